@@ -1,0 +1,29 @@
+using System.Configuration;
+using System.ComponentModel;
+using Vellelia.CWSI.Domain.CommonApi.Entities;
+using Vellelia.CWSI.Infrastructure.Configuration.Utilities;
+
+namespace Vellelia.CWSI.Infrastructure.Configuration.ConfigurationElements
+{
+    public class ClientTypeConfigElement : ConfigurationElement
+    {
+        /// <summary>
+        /// Parsed regardless of case, so "unknown" maps to ClientType.Unknown. Because the
+        /// attribute is required, the default never applies and a missing type fails validation.
+        /// </summary>
+        [ConfigurationProperty("type", IsRequired = true, DefaultValue = ClientType.Unknown)]
+        [TypeConverter(typeof (CaseInsensitiveEnumConfigConverter<ClientType>))]
+        public ClientType ClientType
+        {
+            get { return (ClientType) this["type"]; }
+            set { this["type"] = value; }
+        }
+
+        [ConfigurationProperty("description", IsRequired = false)]
+        public string Description
+        {
+            get { return (string) this["description"]; }
+            set { this["description"] = value; }
+        }
+    }
+}

@@ -1,0 +1,17 @@
+using System.Linq;
+using System.Reflection;
+
+namespace Vellelia.CWSI.Infrastructure.Configuration.Utilities
+{
+    public static class AssemblyAttributeResolver<T>
+    {
+        /// <summary>
+        /// Takes the first attribute of type T on the assembly, or null when none is declared.
+        /// </summary>
+        public static T GetAttributeFromAssembly(Assembly assembly)
+        {
+            var attribute = (T) assembly.GetCustomAttributes(typeof (T), false).FirstOrDefault();
+            return attribute;
+        }
+    }
+}

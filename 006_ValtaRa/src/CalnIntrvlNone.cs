@@ -1,0 +1,120 @@
+using System;
+
+using ValtaRa.Constants;
+using System.Xml; // for serializing and desirializing
+using System.Xml.Serialization; // attributes and namespace for serialization
+namespace ValtaRa
+{
+    #region Constructors
+
+    /// <summary>
+    /// Stores an interval length but has no due date; IsDue and DueDate always throw.
+    /// </summary>
+    [Serializable()]
+    public class CalnIntrvlNone : CalnIntrvl
+    {
+	private TimeInterval calnInterval;
+        #region Constructors
+
+        public CalnIntrvlNone()
+        {
+        }
+        public CalnIntrvlNone(DateTime lastCalnDate, int timeIntrvl, int timeUnit)
+            : base(lastCalnDate)
+        {
+            calnInterval = new TimeInterval( timeIntrvl, (Units)timeUnit, lastCalnDate);
+        }
+
+        #endregion Constructors
+
+        #region Methods
+
+        public override CalnDueStat IsDue(DateTime date)
+        {
+            throw new NotSupportedException();
+        }
+
+        #endregion Methods
+
+        #region Properties
+
+        public override int CalibrationInterval
+        {
+            get
+            {
+                return calnInterval.Value.Days;
+            }
+            set
+            {
+                // TimeSpan(long) takes ticks; this throws NullReferenceException when calnInterval
+                // has not been created.
+                this.calnInterval.Value = new TimeSpan(value);
+            }
+        }
+
+        public override long DispValue
+        {
+            get
+            {
+                return calnInterval.DispValue;
+            }
+        }
+
+
+        public override DateTime DueDate
+        {
+            get
+            {
+                throw new NotSupportedException();
+            }
+            set
+            {
+                throw new NotSupportedException();
+            }
+        }
+
+        public override Units IntervalUnit
+        {
+            get
+            {
+                return calnInterval.DispUnit;
+            }
+            set
+            {
+                this.calnInterval.DispUnit = value;
+            }
+        }
+
+        #endregion Properties
+
+        #region Serialization
+
+        public CalnIntrvlNone(XmlTextReader xmlRd)
+        {
+            ReadValues(xmlRd);
+        }
+
+        protected override void ReadValues(XmlTextReader xmlRd)
+        {
+            base.ReadValues(xmlRd);
+
+            // calnInterval is null after the XmlTextReader constructor, so this setter throws
+            // whenever the attribute is present.
+            if (xmlRd.GetAttribute("CalibrationInterval") != null)
+            {
+                CalibrationInterval = XmlConvert.ToInt32(xmlRd.GetAttribute("CalibrationInterval"));
+            }
+        }
+
+        internal override void WriteValues(XmlTextWriter xmlWr)
+        {
+            xmlWr.WriteStartElement(this.GetType().Name.ToString());
+
+            base.WriteValues(xmlWr);
+
+            xmlWr.WriteEndElement();
+        }
+        #endregion Serialization
+    }
+    #endregion Constructors
+}

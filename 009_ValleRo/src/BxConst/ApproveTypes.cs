@@ -1,0 +1,32 @@
+using System;
+using ValtaRa;
+
+namespace ValleRo.BxConst
+{
+    
+    /// <summary>
+    /// Approve types.
+    /// </summary>
+	[Serializable]
+	public enum ApproveTypes
+	{
+		/// <summary>
+		/// Regular approve, but with electronic signature being needed
+        /// - Approve only (no modifying)
+        /// - Signature dialog (automatically)
+        /// - Success handler
+        /// - Refresh and close if all OK (registered to ApproveOperationSucceeded)
+		/// </summary>
+		ElectronicSignature = 1,
+		
+        /// <summary>
+		/// Regular approve operation
+        /// - Approve only (no modifying)
+        /// - Potential extra checks and actions (registered to ApproveOperationSucceeded)
+        /// - Success handler
+        /// - Refresh and close if all OK (registered to ApproveOperationSucceeded)
+        /// - Message
+        /// </summary>
+		RegularApprove = 2,
+    }
+}

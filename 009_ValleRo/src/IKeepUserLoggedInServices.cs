@@ -1,0 +1,16 @@
+namespace ValleRo
+{
+    /// <summary>
+    /// Programmer interface for user and login manipulation on data server
+    /// </summary>
+    public interface IKeepUserLoggedInServices
+    {
+        // Keep user logged in feature's idle time counter
+        void IdleTimeCounterLock();
+        /// <summary>
+        /// Must be paired with IdleTimeCounterLock; while the lock is held the idle time counter
+        /// does not run.
+        /// </summary>
+        void IdleTimeCounterRelease();
+    }
+}

@@ -1,0 +1,6 @@
+Namespace DataForm
+Partial Class CalProcedure
+    Inherits RenmeNia.DtViewWithFilterBase
+
+End Class
+End Namespace

@@ -1,0 +1,6 @@
+Namespace DataForm
+    Public Enum ITEM
+        POS
+        DEV
+    End Enum
+End Namespace

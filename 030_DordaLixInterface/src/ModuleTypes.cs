@@ -1,0 +1,12 @@
+namespace DordaLixInterface
+{
+    /// <summary>
+    /// Starts at 1, so the default value 0 is no named member.
+    /// </summary>
+    public enum ModuleTypes
+    {
+        CalibratorModule = 1,
+        Weight,
+        ReferenceSensor
+    }
+}

@@ -1,0 +1,3 @@
+Partial Class dsPosition
+
+End Class

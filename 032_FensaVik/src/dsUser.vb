@@ -1,0 +1,5 @@
+Partial Class dsUser
+    Partial Public Class PERSONDataTable
+
+    End Class
+End Class

@@ -1,0 +1,41 @@
+Partial Public Class frmAbout
+  Inherits QualeRia.frmAboutBase
+
+  'Form overrides dispose to clean up the component list.
+  Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
+    If disposing Then
+      If Not (components Is Nothing) Then
+        components.Dispose()
+      End If
+    End If
+    MyBase.Dispose(disposing)
+  End Sub
+
+  'Required by the Windows Form Designer
+  Private components As System.ComponentModel.IContainer
+
+  'NOTE: The following procedure is required by the Windows Form Designer
+  'It can be modified using the Windows Form Designer.  
+  'Do not modify it using the code editor.
+  <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
+    CType(Me.PictureBoxDemo, System.ComponentModel.ISupportInitialize).BeginInit()
+    CType(Me.PictureBoxLight, System.ComponentModel.ISupportInitialize).BeginInit()
+    CType(Me.PictureBoxProfessional, System.ComponentModel.ISupportInitialize).BeginInit()
+    CType(Me.PictureBoxEnterprise, System.ComponentModel.ISupportInitialize).BeginInit()
+    Me.SuspendLayout()
+    '
+    'frmAbout
+    '
+    Me.AutoScaleBaseSize = New System.Drawing.Size(8, 19)
+    Me.ClientSize = New System.Drawing.Size(410, 392)
+    Me.Name = "frmAbout"
+    CType(Me.PictureBoxDemo, System.ComponentModel.ISupportInitialize).EndInit()
+    CType(Me.PictureBoxLight, System.ComponentModel.ISupportInitialize).EndInit()
+    CType(Me.PictureBoxProfessional, System.ComponentModel.ISupportInitialize).EndInit()
+    CType(Me.PictureBoxEnterprise, System.ComponentModel.ISupportInitialize).EndInit()
+    Me.ResumeLayout(False)
+    Me.PerformLayout()
+
+  End Sub
+
+End Class

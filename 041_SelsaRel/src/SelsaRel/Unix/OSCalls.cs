@@ -1,0 +1,9 @@
+namespace SelsaRel.Unix
+{
+	/// <summary>
+	/// No calls are defined for this platform.
+	/// </summary>
+	internal class OSCalls
+	{
+	}
+}

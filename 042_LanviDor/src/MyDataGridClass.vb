@@ -1,0 +1,12 @@
+Friend Class MyDataGridClass
+    Inherits System.Windows.Forms.DataGridView
+    Const WM_KEYDOWN As Integer = &H100
+    Protected Overrides Function ProcessCmdKey(ByRef msg As Message, ByVal keyData As Keys) As Boolean
+        If msg.Msg = WM_KEYDOWN Then
+            ' Delete is reported as handled, so the grid never acts on it.
+            Return (keyData = Keys.Delete)
+        End If
+        Return MyBase.ProcessCmdKey(msg, keyData)
+    End Function
+
+End Class
