@@ -19,7 +19,7 @@ namespace Vellelia.CWSI.Clients.ClientBase
 {
     /// <summary>
     /// Base for CWSI clients. Derived classes implement Route, which receives every incoming binary
-    /// message. It also receives failure messages built locally with ServerMethod.Invalid and a
+    /// message. It also receives failure messages built locally with ServerMethod.UndefinedServerMethod and a
     /// NotFound status.
     /// </summary>
     public abstract class CWSIClientBase : IConsumeServerApiAsync, IDisposable
@@ -81,7 +81,7 @@ namespace Vellelia.CWSI.Clients.ClientBase
             // task.
             var messageMetadata = new MessageMetadata
             {
-                ServerMethod = ServerMethod.GetServerClientListRq,
+                ServerMethod = ServerMethod.GetServerClientList,
                 SourceGuid = ConnectionInfo.ClientId,
                 DestinationGuid = Guid.Empty
             };
@@ -435,7 +435,7 @@ namespace Vellelia.CWSI.Clients.ClientBase
                 // constructor, this branch never applies.
                 var messageMetadata = new MessageMetadata
                 {
-                    ServerMethod = ServerMethod.Invalid,
+                    ServerMethod = ServerMethod.UndefinedServerMethod,
                     Status = new Status()
                     {
                         Code = HttpStatusCode.NotFound,
@@ -444,7 +444,7 @@ namespace Vellelia.CWSI.Clients.ClientBase
                 };
 
                 var message = Serializer.PackNoPayloadMessage(messageMetadata);
-                var messageArgs = new CWSIMessageArgs(messageMetadata, message);
+                var messageArgs = new CWSIMessageArgs(messageMetadata, message, null, false, null);
                 Route(messageArgs);
                 return;
             }
@@ -497,7 +497,7 @@ namespace Vellelia.CWSI.Clients.ClientBase
                 // OnClose, carrying the exception message.
                 var messageMetadata = new MessageMetadata
                 {
-                    ServerMethod = ServerMethod.Invalid,
+                    ServerMethod = ServerMethod.UndefinedServerMethod,
                     Status = new Status()
                     {
                         Code = HttpStatusCode.NotFound,
@@ -506,7 +506,7 @@ namespace Vellelia.CWSI.Clients.ClientBase
                 };
 
                 var message = Serializer.PackNoPayloadMessage(messageMetadata);
-                var messageArgs = new CWSIMessageArgs(messageMetadata, message);
+                var messageArgs = new CWSIMessageArgs(messageMetadata, message, null, false, null);
                 Route(messageArgs);
             }
         }
@@ -581,14 +581,14 @@ namespace Vellelia.CWSI.Clients.ClientBase
             _reconnectTimer.Enabled = false;
             // Success is only seen on the tick after an attempt. With ReconnectAttempts 3 and
             // ReconnectTimeout 5, attempts start at 5, 10 and 15 s, and the 20 s tick reports
-            // ReconnectSuccessful or ReconnectFailed.
+            // Reconnected or ReconnectFailed.
             if (_reconnectAttempts >= Configuration.ReconnectAttempts || WebSocket.Handshaked)
             {
                 // Reset so the next disconnect gets a full set of attempts.
                 _reconnectAttempts = 0;
                 _isReconnecting = false;
                 Log.Debug($"Reconnect halted : {(WebSocket.Handshaked ? "Connected" : "Exhausted Reconnect Attempts")}");
-                OnReconnectEvent(this, WebSocket.Handshaked ? new ReconnectEventArgs(ConnectionInfo, ReconnectEventType.ReconnectSuccessful) : new ReconnectEventArgs(ConnectionInfo, ReconnectEventType.ReconnectFailed));
+                OnReconnectEvent(this, WebSocket.Handshaked ? new ReconnectEventArgs(ConnectionInfo, ReconnectEventType.Reconnected) : new ReconnectEventArgs(ConnectionInfo, ReconnectEventType.ReconnectFailed));
                 return;
             }
 
@@ -612,7 +612,7 @@ namespace Vellelia.CWSI.Clients.ClientBase
             var binaryArgs = (DataReceivedEventArgs) e;
             // Metadata is read from the same bytes, and the whole frame is kept so the payload can
             // be deserialized later.
-            var messageArgs = new CWSIMessageArgs(Serializer.GetMessageMetadata(binaryArgs.Data), binaryArgs.Data);
+            var messageArgs = new CWSIMessageArgs(Serializer.GetMessageMetadata(binaryArgs.Data), binaryArgs.Data, null, false, null);
             Route(messageArgs);
         }
 
@@ -677,7 +677,7 @@ namespace Vellelia.CWSI.Clients.ClientBase
 
         /// <summary>
         /// Raised with Disconnected when a drop is detected. It is raised again with
-        /// ReconnectSuccessful or ReconnectFailed from the timer thread when the cycle ends.
+        /// Reconnected or ReconnectFailed from the timer thread when the cycle ends.
         /// </summary>
         public event EventHandler<ReconnectEventArgs> NotifyReconnectEvent;
     }

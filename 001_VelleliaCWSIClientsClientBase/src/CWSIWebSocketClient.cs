@@ -167,8 +167,8 @@ namespace Vellelia.CWSI.Clients.ClientBase
         /// </summary>
         public bool AllowUnstrustedCertificate
         {
-            get { return _webSocket.AllowUnstrustedCertificate; }
-            set { _webSocket.AllowUnstrustedCertificate = value; }
+            get { return _webSocket.Security.AllowUnstrustedCertificate; }
+            set { _webSocket.Security.AllowUnstrustedCertificate = value; }
         }
 
         #endregion Socket Properties

@@ -351,6 +351,14 @@ namespace ValtaRa
 			return true;
 		}
 
+		/// <summary>
+		/// The uncertainty at the reading alone, without a temperature term.
+		/// </summary>
+		public QuantityValue Get(QuantityValue rdng)
+		{
+			return Get(rdng, null, this._spm);
+		}
+
 		public QuantityValue Get(QuantityValue rdng,QuantityValue temperature)
 		{
 			return Get(rdng, temperature, this._spm);

@@ -83,7 +83,7 @@ namespace ValtaRa
     {
       if (Standardization == Constants.CalPointsStd.SPANVALUES)
         return this;
-      if (Standardization == Constants.CalPointsStd.UNDEFINED_StdvsPerCent)
+      if (Standardization == Constants.CalPointsStd.UNDEFINED)
         throw new Exception("Undefined calibration points!");
       // Percentages are first brought to 0..1 fractions and then scaled, e.g. 25 % of the range
       // 4..20 gives 4 + 0.25 × 16 = 8.
@@ -129,7 +129,7 @@ namespace ValtaRa
         return this;
       if (Standardization == Constants.CalPointsStd.PERCENT)
         return PerCentToStd();
-      if (Standardization == Constants.CalPointsStd.UNDEFINED_StdvsPerCent)
+      if (Standardization == Constants.CalPointsStd.UNDEFINED)
         throw new Exception("Undefined calibration points!");
       Standardization = Constants.CalPointsStd.STANDARDIZED;
       Value span = new Value(rngeMax - rngeMin, Value.UseAwayFromZeroRounding);

@@ -404,6 +404,11 @@ namespace ValtaRa
             RTD_50M_428_06          = -140,
             RTD_100M_428_06         = -141,
 
+            // No file here gives the codes of these; the values lie outside the shared numbering.
+            EXT_TC                  = -1001,
+            EXT_mV                  = -1002,
+            RTD_TRUNC_COND          = -1003,
+
         }
 
         /// <summary>

@@ -129,7 +129,11 @@ namespace ValtaRa.Constants
 		CALRMDL_TRX_II_IS		= 21011112,
 		CALRMDL_MCX_II			= 21012300,
 		CALRMDL_743B			= 30074302,
-		CALRMDL_744				= 30074400
+		CALRMDL_744				= 30074400,
+		// No file here gives the model codes of these two; the negative values only keep them apart
+		// from the known models.
+		CALRMDL_RDC501			= -1,
+		CALRMDL_DUALSDC			= -2
 	}
 
 	[Serializable]
@@ -206,7 +210,9 @@ namespace ValtaRa.Constants
 		Undefined = 0,
 		WetContact = 1,
 		DryContactLow = 2,	// NC contact
-		DryContactHigh = 3	// NO contact
+		DryContactHigh = 3,	// NO contact
+		// Older stored name for a dry contact; IOBlockState maps it on read to DryContactLow or WetContact.
+		DryContact = 4
 	}
 
 	[Serializable]

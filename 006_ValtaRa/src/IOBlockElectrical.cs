@@ -178,7 +178,7 @@ namespace ValtaRa
 
       // Infers a contact type only when the file gave none (or gave Null), only for the listed
       // unit codes, and only for measured signals. Every other case is left as Null.
-      if (ContactType == Constants.ContactTypes.Null)
+      if (ContactType == Constants.ContactTypes.Undefined)
       {
         if (this.Unit.UnitCode == -5 ||
              this.Unit.UnitCode == -6 ||

@@ -151,8 +151,8 @@ namespace ValtaRa
                 }
             }
             throw new EDorvelin(polyns.Length != 0
-                                 ? scaleExist ? ErrCodes.NotFoundTemperatureRange : ErrCodes.NotFoundPolyTempScale
-                                 : ErrCodes.PolyNsrIdxOutOfRange);
+                                 ? scaleExist ? ErrCodes.ValueOutOfSensorRange : ErrCodes.TempScaleNotSupported
+                                 : ErrCodes.SensorNotSupported);
         }
 
         #endregion

@@ -1,7 +1,6 @@
 using System;
 using System.Collections;
 
-using TalbedexHardwareDef;
 using ValtaRa.Exceptions;
 using ValtaRa.Constants;
 
@@ -87,16 +86,16 @@ namespace ValtaRa
                 if (specs is PressureModuleSpecs && 
                     rdngEntity is IOBlockPressure)
                 {
-                    // NOT_SET on the spec side acts as a wildcard for gauge type, and the same
+                    // UNDEFINED on the spec side acts as a wildcard for gauge type, and the same
                     // holds for wire count below.
-                    if ((((PressureModuleSpecs)specs).PressureType != PressureGaugeTypes.NOT_SET) &&
+                    if ((((PressureModuleSpecs)specs).PressureType != PressureTypes.UNDEFINED) &&
                         ((int)((PressureModuleSpecs)specs).PressureType != ((IOBlockPressure)rdngEntity).PressureType))
                         continue;
                 }
                 else if (specs is ElectricalModuleSpecs && 
                     rdngEntity is IOBlockElectrical)
                 {
-                    if ((((ElectricalModuleSpecs)specs).WireCount != WireCounts.NOT_SET) &&
+                    if ((((ElectricalModuleSpecs)specs).WireCount != WireCounts.UNDEFINED) &&
                         ((int)((ElectricalModuleSpecs)specs).WireCount != ((IOBlockElectrical)rdngEntity).WiresNbr))
                         continue;
                 }
@@ -114,12 +113,12 @@ namespace ValtaRa
 
                     if (spec.Sensor != null)
                     {
-                        // NA and NOT_SET scales and an N_A sensor type on the spec side match any
+                        // All and None scales and an UNDEFINED sensor type on the spec side match any
                         // reading sensor.
-                        if ((spec.Sensor.TempScale != TempScales.NA && 
-                                spec.Sensor.TempScale != TempScales.NOT_SET &&
+                        if ((spec.Sensor.TempScale != TempScales.All && 
+                                spec.Sensor.TempScale != TempScales.None &&
                                 spec.Sensor.TempScale != rdng.TempSensor.TempScale) ||
-                            (spec.Sensor.Type != (int)SensorType.N_A &&
+                            (spec.Sensor.Type != (int)Sensors.UNDEFINED &&
                                 spec.Sensor.Type != rdng.TempSensor.Type))
                             continue;
 
@@ -147,7 +146,7 @@ namespace ValtaRa
                                         {
                                             if (((ExternalRJ)spec_sensor.RJ).Sensor is SensorRTD)
                                             {
-                                                if (((SensorRTD)((ExternalRJ)spec_sensor.RJ).Sensor).WiresNbr != (int)WireCounts.NOT_SET &&
+                                                if (((SensorRTD)((ExternalRJ)spec_sensor.RJ).Sensor).WiresNbr != (int)WireCounts.UNDEFINED &&
                                                   ((SensorRTD)((ExternalRJ)spec_sensor.RJ).Sensor).WiresNbr !=
                                                   ((SensorRTD)((ExternalRJ)rdng_sensor.RJ).Sensor).WiresNbr)
                                                     continue;
@@ -155,7 +154,7 @@ namespace ValtaRa
                                             else
                                             if (((ExternalRJ)spec_sensor.RJ).Sensor is SensorCallendarVanDusen)
                                             {
-                                                if (((SensorCallendarVanDusen)((ExternalRJ)spec_sensor.RJ).Sensor).WiresNbr != (int)WireCounts.NOT_SET &&
+                                                if (((SensorCallendarVanDusen)((ExternalRJ)spec_sensor.RJ).Sensor).WiresNbr != (int)WireCounts.UNDEFINED &&
                                                   ((SensorCallendarVanDusen)((ExternalRJ)spec_sensor.RJ).Sensor).WiresNbr !=
                                                   ((SensorCallendarVanDusen)((ExternalRJ)rdng_sensor.RJ).Sensor).WiresNbr)
                                                     continue;
@@ -167,7 +166,7 @@ namespace ValtaRa
                         }
                         else if (spec.Sensor is SensorRTD && spec.Sensor is SensorRTD)
                         {
-                            if ((((SensorRTD)spec.Sensor).WiresNbr != (int)WireCounts.NOT_SET) &&
+                            if ((((SensorRTD)spec.Sensor).WiresNbr != (int)WireCounts.UNDEFINED) &&
                                 (((SensorRTD)spec.Sensor).WiresNbr != (((SensorRTD)rdng.TempSensor).WiresNbr)))
                                 continue;
                         }

@@ -2,7 +2,6 @@ using System;
 using System.Xml;
 using ValtaRa.Constants;
 using ValtaRa.Exceptions;
-using AppDataUtils;
 
 namespace ValtaRa
 {
@@ -18,7 +17,7 @@ namespace ValtaRa
 		private int _mode;
 
 		///Default Constructor
-		public RefJunction() : this((int)RJModes.RJ_Manual) { }
+		public RefJunction() : this((int)RJModes.MANUAL) { }
 
 		// Constructor
 		public RefJunction(int mode)
@@ -59,13 +58,13 @@ namespace ValtaRa
 		public MeasSensor Sensor; // external sensor, may be null
 
 		///Default Constructor
-		public ExternalRJ() : base((int)RJModes.RJ_External) { }
+		public ExternalRJ() : base((int)RJModes.EXTERNAL) { }
 
 		///Constructor with argument
 		public ExternalRJ(RJModes mode) : base((int)mode) { }
 
 		// internal: constructor based on xml-file
-		internal ExternalRJ(XmlTextReader xmlRd) : base((int)RJModes.RJ_External)
+		internal ExternalRJ(XmlTextReader xmlRd) : base((int)RJModes.EXTERNAL)
 		{
 			// Reads forward until the end tag named after this type. It must be called while the
 			// reader is on this type's start element.
@@ -127,10 +126,10 @@ namespace ValtaRa
 		public double ErrRdOut;    // correction for display output
 
 		/// Constructor
-		public ManualRJ() : base((int)RJModes.RJ_Manual) { ErrRdOut = 0; }
+		public ManualRJ() : base((int)RJModes.MANUAL) { ErrRdOut = 0; }
 
 		// internal: constructor based on xml-file
-		internal ManualRJ(XmlTextReader xmlRd) : base((int)RJModes.RJ_Manual)
+		internal ManualRJ(XmlTextReader xmlRd) : base((int)RJModes.MANUAL)
 		{
 			// Temperature stays null if no QuantityValue child is found.
 			ReadValues(xmlRd);
@@ -179,14 +178,14 @@ namespace ValtaRa
 		public double ErrRdOut;    // correction for display output
 
 		/// Constructor
-		public ManualRJ_0C() : base((int)RJModes.RJ_0C) { 
+		public ManualRJ_0C() : base((int)RJModes.MANUAL_0C) { 
 				ErrRdOut = 0;
 				// The temperature is fixed at 0 C.
 				Temperature = new QuantityValue(Unit.C, new Value(0.0, Value.UseAwayFromZeroRounding));
 		}
 
 		// internal: constructor based on xml-file
-		internal ManualRJ_0C(XmlTextReader xmlRd) : base((int)RJModes.RJ_0C)
+		internal ManualRJ_0C(XmlTextReader xmlRd) : base((int)RJModes.MANUAL_0C)
 		{
 			// Nothing is read from XML. Temperature is always reset to 0 C, because WriteValues
 			// stores only Mode.

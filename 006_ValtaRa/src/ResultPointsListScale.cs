@@ -4,9 +4,7 @@ using System.Xml;
 using System.Collections;
 using System.Collections.Generic;
 using System.Runtime.Serialization.Formatters.Binary;
-using TalbedexCommonFunctionality;
 using Algorithms;
-using Algorithms.Shared;
 using ValtaRa.Constants;
 
 namespace ValtaRa

@@ -25,7 +25,7 @@ namespace ValtaRa
         public SensorRTD( int snsrType ) : base( snsrType )
         {
             // Output is a resistance, so the electrical unit is fixed to ohm for every RTD type.
-            _elOutUnit = new MeasUnit( ValtaRa.Constants.Unit.ohm );
+            _elOutUnit = new MeasUnit( Unit.ohm );
             polySnsr = new Horner();
 
             switch ( (Sensors)_type)

@@ -1,5 +1,4 @@
 using System;
-using AppDataUtils;
 
 namespace ValtaRa
 {

@@ -2,7 +2,6 @@ using System;
 using System.Xml;
 using ValtaRa.Constants;
 using ValtaRa.Exceptions;
-using AppDataUtils;
 using Algorithms;
 
 namespace ValtaRa

@@ -1,5 +1,4 @@
 using System;
-using TalbedexHardwareDef;
 using ValtaRa.Constants;
 using ValtaRa.Exceptions;
 
@@ -230,7 +229,7 @@ namespace ValtaRa
 
             // For RTD_TRUNC_COND, the back-conversion starts from at least 50.0 C. Lower readings
             // use 50.0 as the starting guess passed to TempValue.
-            if (Sensor.Type == (int)SensorType.RTD_TRUNC_COND)
+            if (Sensor.Type == (int)Sensors.RTD_TRUNC_COND)
             {
                 if (elDisplayedTemp.Value.RawReading < 50.0)
                     truncWaterTemp = Sensor.TempValue(elTempPlusSpecs, 50.0, 0.005);

@@ -230,7 +230,7 @@ namespace ValtaRa
 		{
 			// The mode sets the search order: values above InvalidInterpolation search ascending
 			// x, values below search descending x.
-			if (interpolationModeOfPointsX == InterpolationModes.InvalidInterpolation)
+			if (interpolationModeOfPointsX == InterpolationModes.Undefined)
 			{
 				return spline_calc_status_codes.SPCS_CALC_ERROR;
 			}
@@ -239,7 +239,7 @@ namespace ValtaRa
 			int right
 				= transferFunctionPoints.Count;
 			int mid;
-			if (interpolationModeOfPointsX > InterpolationModes.InvalidInterpolation)
+			if (interpolationModeOfPointsX > InterpolationModes.Undefined)
 			{
 				// The binary search ends with left as the last point whose x is below x and right
 				// as the first at or above it.

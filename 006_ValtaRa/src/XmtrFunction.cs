@@ -109,7 +109,7 @@ namespace ValtaRa
 					break;
 
 				default:
-				case (ValtaRa.Constants.TrFunTypes.SquareRoot):
+				case (ValtaRa.Constants.TrFunTypes.SquarRoot):
 					// Both terms are measured from the low bound, so x equal to the input low
 					// always gives the output low.
 					y = slope () *
@@ -134,7 +134,7 @@ namespace ValtaRa
 					break;
 
 				default:
-				case (ValtaRa.Constants.TrFunTypes.SquareRoot):
+				case (ValtaRa.Constants.TrFunTypes.SquarRoot):
 					// This Pow2N call passes the function type, unlike the one-argument call in
 					// invSlope.
 					x = invSlope () *
@@ -159,7 +159,7 @@ namespace ValtaRa
 					break;
 
 				default:
-				case (ValtaRa.Constants.TrFunTypes.SquareRoot):
+				case (ValtaRa.Constants.TrFunTypes.SquarRoot):
 					// The square-root error is the difference of the curve at x and at x plus the
 					// error, normalised by the input span; its sign is the reverse of the error
 					// added.
@@ -182,7 +182,7 @@ namespace ValtaRa
 					break;
 
 				default:
-				case (ValtaRa.Constants.TrFunTypes.SquareRoot):
+				case (ValtaRa.Constants.TrFunTypes.SquarRoot):
 					// The output values are normalised to the output span and squared before
 					// Pow2N, so the result is a fraction of the input span.
 					outCalErr = _inRange.Span *

@@ -2,7 +2,7 @@ using System;
 using System.Collections;
 using System.Collections.Generic;
 using ValtaRa;
-using EventID = ValtaRa.EventID;
+using Constants = ValtaRa.Constants;
 
 namespace ValleRo
 {
@@ -25,13 +25,13 @@ namespace ValleRo
         /// <param name="getOnlyCalibrators">selects calibrators or generators or both</param>
         /// <param name="getWeightSets">flag specifying whether or not weight sets are needed</param>
         /// <param name="getSpecs">Specs of the calibrator</param>
-        CalibratorList GetCalibratorsList(bool getOnlyCalibrators, bool getWeightSets, bool getSpecs, Constants.CalibratorSortOrder calibratorSortOrder = Constants.CalibratorSortOrder.Name);
+        CalibratorList GetCalibratorsList(bool getOnlyCalibrators, bool getWeightSets, bool getSpecs, Constants.CalibratorSortOrder calibratorSortOrder = Constants.CalibratorSortOrder.MODEL);
 
 		/// <param name="getOnlyCalibrators">selects calibrators or generators or both</param>
 		/// <param name="getWeightSets">flag specifying whether or not weight sets are needed</param>
         /// <param name="getSpecs">Specs of the calibrator</param>
         /// <param name="bDBConversion">Method called by database convertor, not to be used outside it.</param>
-        CalibratorList GetCalibratorsList(bool getOnlyCalibrators, bool getWeightSets, bool getSpecs, bool bDBConversion, Constants.CalibratorSortOrder calibratorSortOrder = Constants.CalibratorSortOrder.Name);
+        CalibratorList GetCalibratorsList(bool getOnlyCalibrators, bool getWeightSets, bool getSpecs, bool bDBConversion, Constants.CalibratorSortOrder calibratorSortOrder = Constants.CalibratorSortOrder.MODEL);
 
 		/// <summary>
 		/// Gets calibrator list with recommendation information for the specified procedure code
@@ -46,13 +46,13 @@ namespace ValleRo
 		/// <param name="getOnlyCalibrators">selects calibrators or generators or both</param>
 		/// <param name="getWeightSets">flag specifying whether or not weight sets are needed</param>
         /// <param name="procCode">procedure code of the calibrator need information for</param>
-        CalibratorList GetRecommendedCalibratorsList(bool getOnlyCalibrators, bool getWeightSets, int procCode, Constants.CalibratorSortOrder calibratorSortOrder = Constants.CalibratorSortOrder.Name);
+        CalibratorList GetRecommendedCalibratorsList(bool getOnlyCalibrators, bool getWeightSets, int procCode, Constants.CalibratorSortOrder calibratorSortOrder = Constants.CalibratorSortOrder.MODEL);
 
         /// <param name="getOnlyCalibrators">selects calibrators or generators or both</param>
         /// <param name="getWeightSets">flag specifying whether or not weight sets are needed</param>
         /// <param name="getSpecs">Specs of the calibrator</param>
         /// <param name="procCode">procedure code of the calibrator need information for</param>
-        CalibratorList GetRecommendedCalibratorsList(bool getOnlyCalibrators, bool getWeightSets, bool getSpecs, int procCode, Constants.CalibratorSortOrder calibratorSortOrder = Constants.CalibratorSortOrder.Name);
+        CalibratorList GetRecommendedCalibratorsList(bool getOnlyCalibrators, bool getWeightSets, bool getSpecs, int procCode, Constants.CalibratorSortOrder calibratorSortOrder = Constants.CalibratorSortOrder.MODEL);
 
 	
 		// methods to process data

@@ -1,7 +1,9 @@
 using System;
 
 using ValtaRa;
-using ValtaRa.Resources;
+using Constants = ValtaRa.Constants;
+using Calibrator = ValtaRa.Calibrator;
+using User = ValleRo.RenleRo.User;
 
 using ValleRo.RenleRo;
 using System.Collections;

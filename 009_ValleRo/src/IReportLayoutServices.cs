@@ -2,7 +2,6 @@ using ValleRo.RenleRo;
 using ValleRo.BxData;
 
 using ValtaRa;
-using ValtaRa.BxGeneric;
 
 namespace ValleRo
 {

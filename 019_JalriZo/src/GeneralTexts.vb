@@ -18,4 +18,27 @@ Public Enum GeneralTexts As Integer
     No = 12
     Replace = 13
     Details = 14
+    Help = 15
+    Abort = 16
+    Skip = 17
+    Define = 18
+    Export = 19
+    Back = 20
+    ' Other names the designers use for the same texts.
+    None = _ENTERED_
+    NOTSPECIFIED = _ENTERED_
+    NUL = _ENTERED_
+    msgOK_ID = Ok
+    cOk = Ok
+    btn_ok_text = Ok
+    rsCancel = Cancel
+    cCancel = Cancel
+    msgCancel_ID = Cancel
+    btn_cancel_text = Cancel
+    CancelButton = Cancel
+    g_button_delete = Delete
+    DeleteButton = Delete
+    g_button_close = Close
+    g_button_export = Export
+    rsBack = Back
 End Enum

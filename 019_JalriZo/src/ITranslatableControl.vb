@@ -5,6 +5,7 @@ Imports System.Drawing
 Public Interface ITranslatableControl
     Sub BxChangeText(ByVal sNewText As String)
     Function BxGetOriginalText() As String
+    ReadOnly Property BxText() As String
     Function BxGetSize() As Size
     Function BxGetLocation() As Point
     Sub BxLaunchEnterNewText()

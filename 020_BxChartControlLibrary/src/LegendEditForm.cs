@@ -428,9 +428,9 @@ namespace BxChartControlLibrary
 			// Other styles have no entry and would throw.
 			DashStyleComboBox.SelectedIndex = (int)ParentLegend.Chart.Series[Sel].LineStyle;
 			SeriesWidthLabel.Enabled = true;
- 			// Tick size applies to every series type except LinearValueSeries; its spinner accepts
- 			// 0..25.
- 			if (ParentLegend.Chart.Series[Sel].SeriesType == ChartTypes.LinearValueSeries)
+ 			// Tick size applies to every series type except Undefined (the plain line series);
+ 			// its spinner accepts 0..25.
+ 			if (ParentLegend.Chart.Series[Sel].SeriesType == Series_Type.Undefined)
 			{
 				TickSizeLabel.Visible = false;
 				TickSizeNumericUpDown.Visible = false;

@@ -4,6 +4,7 @@
 Public Interface IAutoPos
    Property BxPreviousField() As IAutoPos
    Property BxParallelParentField() As ICtrl 'Parallel field who is owner of this control.
+   Property BxNextField() As IAutoPos 'Field whose previous field is this control.
 End Interface
 
 Public Interface ICtrl : Inherits IAutoPos

@@ -29,7 +29,7 @@ Public Class ImprovedRichTextBox
     End Property
 
     Private _bxNextField As IAutoPos
-    Friend Property BxNextField As IAutoPos
+    Friend Property BxNextField As IAutoPos Implements IAutoPos.BxNextField
         Get
             Return _bxNextField
         End Get

@@ -27,7 +27,7 @@ Public Class Label
     End Property
 
     Private _BxNextField As IAutoPos
-    Friend Property BxNextField As IAutoPos
+    Friend Property BxNextField As IAutoPos Implements IAutoPos.BxNextField
         Get
             Return _BxNextField
         End Get

@@ -29,7 +29,7 @@ Public Class RichTextBox
     End Property
 
     Private _BxNextField As IAutoPos
-    Friend Property BxNextField As IAutoPos
+    Friend Property BxNextField As IAutoPos Implements IAutoPos.BxNextField
         Get
             Return _BxNextField
         End Get

@@ -34,7 +34,7 @@ Public Class TextBox : Inherits System.Windows.Forms.TextBox : Implements ICtrl
    ''' <summary>
    ''' The field whose previous field is this field
    ''' </summary>
-   Friend Property BxNextField() As IAutoPos
+   Friend Property BxNextField() As IAutoPos Implements IAutoPos.BxNextField
       Get
          Return _BxNextField
       End Get

@@ -1,6 +1,7 @@
 using System;
 using System.Collections;
 using ValtaRa;
+using Constants = ValtaRa.Constants;
 
 namespace PrivoTia
 {

@@ -8,10 +8,10 @@ namespace Vellelia.CWSI.Infrastructure.Configuration.ConfigurationElements
     public class ClientTypeConfigElement : ConfigurationElement
     {
         /// <summary>
-        /// Parsed regardless of case, so "unknown" maps to ClientType.Unknown. Because the
+        /// Parsed regardless of case, so "undefined" maps to ClientType.Undefined. Because the
         /// attribute is required, the default never applies and a missing type fails validation.
         /// </summary>
-        [ConfigurationProperty("type", IsRequired = true, DefaultValue = ClientType.Unknown)]
+        [ConfigurationProperty("type", IsRequired = true, DefaultValue = ClientType.Undefined)]
         [TypeConverter(typeof (CaseInsensitiveEnumConfigConverter<ClientType>))]
         public ClientType ClientType
         {

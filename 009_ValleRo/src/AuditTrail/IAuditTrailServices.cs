@@ -2,6 +2,7 @@ using System;
 using System.Collections;
 
 using ValtaRa;
+using Constants = ValtaRa.Constants;
 
 namespace ValleRo.AuditTrail
 {

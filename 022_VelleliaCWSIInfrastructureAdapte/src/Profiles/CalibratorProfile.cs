@@ -55,7 +55,7 @@ namespace Vellelia.CWSI.Infrastructure.Adapter.CommonInterface.Profiles
                 .ForMember(d => d.TempCoefficient, o => o.MapFrom(s => s.TemperatureCoefficient))
                 .ForMember(d => d.SpecsCalcAlgorithm, o => o.MapFrom(s => (int)s.SpecsCalcAlgorithm));
 
-            // ExtType holds the integer code of ExternalInternalModuleType, derived from the
+            // ExtType holds the integer code of ExtTypes, derived from the
             // boolean External flag. Specs is mapped element by element through the Specs to
             // Specification map above, so that map must exist for this one to work.
             CreateMap<DordaLixInterface.Module, Domain.ClientApi.Entities.Module>()
@@ -66,7 +66,7 @@ namespace Vellelia.CWSI.Infrastructure.Adapter.CommonInterface.Profiles
                 .ForMember(d => d.CalibrationInterval, o => o.MapFrom(s => s.CalibrationInterval))
                 .ForMember(d => d.DueDate, o => o.MapFrom(s => s.DueDate))
                 .ForMember(d => d.CalibrationLabName, o => o.MapFrom(s => s.CalibrationLaboratoryName))
-                .ForMember(d => d.ExtType, o => o.MapFrom(s => s.External ? (int)ExternalInternalModuleType.External : (int)ExternalInternalModuleType.Internal))
+                .ForMember(d => d.ExtType, o => o.MapFrom(s => s.External ? (int)ExtTypes.External : (int)ExtTypes.Internal))
                 .ForMember(d => d.Specifications, o => o.MapFrom(s => s.Specs))
                 .ForMember(d => d.Note, o => o.MapFrom(s => s.ReferenceNotes))
                 .ForMember(d => d.ModuleType, o => o.MapFrom(s => (int)s.ModuleType));
@@ -121,7 +121,7 @@ namespace Vellelia.CWSI.Infrastructure.Adapter.CommonInterface.Profiles
                 .ForMember(d => d.SensorType, o => o.MapFrom(s => s.Sensor))
                 .ForMember(d => d.TemperatureScale, o => o.Condition(s => s.TemperatureScale.HasValue)).ForMember(d => d.TemperatureScale, o => o.MapFrom(s => (TemperatureScales)s.TemperatureScale))
                 .ForMember(d => d.SensorFamily, o => o.Condition(s => s.SensorFamily.HasValue)).ForMember(d => d.SensorFamily, o => o.MapFrom(s => (SensorFamilies)s.SensorFamily))
-                .ForMember(d => d.RJMode, o => o.Condition(s => s.RjMode.HasValue)).ForMember(d => d.RJMode, o => o.MapFrom(s => (IOBlockTemperatureTC.RJModes)s.RjMode))
+                .ForMember(d => d.RJMode, o => o.Condition(s => s.RjMode.HasValue)).ForMember(d => d.RJMode, o => o.MapFrom(s => (DordaLixInterface.IOBlockTemperatureTC.RJModes)s.RjMode))
                 .ForMember(d => d.MinOperatingTemperature, o => o.MapFrom(s => s.MinOperationTemp))
                 .ForMember(d => d.MaxOperatingTemperature, o => o.MapFrom(s => s.MaxOperationTemp))
                 .ForMember(d => d.MinSpecsTemperature, o => o.MapFrom(s => s.MinSpecificationTemp))
@@ -142,7 +142,7 @@ namespace Vellelia.CWSI.Infrastructure.Adapter.CommonInterface.Profiles
                 .ForMember(d => d.CalibrationInterval, o => o.MapFrom(s => s.CalibrationInterval))
                 .ForMember(d => d.DueDate, o => o.MapFrom(s => s.DueDate))
                 .ForMember(d => d.CalibrationLaboratoryName, o => o.MapFrom(s => s.CalibrationLabName))
-                .ForMember(d => d.External, o => o.MapFrom(s => (ExternalInternalModuleType)s.ExtType == ExternalInternalModuleType.External))
+                .ForMember(d => d.External, o => o.MapFrom(s => (ExtTypes)s.ExtType == ExtTypes.External))
                 .ForMember(d => d.Specs, o => o.MapFrom(s => s.Specifications))
                 .ForMember(d => d.ReferenceNotes, o => o.MapFrom(s => s.Note))
                 .ForMember(d => d.ModuleType, o => o.Condition(s => s.ModuleType.HasValue)).ForMember(d => d.ModuleType, o => o.MapFrom(s => (ModuleTypes)s.ModuleType));

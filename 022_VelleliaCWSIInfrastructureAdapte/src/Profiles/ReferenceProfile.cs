@@ -1,6 +1,4 @@
-using Vellelia.CWSI.Domain.CommonApi.Contracts.Entities;
 using AutoMapper;
-using Vellelia.CWSI.Domain.ClientApi.Contracts;
 using Vellelia.CWSI.Domain.ClientApi.Entities;
 using System.Linq.Expressions;
 using CalibratorCommonInterface = DordaLixInterface;

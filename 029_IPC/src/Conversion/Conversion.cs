@@ -125,7 +125,7 @@ namespace Conversion
 		{
 			// Only the port and the requested item mask are sent, and the reply arrives through
 			// Add.
-			Message msg = new Message(MessageId.RESPONSE_CALIBR_INFO);
+			Message msg = new Message(MessageId.IPCM_CALINFO_QRY);
 			msg.info[0] = (sbyte)(info.ComPort);
 			msg.info[1] = (sbyte)(byte)(info.Info);
 			return msg;
@@ -389,7 +389,7 @@ namespace Conversion
 		}
 		public static implicit operator Message(InstrumentIk list)
 		{
-			Message msg = new Message(MessageId.REQUEST_CONTROL_ON);
+			Message msg = new Message(MessageId.IPCM_DELETE);
 			msg.info[0] = (sbyte)(list.ComPort);
 			msg.info[1] = (sbyte)(byte)(list.DataType);
 			list.BcpIk.SetBcpik(msg,2);
@@ -764,7 +764,7 @@ namespace Conversion
 		public static implicit operator Message(GetDeviceData info)
 		{
 
-			Message msg = new Message(MessageId.REQUEST_GET_DEVICE_DATA);
+			Message msg = new Message(MessageId.IPCM_DUT_UPLD);
 			msg.info[0] = (sbyte)(info.ComPort);
 			info.BcpIk.SetBcpik(msg,1);
 			return msg;
@@ -916,7 +916,7 @@ namespace Conversion
 
 		public static implicit operator Message(PositionName name)
 		{
-			Message msg = new Message(MessageId.REQUEST_SET_POSNAME);
+			Message msg = new Message(MessageId.IPCM_POSITION_NAME);
 			msg.info[0] = (sbyte)(name.ComPort);
 			// The name is capped at 50 characters, so the length byte stays positive in the signed
 			// buffer and matches what the reader takes.
@@ -1031,7 +1031,7 @@ namespace Conversion
 		}
 		public static implicit operator Message(InputDef input)
 		{
-			Message msg = new Message(MessageId.REQUEST_SET_INPUT);
+			Message msg = new Message(MessageId.IPCM_QDEF_INPUT);
 			msg.info[0] = (sbyte)(input.ComPort);
 			msg.info[1] = (sbyte)(input.qType);
 			msg.info[2] = (sbyte)(input.qTcat);

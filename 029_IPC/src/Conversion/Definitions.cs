@@ -51,7 +51,7 @@ namespace Conversion
             // Layout: byte 0 is the port, the BCPIK block starts at offset 1, and the
             // remaining-instrument count is a short at offset 64. Values above 32767 wrap when
             // cast to short.
-            IPC.Message msg =  new IPC.Message(IPC.MessageId.IPCM_INSTRUMENT);
+            IPC.Message msg =  new IPC.Message(IPC.MessageId.IPCM_BATCH_DWNLD);
             // Byte fields go through sbyte because info is sbyte. A port of 200 is stored as -56,
             // and casting back to byte on the receiving side restores 200.
             msg.info[0] = (sbyte)inst.ComPort;
@@ -179,7 +179,7 @@ namespace Conversion
         private IPC.Message GetSn()
         {
             // si el número de serie es mayor a 50 caracteres entonces asignar 50
-            IPC.Message m = new IPC.Message(IPC.MessageId.IPCM_DUT_NUMBER);
+            IPC.Message m = new IPC.Message(IPC.MessageId.IPCM_DUT_SN);
             m.info[0] = (sbyte)ComPort;
             if(DutSn.Length > 50)
             {
@@ -397,7 +397,7 @@ namespace Conversion
         /// <returns>IPC message to be sent</returns>
         public static implicit operator IPC.Message(OutputDef output)
         {
-            IPC.Message msg = new IPC.Message(IPC.MessageId.IPCM_OUTPUT);
+            IPC.Message msg = new IPC.Message(IPC.MessageId.IPCM_QDEF_OUTPUT);
 
             msg.info[0] = (sbyte)output.ComPort;
 
@@ -947,7 +947,7 @@ namespace Conversion
         {
             for(int i = 0 ; i < Count ; i+=25)
             {
-                IPC.Message msg = new IPC.Message(IPC.MessageId.IPCM_TPSET);
+                IPC.Message msg = new IPC.Message(IPC.MessageId.IPCM_BDWNLD_TPOINTS);
                 msg.info[0] = (sbyte)ComPort;
                 msg.info[1] = 25;
                 if(25+i > Count)
@@ -965,7 +965,7 @@ namespace Conversion
             }
             // Always sent, even with no points. It tells the receiver the list is complete and
             // carries dwTime.
-            IPC.Message m = new IPC.Message(IPC.MessageId.IPCM_TPSET);
+            IPC.Message m = new IPC.Message(IPC.MessageId.IPCM_BDWNLD_TPOINTS);
             m.info[0] = (sbyte)ComPort;
             m.info[1] = 0;
             Conv.SetInt(m.info,2,dwTime);
@@ -1037,7 +1037,7 @@ namespace Conversion
         /// <returns>IPC message to be sent</returns>
         public static implicit operator IPC.Message(ProcedureDef procedure)
         {
-            IPC.Message msg =  new IPC.Message(IPC.MessageId.IPCM_PROCEDURE);
+            IPC.Message msg =  new IPC.Message(IPC.MessageId.IPCM_BDWNLD_PROCEDURE);
 
             msg.info[0] = (sbyte)procedure.ComPort;
            
@@ -1149,7 +1149,7 @@ namespace Conversion
         /// <returns>IPC message to be sent</returns>
         public static implicit operator IPC.Message(StrategyDef strategy)
         {
-            IPC.Message msg = new IPC.Message(IPC.MessageId.IPCM_STRATEGY);
+            IPC.Message msg = new IPC.Message(IPC.MessageId.IPCM_BDWNLD_STRATEGY);
             msg.info[0] = (sbyte)strategy.ComPort;
            
             Conv.SetFloat(msg.info,1,strategy.ErrRejectIf);
@@ -1241,7 +1241,7 @@ namespace Conversion
         /// <returns>IPC message to be sent</returns>
         public static implicit operator IPC.Message(GetResultData resu)
         {
-            IPC.Message msg = new IPC.Message(IPC.MessageId.IPCM_GETRESULT);
+            IPC.Message msg = new IPC.Message(IPC.MessageId.IPCM_BATCH_UPLD);
             msg.info[0] = (sbyte)resu.ComPort;
             resu.BcpIk.SetBcpik(msg, 1);
             return msg;

@@ -1,6 +1,4 @@
 using System;
-using TALBEDEX.AppData;
-using TALBEDEX.AppUtilities;
 
 namespace Conversion
 {

@@ -601,9 +601,9 @@ namespace IPC
 							// The finally block makes sure the driver always gets an overwrite
 							// answer, even if the dialog or the handler throws.
 							if (conf.OverWrite)
-								ipc.Send(new Conversion.MiscInfo(Port, MiscInfo.OVERWRITE_ON));
+								ipc.Send(new Conversion.MiscInfo(Port, MiscInfo.OK));
 							else
-								ipc.Send(new Conversion.MiscInfo(Port, MiscInfo.OVERWRITE_OFF));
+								ipc.Send(new Conversion.MiscInfo(Port, MiscInfo.CANCEL));
 						}
 						// If overwrite is allowed, Instrument stays set and a later confirmation
 						// finishes this send.

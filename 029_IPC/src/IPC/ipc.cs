@@ -3,8 +3,6 @@ using System.Collections;
 using System.Collections.Specialized;
 using System.ComponentModel;
 using System.Threading;
-using TALBEDEX.AppData;
-using TALBEDEX.AppUtilities;
 using Conversion;
 
 namespace IPC
@@ -465,7 +463,7 @@ namespace IPC
 
 			switch (err)
 			{
-				case MailSlot.Mail.ErrorId.ERROR_OK:
+				case MailSlot.Mail.ErrorId.OK:
 					// Every received message that is not itself an ACK or NAK is acknowledged with
 					// its own refno, so the sender can stop retrying.
 					if (ipcm.IsAck == false && ipcm.IsNak == false)
@@ -473,26 +471,26 @@ namespace IPC
 
 					return ipcm;
 										
-				case MailSlot.Mail.ErrorId.IPCM_NO_MESSAGE:
+				case MailSlot.Mail.ErrorId.NO_MORE_MESSAGES:
 					ipcm.Clear();
 					return ipcm;
 				
-				case MailSlot.Mail.ErrorId.IPCM_MX_DATA:
-					// IPCM_MX_DATA is answered with a NAK and dropped, so the sender retries.
+				case MailSlot.Mail.ErrorId.INVALID_DATA:
+				case MailSlot.Mail.ErrorId.CHECKSUM_ERROR:
+					// Invalid or corrupt data is answered with a NAK and dropped, so the sender retries.
 					if (ipcm.IsAck == false && ipcm.IsNak == false)
 						MySLot.SendMailSlotMesssage(new Message(AckId.NAK, ipcm.refno));
 
 					ipcm.Clear();
 					return ipcm;
 
-				case MailSlot.Mail.ErrorId.ERROR_NO_SLOT:
-				case MailSlot.Mail.ErrorId.ERROR_CREAT_SLOT:
-				case MailSlot.Mail.ErrorId.ERROR_OPEN_SLOT:
-				case MailSlot.Mail.ErrorId.IPCM_NX_NODE:
-				case MailSlot.Mail.ErrorId.ERROR_SEND:
+				case MailSlot.Mail.ErrorId.MEMORY_ERROR:
+				case MailSlot.Mail.ErrorId.INVALID_HANDLE:
+				case MailSlot.Mail.ErrorId.READ_ERROR:
+				case MailSlot.Mail.ErrorId.WRITE_ERROR:
 					// Slot and send errors are reported and stop the thread. The returned message
 					// is cleared, so callers see it as empty.
-					Invoker(err);
+					Invoker((ErrorId)err);
 					this.endthread = true;
 					ipcm.Clear();
 					return ipcm;
@@ -669,11 +667,11 @@ namespace IPC
 			} 
 			catch
 			{
-					this.Invoker(new Message((MessageId)MessageId.ERROR_EXCEPTION));
+					this.Invoker(new Message((MessageId)ErrorId.ERROR_EXCEPTION));
 			}
 			finally
 			{
-				MySLot.SendMailSlotMesssage(new Message((MessageId)MessageId.IPCM_CLOSE));
+				MySLot.SendMailSlotMesssage(new Message((MessageId)MessageId.IPCM_STOP));
 	
 				MySLot.Dispose();
 				

@@ -208,7 +208,7 @@ Partial Public Class BxObjectListView
     ''' Rejects an object already in the list by Equals, scanning every row; items that are not
     ''' CarrierItem are skipped. A Nothing caption uses the object's ToString.
     ''' </summary>
-    Public Function BxAddObject(ByVal baseObj As ValleRo.RenleRo.Base, ByVal sCaption As String) As CarrierItem
+    Public Function BxAddObject(ByVal baseObj As ValleRo.RenleRo.Base, Optional ByVal sCaption As String = Nothing) As CarrierItem
 
         'check if exists
         Dim itemObject As Object

@@ -97,8 +97,8 @@ namespace VeltaRia
 		public bool DorvelinOption36											{get{return this.options_bits[(int)DorvelinOptionBits.FREE_36];}}
 		public bool DorvelinOption37											{get{return this.options_bits[(int)DorvelinOptionBits.FREE_37];}}
 		// ELVILIX version
-		public bool OptionLightVersion										{get{return this.options_bits[(int)DorvelinOptionBits.ELVILIX_LIGHT_VERSION];}}
-		public bool OptionEnterpriseVersion									{get{return this.options_bits[(int)DorvelinOptionBits.ELVILIX_ENTERPRISE_VERSION];}}
+		public bool OptionLightVersion										{get{return this.options_bits[(int)DorvelinOptionBits.LIGHT_VERSION];}}
+		public bool OptionEnterpriseVersion									{get{return this.options_bits[(int)DorvelinOptionBits.ENTERPRISE_VERSION];}}
 
 		#endregion
 		#region strings
@@ -209,9 +209,9 @@ namespace VeltaRia
 
 			// The counting pass and the filling pass below must use identical conditions. If they
 			// differ, the array is too short and throws, or it ends with null entries. Both loops
-			// treat every enum value from NON_EVALUATION to ELVILIX_ENTERPRISE_VERSION as an index
+			// treat every enum value from NON_EVALUATION to ENTERPRISE_VERSION as an index
 			// into options_bits.
-			for (option = DorvelinOptionBits.NON_EVALUATION; option <= DorvelinOptionBits.ELVILIX_ENTERPRISE_VERSION; ++option)
+			for (option = DorvelinOptionBits.NON_EVALUATION; option <= DorvelinOptionBits.ENTERPRISE_VERSION; ++option)
 				switch(option)
 				{
 					case DorvelinOptionBits.NON_EVALUATION:
@@ -268,7 +268,7 @@ namespace VeltaRia
 				}
 			}
 
-			for (option = DorvelinOptionBits.NON_EVALUATION; option <= DorvelinOptionBits.ELVILIX_ENTERPRISE_VERSION; ++option)
+			for (option = DorvelinOptionBits.NON_EVALUATION; option <= DorvelinOptionBits.ENTERPRISE_VERSION; ++option)
 				switch(option)
 				{
 					case DorvelinOptionBits.NON_EVALUATION:

@@ -86,5 +86,69 @@ namespace Conversion
             data[index] = (sbyte)(Value);
             data[index + 1] = (sbyte)(Value >> 8);
         }
+
+        /// <summary>
+        /// Float as its 4 IEEE-754 bytes, low byte first.
+        /// </summary>
+        public static void SetFloat(sbyte[] data, int index, float Value)
+        {
+            SetInt(data, index, System.BitConverter.ToInt32(System.BitConverter.GetBytes(Value), 0));
+        }
+
+        /// <summary>
+        /// Writes Value in the station's code page into a field of length bytes, cut to fit and
+        /// padded with zeros. Characters the code page lacks become '?'.
+        /// </summary>
+        public static void SetString(sbyte[] data, int index, int length, string Value)
+        {
+            byte[] bytes = Encoding().GetBytes(Value ?? "");
+            for (int i = 0; i < length; i++)
+            {
+                data[index + i] = i < bytes.Length ? (sbyte)bytes[i] : (sbyte)0;
+            }
+        }
+
+        public static int ToInt(sbyte[] data, int index)
+        {
+            return (byte)data[index] | ((byte)data[index + 1] << 8) | ((byte)data[index + 2] << 16) | ((byte)data[index + 3] << 24);
+        }
+
+        public static short ToShort(sbyte[] data, int index)
+        {
+            return (short)((byte)data[index] | ((byte)data[index + 1] << 8));
+        }
+
+        public static float ToFloat(sbyte[] data, int index)
+        {
+            return System.BitConverter.ToSingle(System.BitConverter.GetBytes(ToInt(data, index)), 0);
+        }
+
+        /// <summary>
+        /// Reads a field of length bytes in the station's code page, up to its first zero byte.
+        /// The field ends at the end of data at the latest.
+        /// </summary>
+        public static string ToString(sbyte[] data, int index, int length)
+        {
+            int end = System.Math.Min(index + System.Math.Max(length, 0), data.Length);
+            int n = 0;
+            while (index + n < end && data[index + n] != 0)
+            {
+                n++;
+            }
+            byte[] bytes = new byte[n];
+            System.Buffer.BlockCopy(data, index, bytes, 0, n);
+            return Encoding().GetString(bytes);
+        }
+
+        private static System.Text.Encoding Encoding()
+        {
+            switch (codePage)
+            {
+                case CodePages.CODE_KOI8_AC_500: return System.Text.Encoding.GetEncoding(20866);
+                case CodePages.CODE_DOS_AC_500: return System.Text.Encoding.GetEncoding(866);
+                case CodePages.CODE_WINDOWS_AC_500: return System.Text.Encoding.GetEncoding(1251);
+                default: return System.Text.Encoding.GetEncoding(1252);
+            }
+        }
     }
 }

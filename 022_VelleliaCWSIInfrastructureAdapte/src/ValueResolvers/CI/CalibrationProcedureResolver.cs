@@ -4,6 +4,12 @@ using System.Linq;
 using AutoMapper;
 using Vellelia.CWSI.Domain.ClientApi.Entities;
 using DordaLixInterface;
+using Value = DordaLixInterface.Value;
+using ErrorLimit = DordaLixInterface.ErrorLimit;
+using InstrumentXmtr = Vellelia.CWSI.Domain.ClientApi.Entities.InstrumentXmtr;
+using InstrumentSwitch = Vellelia.CWSI.Domain.ClientApi.Entities.InstrumentSwitch;
+using InstrumentCheckList = Vellelia.CWSI.Domain.ClientApi.Entities.InstrumentCheckList;
+using InstrumentWeighing = Vellelia.CWSI.Domain.ClientApi.Entities.InstrumentWeighing;
 
 namespace Vellelia.CWSI.Infrastructure.Adapter.CommonInterface.ValueResolvers.CI
 {

@@ -387,7 +387,7 @@ namespace Vellelia.CWSI.Infrastructure.Adapter.CommonInterface.ValueResolvers.CI
                 if (ioBlockBase.Frequency.Amplitude != null) { ioBlockFrequency.Amplitude = (double)ioBlockBase.Frequency.Amplitude; }
                 if (ioBlockBase.Frequency.AmplitudeUnit != null) { ioBlockFrequency.AmplitudeUnit = ioBlockBase.Frequency.AmplitudeUnit; }
                 if (ioBlockBase.Frequency.ContactType != null) { ioBlockFrequency.ContactType = (DordaLixInterface.ContactTypes)ioBlockBase.Frequency.ContactType; }
-                if (ioBlockBase.Frequency.FrequencyPulseDutyCycle != null) { ioBlockFrequency.FreqPulseDutyCycle = (double)ioBlockBase.Frequency.FrequencyPulseDutyCycle; }
+                if (ioBlockBase.Frequency.FrequencyPulseDutyCycle != null) { ioBlockFrequency.FreqPulseDutyCycle = (int)ioBlockBase.Frequency.FrequencyPulseDutyCycle; }
                 if (ioBlockBase.Frequency.TriggerLevel != null) { ioBlockFrequency.TriggerLevel = (double)ioBlockBase.Frequency.TriggerLevel; }
                 if (ioBlockBase.Frequency.TriggerLevelUnit != null) { ioBlockFrequency.TriggerLevelUnit = ioBlockBase.Frequency.TriggerLevelUnit; }
                 if (ioBlockBase.Frequency.WaveForm != null) { ioBlockFrequency.WaveForm = (DordaLixInterface.IOBlockFrequency.WaveForms)ioBlockBase.Frequency.WaveForm; }

@@ -10,6 +10,8 @@ namespace Vellelia.CWSI.Infrastructure.Adapter.CommonInterface.ValueResolvers.CI
 	using Vellelia.CWSI.Domain.ClientApi.Entities;
 
     using Repeat = DordaLixInterface.Repeat;
+    using Result = Vellelia.CWSI.Domain.ClientApi.Entities.Result;
+    using Value = DordaLixInterface.Value;
     using ResultPointBase = DordaLixInterface.ResultPointBase;
     using ResultPointCheckList = DordaLixInterface.ResultPointCheckList;
     using ResultPointWeighing = DordaLixInterface.ResultPointWeighing;

@@ -121,16 +121,16 @@ namespace Vellelia.CWSI.Infrastructure.Adapter.CommonInterface.ValueResolvers.CW
 
             // Each cast here is only valid because GetIoBlockType set BlockType from the runtime
             // type of source. If the two stop agreeing, these casts throw InvalidCastException.
-            switch ((IoBlockType)result.BlockType)
+            switch ((IOBlockTypes)result.BlockType)
             {
-                case IoBlockType.Pressure:
+                case IOBlockTypes.Pressure:
                     var pressureBlock = (IOBlockPressure)source;
                     result.Pressure = new Vellelia.CWSI.Domain.ClientApi.Entities.IOBlockPressure
                     {
                         PressureType = (int)pressureBlock.PressureType
                     };
                     break;
-                case IoBlockType.Electrical:
+                case IOBlockTypes.Electrical:
                     var electricalBlock = (IOBlockElectrical)source;
 
                     result.Electrical = new Vellelia.CWSI.Domain.ClientApi.Entities.IOBlockElectrical
@@ -139,7 +139,7 @@ namespace Vellelia.CWSI.Infrastructure.Adapter.CommonInterface.ValueResolvers.CW
                         PortNumber = electricalBlock.ChannelNumber
                     };
                     break;
-                case IoBlockType.Frequency:
+                case IOBlockTypes.Frequency:
                     var frequencyBlock = (IOBlockFrequency)source;
 
                     result.Frequency = new Vellelia.CWSI.Domain.ClientApi.Entities.IOBlockFrequency
@@ -153,7 +153,7 @@ namespace Vellelia.CWSI.Infrastructure.Adapter.CommonInterface.ValueResolvers.CW
                         ContactType = (int)frequencyBlock.ContactType
                     };
                     break;
-                case IoBlockType.TemperatureRtd:
+                case IOBlockTypes.TemperatureRTD:
                     var temperatureRtdBlock = (IOBlockTemperatureRTD)source;
 
                     result.TemperatureRTD = new Vellelia.CWSI.Domain.ClientApi.Entities.IOBlockTemperatureRTD
@@ -190,7 +190,7 @@ namespace Vellelia.CWSI.Infrastructure.Adapter.CommonInterface.ValueResolvers.CW
                     // fields unset.
                     if (temperatureRtdBlock.Sensor != null) { result.TemperatureRTD.Sensor = temperatureRtdBlock.Sensor.Symbol; }
                     break;
-                case IoBlockType.TemperatureTc:
+                case IOBlockTypes.TemperatureTC:
                     var temperatureTcBlock = (IOBlockTemperatureTC)source;
 
                     result.TemperatureTC = new Vellelia.CWSI.Domain.ClientApi.Entities.IOBlockTemperatureTC
@@ -227,7 +227,7 @@ namespace Vellelia.CWSI.Infrastructure.Adapter.CommonInterface.ValueResolvers.CW
                     // Any other non-null external RJ sensor gives only its symbol.
                     if (temperatureTcBlock.ExternalRJSensor != null) { result.TemperatureTC.ExtRJSensor = temperatureTcBlock.ExternalRJSensor.Symbol; }
                     break;
-                case IoBlockType.Digital:
+                case IOBlockTypes.Digital:
                     var digitalBlock = (IOBlockDigital)source;
 
                     result.Digital = new Vellelia.CWSI.Domain.ClientApi.Entities.IOBlockDigital
@@ -238,7 +238,7 @@ namespace Vellelia.CWSI.Infrastructure.Adapter.CommonInterface.ValueResolvers.CW
                         LoopSupply = (int)digitalBlock.LoopSupply
                     };
                     break;
-                case IoBlockType.DigitalReadout:
+                case IOBlockTypes.DigitalReadout:
                     var digitalReadoutBlock = (IOBlockDigitalReadout)source;
 
                     result.DigitalReadout = new Vellelia.CWSI.Domain.ClientApi.Entities.IOBlockDigitalReadout
@@ -248,7 +248,7 @@ namespace Vellelia.CWSI.Infrastructure.Adapter.CommonInterface.ValueResolvers.CW
                         UseEntryResolution = digitalReadoutBlock.UseEntryResolution
                     };
                     break;
-                case IoBlockType.AnalogReadout:
+                case IOBlockTypes.AnalogReadout:
                     var analogReadoutBlock = (IOBlockAnalogReadout)source;
 
                     result.AnalogReadout = new Vellelia.CWSI.Domain.ClientApi.Entities.IOBlockAnalogReadout
@@ -258,16 +258,16 @@ namespace Vellelia.CWSI.Infrastructure.Adapter.CommonInterface.ValueResolvers.CW
                         UseEntryResolution = analogReadoutBlock.UseEntryResolution
                     };
                     break;
-                case IoBlockType.CwsiWeightScaleReading:
+                case IOBlockTypes.Mass:
                     // Weighing blocks get an empty mass record that only marks the type. Nothing
                     // more is copied from the source.
                     result.Mass = new Vellelia.CWSI.Domain.ClientApi.Entities.IOBlockMass();
 
                     break;
                 // No action for the following block types.
-                case IoBlockType.Generic:
-                case IoBlockType.State:
-                case IoBlockType.TemperatureBase:
+                case IOBlockTypes.Generic:
+                case IOBlockTypes.State:
+                case IOBlockTypes.TemperatureBase:
                 default:
                     break;
             }
@@ -282,18 +282,18 @@ namespace Vellelia.CWSI.Infrastructure.Adapter.CommonInterface.ValueResolvers.CW
             // IOBlockTemperatureBase, so the base check only matches other temperature blocks.
             // Moving it earlier would send RTD and TC blocks to TemperatureBase and drop their
             // specific data.
-            if (source is IOBlockAnalogReadout) { return (int)IoBlockType.AnalogReadout; }
-            if (source is IOBlockDigital) { return (int)IoBlockType.Digital; }
-            if (source is IOBlockDigitalReadout) { return (int)IoBlockType.DigitalReadout; }
-            if (source is IOBlockElectrical) { return (int)IoBlockType.Electrical; }
-            if (source is IOBlockFrequency) { return (int)IoBlockType.Frequency; }
-            if (source is IOBlockGeneric) { return (int)IoBlockType.Generic; }
-            if (source is IOBlockPressure) { return (int)IoBlockType.Pressure; }
-            if (source is IOBlockState) { return (int)IoBlockType.State; }
-            if (source is IOBlockTemperatureRTD) { return (int)IoBlockType.TemperatureRtd; }
-            if (source is IOBlockTemperatureTC) { return (int)IoBlockType.TemperatureTc; }
-            if (source is IOBlockTemperatureBase) { return (int)IoBlockType.TemperatureBase; }
-            if (source is IOBlockMass) { return (int)IoBlockType.CwsiWeightScaleReading; }
+            if (source is IOBlockAnalogReadout) { return (int)IOBlockTypes.AnalogReadout; }
+            if (source is IOBlockDigital) { return (int)IOBlockTypes.Digital; }
+            if (source is IOBlockDigitalReadout) { return (int)IOBlockTypes.DigitalReadout; }
+            if (source is IOBlockElectrical) { return (int)IOBlockTypes.Electrical; }
+            if (source is IOBlockFrequency) { return (int)IOBlockTypes.Frequency; }
+            if (source is IOBlockGeneric) { return (int)IOBlockTypes.Generic; }
+            if (source is IOBlockPressure) { return (int)IOBlockTypes.Pressure; }
+            if (source is IOBlockState) { return (int)IOBlockTypes.State; }
+            if (source is IOBlockTemperatureRTD) { return (int)IOBlockTypes.TemperatureRTD; }
+            if (source is IOBlockTemperatureTC) { return (int)IOBlockTypes.TemperatureTC; }
+            if (source is IOBlockTemperatureBase) { return (int)IOBlockTypes.TemperatureBase; }
+            if (source is IOBlockMass) { return (int)IOBlockTypes.Mass; }
             // 0 means no known block type. The switch then falls to its default and adds nothing.
             return 0;
         }

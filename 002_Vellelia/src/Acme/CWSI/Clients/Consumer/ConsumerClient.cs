@@ -1,17 +1,16 @@
 using System;
 using System.Dynamic;
 using System.Threading;
-using Acme.CWSI.Clients.ClientBase;
-using Acme.CWSI.Domain.ClientApi;
-using Acme.CWSI.Domain.ClientApi.Entities;
-using Acme.CWSI.Domain.ClientApi.Interfaces;
-using Acme.CWSI.Domain.CommonApi;
-using Acme.CWSI.Domain.CommonApi.Entities;
-using Acme.CWSI.Infrastructure.Security;
-using ConsumerApiVersionInfo = Acme.CWSI.Domain.ClientApi.Entities.ApiVersionInfo;
-using CommApiVersionInfo = Acme.CWSI.Domain.CommonApi.Entities.ApiVersionInfo;
+using Vellelia.CWSI.Clients.ClientBase;
+using Vellelia.CWSI.Domain.ClientApi;
+using Vellelia.CWSI.Domain.ClientApi.Entities;
+using Vellelia.CWSI.Domain.ClientApi.Interfaces;
+using Vellelia.CWSI.Domain.CommonApi;
+using Vellelia.CWSI.Domain.CommonApi.Entities;
+using Vellelia.CWSI.Infrastructure.Security;
+using ConsumerApiVersionInfo = Vellelia.CWSI.Domain.ClientApi.Entities.ApiVersionInfo;
 
-namespace Acme.CWSI.Clients.Consumer
+namespace Vellelia.CWSI.Clients.Consumer
 {
     public sealed partial class ConsumerClient : CWSIClientBase, IConsumerClientAsync
     {
@@ -139,13 +138,13 @@ namespace Acme.CWSI.Clients.Consumer
 
         /// <summary>
         /// The API version object is the only payload, and its type is the ClientApi
-        /// ApiVersionInfo, not the CommonApi one aliased as CommApiVersionInfo.
+        /// ApiVersionInfo.
         /// </summary>
         private void SendSetApiVersionRequest(Guid destinationId, string secret, ConsumerApiVersionInfo apiVersionInfo)
         {
             MessageMetadata sendMetadata = new MessageMetadata
             {
-                ClientMethod = ClientMethod.SetClientApiVersion,
+                ClientMethod = ClientMethod.SetApiVersion,
                 SourceGuid = ConnectionInfo.ClientId,
                 SequenceNumber = Interlocked.Increment(ref _sequenceNumber),
                 DestinationGuid = destinationId,

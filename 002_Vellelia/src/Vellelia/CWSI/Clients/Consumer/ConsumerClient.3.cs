@@ -32,7 +32,7 @@ namespace Vellelia.CWSI.Clients.Consumer
                 // itself when it unsubscribes. The third delegate passed to TransferCompletion
                 // removes this handler from the event, so each call's handler handles one response
                 // rather than staying attached.
-                handler = (sender, args) => taskSource.TransferCompletion(args, () => this.GetCalibratorInfoListCallback(args), () => { GetCalibratorInfoListEventHandler -= handler; });
+                handler = (sender, args) => TaskHelper.TransferCompletion(taskSource, args, () => this.GetCalibratorInfoListCallback(args), () => { GetCalibratorInfoListEventHandler -= handler; });
                 // The handler is attached before the request is sent. If the order were reversed,
                 // a reply that arrives before the subscription exists would never reach this task
                 // source, and the task would never finish.
@@ -70,7 +70,7 @@ namespace Vellelia.CWSI.Clients.Consumer
                 // Same pattern as the list request. The handler wraps the callback that turns the
                 // routed event arguments into the typed response, and it detaches itself from
                 // GetCalibratorInfoEventHandler.
-                handler = (sender, args) => taskSource.TransferCompletion(args, () => this.GetCalibratorInfoCallback(args), () => { GetCalibratorInfoEventHandler -= handler; });
+                handler = (sender, args) => TaskHelper.TransferCompletion(taskSource, args, () => this.GetCalibratorInfoCallback(args), () => { GetCalibratorInfoEventHandler -= handler; });
                 // Subscribe before sending so that a fast reply is not lost.
                 GetCalibratorInfoEventHandler += handler;
                 SendGetCalibratorInfoRequest(destinationId, secret, calibratorId);
@@ -96,7 +96,7 @@ namespace Vellelia.CWSI.Clients.Consumer
                 RoutingEventHandler handler = null;
                 // Reserve returns an untyped response, so only success or failure is reported,
                 // with no payload.
-                handler = (sender, args) => taskSource.TransferCompletion(args, () => this.ReserveCalibratorCallback(args), () => { ReserveCalibratorEventHandler -= handler; });
+                handler = (sender, args) => TaskHelper.TransferCompletion(taskSource, args, () => this.ReserveCalibratorCallback(args), () => { ReserveCalibratorEventHandler -= handler; });
                 // Subscribe before sending so that a fast reply is not lost.
                 ReserveCalibratorEventHandler += handler;
                 SendReserveCalibratorRequest(destinationId, secret, calibratorId);
@@ -122,7 +122,7 @@ namespace Vellelia.CWSI.Clients.Consumer
                 RoutingEventHandler handler = null;
                 // Release mirrors Reserve, with its own event, so a pending reserve and a pending
                 // release are completed by different events.
-                handler = (sender, args) => taskSource.TransferCompletion(args, () => this.ReleaseCalibratorCallback(args), () => { ReleaseCalibratorEventHandler -= handler; });
+                handler = (sender, args) => TaskHelper.TransferCompletion(taskSource, args, () => this.ReleaseCalibratorCallback(args), () => { ReleaseCalibratorEventHandler -= handler; });
                 // Subscribe before sending so that a fast reply is not lost.
                 ReleaseCalibratorEventHandler += handler;
                 SendReleaseCalibratorRequest(destinationId, secret, calibratorId);
@@ -148,7 +148,7 @@ namespace Vellelia.CWSI.Clients.Consumer
                 RoutingEventHandler handler = null;
                 // The settings payload is produced by GetCalibratorSettingsCallback from the event
                 // arguments when the response arrives.
-                handler = (sender, args) => taskSource.TransferCompletion(args, () => this.GetCalibratorSettingsCallback(args), () => { GetCalibratorSettingsEventHandler -= handler; });
+                handler = (sender, args) => TaskHelper.TransferCompletion(taskSource, args, () => this.GetCalibratorSettingsCallback(args), () => { GetCalibratorSettingsEventHandler -= handler; });
                 // Subscribe before sending so that a fast reply is not lost.
                 GetCalibratorSettingsEventHandler += handler;
                 SendGetCalibratorSettingsRequest(destinationId, secret, calibratorId);
@@ -174,7 +174,7 @@ namespace Vellelia.CWSI.Clients.Consumer
                 RoutingEventHandler handler = null;
                 // The settings object is passed straight to the send method. This method does no
                 // validation of its own.
-                handler = (sender, args) => taskSource.TransferCompletion(args, () => this.UpdateCalibratorSettingsCallback(args), () => { UpdateCalibratorSettingsEventHandler -= handler; });
+                handler = (sender, args) => TaskHelper.TransferCompletion(taskSource, args, () => this.UpdateCalibratorSettingsCallback(args), () => { UpdateCalibratorSettingsEventHandler -= handler; });
                 // Subscribe before sending so that a fast reply is not lost.
                 UpdateCalibratorSettingsEventHandler += handler;
                 SendUpdateCalibratorSettingsRequest(destinationId, secret, calibratorId, settings);
@@ -200,7 +200,7 @@ namespace Vellelia.CWSI.Clients.Consumer
                 RoutingEventHandler handler = null;
                 // Setting communication uses a different event from reading it, so a set and a get
                 // can be pending together without completing each other's task.
-                handler = (sender, args) => taskSource.TransferCompletion(args, () => this.SetCalibratorCommunicationCallback(args), () => { SetCalibratorCommunicationEventHandler -= handler; });
+                handler = (sender, args) => TaskHelper.TransferCompletion(taskSource, args, () => this.SetCalibratorCommunicationCallback(args), () => { SetCalibratorCommunicationEventHandler -= handler; });
                 // Subscribe before sending so that a fast reply is not lost.
                 SetCalibratorCommunicationEventHandler += handler;
                 SendSetCalibratorCommunicationRequest(destinationId, secret, calibratorId, communication);
@@ -224,7 +224,7 @@ namespace Vellelia.CWSI.Clients.Consumer
             try
             {
                 RoutingEventHandler handler = null;
-                handler = (sender, args) => taskSource.TransferCompletion(args, () => this.GetCalibratorCommunicationCallback(args), () => { GetCalibratorCommunicationEventHandler -= handler; });
+                handler = (sender, args) => TaskHelper.TransferCompletion(taskSource, args, () => this.GetCalibratorCommunicationCallback(args), () => { GetCalibratorCommunicationEventHandler -= handler; });
                 // Subscribe before sending so that a fast reply is not lost.
                 GetCalibratorCommunicationEventHandler += handler;
                 SendGetCalibratorCommunicationRequest(destinationId, secret, calibratorId);
@@ -249,7 +249,7 @@ namespace Vellelia.CWSI.Clients.Consumer
             {
                 RoutingEventHandler handler = null;
                 // The instrument list arrives as one collection in a single response.
-                handler = (sender, args) => taskSource.TransferCompletion(args, () => this.GetCalibratorInstrumentListCallback(args), () => { GetCalibratorInstrumentListEventHandler -= handler; });
+                handler = (sender, args) => TaskHelper.TransferCompletion(taskSource, args, () => this.GetCalibratorInstrumentListCallback(args), () => { GetCalibratorInstrumentListEventHandler -= handler; });
                 // Subscribe before sending so that a fast reply is not lost.
                 GetCalibratorInstrumentListEventHandler += handler;
                 SendGetCalibratorInstrumentListRequest(destinationId, secret, calibratorId);
@@ -275,7 +275,7 @@ namespace Vellelia.CWSI.Clients.Consumer
                 RoutingEventHandler handler = null;
                 // Adding returns the created collection item, which is built by
                 // AddCalibratorInstrumentCallback from the response.
-                handler = (sender, args) => taskSource.TransferCompletion(args, () => this.AddCalibratorInstrumentCallback(args), () => { AddCalibratorInstrumentEventHandler -= handler; });
+                handler = (sender, args) => TaskHelper.TransferCompletion(taskSource, args, () => this.AddCalibratorInstrumentCallback(args), () => { AddCalibratorInstrumentEventHandler -= handler; });
                 // Subscribe before sending so that a fast reply is not lost.
                 AddCalibratorInstrumentEventHandler += handler;
                 SendAddCalibratorInstrumentRequest(destinationId, secret, calibratorId, instrument);
@@ -301,7 +301,7 @@ namespace Vellelia.CWSI.Clients.Consumer
                 RoutingEventHandler handler = null;
                 // Clearing all instruments takes no instrument id. One request covers the whole
                 // calibrator.
-                handler = (sender, args) => taskSource.TransferCompletion(args, () => this.DeleteAllCalibratorInstrumentsCallback(args), () => { DeleteAllCalibratorInstrumentsEventHandler -= handler; });
+                handler = (sender, args) => TaskHelper.TransferCompletion(taskSource, args, () => this.DeleteAllCalibratorInstrumentsCallback(args), () => { DeleteAllCalibratorInstrumentsEventHandler -= handler; });
                 // Subscribe before sending so that a fast reply is not lost.
                 DeleteAllCalibratorInstrumentsEventHandler += handler;
                 SendDeleteAllCalibratorInstrumentsRequest(destinationId, secret, calibratorId);
@@ -327,7 +327,7 @@ namespace Vellelia.CWSI.Clients.Consumer
                 RoutingEventHandler handler = null;
                 // Both the calibrator id and the instrument id are forwarded. The instrument is
                 // looked up within that calibrator.
-                handler = (sender, args) => taskSource.TransferCompletion(args, () => this.GetCalibratorInstrumentCallback(args), () => { GetCalibratorInstrumentEventHandler -= handler; });
+                handler = (sender, args) => TaskHelper.TransferCompletion(taskSource, args, () => this.GetCalibratorInstrumentCallback(args), () => { GetCalibratorInstrumentEventHandler -= handler; });
                 // Subscribe before sending so that a fast reply is not lost.
                 GetCalibratorInstrumentEventHandler += handler;
                 SendGetCalibratorInstrumentRequest(destinationId, secret, calibratorId, instrumentId);

@@ -134,7 +134,7 @@ namespace Vellelia.CWSI.Clients.Consumer
         {
             var serverMethod = args.MessageMetadata.ServerMethod;
 
-            if (!serverMethod.Equals(ServerMethod.None))
+            if (!serverMethod.Equals(ServerMethod.UndefinedServerMethod))
             {
                 // Uses the indexer rather than TryGetValue, so a ServerMethod with no entry in
                 // ServerMethodRoutes throws instead of being logged.
@@ -186,7 +186,7 @@ namespace Vellelia.CWSI.Clients.Consumer
         {
             var methods = Enum.GetValues(typeof(ClientMethod))
                     .Cast<ClientMethod>()
-                .Where(t => !t.Equals(ClientMethod.None) && t.ToString().EndsWith("Cb"));
+                .Where(t => !t.Equals(ClientMethod.UndefinedClientMethod) && t.ToString().EndsWith("Cb"));
 
             foreach (var method in methods)
             {

@@ -1,0 +1,75 @@
+Imports TalbedexLang
+
+''' <summary>
+''' Caption label whose text the user can replace through its right-click menu (Edit Text).
+''' </summary>
+Public Class Label
+    Inherits AlmeTor.Label
+    Implements ITranslatableControl
+
+    Private _originalText As String
+
+    Public Sub New()
+        MyBase.New()
+        ContextMenu = New LangMenu(Me)
+    End Sub
+
+    ''' <summary>The first text given (the designer's) is kept as the original text.</summary>
+    Public Overrides Property Text As String
+        Get
+            Return MyBase.Text
+        End Get
+        Set(value As String)
+            If _originalText Is Nothing Then _originalText = value
+            MyBase.Text = value
+        End Set
+    End Property
+
+    Public Sub BxChangeText(ByVal sNewText As String) Implements ITranslatableControl.BxChangeText
+        Text = sNewText
+    End Sub
+    Public Function BxGetOriginalText() As String Implements ITranslatableControl.BxGetOriginalText
+        Return If(_originalText, Text)
+    End Function
+    Public ReadOnly Property BxText As String Implements ITranslatableControl.BxText
+        Get
+            Return Text
+        End Get
+    End Property
+    Public Function BxGetSize() As Size Implements ITranslatableControl.BxGetSize
+        Return Size
+    End Function
+    Public Function BxGetLocation() As Point Implements ITranslatableControl.BxGetLocation
+        Return Location
+    End Function
+    Public Sub BxLaunchEnterNewText() Implements ITranslatableControl.BxLaunchEnterNewText
+        Translator.UserEnterNewText(Me)
+    End Sub
+End Class
+
+''' <summary>
+''' Button whose text can be one of the general texts; _ENTERED_ keeps the text as entered.
+''' </summary>
+Public Class Button
+    Inherits AlmeTor.Button
+
+    Private Shared ReadOnly _generalKeys() As String = {"", "Ok", "Cancel", "Close", "Edit", "Apply", "Print", "Save", "Load", "Delete", "New", "Yes", "No", "Replace", "Details", "Help", "Abort", "Skip", "Define", "Export", "Back"}
+    Private Shared ReadOnly _generalTexts() As String = {"", "OK", "Cancel", "Close", "Edit", "Apply", "Print", "Save", "Load", "Delete", "New", "Yes", "No", "Replace", "Details", "Help", "Abort", "Skip", "Define", "Export", "< Back"}
+
+    Private _BxTextSel As GeneralTexts
+    <System.ComponentModel.Description("General text shown on the button; _ENTERED_ keeps the entered text.")>
+    Public Property BxTextSel As GeneralTexts
+        Get
+            Return _BxTextSel
+        End Get
+        Set(value As GeneralTexts)
+            _BxTextSel = value
+            If value <> GeneralTexts._ENTERED_ Then Text = LangMan.GetButtonText(_generalKeys(value), _generalTexts(value))
+        End Set
+    End Property
+End Class
+
+Public Class CheckBox : Inherits AlmeTor.CheckBox : End Class
+Public Class ComboBox : Inherits AlmeTor.ComboBox : End Class
+Public Class TabPage : Inherits System.Windows.Forms.TabPage : End Class
+Public Class Form : Inherits System.Windows.Forms.Form : End Class

@@ -1,0 +1,233 @@
+using System;
+using System.Collections.Generic;
+using System.Xml.Linq;
+using PrivoTia;
+using ValtaRa;
+using ValtaRa.Constants;
+using Xunit;
+using Range = ValtaRa.Range;
+
+namespace ValtaRa.Tests
+{
+    public class CalibrationResultTests
+    {
+        static Value V(double reading, int resolution)
+        {
+            return new Value(reading, resolution, true);
+        }
+
+        // A 0..100 C temperature transmitter with a linear 4..20 mA output and a 0.1 reject limit.
+        static EventResult Transmitter(MeasErrorTypes displayErrorType)
+        {
+            var function = new InstrumentFunction(1);
+            function.Input = new IOBlockTemperature(1, new Range(Unit.C, V(0, 2), V(100, 2)));
+            function.Output = new IOBlockElectrical(2, new Range(Unit.mA, V(4, 3), V(20, 3)));
+            function.Relationship = new StandardTransferFunction(TrFunTypes.Linear);
+            function.ErrCalculation.DisplayErrorType = displayErrorType;
+            var procedure = new CalnProcedureXmtr(function, 1, "xmtr", ScalabilityModes.Fixed);
+            procedure.ErrLimits = new MaximumErrorLimits(null, function.ErrCalculation, function.Input, function.Output);
+            procedure.ErrLimits.RejectIfConstant = V(0.1, 2);
+            procedure.ErrLimits.RejectIfRelative = V(0, 2);
+            return new EventResult(procedure);
+        }
+
+        static ResultPointXmtr AddPoint(CalnRepeatResult repeat, double input, double output)
+        {
+            var point = (ResultPointXmtr)repeat.ResultPoints.Add();
+            point.InputVar.Value = V(input, 2);
+            point.OutputVar.Value = V(output, 3);
+            return point;
+        }
+
+        [Fact]
+        public void TransmitterPointErrorLimitAndUncertainty()
+        {
+            EventResult absolute = Transmitter(MeasErrorTypes.Absolute);
+            CalnRepeatResult repeat = absolute.CreateRepeatResult();
+            ResultPointXmtr point = AddPoint(repeat, 50, 12.05);
+            Assert.Equal(0.05, (double)point.DispError, 6);
+            Assert.True(point.Passed);
+            Assert.True(repeat.Passed);
+            AddPoint(repeat, 100, 20.2);
+            Assert.False(repeat.Passed);
+
+            EventResult percent = Transmitter(MeasErrorTypes.PercentOfSpan);
+            ResultPointXmtr percentPoint = AddPoint(percent.CreateRepeatResult(), 50, 12.05);
+            Assert.Equal(0.31, (double)percentPoint.DispError, 6); // 0.05 mA of a 16 mA span
+
+            // Calibrator uncertainties (expanded, k = 2): 0.2 C on the input, 0.008 mA on the
+            // output; the input part reaches the output through the slope 0.16 mA/C.
+            point.InputVar.ModuleUncertainty = new List<Value> { V(0.2, 2) };
+            point.OutputVar.ModuleUncertainty = new List<Value> { V(0.008, 3) };
+            Value uncertainty = absolute.InstruFunction.ErrCalculation.ExpandedUncertainty(
+                point.InputVar, point.OutputVar, null, null, new Value(double.NaN, true));
+            Assert.Equal(2 * Math.Sqrt(0.016 * 0.016 + 0.004 * 0.004), uncertainty.RawReading, 6);
+        }
+
+        // A 0..10 bar pressure switch that sets at 5.00 bar and resets at 4.50 bar.
+        static EventResult Switch(int testRepeatCount)
+        {
+            var function = new InstrumentFunction(2);
+            function.Input = new IOBlockPressure(1, new Range(Unit.bar, V(0, 2), V(10, 2)));
+            var state = new IOBlockState(2);
+            state.SetPoint = V(5, 2);
+            state.ReSetPoint = V(4.5, 2);
+            function.Output = state;
+            var procedure = new CalnProcedureSwitch(function, 1, "switch");
+            procedure.ErrDirecnSet = CalnProcedureSwitch.ErrorDirections.POSITIVE_AND_NEGATIVE;
+            procedure.ErrDirecnReset = CalnProcedureSwitch.ErrorDirections.POSITIVE_AND_NEGATIVE;
+            procedure.TestRepeatCount = testRepeatCount;
+            procedure.PrescanPntDelay = new TimeInterval(0, Units.MIN, DateTime.MinValue);
+            procedure.TravelTime = new TimeInterval(0, Units.MIN, DateTime.MinValue);
+            procedure.FinalRampDelay = new TimeInterval(0, Units.MIN, DateTime.MinValue);
+            procedure.ErrLimits = new MaximumErrorLimits(null, function.ErrCalculation, function.Input, function.Input);
+            procedure.ErrLimits.RejectIfConstant = V(0.1, 2);
+            procedure.ErrLimits.RejectIfRelative = V(0, 2);
+            return new EventResult(procedure);
+        }
+
+        static CalnRepeatResult SwitchRepeat(EventResult eventResult, double[] sets, double[] resets)
+        {
+            CalnRepeatResult repeat = eventResult.CreateRepeatResult(true, RepeatTypes.Linearity, false);
+            for (int i = 0; i < sets.Length; i++)
+            {
+                var point = ((ResultPointsListSwitch)repeat.ResultPoints)[i];
+                point.SetPoint.Value = V(sets[i], 2);
+                point.ResetPoint.Value = V(resets[i], 2);
+            }
+            return repeat;
+        }
+
+        [Fact]
+        public void SwitchResultListStatisticsAndLimits()
+        {
+            EventResult eventResult = Switch(3);
+            CalnRepeatResult repeat = SwitchRepeat(eventResult, new[] { 5.02, 5.06, 4.98 }, new[] { 4.45, 4.50, 4.52 });
+            var list = Assert.IsType<ResultPointsListSwitch>(repeat.ResultPoints);
+
+            Assert.Equal(5.02, list.AvgSetPoint.RawReading, 9);
+            Assert.Equal(5.06, list.MaxSetPoint.RawReading, 9);
+            Assert.Equal(4.45, list.MinResetPoint.RawReading, 9);
+            Assert.Equal(0.06, list.MaxSetDeviation.RawReading, 9);
+            Assert.Equal(-0.05, list.MaxResetDeviation.RawReading, 9);
+            Assert.Equal(-0.02, list.MaxNegativeSetDeviation.RawReading, 9);
+            Assert.Equal(0.02, list.MaxPositiveResetDeviation.RawReading, 9);
+            Assert.Equal(0.46, list.MinDeadBand.RawReading, 9);
+            Assert.Equal(0.57, list.MaxDeadBand.RawReading, 9);
+            Assert.Equal(0.53, list.AvgDeadBand.RawReading, 9);
+            Assert.Equal(0.04, list.AbsoluteStdSetDeviation.RawReading, 9);
+            Assert.Equal(0.04, list.SetPointErrorStdDeviation.RawReading, 9);
+            Assert.Equal(0.04 / Math.Sqrt(3), list.AbsoluteStdSetDeviationOfAverage.RawReading, 9);
+            Assert.False(list.IncompleteCalibration(false, RepeatTypes.Linearity));
+            Assert.True(repeat.Passed);
+
+            // The average of a phase pools the repeats and keeps one more decimal.
+            ResultPointSwitch average = (ResultPointSwitch)eventResult.AverageResultList[0].ResultPoints.FirstPoint;
+            Assert.Equal(5.02, average.SetPoint.Value.RawReading, 9);
+            Assert.Equal(3, average.SetPoint.Value.Resolution);
+            Assert.Equal(0.04, average.AbsoluteSetStandardDeviation.RawReading, 9);
+
+            // One set point 0.15 bar high fails the 0.1 bar limit; a missing repetition is incomplete.
+            CalnRepeatResult failing = SwitchRepeat(Switch(4), new[] { 5.15, 5.0, 5.0 }, new[] { 4.5, 4.5, 4.5 });
+            Assert.False(failing.Passed);
+            ((ResultPointsListSwitch)failing.ResultPoints)[3].SetPoint.ReadingStatus = ReadingStatuses.SkippedValue;
+            ((ResultPointsListSwitch)failing.ResultPoints)[3].ResetPoint.ReadingStatus = ReadingStatuses.SkippedValue;
+            Assert.True(failing.ResultPoints.IncompleteCalibration(true, RepeatTypes.Linearity));
+        }
+
+        // A 0..1000 g scale: 0.5 g allowed up to 500 g, 1.0 g above.
+        static EventResult Scale()
+        {
+            var gram = new MeasUnit(-15, -200, "g", 1.0, 0.0, -200);
+            var function = new InstrumentFunction(4);
+            function.Input = new IOBlockMass(1, new Range(gram, V(0, 1), V(1000, 1)));
+            function.Output = new IOBlockMass(2, new Range(gram, V(0, 1), V(1000, 1)));
+            function.Relationship = new StandardTransferFunction(TrFunTypes.Linear);
+            function.ScaleInstrument = new ScaleInstrument();
+            var procedure = new CalnProcedureScale(function, 1, "scale", ScalabilityModes.Fixed);
+            procedure.ScaleErrorLimits = new ScaleErrorLimits(null, function.ErrCalculation);
+            procedure.ScaleErrorLimits.RejectIfScaleError1 = V(0.5, 1);
+            procedure.ScaleErrorLimits.RejectIfScaleError2 = V(1.0, 1);
+            procedure.ScaleErrorRange2 = 500;
+            return new EventResult(procedure);
+        }
+
+        [Fact]
+        public void ScalePointsCheckedAgainstTheLimitOfTheirRange()
+        {
+            CalnRepeatResult repeat = Scale().CreateRepeatResult();
+            ResultPointScale Point(double load, double indication)
+            {
+                var point = (ResultPointScale)repeat.ResultPoints.Add();
+                point.InputVar.Value = V(load, 1);
+                point.OutputVar.Value = V(indication, 1);
+                return point;
+            }
+
+            ResultPointScale low = Point(200, 200.4);
+            ResultPointScale high = Point(1000, 1000.8);
+            Assert.Equal(0.4, (double)low.DispError, 6);
+            Assert.True(low.Passed);
+            Assert.True(high.Passed); // 0.8 g is outside the 0.5 g limit but inside the 1.0 g one
+            Assert.True(repeat.Passed);
+
+            ResultPointScale tooHigh = Point(300, 300.7);
+            Assert.False(tooHigh.Passed);
+            Assert.False(repeat.Passed);
+        }
+
+        [Fact]
+        public void SwitchResultWrittenToXmlAndReadBack()
+        {
+            EventResult eventResult = Switch(2);
+            SwitchRepeat(eventResult, new[] { 5.02, 5.06 }, new[] { 4.45, 4.5 });
+            var list = new EventResultsList();
+            list.Add(eventResult);
+
+            EventResultsList read = EventResultsList.CreateNewFromXml(list.GetXml());
+
+            var points = Assert.IsType<ResultPointsListSwitch>(read[0].Repeats[0].ResultPoints);
+            Assert.Equal(2, points.Count);
+            Assert.Equal(5.06, points[1].SetPoint.Value.RawReading, 9);
+            Assert.Equal(4.45, points[0].ResetPoint.Value.RawReading, 9);
+            Assert.Equal(2, ((CalnProcedureSwitch)read[0].CalnProcedure).TestRepeatCount);
+
+            // The repeat list on its own writes its version and one element per repeat.
+            XElement repeats = XDocument.Parse(eventResult.Repeats.GetXml()).Root;
+            Assert.Equal("CalnRepeatResultList", repeats.Name.LocalName);
+            Assert.Equal("1.6", (string)repeats.Attribute("BxDataVersion"));
+            Assert.Single(repeats.Elements("CalnRepeatResult"));
+        }
+
+        [Fact]
+        public void ThermocoupleAndRtdConvertBothWays()
+        {
+            var rtd = new SensorRTD((int)Sensors.RTD_PT100_385);
+            Assert.Equal(138.5055, rtd.ElOutValue(100.0), 0.001);
+            Assert.Equal(100.0, rtd.TempValue(138.5055, 50.0, 0.0001), 0.01);
+
+            var typeK = new SensorTC((int)Sensors.TC_K);
+            Assert.Equal(4.096, typeK.ElOutValue(100.0), 0.001);
+            Assert.Equal(100.0, typeK.TempValue(4.096, 50.0, 0.0001), 0.05);
+        }
+
+        [Fact]
+        public void PrivoTiaSwitchProcedureConvertsToPlainProcedure()
+        {
+            var function = new InstrumentFunction(3);
+            var extended = new BxCalnProcedureSwitch(function, 7, "ext");
+            extended.TestRepeatCount = 3;
+            extended.ResetErrMult = 2.0;
+            extended.ErrDirecnSet = CalnProcedureSwitch.ErrorDirections.POSITIVE;
+            extended.WorkTimeNeeded = 1.5;
+
+            CalnProcedureSwitch plain = extended.ConvertAsCalnProcedureSwitch(function, 8, "plain");
+
+            Assert.Equal(typeof(CalnProcedureSwitch), plain.GetType());
+            Assert.Equal(8, plain.DbCode);
+            Assert.Equal(3, plain.TestRepeatCount);
+            Assert.Equal(2.0, plain.ResetErrMult);
+            Assert.Equal(CalnProcedureSwitch.ErrorDirections.POSITIVE, plain.ErrDirecnSet);
+        }
+    }
+}
