@@ -55,22 +55,22 @@ Partial Public Class DbIOCalibrator
 #Region "Public procedures"
     Public Function GetCalibratorsList(ByVal bRegular As Boolean, ByVal connection As System.Data.IDbConnection, _
         Optional ByVal getSpecs As Boolean = True, Optional ByVal bDBConversion As Boolean = False, Optional ByVal fromDBVersion As String = "", _
-        Optional ByVal CalibratorSortOrder As ValtaRa.Constants.CalibratorSortOrder = Constants.CalibratorSortOrder.SortedByCalrCodeBxCalibratorServer) As ValtaRa.CalibratorList
+        Optional ByVal CalibratorSortOrder As ValtaRa.Constants.CalibratorSortOrder = Constants.CalibratorSortOrder.MODEL) As ValtaRa.CalibratorList
         ' A supervisor skips the access-group filter entirely, so the empty name and code 0 are
         ' never used in SQL.
-        Dim SuperUser As New User("", 0)
+        Dim SuperUser As New ValleRo.RenleRo.User("", 0)
         SuperUser.Supervisor = True
         Return Me.GetCalibratorsList(bRegular, SuperUser, connection, False, False, getSpecs, bDBConversion, fromDBVersion, CalibratorSortOrder)
     End Function
 
-    Public Function GetCalibratorsList(ByVal bRegular As Boolean, ByVal User As User, _
+    Public Function GetCalibratorsList(ByVal bRegular As Boolean, ByVal User As ValleRo.RenleRo.User, _
         ByVal connection As System.Data.IDbConnection, _
         Optional ByVal getOnlyCalibrators As Boolean = False, _
         Optional ByVal getWeightSets As Boolean = False, _
         Optional ByVal getSpecs As Boolean = True, _
         Optional ByVal bDBConversion As Boolean = False, _
         Optional ByVal fromDBVersion As String = "", _
-        Optional ByVal CalibratorSortOrder As ValtaRa.Constants.CalibratorSortOrder = Constants.CalibratorSortOrder.SortedByCalrCodeBxCalibratorServer) As ValtaRa.CalibratorList
+        Optional ByVal CalibratorSortOrder As ValtaRa.Constants.CalibratorSortOrder = Constants.CalibratorSortOrder.MODEL) As ValtaRa.CalibratorList
 
         Dim i As Integer
         Dim calib As Calibrator
@@ -154,7 +154,7 @@ Partial Public Class DbIOCalibrator
     Public Function GetRecommendedCalibratorsList(ByVal bRegular As Boolean, ByVal procCode As Integer, ByVal connection As System.Data.IDbConnection, _
         ByVal calibratorSortOrder As ValtaRa.Constants.CalibratorSortOrder) _
         As ValtaRa.CalibratorList
-        Dim SuperUser As New User("", 0)
+        Dim SuperUser As New ValleRo.RenleRo.User("", 0)
         SuperUser.Supervisor = True
         ' This wrapper loads modules without specs (getSpecs False), unlike the longer overload's
         ' default of True.
@@ -228,12 +228,12 @@ Partial Public Class DbIOCalibrator
         Return calrCodeList
     End Function
 
-    Public Function GetRecommendedCalibratorsList(ByVal bRegular As Boolean, ByVal procCode As Integer, ByVal User As User, _
+    Public Function GetRecommendedCalibratorsList(ByVal bRegular As Boolean, ByVal procCode As Integer, ByVal User As ValleRo.RenleRo.User, _
             ByVal connection As System.Data.IDbConnection, _
             Optional ByVal getOnlyCalibrators As Boolean = False, _
             Optional ByVal getWeightSets As Boolean = False, _
             Optional ByVal getSpecs As Boolean = True, _
-            Optional ByVal calSortOrder As ValtaRa.Constants.CalibratorSortOrder = Constants.CalibratorSortOrder.SortedByCalrCodeBxCalibratorServer) As ValtaRa.CalibratorList
+            Optional ByVal calSortOrder As ValtaRa.Constants.CalibratorSortOrder = Constants.CalibratorSortOrder.MODEL) As ValtaRa.CalibratorList
 
 
         Dim cmd As System.Text.StringBuilder
@@ -523,7 +523,7 @@ Partial Public Class DbIOCalibrator
     ''' </summary>
     Private Sub GetModulesListForCalibrator(ByVal bOnlyActive As Boolean, ByVal calr As ValtaRa.Calibrator, _
             ByVal connection As System.Data.IDbConnection)
-        Dim User As New User("", 0)
+        Dim User As New ValleRo.RenleRo.User("", 0)
         User.Supervisor = True
         Me.GetModulesListForCalibrator(bOnlyActive, calr, User, connection, True, False, "")
     End Sub

@@ -16,11 +16,6 @@ Partial Public Class DbIOCalibrator
 
 #Region "List of Properties"
 
-    Protected Overridable Property cmdInsertCalibrator As OleDb.OleDbCommand
-    Protected Overridable Property cmdGetCalibrator As OleDbCommand
-    Protected Overridable Property cmdUpdateCalibrator As OleDbCommand
-    Protected Overridable Property cmdUpdateNewestCal As OleDbCommand
-    Protected Overridable Property cmdGetCalibratorDatesAndInterval As OleDbCommand
 
 
 #End Region  'List of Properties

@@ -18,8 +18,8 @@ Partial Public Class DbIOCalibrator
 
 #Region " Commands"
     Protected WithEvents cmdGetModelFromCommNameUsingManufacturer As OleDbCommand
-    Private WithEvents cmdGetModuleForCalibID As BxbDbCommand
-    Private WithEvents cmdGetModuleForCalIDAndManufacturer As BxbDbCommand
+    Private WithEvents cmdGetModuleForCalibID As TalbedexDbCommand
+    Private WithEvents cmdGetModuleForCalIDAndManufacturer As TalbedexDbCommand
 
 #End Region
 
@@ -265,13 +265,13 @@ Partial Public Class DbIOCalibrator
             If Not CalID.Manufacturer Is Nothing AndAlso CalID.Manufacturer.Trim.Length > 0 Then
                 ' This writes back to the caller's CalibratorID.
                 CalID.Manufacturer = AdaptManufacturer(CalID.Manufacturer, connection, transaction)
-                cmdGetModuleForCalIDAndManufacturer.BxbDbSetDbInfo(connection, transaction)
+                cmdGetModuleForCalIDAndManufacturer.TalbedexDbSetDbInfo(connection, transaction)
                 cmdGetModuleForCalIDAndManufacturer.Parameters("MODEL").Value = CalID.ModelID
                 cmdGetModuleForCalIDAndManufacturer.Parameters("SERNO").Value = CalID.SerialNumber
                 cmdGetModuleForCalIDAndManufacturer.Parameters("NAME").Value = CalID.Manufacturer
                 oReader = cmdGetModuleForCalIDAndManufacturer.ExecuteReader()
             Else
-                cmdGetModuleForCalibID.BxbDbSetDbInfo(connection, transaction)
+                cmdGetModuleForCalibID.TalbedexDbSetDbInfo(connection, transaction)
                 cmdGetModuleForCalibID.Parameters("MODEL").Value = CalID.ModelID
                 cmdGetModuleForCalibID.Parameters("SERNO").Value = CalID.SerialNumber
                 oReader = cmdGetModuleForCalibID.ExecuteReader()
@@ -322,7 +322,7 @@ Partial Public Class DbIOCalibrator
 
             Dim oCalCode As Object = Nothing
             If Not calModuleID.Manufacturer Is Nothing AndAlso calModuleID.Manufacturer.Trim.Length > 0 Then
-                cmdGetCalibratorCodeFromModComnameUsingManufacturer.BxbDbSetDbInfo(connection, transaction)
+                cmdGetCalibratorCodeFromModComnameUsingManufacturer.TalbedexDbSetDbInfo(connection, transaction)
                 cmdGetCalibratorCodeFromModComnameUsingManufacturer.Parameters("NAME").Value = calModuleID.Manufacturer
                 cmdGetCalibratorCodeFromModComnameUsingManufacturer.Parameters("COMMNAME").Value = calModuleID.ModelID
                 cmdGetCalibratorCodeFromModComnameUsingManufacturer.Parameters("SERNO").Value = calModuleID.SerialNumber

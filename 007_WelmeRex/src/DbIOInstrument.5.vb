@@ -19,7 +19,7 @@ Partial Public Class DbIOInstrument
     ''' _ftTransaction when one is set, so it can see rows that transaction has not committed yet.
     ''' Only the first matching block subtype is handled, because each branch exits the method.
     ''' </summary>
-    Private Sub GetOtherDataForEntity(ByRef enty As IOBlock, ByVal dsQueryAllMeasUnitByDbCode As System.Data.DataSet, ByVal connection As IDbConnection)
+    Private Overloads Sub GetOtherDataForEntity(ByRef enty As IOBlock, ByVal dsQueryAllMeasUnitByDbCode As System.Data.DataSet, ByVal connection As IDbConnection)
         If enty Is Nothing Then Exit Sub
         ' The range unit is resolved from the block's own Unit code, not from a code stored on
         ' Range.

@@ -10,9 +10,7 @@ Partial Public Class DbIOInstrument
 #Region " Generated Properties go here "
 
 
-    Friend WithEvents cmdGetPosCodeByProcCode As System.Data.OleDb.OleDbCommand, _
-    cmdGetDevProcCodeByPosProcCode As System.Data.OleDb.OleDbCommand, _
-    cmdGetPosProcCodeByDevProcCode As System.Data.OleDb.OleDbCommand
+    Friend WithEvents cmdGetPosCodeByProcCode As System.Data.OleDb.OleDbCommand
 
 #End Region
 

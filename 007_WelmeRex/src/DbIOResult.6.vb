@@ -44,7 +44,7 @@ Partial Public Class DbIOResult
     Public Function SaveEventResult(
                                   ByVal productVersion As String,
                                   ByVal eventResult As EventResult,
-                                  ByVal user As User,
+                                  ByVal user As ValleRo.RenleRo.User,
                                   ByVal sPlantSeparator As Char,
                                   ByVal certGenOption As Boolean,
                                   ByVal calRefOption As Boolean,

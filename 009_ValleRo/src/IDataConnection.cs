@@ -18,5 +18,14 @@ namespace ValleRo
 		bool IsTransactionPending();
 		event EventHandler TransactionCommitted;
 		event EventHandler TransactionRollback;
+		void CommitTransaction();
+		void RollbackTransaction();
+		/// <summary>
+		/// Throws BxLoggedOffErrorMessageException when the session is not logged in.
+		/// </summary>
+		void TestLogin();
+		IInstrumentServices GetInstrumentservices();
+		ICalibratorServices GetCalibratorServices();
+		IHiddenFieldServices GetHiddenFieldServices();
 	}
 }

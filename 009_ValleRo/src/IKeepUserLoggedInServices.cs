@@ -5,6 +5,11 @@ namespace ValleRo
     /// </summary>
     public interface IKeepUserLoggedInServices
     {
+        /// <summary>
+        /// Tells the server the client is still there, so the session is kept.
+        /// </summary>
+        void KeepAlive();
+
         // Keep user logged in feature's idle time counter
         void IdleTimeCounterLock();
         /// <summary>

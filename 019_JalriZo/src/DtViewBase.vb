@@ -54,6 +54,9 @@ Public Class DtViewBase
         End Set
     End Property
 
+    <Description("Background of the caption band.")>
+    Public Property CaptColor As Color = SystemColors.Control
+
     Private _BxCaptionStyle As CaptionStyles
     Public Property BxCaptionStyle As CaptionStyles
         Get
@@ -103,6 +106,9 @@ Public Class DtViewBase
         Dim captionHeight As Integer = Font.Height + 4
         If _BxShowCaption AndAlso Not String.IsNullOrEmpty(_BxCaption) Then
             Dim band As New Rectangle(0, 0, Width, captionHeight)
+            Using captionBrush As New SolidBrush(CaptColor)
+                e.Graphics.FillRectangle(captionBrush, band)
+            End Using
             If _BxCaptionStyle = CaptionStyles.Style3D Then ControlPaint.DrawBorder3D(e.Graphics, band, Border3DStyle.RaisedInner)
             Using captionFont As New Font(Font, If(_BxCaptionStyle = CaptionStyles.Normal, FontStyle.Regular, FontStyle.Bold))
                 TextRenderer.DrawText(e.Graphics, _BxCaption, captionFont, New Point(2, 2), ForeColor)

@@ -24,14 +24,14 @@ Friend Class frmNewText
     End Sub
 
     Private Sub InitializeComponent()
-        lblOriginal = New System.Windows.Forms.Label With {.Location = New Point(8, 11), .Size = New Size(100, 20),
+        lblOriginal = New System.Windows.Forms.Label With {.Name = "lblOriginal", .Location = New Point(8, 11), .Size = New Size(100, 20),
             .Text = LangMan.GetFormText("frmNewText", "lblOriginal", "Original text:")}
-        txtOriginal = New System.Windows.Forms.TextBox With {.Location = New Point(112, 8), .Size = New Size(272, 20), .ReadOnly = True, .TabStop = False}
-        lblNewText = New System.Windows.Forms.Label With {.Location = New Point(8, 39), .Size = New Size(100, 20),
+        txtOriginal = New System.Windows.Forms.TextBox With {.Name = "txtOriginal", .Location = New Point(112, 8), .Size = New Size(272, 20), .ReadOnly = True, .TabStop = False}
+        lblNewText = New System.Windows.Forms.Label With {.Name = "lblNewText", .Location = New Point(8, 39), .Size = New Size(100, 20),
             .Text = LangMan.GetFormText("frmNewText", "lblNewText", "New text:")}
-        txtNewText = New System.Windows.Forms.TextBox With {.Location = New Point(112, 36), .Size = New Size(272, 20), .TabIndex = 0}
-        butOk = New Button With {.Location = New Point(216, 68), .Size = New Size(80, 24), .TabIndex = 1, .BxTextSel = GeneralTexts.Ok}
-        butCancel = New Button With {.Location = New Point(304, 68), .Size = New Size(80, 24), .TabIndex = 2, .BxTextSel = GeneralTexts.Cancel,
+        txtNewText = New System.Windows.Forms.TextBox With {.Name = "txtNewText", .Location = New Point(112, 36), .Size = New Size(272, 20), .TabIndex = 0}
+        butOk = New Button With {.Name = "butOk", .Location = New Point(216, 68), .Size = New Size(80, 24), .TabIndex = 1, .BxTextSel = GeneralTexts.Ok}
+        butCancel = New Button With {.Name = "butCancel", .Location = New Point(304, 68), .Size = New Size(80, 24), .TabIndex = 2, .BxTextSel = GeneralTexts.Cancel,
             .DialogResult = System.Windows.Forms.DialogResult.Cancel}
         Controls.AddRange(New Control() {lblOriginal, txtOriginal, lblNewText, txtNewText, butOk, butCancel})
         AcceptButton = butOk
@@ -42,6 +42,7 @@ Friend Class frmNewText
         MinimizeBox = False
         ShowInTaskbar = False
         StartPosition = FormStartPosition.CenterParent
+        Name = "frmNewText"
         Text = LangMan.GetFormText("frmNewText", "Edit Text")
     End Sub
 

@@ -57,6 +57,23 @@ Public Class AutoPosControlBase
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Asks for BxReCreateLayout once the pending messages are handled, or when the container is
+    ''' shown.
+    ''' </summary>
+    Public Sub BxSignalReCreateLayout()
+        If IsHandleCreated Then
+            BeginInvoke(New MethodInvoker(AddressOf BxReCreateLayout))
+        Else
+            _layoutPending = True
+        End If
+    End Sub
+
+    ''' <summary>True when this container is itself a field of an enclosing container.</summary>
+    Protected Function IsAutoPosSubView() As Boolean
+        Return TypeOf Parent Is AutoPosControlBase
+    End Function
+
     Private Sub PlaceField(ByVal ctrl As Control, ByVal placed As HashSet(Of Control))
         If Not placed.Add(ctrl) OrElse Not TypeOf ctrl Is IAutoPos Then Exit Sub
         Dim previous As Control = TryCast(DirectCast(ctrl, IAutoPos).BxPreviousField, Control)

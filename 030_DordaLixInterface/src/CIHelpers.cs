@@ -162,9 +162,8 @@ namespace DordaLixInterface
       System.Collections.Generic.List<TestPoint> retTestPoints = new System.Collections.Generic.List<TestPoint>();
       for (int i = 0; i < TestPoints.Count; i++)
       {
-        // A point with undefined resolution uses 0 here, so the Math.Min below caps the result at
-        // 0 significant numbers.
-        int significantNumbers = 0;
+        // A point with undefined resolution leaves the result's significant numbers as they are.
+        int significantNumbers = int.MaxValue;
         if (!TestPoints[i].Value.UndefinedResolution)
         {
           significantNumbers = TestPoints[i].Value.SignificantNumbers;

@@ -729,7 +729,7 @@ Public Class DbhSet
     ''' Null entries in the list are ignored.
     ''' </summary>
     Public Overridable Sub CreateSetByEventInfos(ByVal eventInfoList As ValtaRa.EventInfo(), ByVal sName As String,
-                                    ByVal setType As ValleRo.SetTypes)
+                                    ByVal setType As ValleRo.SetTypes) Implements ValleRo.ISetServices.CreateSetByEventInfos
         Dim nSetCode As Integer
         Dim eventInfo As ValtaRa.EventInfo
         Dim sDescription, newSetObjKey As String

@@ -11,7 +11,6 @@ Public Delegate Function GetAuditTrailEnabledDelegate() As Boolean
 Public Delegate Function GetAuditTrailTimeFormatDelegate() As Integer
 Public Delegate Function GetCalibratorList(ByVal bRegular As Boolean, ByVal connection As IDbConnection, ByVal getSpecs As Boolean, ByVal bDBConversion As Boolean, ByVal fromDBVersion As String) As ValtaRa.CalibratorList
 Public Delegate Function GetConnectionString() As String
-Public Delegate Function GetDueLimitDateDelegate() As DateTime
 Public Delegate Sub GetEntities(ByVal dbReader As IDataReader, ByVal instruFun As ValtaRa.InstrumentFunction, ByVal connection As IDbConnection, ByVal bRoundAwayFromZero As Boolean)
 Public Delegate Function GetFriendlyPlantPathByPlantCodeDelegate(ByVal plantCode As Integer) As String
 Public Delegate Function GetMeasUnitData(ByVal unitCode As Integer, ByVal connection As IDbConnection) As ValtaRa.MeasUnit

@@ -309,8 +309,7 @@ Public Class DtComboBox
     End Sub
 
 
-    Public Property DiscardUpdate() As Boolean _
-    Implements IDataAwareClientControl.DiscardUpdate
+    Public Property DiscardUpdate() As Boolean
         Get
             Return Me._DiscardUpdate
         End Get

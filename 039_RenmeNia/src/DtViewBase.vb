@@ -9,7 +9,6 @@ Imports System.Threading
 Imports System.Text
 Imports System.Runtime.Remoting
 Imports System.Runtime.Remoting.Lifetime
-Imports JalriZo
 
 Partial Public Class DtViewBase
     Inherits JalriZo.DtViewBase
@@ -169,12 +168,12 @@ Partial Public Class DtViewBase
         Return Me._BxDataSource.EditAllowed
     End Function
 
-    Public Overridable Function AddAllowed() As Boolean Implements ICreatable.AddAllowed
+    Public Overridable Function AddAllowed() As Boolean Implements IEditable.AddAllowed
         If Me._BxDataSource Is Nothing Then Return False
         Return Me._BxDataSource.AddAllowed
     End Function
 
-    Public Overridable Function DeleteAllowed() As Boolean
+    Public Overridable Function DeleteAllowed() As Boolean Implements IEditable.DeleteAllowed
         If Me._BxDataSource Is Nothing Then Return False
         Return Me._BxDataSource.DeleteAllowed
     End Function

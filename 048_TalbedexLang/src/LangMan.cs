@@ -79,8 +79,8 @@ namespace TalbedexLang
         }
 
         /// <summary>
-        /// Loads the texts from the source. Nothing drops the texts, and every call answers with its
-        /// default text.
+        /// Loads the texts from the source. With null the texts are dropped, and every call answers
+        /// with its default text.
         /// </summary>
         public static void SetUITextSource(IUITextSource source)
         {

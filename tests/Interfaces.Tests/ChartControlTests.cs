@@ -21,19 +21,30 @@ namespace Interfaces.Tests
                 series.AddPoint(0.0, 0.0);
                 series.AddPoint(10.0, 10.0);
                 chart.SeriesCollection.AddSeries(series);
+                form.StartPosition = FormStartPosition.Manual;
+                form.Location = new Point(100, 100);
                 form.Show();
-                form.Refresh();
-                for (int i = 0; i < 10; i++)
-                    Application.DoEvents();
 
-                using (var bitmap = new Bitmap(400, 300))
+                // Other test assemblies share the display: a window of theirs may cover this one
+                // for a moment, so the capture is retried a few times.
+                int left = 0, right = 0;
+                for (int attempt = 0; attempt < 5 && (left <= 50 || right <= 50); attempt++)
                 {
-                    using (Graphics g = Graphics.FromImage(bitmap))
-                        g.CopyFromScreen(form.PointToScreen(Point.Empty), Point.Empty, bitmap.Size);
-                    // The rising line crosses the plot area: red pixels in its left and right halves.
-                    Assert.True(CountRed(bitmap, 0, 200) > 50);
-                    Assert.True(CountRed(bitmap, 200, 400) > 50);
+                    form.BringToFront();
+                    form.Refresh();
+                    for (int i = 0; i < 10; i++)
+                        Application.DoEvents();
+                    using (var bitmap = new Bitmap(400, 300))
+                    {
+                        using (Graphics g = Graphics.FromImage(bitmap))
+                            g.CopyFromScreen(form.PointToScreen(Point.Empty), Point.Empty, bitmap.Size);
+                        left = CountRed(bitmap, 0, 200);
+                        right = CountRed(bitmap, 200, 400);
+                    }
                 }
+                // The rising line crosses the plot area: red pixels in its left and right halves.
+                Assert.True(left > 50, "red pixels left: " + left);
+                Assert.True(right > 50, "red pixels right: " + right);
             }
         }
 

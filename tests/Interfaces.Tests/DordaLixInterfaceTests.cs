@@ -13,7 +13,7 @@ namespace Interfaces.Tests
             xmtr.Output = new IOBlockElectrical { Low = new Value(4.0), High = new Value(20.0) };
             xmtr.CalibrationProcedure.TestPointsOnOutput = true;
             xmtr.CalibrationProcedure.TestPointScalabilityMode = ProcedureBase.TestPointScalabilityModes.Scalable;
-            xmtr.CalibrationProcedure.TestPoints = new List<TestPoint> { new TestPoint(new Value("0.25")), new TestPoint(new Value("1.00")) };
+            xmtr.CalibrationProcedure.TestPoints = new List<TestPoint> { new TestPoint(new Value(0.25)), new TestPoint(new Value(1.0)) };
 
             CIHelpers.TestPointsToFixedValues(xmtr);
 
@@ -26,7 +26,7 @@ namespace Interfaces.Tests
         }
 
         [Fact]
-        public void UndefinedScalabilityModeIsRefused()
+        public void ConversionRefusesUndefinedModeAndInstrumentsWithoutTestPoints()
         {
             var xmtr = new InstrumentXmtr();
             xmtr.CalibrationProcedure.TestPointScalabilityMode = ProcedureBase.TestPointScalabilityModes.Undefined;

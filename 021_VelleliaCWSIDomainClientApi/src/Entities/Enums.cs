@@ -22,6 +22,16 @@ namespace Vellelia.CWSI.Domain.ClientApi.Entities
     }
 
     /// <summary>
+    /// Code carried in IOBlockBase.Method for a block that the calibrator sources at one fixed
+    /// value, such as a sensor supply. IOBlockBase.Method holds the common interface's IOMethods
+    /// codes, where sourcing is -2.
+    /// </summary>
+    public enum IoEntryMethod
+    {
+        FixedSetpoint = -2
+    }
+
+    /// <summary>
     /// Codes carried in UserDefinedSensor.SensorTypeClass.
     /// </summary>
     public enum SensorTypeClass

@@ -39,7 +39,7 @@ Namespace Calibrator
         Public Sub New(ByVal uiText As IUIText)
             MyBase.New(uiText.GetUniversalText("QueryDueCalibratorWithin", "Due within..."), False)
 
-            MyBase._imageIndex = ImageIndexes.History
+            MyBase._imageIndex = ImageIndexes.QUERY_DUE
             Tip = uiText.GetUniversalText("QueryDueCalibratorWithinDesc", "Query returns calibrators due within certain time range")
         End Sub
 

@@ -17,7 +17,7 @@ Namespace Calibrator
         Public Sub New(ByVal dueForCalibratorCalibrationGetLimitDate As Date, ByVal uiText As IUIText)
             MyBase.New(uiText.GetUniversalText("QueryDueForCalibratorCal", "Due for calibration"), False)
             Me.dueForCalibratorCalibrationGetLimitDate = dueForCalibratorCalibrationGetLimitDate
-            MyBase._imageIndex = ImageIndexes.History
+            MyBase._imageIndex = ImageIndexes.QUERY_DUE
             Tip = uiText.GetUniversalText("QueryDueForCalibratorCalDesc", "Query returns calibrators due for calibration")
         End Sub
 

@@ -83,7 +83,7 @@ Namespace Device
         Public Sub New(ByVal dueForCalibrationGetLimitDate As Date, ByVal uiText As IUIText)
             MyBase.New(uiText.GetUniversalText("QueryDevDueForCal", "Due for calibration"), True)
             Me.dueForCalibrationGetLimitDate = dueForCalibrationGetLimitDate
-            _imageIndex = ImageIndexes.MeterCalibration
+            _imageIndex = ImageIndexes.QUERY_DUE
             Tip = uiText.GetUniversalText("QueryDevDueForCalDesc", "Query returns functions due for calibration")
         End Sub
         ''' <summary>
@@ -145,7 +145,7 @@ Namespace Device
 
         Public Sub New(ByVal uiText As IUIText)
             MyBase.New(uiText.GetUniversalText("QueryDevDueWithin", "Due within..."), True)
-            _imageIndex = ImageIndexes.MeterCalibration
+            _imageIndex = ImageIndexes.QUERY_DUE
             Tip = uiText.GetUniversalText("QueryDevDueWithinDesc", "Query returns functions due within certain time range")
         End Sub
         Private _fromDate As Date = Date.MinValue

@@ -107,7 +107,7 @@ Namespace Position
         Public Sub New(dueForCalibrationLimitDate As Date, uiText As IUIText)
             MyBase.New(uiText.GetUniversalText("QueryDueForCal", "Due for calibration"), True)
             Me.dueForCalibrationLimitDate = dueForCalibrationLimitDate
-            _imageIndex = RenleRo.ImageIndexes.iiIsDueAppr
+            _imageIndex = RenleRo.ImageIndexes.QUERY_DUE
 
             Me.Tip = uiText.GetUniversalText("QueryDueForCalDesc", "Query returns functions due for calibration")
         End Sub
@@ -181,7 +181,7 @@ Namespace Position
 
         Public Sub New(uiText As IUIText)
             MyBase.New(uiText.GetUniversalText("QueryDueWithin", "Due within..."), True)
-            _imageIndex = RenleRo.ImageIndexes.iiIsDueAppr
+            _imageIndex = RenleRo.ImageIndexes.QUERY_DUE
 
             Me.Tip = uiText.GetUniversalText("QueryDueWithinDesc", "Query returns functions due within certain time range")
         End Sub

@@ -2,6 +2,9 @@ using AutoMapper;
 using Vellelia.CWSI.Domain.ClientApi.Entities;
 using DordaLixInterface;
 using IOBlockBase = Vellelia.CWSI.Domain.ClientApi.Entities.IOBlockBase;
+using InstrumentXmtr = DordaLixInterface.InstrumentXmtr;
+using InstrumentSwitch = DordaLixInterface.InstrumentSwitch;
+using Value = Vellelia.CWSI.Domain.ClientApi.Entities.Value;
 using IOBlockElectrical = Vellelia.CWSI.Domain.ClientApi.Entities.IOBlockElectrical;
 using IOBlockPressure = DordaLixInterface.IOBlockPressure;
 
@@ -37,7 +40,7 @@ namespace Vellelia.CWSI.Infrastructure.Adapter.CommonInterface.ValueResolvers.CW
 
                     result = new IOBlockBase
                     {
-                        BlockType = (int)IoBlockType.Electrical,
+                        BlockType = (int)IOBlockTypes.Electrical,
                         Electrical = new IOBlockElectrical(),
                         Method = (int)IoEntryMethod.FixedSetpoint,
                         Low = mappingEngine.Map<Value>(inputBlock.SensorSupply),
@@ -53,7 +56,7 @@ namespace Vellelia.CWSI.Infrastructure.Adapter.CommonInterface.ValueResolvers.CW
 
                     result = new IOBlockBase
                     {
-                        BlockType = (int)IoBlockType.Electrical,
+                        BlockType = (int)IOBlockTypes.Electrical,
                         Electrical = new IOBlockElectrical(),
                         Method = (int)IoEntryMethod.FixedSetpoint,
                         Low = mappingEngine.Map<Value>(outputBlock.SensorSupply),
@@ -73,7 +76,7 @@ namespace Vellelia.CWSI.Infrastructure.Adapter.CommonInterface.ValueResolvers.CW
 
                     result = new IOBlockBase
                     {
-                        BlockType = (int)IoBlockType.Electrical,
+                        BlockType = (int)IOBlockTypes.Electrical,
                         Electrical = new IOBlockElectrical(),
                         Method = (int)IoEntryMethod.FixedSetpoint,
                         Low = mappingEngine.Map<Value>(inputBlock.SensorSupply),
