@@ -16,6 +16,10 @@ namespace ValtaRa
             PercentOfRate = -203,
             PercentOfLoad = -204,
             PercentOfAccuracyClassLimit = -205,
+            FiguresOfMerit_Percentage = -206,
+            FiguresOfMerit_Ratio = -207,
+            InstrumentError = -208,
+            PrecisionError = -209
         }
 
         [Serializable]
@@ -76,14 +80,23 @@ namespace ValtaRa
             FUNCHISTORY        = 18,
             CALPROCEDUREHISTORY= 19,
             CALMODULEHISTORY   = 20,
-            MAINTENANCEHISTORY = 21
+            MAINTENANCEHISTORY = 21,
+            Assay = 22,
+            Calibration = 23,
+            CalibratorGroup = 24,
+            ResultAssay = 25,
+            ResultCalibrator = 26,
+            ResultCalibratorGroup = 27,
+            ResultSample = 28,
+            Sample = 29
         }
 
         [Serializable]
         public enum PntAdvModes{
             Undefined	= 0,
             Free		= -1,
-            Supervised	= -2
+            Supervised	= -2,
+            ByReading = -3
         }
 
 
@@ -122,7 +135,9 @@ namespace ValtaRa
             PH			= -13,
             VALUE		= -14,
             MASS        = -15,
-            CHECKLIST   = -16
+            CHECKLIST   = -16,
+            Other = -17,
+            UserdefinedQuantity = -18
         }
 
         [Serializable]
@@ -179,7 +194,8 @@ namespace ValtaRa
             /// 0xFFFF has every low bit set and overlaps every other flag here; check for it by
             /// equality before any mask test.
             /// </summary>
-            SkippedValue            = 0xFFFF
+            SkippedValue            = 0xFFFF,
+            NotDefined = 65536
         }
 
         public enum RepeatTypes{
@@ -187,7 +203,11 @@ namespace ValtaRa
             Linearity		= 1,
             Eccentricity	= 2,
             Repeatability	= 3,
-            MinimumWeight	= 4
+            MinimumWeight	= 4,
+            DetermineHysteresis = 5,
+            IUOUT = 6,
+            InputErrorFromIUOUT = 7,
+            USP41Repeatability = 8
         }
 
         /// <summary>
@@ -195,7 +215,9 @@ namespace ValtaRa
         /// </summary>
         public enum RepeatabilityFormula{
             RESULTS = 10,
-            AVERAGE = 11
+            AVERAGE = 11,
+            Calculated_S = 12,
+            Calculated_Sn = 13
         }
 
 
@@ -236,14 +258,36 @@ namespace ValtaRa
             CommonInterface = 0x0020,
             BusinessBridge  = 0x0040,
             WebService		= 0x0080,
-            MobileWorker	= 0x0100
+            MobileWorker	= 0x0100,
+            AsShownTab = 0x0200,
+            CIUserDefined = 0x0400,
+            CompleteDevicebase = 0x0800,
+            DCTAddIOBlock = 0x1000,
+            DCTCopyIOBlock = 0x2000,
+            DCTImportIOBlocks = 0x4000,
+            DCTImportSaveIOBlocks = 0x8000,
+            DCTModifyIOBlock = 0x10000,
+            DCTSaveIOBlocks = 0x20000,
+            InstallDeviceDll = 0x40000,
+            InstallFirmware = 0x80000,
+            InstallInstrumentLib = 0x100000,
+            MultiCalibratorSwitchDevice = 0x200000,
+            MultiCalibratorTransmitter = 0x400000,
+            MultiCalibratorTransmitterDevice = 0x800000,
+            SS_Import = 0x1000000,
+            SS_Import_CI = 0x2000000,
+            SS_PDA_CI_Merge = 0x4000000,
+            ScaledAnalogDefinition = 0x8000000,
+            eCATS = 0x10000000,
+            CreatedBySyncronization = 0x20000000
         }
 
         [Serializable]
         public enum ScalabilityModes{
             Undefined	= 0,
             Fixed		= -1,
-            Scalable	= -2
+            Scalable	= -2,
+            ScaleTypePlan = -3
         }
 
         /// <summary>
@@ -446,14 +490,19 @@ namespace ValtaRa
             OPEN		= 1,
             HIGH		= 2,
             LOW			= 3,
-            UNDEFINED	= -1
+            UNDEFINED	= -1,
+            HAShutOff = 4,
+            HAShutOn = 5
         }
 
         [Serializable]
         public enum SuperPosnMethods{
             Undefined = 0,
             Sum = 1,
-            Maximum = 2
+            Maximum = 2,
+            PntToPnt = 3,
+            RSS = 4,
+            WurzelNichtNegativUnterEinsHoch3 = 5
         }
 
         [Serializable]
@@ -465,7 +514,8 @@ namespace ValtaRa
             /// All equals ITS90 + IPTS68 (1 + 2 = 3), so both scales can be tested with bitwise AND
             /// even though the type lacks a Flags attribute.
             /// </summary>
-            All = 3//scale_temp_ITS90+scale_temp_IPTS68
+            All = 3,//scale_temp_ITS90+scale_temp_IPTS68
+            C = 4
         }
 
 		[Serializable]
@@ -483,7 +533,13 @@ namespace ValtaRa
 			Sensor					= 0x20,
 			Array					= 0x40,
             ArrayInterpol           = 0x80,
-            Switch                 = 0x100
+            Switch                 = 0x100,
+            Exponential = 0x0200,
+            Polynomial2 = 0x0400,
+            Polynomial3 = 0x0800,
+            RelnUsesCustomCurve = 0x1000,
+            UserDefined = 0x2000,
+            UserSpecific = 0x4000
 		}
 
         /// <summary>
@@ -620,6 +676,17 @@ namespace ValtaRa
 			WRSCNTR_4_WIRES		= 4
 		}
 
+        /// <summary>
+        /// MANUFACTUR codes of the manufacturers whose calibrators the code adapts to.
+        /// </summary>
+        [Serializable]
+        public enum Manufacturers {
+            Vellelia = 1,
+            Fluke    = 2,
+            Druck    = 3,
+            Omega    = 4
+        }
+
         [Serializable]
         public enum WorkOrderStatuses {
             Undefined   =  0,
@@ -630,7 +697,9 @@ namespace ValtaRa
             Failed      =  5,
             NotAvailable=  6,
             Done        =  7,
-            Aborted     =  8
+            Aborted     =  8,
+            Closed = 9,
+            Pending = 10
         }
 
         /// <summary>

@@ -76,7 +76,9 @@ namespace ValtaRa.Constants
 		UNDEFINED = 0,
 		SPANVALUES = 1,
 		STANDARDIZED = 2,
-		PERCENT = 3
+		PERCENT = 3,
+		Fixed = 4,
+		Variable = 5
 	}
 
 	[Serializable]
@@ -157,7 +159,8 @@ namespace ValtaRa.Constants
 	{
 		Undefined = 0,
 		AsFound = 1,
-		AsLeft = 2
+		AsLeft = 2,
+		AsReturned = 3
 	}
 
 	/// <summary>
@@ -191,7 +194,15 @@ namespace ValtaRa.Constants
 		AnalogReadOut = -3,
 		DigitalReadOut = -4,
 		VoltageState = -5,
-		SwitchState = -6
+		SwitchState = -6,
+		CircularScale = -7,
+		ComOutput = -8,
+		ComTotalOutput = -9,
+		Electrical = -10,
+		PIDIndicator = -11,
+		Pressure = -12,
+		Pulse = -13,
+		Temperature = -14
 	}
 
 	[Serializable]
@@ -234,7 +245,8 @@ namespace ValtaRa.Constants
 		Uninitalized = 0,
 		ExactDate = 4,
 		Suggestion = 8,
-		Undefined = 9
+		Undefined = 9,
+		OneYear = 10
 	}
 
 	[Serializable]
@@ -260,7 +272,14 @@ namespace ValtaRa.Constants
 		/// <summary>
 		/// Undefined equals Int32.MinValue, the same sentinel as KeyConst.CODE_NOT_EXISTS.
 		/// </summary>
-		Undefined = -1 - System.Int32.MaxValue
+		Undefined = -1 - System.Int32.MaxValue,
+		Auxiliary = 21,
+		Client = 22,
+		OtherOrganization = 23,
+		Reference = 24,
+		Repairer = 25,
+		TechnicalIO = 26,
+		WorkRequester = 27
 	}
 
 	[Serializable]
@@ -331,7 +350,8 @@ namespace ValtaRa.Constants
 		SPECIAL_ANALYZER_CALIBRATION = 4,
 		GENERAL_MAINTENANCE_EVENT = 5,
 		CALIBRATOR_CALIBRATION = 6,
-		LOOP_CALIBRATION = 7
+		LOOP_CALIBRATION = 7,
+		Reference = 8
 	}
 
 	[Serializable]
@@ -365,7 +385,19 @@ namespace ValtaRa.Constants
 		/// </summary>
 		DIGITAL_HART = -12,
 		DIGITAL_FF = -13,
-		DIGITAL_PA = -14
+		DIGITAL_PA = -14,
+		Communication = -15,
+		ContactDetection = -16,
+		Conventional = -17,
+		Dialog = -18,
+		DigitalFrequency = -19,
+		Fixed = -20,
+		FixedValue = -21,
+		FromCodeList = -22,
+		PreCalibrated = -23,
+		Pulse = -24,
+		Total = -25,
+		UserDefinedSelectionAndEntries = -26
 	}
 
 	[Serializable]

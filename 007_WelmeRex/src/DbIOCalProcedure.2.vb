@@ -105,7 +105,7 @@ Partial Public Class DbIOCalProcedure
             cmdSelectCalPoints.Parameters("CALPROCCODE").Value = calnProc.DbCode
             ' A transmitter has only Standard points. Other repeat types stored for the same
             ' procedure are not loaded here.
-            cmdSelectCalPoints.Parameters("REPEATTYPECODE").Value = RepeatTypes.Standard
+            cmdSelectCalPoints.Parameters("REPEATTYPECODE").Value = RepeatTypes.Linearity
 
             rdr = cmdSelectCalPoints.ExecuteReader()
             Dim pointValue As CalnPoint
@@ -128,7 +128,7 @@ Partial Public Class DbIOCalProcedure
             cmdSelectCalPointsHistory.Connection = CType(connection, OleDbConnection)
 
             cmdSelectCalPointsHistory.Parameters("EVENTCODE").Value = eventCode
-            cmdSelectCalPointsHistory.Parameters("REPEATTYPECODE").Value = RepeatTypes.Standard
+            cmdSelectCalPointsHistory.Parameters("REPEATTYPECODE").Value = RepeatTypes.Linearity
 
             rdr = cmdSelectCalPointsHistory.ExecuteReader()
             Dim pointValue As CalnPoint

@@ -134,7 +134,7 @@ Partial Public Class DbIOCalProcedure
                     If saveSource = Constants.SaveSources.AsShownTab Then
                         .Parameters("STARTDATEMODECODE").Value = DBNull.Value
                     Else
-                        .Parameters("STARTDATEMODECODE").Value = Constants.StartDateModes.Continuous
+                        .Parameters("STARTDATEMODECODE").Value = Constants.StartDateModes.FixedDay
                     End If
                 End If
 
@@ -146,7 +146,7 @@ Partial Public Class DbIOCalProcedure
                     If TypeOf calnProcedure.CalnIntrvl Is ValtaRa.CalnIntrvlEmpty Then
                         .Parameters("INTERVALMODECODE").Value = DBNull.Value
                     Else
-                        .Parameters("INTERVALMODECODE").Value = Constants.CalnIntervalModes.Yes
+                        .Parameters("INTERVALMODECODE").Value = Constants.CalnIntervalModes.Fixed
                     End If
                 End If
             Else
@@ -157,7 +157,7 @@ Partial Public Class DbIOCalProcedure
                     .Parameters("STARTDATEMODECODE").Value = DBNull.Value
                     .Parameters("INTERVALMODECODE").Value = DBNull.Value
                 Else
-                    .Parameters("STARTDATEMODECODE").Value = Constants.StartDateModes.Continuous
+                    .Parameters("STARTDATEMODECODE").Value = Constants.StartDateModes.FixedDay
                     .Parameters("INTERVALMODECODE").Value = Constants.CalnIntervalModes.None
                 End If
             End If
@@ -184,8 +184,8 @@ Partial Public Class DbIOCalProcedure
                 If calnProcedure.ErrLimits.RejectIfConstant.IsIllegalValue Then
                     .Parameters("REJECTIFBASEERROR").Value = 0
                 Else
-                    If calnProcedure.InstruFunction.ErrCalculation.DisplayErrorType = ValtaRa.Constants.ErrorTypes.FiguresOfMerit_Ratio Or _
-                       calnProcedure.InstruFunction.ErrCalculation.DisplayErrorType = ValtaRa.Constants.ErrorTypes.FiguresOfMerit_Percentage Then
+                    If calnProcedure.InstruFunction.ErrCalculation.DisplayErrorType = ValtaRa.Constants.MeasErrorTypes.FiguresOfMerit_Ratio Or _
+                       calnProcedure.InstruFunction.ErrCalculation.DisplayErrorType = ValtaRa.Constants.MeasErrorTypes.FiguresOfMerit_Percentage Then
                         .Parameters("REJECTIFBASEERROR").Value = 0
                     Else
                         .Parameters("REJECTIFBASEERROR").Value = calnProcedure.ErrLimits.RejectIfConstant
@@ -199,7 +199,7 @@ Partial Public Class DbIOCalProcedure
                 If calnProcedure.ErrLimits.RejectIfRelative.IsIllegalValue Then
                     .Parameters("REJECTIFRELATIVEERROR").Value = 0
                 ElseIf TypeOf calnProcedure Is ValtaRa.CalnProcedureSwitch Then
-                    If calnProcedure.InstruFunction.ErrCalculation.DisplayErrorType <> ValtaRa.Constants.ErrorTypes.FiguresOfMerit_Ratio Then
+                    If calnProcedure.InstruFunction.ErrCalculation.DisplayErrorType <> ValtaRa.Constants.MeasErrorTypes.FiguresOfMerit_Ratio Then
                         .Parameters("REJECTIFRELATIVEERROR").Value = 0
                     Else
                         .Parameters("REJECTIFRELATIVEERROR").Value = calnProcedure.ErrLimits.RejectIfRelative
@@ -628,25 +628,25 @@ Partial Public Class DbIOCalProcedure
 
                 ' NotAssigned in any of these scale modes is stored as NULL, not as its numeric
                 ' code.
-                If CType(calnProcedure, ValtaRa.CalnProcedureScale).Mass = Constants.MassModes.NotAssigned Then
+                If CType(calnProcedure, ValtaRa.CalnProcedureScale).Mass = Constants.MassModes.Undefined Then
                     .Parameters("SCALEMASSCODE").Value = DBNull.Value
                 Else
                     .Parameters("SCALEMASSCODE").Value = CType(calnProcedure, ValtaRa.CalnProcedureScale).Mass
                 End If
 
-                If CType(calnProcedure, ValtaRa.CalnProcedureScale).EccentricityUncertainty = Constants.EccentricityUncertaintyModes.NotAssigned Then
+                If CType(calnProcedure, ValtaRa.CalnProcedureScale).EccentricityUncertainty = Constants.EccentricityUncertaintyModes.Undefined Then
                     .Parameters("ECCENTRICITYUNCERTAINTYCODE").Value = DBNull.Value
                 Else
                     .Parameters("ECCENTRICITYUNCERTAINTYCODE").Value = CType(calnProcedure, ValtaRa.CalnProcedureScale).EccentricityUncertainty
                 End If
 
-                If CType(calnProcedure, ValtaRa.CalnProcedureScale).UncertaintyAtNoLoadPoint = Constants.UncertaintyAtNoLoadPointModes.NotAssigned Then
+                If CType(calnProcedure, ValtaRa.CalnProcedureScale).UncertaintyAtNoLoadPoint = Constants.UncertaintyAtNoLoadPointModes.Undefined Then
                     .Parameters("UNCERTATNOLOADPOINTCODE").Value = DBNull.Value
                 Else
                     .Parameters("UNCERTATNOLOADPOINTCODE").Value = CType(calnProcedure, ValtaRa.CalnProcedureScale).UncertaintyAtNoLoadPoint
                 End If
 
-                If CType(calnProcedure, ValtaRa.CalnProcedureScale).NoLoadUncertaintyFormula = Constants.NoLoadUncertaintyFormulas.NotAssigned Then
+                If CType(calnProcedure, ValtaRa.CalnProcedureScale).NoLoadUncertaintyFormula = Constants.NoLoadUncertaintyFormulas.Undefined Then
                     .Parameters("NOLOADRESOLUNCERTCODE").Value = DBNull.Value
                 Else
                     .Parameters("NOLOADRESOLUNCERTCODE").Value = CType(calnProcedure, ValtaRa.CalnProcedureScale).NoLoadUncertaintyFormula
@@ -818,12 +818,12 @@ Partial Public Class DbIOCalProcedure
                 End If
 
                 ' For switches the acceptance code comes only from AutoTest: AutoTest gives
-                ' RdngAccModes.AutoTest, anything else gives None. RdnAcc is not consulted on this
+                ' RdngAccModes.Automatic, anything else gives None. RdnAcc is not consulted on this
                 ' branch.
                 If CType(calnProcedure, ValtaRa.CalnProcedureSwitch).AutoTest Then
-                    .Parameters("ACCEPTANCECODE").Value = ValtaRa.Constants.RdngAccModes.AutoTest
+                    .Parameters("ACCEPTANCECODE").Value = ValtaRa.Constants.RdngAccModes.Automatic
                 Else
-                    .Parameters("ACCEPTANCECODE").Value = ValtaRa.Constants.RdngAccModes.None
+                    .Parameters("ACCEPTANCECODE").Value = ValtaRa.Constants.RdngAccModes.Undefined
                 End If
 
                 .Parameters("ADVANCEMENTCODE").Value = ValtaRa.Constants.PntAdvModes.ByReading
@@ -1123,19 +1123,19 @@ Partial Public Class DbIOCalProcedure
         If TypeOf calnProcedure Is PrivoTia.BxCalnProcedureXmtr _
             AndAlso Not CType(calnProcedure, PrivoTia.BxCalnProcedureXmtr).ProcedureDocumentLinks Is Nothing _
             AndAlso CType(calnProcedure, PrivoTia.BxCalnProcedureXmtr).ProcedureDocumentLinks.Count > 0 Then
-            docList = dbIOGeneral.ConvertDocumentLinks(Constants.ParentTypes.Procedure, newCode, CType(calnProcedure, PrivoTia.BxCalnProcedureXmtr).ProcedureDocumentLinks)
+            docList = dbIOGeneral.ConvertDocumentLinks(Constants.ParentTypes.CALPROCEDURE, newCode, CType(calnProcedure, PrivoTia.BxCalnProcedureXmtr).ProcedureDocumentLinks)
         ElseIf TypeOf calnProcedure Is PrivoTia.BxCalnProcedureScale _
             AndAlso Not CType(calnProcedure, PrivoTia.BxCalnProcedureScale).ProcedureDocumentLinks Is Nothing _
             AndAlso CType(calnProcedure, PrivoTia.BxCalnProcedureScale).ProcedureDocumentLinks.Count > 0 Then
-            docList = dbIOGeneral.ConvertDocumentLinks(Constants.ParentTypes.Procedure, newCode, CType(calnProcedure, PrivoTia.BxCalnProcedureScale).ProcedureDocumentLinks)
+            docList = dbIOGeneral.ConvertDocumentLinks(Constants.ParentTypes.CALPROCEDURE, newCode, CType(calnProcedure, PrivoTia.BxCalnProcedureScale).ProcedureDocumentLinks)
         ElseIf TypeOf calnProcedure Is PrivoTia.BxCalnProcedureSwitch _
             AndAlso Not CType(calnProcedure, PrivoTia.BxCalnProcedureSwitch).ProcedureDocumentLinks Is Nothing _
             AndAlso CType(calnProcedure, PrivoTia.BxCalnProcedureSwitch).ProcedureDocumentLinks.Count > 0 Then
-            docList = dbIOGeneral.ConvertDocumentLinks(Constants.ParentTypes.Procedure, newCode, CType(calnProcedure, PrivoTia.BxCalnProcedureSwitch).ProcedureDocumentLinks)
+            docList = dbIOGeneral.ConvertDocumentLinks(Constants.ParentTypes.CALPROCEDURE, newCode, CType(calnProcedure, PrivoTia.BxCalnProcedureSwitch).ProcedureDocumentLinks)
         ElseIf TypeOf calnProcedure Is PrivoTia.BxCalnProcedureCheckList _
             AndAlso Not CType(calnProcedure, PrivoTia.BxCalnProcedureCheckList).ProcedureDocumentLinks Is Nothing _
             AndAlso CType(calnProcedure, PrivoTia.BxCalnProcedureCheckList).ProcedureDocumentLinks.Count > 0 Then
-            docList = dbIOGeneral.ConvertDocumentLinks(Constants.ParentTypes.Procedure, newCode, CType(calnProcedure, PrivoTia.BxCalnProcedureCheckList).ProcedureDocumentLinks)
+            docList = dbIOGeneral.ConvertDocumentLinks(Constants.ParentTypes.CALPROCEDURE, newCode, CType(calnProcedure, PrivoTia.BxCalnProcedureCheckList).ProcedureDocumentLinks)
         End If
         ' A null or empty converted list writes no document rows.
         If Not docList Is Nothing AndAlso docList.Length > 0 Then

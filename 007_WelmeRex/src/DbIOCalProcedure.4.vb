@@ -92,46 +92,46 @@ Partial Public Class DbIOCalProcedure
                 If calnProcedure.CalnIntrvl.DueDateMode <> 0 Then
                     .Parameters("DUEDATEMODECODE").Value = CInt(calnProcedure.CalnIntrvl.DueDateMode)
                 Else
-                    .Parameters("DUEDATEMODECODE").Value = Constants.DueDateModes.DueDateModeNotSet
+                    .Parameters("DUEDATEMODECODE").Value = Constants.DueDateModes.Uninitalized
                 End If
 
                 ' An unset start date mode is stored as null only for SS_Null saves. Every
                 ' other save source defaults it to SDM_LastCalDate.
                 If calnProcedure.CalnIntrvl.StartDateMode <> 0 Then
                     .Parameters("STARTDATEMODECODE").Value = CInt(calnProcedure.CalnIntrvl.StartDateMode)
-                ElseIf saveSource = Constants.SaveSources.SS_Null Then
+                ElseIf saveSource = Constants.SaveSources.Undefined Then
                     ' Hypothetical case at this time, needed in case a user has no interval modes and is using IntervalNone
                     .Parameters("STARTDATEMODECODE").Value = DBNull.Value
                 Else
-                    .Parameters("STARTDATEMODECODE").Value = Constants.StartDateModes.SDM_LastCalDate
+                    .Parameters("STARTDATEMODECODE").Value = Constants.StartDateModes.LastCaln
                 End If
 
                 ' The interval subtype decides the mode. CalnIntrvlNone gives NoCalnInterval,
                 ' CalnIntrvlEmpty gives null, and any other interval gives UseCalnInterval.
                 If TypeOf calnProcedure.CalnIntrvl Is CalnIntrvlNone Then
-                    .Parameters("INTERVALMODECODE").Value = Constants.CalnIntervalModes.NoCalnInterval
+                    .Parameters("INTERVALMODECODE").Value = Constants.CalnIntervalModes.None
                 ElseIf TypeOf calnProcedure.CalnIntrvl Is CalnIntrvlEmpty Then
                     .Parameters("INTERVALMODECODE").Value = DBNull.Value
                 Else
-                    .Parameters("INTERVALMODECODE").Value = Constants.CalnIntervalModes.UseCalnInterval
+                    .Parameters("INTERVALMODECODE").Value = Constants.CalnIntervalModes.Fixed
                 End If
 
             Else  ' calnProcedure.CalnIntrvl Is Nothing
 
                 ' With no interval object the due date mode is always DueDateModeNotSet,
                 ' whatever the save source.
-                .Parameters("DUEDATEMODECODE").Value = Constants.DueDateModes.DueDateModeNotSet
+                .Parameters("DUEDATEMODECODE").Value = Constants.DueDateModes.Uninitalized
 
                 ' SS_Null leaves the start date mode and the interval mode null. Other sources
                 ' get SDM_LastCalDate and NoCalnInterval, which matches the defaults used when
                 ' an interval is present.
-                If saveSource = Constants.SaveSources.SS_Null Then
+                If saveSource = Constants.SaveSources.Undefined Then
                     ' Hypothetical case at this time, needed in case a user has no interval modes and is using IntervalNone
                     .Parameters("STARTDATEMODECODE").Value = DBNull.Value
                     .Parameters("INTERVALMODECODE").Value = DBNull.Value
                 Else
-                    .Parameters("STARTDATEMODECODE").Value = Constants.StartDateModes.SDM_LastCalDate
-                    .Parameters("INTERVALMODECODE").Value = Constants.CalnIntervalModes.NoCalnInterval
+                    .Parameters("STARTDATEMODECODE").Value = Constants.StartDateModes.LastCaln
+                    .Parameters("INTERVALMODECODE").Value = Constants.CalnIntervalModes.None
                 End If
 
             End If
@@ -143,8 +143,8 @@ Partial Public Class DbIOCalProcedure
                 ' exception limits below are stored as null. Checklists and illegal values
                 ' always give 0 here.
                 .Parameters("REJECTIFBASEERROR").Value = 0
-            ElseIf (Constants.ProductNames.InstrumentError = calnProcedure.InstruFunction.ErrCalculation.DisplayErrorType _
-              Or Constants.ProductNames.PrecisionError = calnProcedure.InstruFunction.ErrCalculation.DisplayErrorType) Then
+            ElseIf (Constants.MeasErrorTypes.InstrumentError = calnProcedure.InstruFunction.ErrCalculation.DisplayErrorType _
+              Or Constants.MeasErrorTypes.PrecisionError = calnProcedure.InstruFunction.ErrCalculation.DisplayErrorType) Then
                 ' For the InstrumentError and PrecisionError display types the base error
                 ' limit is stored as 0, even when the procedure holds a legal value.
                 .Parameters("REJECTIFBASEERROR").Value = 0
@@ -158,7 +158,7 @@ Partial Public Class DbIOCalProcedure
             ElseIf TypeOf calnProcedure Is CalnProcedureSwitch Then
                 ' A switch keeps its relative reject limit only when its display type is
                 ' InstrumentError. Every other type always gets 0.
-                If Constants.ProductNames.InstrumentError <> calnProcedure.InstruFunction.ErrCalculation.DisplayErrorType Then
+                If Constants.MeasErrorTypes.InstrumentError <> calnProcedure.InstruFunction.ErrCalculation.DisplayErrorType Then
                     .Parameters("REJECTIFRELATIVEERROR").Value = 0
                 Else
                     .Parameters("REJECTIFRELATIVEERROR").Value = calnProcedure.ErrLimits.RejectIfRelative
@@ -311,7 +311,7 @@ Partial Public Class DbIOCalProcedure
 
                 ' Scales test the unit against NoUnits rather than 0. Otherwise the delay
                 ' handling matches transmitters.
-                If CType(calnProcedure, CalnProcedureScale).DelayTime.DispUnit <> Constants.Units.NoUnits Then
+                If CType(calnProcedure, CalnProcedureScale).DelayTime.DispUnit <> Constants.Units.UNDEFINED Then
                     ' if disp unit is >0 then we have a matching disp value as well
                     .Parameters("CALPOINTDELAY").Value = CType(calnProcedure, CalnProcedureScale).DelayTime.GetActualValue(CType(calnProcedure, CalnProcedureScale).DelayTime.DispUnit)
                     .Parameters("DELAYUNITCODE").Value = CInt(CType(calnProcedure, CalnProcedureScale).DelayTime.DispUnit)
@@ -385,9 +385,9 @@ Partial Public Class DbIOCalProcedure
                 If CType(calnProcedure, CalnProcedureSwitch).AutoTest Then
                     ' Only switches derive the acceptance code from AutoTest instead of
                     ' RdnAcc.
-                    .Parameters("ACCEPTANCECODE").Value = Constants.RdngAccModes.DisplayAuto ' -1
+                    .Parameters("ACCEPTANCECODE").Value = Constants.RdngAccModes.Automatic ' -1
                 Else
-                    .Parameters("ACCEPTANCECODE").Value = Constants.RdngAccModes.DisplayManual   ' -2
+                    .Parameters("ACCEPTANCECODE").Value = Constants.RdngAccModes.Manual   ' -2
                 End If
 
 #End Region
@@ -622,8 +622,8 @@ Partial Public Class DbIOCalProcedure
         ' are written only for these save sources. SS_PDA and any other source skip the whole
         ' section.
         If saveSource = Constants.SaveSources.SS_PDA_CI_Merge _
-        Or saveSource = Constants.SaveSources.SS_CI _
-        Or saveSource = Constants.SaveSources.SS_Null _
+        Or saveSource = Constants.SaveSources.CommonInterface _
+        Or saveSource = Constants.SaveSources.Undefined _
         Or saveSource = Constants.SaveSources.SS_Import _
         Or saveSource = Constants.SaveSources.SS_Import_CI Then
 
@@ -650,7 +650,7 @@ Partial Public Class DbIOCalProcedure
                     End If
 
                     ' Calibration points reference
-                    If calnProcedure.CalnPointsRef = Constants.EntityRoles.Input_SideX Then
+                    If calnProcedure.CalnPointsRef = Constants.EntityRoles.Input Then
                         ' Any CalnPointsRef other than Input_SideX counts as output-side
                         ' points.
                         .Parameters("OUTPUTPOINTS").Value = False
@@ -669,7 +669,7 @@ Partial Public Class DbIOCalProcedure
                     If CType(calnProcedure, CalnProcedureXmtr).Scalability <> 0 Then
                         .Parameters("SCALABILITYCODE").Value = CType(calnProcedure, CalnProcedureXmtr).Scalability
                     Else
-                        .Parameters("SCALABILITYCODE").Value = Constants.ScalabilityModes.NotSet
+                        .Parameters("SCALABILITYCODE").Value = Constants.ScalabilityModes.Undefined
                     End If
 
                     ' Before Note
@@ -811,7 +811,7 @@ Partial Public Class DbIOCalProcedure
                     End If
 
                     ' Calibration points reference
-                    If calnProcedure.CalnPointsRef = Constants.EntityRoles.Input_SideX Then
+                    If calnProcedure.CalnPointsRef = Constants.EntityRoles.Input Then
                         .Parameters("OUTPUTPOINTS").Value = False
                     Else
                         .Parameters("OUTPUTPOINTS").Value = True
@@ -820,7 +820,7 @@ Partial Public Class DbIOCalProcedure
                     If CType(calnProcedure, CalnProcedureScale).Scalability <> 0 Then
                         .Parameters("SCALABILITYCODE").Value = CType(calnProcedure, CalnProcedureScale).Scalability
                     Else
-                        .Parameters("SCALABILITYCODE").Value = Constants.ScalabilityModes.NotSet
+                        .Parameters("SCALABILITYCODE").Value = Constants.ScalabilityModes.Undefined
                     End If
 
                     ' Before Note
@@ -1487,10 +1487,10 @@ Partial Public Class DbIOCalProcedure
                 ' Points of a non-scalable procedure are converted with ToStd against the
                 ' range of the side named by CalnPointsRef. Scalable points are saved exactly
                 ' as held.
-                If CType(calnProcedure, CalnProcedureXmtr).Scalability = Constants.ScalabilityModes.NotSet Then
+                If CType(calnProcedure, CalnProcedureXmtr).Scalability = Constants.ScalabilityModes.Undefined Then
 
                     ' Get IN UNITS of INPUT
-                    If calnProcedure.CalnPointsRef = Constants.EntityRoles.Input_SideX Then
+                    If calnProcedure.CalnPointsRef = Constants.EntityRoles.Input Then
                         ' Input_SideX converts against the input range, and any other
                         ' reference converts against the output range.
                         calPointsList = CType(calnProcedure, CalnProcedureXmtr).CalnPoints.ToStd(calnProcedure.InstruFunction.Input.Range)
@@ -1502,7 +1502,7 @@ Partial Public Class DbIOCalProcedure
 
                     calPointsList = CType(calnProcedure, CalnProcedureXmtr).CalnPoints
 
-                End If ' CType(calnProcedure, CalnProcedureXmtr).Scalability = Constants.ScalabilityModes.NotSet
+                End If ' CType(calnProcedure, CalnProcedureXmtr).Scalability = Constants.ScalabilityModes.Undefined
 
                 ' Select Old Calibration Values
                 Dim cmdOldPoints As OleDbCommand = New OleDbCommand("SELECT * FROM CALPOINT WHERE CALPROCCODE = ?" & _
@@ -1534,15 +1534,15 @@ Partial Public Class DbIOCalProcedure
                 ' Only PDA, CI and Import saves pass the old points on for comparison. Every
                 ' other source, SS_Null included, passes Nothing. The points are still deleted
                 ' and rewritten for every save source.
-                If saveSource = Constants.SaveSources.SS_PDA _
-                Or saveSource = Constants.SaveSources.SS_CI _
+                If saveSource = Constants.SaveSources.PocketPC _
+                Or saveSource = Constants.SaveSources.CommonInterface _
                 Or saveSource = Constants.SaveSources.SS_Import Then
 
                     ' PDA, CI and Import saves compare against the old points.
                     SaveCalPointsListByProcCode(calnProcedure.DbCode, _
                     calPointsList, Constants.RepeatTypes.IUOUT, connection, _
                       transaction, oldCalPoints)
-                ElseIf saveSource = Constants.SaveSources.SS_Null Then
+                ElseIf saveSource = Constants.SaveSources.Undefined Then
 
                     ' SS_Null saves write the points without comparing against the old ones,
                     ' and the Else branch below makes the same call.
@@ -1596,10 +1596,10 @@ Partial Public Class DbIOCalProcedure
 
                     ' A non-scalable scale converts each list with ToStd against the range of
                     ' the side named by CalnPointsRef. Missing lists are skipped.
-                    If CType(calnProcedure, CalnProcedureScale).Scalability = Constants.ScalabilityModes.NotSet Then
+                    If CType(calnProcedure, CalnProcedureScale).Scalability = Constants.ScalabilityModes.Undefined Then
 
                         ' Get IN UNITS of INPUT
-                        If calnProcedure.CalnPointsRef = Constants.EntityRoles.Input_SideX Then
+                        If calnProcedure.CalnPointsRef = Constants.EntityRoles.Input Then
 
                             If Not CType(calnProcedure, CalnProcedureScale).LinearityCalnPoints _
                             Is Nothing Then

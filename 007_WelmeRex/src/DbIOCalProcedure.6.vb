@@ -24,9 +24,9 @@ Partial Public Class DbIOCalProcedure
         ' Nothing or its role is not one of these three.
         If Not CMXIOBlock Is Nothing Then
             Select Case CMXIOBlock.Role
-                Case Constants.EntityRoles.InputQuantity
+                Case Constants.EntityRoles.Input
                     strCapFun = "INPUTQUANTITY"
-                Case Constants.EntityRoles.OutputQuantity
+                Case Constants.EntityRoles.Output
                     strCapFun = "OUTPUTQUANTITY"
                 Case Constants.EntityRoles.Supply
                     strCapFun = "SUPPLYQUANTITY"
@@ -111,7 +111,7 @@ Partial Public Class DbIOCalProcedure
                     ' A copied block with no data I/O method takes the ELVILIX reference junction
                     ' outright, so the mode is not compared and no row is logged. Any other case
                     ' compares only the modes.
-                    If saveSource = Constants.SaveSources.DCTCopyIOBlock AndAlso ResultIOBlock.DataIOMethod = ValtaRa.Constants.DataIOMethods.None Then
+                    If saveSource = Constants.SaveSources.DCTCopyIOBlock AndAlso ResultIOBlock.DataIOMethod = ValtaRa.Constants.IOMethods.UNDEFINED Then
                         CType(CType(ResultIOBlock, IOBlockTemperature).TempSensor, SensorTC).RJ = CType(CType(CMXIOBlock, IOBlockTemperature).TempSensor, SensorTC).RJ
                     Else
                         If CType(CType(CMXIOBlock, IOBlockTemperature).TempSensor, SensorTC).RJ.Mode <> CType(CType(ResultIOBlock, IOBlockTemperature).TempSensor, SensorTC).RJ.Mode Then
@@ -267,7 +267,7 @@ Partial Public Class DbIOCalProcedure
             ' read by ELVILIX.
             If IsFrequencyUnit(CMXIOBlock.Unit.UnitCode) Then
                 'Frequency function contact type may be set to pulse for a Unable condition
-                If CMXIOBlock.DataIOMethod = Constants.DataIOMethods.ELVILIXRead Then
+                If CMXIOBlock.DataIOMethod = Constants.IOMethods.READ Then
                     'Test contact type
                     If (CType(CMXIOBlock, IOBlockElectrical).ContactType <> CType(ResultIOBlock, IOBlockElectrical).ContactType) Then
                         CreateLogRow(LogRows, "CONTACTTYPECODE", "ENTITY", "ENTITY", PosDevID & "/" & _
@@ -382,7 +382,7 @@ Partial Public Class DbIOCalProcedure
             ' without a log row. For a ELVILIX pressure type of 1, for another role or for another
             ' save source, the Else below runs. In that Else, a source outside the five DCT save
             ' sources only has the pressure type compared.
-            If saveSource = Constants.SaveSources.DCTCopyIOBlock AndAlso CMXIOBlock.Role = Constants.EntityRoles.OutputQuantity AndAlso CType(CMXIOBlock, IOBlockPressure).PressureType <> 1 Then
+            If saveSource = Constants.SaveSources.DCTCopyIOBlock AndAlso CMXIOBlock.Role = Constants.EntityRoles.Output AndAlso CType(CMXIOBlock, IOBlockPressure).PressureType <> 1 Then
                 CType(ResultIOBlock, IOBlockPressure).PressureType = CType(CMXIOBlock, IOBlockPressure).PressureType
             Else
                 If saveSource = Constants.SaveSources.DCTSaveIOBlocks OrElse saveSource = Constants.SaveSources.DCTModifyIOBlock OrElse _

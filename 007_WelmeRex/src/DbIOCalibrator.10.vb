@@ -312,13 +312,13 @@ Partial Public Class DbIOCalibrator
       Dim ioMod As [Module]
       Dim ioCounter As Integer
       For Each ioMod In calib.IOModules
-        Dim moduleType As Constants.ModuleTypes = Constants.ModuleTypes.cModule
+        Dim moduleType As Constants.ModuleTypes = Constants.ModuleTypes.MEASUREMENT
         If TypeOf ioMod Is RefSensor Then
           ' The type code is cModule plus the sensor or weight code. Other modules use cModule
           ' alone.
-          moduleType = CType(moduleType + Constants.ModuleTypes.cReferenceSensor, Constants.ModuleTypes)
+          moduleType = CType(moduleType + Constants.ModuleTypes.REFERENCE, Constants.ModuleTypes)
         ElseIf TypeOf ioMod Is Weight Then
-          moduleType = CType(moduleType + Constants.ModuleTypes.cWeight, Constants.ModuleTypes)
+          moduleType = CType(moduleType + Constants.ModuleTypes.WEIGHT, Constants.ModuleTypes)
         End If
 
         If ioCounter = 0 Then

@@ -275,7 +275,7 @@ Partial Public Class DbIOCalibrator
                         ' An interval counts only with a selected unit and a nonzero value.
                         ' For example, 12 with unit NotSelected, or 0 with any unit, keeps the
                         ' stored pair.
-                        If calModule.DueCaln.IntervalUnit <> ValtaRa.Constants.Units.NotSelected AndAlso calModule.DueCaln.DispValue <> 0 Then
+                        If calModule.DueCaln.IntervalUnit <> ValtaRa.Constants.Units.UNDEFINED AndAlso calModule.DueCaln.DispValue <> 0 Then
                             cmdInsertCalModule.Parameters("INTERVAL").Value = calModule.DueCaln.DispValue
                             cmdInsertCalModule.Parameters("INTERVALUNITCODE").Value = CInt(calModule.DueCaln.IntervalUnit)
                         Else
@@ -284,7 +284,7 @@ Partial Public Class DbIOCalibrator
                         End If
                         ' The due date from the device is used only when the interval is valid
                         ' too.
-                        If Not calModule.DueCaln.DueDate.Equals(New Date(1900, 1, 1)) AndAlso calModule.DueCaln.IntervalUnit <> ValtaRa.Constants.Units.NotSelected AndAlso calModule.DueCaln.DispValue <> 0 Then
+                        If Not calModule.DueCaln.DueDate.Equals(New Date(1900, 1, 1)) AndAlso calModule.DueCaln.IntervalUnit <> ValtaRa.Constants.Units.UNDEFINED AndAlso calModule.DueCaln.DispValue <> 0 Then
                             cmdInsertCalModule.Parameters("DUEDATE").Value = calModule.DueCaln.DueDate.ToShortDateString
                         Else
                             cmdInsertCalModule.Parameters("DUEDATE").Value = dtCalModData.Tables(0).Rows(0)("DUEDATE")
@@ -311,7 +311,7 @@ Partial Public Class DbIOCalibrator
                     ' the code fetched right after the insert, so no other insert may run in
                     ' between.
                     UpdateCalibratorModuleAccessibility(CalModuleCode, nCalModuleCode, connection, transaction)
-                    CreateDocumentListHistory(CalModuleCode, nCalModuleCode, ParentTypes.CalibratorModule, connection, transaction)
+                    CreateDocumentListHistory(CalModuleCode, nCalModuleCode, ParentTypes.CALMODULE, connection, transaction)
                     ' AndAlso short-circuits, so the cast to MeasModule is only tried on
                     ' modules that are not BxModule.
                     If bolAutomaticSpecs = True AndAlso Not TypeOf calModule Is BxModule AndAlso CType(calModule, MeasModule).Specs.Count > 0 Then
@@ -387,14 +387,14 @@ Partial Public Class DbIOCalibrator
                     Else
                         cmdUpdateCalModule.Parameters("CALDATE").Value = DBNull.Value
                     End If
-                    If CType(calModule, BxModule).IntervalUnit <> ValtaRa.Constants.Units.NotSelected AndAlso CType(calModule, BxModule).Interval <> 0 Then
+                    If CType(calModule, BxModule).IntervalUnit <> ValtaRa.Constants.Units.UNDEFINED AndAlso CType(calModule, BxModule).Interval <> 0 Then
                         cmdUpdateCalModule.Parameters("INTERVAL").Value = CType(calModule, BxModule).Interval
                         cmdUpdateCalModule.Parameters("INTERVALUNITCODE").Value = CType(calModule, BxModule).IntervalUnit
                     Else
                         cmdUpdateCalModule.Parameters("INTERVAL").Value = DBNull.Value
                         cmdUpdateCalModule.Parameters("INTERVALUNITCODE").Value = DBNull.Value
                     End If
-                    If Not CType(calModule, BxModule).DueDate.Equals(New Date(1900, 1, 1)) AndAlso CType(calModule, BxModule).IntervalUnit <> ValtaRa.Constants.Units.NotSelected AndAlso CType(calModule, BxModule).Interval <> 0 Then
+                    If Not CType(calModule, BxModule).DueDate.Equals(New Date(1900, 1, 1)) AndAlso CType(calModule, BxModule).IntervalUnit <> ValtaRa.Constants.Units.UNDEFINED AndAlso CType(calModule, BxModule).Interval <> 0 Then
                         cmdUpdateCalModule.Parameters("DUEDATE").Value = CType(calModule, BxModule).DueDate.ToShortDateString
                     Else
                         cmdUpdateCalModule.Parameters("DUEDATE").Value = DBNull.Value
@@ -417,9 +417,9 @@ Partial Public Class DbIOCalibrator
 
                         ' Same later-wins rule for the due date. The device due date takes
                         ' part only when the device interval is valid.
-                        If Not calModule.DueCaln.DueDate.Equals(New Date(1900, 1, 1)) AndAlso calModule.DueCaln.IntervalUnit <> ValtaRa.Constants.Units.NotSelected AndAlso calModule.DueCaln.DispValue <> 0 AndAlso Not dtNextDueDate.Equals(LastCalnDate) AndAlso dtNextDueDate >= calModule.DueCaln.DueDate Then
+                        If Not calModule.DueCaln.DueDate.Equals(New Date(1900, 1, 1)) AndAlso calModule.DueCaln.IntervalUnit <> ValtaRa.Constants.Units.UNDEFINED AndAlso calModule.DueCaln.DispValue <> 0 AndAlso Not dtNextDueDate.Equals(LastCalnDate) AndAlso dtNextDueDate >= calModule.DueCaln.DueDate Then
                             cmdUpdateCalModule.Parameters("DUEDATE").Value = dtNextDueDate.ToShortDateString
-                        ElseIf Not calModule.DueCaln.DueDate.Equals(New Date(1900, 1, 1)) AndAlso calModule.DueCaln.IntervalUnit <> ValtaRa.Constants.Units.NotSelected AndAlso calModule.DueCaln.DispValue <> 0 Then
+                        ElseIf Not calModule.DueCaln.DueDate.Equals(New Date(1900, 1, 1)) AndAlso calModule.DueCaln.IntervalUnit <> ValtaRa.Constants.Units.UNDEFINED AndAlso calModule.DueCaln.DispValue <> 0 Then
                             cmdUpdateCalModule.Parameters("DUEDATE").Value = calModule.DueCaln.DueDate.ToShortDateString
                         ElseIf Not dtNextDueDate.Equals(LastCalnDate) Then
                             cmdUpdateCalModule.Parameters("DUEDATE").Value = dtNextDueDate.ToShortDateString
@@ -430,7 +430,7 @@ Partial Public Class DbIOCalibrator
                         ' The device pair wins when valid. Otherwise the stored pair is kept
                         ' only if both parts are nonzero; for example, a stored interval of 6
                         ' with unit code 0 becomes NULL.
-                        If calModule.DueCaln.IntervalUnit <> ValtaRa.Constants.Units.NotSelected AndAlso calModule.DueCaln.DispValue <> 0 Then
+                        If calModule.DueCaln.IntervalUnit <> ValtaRa.Constants.Units.UNDEFINED AndAlso calModule.DueCaln.DispValue <> 0 Then
                             cmdUpdateCalModule.Parameters("INTERVAL").Value = calModule.DueCaln.DispValue
                             cmdUpdateCalModule.Parameters("INTERVALUNITCODE").Value = CInt(calModule.DueCaln.IntervalUnit)
                         ElseIf i2 <> 0 AndAlso i1 <> 0 Then

@@ -105,9 +105,9 @@ Partial Public Class DbIOCalibrator
 
             ' The type code must match TYPECODE. Anything other than RefSensor or Weight is
             ' looked up as unknown.
-            Dim cod As Constants.ModuleTypes = Constants.ModuleTypes.unknown 'The code of the main (calculated) Module type e.g. UserSensor
+            Dim cod As Constants.ModuleTypes = Constants.ModuleTypes.UNDEFINED 'The code of the main (calculated) Module type e.g. UserSensor
             If TypeOf calmod Is RefSensor Then
-                cod = Constants.ModuleTypes.refSensor
+                cod = Constants.ModuleTypes.REFERENCE
             ElseIf TypeOf calmod Is Weight Then
                 cod = Constants.ModuleTypes.weight
             End If
@@ -406,7 +406,7 @@ Partial Public Class DbIOCalibrator
                 ' The due date is compared only when it is set and an interval unit and a
                 ' non-zero value exist, the same rule as the null branch below.
                 If Not calib.DueCaln.DueDate.Equals(New System.DateTime(1900, 1, 1)) AndAlso
-                calib.DueCaln.IntervalUnit <> Constants.Units.unknown AndAlso
+                calib.DueCaln.IntervalUnit <> Constants.Units.UNDEFINED AndAlso
                 calib.DueCaln.DispValue <> 0 AndAlso
                 Not IsDBNull(ds.Tables(0).Rows(0)("DUEDATE")) AndAlso
                 CDate(ds.Tables(0).Rows(0)("DUEDATE")) < calib.DueCaln.DueDate Then
@@ -422,7 +422,7 @@ Partial Public Class DbIOCalibrator
                 ElseIf IsDBNull(ds.Tables(0).Rows(0)("DUEDATE")) Then
 
                     If Not calib.DueCaln.DueDate.Equals(New System.DateTime(1900, 1, 1)) AndAlso
-                            calib.DueCaln.IntervalUnit <> Constants.Units.unknown AndAlso
+                            calib.DueCaln.IntervalUnit <> Constants.Units.UNDEFINED AndAlso
                             calib.DueCaln.DispValue <> 0 Then
 
                         CreateLogRow(Me._LogRows, "DUEDATE", "CALIBRATOR", _
@@ -438,10 +438,10 @@ Partial Public Class DbIOCalibrator
                 ' A difference in the unit or in the value gives one INTERVAL log row. Old and
                 ' new are written as "value symbol", e.g. stored 6 against new 12 logs "6
                 ' <symbol>" then "12 <symbol>".
-                If (calib.DueCaln.IntervalUnit <> Constants.Units.unknown AndAlso
+                If (calib.DueCaln.IntervalUnit <> Constants.Units.UNDEFINED AndAlso
                     Not IsDBNull(ds.Tables(0).Rows(0)("INTERVALUNITCODE")) AndAlso
                     CStr(ds.Tables(0).Rows(0)("INTERVALUNITCODE")) <> CInt(calib.DueCaln.IntervalUnit).ToString) Or
-                   (calib.DueCaln.IntervalUnit <> Constants.Units.unknown AndAlso calib.DueCaln.DispValue <> 0 AndAlso
+                   (calib.DueCaln.IntervalUnit <> Constants.Units.UNDEFINED AndAlso calib.DueCaln.DispValue <> 0 AndAlso
                     Not IsDBNull(ds.Tables(0).Rows(0)("INTERVAL")) AndAlso
                     CStr(ds.Tables(0).Rows(0)("INTERVAL")) <> calib.DueCaln.DispValue.ToString) Then
 
@@ -457,7 +457,7 @@ Partial Public Class DbIOCalibrator
 
                 ElseIf (IsDBNull(ds.Tables(0).Rows(0)("INTERVAL")) Or
                         IsDBNull(ds.Tables(0).Rows(0)("INTERVALUNITCODE"))) AndAlso _
-                    calib.DueCaln.IntervalUnit <> Constants.Units.unknown AndAlso _
+                    calib.DueCaln.IntervalUnit <> Constants.Units.UNDEFINED AndAlso _
                     calib.DueCaln.DispValue <> 0 Then
 
                     CreateLogRow(Me._LogRows, "INTERVAL", "CALIBRATOR", _

@@ -64,12 +64,12 @@ Partial Public Class DbIOCalibrator
                 If CType(calModule, BxModule).Interval <> 0 Then
                     If CStr(ds.Tables(0).Rows(0)("INTERVAL")) <> CType(calModule, BxModule).Interval.ToString Then Return True
                 End If
-                If CType(calModule, BxModule).IntervalUnit <> ValtaRa.Constants.Units.Empty Then
+                If CType(calModule, BxModule).IntervalUnit <> ValtaRa.Constants.Units.UNDEFINED Then
                     If CStr(ds.Tables(0).Rows(0)("INTERVALUNITCODE")) <> CType(calModule, BxModule).IntervalUnit.ToString Then Return True
                 End If
                 If Not CType(calModule, BxModule).DueDate.Equals(New Date(1900, 1, 1)) Then
                     ' The due date is compared only when both the interval and its unit are set.
-                    If CType(calModule, BxModule).IntervalUnit <> ValtaRa.Constants.Units.Empty AndAlso CType(calModule, BxModule).Interval <> 0 Then
+                    If CType(calModule, BxModule).IntervalUnit <> ValtaRa.Constants.Units.UNDEFINED AndAlso CType(calModule, BxModule).Interval <> 0 Then
                         If CStr(ds.Tables(0).Rows(0)("DUEDATE")) <> CType(calModule, BxModule).DueDate.ToShortDateString Then Return True
                     End If
                 End If
@@ -97,17 +97,17 @@ Partial Public Class DbIOCalibrator
 
                 ' A due date counts only when an interval unit and a non-zero DispValue are also
                 ' set. As with CALDATE, it must be later than the stored DUEDATE.
-                If Not calModule.DueCaln.DueDate.Equals(New Date(1900, 1, 1)) AndAlso calModule.DueCaln.IntervalUnit <> ValtaRa.Constants.Units.Empty AndAlso calModule.DueCaln.DispValue <> 0 AndAlso Not IsDBNull(ds.Tables(0).Rows(0)("DUEDATE")) AndAlso CType(ds.Tables(0).Rows(0)("DUEDATE"), Date) < calModule.DueCaln.DueDate Then
+                If Not calModule.DueCaln.DueDate.Equals(New Date(1900, 1, 1)) AndAlso calModule.DueCaln.IntervalUnit <> ValtaRa.Constants.Units.UNDEFINED AndAlso calModule.DueCaln.DispValue <> 0 AndAlso Not IsDBNull(ds.Tables(0).Rows(0)("DUEDATE")) AndAlso CType(ds.Tables(0).Rows(0)("DUEDATE"), Date) < calModule.DueCaln.DueDate Then
                     CreateLogRow(_LogRows, "DUEDATE", "CALMODULE", "CALMODULE", calModule.Model.Model & "-" & calModule.SerialNbr, CType(ds.Tables(0).Rows(0)("DUEDATE"), Date).ToShortDateString, calModule.DueCaln.DueDate.ToShortDateString)
                     localHasDataChanged = True
                 ElseIf IsDBNull(ds.Tables(0).Rows(0)("DUEDATE")) Then
-                    If Not calModule.DueCaln.DueDate.Equals(New Date(1900, 1, 1)) AndAlso calModule.DueCaln.IntervalUnit <> ValtaRa.Constants.Units.Empty AndAlso calModule.DueCaln.DispValue <> 0 Then
+                    If Not calModule.DueCaln.DueDate.Equals(New Date(1900, 1, 1)) AndAlso calModule.DueCaln.IntervalUnit <> ValtaRa.Constants.Units.UNDEFINED AndAlso calModule.DueCaln.DispValue <> 0 Then
                         CreateLogRow(_LogRows, "DUEDATE", "CALMODULE", "CALMODULE", calModule.Model.Model & "-" & calModule.SerialNbr, "", calModule.DueCaln.DueDate.ToShortDateString)
                         localHasDataChanged = True
                     End If
                 End If
                 'Interval is here an Interval-Couple Interval and Interval units.
-                If (calModule.DueCaln.IntervalUnit <> ValtaRa.Constants.Units.Empty AndAlso Not IsDBNull(ds.Tables(0).Rows(0)("INTERVALUNITCODE")) AndAlso CStr(ds.Tables(0).Rows(0)("INTERVALUNITCODE")) <> CType(calModule.DueCaln.IntervalUnit, Integer).ToString) Or (calModule.DueCaln.IntervalUnit <> ValtaRa.Constants.Units.Empty AndAlso calModule.DueCaln.DispValue <> 0 AndAlso Not IsDBNull(ds.Tables(0).Rows(0)("INTERVAL")) AndAlso CStr(ds.Tables(0).Rows(0)("INTERVAL")) <> calModule.DueCaln.DispValue.ToString) Then
+                If (calModule.DueCaln.IntervalUnit <> ValtaRa.Constants.Units.UNDEFINED AndAlso Not IsDBNull(ds.Tables(0).Rows(0)("INTERVALUNITCODE")) AndAlso CStr(ds.Tables(0).Rows(0)("INTERVALUNITCODE")) <> CType(calModule.DueCaln.IntervalUnit, Integer).ToString) Or (calModule.DueCaln.IntervalUnit <> ValtaRa.Constants.Units.UNDEFINED AndAlso calModule.DueCaln.DispValue <> 0 AndAlso Not IsDBNull(ds.Tables(0).Rows(0)("INTERVAL")) AndAlso CStr(ds.Tables(0).Rows(0)("INTERVAL")) <> calModule.DueCaln.DispValue.ToString) Then
                     CreateLogRow(_LogRows, "INTERVAL", "CALMODULE",
                                      "CALMODULE",
                                      calModule.Model.Model & "-" & calModule.SerialNbr,
@@ -115,7 +115,7 @@ Partial Public Class DbIOCalibrator
                                      calModule.DueCaln.DispValue.ToString & " " & _dbIOQuantity.GetMeasUnitData(calModule.DueCaln.IntervalUnit).Symbol)
                     localHasDataChanged = True
                 ElseIf IsDBNull(ds.Tables(0).Rows(0)("INTERVAL")) Or IsDBNull(ds.Tables(0).Rows(0)("INTERVALUNITCODE")) Then
-                    If calModule.DueCaln.IntervalUnit <> ValtaRa.Constants.Units.Empty AndAlso calModule.DueCaln.DispValue <> 0 Then
+                    If calModule.DueCaln.IntervalUnit <> ValtaRa.Constants.Units.UNDEFINED AndAlso calModule.DueCaln.DispValue <> 0 Then
                         CreateLogRow(_LogRows, "INTERVAL", "CALMODULE",
                              "CALMODULE",
                              calModule.Model.Model & "-" & calModule.SerialNbr,
@@ -155,12 +155,12 @@ Partial Public Class DbIOCalibrator
             If TypeOf modSpecs Is TemperatureModuleSpecs Then
                 strName = _dbIOQuantity.GetValueForCode("SENSORTYPE", CType(modSpecs, TemperatureModuleSpecs).Sensor.Type, connection, transaction)
                 If TypeOf CType(modSpecs, TemperatureModuleSpecs).Sensor Is ValtaRa.SensorTC Then
-                    If CType(CType(modSpecs, TemperatureModuleSpecs).Sensor, ValtaRa.SensorTC).RJ IsNot Nothing AndAlso CType(CType(modSpecs, TemperatureModuleSpecs).Sensor, ValtaRa.SensorTC).RJ.Mode <> ValtaRa.Constants.RJModes.Empty Then
+                    If CType(CType(modSpecs, TemperatureModuleSpecs).Sensor, ValtaRa.SensorTC).RJ IsNot Nothing AndAlso CType(CType(modSpecs, TemperatureModuleSpecs).Sensor, ValtaRa.SensorTC).RJ.Mode <> ValtaRa.Constants.RJModes.UNDEFINED Then
                         strName += "/" & _dbIOQuantity.GetValueForCode("RJMODE", CType(CType(modSpecs, TemperatureModuleSpecs).Sensor, ValtaRa.SensorTC).RJ.Mode, connection, transaction)
                     End If
                 End If
 
-                If CType(modSpecs, TemperatureModuleSpecs).WireCount <> ValtaRa.Constants.WireCounts.Empty Then
+                If CType(modSpecs, TemperatureModuleSpecs).WireCount <> ValtaRa.Constants.WireCounts.UNDEFINED Then
                     strName += "/" & _dbIOQuantity.GetValueForCode("WIRECOUNT", CType(modSpecs, TemperatureModuleSpecs).WireCount, connection, transaction)
                 End If
             ElseIf TypeOf modSpecs Is PressureModuleSpecs Then
@@ -168,7 +168,7 @@ Partial Public Class DbIOCalibrator
             Else
                 strName = _dbIOQuantity.GetMeasUnitData(modSpecs.Range.Unit.UnitCode, connection, transaction).Symbol
                 If TypeOf modSpecs Is ElectricalModuleSpecs Then
-                    If CType(modSpecs, ElectricalModuleSpecs).WireCount <> ValtaRa.Constants.WireCounts.Empty Then
+                    If CType(modSpecs, ElectricalModuleSpecs).WireCount <> ValtaRa.Constants.WireCounts.UNDEFINED Then
                         strName += "/" & _dbIOQuantity.GetValueForCode("WIRECOUNT", CType(modSpecs, ElectricalModuleSpecs).WireCount, connection, transaction)
                     End If
                 End If
@@ -201,7 +201,7 @@ Partial Public Class DbIOCalibrator
                 Values.Append(CInt(CType(modSpecs, TemperatureModuleSpecs).Sensor.TempScale).ToString & ", ")
 
                 If TypeOf CType(modSpecs, TemperatureModuleSpecs).Sensor Is ValtaRa.SensorTC Then
-                    If CType(CType(modSpecs, TemperatureModuleSpecs).Sensor, ValtaRa.SensorTC).RJ IsNot Nothing AndAlso CType(CType(modSpecs, TemperatureModuleSpecs).Sensor, ValtaRa.SensorTC).RJ.Mode <> ValtaRa.Constants.RJModes.Empty Then
+                    If CType(CType(modSpecs, TemperatureModuleSpecs).Sensor, ValtaRa.SensorTC).RJ IsNot Nothing AndAlso CType(CType(modSpecs, TemperatureModuleSpecs).Sensor, ValtaRa.SensorTC).RJ.Mode <> ValtaRa.Constants.RJModes.UNDEFINED Then
                         Attributes.Append("RJMODECODE, ")
                         Values.Append(CType(CType(modSpecs, TemperatureModuleSpecs).Sensor, ValtaRa.SensorTC).RJ.Mode.ToString & ", ")
                     End If
@@ -209,7 +209,7 @@ Partial Public Class DbIOCalibrator
             End If
 
             Attributes.Append("DIOMCODE, ")
-            If modSpecs.DataIOMethod = ValtaRa.Constants.IOMethods.Empty Then
+            If modSpecs.DataIOMethod = ValtaRa.Constants.IOMethods.UNDEFINED Then
                 ' An Empty IO method is stored as -1, not as the integer value of Empty.
                 Values.Append((-1).ToString & ", ")
             Else
@@ -364,14 +364,14 @@ Partial Public Class DbIOCalibrator
             End If
 
             If TypeOf modSpecs Is ElectricalModuleSpecs Then
-                If CType(modSpecs, ElectricalModuleSpecs).WireCount <> ValtaRa.Constants.WireCounts.Empty Then
+                If CType(modSpecs, ElectricalModuleSpecs).WireCount <> ValtaRa.Constants.WireCounts.UNDEFINED Then
                     Attributes.Append("WIRECOUNTCODE, ")
                     Values.Append(CInt(CType(modSpecs, ElectricalModuleSpecs).WireCount).ToString & ", ")
                     strName += "/" & _dbIOQuantity.GetValueForCode("WIRECOUNT", CType(modSpecs,
                                                                                       ElectricalModuleSpecs).WireCount, connection, transaction)
                 End If
             ElseIf TypeOf modSpecs Is TemperatureModuleSpecs Then
-                If CType(modSpecs, TemperatureModuleSpecs).WireCount <> ValtaRa.Constants.WireCounts.Empty Then
+                If CType(modSpecs, TemperatureModuleSpecs).WireCount <> ValtaRa.Constants.WireCounts.UNDEFINED Then
                     Attributes.Append("WIRECOUNTCODE, ")
                     Values.Append(CInt(CType(modSpecs, TemperatureModuleSpecs).WireCount).ToString & ", ")
 

@@ -171,11 +171,11 @@ Partial Public Class DbIOCalibrator
                     ' Weight takes precedence over reference sensor, so a model flagged as
                     ' both is stored as a weight module.
                     If modmodel.IsWeight Then
-                        .Parameters("TYPECODE").Value = ValtaRa.Constants.ModuleTypes.ModuleWeight
+                        .Parameters("TYPECODE").Value = ValtaRa.Constants.ModuleTypes.WEIGHT
                     ElseIf modmodel.IsReferenceSensor Then
-                        .Parameters("TYPECODE").Value = ValtaRa.Constants.ModuleTypes.ReferenceSensor
+                        .Parameters("TYPECODE").Value = ValtaRa.Constants.ModuleTypes.REFERENCE
                     Else
-                        .Parameters("TYPECODE").Value = ValtaRa.Constants.ModuleTypes.ModuleInternal
+                        .Parameters("TYPECODE").Value = ValtaRa.Constants.ModuleTypes.MEASUREMENT
                     End If
 
                     Dim iMCode As Integer = dbiodevice.GetManufacturerCode(True, modmodel.Manufacturer, connection, transaction)
@@ -420,7 +420,7 @@ Partial Public Class DbIOCalibrator
                         ' A reference value and its unit are stored only with a fixed
                         ' reference temperature. TemperatureUnit supplies both RJUNITCODE and
                         ' TEMPUNITCODE.
-                        If (moduleSpecs.RJMode = ValtaRa.Constants.RJModes.FixedReferenceTemperature) Then
+                        If (moduleSpecs.RJMode = ValtaRa.Constants.RJModes.MANUAL) Then
                             .Parameters("RJVALUE").Value = moduleSpecs.RJValue.ToString
                             If moduleSpecs.TemperatureUnit <> 0 Then
                                 .Parameters("RJUNITCODE").Value = moduleSpecs.TemperatureUnit

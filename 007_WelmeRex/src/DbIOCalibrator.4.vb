@@ -73,7 +73,7 @@ Partial Public Class DbIOCalibrator
         Optional ByVal CalibratorSortOrder As ValtaRa.Constants.CalibratorSortOrder = Constants.CalibratorSortOrder.MODEL) As ValtaRa.CalibratorList
 
         Dim i As Integer
-        Dim calib As Calibrator
+        Dim calib As ValtaRa.Calibrator
         Dim calibratorList As CalibratorList
         Dim cmd As System.Text.StringBuilder
         Dim rdr As System.Data.IDataReader
@@ -300,7 +300,7 @@ Partial Public Class DbIOCalibrator
         End Try
 
         If Not getOnlyCalibrators Then
-            For Each calib As Calibrator In calibratorList
+            For Each calib As ValtaRa.Calibrator In calibratorList
 
                 GetModulesListForCalibrator(True, calib, User, connection, getSpecs, False, "")
                 If calib.IOModules.Count > 0 Then
@@ -411,7 +411,7 @@ Partial Public Class DbIOCalibrator
     Public Function GetCalibratorsSpecs(ByVal calID As ValtaRa.CalibratorID, ByVal connection As IDbConnection, _
         Optional ByVal bBxCalibrator As Boolean = False, Optional ByVal bGetAlsoInactive As Boolean = False) As ValtaRa.Calibrator
         Dim rdr As System.Data.IDataReader
-        Dim cal As Calibrator
+        Dim cal As ValtaRa.Calibrator
         Dim calCode As Integer
 
         If calID Is Nothing Then
@@ -454,11 +454,11 @@ Partial Public Class DbIOCalibrator
     ''' here do not select them, so only the single-calibrator command row can be passed with True.
     ''' </summary>
     Private Function CreateCalibratorFromReader(ByVal rdr As System.Data.IDataReader, ByVal connection As System.Data.IDbConnection, Optional ByVal bBxCalibrator As Boolean = False) As ValtaRa.Calibrator
-        Dim calib As Calibrator
+        Dim calib As ValtaRa.Calibrator
         If bBxCalibrator Then
             calib = New PrivoTia.BxCalibrator(ReadDb.GetInt32(rdr, "CALRCODE"), ReadDb.GetInt32(rdr, "MODELCODE"))
         Else
-            calib = New Calibrator(ReadDb.GetInt32(rdr, "CALRCODE"), ReadDb.GetInt32(rdr, "MODELCODE"))
+            calib = New ValtaRa.Calibrator(ReadDb.GetInt32(rdr, "CALRCODE"), ReadDb.GetInt32(rdr, "MODELCODE"))
         End If
         ' CALRID is read unsigned into ModelCode, which is separate from the MODELCODE key passed
         ' to the constructor.
@@ -480,7 +480,7 @@ Partial Public Class DbIOCalibrator
             Dim calibrAccessRdr As System.Data.IDataReader
             ' The shared command's parameter values are cleared before the code is set, so no
             ' value is carried over from an earlier call.
-            Helpers.ClearParameters(Me.cmdGetCalibratorAccessibility.Parameters)
+            AldeNex.Helpers.ClearParameters(Me.cmdGetCalibratorAccessibility.Parameters)
             Me.cmdGetCalibratorAccessibility.Connection = connection
             Me.cmdGetCalibratorAccessibility.Parameters("CALIBRATORCODE").Value = ReadDb.GetInt32(rdr, "CALRCODE")
             calibrAccessRdr = Me.cmdGetCalibratorAccessibility.ExecuteReader(CommandBehavior.SingleResult)

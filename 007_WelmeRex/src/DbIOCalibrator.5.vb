@@ -178,7 +178,7 @@ Partial Public Class DbIOCalibrator
             If calr.IOModules.Count > 0 Then
                 ' Walks backwards so RemoveAt does not shift the modules still to be visited.
                 For i As Integer = calr.IOModules.Count - 1 To 0 Step -1
-                    Dim module1 As DAModule = calr.IOModules(i)
+                    Dim module1 As DAModule = CType(calr.IOModules(i), DAModule)
 
                     If TypeOf (module1) Is Weight Then
 
@@ -214,21 +214,21 @@ Partial Public Class DbIOCalibrator
     Public Shared Function Create(ByVal codeModule As Integer, ByVal codeModel As Integer, ByVal codeType As Integer, ByVal isRefSensor As Boolean) As DAModule
         ' FreqCntr, DN_CNTR and unknown type codes give Nothing, which the caller skips.
         Select Case codeType
-            Case ModTypeCodeEnum.Muliple_I_O
+            Case Constants.ModuleTypes.MEASUREMENT
                 Return New MeasModule(codeModule, codeModel)
 
-            Case ModTypeCodeEnum.Reference
+            Case Constants.ModuleTypes.REFERENCE
                 If isRefSensor Then
                     Return New RefSensor(codeModule, codeModel)
                 Else
                     Return New RefXMTR(codeModule, codeModel)
                 End If
 
-            Case ModTypeCodeEnum.FreqCntr
+            Case Constants.ModuleTypes.CNTRLDEV
                 Return Nothing
-            Case ModTypeCodeEnum.DN_CNTR
+            Case Constants.ModuleTypes.DIGITALPORT
                 Return Nothing
-            Case ModTypeCodeEnum.Weight
+            Case Constants.ModuleTypes.WEIGHT
                 Return New Weight(codeModule, codeModel)
             Case Else
                 Return Nothing
@@ -317,7 +317,7 @@ Partial Public Class DbIOCalibrator
                         modle.DueCaln.DueDateDatabase = ReadDb.GetDateTime(rdr, "DUEDATE")
                     End If
                 Else
-                    modle.DueCaln = New CalnIntrvlFixed(ReadDb.GetDateTime(rdr, "CALDATE"), 0, ValleRo.eMsrUnits.Months)
+                    modle.DueCaln = New CalnIntrvlFixed(ReadDb.GetDateTime(rdr, "CALDATE"), 0, ValtaRa.Constants.Units.MONTH)
                     If rdr("DUEDATE") IsNot DBNull.Value Then
                         modle.DueCaln.DueDateDatabase = ReadDb.GetDateTime(rdr, "DUEDATE")
                     End If

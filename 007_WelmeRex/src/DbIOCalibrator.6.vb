@@ -75,12 +75,12 @@ Partial Public Class DbIOCalibrator
                     ' Units are changed only for the sensor spec form. Thermocouple specs move the
                     ' additive and percent parts to absolute mV, RTD specs move them to ohms. With
                     ' no matching entry the parts stay in the range unit.
-                    If ReadDb.GetInt32(rdr, "SPECFORMCODE") = Constants.FuncForms.Sensor Then
+                    If ReadDb.GetInt32(rdr, "SPECFORMCODE") = Constants.TrFunTypes.Sensor Then
                         If TypeOf (CType(modSpecs, TemperatureModuleSpecs)).Sensor Is SensorTC Then
                             ' The loop does not stop at the first match, so the last matching unit
                             ' in the list wins.
                             For k As Integer = 0 To measUnitList.Count - 1
-                                If measUnitList.Item(k).UnitCode = Constants.Units.Absolute_mV Then
+                                If measUnitList.Item(k).UnitCode = Constants.Units.MV Then
                                     modSpecs.AdditivePart.SetUnit(measUnitList.Item(k))
                                     ' PercentPart is read into a local, given the new unit and
                                     ' assigned back through the property.
@@ -91,13 +91,13 @@ Partial Public Class DbIOCalibrator
                             Next
                         ElseIf TypeOf (CType(modSpecs, TemperatureModuleSpecs)).Sensor Is SensorRTD Then
                             For k As Integer = 0 To measUnitList.Count - 1
-                                If measUnitList.Item(k).UnitCode = Constants.Units.Ohms Then
+                                If measUnitList.Item(k).UnitCode = Constants.Units.OHM Then
                                     modSpecs.AdditivePart.SetUnit(measUnitList.Item(k))
                                     Dim qty As QuantityValue = modSpecs.PercentPart
                                     ' The percent part's unit comes from _dbIOQuantity, not from
                                     ' measUnitList, so _dbIOQuantity must be set before this
                                     ' branch runs.
-                                    qty.SetUnit(_dbIOQuantity.GetMeasUnitData(Constants.Units.Ohms))
+                                    qty.SetUnit(_dbIOQuantity.GetMeasUnitData(Constants.Units.OHM))
                                     modSpecs.PercentPart = qty
                                 End If
                             Next
@@ -212,21 +212,21 @@ Partial Public Class DbIOCalibrator
         Dim tempScaleCode As Constants.TempScales = CType(ReadDb.GetInt32(snsrDta, "TEMPSCALECODE"), Constants.TempScales)
 
         Select Case snsrFamilyCode
-            Case Constants.Sensors.Family.ThermoCouple
+            Case Constants.SensorFamilies.TC
                 q = New SensorTC(snsrTypeCode)
                 CType(q, SensorTC).RJ = GetRefJunctionDta(snsrDta)
                 q.TempScale = tempScaleCode
 
-            Case Constants.Sensors.Family.RTD
+            Case Constants.SensorFamilies.RTD
                 q = New SensorRTD(snsrTypeCode)
                 CType(q, SensorRTD).WiresNbr = ReadDb.GetInt32(snsrDta, "WIRECOUNTCODE")
                 q.TempScale = tempScaleCode
 
-            Case Constants.Sensors.Family.CallendarVanDusen
+            Case Constants.SensorFamilies.CALLENDAR_VAN_DUSEN
                 q = New SensorCallendarVanDusen(snsrTypeCode)
                 CType(q, SensorCallendarVanDusen).WiresNbr = ReadDb.GetInt32(snsrDta, "WIRECOUNTCODE")
                 q.TempScale = tempScaleCode
-            Case Constants.Sensors.Family.PH
+            Case Constants.SensorFamilies.PH
                 q = New SensorPH(snsrTypeCode)
                 ' pH sensors always get TempScales.NONE, whatever the row holds.
                 q.TempScale = Constants.TempScales.NONE

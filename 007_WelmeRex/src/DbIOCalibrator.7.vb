@@ -399,7 +399,7 @@ Partial Public Class DbIOCalibrator
 
 
             ' Check if we can add an interval
-            If (Not calib.DueCaln Is Nothing) AndAlso calib.DueCaln.IntervalUnit <> Constants.Units.uNone _
+            If (Not calib.DueCaln Is Nothing) AndAlso calib.DueCaln.IntervalUnit <> Constants.Units.UNDEFINED _
                AndAlso calib.DueCaln.DispValue <> 0 Then
               cmdAddCalibrator.Parameters("INTERVAL").Value = calib.DueCaln.DispValue
               cmdAddCalibrator.Parameters("INTERVALUNITCODE").Value = CInt(calib.DueCaln.IntervalUnit)
@@ -411,7 +411,7 @@ Partial Public Class DbIOCalibrator
             If (Not calib.DueCaln Is Nothing) AndAlso (Not calib.DueCaln.DueDate.Equals(New Date)) _
                AndAlso (Not calib.DueCaln.DueDate.Equals(New Date(1900, 1, 1))) _
                AndAlso calib.DueCaln.DueDate.Ticks <> 0 _
-               AndAlso calib.DueCaln.IntervalUnit <> Constants.Units.uNone _
+               AndAlso calib.DueCaln.IntervalUnit <> Constants.Units.UNDEFINED _
                AndAlso calib.DueCaln.DispValue <> 0 Then
               cmdAddCalibrator.Parameters("DUEDATE").Value = calib.DueCaln.DueDate.ToShortDateString
             Else

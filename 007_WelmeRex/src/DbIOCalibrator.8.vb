@@ -159,7 +159,7 @@ Partial Public Class DbIOCalibrator
                         End If
 
                         'Interval and interval unit
-                        If calrMod.DueCaln IsNot Nothing AndAlso calrMod.DueCaln.IntervalUnit <> Constants.Units.NULL_UNIT AndAlso calrMod.DueCaln.DispValue Then
+                        If calrMod.DueCaln IsNot Nothing AndAlso calrMod.DueCaln.IntervalUnit <> Constants.Units.UNDEFINED AndAlso calrMod.DueCaln.DispValue Then
                             .Parameters.Item("INTERVAL").Value = calrMod.DueCaln.DispValue
                             .Parameters.Item("INTERVALUNITCODE").Value = CInt(calrMod.DueCaln.IntervalUnit)
                         Else
@@ -169,7 +169,7 @@ Partial Public Class DbIOCalibrator
 
                         'Due Date
                         'When creating an extended version of this sub, remember to set the CalibrationDate to no date, (convert the value from calrMod.DueCaln.DueDate), but not here...
-                        If calrMod.DueCaln IsNot Nothing AndAlso Not calrMod.DueCaln.DueDate.Equals(srefMole) AndAlso Not calrMod.DueCaln.DueDate.Equals(New DateTime(1900, 1, 1)) AndAlso calrMod.DueCaln.IntervalUnit <> Constants.Units.NULL_UNIT AndAlso calrMod.DueCaln.DispValue Then
+                        If calrMod.DueCaln IsNot Nothing AndAlso Not calrMod.DueCaln.DueDate.Equals(srefMole) AndAlso Not calrMod.DueCaln.DueDate.Equals(New DateTime(1900, 1, 1)) AndAlso calrMod.DueCaln.IntervalUnit <> Constants.Units.UNDEFINED AndAlso calrMod.DueCaln.DispValue Then
                             ' The due date follows the same rule as the interval. It is stored
                             ' only when the interval and unit are set, and it goes in as a short
                             ' date string.
@@ -424,7 +424,7 @@ Partial Public Class DbIOCalibrator
                         End If
 
                         'Interval and interval unit
-                        If calModule.DueCaln IsNot Nothing AndAlso calModule.DueCaln.IntervalUnit <> Constants.Units.NULL_UNIT AndAlso calModule.DueCaln.DispValue Then
+                        If calModule.DueCaln IsNot Nothing AndAlso calModule.DueCaln.IntervalUnit <> Constants.Units.UNDEFINED AndAlso calModule.DueCaln.DispValue Then
                             .Parameters.Item("INTERVAL").Value = calModule.DueCaln.DispValue
                             .Parameters.Item("INTERVALUNITCODE").Value = CInt(calModule.DueCaln.IntervalUnit)
                         Else
@@ -433,7 +433,7 @@ Partial Public Class DbIOCalibrator
                         End If
 
                         'Due Date
-                        If calModule.DueCaln IsNot Nothing AndAlso Not calModule.DueCaln.DueDate.Equals(New DateTime()) AndAlso Not calModule.DueCaln.DueDate.Equals(New DateTime(1900, 1, 1)) AndAlso calModule.DueCaln.IntervalUnit <> Constants.Units.NULL_UNIT AndAlso calModule.DueCaln.DispValue Then
+                        If calModule.DueCaln IsNot Nothing AndAlso Not calModule.DueCaln.DueDate.Equals(New DateTime()) AndAlso Not calModule.DueCaln.DueDate.Equals(New DateTime(1900, 1, 1)) AndAlso calModule.DueCaln.IntervalUnit <> Constants.Units.UNDEFINED AndAlso calModule.DueCaln.DispValue Then
                             'When creating an extended version of this sub, remember to set the CalibrationDate to no date, (convert the value from calmod.DueCaln.DueDate), but not here...
                             .Parameters.Item("DUEDATE").Value = calModule.DueCaln.DueDate.ToShortDateString
                         Else

@@ -111,7 +111,7 @@ Partial Public Class DbIOCalibrator
                 ' Access rights and document history are carried from the old row to the new one,
                 ' so both codes must be known here.
                 UpdateCalibratorAccessibility(OldCalibCode, CalCode, connection, transaction)
-                CreateDocumentListHistory(OldCalibCode, CalCode, ParentTypes.CalCMT, connection, transaction)
+                CreateDocumentListHistory(OldCalibCode, CalCode, ParentTypes.CALIBRATOR, connection, transaction)
             Else
 
                 ' These defaults let DBNull columns fall through to the same "no date" and zero

@@ -90,7 +90,7 @@ Partial Public Class DbIOInstrument
             Select Case dataBasket.Type
                 ' A type not listed here leaves Relationship as it was. If that is Nothing or
                 ' an unknown type, the Else branch below throws NotImplementedException.
-                Case TrFunTypes.Exponential, TrFunTypes.Linear, TrFunTypes.None, TrFunTypes.Polynomial2, TrFunTypes.Polynomial3
+                Case TrFunTypes.Exponential, TrFunTypes.Linear, TrFunTypes.UndefinedNonStandard, TrFunTypes.Polynomial2, TrFunTypes.Polynomial3
                     instruFun.Relationship = New StandardTransferFunction(dataBasket.Type)
 
                 Case TrFunTypes.Sensor
@@ -98,15 +98,15 @@ Partial Public Class DbIOInstrument
                     ' set instruFun.Input; with no Input this line raises a
                     ' NullReferenceException.
                     instruFun.Relationship = New TrSensor(-1, -67, instruFun.Input.Range, _
-                     TempScales.TtsInternational1990)
+                     TempScales.ITS90)
 
-                Case TrFunTypes.SwitchPoint
+                Case TrFunTypes.Switch
                     instruFun.Relationship = New SwitchTransferFunction()
 
                 Case TrFunTypes.UserDefined
                     instruFun.Relationship = New TrUserDefinedCalPoints
 
-                Case TrFunTypes.NotSet
+                Case TrFunTypes.UndefinedNonStandard
                     Throw New NotImplementedException()
             End Select
 
@@ -136,7 +136,7 @@ Partial Public Class DbIOInstrument
                 Dim bRoundAwayFromZero As Boolean = Value.UseAwayFromZeroRounding
                 ' Current points always use the global rounding default and leave the
                 ' interpolation mode NotSet. Only history rows can override either value.
-                Dim intpm As InterpolationModes = InterpolationModes.NotSet
+                Dim intpm As InterpolationModes = InterpolationModes.Undefined
 
                 Dim OleDbReader As System.Data.IDataReader
                 Dim l As ArrayList

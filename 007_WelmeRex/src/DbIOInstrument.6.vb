@@ -83,7 +83,7 @@ Partial Public Class DbIOInstrument
             ' Non-switch functions are stored as linear, and switches have no polynomial
             ' degree.
             If Not instruFunc.IsSwitch Then
-                .Parameters("POLYDEGREECODE").Value = PolyDegrees.Linear
+                .Parameters("POLYDEGREECODE").Value = PolyDegrees.First
             Else
                 .Parameters("POLYDEGREECODE").Value = DBNull.Value
             End If
@@ -184,7 +184,7 @@ Partial Public Class DbIOInstrument
                 With New DbIOGeneral
                     ' Links are keyed to funcCode, so this can only run after the row exists
                     ' and its code is known.
-                    linksToDB = .ConvertDocumentLinks(ParentTypes.Function, funcCode, CType(instruFunc, PelbeRia).InstrumentDocumentLinks)
+                    linksToDB = .ConvertDocumentLinks(ParentTypes.FUNC, funcCode, CType(instruFunc, PelbeRia).InstrumentDocumentLinks)
                     If linksToDB Is Nothing OrElse linksToDB.Length() = 0 Then
                         'nothing todo
                     Else
@@ -283,7 +283,7 @@ Partial Public Class DbIOInstrument
             End If
 
             If Not instruFunc.IsSwitch Then
-                .Parameters("POLYDEGREECODE").Value = PolyDegrees.Linear
+                .Parameters("POLYDEGREECODE").Value = PolyDegrees.First
             Else
                 .Parameters("POLYDEGREECODE").Value = DBNull.Value
             End If

@@ -25,18 +25,18 @@ Partial Public Class DbIOInstrument
                 .Transaction = CType(transaction, OleDbTransaction)
                 .Parameters("FUNCCODE").Value = funcCode
                 .Parameters("ENTITYROLECODE").Value = ioBlock.Role
-                ' Reference and auxiliary rows always store Categories.None, whatever category the
+                ' Reference and auxiliary rows always store Categories.Undefined, whatever category the
                 ' block holds.
                 If ioBlock.Role = EntityRoles.Reference Or ioBlock.Role = EntityRoles.Auxiliary Then
-                    .Parameters("CATEGORYCODE").Value = Categories.None
+                    .Parameters("CATEGORYCODE").Value = Categories.Undefined
                 Else
                     .Parameters("CATEGORYCODE").Value = ioBlock.Category
                 End If
 
-                ' An auxiliary electrical block with quantity code 0 stores Quantities.None
+                ' An auxiliary electrical block with quantity code 0 stores Quantities.UNDEFINED
                 ' instead.
                 If ioBlock.Role = EntityRoles.Auxiliary AndAlso ioBlock.Unit.QuantityCode = 0 AndAlso TypeOf ioBlock Is IOBlockElectrical Then
-                    .Parameters("QUANTITYCODE").Value = Quantities.None
+                    .Parameters("QUANTITYCODE").Value = Quantities.UNDEFINED
                 Else
                     .Parameters("QUANTITYCODE").Value = ioBlock.Unit.QuantityCode
                 End If
@@ -111,8 +111,8 @@ Partial Public Class DbIOInstrument
                     End If
                 End If
 
-                ' IOMethods.None is stored as NULL, not as its code.
-                If ioBlock.DataIOMethod = IOMethods.None Then
+                ' IOMethods.UNDEFINED is stored as NULL, not as its code.
+                If ioBlock.DataIOMethod = IOMethods.UNDEFINED Then
                     .Parameters("DIOMCODE").Value = DBNull.Value
                 Else
                     .Parameters("DIOMCODE").Value = ioBlock.DataIOMethod
@@ -120,7 +120,7 @@ Partial Public Class DbIOInstrument
 
                 ' Required resolution is stored only for indicator and display categories. Both
                 ' conditions are always evaluated.
-                If ioBlock.RequiredResolutionDefined And (ioBlock.Category = Categories.Indicator Or ioBlock.Category = Categories.Display) Then
+                If ioBlock.RequiredResolutionDefined And (ioBlock.Category = Categories.AnalogReadOut Or ioBlock.Category = Categories.DigitalReadOut) Then
                     .Parameters("REQUIREDRESOLUTION").Value = ioBlock.RequiredResolution
                 Else
                     .Parameters("REQUIREDRESOLUTION").Value = DBNull.Value
@@ -154,7 +154,7 @@ Partial Public Class DbIOInstrument
                             cmdGetCustomSensorByValue.Connection = CType(connection, OleDbConnection)
                             cmdGetCustomSensorByValue.Transaction = CType(transaction, OleDbTransaction)
                             cmdGetCustomSensorByValue.Parameters("VALUE").Value = CType(CType(ioBlock, IOBlockTemperature).TempSensor, SensorCallendarVanDusen).Name
-                            cmdGetCustomSensorByValue.Parameters("SENSORFAMILYCODE").Value = SensorFamilies.CallendarVanDusen
+                            cmdGetCustomSensorByValue.Parameters("SENSORFAMILYCODE").Value = SensorFamilies.CALLENDAR_VAN_DUSEN
                             Dim sensorReader As IDataReader = cmdGetCustomSensorByValue.ExecuteReader()
                             If sensorReader.Read() Then
                                 Dim iSensorCode As Integer = CInt(sensorReader("CODE"))
@@ -212,7 +212,7 @@ Partial Public Class DbIOInstrument
                                         cmdGetCustomSensorByValue.Connection = CType(connection, OleDbConnection)
                                         cmdGetCustomSensorByValue.Transaction = CType(transaction, OleDbTransaction)
                                         cmdGetCustomSensorByValue.Parameters("VALUE").Value = CType(CType(CType(CType(ioBlock, IOBlockTemperature).TempSensor, SensorTC).RJ, ExternalRJ).Sensor, SensorCallendarVanDusen).Name
-                                        cmdGetCustomSensorByValue.Parameters("SENSORFAMILYCODE").Value = SensorFamilies.CallendarVanDusen
+                                        cmdGetCustomSensorByValue.Parameters("SENSORFAMILYCODE").Value = SensorFamilies.CALLENDAR_VAN_DUSEN
                                         Dim extSensorReader As IDataReader = cmdGetCustomSensorByValue.ExecuteReader()
                                         If extSensorReader.Read() Then
                                             Dim iExtSensorCode As Integer = CInt(extSensorReader("CODE"))
@@ -279,7 +279,7 @@ Partial Public Class DbIOInstrument
                     End If
                     ' Contact type is stored only for a measured frequency unit with a nonzero
                     ' contact type.
-                    If (IsFrequencyUnit(ioBlock.Unit.UnitCode) AndAlso ioBlock.DataIOMethod = IOMethods.Measure) And electricalBlock.ContactType <> 0 Then
+                    If (IsFrequencyUnit(ioBlock.Unit.UnitCode) AndAlso ioBlock.DataIOMethod = IOMethods.MEASURED) And electricalBlock.ContactType <> 0 Then
                         .Parameters("CONTACTTYPECODE").Value = CInt(electricalBlock.ContactType)
                     Else
                         .Parameters("CONTACTTYPECODE").Value = DBNull.Value
@@ -287,7 +287,7 @@ Partial Public Class DbIOInstrument
                     ' TRIGAMPLUNITCODE is shared. A measuring block stores the trigger level's
                     ' unit in it, and any other block stores the amplitude's unit. The frequency
                     ' columns of the other mode are set to NULL.
-                    If ioBlock.DataIOMethod = IOMethods.Measure And electricalBlock.TriggerLevel IsNot Nothing Then
+                    If ioBlock.DataIOMethod = IOMethods.MEASURED And electricalBlock.TriggerLevel IsNot Nothing Then
                         If Not electricalBlock.TriggerLevel.Value.IsIllegalValue Then
                             .Parameters("FREQTRIG").Value = electricalBlock.TriggerLevel.Value.Reading
                         Else
@@ -297,14 +297,14 @@ Partial Public Class DbIOInstrument
                         .Parameters("FREQAMPLITUDE").Value = DBNull.Value
                         .Parameters("WAVEFORMCODE").Value = DBNull.Value
                         .Parameters("FREQUENCYDUTYCYCLE").Value = DBNull.Value
-                    ElseIf ioBlock.DataIOMethod <> IOMethods.Measure And electricalBlock.Amplitude IsNot Nothing Then
+                    ElseIf ioBlock.DataIOMethod <> IOMethods.MEASURED And electricalBlock.Amplitude IsNot Nothing Then
                         If Not electricalBlock.Amplitude.Value.IsIllegalValue Then
                             .Parameters("FREQAMPLITUDE").Value = electricalBlock.Amplitude.Value.Reading
                         Else
                             .Parameters("FREQAMPLITUDE").Value = DBNull.Value
                         End If
                         .Parameters("TRIGAMPLUNITCODE").Value = CInt(electricalBlock.Amplitude.UnitCode)
-                        If electricalBlock.WaveForm <> WaveFormTypes.None Then
+                        If electricalBlock.WaveForm <> WaveFormTypes.NOT_USED Then
                             .Parameters("WAVEFORMCODE").Value = CInt(electricalBlock.WaveForm)
                         Else
                             .Parameters("WAVEFORMCODE").Value = DBNull.Value
@@ -342,7 +342,7 @@ Partial Public Class DbIOInstrument
                     .Parameters("SWITCHINVERTOPENCLOSE").Value = stateBlock.InvertOpenClose
                     ' When the block is not measuring, or its contact type is 0, contact type 2 is
                     ' stored.
-                    If ioBlock.DataIOMethod = IOMethods.Measure And stateBlock.ContactType <> 0 Then
+                    If ioBlock.DataIOMethod = IOMethods.MEASURED And stateBlock.ContactType <> 0 Then
                         .Parameters("CONTACTTYPECODE").Value = CInt(stateBlock.ContactType)
                     Else
                         .Parameters("CONTACTTYPECODE").Value = 2
@@ -366,7 +366,7 @@ Partial Public Class DbIOInstrument
                         Dim electricalPortBlock As IOBlockElectrical = CType(ioBlock, IOBlockElectrical)
                         If electricalPortBlock.Port > 0 Then
                             .Parameters("MEASUREMENTCHANNEL").Value = electricalPortBlock.Port
-                        ElseIf ioBlock.Role = EntityRoles.Reference AndAlso ioBlock.DataIOMethod <> IOMethods.Measure AndAlso (ioBlock.Unit.UnitCode = -70 Or ioBlock.Unit.UnitCode = -83) Then
+                        ElseIf ioBlock.Role = EntityRoles.Reference AndAlso ioBlock.DataIOMethod <> IOMethods.MEASURED AndAlso (ioBlock.Unit.UnitCode = -70 Or ioBlock.Unit.UnitCode = -83) Then
                             .Parameters("MEASUREMENTCHANNEL").Value = 1
                         Else
                             .Parameters("MEASUREMENTCHANNEL").Value = DBNull.Value
@@ -375,7 +375,7 @@ Partial Public Class DbIOInstrument
                         Dim temperatureBlock As IOBlockTemperature = CType(ioBlock, IOBlockTemperature)
                         If temperatureBlock.Port > 0 Then
                             .Parameters("MEASUREMENTCHANNEL").Value = temperatureBlock.Port
-                        ElseIf ioBlock.Role = EntityRoles.Reference AndAlso ioBlock.DataIOMethod <> IOMethods.Measure Then
+                        ElseIf ioBlock.Role = EntityRoles.Reference AndAlso ioBlock.DataIOMethod <> IOMethods.MEASURED Then
                             .Parameters("MEASUREMENTCHANNEL").Value = 1
                         Else
                             .Parameters("MEASUREMENTCHANNEL").Value = DBNull.Value

@@ -30,11 +30,11 @@ Partial Public Class DbIOInstrument
             ' The type checks run in order: digital, then state, then the fallback. A block
             ' matching an earlier test never reaches a later one.
             If TypeOf instruFun.Input Is IOBlockDigital Then
-                instruFun.Input.Category = ValtaRa.Constants.Categories.ContactClosureInput
+                instruFun.Input.Category = ValtaRa.Constants.Categories.DigitalVariable
             ElseIf TypeOf instruFun.Input Is IOBlockState Then
-                instruFun.Input.Category = ValtaRa.Constants.Categories.SwitchInput
+                instruFun.Input.Category = ValtaRa.Constants.Categories.SwitchState
             Else
-                instruFun.Input.Category = ValtaRa.Constants.Categories.AnalogInput
+                instruFun.Input.Category = ValtaRa.Constants.Categories.AnalogVariable
             End If
         End If
 
@@ -44,27 +44,27 @@ Partial Public Class DbIOInstrument
                 ' A digital output is given the input category ContactClosureInput, the same as a
                 ' digital input.
                 If TypeOf instruFun.Output Is IOBlockDigital Then
-                    instruFun.Output.Category = ValtaRa.Constants.Categories.ContactClosureInput
+                    instruFun.Output.Category = ValtaRa.Constants.Categories.DigitalVariable
                 ElseIf TypeOf instruFun.Output Is IOBlockState Then
 
                     ' Only the two HA shut states make a state output a SwitchInput. Every other
                     ' set state makes it a PIDIndicator.
                     If CType(instruFun.Output, IOBlockState).SetState = ValtaRa.Constants.States.HAShutOff _
                     Or CType(instruFun.Output, IOBlockState).SetState = ValtaRa.Constants.States.HAShutOn Then
-                        instruFun.Output.Category = ValtaRa.Constants.Categories.SwitchInput
+                        instruFun.Output.Category = ValtaRa.Constants.Categories.SwitchState
                     Else
                         instruFun.Output.Category = ValtaRa.Constants.Categories.PIDIndicator
                     End If
 
 
-                ElseIf instruFun.Output.DataIOMethod = ValtaRa.Constants.DataIOMethods.Total Then
+                ElseIf instruFun.Output.DataIOMethod = ValtaRa.Constants.IOMethods.Total Then
                     instruFun.Output.Category = ValtaRa.Constants.Categories.ComTotalOutput
 
-                ElseIf instruFun.Output.DataIOMethod = ValtaRa.Constants.DataIOMethods.Communication Then
+                ElseIf instruFun.Output.DataIOMethod = ValtaRa.Constants.IOMethods.Communication Then
                     instruFun.Output.Category = ValtaRa.Constants.Categories.ComOutput
 
                 Else
-                    instruFun.Output.Category = ValtaRa.Constants.Categories.AnalogInput
+                    instruFun.Output.Category = ValtaRa.Constants.Categories.AnalogVariable
                 End If
             End If
         End If
@@ -74,9 +74,9 @@ Partial Public Class DbIOInstrument
 
             If instruFun.Supply.Category = ValtaRa.Constants.Categories.Undefined Then
                 If TypeOf instruFun.Supply Is ValtaRa.IOBlockDigital Then
-                    instruFun.Supply.Category = ValtaRa.Constants.Categories.ContactClosureInput
+                    instruFun.Supply.Category = ValtaRa.Constants.Categories.DigitalVariable
                 Else
-                    instruFun.Supply.Category = ValtaRa.Constants.Categories.AnalogInput
+                    instruFun.Supply.Category = ValtaRa.Constants.Categories.AnalogVariable
                 End If
             End If
         End If

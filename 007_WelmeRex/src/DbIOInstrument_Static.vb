@@ -24,7 +24,7 @@ Partial Public Class DbIOInstrument
         Dim nExtWiresNbr As Integer = 0           'Variable used to store the extension wire count
         Dim cmdParameters As OleDb.OleDbParameterCollection
         If ioBlock IsNot Nothing Then
-            If ioBlock.Category = Constants.Categories.Digital Then
+            If ioBlock.Category = Constants.Categories.DigitalVariable Then
                 ' For the digital command, only function, role, quantity, range, unit and IO
                 ' method are set; none of the pressure, temperature, signal or channel parameters
                 ' are used.
@@ -59,7 +59,7 @@ Partial Public Class DbIOInstrument
                         ' A negative unit code is written as is, with no database lookup, unless
                         ' the quantity is a temperature point. Temperature point units always go
                         ' through the database checks below. Both operands of And are evaluated.
-                        If Not (ioBlock.Unit.QuantityCode = Constants.Quantities.TemperaturePoint) And ioBlock.Unit.UnitCode < 0 Then
+                        If Not (ioBlock.Unit.QuantityCode = Constants.Quantities.TEMPERATURE) And ioBlock.Unit.UnitCode < 0 Then
                             .Parameters("RANGEUNITCODE").Value = ioBlock.Unit.UnitCode
                         ElseIf ioBlock.Unit.UnitCode <> 0 AndAlso ioBlock.Unit.UnitCode = _dbIOQuantity.GetCodeForUnit(ioBlock.Unit.Symbol, connection, transaction) Then
                             .Parameters("RANGEUNITCODE").Value = ioBlock.Unit.UnitCode
@@ -172,7 +172,7 @@ Partial Public Class DbIOInstrument
                     If ioBlock.Unit.UnitCode <> Integer.MinValue Then
                         ' This is the same unit resolution as in the digital branch above, so a
                         ' change to one must be made to the other.
-                        If Not (ioBlock.Unit.QuantityCode = Constants.Quantities.TemperaturePoint) And ioBlock.Unit.UnitCode < 0 Then
+                        If Not (ioBlock.Unit.QuantityCode = Constants.Quantities.TEMPERATURE) And ioBlock.Unit.UnitCode < 0 Then
                             .Parameters("RANGEUNITCODE").Value = ioBlock.Unit.UnitCode
                         ElseIf ioBlock.Unit.UnitCode <> 0 AndAlso ioBlock.Unit.UnitCode = _dbIOQuantity.GetCodeForUnit(ioBlock.Unit.Symbol, connection, transaction) Then
                             .Parameters("RANGEUNITCODE").Value = ioBlock.Unit.UnitCode
@@ -256,7 +256,7 @@ Partial Public Class DbIOInstrument
                                 cmdGetCustomSensorByValue.Connection = connection
                                 cmdGetCustomSensorByValue.Transaction = transaction
                                 cmdGetCustomSensorByValue.Parameters("VALUE").Value = DirectCast(DirectCast(ioBlock, IOBlockTemperature).TempSensor, SensorCallendarVanDusen).Name
-                                cmdGetCustomSensorByValue.Parameters("SENSORFAMILYCODE").Value = Constants.SensorFamilies.VanDusen
+                                cmdGetCustomSensorByValue.Parameters("SENSORFAMILYCODE").Value = Constants.SensorFamilies.CALLENDAR_VAN_DUSEN
                                 Dim reader As IDataReader = cmdGetCustomSensorByValue.ExecuteReader()
                                 If reader.Read() Then
                                     Dim nCode As Integer = reader("CODE")
@@ -320,7 +320,7 @@ Partial Public Class DbIOInstrument
                                             cmdGetCustomSensorByValue.Connection = connection
                                             cmdGetCustomSensorByValue.Transaction = transaction
                                             cmdGetCustomSensorByValue.Parameters("VALUE").Value = DirectCast(DirectCast(DirectCast(DirectCast(ioBlock, IOBlockTemperature).TempSensor, SensorTC).RJ, ExternalRJ).Sensor, SensorCallendarVanDusen).Name
-                                            cmdGetCustomSensorByValue.Parameters("SENSORFAMILYCODE").Value = Constants.SensorFamilies.VanDusen
+                                            cmdGetCustomSensorByValue.Parameters("SENSORFAMILYCODE").Value = Constants.SensorFamilies.CALLENDAR_VAN_DUSEN
                                             Dim reader As IDataReader = cmdGetCustomSensorByValue.ExecuteReader()
                                             If reader.Read() Then
                                                 Dim nCode As Integer = reader("CODE")
@@ -514,7 +514,7 @@ NEXTSTEPs3:
             ' sources, only the exact combination of PDA and ScaledAnalogDefinition reaches the
             ' extra update, and any other combination skips it. Digital blocks also reach this
             ' update; for them both wire counts are still 0 and are stored as NULL.
-            If SaveSource = Constants.SaveSources.PDA Or SaveSource = Constants.SaveSources.CI Or SaveSource = Constants.SaveSources.CIUserDefined Or SaveSource = Constants.SaveSources.ScaledAnalogDefinition Or SaveSource = (Constants.SaveSources.PDA Or Constants.SaveSources.ScaledAnalogDefinition) Then
+            If SaveSource = Constants.SaveSources.PocketPC Or SaveSource = Constants.SaveSources.CommonInterface Or SaveSource = Constants.SaveSources.CIUserDefined Or SaveSource = Constants.SaveSources.ScaledAnalogDefinition Or SaveSource = (Constants.SaveSources.PocketPC Or Constants.SaveSources.ScaledAnalogDefinition) Then
                 cmdParameters = cmdUpdateEntityFromPDAandCI.Parameters
                 ClearParameters(cmdParameters)
 

@@ -304,7 +304,7 @@ Public Class DbIOPlant
             Dim ParentPath As Object
             Dim LastNodeCode As Int32
 
-            Helpers.ClearParameters(cmdAddPlantNode.Parameters)
+            AldeNex.Helpers.ClearParameters(cmdAddPlantNode.Parameters)
             With cmdAddPlantNode
                 .Connection = CType(connection, OleDb.OleDbConnection)
                 .Transaction = CType(transaction, OleDb.OleDbTransaction)
@@ -420,7 +420,7 @@ Public Class DbIOPlant
     Public Function UpdatePlantNodeToDatabase(ByVal plantCode As Int32, ByVal plant As PlantNodeExt, ByVal connection As IDbConnection, ByVal transaction As IDbTransaction) As Boolean
         Dim result As Boolean = False
         Try
-            Helpers.ClearParameters(cmdUpdatePlantNode.Parameters)
+            AldeNex.Helpers.ClearParameters(cmdUpdatePlantNode.Parameters)
             With cmdUpdatePlantNode
                 .Connection = CType(connection, OleDb.OleDbConnection)
                 .Transaction = CType(transaction, OleDb.OleDbTransaction)

@@ -206,7 +206,7 @@ Partial Public Class DbIOResult
         ' Uncertainty is worked out here only for a point whose reading status is Null, whose
         ' uncertainty reads 0.0, and only when _calibratorList is set. A non-zero uncertainty
         ' already on the point is kept as it is.
-        If resultPoint.SetPoint.ReadingStatus = ValtaRa.Constants.ReadingStatuses.Null AndAlso resultPoint.SetPoint.Uncertainty.Reading = 0.0 AndAlso _calibratorList IsNot Nothing Then
+        If resultPoint.SetPoint.ReadingStatus = ValtaRa.Constants.ReadingStatuses.NoError AndAlso resultPoint.SetPoint.Uncertainty.Reading = 0.0 AndAlso _calibratorList IsNot Nothing Then
           Try
             ' Started afresh, so a repeated save does not append to a list from an earlier one.
             resultPoint.SetPoint.ModuleUncertainty = New List(Of ValtaRa.Value)
@@ -265,7 +265,7 @@ Partial Public Class DbIOResult
 
         ' Same as the set side, except that the extra component is calnResult.OutputUncertainty.
         ' The module value is still taken for instruFunc.Input, in its unit, at the reset value.
-        If resultPoint.ResetPoint.ReadingStatus = ValtaRa.Constants.ReadingStatuses.Null AndAlso resultPoint.ResetPoint.Uncertainty.Reading = 0.0 AndAlso _calibratorList IsNot Nothing Then
+        If resultPoint.ResetPoint.ReadingStatus = ValtaRa.Constants.ReadingStatuses.NoError AndAlso resultPoint.ResetPoint.Uncertainty.Reading = 0.0 AndAlso _calibratorList IsNot Nothing Then
           Try
             resultPoint.ResetPoint.ModuleUncertainty = New List(Of ValtaRa.Value)
             If resultPoint.ResetPoint.CalibratorID IsNot Nothing AndAlso resultPoint.ResetPoint.ModuleID IsNot Nothing Then
@@ -309,7 +309,7 @@ Partial Public Class DbIOResult
         ' point's value.
         cmdInsertSwitchResultPoint.Parameters("REPEATCODE").Value = repeatCode
 
-        If resultPoint.SetPoint.ReadingStatus = ValtaRa.Constants.ReadingStatuses.Null Then
+        If resultPoint.SetPoint.ReadingStatus = ValtaRa.Constants.ReadingStatuses.NoError Then
           ' Value and resolution are stored only for status Null. The status code is stored in
           ' every case.
           cmdInsertSwitchResultPoint.Parameters("SETVALUE").Value = resultPoint.SetPoint.Value.RawReading
@@ -378,7 +378,7 @@ Partial Public Class DbIOResult
         ' A stability of 0 is stored as the Null stability mode. Any other value is cast to
         ' CalnPntStabilityModes as it is.
         If resultPoint.SetPoint.Stability = 0 Then
-          cmdInsertSwitchResultPoint.Parameters("SETSTABILITY").Value = ValtaRa.Constants.CalnPntStabilityModes.Null
+          cmdInsertSwitchResultPoint.Parameters("SETSTABILITY").Value = ValtaRa.Constants.CalnPntStabilityModes.Undefined
         Else
           cmdInsertSwitchResultPoint.Parameters("SETSTABILITY").Value = CType(resultPoint.SetPoint.Stability, ValtaRa.Constants.CalnPntStabilityModes)
         End If
@@ -401,7 +401,7 @@ Partial Public Class DbIOResult
 
         cmdInsertSwitchResultPoint.Parameters("SETPASSED").Value = resultPoint.SetPointPassed
 
-        If resultPoint.ResetPoint.ReadingStatus = ValtaRa.Constants.ReadingStatuses.Null Then
+        If resultPoint.ResetPoint.ReadingStatus = ValtaRa.Constants.ReadingStatuses.NoError Then
           cmdInsertSwitchResultPoint.Parameters("RESETVALUE").Value = resultPoint.ResetPoint.Value.RawReading
           cmdInsertSwitchResultPoint.Parameters("RESETRESOL").Value = resultPoint.ResetPoint.Value.Resolution
         Else
@@ -455,7 +455,7 @@ Partial Public Class DbIOResult
         End If
 
         If resultPoint.ResetPoint.Stability = 0 Then
-          cmdInsertSwitchResultPoint.Parameters("RESETSTABILITY").Value = ValtaRa.Constants.CalnPntStabilityModes.Null
+          cmdInsertSwitchResultPoint.Parameters("RESETSTABILITY").Value = ValtaRa.Constants.CalnPntStabilityModes.Undefined
         Else
           cmdInsertSwitchResultPoint.Parameters("RESETSTABILITY").Value = CType(resultPoint.ResetPoint.Stability, ValtaRa.Constants.CalnPntStabilityModes)
         End If
@@ -757,9 +757,9 @@ Partial Public Class DbIOResult
         Dim calnRepeatResult As ValtaRa.CalnRepeatResult
 
         For Each calnRepeatResult In eventResult.Repeats
-          If calnResult.CalnPhase = calnRepeatResult.CalnPhase AndAlso calnRepeatResult.RepeatType = ValtaRa.Constants.RepeatTypes.DetermineEccentricity Then
+          If calnResult.CalnPhase = calnRepeatResult.CalnPhase AndAlso calnRepeatResult.RepeatType = ValtaRa.Constants.RepeatTypes.Eccentricity Then
             ecRepeatType = calnRepeatResult
-          ElseIf calnResult.CalnPhase = calnRepeatResult.CalnPhase AndAlso calnRepeatResult.RepeatType = ValtaRa.Constants.RepeatTypes.DetermineRepeatability Then
+          ElseIf calnResult.CalnPhase = calnRepeatResult.CalnPhase AndAlso calnRepeatResult.RepeatType = ValtaRa.Constants.RepeatTypes.Repeatability Then
             iRepeatType = calnRepeatResult
           ElseIf calnResult.CalnPhase = calnRepeatResult.CalnPhase AndAlso calnRepeatResult.RepeatType = ValtaRa.Constants.RepeatTypes.DetermineHysteresis Then
             hyRepeatType = calnRepeatResult
@@ -770,7 +770,7 @@ Partial Public Class DbIOResult
 
           ' Input uncertainty is worked out only for a point with reading status Null whose
           ' uncertainty is illegal or zero, and only when _calibratorList is set.
-          If (resultPoint.InputVar.ReadingStatus = ValtaRa.Constants.ReadingStatuses.Null AndAlso (resultPoint.InputVar.Uncertainty.IsIllegalValue Or resultPoint.InputVar.Uncertainty.Reading = 0.0)) AndAlso _calibratorList IsNot Nothing Then
+          If (resultPoint.InputVar.ReadingStatus = ValtaRa.Constants.ReadingStatuses.NoError AndAlso (resultPoint.InputVar.Uncertainty.IsIllegalValue Or resultPoint.InputVar.Uncertainty.Reading = 0.0)) AndAlso _calibratorList IsNot Nothing Then
             Try
               Dim inputUncertaintyList As New ArrayList
               If resultPoint.InputVar.CalibratorID IsNot Nothing AndAlso resultPoint.InputVar.ModuleID IsNot Nothing Then
@@ -804,7 +804,7 @@ Partial Public Class DbIOResult
             End Try
           End If
 
-          If resultPoint.OutputVar.ReadingStatus = ValtaRa.Constants.ReadingStatuses.Null Then
+          If resultPoint.OutputVar.ReadingStatus = ValtaRa.Constants.ReadingStatuses.NoError Then
             ' Output uncertainty is worked out only for a Null reading whose uncertainty is
             ' illegal or zero. The components below are stored on the point before
             ' ScaleDisplayUncertainty receives that point.
@@ -814,8 +814,8 @@ Partial Public Class DbIOResult
               If hyRepeatType IsNot Nothing Then resultPoint.HysteresisUncertainty = eventResult.InstruFunction.ErrCalculation.ScaleHysteresisUncertainty(CType(eventResult.CalnProcedure, ValtaRa.CalnProcedureScale), resultPoint, hyRepeatType, eventResult.RoundAwayFromZero)
               ' Resolution components are computed only for DigitalDisplay and CircularScale
               ' outputs. Other categories get NaN, which is stored as NULL.
-              If eventResult.InstruFunction.Output.Category = ValtaRa.Constants.FunctionCategories.DigitalDisplay _
-                Or eventResult.InstruFunction.Output.Category = ValtaRa.Constants.FunctionCategories.CircularScale Then
+              If eventResult.InstruFunction.Output.Category = ValtaRa.Constants.Categories.DigitalReadOut _
+                Or eventResult.InstruFunction.Output.Category = ValtaRa.Constants.Categories.CircularScale Then
                 resultPoint.NoLoadResolutionUncertainty = eventResult.InstruFunction.ErrCalculation.ScaleNoLoadResolutionUncertainty(CType(eventResult.CalnProcedure, ValtaRa.CalnProcedureScale), resultPoint, eventResult.RoundAwayFromZero)
                 resultPoint.LoadResolutionUncertainty = eventResult.InstruFunction.ErrCalculation.ScaleLoadResolutionUncertainty(CType(eventResult.CalnProcedure, ValtaRa.CalnProcedureScale), resultPoint, eventResult.RoundAwayFromZero)
               Else
@@ -866,7 +866,7 @@ Partial Public Class DbIOResult
             cmdInsertScalePoint.Parameters("ADDITIONALWEIGHT").Value = resultPoint.AdditionalWeight
           End If
 
-          If resultPoint.InputVar.ReadingStatus = ValtaRa.Constants.ReadingStatuses.Null And Not resultPoint.InputVar.Value.IsIllegalValue Then
+          If resultPoint.InputVar.ReadingStatus = ValtaRa.Constants.ReadingStatuses.NoError And Not resultPoint.InputVar.Value.IsIllegalValue Then
             cmdInsertScalePoint.Parameters("INPUT").Value = resultPoint.InputVar.Value.RawReading
             cmdInsertScalePoint.Parameters("INPUTRESOL").Value = resultPoint.InputVar.Value.Resolution
           Else
@@ -891,11 +891,11 @@ Partial Public Class DbIOResult
           End If
 
           ' Scale points are always stored with Null input stability and no corrected input.
-          cmdInsertScalePoint.Parameters("INPUTSTABILITY").Value = ValtaRa.Constants.CalnPntStabilityModes.Null
+          cmdInsertScalePoint.Parameters("INPUTSTABILITY").Value = ValtaRa.Constants.CalnPntStabilityModes.Undefined
           cmdInsertScalePoint.Parameters("CORRECTINPUT").Value = System.DBNull.Value
           cmdInsertScalePoint.Parameters("CORRECTINPUTRESOL").Value = System.DBNull.Value
 
-          If resultPoint.OutputVar.ReadingStatus = ValtaRa.Constants.ReadingStatuses.Null And Not resultPoint.OutputVar.Value.IsIllegalValue Then
+          If resultPoint.OutputVar.ReadingStatus = ValtaRa.Constants.ReadingStatuses.NoError And Not resultPoint.OutputVar.Value.IsIllegalValue Then
             cmdInsertScalePoint.Parameters("OUTPUT").Value = resultPoint.OutputVar.Value.RawReading
             cmdInsertScalePoint.Parameters("OUTPUTRESOL").Value = resultPoint.OutputVar.Value.Resolution
           Else
@@ -924,7 +924,7 @@ Partial Public Class DbIOResult
           End If
 
           If resultPoint.OutputVar.Stability = 0 Then
-            cmdInsertScalePoint.Parameters("OUTPUTSTABILITY").Value = ValtaRa.Constants.CalnPntStabilityModes.Null
+            cmdInsertScalePoint.Parameters("OUTPUTSTABILITY").Value = ValtaRa.Constants.CalnPntStabilityModes.Undefined
           Else
             cmdInsertScalePoint.Parameters("OUTPUTSTABILITY").Value = CType(resultPoint.OutputVar.Stability, ValtaRa.Constants.CalnPntStabilityModes)
           End If
@@ -942,7 +942,7 @@ Partial Public Class DbIOResult
             ' Only a repeatability repeat under a procedure with USP41RepeatabilityTest stores
             ' USP41AccuracyDispError. Every other scale repeat stores DispError. A failed cast
             ' of CalnProcedure lands in the Catch and stores NULL.
-            If calnResult.RepeatType = ValtaRa.Constants.RepeatTypes.DetermineRepeatability AndAlso CType(eventResult.CalnProcedure, ValtaRa.CalnProcedureScale).USP41RepeatabilityTest Then
+            If calnResult.RepeatType = ValtaRa.Constants.RepeatTypes.Repeatability AndAlso CType(eventResult.CalnProcedure, ValtaRa.CalnProcedureScale).USP41RepeatabilityTest Then
               If resultPoint.USP41AccuracyDispError.IsIllegalValue Then
                 cmdInsertScalePoint.Parameters("ERRORVALUE").Value = System.DBNull.Value
                 cmdInsertScalePoint.Parameters("ERRORVALUERESOL").Value = System.DBNull.Value
@@ -1230,8 +1230,8 @@ Partial Public Class DbIOResult
             Or (resultPoint.InputVar.CalibratorID IsNot Nothing AndAlso resultPoint.InputVar.CalibratorID.Count < 1)) _
             Or (resultPoint.InputVar.ModuleID Is Nothing _
               Or (resultPoint.InputVar.ModuleID IsNot Nothing AndAlso resultPoint.InputVar.ModuleID.Count < 1)) _
-              Or (CInt(instruFunc.Output.Category) <> ValtaRa.Constants.FunctionCategories.DigitalDisplay _
-              AndAlso CInt(instruFunc.Output.Category) <> ValtaRa.Constants.FunctionCategories.CircularScale _
+              Or (CInt(instruFunc.Output.Category) <> ValtaRa.Constants.Categories.DigitalReadOut _
+              AndAlso CInt(instruFunc.Output.Category) <> ValtaRa.Constants.Categories.CircularScale _
               AndAlso ((resultPoint.OutputVar.CalibratorID Is Nothing _
                 Or (resultPoint.OutputVar.CalibratorID IsNot Nothing AndAlso resultPoint.OutputVar.CalibratorID.Count < 1)) _
                 Or (resultPoint.OutputVar.ModuleID Is Nothing _
@@ -1242,7 +1242,7 @@ Partial Public Class DbIOResult
 
           ' Uncertainty is worked out only for a Null reading whose uncertainty reads 0.0, and
           ' only when _calibratorList is set.
-          If resultPoint.InputVar.ReadingStatus = ValtaRa.Constants.ReadingStatuses.Null AndAlso resultPoint.InputVar.Uncertainty.Reading = 0.0 AndAlso _calibratorList IsNot Nothing Then
+          If resultPoint.InputVar.ReadingStatus = ValtaRa.Constants.ReadingStatuses.NoError AndAlso resultPoint.InputVar.Uncertainty.Reading = 0.0 AndAlso _calibratorList IsNot Nothing Then
             Try
               resultPoint.InputVar.ModuleUncertainty = New List(Of ValtaRa.Value)
               If resultPoint.InputVar.CalibratorID IsNot Nothing AndAlso resultPoint.InputVar.ModuleID IsNot Nothing Then
@@ -1297,7 +1297,7 @@ Partial Public Class DbIOResult
             End Try
           End If
 
-          If resultPoint.OutputVar.ReadingStatus = ValtaRa.Constants.ReadingStatuses.Null AndAlso resultPoint.OutputVar.Uncertainty.Reading = 0.0 AndAlso _calibratorList IsNot Nothing Then
+          If resultPoint.OutputVar.ReadingStatus = ValtaRa.Constants.ReadingStatuses.NoError AndAlso resultPoint.OutputVar.Uncertainty.Reading = 0.0 AndAlso _calibratorList IsNot Nothing Then
             Try
               resultPoint.OutputVar.ModuleUncertainty = New List(Of ValtaRa.Value)
               If resultPoint.OutputVar.CalibratorID IsNot Nothing AndAlso resultPoint.OutputVar.ModuleID IsNot Nothing Then
@@ -1336,9 +1336,9 @@ Partial Public Class DbIOResult
                 ' DigitalDisplay, CircularScale and AnalogScale outputs add a resolution
                 ' component. It is RequiredResolution when that is defined, else a value built
                 ' from the reading's ToPrecisionString.
-                If CType(instruFunc.Output.Category, Integer) = ValtaRa.Constants.FunctionCategories.DigitalDisplay _
-                  OrElse CType(instruFunc.Output.Category, Integer) = ValtaRa.Constants.FunctionCategories.CircularScale _
-                  OrElse CType(instruFunc.Output.Category, Integer) = ValtaRa.Constants.FunctionCategories.AnalogScale Then
+                If CType(instruFunc.Output.Category, Integer) = ValtaRa.Constants.Categories.DigitalReadOut _
+                  OrElse CType(instruFunc.Output.Category, Integer) = ValtaRa.Constants.Categories.CircularScale _
+                  OrElse CType(instruFunc.Output.Category, Integer) = ValtaRa.Constants.Categories.AnalogReadOut Then
                   Dim resolution As ValtaRa.Value
                   If instruFunc.Output.RequiredResolutionDefined Then
                     resolution = New ValtaRa.Value(instruFunc.Output.RequiredResolution, eventResult.RoundAwayFromZero)
@@ -1353,9 +1353,9 @@ Partial Public Class DbIOResult
                 ' Without output references, a display-type output still gets an uncertainty
                 ' from its resolution and calnResult.OutputUncertainty, with a NaN placeholder
                 ' as its only module value. Other categories get NaN.
-                If CType(instruFunc.Output.Category, Integer) = ValtaRa.Constants.FunctionCategories.DigitalDisplay _
-                  OrElse CType(instruFunc.Output.Category, Integer) = ValtaRa.Constants.FunctionCategories.CircularScale _
-                  OrElse CType(instruFunc.Output.Category, Integer) = ValtaRa.Constants.FunctionCategories.AnalogScale Then
+                If CType(instruFunc.Output.Category, Integer) = ValtaRa.Constants.Categories.DigitalReadOut _
+                  OrElse CType(instruFunc.Output.Category, Integer) = ValtaRa.Constants.Categories.CircularScale _
+                  OrElse CType(instruFunc.Output.Category, Integer) = ValtaRa.Constants.Categories.AnalogReadOut Then
                   resultPoint.OutputVar.ModuleUncertainty.Add(New ValtaRa.Value(Double.NaN, ValtaRa.Value.UseAwayFromZeroRounding))
                   Dim resolution As ValtaRa.Value
                   If instruFunc.Output.RequiredResolutionDefined Then
@@ -1373,7 +1373,7 @@ Partial Public Class DbIOResult
               resultPoint.OutputVar.Uncertainty = New ValtaRa.Value(Double.NaN, ValtaRa.Value.UseAwayFromZeroRounding)
               resultPoint.OutputVar.ModuleUncertainty.Add(New ValtaRa.Value(Double.NaN, ValtaRa.Value.UseAwayFromZeroRounding))
             End Try
-          End If 'if resultPoint.OutputVar.ReadingStatus = ValtaRa.Constants.ReadingStatuses.Null AndAlso resultPoint.OutputVar.Uncertainty.Reading = 0.0 AndAlso _calibratorList IsNot Nothing Then
+          End If 'if resultPoint.OutputVar.ReadingStatus = ValtaRa.Constants.ReadingStatuses.NoError AndAlso resultPoint.OutputVar.Uncertainty.Reading = 0.0 AndAlso _calibratorList IsNot Nothing Then
 
           ' Parameters were cleared once before the loop, so every one must be set on each point
           ' or it carries the previous point's value.
@@ -1381,7 +1381,7 @@ Partial Public Class DbIOResult
 
           ' A reading is stored only when its status is Null and its value is legal. Otherwise
           ' value and resolution are both NULL, while the status code is still stored.
-          If resultPoint.InputVar.ReadingStatus = ValtaRa.Constants.ReadingStatuses.Null And Not resultPoint.InputVar.Value.IsIllegalValue Then
+          If resultPoint.InputVar.ReadingStatus = ValtaRa.Constants.ReadingStatuses.NoError And Not resultPoint.InputVar.Value.IsIllegalValue Then
             cmdInsertResultPoint.Parameters("INPUT").Value = resultPoint.InputVar.Value.RawReading
             cmdInsertResultPoint.Parameters("INPUTRESOL").Value = resultPoint.InputVar.Value.Resolution
           Else
@@ -1402,7 +1402,7 @@ Partial Public Class DbIOResult
           End If
 
           If resultPoint.InputVar.Stability = 0 Then
-            cmdInsertResultPoint.Parameters("INPUTSTABILITY").Value = ValtaRa.Constants.CalnPntStabilityModes.Null
+            cmdInsertResultPoint.Parameters("INPUTSTABILITY").Value = ValtaRa.Constants.CalnPntStabilityModes.Undefined
           Else
             cmdInsertResultPoint.Parameters("INPUTSTABILITY").Value = CType(resultPoint.InputVar.Stability, ValtaRa.Constants.CalnPntStabilityModes)
           End If
@@ -1410,7 +1410,7 @@ Partial Public Class DbIOResult
           cmdInsertResultPoint.Parameters("CORRECTINPUT").Value = System.DBNull.Value
           cmdInsertResultPoint.Parameters("CORRECTINPUTRESOL").Value = System.DBNull.Value
 
-          If resultPoint.OutputVar.ReadingStatus = ValtaRa.Constants.ReadingStatuses.Null And Not resultPoint.OutputVar.Value.IsIllegalValue Then
+          If resultPoint.OutputVar.ReadingStatus = ValtaRa.Constants.ReadingStatuses.NoError And Not resultPoint.OutputVar.Value.IsIllegalValue Then
             cmdInsertResultPoint.Parameters("OUTPUT").Value = resultPoint.OutputVar.Value.RawReading
             cmdInsertResultPoint.Parameters("OUTPUTRESOL").Value = resultPoint.OutputVar.Value.Resolution
           Else
@@ -1432,8 +1432,8 @@ Partial Public Class DbIOResult
           ' above also covers AnalogScale. Without RequiredResolution, Resolution is taken as a
           ' count of decimals: Resolution 2 gives 10^-2 = 0.01. If the lookup throws, resolution
           ' stays 0 and 0 is stored, not NULL.
-          If instruFunc.Output.Category = ValtaRa.Constants.FunctionCategories.DigitalDisplay _
-            OrElse instruFunc.Output.Category = ValtaRa.Constants.FunctionCategories.CircularScale Then
+          If instruFunc.Output.Category = ValtaRa.Constants.Categories.DigitalReadOut _
+            OrElse instruFunc.Output.Category = ValtaRa.Constants.Categories.CircularScale Then
             Dim resolution As Double = 0
             Try
               If instruFunc.Output.RequiredResolutionDefined Then
@@ -1451,7 +1451,7 @@ Partial Public Class DbIOResult
           End If
 
           If resultPoint.OutputVar.Stability = 0 Then
-            cmdInsertResultPoint.Parameters("OUTPUTSTABILITY").Value = ValtaRa.Constants.CalnPntStabilityModes.Null
+            cmdInsertResultPoint.Parameters("OUTPUTSTABILITY").Value = ValtaRa.Constants.CalnPntStabilityModes.Undefined
           Else
             cmdInsertResultPoint.Parameters("OUTPUTSTABILITY").Value = CType(resultPoint.OutputVar.Stability, ValtaRa.Constants.CalnPntStabilityModes)
           End If

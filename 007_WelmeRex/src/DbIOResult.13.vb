@@ -104,7 +104,7 @@ Partial Public Class DbIOResult
                                                         ' method is saved here and put back straight after
                                                         ' the retry.
                                                         Dim backupDataIOMethod As IOMethods = instruFunc.Input.DataIOMethod
-                                                        instruFunc.Input.DataIOMethod = IOMethods.NotDefined
+                                                        instruFunc.Input.DataIOMethod = IOMethods.UNDEFINED
                                                         refUncertainty = measModule.GetUncertaintyValue(instruFunc.Input, _
                                                                                                         New QuantityValue(instruFunc.Input.Unit, _
                                                                                                                           rp.SetPoint.Value), _
@@ -158,9 +158,9 @@ Partial Public Class DbIOResult
                     ' Picks the repeatability term for the expanded uncertainty from the
                     ' instrument function's formula: the standard deviation of the average, or the
                     ' plain standard deviation. Any other formula gives NaN.
-                    If instruFunc.RepeatabilityFormula = RepeatabilityFormula.StdDevOfAverage Then
+                    If instruFunc.RepeatabilityFormula = RepeatabilityFormula.AVERAGE Then
                         setPointError = rp.AbsoluteSetStandardDeviationOfAverage
-                    ElseIf instruFunc.RepeatabilityFormula = RepeatabilityFormula.StdDev Then
+                    ElseIf instruFunc.RepeatabilityFormula = RepeatabilityFormula.RESULTS Then
                         setPointError = rp.AbsoluteSetStandardDeviation
                     Else
                         setPointError = New Value(Double.NaN, Value.UseAwayFromZeroRounding)
@@ -214,7 +214,7 @@ Partial Public Class DbIOResult
 
                                                     If refUncertainty.IsIllegalValue AndAlso (instruFunc.Input.DataIOMethod = IOMethods.PreCalibrated Or instruFunc.Input.DataIOMethod = IOMethods.FixedValue Or instruFunc.Input.DataIOMethod = IOMethods.Conventional) Then
                                                         Dim backupDataIOMethod As IOMethods = instruFunc.Input.DataIOMethod
-                                                        instruFunc.Input.DataIOMethod = IOMethods.NotDefined
+                                                        instruFunc.Input.DataIOMethod = IOMethods.UNDEFINED
                                                         refUncertainty = measModule.GetUncertaintyValue(instruFunc.Input, _
                                                                                                         New QuantityValue(instruFunc.Input.Unit, _
                                                                                                                           rp.ResetPoint.Value), _
@@ -257,9 +257,9 @@ Partial Public Class DbIOResult
                         End Try
                     End If
 
-                    If instruFunc.RepeatabilityFormula = RepeatabilityFormula.StdDevOfAverage Then
+                    If instruFunc.RepeatabilityFormula = RepeatabilityFormula.AVERAGE Then
                         resetPointError = rp.AbsoluteResetStandardDeviationOfAverage
-                    ElseIf instruFunc.RepeatabilityFormula = RepeatabilityFormula.StdDev Then
+                    ElseIf instruFunc.RepeatabilityFormula = RepeatabilityFormula.RESULTS Then
                         resetPointError = rp.AbsoluteResetStandardDeviation
                     Else
                         resetPointError = New Value(Double.NaN, Value.UseAwayFromZeroRounding)
@@ -683,7 +683,7 @@ Partial Public Class DbIOResult
 
                                                         If refUncertainty.IsIllegalValue AndAlso (instruFunc.Input.DataIOMethod = IOMethods.PreCalibrated Or instruFunc.Input.DataIOMethod = IOMethods.FixedValue Or instruFunc.Input.DataIOMethod = IOMethods.Conventional) Then
                                                             Dim backupDataIOMethod As IOMethods = instruFunc.Input.DataIOMethod
-                                                            instruFunc.Input.DataIOMethod = IOMethods.NotDefined
+                                                            instruFunc.Input.DataIOMethod = IOMethods.UNDEFINED
                                                             refUncertainty = measModule.GetUncertaintyValue(instruFunc.Input, _
                                                                                                             New QuantityValue(instruFunc.Input.Unit, _
                                                                                                                               rp.InputVar.Value), _
@@ -754,7 +754,7 @@ Partial Public Class DbIOResult
                                                         ' setting that constant back restores the original
                                                         ' value.
                                                         If refUncertainty.IsIllegalValue AndAlso instruFunc.Output.DataIOMethod = IOMethods.PreCalibrated Then
-                                                            instruFunc.Output.DataIOMethod = IOMethods.NotDefined
+                                                            instruFunc.Output.DataIOMethod = IOMethods.UNDEFINED
                                                             refUncertainty = measModule.GetUncertaintyValue(instruFunc.Output, _
                                                                                                             New QuantityValue(instruFunc.Output.Unit, _
                                                                                                                               rp.OutputVar.Value), _
@@ -782,7 +782,7 @@ Partial Public Class DbIOResult
                                     ' For AI, DI and pulse outputs, a resolution term is included.
                                     ' It is the required resolution when one is defined, and
                                     ' otherwise a Value built from the reading's precision string.
-                                    If instruFunc.Output.Category = OutputCategories.AI Or instruFunc.Output.Category = OutputCategories.DI Or instruFunc.Output.Category = OutputCategories.Pulse Then
+                                    If instruFunc.Output.Category = Constants.Categories.AnalogVariable Or instruFunc.Output.Category = Constants.Categories.DigitalVariable Or instruFunc.Output.Category = Constants.Categories.Pulse Then
                                         Dim rResult As Value
                                         If instruFunc.Output.RequiredResolutionDefined Then
                                             rResult = New Value(instruFunc.Output.RequiredResolution, calnResult.GetEventResult.RoundAwayFromZero)
@@ -809,7 +809,7 @@ Partial Public Class DbIOResult
                                     ' Without calibrator or module IDs, AI, DI and pulse outputs
                                     ' still get an uncertainty, with a NaN module entry plus the
                                     ' resolution term. Other output categories get NaN.
-                                    If instruFunc.Output.Category = OutputCategories.AI Or instruFunc.Output.Category = OutputCategories.DI Or instruFunc.Output.Category = OutputCategories.Pulse Then
+                                    If instruFunc.Output.Category = Constants.Categories.AnalogVariable Or instruFunc.Output.Category = Constants.Categories.DigitalVariable Or instruFunc.Output.Category = Constants.Categories.Pulse Then
                                         rp.OutputVar.ModuleUncertainty.Add(New Value(Double.NaN, Value.UseAwayFromZeroRounding))
                                         Dim rResult As Value
                                         If instruFunc.Output.RequiredResolutionDefined Then
@@ -840,9 +840,9 @@ Partial Public Class DbIOResult
 
                         ' Picks the repeatability term for the expanded uncertainty in the same
                         ' way as for switch points.
-                        If instruFunc.RepeatabilityFormula = RepeatabilityFormula.StdDevOfAverage Then
+                        If instruFunc.RepeatabilityFormula = RepeatabilityFormula.AVERAGE Then
                             stdDeviationAverage = rp.AbsoluteStandardDeviationOfAverage
-                        ElseIf instruFunc.RepeatabilityFormula = RepeatabilityFormula.StdDev Then
+                        ElseIf instruFunc.RepeatabilityFormula = RepeatabilityFormula.RESULTS Then
                             stdDeviationAverage = rp.AbsoluteStandardDeviation
                         Else
                             stdDeviationAverage = New Value(Double.NaN, Value.UseAwayFromZeroRounding)

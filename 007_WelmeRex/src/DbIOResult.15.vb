@@ -84,9 +84,9 @@ Partial Public Class DbIOResult
                   ' When the module returns no legal value for these IO methods, the input is
                   ' evaluated again with DataIOMethod set to -1. The method is restored afterwards
                   ' because eventResult is shared by every point and by both halves of each point.
-                  If moduleUncertainty.IsIllegalValue AndAlso (eventResult.InstruFunction.Input.DataIOMethod = IOMethods.Illegal Or _
+                  If moduleUncertainty.IsIllegalValue AndAlso (eventResult.InstruFunction.Input.DataIOMethod = IOMethods.UNDEFINED Or _
                                                                eventResult.InstruFunction.Input.DataIOMethod = IOMethods.UserDefinedSelectionAndEntries Or _
-                                                               eventResult.InstruFunction.Input.DataIOMethod = IOMethods.ManualEntry) Then
+                                                               eventResult.InstruFunction.Input.DataIOMethod = IOMethods.KEYED) Then
                     ' use the Fixed or ScriptExpression instead
                     Dim IOmType = eventResult.InstruFunction.Input.DataIOMethod
                     eventResult.InstruFunction.Input.DataIOMethod = -1
@@ -172,9 +172,9 @@ Partial Public Class DbIOResult
                                             DateTime.Now, _
                                             DateTime.Now _
                                            ).GetNewUnit(eventResult.InstruFunction.Input.Unit).Value
-                  If resetModuleUncertainty.IsIllegalValue AndAlso (eventResult.InstruFunction.Input.DataIOMethod = IOMethods.Illegal Or _
+                  If resetModuleUncertainty.IsIllegalValue AndAlso (eventResult.InstruFunction.Input.DataIOMethod = IOMethods.UNDEFINED Or _
                                                                     eventResult.InstruFunction.Input.DataIOMethod = IOMethods.UserDefinedSelectionAndEntries Or _
-                                                                    eventResult.InstruFunction.Input.DataIOMethod = IOMethods.ManualEntry) Then
+                                                                    eventResult.InstruFunction.Input.DataIOMethod = IOMethods.KEYED) Then
                     ' use the Fixed or ScriptExpression instead
                     Dim IOmType = eventResult.InstruFunction.Input.DataIOMethod
                     eventResult.InstruFunction.Input.DataIOMethod = -1
@@ -371,9 +371,9 @@ Partial Public Class DbIOResult
                   ' The fallback to DataIOMethod -1 applies to the input side only for the
                   ' Illegal, user-defined and manual-entry methods. The original method is
                   ' restored after the second evaluation.
-                  If inputModuleUncertainty.IsIllegalValue AndAlso (eventResult.InstruFunction.Input.DataIOMethod = IOMethods.Illegal Or _
+                  If inputModuleUncertainty.IsIllegalValue AndAlso (eventResult.InstruFunction.Input.DataIOMethod = IOMethods.UNDEFINED Or _
                                                                     eventResult.InstruFunction.Input.DataIOMethod = IOMethods.UserDefinedSelectionAndEntries Or _
-                                                                    eventResult.InstruFunction.Input.DataIOMethod = IOMethods.ManualEntry) Then
+                                                                    eventResult.InstruFunction.Input.DataIOMethod = IOMethods.KEYED) Then
                     ' use the Fixed or ScriptExpression Input instead
                     Dim IOmType = eventResult.InstruFunction.Input.DataIOMethod
                     eventResult.InstruFunction.Input.DataIOMethod = -1
@@ -435,9 +435,9 @@ Partial Public Class DbIOResult
                                             DateTime.Now _
                                           ).GetNewUnit(eventResult.InstruFunction.Output.Unit).Value
                   ' On the output side only the Illegal IO method triggers the second evaluation.
-                  ' Restoring IOMethods.Illegal therefore puts back the value that was there
+                  ' Restoring IOMethods.UNDEFINED therefore puts back the value that was there
                   ' before.
-                  If outputModuleUncertainty.IsIllegalValue AndAlso (eventResult.InstruFunction.Output.DataIOMethod = IOMethods.Illegal) Then
+                  If outputModuleUncertainty.IsIllegalValue AndAlso (eventResult.InstruFunction.Output.DataIOMethod = IOMethods.UNDEFINED) Then
                     ' use the Fixed or ScriptExpression instead
                     eventResult.InstruFunction.Output.DataIOMethod = -1
                     outputModuleUncertainty = measMod.GetUncertaintyValue( _
@@ -448,7 +448,7 @@ Partial Public Class DbIOResult
                                 DateTime.Now, _
                                 DateTime.Now _
                               ).GetNewUnit(eventResult.InstruFunction.Output.Unit).Value
-                    eventResult.InstruFunction.Output.DataIOMethod = IOMethods.Illegal
+                    eventResult.InstruFunction.Output.DataIOMethod = IOMethods.UNDEFINED
                   End If
                   If Not outputModuleUncertainty.IsIllegalValue And Not ExcludeModuleUncertainty Then
                     If outputModuleUncertainty.Resolution > 5 Then outputModuleUncertainty.Resolution = 5

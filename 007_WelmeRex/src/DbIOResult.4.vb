@@ -58,7 +58,7 @@ Partial Public Class DbIOResult
                                             averagespanerror, _
                                             maximumhysteresis, _
                                             maximumnonlinearity, _
-                                            False, Constants.AdditionalErrorStatuses.None)
+                                            False, Constants.AdditionalErrorStatuses.NoAdditionalError)
             Else
 
                 ' Switch repeats carry no aggregated errors, so every result argument is
@@ -68,7 +68,7 @@ Partial Public Class DbIOResult
                                            Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, _
                                            Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, _
                                            Nothing, Nothing, Nothing, Nothing, Nothing, _
-                                           False, Constants.AdditionalErrorStatuses.None)
+                                           False, Constants.AdditionalErrorStatuses.NoAdditionalError)
 
             End If
             

@@ -382,7 +382,7 @@ Partial Public Class DbIOResult
                     reader.Close()
                     .ExecuteNonQuery()
                 End With
-                Me.SaveDocumentLinksToHistory(jointInfo.DevCode, ParentTypes.Instrument, eventInfo.EventCode, connection, transaction)
+                Me.SaveDocumentLinksToHistory(jointInfo.DevCode, ParentTypes.DEVICE, eventInfo.EventCode, connection, transaction)
                 '--------------------------------
                 ' Set data in history Function 
                 '--------------------------------
@@ -475,9 +475,9 @@ Partial Public Class DbIOResult
                 End If
                 ' Function document links follow the same position-first choice as the lookups.
                 If jointInfo.PosFuncCode <> 0 Then
-                    Me.SaveDocumentLinksToHistory(jointInfo.PosFuncCode, ParentTypes.InstrumentFunction, eventInfo.EventCode, connection, transaction)
+                    Me.SaveDocumentLinksToHistory(jointInfo.PosFuncCode, ParentTypes.FUNC, eventInfo.EventCode, connection, transaction)
                 Else
-                    Me.SaveDocumentLinksToHistory(jointInfo.DevFuncCode, ParentTypes.InstrumentFunction, eventInfo.EventCode, connection, transaction)
+                    Me.SaveDocumentLinksToHistory(jointInfo.DevFuncCode, ParentTypes.FUNC, eventInfo.EventCode, connection, transaction)
                 End If
 
                 '----------------------------------
@@ -707,7 +707,7 @@ Partial Public Class DbIOResult
                             ' calibration done before that due date, LastCalnDate is moved forward
                             ' from the event time by dueForCalibrationInterval. In every other
                             ' case it is the event time itself.
-                            If eventResult.CalnProcedure.CalnIntrvl.StartDateMode = StartDateModes.Shifting Then
+                            If eventResult.CalnProcedure.CalnIntrvl.StartDateMode = StartDateModes.LastCaln Then
                                 If eventResult.CalnProcedure IsNot Nothing AndAlso _
                                 eventResult.CalnProcedure.DueDate.Equals(Nothing) = False AndAlso _
                                 eventResult.Time < eventResult.CalnProcedure.DueDate Then
@@ -1994,7 +1994,7 @@ Partial Public Class DbIOResult
                                 ' the USP41 maximum accuracy error with no resolution. Every other
                                 ' repeat stores the maximum displayed error. AndAlso evaluates the
                                 ' scale procedure cast only for repeatability tests.
-                                If eventResult.Repeats(I).RepeatType = Constants.RepeatTypes.RepeatabilityTest AndAlso _
+                                If eventResult.Repeats(I).RepeatType = Constants.RepeatTypes.Repeatability AndAlso _
                                     CType(eventResult.CalnProcedure, CalnProcedureScale).USP41RepeatabilityTest Then
                                     If CType(eventResult.Repeats(I).ResultPoints, ResultPointsListScale).ScaleUSP41RepeatabilityMaxAccuracyError.IsIllegalValue Then
                                         .Parameters("MAXERROR").Value = DBNull.Value
@@ -2021,7 +2021,7 @@ Partial Public Class DbIOResult
                                 ' The repeatability standard deviation is stored only for
                                 ' repeatability tests. Every other repeat stores null in both
                                 ' columns.
-                                If eventResult.Repeats(I).RepeatType = Constants.RepeatTypes.RepeatabilityTest Then
+                                If eventResult.Repeats(I).RepeatType = Constants.RepeatTypes.Repeatability Then
                                     If Not CType(eventResult.Repeats(I).ResultPoints, ResultPointsListScale).ScaleRepeatabilityStdDeviation.IsIllegalValue Then
                                         If (Not CType(eventResult.Repeats(I).ResultPoints, ResultPointsListScale).ScaleRepeatabilityStdDeviation.UndefinedResolution) Then
                                             .Parameters("SCAREPEATABILITYSTDDEVIATION").Value = CType(eventResult.Repeats(I).ResultPoints, ResultPointsListScale).ScaleRepeatabilityStdDeviation.RawReading
@@ -2041,7 +2041,7 @@ Partial Public Class DbIOResult
 
                                 ' The minimum weight standard deviation is stored only for minimum
                                 ' weight tests. Every other repeat stores null.
-                                If eventResult.Repeats(I).RepeatType = Constants.RepeatTypes.MinimumWeightTest Then
+                                If eventResult.Repeats(I).RepeatType = Constants.RepeatTypes.MinimumWeight Then
                                     If Not CType(eventResult.Repeats(I).ResultPoints, ResultPointsListScale).ScaleMinimumWeightStdDeviation.IsIllegalValue Then
                                         If (Not CType(eventResult.Repeats(I).ResultPoints, ResultPointsListScale).ScaleMinimumWeightStdDeviation.UndefinedResolution) Then
                                             .Parameters("SCAMINIMUMWEIGHTSTDDEVIATION").Value = CType(eventResult.Repeats(I).ResultPoints, ResultPointsListScale).ScaleMinimumWeightStdDeviation.RawReading
@@ -2062,7 +2062,7 @@ Partial Public Class DbIOResult
                                 ' SCAMINIMUMWEIGHTUNCERTAINTY is shared. A minimum weight test
                                 ' stores its uncertainty there, a USP41 repeatability test stores
                                 ' the USP41 repeatability, and any other repeat stores null.
-                                If eventResult.Repeats(I).RepeatType = Constants.RepeatTypes.MinimumWeightTest Then
+                                If eventResult.Repeats(I).RepeatType = Constants.RepeatTypes.MinimumWeight Then
                                     If Not CType(eventResult.Repeats(I).ResultPoints, ResultPointsListScale).ScaleMinimumWeightUncertainty.IsIllegalValue Then
                                         If (Not CType(eventResult.Repeats(I).ResultPoints, ResultPointsListScale).ScaleMinimumWeightUncertainty.UndefinedResolution) Then
                                             .Parameters("SCAMINIMUMWEIGHTUNCERTAINTY").Value = CType(eventResult.Repeats(I).ResultPoints, ResultPointsListScale).ScaleMinimumWeightUncertainty.RawReading
@@ -2075,7 +2075,7 @@ Partial Public Class DbIOResult
                                         .Parameters("SCAMINIMUMWEIGHTUNCERTAINTY").Value = DBNull.Value
                                         .Parameters("SCAMINWEIGHTUNCERTRESOL").Value = DBNull.Value
                                     End If
-                                ElseIf eventResult.Repeats(I).RepeatType = Constants.RepeatTypes.RepeatabilityTest AndAlso _
+                                ElseIf eventResult.Repeats(I).RepeatType = Constants.RepeatTypes.Repeatability AndAlso _
          CType(eventResult.CalnProcedure, CalnProcedureScale).USP41RepeatabilityTest Then
                                     If Not CType(eventResult.Repeats(I).ResultPoints, ResultPointsListScale).ScaleUSP41Repeatability.IsIllegalValue Then
                                         If (Not CType(eventResult.Repeats(I).ResultPoints, ResultPointsListScale).ScaleUSP41Repeatability.UndefinedResolution) Then
@@ -2096,7 +2096,7 @@ Partial Public Class DbIOResult
 
                                 ' The theoretical and calculated minimum weights are stored only
                                 ' for USP41 repeatability tests.
-                                If eventResult.Repeats(I).RepeatType = Constants.RepeatTypes.RepeatabilityTest AndAlso _
+                                If eventResult.Repeats(I).RepeatType = Constants.RepeatTypes.Repeatability AndAlso _
                                     CType(eventResult.CalnProcedure, CalnProcedureScale).USP41RepeatabilityTest Then
                                     If Not CType(eventResult.Repeats(I).ResultPoints, ResultPointsListScale).USP41RepeatabilityTheoreticalMinimumWeight.IsIllegalValue Then
                                         If (Not CType(eventResult.Repeats(I).ResultPoints, ResultPointsListScale).USP41RepeatabilityTheoreticalMinimumWeight.UndefinedResolution) Then
@@ -2115,7 +2115,7 @@ Partial Public Class DbIOResult
                                     .Parameters("SCATHEORETICALMINWEIGHTRESOL").Value = DBNull.Value
                                 End If
 
-                                If eventResult.Repeats(I).RepeatType = Constants.RepeatTypes.RepeatabilityTest AndAlso _
+                                If eventResult.Repeats(I).RepeatType = Constants.RepeatTypes.Repeatability AndAlso _
                                     CType(eventResult.CalnProcedure, CalnProcedureScale).USP41RepeatabilityTest Then
                                     If Not CType(eventResult.Repeats(I).ResultPoints, ResultPointsListScale).USP41RepeatabilityCalculatedMinimumWeight.IsIllegalValue Then
                                         If (Not CType(eventResult.Repeats(I).ResultPoints, ResultPointsListScale).USP41RepeatabilityCalculatedMinimumWeight.UndefinedResolution) Then

@@ -78,7 +78,7 @@ Partial Public Class DbIOResult
             For Each fileLink As ValleRo.RenleRo.DocumentLink In docList
                 ' Each copy is attached to the event, not to its original parent record.
                 insertDocHistory.Parameters("PARENTCODE").Value = eventCode
-                insertDocHistory.Parameters("PARENTTYPECODE").Value = CInt(ConvertParentType(fileLink.ParentType))
+                insertDocHistory.Parameters("PARENTTYPECODE").Value = CInt(ConvertParentType(CType(fileLink.ParentType, ValtaRa.Constants.ParentTypes)))
                 ' An empty or missing name is stored as NULL rather than an empty string.
                 If fileLink.Name IsNot Nothing AndAlso fileLink.Name.Length > 0 Then
                     insertDocHistory.Parameters("NAME").Value = fileLink.Name

@@ -59,11 +59,11 @@ namespace WelmeRex
             TemporaryDataBasket tempDataBasket = default(TemporaryDataBasket);
 
             cmdSelectParameters = this.cmdSelectFuncHistory.Parameters;
-            Helpers.ClearParameters(ref cmdSelectParameters);
+            AldeNex.Helpers.ClearParameters(ref cmdSelectParameters);
             cmdSelectParameters = this.cmdSelectEntitiesHistory.Parameters;
-            Helpers.ClearParameters(ref cmdSelectParameters);
+            AldeNex.Helpers.ClearParameters(ref cmdSelectParameters);
             cmdSelectParameters = this.cmdSelectProcedureHistory.Parameters;
-            Helpers.ClearParameters(ref cmdSelectParameters);
+            AldeNex.Helpers.ClearParameters(ref cmdSelectParameters);
 
             // Start SELECT instrument function
             this.cmdSelectFuncHistory.Connection = connection as OleDbConnection;
@@ -94,7 +94,7 @@ namespace WelmeRex
             if (instrumentFunction.EventClass == Constants.EventClasses.cEventClassScale)
             {
                 cmdSelectParameters = this.cmdSelectFuncScaleHistory.Parameters;
-                Helpers.ClearParameters(ref cmdSelectParameters);
+                AldeNex.Helpers.ClearParameters(ref cmdSelectParameters);
 
                 this.cmdSelectFuncScaleHistory.Connection = connection as OleDbConnection;
                 this.cmdSelectFuncScaleHistory.Parameters["EVENTCODE"].Value = eventCode;
@@ -174,7 +174,7 @@ namespace WelmeRex
 
             OleDbParameterCollection cmdSelectParameters;
             cmdSelectParameters = this.cmdSelectEventHistory.Parameters;
-            Helpers.ClearParameters(ref cmdSelectParameters);
+            AldeNex.Helpers.ClearParameters(ref cmdSelectParameters);
 
             this.cmdSelectEventHistory.Connection = (OleDbConnection)connection;
             this.cmdSelectEventHistory.Parameters["EVENTCODE"].Value = eventCode;
@@ -263,7 +263,7 @@ namespace WelmeRex
 
             OleDbParameterCollection cmdSelectParameters;
             cmdSelectParameters = this.cmdSelectCalRepeatHistory.Parameters;
-            Helpers.ClearParameters(ref cmdSelectParameters);
+            AldeNex.Helpers.ClearParameters(ref cmdSelectParameters);
 
             this.cmdSelectCalRepeatHistory.Connection = connection as OleDbConnection;
             this.cmdSelectCalRepeatHistory.Parameters["EVENTCODE"].Value = eventCode;
@@ -465,7 +465,7 @@ namespace WelmeRex
             // get the calibrator and module references
             OleDbParameterCollection cmdSelectParameters;
             cmdSelectParameters = this.cmdSelectSwitchResultPoint.Parameters;
-            Helpers.ClearParameters(ref cmdSelectParameters);
+            AldeNex.Helpers.ClearParameters(ref cmdSelectParameters);
 
             this.cmdSelectSwitchResultPoint.Connection = connection as OleDbConnection;
             this.cmdSelectSwitchResultPoint.Parameters["REPEATCODE"].Value = calnResult.RepeatCode;
@@ -630,7 +630,7 @@ namespace WelmeRex
 
             OleDbParameterCollection cmdSelectParameters;
             cmdSelectParameters = this.cmdSelectScaleResultPoint.Parameters;
-            Helpers.ClearParameters(ref cmdSelectParameters);
+            AldeNex.Helpers.ClearParameters(ref cmdSelectParameters);
 
             this.cmdSelectScaleResultPoint.Connection = connection as OleDbConnection;
             this.cmdSelectScaleResultPoint.Parameters["REPEATCODE"].Value = calnResult.RepeatCode;
@@ -912,7 +912,7 @@ namespace WelmeRex
 
             OleDbParameterCollection cmdSelectParameters;
             cmdSelectParameters = this.cmdSelectRegularResultPoint.Parameters;
-            Helpers.ClearParameters(ref cmdSelectParameters);
+            AldeNex.Helpers.ClearParameters(ref cmdSelectParameters);
 
             this.cmdSelectRegularResultPoint.Connection = connection as OleDbConnection;
             this.cmdSelectRegularResultPoint.Parameters["REPEATCODE"].Value = calnResult.RepeatCode;
@@ -1176,7 +1176,7 @@ namespace WelmeRex
 
             OleDbParameterCollection cmdGetEventCodesParameters;
             cmdGetEventCodesParameters = this.cmdGetEventCodes.Parameters;
-            Helpers.ClearParameters(ref cmdGetEventCodesParameters);
+            AldeNex.Helpers.ClearParameters(ref cmdGetEventCodesParameters);
 
             this.cmdGetEventCodes.Connection = connection as OleDbConnection;
             this.cmdGetEventCodes.Parameters["POSFUNCCODE"].Value = instruFun.FunCode;
@@ -1196,7 +1196,7 @@ namespace WelmeRex
 
             OleDbParameterCollection cmdSelectParameters;
             cmdSelectParameters = this.cmdSelectCalRepeatHistory.Parameters;
-            Helpers.ClearParameters(ref cmdSelectParameters);
+            AldeNex.Helpers.ClearParameters(ref cmdSelectParameters);
 
             this.cmdSelectCalRepeatHistory.Connection = connection as OleDbConnection;
             // Only the last event code in query order is examined. Which event that is depends on
@@ -1259,17 +1259,17 @@ namespace WelmeRex
         {
             OleDbParameterCollection cmdSelectParameters;
             cmdSelectParameters = this.cmdGetEventCodes.Parameters;
-            Helpers.ClearParameters(ref cmdSelectParameters);
+            AldeNex.Helpers.ClearParameters(ref cmdSelectParameters);
             cmdSelectParameters = this.cmdSelectFuncHistory.Parameters;
-            Helpers.ClearParameters(ref cmdSelectParameters);
+            AldeNex.Helpers.ClearParameters(ref cmdSelectParameters);
             cmdSelectParameters = this.cmdSelectEntitiesHistory.Parameters;
-            Helpers.ClearParameters(ref cmdSelectParameters);
+            AldeNex.Helpers.ClearParameters(ref cmdSelectParameters);
             cmdSelectParameters = this.cmdSelectProcedureHistory.Parameters;
-            Helpers.ClearParameters(ref cmdSelectParameters);
+            AldeNex.Helpers.ClearParameters(ref cmdSelectParameters);
             cmdSelectParameters = this.cmdSelectEventHistory.Parameters;
-            Helpers.ClearParameters(ref cmdSelectParameters);
+            AldeNex.Helpers.ClearParameters(ref cmdSelectParameters);
             cmdSelectParameters = this.cmdSelectCalRepeatHistory.Parameters;
-            Helpers.ClearParameters(ref cmdSelectParameters);
+            AldeNex.Helpers.ClearParameters(ref cmdSelectParameters);
 
             ArrayList retEventResultList = new ArrayList();
             ArrayList eventCodeList = new ArrayList();
@@ -1522,7 +1522,7 @@ namespace WelmeRex
             {
                 OleDbParameterCollection cmdSelectCalRepParameters;
                 cmdSelectCalRepParameters = this.cmdGetApproval.Parameters;
-                Helpers.ClearParameters(ref cmdSelectCalRepParameters);
+                AldeNex.Helpers.ClearParameters(ref cmdSelectCalRepParameters);
                 this.cmdGetApproval.Connection = connection as OleDbConnection;
                 this.cmdGetApproval.Parameters["EVENTCODE"].Value = eventCode;
                 dbReader = this.cmdGetApproval.ExecuteReader();
@@ -1590,7 +1590,7 @@ namespace WelmeRex
             {
                 OleDbParameterCollection cmdSelectCalRepParameters;
                 cmdSelectCalRepParameters = this.cmdGetApproval.Parameters;
-                Helpers.ClearParameters(ref cmdSelectCalRepParameters);
+                AldeNex.Helpers.ClearParameters(ref cmdSelectCalRepParameters);
                 this.cmdGetApproval.Connection = (OleDbConnection)connection;
                 this.cmdGetApproval.Parameters["EVENTCODE"].Value = eventCode;
 

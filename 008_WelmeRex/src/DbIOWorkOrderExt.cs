@@ -407,7 +407,7 @@ namespace WelmeRex
 					//UPDATE OF THIS FEATURE, 
                     CreatePendingWOProcedureTable(connection, transaction);
 					CopyOpenWorkOrdersToProcedures(connection, transaction);
-					if (Helpers.IsOracle)
+					if (ValleRo.Helpers.IsOracle)
 					{
 						//ORACLE CONVERSION SCRIPTS
 						ExecuteConversionSentence("ALTER TABLE WORKORDERSTATUS ADD ISCMX NUMBER(3)", connection, transaction);
@@ -449,7 +449,7 @@ namespace WelmeRex
                 // every version below 1.2.
                 if (fromDatabaseVersion < new System.Version(WORKORDERINFOVERSION))
                 {
-                    foreach (String conversionCmd in Helpers.IsOracle ? _version12_OracleChanges : _version12_MsSqlChanges)
+                    foreach (String conversionCmd in ValleRo.Helpers.IsOracle ? _version12_OracleChanges : _version12_MsSqlChanges)
                     {
                         ExecuteConversionSentence(conversionCmd, connection, transaction);
                     }
@@ -494,7 +494,7 @@ namespace WelmeRex
         private void CreatePendingWorkOrderTable(IDbConnection connection, IDbTransaction transaction)
         {
             StringBuilder strCmdText = new StringBuilder();
-            if (Helpers.IsOracle)
+            if (ValleRo.Helpers.IsOracle)
             {
                 //ORACLE 
                 strCmdText.Length = 0;
@@ -540,7 +540,7 @@ namespace WelmeRex
 		private void CreatePendingWOProcedureTable(IDbConnection connection, IDbTransaction transaction)
 		{
 			StringBuilder strCmdText = new StringBuilder();
-			if (Helpers.IsOracle)
+			if (ValleRo.Helpers.IsOracle)
 			{
 				//ORACLE 
 				strCmdText.Length = 0;
@@ -568,7 +568,7 @@ namespace WelmeRex
 			try
 			{
 				// Create table
-				if (Helpers.IsOracle)
+				if (ValleRo.Helpers.IsOracle)
 				{
 					//ORACLE 
 					strCmdText.Length = 0;
@@ -602,7 +602,7 @@ namespace WelmeRex
             try
             {
                 // Create table
-                if (Helpers.IsOracle)
+                if (ValleRo.Helpers.IsOracle)
                 {
                     //ORACLE 
                     strCmdText.Length = 0;
@@ -1370,7 +1370,7 @@ namespace WelmeRex
 				strCmdText.Append(keyField);
 				strCmdText.Append(" = '");
 				// Only the key value is quoted, with its apostrophes doubled.
-				strCmdText.Append(Helpers.DuplicateApostrophe(sID));
+				strCmdText.Append(ValleRo.Helpers.DuplicateApostrophe(sID));
 				strCmdText.Append("'");
 				ExecuteConversionSentence(strCmdText.ToString(), connection, transaction);
 			}
@@ -1409,9 +1409,9 @@ namespace WelmeRex
 					strCmdText.Append(" WHERE CODE IN (SELECT CALPROCEDURE.CODE FROM CALPROCEDURE INNER JOIN FUNC ON CALPROCEDURE.FUNCCODE = FUNC.FUNCCODE");
 					strCmdText.Append(" LEFT OUTER JOIN DEVICE ON FUNC.DEVCODE = DEVICE.DEVCODE LEFT OUTER JOIN POSITION ON FUNC.POSCODE = POSITION.POSCODE");
 					strCmdText.Append(" WHERE (POSITION.POSID = '");
-					strCmdText.Append(Helpers.DuplicateApostrophe(posID));
+					strCmdText.Append(ValleRo.Helpers.DuplicateApostrophe(posID));
 					strCmdText.Append("' OR DEVICE.DEVID = '");
-					strCmdText.Append(Helpers.DuplicateApostrophe(devID));
+					strCmdText.Append(ValleRo.Helpers.DuplicateApostrophe(devID));
 					strCmdText.Append("'))");
 				}
 				else
@@ -1421,7 +1421,7 @@ namespace WelmeRex
 						strCmdText.Append(" WHERE CODE IN (SELECT CALPROCEDURE.CODE FROM CALPROCEDURE INNER JOIN FUNC ON CALPROCEDURE.FUNCCODE = FUNC.FUNCCODE");
 						strCmdText.Append(" LEFT OUTER JOIN POSITION ON FUNC.POSCODE = POSITION.POSCODE");
 						strCmdText.Append(" WHERE (POSITION.POSID = '");
-						strCmdText.Append(Helpers.DuplicateApostrophe(posID));
+						strCmdText.Append(ValleRo.Helpers.DuplicateApostrophe(posID));
 						strCmdText.Append("'))");
 						// Position-only clearing takes two statements. The first clears the
 						// position's own function procedures, the second the device procedures
@@ -1441,14 +1441,14 @@ namespace WelmeRex
 						strCmdText.Append(" WHERE CODE IN (SELECT CALPROCEDURE.CODE FROM CALPROCEDURE INNER JOIN JOINT ON CALPROCEDURE.FUNCCODE = JOINT.DEVFUNCCODE ");
 						strCmdText.Append(" INNER JOIN POSITION ON JOINT.POSCODE = POSITION.POSCODE");
 						strCmdText.Append(" WHERE (POSITION.POSID = '");
-						strCmdText.Append(Helpers.DuplicateApostrophe(posID));
+						strCmdText.Append(ValleRo.Helpers.DuplicateApostrophe(posID));
 						strCmdText.Append("'))");
 					} else if (string.IsNullOrEmpty(posID) && (!string.IsNullOrEmpty(devID))) {
 						//FILL POSIDS BY DEVICE
 						strCmdText.Append(" WHERE CODE IN (SELECT CALPROCEDURE.CODE FROM CALPROCEDURE INNER JOIN FUNC ON CALPROCEDURE.FUNCCODE = FUNC.FUNCCODE");
 						strCmdText.Append(" LEFT OUTER JOIN DEVICE ON FUNC.DEVCODE = DEVICE.DEVCODE");
 						strCmdText.Append(" WHERE (DEVICE.DEVID = '");
-						strCmdText.Append(Helpers.DuplicateApostrophe(devID));
+						strCmdText.Append(ValleRo.Helpers.DuplicateApostrophe(devID));
 						strCmdText.Append("'))");
 						// Device-only clearing mirrors the position case. It clears the device's
 						// own procedures, then the position procedures joined to that device
@@ -1467,7 +1467,7 @@ namespace WelmeRex
 						strCmdText.Append(" WHERE CODE IN (SELECT CALPROCEDURE.CODE FROM CALPROCEDURE INNER JOIN JOINT ON CALPROCEDURE.FUNCCODE = JOINT.POSFUNCCODE ");
 						strCmdText.Append(" INNER JOIN DEVICE ON JOINT.DEVCODE = DEVICE.DEVCODE");
 						strCmdText.Append(" WHERE (DEVICE.DEVID = '");
-						strCmdText.Append(Helpers.DuplicateApostrophe(devID));
+						strCmdText.Append(ValleRo.Helpers.DuplicateApostrophe(devID));
 						strCmdText.Append("'))");
 					} else {
 						//COULD BE POSID = NULL  AND DEVID = NULL THIS MAKES NO SENSE TO CLEAR PROCEDURES!!! NO WOCODE RELATED TO SUCH PROCEDURE

@@ -20,10 +20,10 @@ Public Class CheckListGroupView
     Public Sub New()
         InitializeComponent()
 
-        Me.butDeleteGroup.Text = BxbLang.LangMan.GetuniversalText("DeleteGroup", "Delete Group")
-        Me.butAddCheckItem.Text = BxbLang.LangMan.GetuniversalText("AddCheckItem", "Add Check Item")
-        Me.butMoveDown.Text = BxbLang.LangMan.GetuniversalText("MoveDown", "Move Down")
-        Me.butMoveUp.Text = BxbLang.LangMan.GetuniversalText("MoveUp", "Move Up")
+        Me.butDeleteGroup.Text = TalbedexLang.LangMan.GetuniversalText("DeleteGroup", "Delete Group")
+        Me.butAddCheckItem.Text = TalbedexLang.LangMan.GetuniversalText("AddCheckItem", "Add Check Item")
+        Me.butMoveDown.Text = TalbedexLang.LangMan.GetuniversalText("MoveDown", "Move Down")
+        Me.butMoveUp.Text = TalbedexLang.LangMan.GetuniversalText("MoveUp", "Move Up")
 
     End Sub
 
@@ -247,8 +247,8 @@ Public Class CheckListGroupView
     Public Sub lblGroup_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblGroup.DoubleClick
         Dim inputString As String = Nothing
 
-        Dim message As String = BxbLang.LangMan.GetDialogText("CheckListGroupNamePromt", "Enter Check List Group Name (max 50 characters are allowed):")
-        Dim title As String = BxbLang.LangMan.GetDialogText("CheckListGroupNameTitle", "Check List")
+        Dim message As String = TalbedexLang.LangMan.GetDialogText("CheckListGroupNamePromt", "Enter Check List Group Name (max 50 characters are allowed):")
+        Dim title As String = TalbedexLang.LangMan.GetDialogText("CheckListGroupNameTitle", "Check List")
 
         inputString = InputBox(message, title, Me.lblGroup.Text)
 

@@ -3,7 +3,7 @@ Imports System.Configuration
 Imports ValleRo
 Imports ValleRo.Helpers
 Imports ValleRo.BxData
-Imports BxbLang
+Imports TalbedexLang
 
 Public Class frmLogin
     Inherits JalriZo.Form
@@ -29,14 +29,14 @@ Public Class frmLogin
             CType(ConfigurationManager.GetSection("AppServer"), IDictionary)
 
         txtUserID.Text = Environment.UserName
-        lblDatabaseName.Visible = (Bxb.AppMode = Bxb.AppModes.STAND_ALONE)
+        lblDatabaseName.Visible = (Talbedex.AppMode = Talbedex.AppModes.STAND_ALONE)
 
-        If Bxb.Session.GetSAMModuleOptions().OptionLightVersion Then
+        If Talbedex.Session.GetSAMModuleOptions().OptionLightVersion Then
             ' Light versions never offer the database dialog. butDatabase_Click checks the same
             ' option.
             butDatabase.Visible = False
         Else
-            butDatabase.Visible = (Bxb.AppMode = Bxb.AppModes.STAND_ALONE)
+            butDatabase.Visible = (Talbedex.AppMode = Talbedex.AppModes.STAND_ALONE)
         End If
 
         Dim conns As ConnectionList, n As Integer
@@ -44,9 +44,9 @@ Public Class frmLogin
         ' This local shadows the public field conn, so the field can only be set through Me.conn.
         Dim conn As Connection
 
-        If Bxb.AppMode = Bxb.AppModes.CLIENT_SERVER Then
+        If Talbedex.AppMode = Talbedex.AppModes.CLIENT_SERVER Then
             lblHostName.Text = CType(ELVILIXSection("Host"), String)
-            conns = Bxb.ClientServices.GetAvailableDatabases
+            conns = Talbedex.ClientServices.GetAvailableDatabases
 
             If Not conns Is Nothing Then
                 If conns.Count() > 0 Then
@@ -100,8 +100,8 @@ Public Class frmLogin
 
         Try
             If PreliminaryOpenDatabase() Then
-                PasswordEnabled = Bxb.Session.AppSettings.LDAP.UseLDAPAuthentication Or _
-                    Bxb.Session.AppSettings.UserSecurity.Password
+                PasswordEnabled = Talbedex.Session.AppSettings.LDAP.UseLDAPAuthentication Or _
+                    Talbedex.Session.AppSettings.UserSecurity.Password
             End If
         Catch ex As Exception
             ' Clearing the selection raises SelectedIndexChanged, which disables OK in
@@ -195,9 +195,9 @@ Public Class frmLogin
                                 LangMan.GetuniversalText("Language_caption", "Language"))
             Return
         End If
-        If Bxb.AppMode = Bxb.AppModes.STAND_ALONE Then
+        If Talbedex.AppMode = Talbedex.AppModes.STAND_ALONE Then
             Try
-                Bxb.Session.TestDBConnection()
+                Talbedex.Session.TestDBConnection()
             Catch ex As Exception
                 System.Windows.Forms.MessageBox.Show(ex.Message, Me.Text, System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Information)
                 Return
@@ -206,7 +206,7 @@ Public Class frmLogin
 
         Dim configD As IDictionary
 
-        If Bxb.AppMode = Bxb.AppModes.CLIENT_SERVER Then
+        If Talbedex.AppMode = Talbedex.AppModes.CLIENT_SERVER Then
             ' A database given by start parameters is never written back, so the next normal start
             ' keeps the configured name.
             If Not RunWithParametersClass.ParametersUsed Then
@@ -228,9 +228,9 @@ Public Class frmLogin
 
         ' The plain password is passed only when the LDAP module option and the LDAP setting are
         ' both on. Otherwise only the hash digest leaves the form.
-        If Bxb.Session.GetSAMModuleOptions().OptionLDAPAuthentication() And _
-            Not Bxb.Session.AppSettings Is Nothing Then
-            If Bxb.Session.AppSettings.LDAP.UseLDAPAuthentication Then
+        If Talbedex.Session.GetSAMModuleOptions().OptionLDAPAuthentication() And _
+            Not Talbedex.Session.AppSettings Is Nothing Then
+            If Talbedex.Session.AppSettings.LDAP.UseLDAPAuthentication Then
                 _LoginData = New LoginData(txtUserID.Text, txtPassWord.Text)
             Else
                 _LoginData = New LoginData(txtUserID.Text, Helpers.GenerateHashDigest(txtPassWord.Text))
@@ -251,13 +251,13 @@ Public Class frmLogin
                 _LoginData.Connection = DirectCast(cboDatabase.SelectedItem, Connection)
             Else
                 'Helpful for stand alone
-                _LoginData.Connection = Bxb.Session.UsedConnectionObject
+                _LoginData.Connection = Talbedex.Session.UsedConnectionObject
             End If
         End If
 
         ' Application.Exit does not end this method, so Shell still runs. Shell starts a new
         ' instance without waiting, and that instance reads the database name saved above.
-        If Bxb.AppMode = Bxb.AppModes.CLIENT_SERVER Then
+        If Talbedex.AppMode = Talbedex.AppModes.CLIENT_SERVER Then
             If _RebootAtDatabaseChange Then
                 System.Windows.Forms.Application.Exit()
                 Shell(System.Windows.Forms.Application.ExecutablePath, AppWinStyle.NormalFocus, False)
@@ -274,9 +274,9 @@ Public Class frmLogin
         _LoginData = Nothing
         'BxConnection Stuff
         'In Stand Alone Mode if you Cancel and do not end up connecting to the DB
-        'you have to Dispose DB Resources specially since Bxb.Session.CloseConnection
+        'you have to Dispose DB Resources specially since Talbedex.Session.CloseConnection
         'will not be done in Stand Alone Mode
-        Bxb.Session.Dispose()
+        Talbedex.Session.Dispose()
         Me.Hide()
     End Sub
 
@@ -310,17 +310,17 @@ Public Class frmLogin
 
 
     Private Sub butDatabase_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butDatabase.Click
-        If Bxb.Session.GetSAMModuleOptions().OptionLightVersion Then
+        If Talbedex.Session.GetSAMModuleOptions().OptionLightVersion Then
             Exit Sub
         End If
         ' The caller reads this flag after the form hides. LoginData is built here so the caller
         ' also has the credentials.
-        Bxb.ShowDBSettings = True
+        Talbedex.ShowDBSettings = True
 
         'BxConnection Stuff
-        If Bxb.Session.GetSAMModuleOptions().OptionLDAPAuthentication() And _
-            Not Bxb.Session.AppSettings Is Nothing Then
-            If Bxb.Session.AppSettings.LDAP.UseLDAPAuthentication Then
+        If Talbedex.Session.GetSAMModuleOptions().OptionLDAPAuthentication() And _
+            Not Talbedex.Session.AppSettings Is Nothing Then
+            If Talbedex.Session.AppSettings.LDAP.UseLDAPAuthentication Then
                 _LoginData = New LoginData(txtUserID.Text, txtPassWord.Text)
             Else
                 _LoginData = New LoginData(txtUserID.Text, Helpers.GenerateHashDigest(txtPassWord.Text))
@@ -337,7 +337,7 @@ Public Class frmLogin
     End Sub
 
     Private Sub cboDatabase_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboDatabase.SelectedIndexChanged
-        If Bxb.AppMode = Bxb.AppModes.CLIENT_SERVER Then
+        If Talbedex.AppMode = Talbedex.AppModes.CLIENT_SERVER Then
 
             butOk.Enabled = Not (cboDatabase.SelectedItem Is Nothing)
             If cboDatabase.SelectedItem Is Nothing Then
@@ -362,11 +362,11 @@ Public Class frmLogin
     ''' no database is selected. Exceptions from initialization reach the caller.
     ''' </summary>
     Private Function PreliminaryOpenDatabase() As Boolean
-        If Bxb.AppMode = Bxb.AppModes.STAND_ALONE Then
+        If Talbedex.AppMode = Talbedex.AppModes.STAND_ALONE Then
             'Since there is no connectionString no need to check if connection can be opened 
-            Bxb.Session.InitializeDatabaseConnection(Nothing)
-            PasswordEnabled = Bxb.Session.AppSettings.LDAP.UseLDAPAuthentication Or _
-                Bxb.Session.AppSettings.UserSecurity.Password
+            Talbedex.Session.InitializeDatabaseConnection(Nothing)
+            PasswordEnabled = Talbedex.Session.AppSettings.LDAP.UseLDAPAuthentication Or _
+                Talbedex.Session.AppSettings.UserSecurity.Password
             Return True
         End If
 
@@ -378,9 +378,9 @@ Public Class frmLogin
                 DatabaseConnection = conn
             End If
 
-            Bxb.Session.InitializeDatabaseConnection(DatabaseConnection)
-            Me.PasswordEnabled = Bxb.Session.AppSettings.LDAP.UseLDAPAuthentication Or _
-                Bxb.Session.AppSettings.UserSecurity.Password
+            Talbedex.Session.InitializeDatabaseConnection(DatabaseConnection)
+            Me.PasswordEnabled = Talbedex.Session.AppSettings.LDAP.UseLDAPAuthentication Or _
+                Talbedex.Session.AppSettings.UserSecurity.Password
             Return True
         End If
 
@@ -391,7 +391,7 @@ Public Class frmLogin
         Dim configForm As New frmConfig
         If configForm.ShowDialog(CType(Me, Windows.Forms.IWin32Window)) = Windows.Forms.DialogResult.OK Then
             ' The session is disposed only when the host settings were confirmed with OK.
-            Bxb.Session.Dispose()
+            Talbedex.Session.Dispose()
         Else
             Return
         End If
@@ -404,7 +404,7 @@ Public Class frmLogin
     Public Sub getLanguages()
         Dim tFI As FileInfo
         Dim ELVILIXLanguageFileInfos As FileInfo() = Nothing
-        ELVILIXLanguageFileInfos = Bxb.ClientServices.GetLanguageFilesFromServer
+        ELVILIXLanguageFileInfos = Talbedex.ClientServices.GetLanguageFilesFromServer
         If ELVILIXLanguageFileInfos Is Nothing OrElse ELVILIXLanguageFileInfos.Length < 1 Then
             MessageBox.Show("No languages available, please install from ELVILIX CD.", "Language", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Else

@@ -1,4 +1,4 @@
-Imports BxbLang
+Imports TalbedexLang
 
 Public Class ResultCheckListItemView
 

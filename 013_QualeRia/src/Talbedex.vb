@@ -10,7 +10,6 @@ Imports System.Windows.Forms
 Imports NorroRio.NorroRio
 Imports NorroRio
 Imports PriroVio
-Imports PriroVio.frmWizard
 Imports RenmeNia
 Imports NorleRen
 Imports NorleRen.Tree
@@ -69,6 +68,7 @@ Public Class Talbedex
         UNDEFINED = 0
         STAND_ALONE
         CLIENT_SERVER
+        multiUserInProcess = CLIENT_SERVER
     End Enum
 
 

@@ -55,7 +55,7 @@ Public Class frmCalibrators
         ' The query is chosen while updates are frozen. Updates are allowed again only just before
         ' the explicit tree load.
         Me.CalibratorsTreeView1.FreezeUpdates()
-        Me.CalibratorsTreeView1.Session = Bxb.Session
+        Me.CalibratorsTreeView1.Session = Talbedex.Session
 
 
         Me.cboCalibratorQuery.ImageList = ilsObjects
@@ -76,7 +76,7 @@ Public Class frmCalibrators
         Me.treeCalibrator.BxUpdateFromSource(True)
 
         Me.CalibratorModulesTreeView1.FreezeUpdates()
-        Me.CalibratorModulesTreeView1.Session = Bxb.Session
+        Me.CalibratorModulesTreeView1.Session = Talbedex.Session
 
         Me.cboModuleQuery.ImageList = ilsObjects
 
@@ -92,11 +92,11 @@ Public Class frmCalibrators
         Me.CalibratorModulesTreeView1.AllowUpdates(False)
         Me.treeCalModule.BxUpdateFromSource(True)
 
-        Me.CompatibleModulesList1.Session = Bxb.Session
+        Me.CompatibleModulesList1.Session = Talbedex.Session
 
         Me.FreeModulesBxListView.SmallImageList = ilsObjects
 
-        Me.ModuleByCalibratorList1.Session = Bxb.Session
+        Me.ModuleByCalibratorList1.Session = Talbedex.Session
 
         Me.InstalledModBxListView.SmallImageList = ilsObjects
 
@@ -122,9 +122,9 @@ Public Class frmCalibrators
 
 
         ' The same action code gates the New items, Copy and detection elsewhere in this form.
-        Me.butDetectCal.Enabled = Bxb.Session.ActionAllowed(-3502)
+        Me.butDetectCal.Enabled = Talbedex.Session.ActionAllowed(-3502)
 
-        Me.mnuToolsDetectCalibrator.Enabled = Bxb.Session.ActionAllowed(-3502)
+        Me.mnuToolsDetectCalibrator.Enabled = Talbedex.Session.ActionAllowed(-3502)
 
         Me.treeCalibrator.Select()
 
@@ -143,40 +143,40 @@ Public Class frmCalibrators
 
         'Add any initialization after the InitializeComponent() call
 
-        Me.TabCalibrator.Text = BxbLang.LangMan.GetFormText("frmCalibrators", "tabCalibrator", "Calibrators", BxbLang.LangMan.ReturnTextTypes.NORMAL)
-        Me.TabModule.Text = BxbLang.LangMan.GetFormText("frmCalibrators", "tabModule", "Modules", BxbLang.LangMan.ReturnTextTypes.NORMAL)
-        Me.TabData.Text = BxbLang.LangMan.GetFormText("frmCalibrators", "TabData", "Properties", BxbLang.LangMan.ReturnTextTypes.NORMAL)
-        Me.TabInstallModules.Text = BxbLang.LangMan.GetFormText("frmCalibrators", "TabInstallModules", "Installed Modules", BxbLang.LangMan.ReturnTextTypes.NORMAL)
+        Me.TabCalibrator.Text = TalbedexLang.LangMan.GetFormText("frmCalibrators", "tabCalibrator", "Calibrators", TalbedexLang.LangMan.ReturnTextTypes.NORMAL)
+        Me.TabModule.Text = TalbedexLang.LangMan.GetFormText("frmCalibrators", "tabModule", "Modules", TalbedexLang.LangMan.ReturnTextTypes.NORMAL)
+        Me.TabData.Text = TalbedexLang.LangMan.GetFormText("frmCalibrators", "TabData", "Properties", TalbedexLang.LangMan.ReturnTextTypes.NORMAL)
+        Me.TabInstallModules.Text = TalbedexLang.LangMan.GetFormText("frmCalibrators", "TabInstallModules", "Installed Modules", TalbedexLang.LangMan.ReturnTextTypes.NORMAL)
 
         'menu items
-        Me.mnuFile.Text = BxbLang.LangMan.GetMenuText("mnuFile", "&File", BxbLang.LangMan.ReturnTextTypes.NORMAL)
-        Me.mnuNew.Text = BxbLang.LangMan.GetMenuText("mnuNew", "&New", BxbLang.LangMan.ReturnTextTypes.NORMAL)
-        Me.MenuItemNew.Text = BxbLang.LangMan.GetMenuText("mnuNew", "&New", BxbLang.LangMan.ReturnTextTypes.NORMAL)
-        Me.mnuDelete.Text = BxbLang.LangMan.GetMenuText("mnuDelete", "&Delete", BxbLang.LangMan.ReturnTextTypes.NORMAL)
-        Me.MenuItemDelete.Text = BxbLang.LangMan.GetMenuText("mnuDelete", "&Delete", BxbLang.LangMan.ReturnTextTypes.NORMAL)
-        Me.MenuItemCopy.Text = BxbLang.LangMan.GetMenuText("mnuCopy", "Copy...", BxbLang.LangMan.ReturnTextTypes.NORMAL)
-        Me.mnuCopy.Text = BxbLang.LangMan.GetMenuText("mnuCopy", "Copy...", BxbLang.LangMan.ReturnTextTypes.NORMAL)
-        Me.mnuEdit.Text = BxbLang.LangMan.GetMenuText("mnuEditRecord", "&Edit Record", BxbLang.LangMan.ReturnTextTypes.NORMAL)
-        Me.mnuCancel.Text = BxbLang.LangMan.GetMenuText("mnuCancel", "C&ancel Record", BxbLang.LangMan.ReturnTextTypes.NORMAL)
-        Me.mnuSave.Text = BxbLang.LangMan.GetMenuText("mnuSave", "&Save Record", BxbLang.LangMan.ReturnTextTypes.NORMAL)
-        Me.mnuClose.Text = BxbLang.LangMan.GetMenuText("mnuClose", "&Close", BxbLang.LangMan.ReturnTextTypes.NORMAL)
-        Me.mnuHelp.Text = BxbLang.LangMan.GetMenuText("mnuHelp", "&Help", BxbLang.LangMan.ReturnTextTypes.NORMAL)
-        Me.mnuTools.Text = BxbLang.LangMan.GetMenuText("mnuTools", "&Tools", BxbLang.LangMan.ReturnTextTypes.NORMAL)
-        Me.mnuToolsOptions.Text = BxbLang.LangMan.GetMenuText("mnuToolsOptions", "&Options...", BxbLang.LangMan.ReturnTextTypes.NORMAL)
-        Me.mnuToolsRefresh.Text = BxbLang.LangMan.GetMenuText("mnuToolsRefresh", "&Refresh", BxbLang.LangMan.ReturnTextTypes.NORMAL)
+        Me.mnuFile.Text = TalbedexLang.LangMan.GetMenuText("mnuFile", "&File", TalbedexLang.LangMan.ReturnTextTypes.NORMAL)
+        Me.mnuNew.Text = TalbedexLang.LangMan.GetMenuText("mnuNew", "&New", TalbedexLang.LangMan.ReturnTextTypes.NORMAL)
+        Me.MenuItemNew.Text = TalbedexLang.LangMan.GetMenuText("mnuNew", "&New", TalbedexLang.LangMan.ReturnTextTypes.NORMAL)
+        Me.mnuDelete.Text = TalbedexLang.LangMan.GetMenuText("mnuDelete", "&Delete", TalbedexLang.LangMan.ReturnTextTypes.NORMAL)
+        Me.MenuItemDelete.Text = TalbedexLang.LangMan.GetMenuText("mnuDelete", "&Delete", TalbedexLang.LangMan.ReturnTextTypes.NORMAL)
+        Me.MenuItemCopy.Text = TalbedexLang.LangMan.GetMenuText("mnuCopy", "Copy...", TalbedexLang.LangMan.ReturnTextTypes.NORMAL)
+        Me.mnuCopy.Text = TalbedexLang.LangMan.GetMenuText("mnuCopy", "Copy...", TalbedexLang.LangMan.ReturnTextTypes.NORMAL)
+        Me.mnuEdit.Text = TalbedexLang.LangMan.GetMenuText("mnuEditRecord", "&Edit Record", TalbedexLang.LangMan.ReturnTextTypes.NORMAL)
+        Me.mnuCancel.Text = TalbedexLang.LangMan.GetMenuText("mnuCancel", "C&ancel Record", TalbedexLang.LangMan.ReturnTextTypes.NORMAL)
+        Me.mnuSave.Text = TalbedexLang.LangMan.GetMenuText("mnuSave", "&Save Record", TalbedexLang.LangMan.ReturnTextTypes.NORMAL)
+        Me.mnuClose.Text = TalbedexLang.LangMan.GetMenuText("mnuClose", "&Close", TalbedexLang.LangMan.ReturnTextTypes.NORMAL)
+        Me.mnuHelp.Text = TalbedexLang.LangMan.GetMenuText("mnuHelp", "&Help", TalbedexLang.LangMan.ReturnTextTypes.NORMAL)
+        Me.mnuTools.Text = TalbedexLang.LangMan.GetMenuText("mnuTools", "&Tools", TalbedexLang.LangMan.ReturnTextTypes.NORMAL)
+        Me.mnuToolsOptions.Text = TalbedexLang.LangMan.GetMenuText("mnuToolsOptions", "&Options...", TalbedexLang.LangMan.ReturnTextTypes.NORMAL)
+        Me.mnuToolsRefresh.Text = TalbedexLang.LangMan.GetMenuText("mnuToolsRefresh", "&Refresh", TalbedexLang.LangMan.ReturnTextTypes.NORMAL)
 
-        Me.mnuDatabase.Text = BxbLang.LangMan.GetFormText("frmCalibrators", "mnuDatabase", "&Database", BxbLang.LangMan.ReturnTextTypes.NORMAL)
-        Me.mnuNewCalibrator.Text = BxbLang.LangMan.GetFormText("frmCalibrators", "mnuNewCalibrator", "&Calibrator...", BxbLang.LangMan.ReturnTextTypes.NORMAL)
-        Me.mnuNewItemCalibrator.Text = BxbLang.LangMan.GetFormText("frmCalibrators", "mnuNewCalibrator", "&Calibrator...", BxbLang.LangMan.ReturnTextTypes.NORMAL)
-        Me.mnuNewModule.Text = BxbLang.LangMan.GetFormText("frmCalibrators", "mnuNewModule", "&Module...", BxbLang.LangMan.ReturnTextTypes.NORMAL)
-        Me.mnuNewItemModule.Text = BxbLang.LangMan.GetFormText("frmCalibrators", "mnuNewModule", "&Module...", BxbLang.LangMan.ReturnTextTypes.NORMAL)
-        Me.mnuNewModuleRange.Text = BxbLang.LangMan.GetFormText("frmCalibrators", "mnuNewModuleRange", "Module &Range...", BxbLang.LangMan.ReturnTextTypes.NORMAL)
-        Me.mnuNewItemModuleRange.Text = BxbLang.LangMan.GetFormText("frmCalibrators", "mnuNewModuleRange", "Module &Range...", BxbLang.LangMan.ReturnTextTypes.NORMAL)
-        Me.mnuDBCalibratorManufacturers.Text = BxbLang.LangMan.GetFormText("frmCalibrators", "mnuDBCalibratorManufacturers", "Calibrator &Manufacturers...", BxbLang.LangMan.ReturnTextTypes.NORMAL)
-        Me.mnuToolsDetectCalibrator.Text = BxbLang.LangMan.GetFormText("frmCalibrators", "mnuToolsDetectCalibrator", "&Detect Calibrator", BxbLang.LangMan.ReturnTextTypes.NORMAL)
+        Me.mnuDatabase.Text = TalbedexLang.LangMan.GetFormText("frmCalibrators", "mnuDatabase", "&Database", TalbedexLang.LangMan.ReturnTextTypes.NORMAL)
+        Me.mnuNewCalibrator.Text = TalbedexLang.LangMan.GetFormText("frmCalibrators", "mnuNewCalibrator", "&Calibrator...", TalbedexLang.LangMan.ReturnTextTypes.NORMAL)
+        Me.mnuNewItemCalibrator.Text = TalbedexLang.LangMan.GetFormText("frmCalibrators", "mnuNewCalibrator", "&Calibrator...", TalbedexLang.LangMan.ReturnTextTypes.NORMAL)
+        Me.mnuNewModule.Text = TalbedexLang.LangMan.GetFormText("frmCalibrators", "mnuNewModule", "&Module...", TalbedexLang.LangMan.ReturnTextTypes.NORMAL)
+        Me.mnuNewItemModule.Text = TalbedexLang.LangMan.GetFormText("frmCalibrators", "mnuNewModule", "&Module...", TalbedexLang.LangMan.ReturnTextTypes.NORMAL)
+        Me.mnuNewModuleRange.Text = TalbedexLang.LangMan.GetFormText("frmCalibrators", "mnuNewModuleRange", "Module &Range...", TalbedexLang.LangMan.ReturnTextTypes.NORMAL)
+        Me.mnuNewItemModuleRange.Text = TalbedexLang.LangMan.GetFormText("frmCalibrators", "mnuNewModuleRange", "Module &Range...", TalbedexLang.LangMan.ReturnTextTypes.NORMAL)
+        Me.mnuDBCalibratorManufacturers.Text = TalbedexLang.LangMan.GetFormText("frmCalibrators", "mnuDBCalibratorManufacturers", "Calibrator &Manufacturers...", TalbedexLang.LangMan.ReturnTextTypes.NORMAL)
+        Me.mnuToolsDetectCalibrator.Text = TalbedexLang.LangMan.GetFormText("frmCalibrators", "mnuToolsDetectCalibrator", "&Detect Calibrator", TalbedexLang.LangMan.ReturnTextTypes.NORMAL)
 
 
-        Me.lblErrorMessage.Text = BxbLang.LangMan.GetFormText("frmCalibrators", "lblErrorMessage", "Pick from the list an Item to be viewed", BxbLang.LangMan.ReturnTextTypes.NORMAL)
+        Me.lblErrorMessage.Text = TalbedexLang.LangMan.GetFormText("frmCalibrators", "lblErrorMessage", "Pick from the list an Item to be viewed", TalbedexLang.LangMan.ReturnTextTypes.NORMAL)
         ' Kept so the original prompt can be restored after an error message replaced it.
         Me.sErrorText = Me.lblErrorMessage.Text
         SetMenuState(False)
@@ -345,7 +345,7 @@ Public Class frmCalibrators
 #End Region '   Tree Proc complete
 
     Private Sub ShowView(ByVal ctrlBase As RenmeNia.DtViewBase)
-        ctrlBase.HiddenFieldServices = Bxb.Session.GetHiddenFieldServices
+        ctrlBase.HiddenFieldServices = Talbedex.Session.GetHiddenFieldServices
         ctrlBase.Parent = Me.panContainer
         ctrlBase.Dock = DockStyle.Fill
         ctrlBase.Show()
@@ -592,7 +592,7 @@ Public Class frmCalibrators
         If TabControl1.SelectedTab Is tabCalibrator AndAlso Not IsNothing(treeCalibrator.SelectedNode) Then
             carrierObject = CType(treeCalibrator.SelectedNode, NorleRen.Tree.CarrierNode).RenleRo
             If Not IsNothing(carrierObject) AndAlso TypeOf carrierObject Is Calibrator Then
-                Me.mnuCopy.Enabled = Bxb.Session.ActionAllowed(-3502)
+                Me.mnuCopy.Enabled = Talbedex.Session.ActionAllowed(-3502)
             Else
                 Me.mnuCopy.Enabled = False
             End If
@@ -604,7 +604,7 @@ Public Class frmCalibrators
         End If
         ' ANDing with the current value lets the permission only narrow what SetMenuState set. It
         ' never re-enables New during edit.
-        mnuNew.Enabled = mnuNew.Enabled And Bxb.Session.ActionAllowed(-3502)
+        mnuNew.Enabled = mnuNew.Enabled And Talbedex.Session.ActionAllowed(-3502)
 
         ' Query nodes cannot be edited or deleted. TypeOf on Nothing yields False, so an empty
         ' selection takes the Else branch.
@@ -612,9 +612,9 @@ Public Class frmCalibrators
             mnuDelete.Enabled = False
             mnuEdit.Enabled = False
         Else
-            mnuDelete.Enabled = Not _bEdit And Bxb.Session.ActionAllowed(-3504)
+            mnuDelete.Enabled = Not _bEdit And Talbedex.Session.ActionAllowed(-3504)
 
-            mnuEdit.Enabled = Not _bEdit And Bxb.Session.ActionAllowed(-3503)
+            mnuEdit.Enabled = Not _bEdit And Talbedex.Session.ActionAllowed(-3503)
 
         End If
         If _bEdit Then mnuCopy.Enabled = False
@@ -699,16 +699,16 @@ Public Class frmCalibrators
                 cItem.Visible = Not _bEdit
             End If
             If Me.mnuPopTree.MenuItems(mnuNewItemModuleRange.Index) Is cItem Then
-                cItem.Enabled = Bxb.Session.ActionAllowed(-3502)
+                cItem.Enabled = Talbedex.Session.ActionAllowed(-3502)
             End If
             If Me.mnuPopTree.MenuItems(mnuNewItemCalibrator.Index) Is cItem Then
-                cItem.Enabled = Bxb.Session.ActionAllowed(-3502)
+                cItem.Enabled = Talbedex.Session.ActionAllowed(-3502)
             End If
             If Me.mnuPopTree.MenuItems(mnuNewItemModule.Index) Is cItem Then
-                cItem.Enabled = Bxb.Session.ActionAllowed(-3502)
+                cItem.Enabled = Talbedex.Session.ActionAllowed(-3502)
             End If
             If Me.mnuPopTree.MenuItems(MenuItemDelete.Index) Is cItem Then
-                cItem.Enabled = Bxb.Session.ActionAllowed(-3504)
+                cItem.Enabled = Talbedex.Session.ActionAllowed(-3504)
             End If
         Next cItem
     End Sub
@@ -800,7 +800,7 @@ Public Class frmCalibrators
             ' nothing.
             If Not IsNothing(calibratorToCopy) AndAlso TypeOf calibratorToCopy Is Calibrator Then
 
-                Dim calibratorServices As ValleRo.ICalibratorServices = Bxb.Session.GetCalibratorServices
+                Dim calibratorServices As ValleRo.ICalibratorServices = Talbedex.Session.GetCalibratorServices
                 Dim calibratorID As ValtaRa.CalibratorID = calibratorServices.GetCalibratorIDByCalCode(CType(calibratorToCopy, ListObj).Code)
                 Dim calibratorOld As PrivoTia.BxCalibrator = New PrivoTia.BxCalibrator
                 calibratorOld = CType(calibratorServices.GetCalibratorsSpecs(calibratorID, True, True), PrivoTia.BxCalibrator)
@@ -939,7 +939,7 @@ Public Class frmCalibrators
     ''' </summary>
     Private Sub DeleteItem()
         Try
-            Bxb.Session.BeginTransaction(BrideLia.Session.Islationlevel.DEFAULT_LEVEL)
+            Talbedex.Session.BeginTransaction(BrideLia.Session.Islationlevel.DEFAULT_LEVEL)
             Dim carrierObject As ValleRo.RenleRo.Base
             ' Now the tab from wich the object will come depends on the selected Tab
             If Me.TabControl1.SelectedTab Is Me.tabCalibrator Then
@@ -957,12 +957,12 @@ Public Class frmCalibrators
                 CalRangeDataView.Delete()
             End If
 
-            Bxb.Session.CommitTransaction()
+            Talbedex.Session.CommitTransaction()
 
         Catch ex As Exception
 
-            If Bxb.Session.IsTransactionPending Then
-                Bxb.Session.RollbackTransaction()
+            If Talbedex.Session.IsTransactionPending Then
+                Talbedex.Session.RollbackTransaction()
             End If
 
             Throw ex
@@ -1008,7 +1008,7 @@ Public Class frmCalibrators
         Dim detect As CalteRix.frmCalDetect
         Dim calibratorId As String
 
-        detect = New CalteRix.frmCalDetect(Bxb.Session.InstrumentServices, Bxb.Session.GetCalibratorServices, Me._Options)
+        detect = New CalteRix.frmCalDetect(Talbedex.Session.InstrumentServices, Talbedex.Session.GetCalibratorServices, Me._Options)
 
         detect.ShowDialog()
 
@@ -1170,7 +1170,7 @@ Public Class frmCalibrators
     ''' item.
     ''' </summary>
     Private Sub mnuDBCalibratorManufacturers_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuDBCalibratorManufacturers.Click
-        If Bxb.Session.ActionAllowed(-2190) Then
+        If Talbedex.Session.ActionAllowed(-2190) Then
 
             Dim dbMan As New frmManufModels(BrideLia.DataAware.ManufModelTreeView.States.EDIT_MODE, Me.treeCalibrator.ImageList)
             dbMan.ShowDialog(Me)
@@ -1178,8 +1178,8 @@ Public Class frmCalibrators
 
             RefreshTrees()
         Else
-            Dim Title As String = BxbLang.LangMan.GetuniversalText("access_denied", "Access denied")
-            Dim Message As String = BxbLang.LangMan.GetDialogText("error_privileges_missing", "You don't have privileges to enter into this action")
+            Dim Title As String = TalbedexLang.LangMan.GetuniversalText("access_denied", "Access denied")
+            Dim Message As String = TalbedexLang.LangMan.GetDialogText("error_privileges_missing", "You don't have privileges to enter into this action")
             MessageBox.Show(Message, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End If
     End Sub
@@ -1266,8 +1266,8 @@ Public Class frmCalibrators
         Me.mnuClose.Enabled = Not (bEdit)
         Me.mnuTools.Enabled = Not (bEdit)
         Me.mnuDatabase.Enabled = Not bEdit
-        Me.mnuDBCalibratorManufacturers.Enabled = Bxb.Session.ActionAllowed(-2190)
-        Me.butDetectCal.Enabled = (Not bEdit) AndAlso Bxb.Session.ActionAllowed(-3502)
+        Me.mnuDBCalibratorManufacturers.Enabled = Talbedex.Session.ActionAllowed(-2190)
+        Me.butDetectCal.Enabled = (Not bEdit) AndAlso Talbedex.Session.ActionAllowed(-3502)
     End Sub
 
     Private Sub mnuHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHelp.Click

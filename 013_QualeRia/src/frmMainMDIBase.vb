@@ -14,6 +14,12 @@ Public Class frmMainMDIBase
 
     Friend Shared Instance As frmMainMDIBase
 
+    Private Shared ReadOnly Property Session() As BrideLia.DataAware.DataAwareSession
+        Get
+            Return Talbedex.Session
+        End Get
+    End Property
+
 #Region " Windows Form Designer generated code "
 
     Public Sub New()

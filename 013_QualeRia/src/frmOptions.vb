@@ -1,6 +1,6 @@
 Imports VeltaRia.TOptions
 Imports ValleRo.BxErrorMessageException
-Imports BxbLang.LangMan
+Imports TalbedexLang.LangMan
 Imports ValleRo.Helpers
 Imports System.Windows.Forms
 
@@ -35,60 +35,60 @@ Public Class frmOptions
             ' For ALL, the dialog is editable if any option right is held. Each view still checks
             ' its own right before it begins editing.
             If nSetting = Settings.ALL Then
-                If Bxb.Session.ActionAllowed(-1020) _
-                Or Bxb.Session.ActionAllowed(-1030) _
-                Or Bxb.Session.ActionAllowed(-1000) _
-                Or Bxb.Session.ActionAllowed(-1040) _
-                Or Bxb.Session.ActionAllowed(-1010) _
-                Or Bxb.Session.ActionAllowed(-1050) _
-                Or Bxb.Session.ActionAllowed(-1055) _
-                Or Bxb.Session.ActionAllowed(-1060) _
-                Or Bxb.Session.ActionAllowed(-1070) Then
+                If Talbedex.Session.ActionAllowed(-1020) _
+                Or Talbedex.Session.ActionAllowed(-1030) _
+                Or Talbedex.Session.ActionAllowed(-1000) _
+                Or Talbedex.Session.ActionAllowed(-1040) _
+                Or Talbedex.Session.ActionAllowed(-1010) _
+                Or Talbedex.Session.ActionAllowed(-1050) _
+                Or Talbedex.Session.ActionAllowed(-1055) _
+                Or Talbedex.Session.ActionAllowed(-1060) _
+                Or Talbedex.Session.ActionAllowed(-1070) Then
 
                     ' Every BeginEdit here must be matched by EndEdit or CancelEdit in
                     ' CloseWindows, and that only happens while bReadOnly is False.
-                    Bxb.Session.AppSettings.BeginEdit()
+                    Talbedex.Session.AppSettings.BeginEdit()
                     Me.bReadOnly = False
                 End If
             Else
                 Select Case nSetting
                     Case Settings.GENERALSETTINGS
-                        Me.bReadOnly = Not (Bxb.Session.ActionAllowed(-1060))
+                        Me.bReadOnly = Not (Talbedex.Session.ActionAllowed(-1060))
                     Case Settings.SECURITY
-                        Me.bReadOnly = Not (Bxb.Session.ActionAllowed(-1050))
+                        Me.bReadOnly = Not (Talbedex.Session.ActionAllowed(-1050))
                     Case Settings.MOBILESECURITY
                         ' When the option is off, the page is read-only whatever rights the user
                         ' has.
                         If Not m_Options.OptionMobileSecurityPlus Then
                             Me.bReadOnly = True
                         Else
-                            Me.bReadOnly = Not (Bxb.Session.ActionAllowed(-1055))
+                            Me.bReadOnly = Not (Talbedex.Session.ActionAllowed(-1055))
                         End If
                     Case Settings.CHANGEMANAGEMENT
                         If Not m_Options.OptionChangeManagement Then
                             Me.bReadOnly = True
                         Else
-                            Me.bReadOnly = Not (Bxb.Session.ActionAllowed(-1040))
+                            Me.bReadOnly = Not (Talbedex.Session.ActionAllowed(-1040))
                         End If
                     Case Settings.FUNCTIONDUE, Settings.CALIBRATORDUE
-                        Me.bReadOnly = Not (Bxb.Session.ActionAllowed(-1030))
+                        Me.bReadOnly = Not (Talbedex.Session.ActionAllowed(-1030))
                     Case Settings.IDGENERATION
-                        Me.bReadOnly = Not (Bxb.Session.ActionAllowed(-1010))
+                        Me.bReadOnly = Not (Talbedex.Session.ActionAllowed(-1010))
                     Case Settings.CERTNUMBER
-                        Me.bReadOnly = Not (Bxb.Session.ActionAllowed(-1000))
+                        Me.bReadOnly = Not (Talbedex.Session.ActionAllowed(-1000))
                     Case Settings.CALIBRATION
-                        Me.bReadOnly = Not (Bxb.Session.ActionAllowed(-1020))
+                        Me.bReadOnly = Not (Talbedex.Session.ActionAllowed(-1020))
                     Case Settings.LDAP
                         If Not m_Options.OptionLDAPAuthentication Then
                             Me.bReadOnly = True
                         Else
-                            Me.bReadOnly = Not (Bxb.Session.ActionAllowed(-1070))
+                            Me.bReadOnly = Not (Talbedex.Session.ActionAllowed(-1070))
                         End If
                 End Select
 
                 ' A single page begins editing the shared settings only if that page is writable.
                 If Not Me.bReadOnly Then
-                    Bxb.Session.AppSettings.BeginEdit()
+                    Talbedex.Session.AppSettings.BeginEdit()
                 End If
             End If
 
@@ -215,7 +215,7 @@ Public Class frmOptions
                     If optGeneralSettingsView Is Nothing Then
                         optGeneralSettingsView = New DataForm.OptGeneralSettings()
                         Me.ShowView(optGeneralSettingsView)
-                        If Not Me.bReadOnly AndAlso Bxb.Session.ActionAllowed(-1060) Then
+                        If Not Me.bReadOnly AndAlso Talbedex.Session.ActionAllowed(-1060) Then
                             optGeneralSettingsView.BxBeginEdit()
                         End If
                     End If
@@ -225,7 +225,7 @@ Public Class frmOptions
                     If optUserSecurityView Is Nothing Then
                         optUserSecurityView = New DataForm.OptUserSecurityView()
                         Me.ShowView(optUserSecurityView)
-                        If Not Me.bReadOnly AndAlso Bxb.Session.ActionAllowed(-1050) Then
+                        If Not Me.bReadOnly AndAlso Talbedex.Session.ActionAllowed(-1050) Then
                             optUserSecurityView.BxBeginEdit()
                         End If
                     End If
@@ -235,7 +235,7 @@ Public Class frmOptions
                     If Not optLDAPSettingsView Is Nothing Then
                         optUserSecurityView.UseLDAPAuthentication = optLDAPSettingsView.chkLDAP.Checked
                     Else
-                        optUserSecurityView.UseLDAPAuthentication = Bxb.Session.AppSettings.LDAP.UseLDAPAuthentication
+                        optUserSecurityView.UseLDAPAuthentication = Talbedex.Session.AppSettings.LDAP.UseLDAPAuthentication
                     End If
 
                     optUserSecurityView.ControlSetting()
@@ -252,7 +252,7 @@ Public Class frmOptions
                             ShowView(optMobileSecurityView)
                             If Not bReadOnly AndAlso _
                             optGeneralSettingsView.chkMobileSecurityPlus.Checked AndAlso _
-                            Bxb.Session.ActionAllowed(-1055) Then
+                            Talbedex.Session.ActionAllowed(-1055) Then
                                 optMobileSecurityView.BxBeginEdit()
                             End If
                         End If
@@ -269,7 +269,7 @@ Public Class frmOptions
                         If optChangeManagementView Is Nothing Then
                             optChangeManagementView = New DataForm.OptChangeManagementView(bReadOnly)
                             ShowView(optChangeManagementView)
-                            If Not bReadOnly AndAlso Bxb.Session.ActionAllowed(-1040) Then
+                            If Not bReadOnly AndAlso Talbedex.Session.ActionAllowed(-1040) Then
                                 optChangeManagementView.BxBeginEdit()
                             End If
                         End If
@@ -285,7 +285,7 @@ Public Class frmOptions
                     If optPosDueForCalView Is Nothing Then
                         optPosDueForCalView = New DataForm.QueryDueForCalView()
                         Me.ShowView(optPosDueForCalView)
-                        If Not Me.bReadOnly AndAlso Bxb.Session.ActionAllowed(-1030) Then
+                        If Not Me.bReadOnly AndAlso Talbedex.Session.ActionAllowed(-1030) Then
                             optPosDueForCalView.BxBeginEdit()
                         End If
                     End If
@@ -295,7 +295,7 @@ Public Class frmOptions
                     If optCalibratorDueForCalView Is Nothing Then
                         optCalibratorDueForCalView = New DataForm.QueryCalibratorDueForCalView()
                         Me.ShowView(optCalibratorDueForCalView)
-                        If Not Me.bReadOnly AndAlso Bxb.Session.ActionAllowed(-1030) Then
+                        If Not Me.bReadOnly AndAlso Talbedex.Session.ActionAllowed(-1030) Then
                             optCalibratorDueForCalView.BxBeginEdit()
                         End If
                     End If
@@ -305,7 +305,7 @@ Public Class frmOptions
                     If OptIDGenView Is Nothing Then
                         OptIDGenView = New DataForm.OptIDGenerationView()
                         Me.ShowView(OptIDGenView)
-                        If Not Me.bReadOnly AndAlso Bxb.Session.ActionAllowed(-1010) Then
+                        If Not Me.bReadOnly AndAlso Talbedex.Session.ActionAllowed(-1010) Then
                             OptIDGenView.BxBeginEdit()
                         End If
                     End If
@@ -315,7 +315,7 @@ Public Class frmOptions
                     If OptCertNumberView Is Nothing Then
                         OptCertNumberView = New DataForm.OptCertGenerationView()
                         Me.ShowView(OptCertNumberView)
-                        If Not Me.bReadOnly AndAlso Bxb.Session.ActionAllowed(-1000) Then
+                        If Not Me.bReadOnly AndAlso Talbedex.Session.ActionAllowed(-1000) Then
                             OptCertNumberView.BxBeginEdit()
                         End If
                     End If
@@ -325,7 +325,7 @@ Public Class frmOptions
                     If optCalibrationView Is Nothing Then
                         optCalibrationView = New DataForm.OptCalibration()
                         Me.ShowView(optCalibrationView)
-                        If Not Me.bReadOnly AndAlso Bxb.Session.ActionAllowed(-1020) Then
+                        If Not Me.bReadOnly AndAlso Talbedex.Session.ActionAllowed(-1020) Then
                             optCalibrationView.BxBeginEdit()
                         End If
                     End If
@@ -336,7 +336,7 @@ Public Class frmOptions
                         If optLDAPSettingsView Is Nothing Then
                             optLDAPSettingsView = New DataForm.OptLDAPSettings()
                             Me.ShowView(optLDAPSettingsView)
-                            If Not Me.bReadOnly AndAlso Bxb.Session.ActionAllowed(-1070) Then
+                            If Not Me.bReadOnly AndAlso Talbedex.Session.ActionAllowed(-1070) Then
                                 optLDAPSettingsView.BxBeginEdit()
                             End If
                         End If
@@ -370,12 +370,12 @@ Public Class frmOptions
 
     Private Sub butOk_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles butOk.Click
 
-        Bxb.Session.TestLogin()
+        Talbedex.Session.TestLogin()
         'For LDAP option dialog. If (LDAP checkbox is checked And user is not authenticated), 
         'then cannot save LDAP values and clouse Options Dialog. Must move first to LDAP tab of Options Dialog and 
         'authenticate a ELVILIX user. Then the values can be saved and Options dialog closed.
-        If (optLDAPSettingsView IsNot Nothing AndAlso (optLDAPSettingsView.chkLDAP.Checked And Not Bxb.Session.AppSettings.LDAP.LDAPUserIsAuthenticated)) Then
-            MessageBox.Show(BxbLang.LangMan.GetuniversalText("AuthenticateLDAPUser", "In order to save the changes to the LDAP option settings you must first authenticate a ELVILIX user with 'Option maintain - LDAP' rights."), _
+        If (optLDAPSettingsView IsNot Nothing AndAlso (optLDAPSettingsView.chkLDAP.Checked And Not Talbedex.Session.AppSettings.LDAP.LDAPUserIsAuthenticated)) Then
+            MessageBox.Show(TalbedexLang.LangMan.GetuniversalText("AuthenticateLDAPUser", "In order to save the changes to the LDAP option settings you must first authenticate a ELVILIX user with 'Option maintain - LDAP' rights."), _
                          "ELVILIX", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             ' Clearing DialogResult stops the OK button from closing the dialog.
             butOk.DialogResult = DialogResult.None
@@ -411,7 +411,7 @@ Public Class frmOptions
 
     Private Sub butCancel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles butCancel.Click
 
-        Bxb.Session.TestLogin()
+        Talbedex.Session.TestLogin()
         ' This must be set before CloseWindows, because Me.Close raises OnClosing, which uses this
         ' flag to skip the LDAP check.
         butCancelIsClicked = True
@@ -470,9 +470,9 @@ Public Class frmOptions
         ' The shared edit was begun only when the dialog is not read-only.
         If Not Me.bReadOnly Then
             If nMode = Mode.EDIT Then
-                Bxb.Session.AppSettings.EndEdit()
+                Talbedex.Session.AppSettings.EndEdit()
             ElseIf nMode = Mode.CANCEL Then
-                Bxb.Session.AppSettings.CancelEdit()
+                Talbedex.Session.AppSettings.CancelEdit()
             End If
         End If
 
@@ -508,7 +508,7 @@ Public Class frmOptions
     ''' dialog.
     ''' </summary>
     Protected Overloads Overrides Sub OnClosing(ByVal e As System.ComponentModel.CancelEventArgs)
-        If Not butCancelIsClicked And Not optLDAPSettingsView Is Nothing AndAlso (optLDAPSettingsView.chkLDAP.Checked And Not Bxb.Session.AppSettings.LDAP.LDAPUserIsAuthenticated) Then
+        If Not butCancelIsClicked And Not optLDAPSettingsView Is Nothing AndAlso (optLDAPSettingsView.chkLDAP.Checked And Not Talbedex.Session.AppSettings.LDAP.LDAPUserIsAuthenticated) Then
             e.Cancel = True
         Else
             ' CloseWindows calls Me.Close, which re-enters here with bClosed already True.

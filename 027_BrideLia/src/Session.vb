@@ -293,7 +293,7 @@ Partial Public MustInherit Class Session
         ' the flag stays False and the file is still rewritten.
         If serverDbConnectionObject.PCrypt = False Then
             Try
-                serverDbConnectionObject.P = Helpers.EncryptRijndael(serverDbConnectionObject.P)
+                serverDbConnectionObject.P = ValleRo.Helpers.EncryptRijndael(serverDbConnectionObject.P)
                 serverDbConnectionObject.PCrypt = True
             Catch
                 serverDbConnectionObject.PCrypt = False
@@ -331,7 +331,7 @@ Partial Public MustInherit Class Session
         If serverDbConnectionObject IsNot Nothing Then
             For Each S As Session In _activeSessionsList
                 If S.serverDbConnectionObject IsNot Nothing Then
-                    ' Helpers.IsOracle and ReadDb.IsOracle are set through the type, so they
+                    ' ValleRo.Helpers.IsOracle and ReadDb.IsOracle are set through the type, so they
                     ' are shared by the whole process. That is why one server must not mix
                     ' Oracle and SQL Server sessions. The loop also compares this session's
                     ' own connection with the login data.
@@ -341,7 +341,7 @@ Partial Public MustInherit Class Session
                     End If
                 End If
             Next
-            Helpers.IsOracle = serverDbConnectionObject.IsOracle()
+            ValleRo.Helpers.IsOracle = serverDbConnectionObject.IsOracle()
             ReadDb.IsOracle = serverDbConnectionObject.IsOracle()
         End If
 
@@ -727,7 +727,7 @@ Partial Public MustInherit Class Session
 
                 Dim orclHostName As String = dbSettings.Item("DbName").ToString()
                 connBuilder("Data Source") = orclHostName
-                Helpers.IsOracle = True
+                ValleRo.Helpers.IsOracle = True
                 ReadDb.IsOracle = True
             End If
 
@@ -952,7 +952,7 @@ Partial Public MustInherit Class Session
         _connection = New OleDb.OleDbConnection(CreateConnectionString)
         _connection.Open()
         ' On Oracle the requested isolation level is ignored.
-        If Helpers.IsOracle Then
+        If ValleRo.Helpers.IsOracle Then
             _transaction = _connection.BeginTransaction()
         Else
             If TransIsolLevel = Islationlevel.ReadCommitted Then

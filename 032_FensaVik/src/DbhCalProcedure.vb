@@ -392,9 +392,9 @@ Public Class DbhCalProcedure
             ' The audit record is written before any delete. ObjectKeyFieldValue reads NAME and
             ' FUNCCODE from the CALPROCEDURE row to build its key text, and that row is removed
             ' further down.
-            auditTrailLog.AddNewRecordToLog(Me.uiText.GetUniversalText("CALPROCEDURE", "Procedure"), Me.ObjectKeyFieldValue(procObj, dataConnection), "", ActionNotes.Delete, "", "", "", "", "")
+            auditTrailLog.AddNewRecordToLog(Me.uiText.GetUniversalText("CALPROCEDURE", "Procedure"), Me.ObjectKeyFieldValue(procObj, dataConnection), "", ActionNotes.Deleted, "", "", "", "", "")
          Else
-            auditTrailLog.AddNewRecordToLog(Me.uiText.GetUniversalText("PROCEDURE_Template", "Procedure Template"), Me.ObjectKeyFieldValue(procObj, dataConnection), "", ActionNotes.Delete, "", "", "", "", "")
+            auditTrailLog.AddNewRecordToLog(Me.uiText.GetUniversalText("PROCEDURE_Template", "Procedure Template"), Me.ObjectKeyFieldValue(procObj, dataConnection), "", ActionNotes.Deleted, "", "", "", "", "")
          End If
 
          ' Rows that refer to the procedure code are removed first and the CALPROCEDURE row last.
@@ -415,7 +415,7 @@ Public Class DbhCalProcedure
          cmdInsert.ExecuteNonQuery()
 
          If procObj IsNot Nothing Then
-            DbhDocumentLink.DeleteAllDocumentsForParent(procObj.DbCode, ValleRo.BxConst.DocLinkParents.CalProcedure, dataConnection)
+            DbhDocumentLink.DeleteAllDocumentsForParent(procObj.DbCode, ValtaRa.Constants.ParentTypes.CALPROCEDURE, dataConnection)
          End If
       Catch exSQL As System.Data.OleDb.OleDbException
          Console.WriteLine(exSQL.Message)
@@ -580,12 +580,12 @@ Public Class DbhCalProcedure
          If dataReader.Read Then
             If IsDBNull(dataReader("POSCODE")) = False Then
                ownerCode = CInt(dataReader("POSCODE"))
-               signatureParent = QSignatureTargets.Position
+               signatureParent = QSignatureTargets.POSCODE
             ElseIf IsDBNull(dataReader("DEVCODE")) = False Then
                ownerCode = CInt(dataReader("DEVCODE"))
-               signatureParent = QSignatureTargets.Device
+               signatureParent = QSignatureTargets.DEVCODE
             Else
-               signatureParent = ValleRo.BxConst.QSignatureTargets.Unknown
+               signatureParent = ValleRo.BxConst.QSignatureTargets.NONE
             End If
          End If
       Finally
@@ -1731,7 +1731,7 @@ Public Class DbhCalProcedure
                      Me.auditTrailLog.AddNewRecordToLog(Me.uiText.GetUniversalText("CALPROCEDURE", "Procedure"), _
                         Me.ObjectKeyFieldValue(New CalProcedure("", procCode), Me.DataConnection), _
                         Me.uiText.GetUniversalText("MODIFIED", "Modified"), _
-                        ActionNotes.Modify, _
+                        ActionNotes.Modified, _
                         String.Empty, String.Empty, _
                         Me.uiText.GetExistingFormText("CalProcedure", "lblMPE1", "MPE") & " " & (iIndex + 1).ToString, _
                         If(alOldRejectScaleErrors(iIndex) Is Nothing, "", alOldRejectScaleErrors(iIndex).ToString), _
@@ -1745,7 +1745,7 @@ Public Class DbhCalProcedure
                      Me.auditTrailLog.AddNewRecordToLog(Me.uiText.GetUniversalText("CALPROCEDURE", "Procedure"), _
                         Me.ObjectKeyFieldValue(New CalProcedure("", procCode), Me.DataConnection), _
                         Me.uiText.GetUniversalText("MODIFIED", "Modified"), _
-                        ActionNotes.Modify, _
+                        ActionNotes.Modified, _
                         String.Empty, String.Empty, _
                         Me.uiText.GetExistingFormText("CalProcedure", "lblRejectIfScaleError" & (iIndex + 1).ToString, "MPE Range " & (iIndex + 1).ToString), _
                         If(alOldScaleErrorRanges(iIndex) Is Nothing, "", alOldScaleErrorRanges(iIndex).ToString), _
@@ -1761,7 +1761,7 @@ Public Class DbhCalProcedure
                      Me.auditTrailLog.AddNewRecordToLog(Me.uiText.GetUniversalText("CALPROCEDURE", "Procedure"), _
                         Me.ObjectKeyFieldValue(New CalProcedure("", procCode), Me.DataConnection), _
                         Me.uiText.GetUniversalText("MODIFIED", "Modified"), _
-                        ActionNotes.Modify, _
+                        ActionNotes.Modified, _
                         String.Empty, String.Empty, _
                         Me.uiText.GetUniversalText("Error_Resolution", "Error Resolution") & " " & (iIndex + 1).ToString, _
                         If(alOldRejectScaleErrorsRes(iIndex) Is Nothing, "", Me.GetFriendlyErrorResolution(CInt(alOldRejectScaleErrorsRes(iIndex)))), _

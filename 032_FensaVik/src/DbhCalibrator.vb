@@ -385,7 +385,7 @@ Public Class DbhCalibrator
                 item.Tip = dbReader("DESCRIPTION").ToString()
                 ' ISWEIGHTSET may be NULL, so it is tested before the Boolean conversion.
                 If Not IsDBNull(dbReader("ISWEIGHTSET")) AndAlso dbReader("ISWEIGHTSET") Then
-                    item.SetVisibleType(ValleRo.RenleRo.ImageIndexes.WeightSetCalibratorModel)
+                    item.SetVisibleType(ValleRo.RenleRo.ImageIndexes.WEIGHT_SET_MODEL)
                 End If
                 ArrList.Add(item)
             End While
@@ -412,7 +412,7 @@ Public Class DbhCalibrator
                 Dim item As New ValleRo.RenleRo.CalibratorModel(dbReader("MODEL").ToString(), CType(dbReader("CODE"), Integer))
                 item.Tip = dbReader("DESCRIPTION").ToString()
                 If Not IsDBNull(dbReader("ISWEIGHTSET")) AndAlso dbReader("ISWEIGHTSET") Then
-                    item.SetVisibleType(ValleRo.RenleRo.ImageIndexes.WeightSetCalibratorModel)
+                    item.SetVisibleType(ValleRo.RenleRo.ImageIndexes.WEIGHT_SET_MODEL)
                 End If
                 ArrList.Add(item)
             End While
@@ -434,7 +434,7 @@ Public Class DbhCalibrator
                 Dim item As New ValleRo.RenleRo.CalibratorModel(dbReader("MODEL").ToString(), CType(dbReader("CODE"), Integer))
                 item.Tip = dbReader("DESCRIPTION").ToString()
                 If Not IsDBNull(dbReader("ISWEIGHTSET")) AndAlso dbReader("ISWEIGHTSET") Then
-                    item.SetVisibleType(ValleRo.RenleRo.ImageIndexes.WeightSetCalibratorModel)
+                    item.SetVisibleType(ValleRo.RenleRo.ImageIndexes.WEIGHT_SET_MODEL)
                 End If
                 ArrList.Add(item)
             End While
@@ -461,10 +461,10 @@ Public Class DbhCalibrator
                 item.Tip = dbReader("DESCRIPTION").ToString()
                 ' The EXTMODULE type is tested first, so a model that also has EXTERNALMODULE set
                 ' gets the ExtModuleModel image.
-                If Not IsDBNull(dbReader("TYPECODE")) AndAlso CType(dbReader("TYPECODE"), Integer) = ValleRo.RenleRo.CalModuleTypes.EXTMODULE Then
-                    item.SetVisibleType(ValleRo.RenleRo.ImageIndexes.ExtModuleModel)
+                If Not IsDBNull(dbReader("TYPECODE")) AndAlso CType(dbReader("TYPECODE"), Integer) = ValtaRa.Constants.ModuleTypes.WEIGHT Then
+                    item.SetVisibleType(ValleRo.RenleRo.ImageIndexes.WEIGHT_MODEL)
                 ElseIf Not IsDBNull(dbReader("EXTERNALMODULE")) AndAlso CBool(dbReader("EXTERNALMODULE")) Then
-                    item.SetVisibleType(ValleRo.RenleRo.ImageIndexes.IntModuleModel)
+                    item.SetVisibleType(ValleRo.RenleRo.ImageIndexes.MOD_MODEL_EXT)
                 End If
                 ArrList.Add(item)
             End While
@@ -587,7 +587,7 @@ Public Class DbhCalibrator
                 If GetWeightSets AndAlso Not IsDBNull(modmodReader("ISWEIGHTSET")) AndAlso modmodReader("ISWEIGHTSET") Then
                     Dim item As New ValleRo.RenleRo.CalibratorModel(modmodReader("MODEL").ToString(), CType(modmodReader("CODE"), Integer))
                     item.Tip = modmodReader("DESCRIPTION").ToString()
-                    item.SetVisibleType(ValleRo.RenleRo.ImageIndexes.WeightSetCalibratorModel)
+                    item.SetVisibleType(ValleRo.RenleRo.ImageIndexes.WEIGHT_SET_MODEL)
                     ArrList.Add(item)
                 ElseIf Not GetWeightSets AndAlso Not IsDBNull(modmodReader("ISWEIGHTSET")) AndAlso Not modmodReader("ISWEIGHTSET") Then
                     Dim item As New ValleRo.RenleRo.CalibratorModel(modmodReader("MODEL").ToString(), CType(modmodReader("CODE"), Integer))
@@ -673,10 +673,10 @@ Public Class DbhCalibrator
             While dbReader.Read()
                 Dim item As New ValleRo.RenleRo.CalModuleModel(dbReader("MODEL").ToString(), CType(dbReader("CODE"), Integer))
                 item.Tip = dbReader("DESCRIPTION").ToString()
-                If Not IsDBNull(dbReader("TYPECODE")) AndAlso CType(dbReader("TYPECODE"), Integer) = ValleRo.RenleRo.CalModuleTypes.EXTMODULE Then
-                    item.SetVisibleType(ValleRo.RenleRo.ImageIndexes.ExtModuleModel)
+                If Not IsDBNull(dbReader("TYPECODE")) AndAlso CType(dbReader("TYPECODE"), Integer) = ValtaRa.Constants.ModuleTypes.WEIGHT Then
+                    item.SetVisibleType(ValleRo.RenleRo.ImageIndexes.WEIGHT_MODEL)
                 ElseIf Not IsDBNull(dbReader("EXTERNALMODULE")) AndAlso CBool(dbReader("EXTERNALMODULE")) Then
-                    item.SetVisibleType(ValleRo.RenleRo.ImageIndexes.IntModuleModel)
+                    item.SetVisibleType(ValleRo.RenleRo.ImageIndexes.MOD_MODEL_EXT)
                 End If
                 ArrList.Add(item)
             End While
@@ -899,7 +899,7 @@ Public Class DbhCalibrator
                 Dim item As New ValleRo.RenleRo.CalibratorModel(dbReader("MODEL").ToString(), CType(dbReader("CODE"), Integer))
                 item.Tip = dbReader("DESCRIPTION").ToString()
                 If Not IsDBNull(dbReader("ISWEIGHTSET")) AndAlso dbReader("ISWEIGHTSET") Then
-                    item.SetVisibleType(ValleRo.RenleRo.ImageIndexes.WeightSetCalibratorModel)
+                    item.SetVisibleType(ValleRo.RenleRo.ImageIndexes.WEIGHT_SET_MODEL)
                 End If
                 ArrList.Add(item)
             End While
@@ -924,7 +924,7 @@ Public Class DbhCalibrator
                 item = New ValleRo.RenleRo.CalibratorModel(dbReader("MODEL").ToString(), CType(dbReader("CODE"), Integer))
                 item.Tip = dbReader("DESCRIPTION").ToString()
                 If Not IsDBNull(dbReader("ISWEIGHTSET")) AndAlso dbReader("ISWEIGHTSET") Then
-                    item.SetVisibleType(ValleRo.RenleRo.ImageIndexes.WeightSetCalibratorModel)
+                    item.SetVisibleType(ValleRo.RenleRo.ImageIndexes.WEIGHT_SET_MODEL)
                 End If
             End If
         Finally
@@ -949,11 +949,11 @@ Public Class DbhCalibrator
             dbReader = cmdGetModelOfModule.ExecuteReader(CommandBehavior.SingleResult)
             If dbReader.Read() Then
                 item = New ValleRo.RenleRo.CalModuleModel(dbReader("MODEL").ToString() & ": " & dbReader("DESCRIPTION").ToString(), CType(dbReader("CODE"), Integer))
-                If Not IsDBNull(dbReader("TYPECODE")) AndAlso CType(dbReader("TYPECODE"), Integer) = ValleRo.RenleRo.CalModuleTypes.EXTMODULE Then
-                    item.SetVisibleType(ValleRo.RenleRo.ImageIndexes.ExtModuleModel)
+                If Not IsDBNull(dbReader("TYPECODE")) AndAlso CType(dbReader("TYPECODE"), Integer) = ValtaRa.Constants.ModuleTypes.WEIGHT Then
+                    item.SetVisibleType(ValleRo.RenleRo.ImageIndexes.WEIGHT_MODEL)
                     Exit Try
                 ElseIf Not IsDBNull(dbReader("EXTERNALMODULE")) AndAlso CBool(dbReader("EXTERNALMODULE")) Then
-                    item.SetVisibleType(ValleRo.RenleRo.ImageIndexes.IntModuleModel)
+                    item.SetVisibleType(ValleRo.RenleRo.ImageIndexes.MOD_MODEL_EXT)
                 End If
             End If
         Finally
@@ -979,10 +979,10 @@ Public Class DbhCalibrator
                 While dbReader.Read()
                     Dim item As New ValleRo.RenleRo.CalModuleModel(dbReader(sItem).ToString(), CType(dbReader("CODE"), Integer))
                     item.Tip = dbReader(sTip).ToString()
-                    If Not IsDBNull(dbReader("TYPECODE")) AndAlso CType(dbReader("TYPECODE"), Integer) = ValleRo.RenleRo.CalModuleTypes.EXTMODULE Then
-                        item.SetVisibleType(ValleRo.RenleRo.ImageIndexes.ExtModuleModel)
+                    If Not IsDBNull(dbReader("TYPECODE")) AndAlso CType(dbReader("TYPECODE"), Integer) = ValtaRa.Constants.ModuleTypes.WEIGHT Then
+                        item.SetVisibleType(ValleRo.RenleRo.ImageIndexes.WEIGHT_MODEL)
                     ElseIf Not IsDBNull(dbReader("EXTERNALMODULE")) AndAlso CBool(dbReader("EXTERNALMODULE")) Then
-                        item.SetVisibleType(ValleRo.RenleRo.ImageIndexes.IntModuleModel)
+                        item.SetVisibleType(ValleRo.RenleRo.ImageIndexes.MOD_MODEL_EXT)
                     End If
                     ArrList.Add(item)
                 End While
@@ -1007,10 +1007,10 @@ Public Class DbhCalibrator
             While dbReader.Read()
                 Dim item As New ValleRo.RenleRo.CalModuleModel(dbReader("MODEL").ToString(), CType(dbReader("CODE"), Integer))
                 item.Tip = dbReader("DESCRIPTION").ToString()
-                If Not IsDBNull(dbReader("TYPECODE")) AndAlso CType(dbReader("TYPECODE"), Integer) = ValleRo.RenleRo.CalModuleTypes.EXTMODULE Then
-                    item.SetVisibleType(ValleRo.RenleRo.ImageIndexes.ExtModuleModel)
+                If Not IsDBNull(dbReader("TYPECODE")) AndAlso CType(dbReader("TYPECODE"), Integer) = ValtaRa.Constants.ModuleTypes.WEIGHT Then
+                    item.SetVisibleType(ValleRo.RenleRo.ImageIndexes.WEIGHT_MODEL)
                 ElseIf Not IsDBNull(dbReader("EXTERNALMODULE")) AndAlso CBool(dbReader("EXTERNALMODULE")) Then
-                    item.SetVisibleType(ValleRo.RenleRo.ImageIndexes.IntModuleModel)
+                    item.SetVisibleType(ValleRo.RenleRo.ImageIndexes.MOD_MODEL_EXT)
                 End If
                 ArrList.Add(item)
             End While
@@ -1087,10 +1087,10 @@ Public Class DbhCalibrator
 
             ' The documents of Obj1 are deleted even when Obj2 limits the DELETE to a single link.
             If TypeOf (Obj1) Is ValleRo.RenleRo.CalibratorModel Then
-                DbhDocumentLink.DeleteAllDocumentsForParent(CType(Obj1, ValleRo.RenleRo.ListObj).DbCode, ValleRo.RenleRo.LinkDocParentObjectTypes.CalibratorModel, dataConnection)
+                DbhDocumentLink.DeleteAllDocumentsForParent(CType(Obj1, ValleRo.RenleRo.ListObj).DbCode, ValtaRa.Constants.ParentTypes.CALMODEL, dataConnection)
             End If
             If TypeOf (Obj1) Is ValleRo.RenleRo.CalModuleModel Then
-                DbhDocumentLink.DeleteAllDocumentsForParent(CType(Obj1, ValleRo.RenleRo.ListObj).DbCode, ValleRo.RenleRo.LinkDocParentObjectTypes.ModuleModel, dataConnection)
+                DbhDocumentLink.DeleteAllDocumentsForParent(CType(Obj1, ValleRo.RenleRo.ListObj).DbCode, ValtaRa.Constants.ParentTypes.MODULEMODEL, dataConnection)
             End If
         Catch exc As OleDb.OleDbException
             Throw New ValleRo.BxInvalidOperationExeption(exc)
@@ -1122,7 +1122,7 @@ Public Class DbhCalibrator
                     If el.ExecuteNonQuery() < 1 Then Throw New InvalidOperationException
                 End If
                 If Not calmodObj Is Nothing Then
-                    DbhDocumentLink.DeleteAllDocumentsForParent(CType(calmodObj, ValleRo.RenleRo.ListObj).DbCode, ValleRo.RenleRo.LinkDocParentObjectTypes.CalibratorModel, dataConnection)
+                    DbhDocumentLink.DeleteAllDocumentsForParent(CType(calmodObj, ValleRo.RenleRo.ListObj).DbCode, ValtaRa.Constants.ParentTypes.CALMODEL, dataConnection)
                 End If
             Catch exc As OleDb.OleDbException
                 ' The same exception is thrown again. Other exception types, such as
@@ -1151,7 +1151,7 @@ Public Class DbhCalibrator
                     If el.ExecuteNonQuery() < 1 Then Throw New InvalidOperationException
                 End If
                 If Not calmodObj Is Nothing Then
-                    DbhDocumentLink.DeleteAllDocumentsForParent(CType(calmodObj, ValleRo.RenleRo.ListObj).DbCode, ValleRo.RenleRo.LinkDocParentObjectTypes.ModuleModel, dataConnection)
+                    DbhDocumentLink.DeleteAllDocumentsForParent(CType(calmodObj, ValleRo.RenleRo.ListObj).DbCode, ValtaRa.Constants.ParentTypes.MODULEMODEL, dataConnection)
                 End If
             Catch exc As OleDb.OleDbException
                 Throw exc
@@ -1278,7 +1278,7 @@ Public Class DbhCalibrator
                 el.ExecuteNonQuery()
 
                 If Not calObj Is Nothing Then
-                    DbhDocumentLink.DeleteAllDocumentsForParent(CType(calObj, ValleRo.RenleRo.ListObj).DbCode, ValleRo.RenleRo.LinkDocParentObjectTypes.Calibrator, dataConnection)
+                    DbhDocumentLink.DeleteAllDocumentsForParent(CType(calObj, ValleRo.RenleRo.ListObj).DbCode, ValtaRa.Constants.ParentTypes.CALIBRATOR, dataConnection)
                 End If
             Catch exc As OleDb.OleDbException
                 Try
@@ -1296,7 +1296,7 @@ Public Class DbhCalibrator
         ' The audit record is written after either hard or soft removal. Nothing is logged when
         ' the instance was built without auditTrailLog.
         If Not auditTrailLog Is Nothing Then
-            auditTrailLog.AddNewRecordToLog(calObj, calObj.ToString, "", ValleRo.AuditTrail.ActionNotes.RecordDeletion, "", "", "", "", "")
+            auditTrailLog.AddNewRecordToLog(calObj, calObj.ToString, "", ValleRo.AuditTrail.ActionNotes.Deleted, "", "", "", "", "")
         End If
 
     End Sub
@@ -1354,7 +1354,7 @@ Public Class DbhCalibrator
                 el = New OleDb.OleDbCommand(sSQLNew.ToString(), dataConnection.DbConnection, dataConnection.DbTransaction)
                 el.ExecuteNonQuery()
                 If Not modObj Is Nothing Then
-                    DbhDocumentLink.DeleteAllDocumentsForParent(CType(modObj, ValleRo.RenleRo.ListObj).DbCode, ValleRo.RenleRo.LinkDocParentObjectTypes.Module_, dataConnection)
+                    DbhDocumentLink.DeleteAllDocumentsForParent(CType(modObj, ValleRo.RenleRo.ListObj).DbCode, ValtaRa.Constants.ParentTypes.CALMODULE, dataConnection)
                 End If
             Catch exc As OleDb.OleDbException
                 Try
@@ -1370,7 +1370,7 @@ Public Class DbhCalibrator
         End If
 
         If Not auditTrailLog Is Nothing Then
-            auditTrailLog.AddNewRecordToLog(modObj, modObj.ToString, "", ValleRo.AuditTrail.ActionNotes.RecordDeletion, "", "", "", "", "")
+            auditTrailLog.AddNewRecordToLog(modObj, modObj.ToString, "", ValleRo.AuditTrail.ActionNotes.Deleted, "", "", "", "", "")
         End If
     End Sub
 
@@ -1808,12 +1808,12 @@ Public Class DbhCalibrator
         If Not IsDBNull(dbReader("DUEDATE")) Then calbtr.Tip &= ": " & Format(dbReader("DUEDATE"), "Short Date")
         If Not IsDBNull(dbReader("ISACTIVE")) AndAlso Not dbReader("ISACTIVE") Then
             If Not IsDBNull(dbReader("ISWEIGHTSET")) AndAlso dbReader("ISWEIGHTSET") Then
-                calbtr.SetVisibleType(ValleRo.RenleRo.ImageIndexes.InActiveWeightSetCalibrator)
+                calbtr.SetVisibleType(ValleRo.RenleRo.ImageIndexes.INACTIVE_WEIGHT_SET)
             Else
-                calbtr.SetVisibleType(ValleRo.RenleRo.ImageIndexes.InActiveCalibrator)
+                calbtr.SetVisibleType(ValleRo.RenleRo.ImageIndexes.INACTIVE_CALIBRATOR)
             End If
         Else
-            If Not IsDBNull(dbReader("ISWEIGHTSET")) AndAlso dbReader("ISWEIGHTSET") Then calbtr.SetVisibleType(ValleRo.RenleRo.ImageIndexes.WeightSetCalibrator)
+            If Not IsDBNull(dbReader("ISWEIGHTSET")) AndAlso dbReader("ISWEIGHTSET") Then calbtr.SetVisibleType(ValleRo.RenleRo.ImageIndexes.WEIGHT_SET)
         End If
 
         ' Due state is checked first against today, then against the limit date from the delegate.
@@ -1824,13 +1824,13 @@ Public Class DbhCalibrator
         ' throws.
         If (Not IsDBNull(dbReader("DUEDATE")) AndAlso CBool(dbReader("ISACTIVE")) AndAlso CDate(dbReader("DUEDATE")) < Today) Or _
           (Not IsDBNull(dbReader("MODULEDUEDATE")) AndAlso CDate(dbReader("MODULEDUEDATE")) < Today) Then
-            calbtr.DueState = ValleRo.RenleRo.DueStatus.DueExceeded
+            calbtr.DueState = ValleRo.RenleRo.DueStatus.OVERDUED
 
         ElseIf Not getCalibratorDueLimitDate Is Nothing Then
             If (Not IsDBNull(dbReader("DUEDATE")) AndAlso CBool(dbReader("ISACTIVE")) AndAlso CDate(dbReader("DUEDATE")) <= getCalibratorDueLimitDate()) Or _
               (Not IsDBNull(dbReader("MODULEDUEDATE")) AndAlso CDate(dbReader("MODULEDUEDATE")) <= getCalibratorDueLimitDate()) Then
 
-                calbtr.DueState = ValleRo.RenleRo.DueStatus.DueLimitExceeded
+                calbtr.DueState = ValleRo.RenleRo.DueStatus.DUEFOR
             End If
         End If
 
@@ -1875,22 +1875,22 @@ Public Class DbhCalibrator
         ' module, the same test IsWeightModule uses.
         If Not IsDBNull(dbReader("ISACTIVE")) AndAlso Not dbReader("ISACTIVE") Then
             If Not IsDBNull(dbReader("EXTERNALMODULE")) AndAlso CBool(dbReader("EXTERNALMODULE")) Then
-                calmod.SetVisibleType(ValleRo.RenleRo.ImageIndexes.InActiveExternalModule)
-            ElseIf Not IsDBNull(dbReader("TYPECODE")) AndAlso CInt(dbReader("TYPECODE")) = ValleRo.RenleRo.CalModuleTypes.EXTMODULE Then
-                calmod.SetVisibleType(ValleRo.RenleRo.ImageIndexes.InActiveWeightModule)
+                calmod.SetVisibleType(ValleRo.RenleRo.ImageIndexes.INACTIVE_MOD_EXT)
+            ElseIf Not IsDBNull(dbReader("TYPECODE")) AndAlso CInt(dbReader("TYPECODE")) = ValtaRa.Constants.ModuleTypes.WEIGHT Then
+                calmod.SetVisibleType(ValleRo.RenleRo.ImageIndexes.INACTIVE_WEIGHT)
             Else
-                calmod.SetVisibleType(ValleRo.RenleRo.ImageIndexes.InActiveInternalModule)
+                calmod.SetVisibleType(ValleRo.RenleRo.ImageIndexes.INACTIVE_MOD_INT)
             End If
-        ElseIf Not IsDBNull(dbReader("TYPECODE")) AndAlso CInt(dbReader("TYPECODE")) = ValleRo.RenleRo.CalModuleTypes.EXTMODULE Then
-            calmod.SetVisibleType(ValleRo.RenleRo.ImageIndexes.WeightModule)
+        ElseIf Not IsDBNull(dbReader("TYPECODE")) AndAlso CInt(dbReader("TYPECODE")) = ValtaRa.Constants.ModuleTypes.WEIGHT Then
+            calmod.SetVisibleType(ValleRo.RenleRo.ImageIndexes.WEIGHT)
         End If
 
         ' Only the module's own DUEDATE counts, and only for active modules. The limit check runs
         ' only when the delegate was supplied.
         If Not IsDBNull(dbReader("DUEDATE")) AndAlso CBool(dbReader("ISACTIVE")) AndAlso CDate(dbReader("DUEDATE")) < Today Then
-            calmod.DueState = ValleRo.RenleRo.DueStatus.DueExceeded
+            calmod.DueState = ValleRo.RenleRo.DueStatus.OVERDUED
         ElseIf Not getCalibratorDueLimitDate Is Nothing AndAlso Not IsDBNull(dbReader("DUEDATE")) AndAlso CBool(dbReader("ISACTIVE")) AndAlso CDate(dbReader("DUEDATE")) <= getCalibratorDueLimitDate() Then
-            calmod.DueState = ValleRo.RenleRo.DueStatus.DueLimitExceeded
+            calmod.DueState = ValleRo.RenleRo.DueStatus.DUEFOR
         End If
 
         Return calmod
@@ -2271,7 +2271,7 @@ Public Class DbhCalibrator
             If nResult Is Nothing Then
                 Return False
             End If
-            Return CInt(nResult) = ValleRo.RenleRo.CalModuleTypes.EXTMODULE
+            Return CInt(nResult) = ValtaRa.Constants.ModuleTypes.WEIGHT
         Catch
             Return False
         End Try

@@ -31,7 +31,7 @@ Partial Public Class DbhDBConversion
 			s.Append("FIELDNAME = 'SCALEACCURACYCLASSCODE' OR FIELDNAME = 'TRANSFCODE'")
 			ExecuteConversionSentence(sql.ToString, connection, transaction)
 
-			If (Helpers.IsOracle) Then
+			If (ValleRo.Helpers.IsOracle) Then
 
 				sql.Length = 0
 				sql.Append("ALTER TABLE DEVICE ADD SENSORSERIALNUMBER varchar2(100)")
@@ -249,7 +249,7 @@ Partial Public Class DbhDBConversion
 			ExecuteConversionSentence("ALTER TABLE CALPOINTMODULE DROP CONSTRAINT FK_CALPOINTMODULE_CALPOINT", connection, transaction)
 			ExecuteConversionSentence("ALTER TABLE CALPOINTMODULE DROP CONSTRAINT FK_CALPOINTMODULE_IOMODULE", connection, transaction)
 
-			If Helpers.IsOracle Then
+			If ValleRo.Helpers.IsOracle Then
 				' Oracle holds these constraint names cut to 30 characters, so the Oracle and SQL
 				' Server names differ. Each branch must use the exact stored name or the DROP
 				' fails.
@@ -266,7 +266,7 @@ Partial Public Class DbhDBConversion
 
 			ExecuteConversionSentence("ALTER TABLE RECOMCALIBRATOR DROP CONSTRAINT FK_RECOMCALIBRATOR_ENTITY", connection, transaction)
 
-			If Helpers.IsOracle Then
+			If ValleRo.Helpers.IsOracle Then
 				ExecuteConversionSentence("ALTER TABLE RECOMCALIBRATOR DROP CONSTRAINT FK_RECOMCALIBRATOR_CALPROCEDUR", connection, transaction)
 			Else
 				ExecuteConversionSentence("ALTER TABLE RECOMCALIBRATOR DROP CONSTRAINT FK_RECOMCALIBRATOR_CALPROCEDURE", connection, transaction)
@@ -274,7 +274,7 @@ Partial Public Class DbhDBConversion
 
 			ExecuteConversionSentence("ALTER TABLE RECOMCALIBRATOR DROP CONSTRAINT FK_RECOMCALIBRATOR_CALMODEL", connection, transaction)
 			ExecuteConversionSentence("ALTER TABLE RECOMCALIBRATOR DROP CONSTRAINT FK_RECOMCALIBRATOR_CALIBRATOR", connection, transaction)
-			If Helpers.IsOracle Then
+			If ValleRo.Helpers.IsOracle Then
 				ExecuteConversionSentence("ALTER TABLE RECOMMODULEHISTORY DROP CONSTRAINT FK_RECOMMODULEHISTORY_CALMODUL", connection, transaction)
 				ExecuteConversionSentence("ALTER TABLE RECOMMODULEHISTORY DROP CONSTRAINT FK_RECOMMODULEHISTORY_RECOMCAL", connection, transaction)
 				ExecuteConversionSentence("ALTER TABLE RECOMCALIBRATORHISTORY DROP CONSTRAINT FK_RECOMCALIBRATORHISTORY_CALI", connection, transaction)
@@ -412,7 +412,7 @@ Partial Public Class DbhDBConversion
 			SystemCodeGenerationSetting("SENSORTYPE", True, connection, transaction)
 
 			' This runs only on SQL Server; the Oracle branch leaves DBLOG.PERSONID as it is.
-			If Not Helpers.IsOracle Then
+			If Not ValleRo.Helpers.IsOracle Then
 				ExecuteConversionSentence("ALTER TABLE DBLOG ALTER COLUMN PERSONID nvarchar(20)", connection, transaction)
 			End If
 

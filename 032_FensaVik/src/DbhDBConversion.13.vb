@@ -27,7 +27,7 @@ Partial Public Class DbhDBConversion
         Try
             '-----------------------------------------------------
             'TalbeDex version 2.04
-            If Helpers.IsOracle Then
+            If ValleRo.Helpers.IsOracle Then
                 sqlSB.Length = 0
                 ' Oracle renames the column in place and keeps its data and type. The other
                 ' branch reaches the same column name in three statements.
@@ -57,7 +57,7 @@ Partial Public Class DbhDBConversion
             '   *ENTITY and ENTITYHISTORY
             '   *CALPROCEDURE and CALPROCEDUREHISTORY
             '   *SENSORTYPE 
-            If Helpers.IsOracle Then
+            If ValleRo.Helpers.IsOracle Then
                 sqlSB.Length = 0
                 With sqlSB
                     ' The Oracle types match the other branch: NUMBER(10) for int and NUMBER(19)

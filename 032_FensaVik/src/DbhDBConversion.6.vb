@@ -19,10 +19,10 @@ Partial Public Class DbhDBConversion
         With sb
             .Length = 0
             .Append("DELETE FROM STDRANGE ")
-            .Append("WHERE (STDRANGE.RANGENAME = '" & Helpers.DuplicateApostrophe(sRangeName) & "' AND STDRANGE.MODULEMODELCODE = -500) OR ")
-            .Append("(STDRANGE.RANGENAME = '" & Helpers.DuplicateApostrophe(sRangeName) & "' AND STDRANGE.MODULEMODELCODE = -700) OR ")
-            .Append("(STDRANGE.RANGENAME = '" & Helpers.DuplicateApostrophe(sRangeName) & "' AND STDRANGE.MODULEMODELCODE = -800) OR ")
-            .Append("(STDRANGE.RANGENAME = '" & Helpers.DuplicateApostrophe(sRangeName) & "' AND STDRANGE.MODULEMODELCODE = -9000)")
+            .Append("WHERE (STDRANGE.RANGENAME = '" & ValleRo.Helpers.DuplicateApostrophe(sRangeName) & "' AND STDRANGE.MODULEMODELCODE = -500) OR ")
+            .Append("(STDRANGE.RANGENAME = '" & ValleRo.Helpers.DuplicateApostrophe(sRangeName) & "' AND STDRANGE.MODULEMODELCODE = -700) OR ")
+            .Append("(STDRANGE.RANGENAME = '" & ValleRo.Helpers.DuplicateApostrophe(sRangeName) & "' AND STDRANGE.MODULEMODELCODE = -800) OR ")
+            .Append("(STDRANGE.RANGENAME = '" & ValleRo.Helpers.DuplicateApostrophe(sRangeName) & "' AND STDRANGE.MODULEMODELCODE = -9000)")
         End With
         ExecuteConversionSentence(sb.ToString, connection, transaction)
     End Sub
@@ -38,11 +38,11 @@ Partial Public Class DbhDBConversion
             ' sOther is appended raw right after the RJMODECODE assignment, so it must be empty or
             ' begin with a comma, for example ", SPECFORMCODE = 1". It is not escaped and must
             ' already be valid SQL.
-            .Append("UPDATE STDRANGE SET STDRANGE.RANGENAME = '" & Helpers.DuplicateApostrophe(sToRangeName) & "', STDRANGE.RJMODECODE = NULL" & sOther)
-            .Append(" WHERE (STDRANGE.RANGENAME = '" & Helpers.DuplicateApostrophe(sFromRangeName) & "' AND STDRANGE.MODULEMODELCODE = -500) OR ")
-            .Append("(STDRANGE.RANGENAME = '" & Helpers.DuplicateApostrophe(sFromRangeName) & "' AND STDRANGE.MODULEMODELCODE = -700) OR ")
-            .Append("(STDRANGE.RANGENAME = '" & Helpers.DuplicateApostrophe(sFromRangeName) & "' AND STDRANGE.MODULEMODELCODE = -800) OR ")
-            .Append("(STDRANGE.RANGENAME = '" & Helpers.DuplicateApostrophe(sFromRangeName) & "' AND STDRANGE.MODULEMODELCODE = -9000)")
+            .Append("UPDATE STDRANGE SET STDRANGE.RANGENAME = '" & ValleRo.Helpers.DuplicateApostrophe(sToRangeName) & "', STDRANGE.RJMODECODE = NULL" & sOther)
+            .Append(" WHERE (STDRANGE.RANGENAME = '" & ValleRo.Helpers.DuplicateApostrophe(sFromRangeName) & "' AND STDRANGE.MODULEMODELCODE = -500) OR ")
+            .Append("(STDRANGE.RANGENAME = '" & ValleRo.Helpers.DuplicateApostrophe(sFromRangeName) & "' AND STDRANGE.MODULEMODELCODE = -700) OR ")
+            .Append("(STDRANGE.RANGENAME = '" & ValleRo.Helpers.DuplicateApostrophe(sFromRangeName) & "' AND STDRANGE.MODULEMODELCODE = -800) OR ")
+            .Append("(STDRANGE.RANGENAME = '" & ValleRo.Helpers.DuplicateApostrophe(sFromRangeName) & "' AND STDRANGE.MODULEMODELCODE = -9000)")
         End With
         ExecuteConversionSentence(sb.ToString, connection, transaction)
     End Sub
@@ -54,11 +54,11 @@ Partial Public Class DbhDBConversion
         Dim sb As New System.Text.StringBuilder
         With sb
             .Length = 0
-            .Append("UPDATE STDRANGE SET STDRANGE.RANGENAME = '" & Helpers.DuplicateApostrophe(sToRangeName) & "', STDRANGE.RJMODECODE = -2" & sOther)
-            .Append(" WHERE (STDRANGE.RANGENAME = '" & Helpers.DuplicateApostrophe(sFromRangeName) & "' AND STDRANGE.MODULEMODELCODE = -500) OR ")
-            .Append("(STDRANGE.RANGENAME = '" & Helpers.DuplicateApostrophe(sFromRangeName) & "' AND STDRANGE.MODULEMODELCODE = -700) OR ")
-            .Append("(STDRANGE.RANGENAME = '" & Helpers.DuplicateApostrophe(sFromRangeName) & "' AND STDRANGE.MODULEMODELCODE = -800) OR ")
-            .Append("(STDRANGE.RANGENAME = '" & Helpers.DuplicateApostrophe(sFromRangeName) & "' AND STDRANGE.MODULEMODELCODE = -9000)")
+            .Append("UPDATE STDRANGE SET STDRANGE.RANGENAME = '" & ValleRo.Helpers.DuplicateApostrophe(sToRangeName) & "', STDRANGE.RJMODECODE = -2" & sOther)
+            .Append(" WHERE (STDRANGE.RANGENAME = '" & ValleRo.Helpers.DuplicateApostrophe(sFromRangeName) & "' AND STDRANGE.MODULEMODELCODE = -500) OR ")
+            .Append("(STDRANGE.RANGENAME = '" & ValleRo.Helpers.DuplicateApostrophe(sFromRangeName) & "' AND STDRANGE.MODULEMODELCODE = -700) OR ")
+            .Append("(STDRANGE.RANGENAME = '" & ValleRo.Helpers.DuplicateApostrophe(sFromRangeName) & "' AND STDRANGE.MODULEMODELCODE = -800) OR ")
+            .Append("(STDRANGE.RANGENAME = '" & ValleRo.Helpers.DuplicateApostrophe(sFromRangeName) & "' AND STDRANGE.MODULEMODELCODE = -9000)")
         End With
         ExecuteConversionSentence(sb.ToString, connection, transaction)
     End Sub
@@ -72,10 +72,10 @@ Partial Public Class DbhDBConversion
         With sb
             .Length = 0
             .Append("UPDATE STDRANGE SET SPECFORMCODE = 1, BASEERROR = 0.004, BASEERRORRESOLUTION = 3 ")
-            .Append(" WHERE (STDRANGE.RANGENAME = '" & Helpers.DuplicateApostrophe(sRangeName) & "' AND STDRANGE.MODULEMODELCODE = -500) OR ")
-            .Append("(STDRANGE.RANGENAME = '" & Helpers.DuplicateApostrophe(sRangeName) & "' AND STDRANGE.MODULEMODELCODE = -700) OR ")
-            .Append("(STDRANGE.RANGENAME = '" & Helpers.DuplicateApostrophe(sRangeName) & "' AND STDRANGE.MODULEMODELCODE = -800) OR ")
-            .Append("(STDRANGE.RANGENAME = '" & Helpers.DuplicateApostrophe(sRangeName) & "' AND STDRANGE.MODULEMODELCODE = -9000)")
+            .Append(" WHERE (STDRANGE.RANGENAME = '" & ValleRo.Helpers.DuplicateApostrophe(sRangeName) & "' AND STDRANGE.MODULEMODELCODE = -500) OR ")
+            .Append("(STDRANGE.RANGENAME = '" & ValleRo.Helpers.DuplicateApostrophe(sRangeName) & "' AND STDRANGE.MODULEMODELCODE = -700) OR ")
+            .Append("(STDRANGE.RANGENAME = '" & ValleRo.Helpers.DuplicateApostrophe(sRangeName) & "' AND STDRANGE.MODULEMODELCODE = -800) OR ")
+            .Append("(STDRANGE.RANGENAME = '" & ValleRo.Helpers.DuplicateApostrophe(sRangeName) & "' AND STDRANGE.MODULEMODELCODE = -9000)")
         End With
         ExecuteConversionSentence(sb.ToString, connection, transaction)
     End Sub
@@ -87,7 +87,7 @@ Partial Public Class DbhDBConversion
             .Append("DELETE FROM MODRANGE ")
             ' The module model filter goes through CALMODULE, because MODRANGE rows refer to a
             ' calibration module only by CALMODULECODE.
-            .Append("WHERE (MODRANGE.RANGENAME = '" & Helpers.DuplicateApostrophe(sRangeName) & "' AND (CALMODULECODE IN (SELECT CODE FROM ")
+            .Append("WHERE (MODRANGE.RANGENAME = '" & ValleRo.Helpers.DuplicateApostrophe(sRangeName) & "' AND (CALMODULECODE IN (SELECT CODE FROM ")
             .Append("CALMODULE WHERE (MODMODELCODE = -500) OR (MODMODELCODE = -700) OR (MODMODELCODE = -800) OR (MODMODELCODE = -9000))))")
         End With
         ExecuteConversionSentence(sb.ToString, connection, transaction)
@@ -97,15 +97,15 @@ Partial Public Class DbhDBConversion
         Dim sb As New System.Text.StringBuilder
         With sb
             .Length = 0
-            .Append("UPDATE MODRANGE SET MODRANGE.RANGENAME = '" & Helpers.DuplicateApostrophe(sToRangeName) & "', MODRANGE.RJMODECODE = NULL" & sOther)
+            .Append("UPDATE MODRANGE SET MODRANGE.RANGENAME = '" & ValleRo.Helpers.DuplicateApostrophe(sToRangeName) & "', MODRANGE.RJMODECODE = NULL" & sOther)
             ' MODRANGE holds no model code of its own, so the rows are picked through CALMODULE.
             ' The IN subquery on CODE keeps the statement in a form that both Oracle and SQL
             ' Server accept, which an UPDATE with a JOIN would not be.
             .Append(" WHERE MODRANGE.CODE IN (SELECT MODRANGE.CODE FROM MODRANGE INNER JOIN CALMODULE ON MODRANGE.CALMODULECODE = CALMODULE.CODE ")
-            .Append("WHERE (MODRANGE.RANGENAME = '" & Helpers.DuplicateApostrophe(sFromRangeName) & "' AND CALMODULE.MODMODELCODE = -500) OR ")
-            .Append("(MODRANGE.RANGENAME = '" & Helpers.DuplicateApostrophe(sFromRangeName) & "' AND CALMODULE.MODMODELCODE = -700) OR ")
-            .Append("(MODRANGE.RANGENAME = '" & Helpers.DuplicateApostrophe(sFromRangeName) & "' AND CALMODULE.MODMODELCODE = -800) OR ")
-            .Append("(MODRANGE.RANGENAME = '" & Helpers.DuplicateApostrophe(sFromRangeName) & "' AND CALMODULE.MODMODELCODE = -9000))")
+            .Append("WHERE (MODRANGE.RANGENAME = '" & ValleRo.Helpers.DuplicateApostrophe(sFromRangeName) & "' AND CALMODULE.MODMODELCODE = -500) OR ")
+            .Append("(MODRANGE.RANGENAME = '" & ValleRo.Helpers.DuplicateApostrophe(sFromRangeName) & "' AND CALMODULE.MODMODELCODE = -700) OR ")
+            .Append("(MODRANGE.RANGENAME = '" & ValleRo.Helpers.DuplicateApostrophe(sFromRangeName) & "' AND CALMODULE.MODMODELCODE = -800) OR ")
+            .Append("(MODRANGE.RANGENAME = '" & ValleRo.Helpers.DuplicateApostrophe(sFromRangeName) & "' AND CALMODULE.MODMODELCODE = -9000))")
         End With
         ExecuteConversionSentence(sb.ToString, connection, transaction)
     End Sub
@@ -114,12 +114,12 @@ Partial Public Class DbhDBConversion
         Dim sb As New System.Text.StringBuilder
         With sb
             .Length = 0
-            .Append("UPDATE MODRANGE SET MODRANGE.RANGENAME = '" & Helpers.DuplicateApostrophe(sToRangeName) & "', MODRANGE.RJMODECODE = -2" & sOther)
+            .Append("UPDATE MODRANGE SET MODRANGE.RANGENAME = '" & ValleRo.Helpers.DuplicateApostrophe(sToRangeName) & "', MODRANGE.RJMODECODE = -2" & sOther)
             .Append(" WHERE MODRANGE.CODE IN (SELECT MODRANGE.CODE FROM MODRANGE INNER JOIN CALMODULE ON MODRANGE.CALMODULECODE = CALMODULE.CODE ")
-            .Append("WHERE (MODRANGE.RANGENAME = '" & Helpers.DuplicateApostrophe(sFromRangeName) & "' AND CALMODULE.MODMODELCODE = -500) OR ")
-            .Append("(MODRANGE.RANGENAME = '" & Helpers.DuplicateApostrophe(sFromRangeName) & "' AND CALMODULE.MODMODELCODE = -700) OR ")
-            .Append("(MODRANGE.RANGENAME = '" & Helpers.DuplicateApostrophe(sFromRangeName) & "' AND CALMODULE.MODMODELCODE = -800) OR ")
-            .Append("(MODRANGE.RANGENAME = '" & Helpers.DuplicateApostrophe(sFromRangeName) & "' AND CALMODULE.MODMODELCODE = -9000))")
+            .Append("WHERE (MODRANGE.RANGENAME = '" & ValleRo.Helpers.DuplicateApostrophe(sFromRangeName) & "' AND CALMODULE.MODMODELCODE = -500) OR ")
+            .Append("(MODRANGE.RANGENAME = '" & ValleRo.Helpers.DuplicateApostrophe(sFromRangeName) & "' AND CALMODULE.MODMODELCODE = -700) OR ")
+            .Append("(MODRANGE.RANGENAME = '" & ValleRo.Helpers.DuplicateApostrophe(sFromRangeName) & "' AND CALMODULE.MODMODELCODE = -800) OR ")
+            .Append("(MODRANGE.RANGENAME = '" & ValleRo.Helpers.DuplicateApostrophe(sFromRangeName) & "' AND CALMODULE.MODMODELCODE = -9000))")
         End With
         ExecuteConversionSentence(sb.ToString, connection, transaction)
     End Sub
@@ -134,10 +134,10 @@ Partial Public Class DbhDBConversion
             .Length = 0
             .Append("UPDATE MODRANGE SET SPECFORMCODE = 1, BASEERROR = 0.004, BASEERRORRESOLUTION = 3 ")
             .Append("WHERE MODRANGE.CODE IN (SELECT MODRANGE.CODE FROM MODRANGE INNER JOIN CALMODULE ON MODRANGE.CALMODULECODE = CALMODULE.CODE ")
-            .Append("WHERE (MODRANGE.RANGENAME = '" & Helpers.DuplicateApostrophe(sRangeName) & "' AND CALMODULE.MODMODELCODE = -500) OR ")
-            .Append("(MODRANGE.RANGENAME = '" & Helpers.DuplicateApostrophe(sRangeName) & "' AND CALMODULE.MODMODELCODE = -700) OR ")
-            .Append("(MODRANGE.RANGENAME = '" & Helpers.DuplicateApostrophe(sRangeName) & "' AND CALMODULE.MODMODELCODE = -800) OR ")
-            .Append("(MODRANGE.RANGENAME = '" & Helpers.DuplicateApostrophe(sRangeName) & "' AND CALMODULE.MODMODELCODE = -9000))")
+            .Append("WHERE (MODRANGE.RANGENAME = '" & ValleRo.Helpers.DuplicateApostrophe(sRangeName) & "' AND CALMODULE.MODMODELCODE = -500) OR ")
+            .Append("(MODRANGE.RANGENAME = '" & ValleRo.Helpers.DuplicateApostrophe(sRangeName) & "' AND CALMODULE.MODMODELCODE = -700) OR ")
+            .Append("(MODRANGE.RANGENAME = '" & ValleRo.Helpers.DuplicateApostrophe(sRangeName) & "' AND CALMODULE.MODMODELCODE = -800) OR ")
+            .Append("(MODRANGE.RANGENAME = '" & ValleRo.Helpers.DuplicateApostrophe(sRangeName) & "' AND CALMODULE.MODMODELCODE = -9000))")
         End With
         ExecuteConversionSentence(sb.ToString, connection, transaction)
     End Sub
@@ -151,7 +151,7 @@ Partial Public Class DbhDBConversion
         With sb
             .Length = 0
             .Append("DELETE FROM STDRANGE ")
-            .Append("WHERE (STDRANGE.RANGENAME = '" & Helpers.DuplicateApostrophe(sRangeName) & "' AND STDRANGE.MODULEMODELCODE = -600)")
+            .Append("WHERE (STDRANGE.RANGENAME = '" & ValleRo.Helpers.DuplicateApostrophe(sRangeName) & "' AND STDRANGE.MODULEMODELCODE = -600)")
         End With
         ExecuteConversionSentence(sb.ToString, connection, transaction)
     End Sub
@@ -160,8 +160,8 @@ Partial Public Class DbhDBConversion
         Dim sb As New System.Text.StringBuilder
         With sb
             .Length = 0
-            .Append("UPDATE STDRANGE SET STDRANGE.RANGENAME = '" & Helpers.DuplicateApostrophe(sToRangeName) & "', STDRANGE.RJMODECODE = NULL" & sOther)
-            .Append(" WHERE (STDRANGE.RANGENAME = '" & Helpers.DuplicateApostrophe(sFromRangeName) & "' AND STDRANGE.MODULEMODELCODE = -600)")
+            .Append("UPDATE STDRANGE SET STDRANGE.RANGENAME = '" & ValleRo.Helpers.DuplicateApostrophe(sToRangeName) & "', STDRANGE.RJMODECODE = NULL" & sOther)
+            .Append(" WHERE (STDRANGE.RANGENAME = '" & ValleRo.Helpers.DuplicateApostrophe(sFromRangeName) & "' AND STDRANGE.MODULEMODELCODE = -600)")
         End With
         ExecuteConversionSentence(sb.ToString, connection, transaction)
     End Sub
@@ -170,8 +170,8 @@ Partial Public Class DbhDBConversion
         Dim sb As New System.Text.StringBuilder
         With sb
             .Length = 0
-            .Append("UPDATE STDRANGE SET STDRANGE.RANGENAME = '" & Helpers.DuplicateApostrophe(sToRangeName) & "', STDRANGE.RJMODECODE = -2" & sOther)
-            .Append(" WHERE (STDRANGE.RANGENAME = '" & Helpers.DuplicateApostrophe(sFromRangeName) & "' AND STDRANGE.MODULEMODELCODE = -600)")
+            .Append("UPDATE STDRANGE SET STDRANGE.RANGENAME = '" & ValleRo.Helpers.DuplicateApostrophe(sToRangeName) & "', STDRANGE.RJMODECODE = -2" & sOther)
+            .Append(" WHERE (STDRANGE.RANGENAME = '" & ValleRo.Helpers.DuplicateApostrophe(sFromRangeName) & "' AND STDRANGE.MODULEMODELCODE = -600)")
         End With
         ExecuteConversionSentence(sb.ToString, connection, transaction)
     End Sub
@@ -180,10 +180,10 @@ Partial Public Class DbhDBConversion
         Dim sb As New System.Text.StringBuilder
         With sb
             .Length = 0
-            .Append("UPDATE STDRANGE SET STDRANGE.RANGENAME = '" & Helpers.DuplicateApostrophe(sToRangeName) & "'" & sOther)
+            .Append("UPDATE STDRANGE SET STDRANGE.RANGENAME = '" & ValleRo.Helpers.DuplicateApostrophe(sToRangeName) & "'" & sOther)
             ' Unlike the other MC3 methods, this one selects by CALIBRATORMODELCODE = -60 rather
             ' than by MODULEMODELCODE. It also leaves RJMODECODE as it is.
-            .Append(" WHERE (STDRANGE.RANGENAME = '" & Helpers.DuplicateApostrophe(sFromRangeName) & "' AND STDRANGE.CALIBRATORMODELCODE = -60)")
+            .Append(" WHERE (STDRANGE.RANGENAME = '" & ValleRo.Helpers.DuplicateApostrophe(sFromRangeName) & "' AND STDRANGE.CALIBRATORMODELCODE = -60)")
         End With
         ExecuteConversionSentence(sb.ToString, connection, transaction)
     End Sub
@@ -196,12 +196,12 @@ Partial Public Class DbhDBConversion
         Dim sb As New System.Text.StringBuilder
         With sb
             .Length = 0
-            .Append("UPDATE MODRANGE SET MODRANGE.RANGENAME = '" & Helpers.DuplicateApostrophe(sToRangeName) & "'" & sOther)
+            .Append("UPDATE MODRANGE SET MODRANGE.RANGENAME = '" & ValleRo.Helpers.DuplicateApostrophe(sToRangeName) & "'" & sOther)
             .Append(" WHERE MODRANGE.CODE IN (SELECT MODRANGE.CODE FROM MODRANGE INNER JOIN CALMODULE ON MODRANGE.CALMODULECODE = CALMODULE.CODE ")
             ' The range test covers the four module models -613, -612, -611 and -610. With
             ' negative codes the lower bound has the larger magnitude, so swapping the two
             ' operators would match no rows.
-            .Append(" WHERE (MODRANGE.RANGENAME = '" & Helpers.DuplicateApostrophe(sFromRangeName) & "' AND CALMODULE.MODMODELCODE >= -613 AND CALMODULE.MODMODELCODE <= -610))")
+            .Append(" WHERE (MODRANGE.RANGENAME = '" & ValleRo.Helpers.DuplicateApostrophe(sFromRangeName) & "' AND CALMODULE.MODMODELCODE >= -613 AND CALMODULE.MODMODELCODE <= -610))")
         End With
         ExecuteConversionSentence(sb.ToString, connection, transaction)
     End Sub
@@ -211,7 +211,7 @@ Partial Public Class DbhDBConversion
         With sb
             .Length = 0
             .Append("UPDATE STDRANGE SET SPECFORMCODE = 1, BASEERROR = 0.004, BASEERRORRESOLUTION = 3 ")
-            .Append(" WHERE (STDRANGE.RANGENAME = '" & Helpers.DuplicateApostrophe(sRangeName) & "' AND STDRANGE.MODULEMODELCODE = -600)")
+            .Append(" WHERE (STDRANGE.RANGENAME = '" & ValleRo.Helpers.DuplicateApostrophe(sRangeName) & "' AND STDRANGE.MODULEMODELCODE = -600)")
         End With
         ExecuteConversionSentence(sb.ToString, connection, transaction)
     End Sub
@@ -221,7 +221,7 @@ Partial Public Class DbhDBConversion
         With sb
             .Length = 0
             .Append("DELETE FROM MODRANGE ")
-            .Append("WHERE (MODRANGE.RANGENAME = '" & Helpers.DuplicateApostrophe(sRangeName) & "' AND (CALMODULECODE IN (SELECT CODE FROM ")
+            .Append("WHERE (MODRANGE.RANGENAME = '" & ValleRo.Helpers.DuplicateApostrophe(sRangeName) & "' AND (CALMODULECODE IN (SELECT CODE FROM ")
             .Append("CALMODULE WHERE (MODMODELCODE = -600))))")
         End With
         ExecuteConversionSentence(sb.ToString, connection, transaction)
@@ -231,9 +231,9 @@ Partial Public Class DbhDBConversion
         Dim sb As New System.Text.StringBuilder
         With sb
             .Length = 0
-            .Append("UPDATE MODRANGE SET MODRANGE.RANGENAME = '" & Helpers.DuplicateApostrophe(sToRangeName) & "', MODRANGE.RJMODECODE = NULL" & sOther)
+            .Append("UPDATE MODRANGE SET MODRANGE.RANGENAME = '" & ValleRo.Helpers.DuplicateApostrophe(sToRangeName) & "', MODRANGE.RJMODECODE = NULL" & sOther)
             .Append(" WHERE MODRANGE.CODE IN (SELECT MODRANGE.CODE FROM MODRANGE INNER JOIN CALMODULE ON MODRANGE.CALMODULECODE = CALMODULE.CODE ")
-            .Append("WHERE (MODRANGE.RANGENAME = '" & Helpers.DuplicateApostrophe(sFromRangeName) & "' AND CALMODULE.MODMODELCODE = -600))")
+            .Append("WHERE (MODRANGE.RANGENAME = '" & ValleRo.Helpers.DuplicateApostrophe(sFromRangeName) & "' AND CALMODULE.MODMODELCODE = -600))")
         End With
         ExecuteConversionSentence(sb.ToString, connection, transaction)
     End Sub
@@ -242,9 +242,9 @@ Partial Public Class DbhDBConversion
         Dim sb As New System.Text.StringBuilder
         With sb
             .Length = 0
-            .Append("UPDATE MODRANGE SET MODRANGE.RANGENAME = '" & Helpers.DuplicateApostrophe(sToRangeName) & "', MODRANGE.RJMODECODE = -2" & sOther)
+            .Append("UPDATE MODRANGE SET MODRANGE.RANGENAME = '" & ValleRo.Helpers.DuplicateApostrophe(sToRangeName) & "', MODRANGE.RJMODECODE = -2" & sOther)
             .Append(" WHERE MODRANGE.CODE IN (SELECT MODRANGE.CODE FROM MODRANGE INNER JOIN CALMODULE ON MODRANGE.CALMODULECODE = CALMODULE.CODE ")
-            .Append("WHERE (MODRANGE.RANGENAME = '" & Helpers.DuplicateApostrophe(sFromRangeName) & "' AND CALMODULE.MODMODELCODE = -600))")
+            .Append("WHERE (MODRANGE.RANGENAME = '" & ValleRo.Helpers.DuplicateApostrophe(sFromRangeName) & "' AND CALMODULE.MODMODELCODE = -600))")
         End With
         ExecuteConversionSentence(sb.ToString, connection, transaction)
     End Sub
@@ -258,9 +258,9 @@ Partial Public Class DbhDBConversion
         With sb
             .Length = 0
             .Append("DELETE FROM STDRANGE ")
-            .Append("WHERE (STDRANGE.RANGENAME = '" & Helpers.DuplicateApostrophe(sRangeName) & "' AND STDRANGE.MODULEMODELCODE = -400) OR ")
-            .Append("(STDRANGE.RANGENAME = '" & Helpers.DuplicateApostrophe(sRangeName) & "' AND STDRANGE.MODULEMODELCODE = -420) OR ")
-            .Append("(STDRANGE.RANGENAME = '" & Helpers.DuplicateApostrophe(sRangeName) & "' AND STDRANGE.MODULEMODELCODE = -430)")
+            .Append("WHERE (STDRANGE.RANGENAME = '" & ValleRo.Helpers.DuplicateApostrophe(sRangeName) & "' AND STDRANGE.MODULEMODELCODE = -400) OR ")
+            .Append("(STDRANGE.RANGENAME = '" & ValleRo.Helpers.DuplicateApostrophe(sRangeName) & "' AND STDRANGE.MODULEMODELCODE = -420) OR ")
+            .Append("(STDRANGE.RANGENAME = '" & ValleRo.Helpers.DuplicateApostrophe(sRangeName) & "' AND STDRANGE.MODULEMODELCODE = -430)")
         End With
         ExecuteConversionSentence(sb.ToString, connection, transaction)
     End Sub
@@ -273,9 +273,9 @@ Partial Public Class DbhDBConversion
             ' Unlike the fixed-list methods, this touches a single model code. sOther and sWhere
             ' are appended raw: sOther must be empty or start with a comma, and sWhere must be
             ' empty or start with " AND".
-            .Append("UPDATE STDRANGE SET STDRANGE.RANGENAME = '" & Helpers.DuplicateApostrophe(sToRangeName) & "'")
+            .Append("UPDATE STDRANGE SET STDRANGE.RANGENAME = '" & ValleRo.Helpers.DuplicateApostrophe(sToRangeName) & "'")
             .Append(sOther)
-            .Append(" WHERE STDRANGE.RANGENAME = '" & Helpers.DuplicateApostrophe(sFromRangeName) & "' AND STDRANGE.MODULEMODELCODE = " & ModelCode.ToString)
+            .Append(" WHERE STDRANGE.RANGENAME = '" & ValleRo.Helpers.DuplicateApostrophe(sFromRangeName) & "' AND STDRANGE.MODULEMODELCODE = " & ModelCode.ToString)
             .Append(sWhere)
         End With
         ExecuteConversionSentence(sb.ToString, connection, transaction)
@@ -286,7 +286,7 @@ Partial Public Class DbhDBConversion
         With sb
             .Length = 0
             .Append("DELETE FROM MODRANGE ")
-            .Append("WHERE (MODRANGE.RANGENAME = '" & Helpers.DuplicateApostrophe(sRangeName) & "' AND (CALMODULECODE IN (SELECT CODE FROM ")
+            .Append("WHERE (MODRANGE.RANGENAME = '" & ValleRo.Helpers.DuplicateApostrophe(sRangeName) & "' AND (CALMODULECODE IN (SELECT CODE FROM ")
 			' Must list the same three codes as GENERAL_STDRANGE_DeleteRange, or the two tables
 			' drift apart.
 			.Append("CALMODULE WHERE (MODMODELCODE = -400) OR (MODMODELCODE = -420) OR (MODMODELCODE = -430))))")
@@ -298,10 +298,10 @@ Partial Public Class DbhDBConversion
         Dim sb As New System.Text.StringBuilder
         With sb
             .Length = 0
-            .Append("UPDATE MODRANGE SET MODRANGE.RANGENAME = '" & Helpers.DuplicateApostrophe(sToRangeName) & "'")
+            .Append("UPDATE MODRANGE SET MODRANGE.RANGENAME = '" & ValleRo.Helpers.DuplicateApostrophe(sToRangeName) & "'")
             .Append(sOther)
             .Append(" WHERE MODRANGE.CODE IN (SELECT MODRANGE.CODE FROM MODRANGE INNER JOIN CALMODULE ON MODRANGE.CALMODULECODE = CALMODULE.CODE ")
-            .Append("WHERE MODRANGE.RANGENAME = '" & Helpers.DuplicateApostrophe(sFromRangeName) & "' AND CALMODULE.MODMODELCODE = " & ModelCode.ToString)
+            .Append("WHERE MODRANGE.RANGENAME = '" & ValleRo.Helpers.DuplicateApostrophe(sFromRangeName) & "' AND CALMODULE.MODMODELCODE = " & ModelCode.ToString)
             ' sWhere ends up inside the subquery, before its closing parenthesis, so it may refer
             ' to MODRANGE and CALMODULE columns there.
             .Append(sWhere)
@@ -337,7 +337,7 @@ Partial Public Class DbhDBConversion
         ' Schema errors are rethrown to the caller. Running this version step a second time
         ' therefore fails on the first column that already exists.
         Try
-            If Helpers.IsOracle Then
+            If ValleRo.Helpers.IsOracle Then
                 ' FLOAT(53) on Oracle and plain FLOAT on SQL Server both give 53-bit binary
                 ' precision, so the new columns hold the same double values on either database.
                 ExecuteConversionSentence("ALTER TABLE CALREPEATHISTORY ADD INPUTUNCERTAINTYVARIABLE1 float(53)", connection, transaction)

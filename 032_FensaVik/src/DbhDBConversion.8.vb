@@ -50,7 +50,7 @@ Partial Public Class DbhDBConversion
             ' Turned off because both inserts below supply their own CODE values. It is turned
             ' back on only after both rows are inserted.
             SystemCodeGenerationSetting("MODULEMODEL", False, connection, transaction)
-            If (Helpers.IsOracle) Then
+            If (ValleRo.Helpers.IsOracle) Then
                 InsertModulemodelText = "INSERT INTO MODULEMODEL(CODE,MODEL,DESCRIPTION,COMMNAME,TYPECODE,EXTERNAL,MANUFCODE,REMOVED) " & _
                     " VALUES("
             Else
@@ -68,7 +68,7 @@ Partial Public Class DbhDBConversion
             ExecuteConversionSentence(strSQL.ToString(), connection, transaction)
 
 
-            If (Helpers.IsOracle) Then
+            If (ValleRo.Helpers.IsOracle) Then
                 InsertModulemodelText = "INSERT INTO MODULEMODEL(CODE,MODEL,DESCRIPTION,COMMNAME,TYPECODE,EXTERNAL,MANUFCODE,REMOVED) " & _
                     " VALUES("
             Else

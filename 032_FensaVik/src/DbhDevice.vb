@@ -258,49 +258,49 @@ Public Class DbhDevice
         ' active, and LocallyCheckedOut is shown the same way as CheckedOut.
         If CType(dbReader.Item("NPOS"), Integer) > 0 Then
             If Not IsDBNull(dbReader.Item("ISACTIVE")) AndAlso Not CBool(dbReader.Item("ISACTIVE")) Then
-                If CreateDevByReader.CheckOutStatus = ValleRo.RenleRo.CheckOutStatus.CheckedOut _
-                Or CreateDevByReader.CheckOutStatus = ValleRo.RenleRo.CheckOutStatus.LocallyCheckedOut Then
-                    CreateDevByReader.SetVisibleType(ValleRo.RenleRo.ImageIndexes.DevInsInactiveCOut)
+                If CreateDevByReader.CheckOutStatus = ValleRo.RenleRo.CheckOutStatus.USERLOCKED _
+                Or CreateDevByReader.CheckOutStatus = ValleRo.RenleRo.CheckOutStatus.SYSTEMLOCKED Then
+                    CreateDevByReader.SetVisibleType(ValleRo.RenleRo.ImageIndexes.INACTIVE_DEV_POS_CHECKOUT)
                 Else
-                    CreateDevByReader.SetVisibleType(ValleRo.RenleRo.ImageIndexes.DevInsInactive)
+                    CreateDevByReader.SetVisibleType(ValleRo.RenleRo.ImageIndexes.INACTIVE_DEV_POS)
                 End If
             Else
-                If CreateDevByReader.CheckOutStatus = ValleRo.RenleRo.CheckOutStatus.CheckedOut Or _
-                   CreateDevByReader.CheckOutStatus = ValleRo.RenleRo.CheckOutStatus.LocallyCheckedOut Then
-                    CreateDevByReader.SetVisibleType(ValleRo.RenleRo.ImageIndexes.DevInsActOCout)
+                If CreateDevByReader.CheckOutStatus = ValleRo.RenleRo.CheckOutStatus.USERLOCKED Or _
+                   CreateDevByReader.CheckOutStatus = ValleRo.RenleRo.CheckOutStatus.SYSTEMLOCKED Then
+                    CreateDevByReader.SetVisibleType(ValleRo.RenleRo.ImageIndexes.DEV_POS_CHECKOUT)
                 Else
-                    CreateDevByReader.SetVisibleType(ValleRo.RenleRo.ImageIndexes.DevInstalled)
+                    CreateDevByReader.SetVisibleType(ValleRo.RenleRo.ImageIndexes.DEV_POS)
                 End If
             End If
         ElseIf CType(dbReader.Item("NSPARE"), Integer) > 0 Then
             If Not IsDBNull(dbReader.Item("ISACTIVE")) AndAlso Not CBool(dbReader.Item("ISACTIVE")) Then
-                If CreateDevByReader.CheckOutStatus = ValleRo.RenleRo.CheckOutStatus.CheckedOut _
-                Or CreateDevByReader.CheckOutStatus = ValleRo.RenleRo.CheckOutStatus.LocallyCheckedOut Then
-                    CreateDevByReader.SetVisibleType(ValleRo.RenleRo.ImageIndexes.DevSpareInactiveCOut)
+                If CreateDevByReader.CheckOutStatus = ValleRo.RenleRo.CheckOutStatus.USERLOCKED _
+                Or CreateDevByReader.CheckOutStatus = ValleRo.RenleRo.CheckOutStatus.SYSTEMLOCKED Then
+                    CreateDevByReader.SetVisibleType(ValleRo.RenleRo.ImageIndexes.INACTIVE_SPARE_CHECKOUT)
                 Else
-                    CreateDevByReader.SetVisibleType(ValleRo.RenleRo.ImageIndexes.DevSpareInactive)
+                    CreateDevByReader.SetVisibleType(ValleRo.RenleRo.ImageIndexes.INACTIVE_SPARE)
                 End If
             Else
-                If CreateDevByReader.CheckOutStatus = ValleRo.RenleRo.CheckOutStatus.CheckedOut Or _
-                   CreateDevByReader.CheckOutStatus = ValleRo.RenleRo.CheckOutStatus.LocallyCheckedOut Then
-                    CreateDevByReader.SetVisibleType(ValleRo.RenleRo.ImageIndexes.DevSpareActivCOut)
+                If CreateDevByReader.CheckOutStatus = ValleRo.RenleRo.CheckOutStatus.USERLOCKED Or _
+                   CreateDevByReader.CheckOutStatus = ValleRo.RenleRo.CheckOutStatus.SYSTEMLOCKED Then
+                    CreateDevByReader.SetVisibleType(ValleRo.RenleRo.ImageIndexes.SPARE_CHECKOUT)
                 Else
-                    CreateDevByReader.SetVisibleType(ValleRo.RenleRo.ImageIndexes.DevSpare)
+                    CreateDevByReader.SetVisibleType(ValleRo.RenleRo.ImageIndexes.SPARE)
                 End If
             End If
         ElseIf Not IsDBNull(dbReader.Item("ISACTIVE")) AndAlso Not CBool(dbReader.Item("ISACTIVE")) Then
-            If CreateDevByReader.CheckOutStatus = ValleRo.RenleRo.CheckOutStatus.CheckedOut _
-                Or CreateDevByReader.CheckOutStatus = ValleRo.RenleRo.CheckOutStatus.LocallyCheckedOut Then
-                CreateDevByReader.SetVisibleType(ValleRo.RenleRo.ImageIndexes.DevInactiveCOut)
+            If CreateDevByReader.CheckOutStatus = ValleRo.RenleRo.CheckOutStatus.USERLOCKED _
+                Or CreateDevByReader.CheckOutStatus = ValleRo.RenleRo.CheckOutStatus.SYSTEMLOCKED Then
+                CreateDevByReader.SetVisibleType(ValleRo.RenleRo.ImageIndexes.INACTIVE_DEV_CHECKOUT)
             Else
-                CreateDevByReader.SetVisibleType(ValleRo.RenleRo.ImageIndexes.DevInactive)
+                CreateDevByReader.SetVisibleType(ValleRo.RenleRo.ImageIndexes.INACTIVE_DEV)
             End If
         Else
-            If CreateDevByReader.CheckOutStatus = ValleRo.RenleRo.CheckOutStatus.CheckedOut Or _
-               CreateDevByReader.CheckOutStatus = ValleRo.RenleRo.CheckOutStatus.LocallyCheckedOut Then
-                CreateDevByReader.SetVisibleType(ValleRo.RenleRo.ImageIndexes.DevActivCOut)
+            If CreateDevByReader.CheckOutStatus = ValleRo.RenleRo.CheckOutStatus.USERLOCKED Or _
+               CreateDevByReader.CheckOutStatus = ValleRo.RenleRo.CheckOutStatus.SYSTEMLOCKED Then
+                CreateDevByReader.SetVisibleType(ValleRo.RenleRo.ImageIndexes.DEV_CHECKOUT)
             Else
-                CreateDevByReader.SetVisibleType(ValleRo.RenleRo.ImageIndexes.Device)
+                CreateDevByReader.SetVisibleType(ValleRo.RenleRo.ImageIndexes.DEV)
             End If
         End If
         CreateDevByReader.Tip = dbReader.Item("SERNO").ToString
@@ -311,9 +311,9 @@ Public Class DbhDevice
         If Not IsDBNull(dbReader.Item("EARLIESTDUEDATE")) AndAlso CBool(dbReader.Item("ISACTIVE")) Then
             CreateDevByReader.Tip = CreateDevByReader.Tip & " " & Format(dbReader.Item("EARLIESTDUEDATE"), "Short Date")
             If CDate(dbReader.Item("EARLIESTDUEDATE")) < Today Then
-                CreateDevByReader.DueState = ValleRo.RenleRo.DueStatus.Expired
+                CreateDevByReader.DueState = ValleRo.RenleRo.DueStatus.OVERDUED
             ElseIf CDate(dbReader.Item("EARLIESTDUEDATE")) <= getDueLimitDate() Then
-                CreateDevByReader.DueState = ValleRo.RenleRo.DueStatus.DueSoon
+                CreateDevByReader.DueState = ValleRo.RenleRo.DueStatus.DUEFOR
             End If
         End If
     End Function
@@ -393,16 +393,16 @@ Public Class DbhDevice
                     posObj.Tip = dbReader.Item("POSNAME").ToString
                     If Not IsDBNull(dbReader.Item("STATUS")) Then posObj.CheckOutStatus = CType(dbReader.Item("STATUS"), ValleRo.RenleRo.CheckOutStatus)
                     If Not IsDBNull(dbReader.Item("ISACTIVE")) AndAlso Not CBool(dbReader.Item("ISACTIVE")) Then
-                        If posObj.CheckOutStatus = ValleRo.RenleRo.CheckOutStatus.CheckedOut Or posObj.CheckOutStatus = ValleRo.RenleRo.CheckOutStatus.LocallyCheckedOut Then
-                            posObj.SetVisibleType(ValleRo.RenleRo.ImageIndexes.PosInactiveCOut)
+                        If posObj.CheckOutStatus = ValleRo.RenleRo.CheckOutStatus.USERLOCKED Or posObj.CheckOutStatus = ValleRo.RenleRo.CheckOutStatus.SYSTEMLOCKED Then
+                            posObj.SetVisibleType(ValleRo.RenleRo.ImageIndexes.INACTIVE_POS_CHECKOUT)
                         Else
-                            posObj.SetVisibleType(ValleRo.RenleRo.ImageIndexes.PosInactive)
+                            posObj.SetVisibleType(ValleRo.RenleRo.ImageIndexes.INACTIVE_POS)
                         End If
                     Else
-                        If posObj.CheckOutStatus = ValleRo.RenleRo.CheckOutStatus.CheckedOut Or posObj.CheckOutStatus = ValleRo.RenleRo.CheckOutStatus.LocallyCheckedOut Then
-                            posObj.SetVisibleType(ValleRo.RenleRo.ImageIndexes.PosActivCOut)
+                        If posObj.CheckOutStatus = ValleRo.RenleRo.CheckOutStatus.USERLOCKED Or posObj.CheckOutStatus = ValleRo.RenleRo.CheckOutStatus.SYSTEMLOCKED Then
+                            posObj.SetVisibleType(ValleRo.RenleRo.ImageIndexes.POS_CHECKOUT)
                         Else
-                            posObj.SetVisibleType(ValleRo.RenleRo.ImageIndexes.Position)
+                            posObj.SetVisibleType(ValleRo.RenleRo.ImageIndexes.POS)
                         End If
                     End If
                     posObj.MayHaveChildren = False
@@ -427,16 +427,16 @@ Public Class DbhDevice
                 posObj.Tip = dbReader.Item("NAME").ToString
                 If Not IsDBNull(dbReader.Item("STATUS")) Then posObj.CheckOutStatus = CType(dbReader.Item("STATUS"), ValleRo.RenleRo.CheckOutStatus)
                 If Not IsDBNull(dbReader.Item("ISACTIVE")) AndAlso Not CBool(dbReader.Item("ISACTIVE")) Then
-                    If posObj.CheckOutStatus = ValleRo.RenleRo.CheckOutStatus.CheckedOut Or posObj.CheckOutStatus = ValleRo.RenleRo.CheckOutStatus.LocallyCheckedOut Then
-                        posObj.SetVisibleType(ValleRo.RenleRo.ImageIndexes.PosInactiveCOut)
+                    If posObj.CheckOutStatus = ValleRo.RenleRo.CheckOutStatus.USERLOCKED Or posObj.CheckOutStatus = ValleRo.RenleRo.CheckOutStatus.SYSTEMLOCKED Then
+                        posObj.SetVisibleType(ValleRo.RenleRo.ImageIndexes.INACTIVE_POS_CHECKOUT)
                     Else
-                        posObj.SetVisibleType(ValleRo.RenleRo.ImageIndexes.PosInactive)
+                        posObj.SetVisibleType(ValleRo.RenleRo.ImageIndexes.INACTIVE_POS)
                     End If
                 Else
-                    If posObj.CheckOutStatus = ValleRo.RenleRo.CheckOutStatus.CheckedOut Or posObj.CheckOutStatus = ValleRo.RenleRo.CheckOutStatus.LocallyCheckedOut Then
-                        posObj.SetVisibleType(ValleRo.RenleRo.ImageIndexes.PosActivCOut)
+                    If posObj.CheckOutStatus = ValleRo.RenleRo.CheckOutStatus.USERLOCKED Or posObj.CheckOutStatus = ValleRo.RenleRo.CheckOutStatus.SYSTEMLOCKED Then
+                        posObj.SetVisibleType(ValleRo.RenleRo.ImageIndexes.POS_CHECKOUT)
                     Else
-                        posObj.SetVisibleType(ValleRo.RenleRo.ImageIndexes.Position)
+                        posObj.SetVisibleType(ValleRo.RenleRo.ImageIndexes.POS)
                     End If
                 End If
                 posObj.MayHaveChildren = False
@@ -466,7 +466,7 @@ Public Class DbhDevice
                 ElseIf TypeOf (itemList(I)) Is ValleRo.RenleRo.Pos Then
                     auditTrailLog.AddNewRecordToLog(uiText.GetUniversalText("UnLink", "UnLink"),
                                                     CType(itemList(I), ValleRo.RenleRo.Pos).ToString & " <> " & devObj.ToString,
-                                                    "", ActionNotes.Automatic, "", "", "",
+                                                    "", ActionNotes.Modified, "", "", "",
                                                     uiText.GetUniversalText("Linked", "Linked"),
                                                     uiText.GetUniversalText("UnLinked", "UnLinked"))
                 End If
@@ -480,8 +480,8 @@ Public Class DbhDevice
             myCmd = New OleDb.OleDbCommand("DELETE FROM DEVICEACCESSIBILITY WHERE DEVCODE = " & devObj.DevCode, dataConnection.DbConnection, dataConnection.DbTransaction)
             myCmd.ExecuteNonQuery()
 
-            If DbhSignature.GetSignatureCount(ValleRo.BxConst.QSignatureTargets.Device, devObj.DevCode, dataConnection) > 0 Then
-                DbhSignature.ClearSignatures(ValleRo.BxConst.QSignatureTargets.Device, devObj.DevCode, dataConnection)
+            If DbhSignature.GetSignatureCount(ValleRo.BxConst.QSignatureTargets.DEVCODE, devObj.DevCode, dataConnection) > 0 Then
+                DbhSignature.ClearSignatures(ValleRo.BxConst.QSignatureTargets.DEVCODE, devObj.DevCode, dataConnection)
             End If
             ' if fail constraint problems
             myCmd = New OleDb.OleDbCommand("DELETE FROM DEVICE WHERE DEVCODE = " & devObj.DevCode, dataConnection.DbConnection, dataConnection.DbTransaction)
@@ -966,12 +966,12 @@ Public Class DbhDevice
             cmdUpdateDeviceStatus.Connection = DataConnection.DbConnection
             cmdUpdateDeviceStatus.Transaction = DataConnection.DbTransaction
             cmdUpdateDeviceStatus.Parameters("DEVCODE").Value = devObj.DevCode
-            cmdUpdateDeviceStatus.Parameters("STATUS").Value = ValleRo.RenleRo.CheckOutStatus.CheckedOut
+            cmdUpdateDeviceStatus.Parameters("STATUS").Value = ValleRo.RenleRo.CheckOutStatus.USERLOCKED
             cmdUpdateDeviceStatus.Parameters("STATUSUSER").Value = user.UserID
             cmdUpdateDeviceStatus.Parameters("STATUSTIME").Value = dtCheckOutDate
             cmdUpdateDeviceStatus.Parameters("STATUSUTCTIME").Value = dtCheckOutDate.ToUniversalTime
             cmdUpdateDeviceStatus.Parameters("STATUSLOCATION").Value = sCheckOutBy
-            cmdUpdateDeviceStatus.Parameters("STATUS_BEFORE").Value = ValleRo.RenleRo.CheckOutStatus.CheckedOut
+            cmdUpdateDeviceStatus.Parameters("STATUS_BEFORE").Value = ValleRo.RenleRo.CheckOutStatus.USERLOCKED
 
             ' The UPDATE ends with "STATUS <> ?" and STATUS_BEFORE holds the new status, so the
             ' row changes only when the device was not already checked out. A count above zero
@@ -992,21 +992,21 @@ Public Class DbhDevice
                         ' sub-items are updated too, and LocallyCheckedOut otherwise.
                         If nChannelID = 0 Then
                             If bUpdateSubItems = True Then
-                                dbhFunction.ChangeFunctionStatus(CType(items(I), ValleRo.RenleRo.FuncBase), ValleRo.RenleRo.CheckOutStatus.CheckedOut)
+                                dbhFunction.ChangeFunctionStatus(CType(items(I), ValleRo.RenleRo.FuncBase), ValleRo.RenleRo.CheckOutStatus.USERLOCKED)
                             Else
-                                dbhFunction.ChangeFunctionStatus(CType(items(I), ValleRo.RenleRo.FuncBase), ValleRo.RenleRo.CheckOutStatus.LocallyCheckedOut)
+                                dbhFunction.ChangeFunctionStatus(CType(items(I), ValleRo.RenleRo.FuncBase), ValleRo.RenleRo.CheckOutStatus.SYSTEMLOCKED)
                             End If
                         ElseIf nChannelID = dbhFunction.GetFunctionChannel(CType(items(I), ValleRo.RenleRo.DevFunc).FuncCode) Then
-                            dbhFunction.ChangeFunctionStatus(CType(items(I), ValleRo.RenleRo.FuncBase), ValleRo.RenleRo.CheckOutStatus.CheckedOut)
+                            dbhFunction.ChangeFunctionStatus(CType(items(I), ValleRo.RenleRo.FuncBase), ValleRo.RenleRo.CheckOutStatus.USERLOCKED)
                         Else
-                            dbhFunction.ChangeFunctionStatus2(CType(items(I), ValleRo.RenleRo.FuncBase), ValleRo.RenleRo.CheckOutStatus.LocallyCheckedOut, ValleRo.RenleRo.CheckOutStatus.None)
+                            dbhFunction.ChangeFunctionStatus2(CType(items(I), ValleRo.RenleRo.FuncBase), ValleRo.RenleRo.CheckOutStatus.SYSTEMLOCKED, ValleRo.RenleRo.CheckOutStatus.FREE)
                         End If
-                    ElseIf Not devObj.ImageIndex = ValleRo.RenleRo.ImageIndexes.DevSpare _
-                        AndAlso Not devObj.ImageIndex = ValleRo.RenleRo.ImageIndexes.DevSpareActivCOut _
-                        AndAlso Not devObj.ImageIndex = ValleRo.RenleRo.ImageIndexes.DevSpareInactive _
+                    ElseIf Not devObj.ImageIndex = ValleRo.RenleRo.ImageIndexes.SPARE _
+                        AndAlso Not devObj.ImageIndex = ValleRo.RenleRo.ImageIndexes.SPARE_CHECKOUT _
+                        AndAlso Not devObj.ImageIndex = ValleRo.RenleRo.ImageIndexes.INACTIVE_SPARE _
                         AndAlso TypeOf (items(I)) Is ValleRo.RenleRo.Pos Then
-                        If CType(items(I), ValleRo.RenleRo.Pos).ImageIndex = ValleRo.RenleRo.ImageIndexes.Position _
-                        Or CType(items(I), ValleRo.RenleRo.Pos).ImageIndex = ValleRo.RenleRo.ImageIndexes.PosInactive Then
+                        If CType(items(I), ValleRo.RenleRo.Pos).ImageIndex = ValleRo.RenleRo.ImageIndexes.POS _
+                        Or CType(items(I), ValleRo.RenleRo.Pos).ImageIndex = ValleRo.RenleRo.ImageIndexes.INACTIVE_POS Then
                             If bUpdateSubItems = True Then
                                 ' dbhPosition must have been set through SetdbhPosition before
                                 ' this call.
@@ -1036,9 +1036,9 @@ Public Class DbhDevice
                         ' Channel 0 clears every function. A specific channel marks only its own
                         ' functions as LocallyCheckedOut.
                         If nChannelID = 0 Then
-                            dbhFunction.ChangeFunctionStatus(CType(items(I), ValleRo.RenleRo.FuncBase), ValleRo.RenleRo.CheckOutStatus.None)
+                            dbhFunction.ChangeFunctionStatus(CType(items(I), ValleRo.RenleRo.FuncBase), ValleRo.RenleRo.CheckOutStatus.FREE)
                         ElseIf nChannelID = dbhFunction.GetFunctionChannel(CType(items(I), ValleRo.RenleRo.DevFunc).FuncCode) Then
-                            dbhFunction.ChangeFunctionStatus(CType(items(I), ValleRo.RenleRo.FuncBase), ValleRo.RenleRo.CheckOutStatus.LocallyCheckedOut)
+                            dbhFunction.ChangeFunctionStatus(CType(items(I), ValleRo.RenleRo.FuncBase), ValleRo.RenleRo.CheckOutStatus.SYSTEMLOCKED)
                         End If
                     End If
                 Next I
@@ -1057,7 +1057,7 @@ Public Class DbhDevice
                 ''' are all unchecked
                 For I = 0 To items.Length - 1
                     If TypeOf (items(I)) Is ValleRo.RenleRo.FuncBase Then
-                        If dbhFunction.GetFunctionStatus(CType(items(I), ValleRo.RenleRo.FuncBase).FuncCode) = ValleRo.RenleRo.CheckOutStatus.CheckedOut Then
+                        If dbhFunction.GetFunctionStatus(CType(items(I), ValleRo.RenleRo.FuncBase).FuncCode) = ValleRo.RenleRo.CheckOutStatus.USERLOCKED Then
                             bFound = False
                             Exit For
                         End If
@@ -1070,7 +1070,7 @@ Public Class DbhDevice
                 If Not nChannelID = 0 Then
                     For I = 0 To items.Length - 1
                         If TypeOf (items(I)) Is ValleRo.RenleRo.FuncBase Then
-                            dbhFunction.ChangeFunctionStatus(CType(items(I), ValleRo.RenleRo.FuncBase), ValleRo.RenleRo.CheckOutStatus.None)
+                            dbhFunction.ChangeFunctionStatus(CType(items(I), ValleRo.RenleRo.FuncBase), ValleRo.RenleRo.CheckOutStatus.FREE)
                         End If
                     Next
                 End If
@@ -1079,14 +1079,14 @@ Public Class DbhDevice
                 cmdUpdateDeviceStatus.Connection = DataConnection.DbConnection
                 cmdUpdateDeviceStatus.Transaction = DataConnection.DbTransaction
                 cmdUpdateDeviceStatus.Parameters("DEVCODE").Value = devObj.DevCode
-                cmdUpdateDeviceStatus.Parameters("STATUS").Value = ValleRo.RenleRo.CheckOutStatus.None
+                cmdUpdateDeviceStatus.Parameters("STATUS").Value = ValleRo.RenleRo.CheckOutStatus.FREE
                 ' User, time and location are cleared to null on check-in, while check-out fills
                 ' them.
                 cmdUpdateDeviceStatus.Parameters("STATUSUSER").Value = DBNull.Value
                 cmdUpdateDeviceStatus.Parameters("STATUSTIME").Value = DBNull.Value
                 cmdUpdateDeviceStatus.Parameters("STATUSUTCTIME").Value = DBNull.Value
                 cmdUpdateDeviceStatus.Parameters("STATUSLOCATION").Value = DBNull.Value
-                cmdUpdateDeviceStatus.Parameters("STATUS_BEFORE").Value = ValleRo.RenleRo.CheckOutStatus.None
+                cmdUpdateDeviceStatus.Parameters("STATUS_BEFORE").Value = ValleRo.RenleRo.CheckOutStatus.FREE
 
                 ' As in check-out, STATUS_BEFORE equals the new status, so a device that is
                 ' already checked in updates no row and writes no audit entry.
@@ -1099,11 +1099,11 @@ Public Class DbhDevice
                     For I = 0 To items.Length - 1
                         ' Positions are checked in only when the device image is not a checked-out
                         ' spare image, and only for positions shown as checked out.
-                        If Not devObj.ImageIndex = ValleRo.RenleRo.ImageIndexes.DevSpareActivCOut _
-                            AndAlso Not devObj.ImageIndex = ValleRo.RenleRo.ImageIndexes.DevSpareInactiveCOut Then
+                        If Not devObj.ImageIndex = ValleRo.RenleRo.ImageIndexes.SPARE_CHECKOUT _
+                            AndAlso Not devObj.ImageIndex = ValleRo.RenleRo.ImageIndexes.INACTIVE_SPARE_CHECKOUT Then
                             If TypeOf (items(I)) Is ValleRo.RenleRo.Pos Then
-                                If CType(items(I), ValleRo.RenleRo.Pos).ImageIndex = ValleRo.RenleRo.ImageIndexes.PosActivCOut _
-                                Or CType(items(I), ValleRo.RenleRo.Pos).ImageIndex = ValleRo.RenleRo.ImageIndexes.PosInactiveCOut _
+                                If CType(items(I), ValleRo.RenleRo.Pos).ImageIndex = ValleRo.RenleRo.ImageIndexes.POS_CHECKOUT _
+                                Or CType(items(I), ValleRo.RenleRo.Pos).ImageIndex = ValleRo.RenleRo.ImageIndexes.INACTIVE_POS_CHECKOUT _
                                 Then
                                     dbhPosition.CheckInPosition(False, CType(items(I), ValleRo.RenleRo.Pos), 0)
                                 End If

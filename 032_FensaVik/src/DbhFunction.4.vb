@@ -62,11 +62,11 @@ Partial Public Class DbhFunction
         Dim strSql As New System.Text.StringBuilder
         strSql.Append("SELECT VALUE, CODE FROM QUANTITY WHERE REMOVED = 0 ")
 
-        If IOcode = InOutCodes.In Then
+        If IOcode = InOutCodes.Input Then
             strSql.Append("AND ISINPUT =1 ")
-        ElseIf IOcode = InOutCodes.Out Then
+        ElseIf IOcode = InOutCodes.Output Then
             strSql.Append("AND ISOUTPUT =1 ")
-        ElseIf IOcode = InOutCodes.Device Then
+        ElseIf IOcode = InOutCodes.Supply Then
             strSql.Append("AND CODE = " & -1 & " ")
         End If
         strSql.Append("ORDER BY VALUE")
@@ -133,9 +133,9 @@ Partial Public Class DbhFunction
         strSql.Append(" FROM         DIOMETHOD")
         strSql.Append(" WHERE     REMOVED = 0 ")
 
-        If IOcode = InOutCodes.In Then
+        If IOcode = InOutCodes.Input Then
             strSql.Append("AND ISINPUT =1 ")
-        ElseIf IOcode = InOutCodes.Out Then
+        ElseIf IOcode = InOutCodes.Output Then
             strSql.Append("AND ISOUTPUT =1 ")
         ElseIf IOcode = InOutCodes.Digital Then
             strSql.Append("AND ISDIGITAL =1 ")
@@ -178,10 +178,10 @@ Partial Public Class DbhFunction
         strSql.Append(" FROM         CATEGORY")
         strSql.Append(" WHERE     REMOVED = 0 ")
 
-        If IOcode = InOutCodes.In Then
+        If IOcode = InOutCodes.Input Then
             strSql.Append("AND ISINPUT =1 ")
 
-        ElseIf IOcode = InOutCodes.Out Then
+        ElseIf IOcode = InOutCodes.Output Then
             strSql.Append("AND ISOUTPUT =1 ")
         End If
         strSql.Append("ORDER BY VALUE")

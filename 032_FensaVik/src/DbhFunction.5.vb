@@ -129,7 +129,7 @@ Partial Public Class DbhFunction
     Public Function GetUserDefinedTrFuncPoints(ByVal funcCode As Integer) As ArrayList
         GetUserDefinedTrFuncPoints = Nothing
         Try
-            Helpers.ClearParameters(cmdGetUserDefinedTrFuncPoints.Parameters)
+            AldeNex.Helpers.ClearParameters(cmdGetUserDefinedTrFuncPoints.Parameters)
             cmdGetUserDefinedTrFuncPoints.Connection = DataConnection.DbConnection
             cmdGetUserDefinedTrFuncPoints.Transaction = DataConnection.DbTransaction
             cmdGetUserDefinedTrFuncPoints.Parameters("FUNCCODE").Value = funcCode
@@ -165,7 +165,7 @@ Partial Public Class DbhFunction
     Public Function SaveUserDefinedTransferFunctionPoints(ByVal funcCode As Integer, ByVal calPoints As ArrayList) As Boolean
         SaveUserDefinedTransferFunctionPoints = False
         Try
-            Helpers.ClearParameters(cmdDeleteUserDefinedTrFuncPoints.Parameters)
+            AldeNex.Helpers.ClearParameters(cmdDeleteUserDefinedTrFuncPoints.Parameters)
             cmdDeleteUserDefinedTrFuncPoints.Connection = DataConnection.DbConnection
             cmdDeleteUserDefinedTrFuncPoints.Transaction = DataConnection.DbTransaction
             cmdDeleteUserDefinedTrFuncPoints.Parameters("FUNCCODE").Value = funcCode
@@ -175,7 +175,7 @@ Partial Public Class DbhFunction
             cmdDeleteUserDefinedTrFuncPoints.ExecuteNonQuery()
             If Not calPoints Is Nothing Then
                 For Each calPoint As ResultPointXmtr In calPoints
-                    Helpers.ClearParameters(cmdInsertUserDefinedTrFuncPoint.Parameters)
+                    AldeNex.Helpers.ClearParameters(cmdInsertUserDefinedTrFuncPoint.Parameters)
                     cmdInsertUserDefinedTrFuncPoint.Connection = DataConnection.DbConnection
                     cmdInsertUserDefinedTrFuncPoint.Transaction = DataConnection.DbTransaction
                     cmdInsertUserDefinedTrFuncPoint.Parameters("FUNCCODE").Value = funcCode

@@ -279,9 +279,9 @@ Partial Public Class DbhFunction
                 Return CType(CInt(retVal), CheckOutStatus)
             End If
 
-            Return CheckOutStatus.Unset
+            Return CheckOutStatus.FREE
         Catch ex As Exception
-            Return CheckOutStatus.Unset
+            Return CheckOutStatus.FREE
         End Try
     End Function
 

@@ -45,7 +45,7 @@ Partial Public Class DbhFunction
                 ' A null ISACTIVE leaves the default visible type. Only an explicit False marks
                 ' the procedure as not operated.
                 If Not IsDBNull(dbReader.Item("ISACTIVE")) Then
-                    If Not CBool(dbReader.Item("ISACTIVE")) Then procObj.SetVisibleType(ImageIndexes.NotOperated)
+                    If Not CBool(dbReader.Item("ISACTIVE")) Then procObj.SetVisibleType(ImageIndexes.INACTIVE_ITEM)
                 End If
 
                 If Not IsDBNull(dbReader.Item("DUEDATE")) Then
@@ -57,9 +57,9 @@ Partial Public Class DbhFunction
                         ' the 10th, limit the 24th: the 9th is OverDue, the 24th is Due, the 25th
                         ' stays unset.
                         If CDate(dbReader.Item("DUEDATE")) < Today Then
-                            procObj.DueState = DueStatus.OverDue
+                            procObj.DueState = DueStatus.OVERDUED
                         ElseIf CDate(dbReader.Item("DUEDATE")) <= getDueLimitDate.Invoke Then
-                            procObj.DueState = DueStatus.Due
+                            procObj.DueState = DueStatus.DUEFOR
                         End If
                     End If
                 End If

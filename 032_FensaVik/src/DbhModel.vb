@@ -192,7 +192,7 @@ Public Class DbhModel
             Do While dr.Read
                 Dim cmdl As New CalibratorModel(dr("NAME").ToString & " : " & dr("MODEL").ToString, CInt(dr("CODE")))
                 ' A NULL ISWEIGHTSET is treated as false.
-                If Not IsDBNull(dr("ISWEIGHTSET")) AndAlso CBool(dr("ISWEIGHTSET")) Then cmdl.SetVisibleType(ValleRo.RenleRo.ImageIndexes.WeightSet)
+                If Not IsDBNull(dr("ISWEIGHTSET")) AndAlso CBool(dr("ISWEIGHTSET")) Then cmdl.SetVisibleType(ValleRo.RenleRo.ImageIndexes.WEIGHT_SET_MODEL)
                 cmdls.Add(cmdl)
             Loop
         Finally
@@ -274,9 +274,9 @@ Public Class DbhModel
             ' The TYPECODE check comes first, so a row with TYPECODE 4096 shows the Display
             ' image even when EXTERNALMODULE is set.
             If Not IsDBNull(dr("TYPECODE")) AndAlso CInt(dr("TYPECODE")) = 4096 Then
-                model.SetVisibleType(ValleRo.RenleRo.ImageIndexes.Display)
+                model.SetVisibleType(ValleRo.RenleRo.ImageIndexes.WEIGHT_MODEL)
             ElseIf Not IsDBNull(dr("EXTERNALMODULE")) AndAlso CBool(dr("EXTERNALMODULE")) Then
-                model.SetVisibleType(ValleRo.RenleRo.ImageIndexes.ExternModule)
+                model.SetVisibleType(ValleRo.RenleRo.ImageIndexes.MOD_MODEL_EXT)
             End If
             models.Add(model)
         Loop

@@ -363,7 +363,7 @@ Public Class DbhPlant
 
         ' A NULL ISACTIVE counts as active; only an explicit false gets the unselected image.
         If Not IsDBNull(dbReader.Item("ISACTIVE")) AndAlso Not CBool(dbReader.Item("ISACTIVE")) Then
-            aReturn.SetVisibleType(ValleRo.RenleRo.ImageIndexes.AccItemsUNSELECTED)
+            aReturn.SetVisibleType(ValleRo.RenleRo.ImageIndexes.INACTIVE_NODE)
         End If
         Return aReturn
     End Function

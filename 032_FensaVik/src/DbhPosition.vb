@@ -367,45 +367,45 @@ Public Class DbhPosition
         If CInt(dbReader("NDEV")) > 0 Then
             If Not IsDBNull(dbReader("ISACTIVE")) Then
                 If Not CBool(dbReader("ISACTIVE")) Then 'InActive position with devices.
-                    If posItem.CheckOutStatus = RenleRo.CheckOutStatus.checkedout Or posItem.CheckOutStatus = RenleRo.CheckOutStatus.checkedoutWithChildren Then
-                        posItem.SetVisibleType(RenleRo.ImageIndexes.inactiveBmdovChecked) 'Dev in position Checked out.- 53
+                    If posItem.CheckOutStatus = RenleRo.CheckOutStatus.USERLOCKED Or posItem.CheckOutStatus = RenleRo.CheckOutStatus.SYSTEMLOCKED Then
+                        posItem.SetVisibleType(RenleRo.ImageIndexes.INACTIVE_POS_DEV_CHECKOUT) 'Dev in position Checked out.- 53
                     Else
-                        posItem.SetVisibleType(RenleRo.ImageIndexes.inactiveBmdov) ' device in inactive position -30
+                        posItem.SetVisibleType(RenleRo.ImageIndexes.INACTIVE_POS_DEV) ' device in inactive position -30
                     End If
                 Else
-                    If posItem.CheckOutStatus = RenleRo.CheckOutStatus.checkedout Or posItem.CheckOutStatus = RenleRo.CheckOutStatus.checkedoutWithChildren Then
-                        posItem.SetVisibleType(RenleRo.ImageIndexes.bmdovChecked) 'Dev in position Checked out  - 48
+                    If posItem.CheckOutStatus = RenleRo.CheckOutStatus.USERLOCKED Or posItem.CheckOutStatus = RenleRo.CheckOutStatus.SYSTEMLOCKED Then
+                        posItem.SetVisibleType(RenleRo.ImageIndexes.POS_DEV_CHECKOUT) 'Dev in position Checked out  - 48
                     Else
-                        posItem.SetVisibleType(RenleRo.ImageIndexes.bmdov) 'BMDOV position with devices -4
+                        posItem.SetVisibleType(RenleRo.ImageIndexes.POS_DEV) 'BMDOV position with devices -4
                     End If
                 End If
             Else
-                If posItem.CheckOutStatus = RenleRo.CheckOutStatus.checkedout Or posItem.CheckOutStatus = RenleRo.CheckOutStatus.checkedoutWithChildren Then
-                    posItem.SetVisibleType(RenleRo.ImageIndexes.bmdovChecked) 'Dev in position Checked out - 48
+                If posItem.CheckOutStatus = RenleRo.CheckOutStatus.USERLOCKED Or posItem.CheckOutStatus = RenleRo.CheckOutStatus.SYSTEMLOCKED Then
+                    posItem.SetVisibleType(RenleRo.ImageIndexes.POS_DEV_CHECKOUT) 'Dev in position Checked out - 48
                 Else
-                    posItem.SetVisibleType(RenleRo.ImageIndexes.bmdov) '4
+                    posItem.SetVisibleType(RenleRo.ImageIndexes.POS_DEV) '4
                 End If
             End If
         Else
             If Not IsDBNull(dbReader("ISACTIVE")) Then
                 If Not CBool(dbReader("ISACTIVE")) Then
-                    If posItem.CheckOutStatus = RenleRo.CheckOutStatus.checkedout Or posItem.CheckOutStatus = RenleRo.CheckOutStatus.checkedoutWithChildren Then
-                        posItem.SetVisibleType(RenleRo.ImageIndexes.inactiveClosedChecked) 'InActive Empty Position Checked out-57
+                    If posItem.CheckOutStatus = RenleRo.CheckOutStatus.USERLOCKED Or posItem.CheckOutStatus = RenleRo.CheckOutStatus.SYSTEMLOCKED Then
+                        posItem.SetVisibleType(RenleRo.ImageIndexes.INACTIVE_POS_CHECKOUT) 'InActive Empty Position Checked out-57
                     Else
-                        posItem.SetVisibleType(RenleRo.ImageIndexes.inactiveClosed) 'InActive Empty Position-29
+                        posItem.SetVisibleType(RenleRo.ImageIndexes.INACTIVE_POS) 'InActive Empty Position-29
                     End If
                 Else
-                    If posItem.CheckOutStatus = RenleRo.CheckOutStatus.checkedout Or posItem.CheckOutStatus = RenleRo.CheckOutStatus.checkedoutWithChildren Then
-                        posItem.SetVisibleType(RenleRo.ImageIndexes.closedChecked) 'Empty Position Checked out - 52
+                    If posItem.CheckOutStatus = RenleRo.CheckOutStatus.USERLOCKED Or posItem.CheckOutStatus = RenleRo.CheckOutStatus.SYSTEMLOCKED Then
+                        posItem.SetVisibleType(RenleRo.ImageIndexes.POS_CHECKOUT) 'Empty Position Checked out - 52
                     Else
-                        posItem.SetVisibleType(RenleRo.ImageIndexes.closed) 'Default position with no device  -3
+                        posItem.SetVisibleType(RenleRo.ImageIndexes.POS) 'Default position with no device  -3
                     End If
                 End If
             Else
-                If posItem.CheckOutStatus = RenleRo.CheckOutStatus.checkedout Or posItem.CheckOutStatus = RenleRo.CheckOutStatus.checkedoutWithChildren Then
-                    posItem.SetVisibleType(RenleRo.ImageIndexes.closedChecked) 'Empty Position Checked out - 52
+                If posItem.CheckOutStatus = RenleRo.CheckOutStatus.USERLOCKED Or posItem.CheckOutStatus = RenleRo.CheckOutStatus.SYSTEMLOCKED Then
+                    posItem.SetVisibleType(RenleRo.ImageIndexes.POS_CHECKOUT) 'Empty Position Checked out - 52
                 Else
-                    posItem.SetVisibleType(RenleRo.ImageIndexes.closed) 'Default position with no device  -3
+                    posItem.SetVisibleType(RenleRo.ImageIndexes.POS) 'Default position with no device  -3
                 End If
             End If
         End If
@@ -420,9 +420,9 @@ Public Class DbhPosition
             ' date leaves DueState unchanged. For example, with the limit 14 days ahead, a date 20
             ' days ahead stays unchanged.
             If CType(dbReader("EARLIESTDUEDATE"), Date) < Today Then
-                posItem.DueState = Vallero.RenleRo.DueStatus.OverDue
+                posItem.DueState = Vallero.RenleRo.DueStatus.OVERDUED
             ElseIf CType(dbReader("EARLIESTDUEDATE"), Date) <= getDueLimitDate() Then
-                posItem.DueState = Vallero.RenleRo.DueStatus.Due
+                posItem.DueState = Vallero.RenleRo.DueStatus.DUEFOR
             End If
         End If
         Return posItem
@@ -671,68 +671,68 @@ Public Class DbhPosition
                         'One level device and function status
                         If Not IsDBNull(dbRdr("ISACTIVE")) Then
                             If Not CBool(dbRdr("ISACTIVE")) Then 'Device may be matching device or a device for a spare function
-                                If devObj.CheckOutStatus = RenleRo.CheckOutStatus.checkedout Or devObj.CheckOutStatus = RenleRo.CheckOutStatus.checkedoutWithChildren Then
-                                    devObj.SetVisibleType(RenleRo.ImageIndexes.inactiveInstalledChecked) ' inactive installed with DEVOV Checked Out- 55
+                                If devObj.CheckOutStatus = RenleRo.CheckOutStatus.USERLOCKED Or devObj.CheckOutStatus = RenleRo.CheckOutStatus.SYSTEMLOCKED Then
+                                    devObj.SetVisibleType(RenleRo.ImageIndexes.INACTIVE_DEV_POS_CHECKOUT) ' inactive installed with DEVOV Checked Out- 55
                                 Else
-                                    devObj.SetVisibleType(RenleRo.ImageIndexes.inactiveInstalled) 'InActive Installed Matching Device-39
+                                    devObj.SetVisibleType(RenleRo.ImageIndexes.INACTIVE_DEV_POS) 'InActive Installed Matching Device-39
                                 End If
                             Else
-                                If devObj.CheckOutStatus = RenleRo.CheckOutStatus.checkedout Or devObj.CheckOutStatus = RenleRo.CheckOutStatus.checkedoutWithChildren Then
-                                    devObj.SetVisibleType(RenleRo.ImageIndexes.installedChecked) 'Installed with DEVOV Checked Out - 50
+                                If devObj.CheckOutStatus = RenleRo.CheckOutStatus.USERLOCKED Or devObj.CheckOutStatus = RenleRo.CheckOutStatus.SYSTEMLOCKED Then
+                                    devObj.SetVisibleType(RenleRo.ImageIndexes.DEV_POS_CHECKOUT) 'Installed with DEVOV Checked Out - 50
                                 Else
-                                    devObj.SetVisibleType(RenleRo.ImageIndexes.installed) 'DEVOV-ok or device of spare function-6
+                                    devObj.SetVisibleType(RenleRo.ImageIndexes.DEV_POS) 'DEVOV-ok or device of spare function-6
                                 End If
                             End If
                         Else
-                            If devObj.CheckOutStatus = RenleRo.CheckOutStatus.checkedout Or devObj.CheckOutStatus = RenleRo.CheckOutStatus.checkedoutWithChildren Then
-                                devObj.SetVisibleType(RenleRo.ImageIndexes.installedChecked) 'Installed with DEVOV Checked Out - 50
+                            If devObj.CheckOutStatus = RenleRo.CheckOutStatus.USERLOCKED Or devObj.CheckOutStatus = RenleRo.CheckOutStatus.SYSTEMLOCKED Then
+                                devObj.SetVisibleType(RenleRo.ImageIndexes.DEV_POS_CHECKOUT) 'Installed with DEVOV Checked Out - 50
                             Else
-                                devObj.SetVisibleType(RenleRo.ImageIndexes.installed) 'DEVOV-ok or spare-6
+                                devObj.SetVisibleType(RenleRo.ImageIndexes.DEV_POS) 'DEVOV-ok or spare-6
                             End If
                         End If
                     Else
                         If CInt(dbRdr("JOINTSTATUS")) = 2 Then
                             If Not IsDBNull(dbRdr("ISACTIVE")) Then
                                 If Not CBool(dbRdr("ISACTIVE")) Then
-                                    If devObj.CheckOutStatus = RenleRo.CheckOutStatus.checkedout Or devObj.CheckOutStatus = RenleRo.CheckOutStatus.checkedoutWithChildren Then
-                                        devObj.SetVisibleType(RenleRo.ImageIndexes.inactiveSpareChecked) ' inactive spare with dev checked out  - 56
+                                    If devObj.CheckOutStatus = RenleRo.CheckOutStatus.USERLOCKED Or devObj.CheckOutStatus = RenleRo.CheckOutStatus.SYSTEMLOCKED Then
+                                        devObj.SetVisibleType(RenleRo.ImageIndexes.INACTIVE_SPARE_CHECKOUT) ' inactive spare with dev checked out  - 56
                                     Else
-                                        devObj.SetVisibleType(RenleRo.ImageIndexes.inactiveSpare) 'Other device with some spares-32
+                                        devObj.SetVisibleType(RenleRo.ImageIndexes.INACTIVE_SPARE) 'Other device with some spares-32
                                     End If
                                 Else
-                                    If devObj.CheckOutStatus = RenleRo.CheckOutStatus.checkedout Or devObj.CheckOutStatus = RenleRo.CheckOutStatus.checkedoutWithChildren Then
-                                        devObj.SetVisibleType(RenleRo.ImageIndexes.spareChecked)
+                                    If devObj.CheckOutStatus = RenleRo.CheckOutStatus.USERLOCKED Or devObj.CheckOutStatus = RenleRo.CheckOutStatus.SYSTEMLOCKED Then
+                                        devObj.SetVisibleType(RenleRo.ImageIndexes.SPARE_CHECKOUT)
                                     Else
-                                        devObj.SetVisibleType(RenleRo.ImageIndexes.spare) 'Other device with some spares-8
+                                        devObj.SetVisibleType(RenleRo.ImageIndexes.SPARE) 'Other device with some spares-8
                                     End If
                                 End If
                             Else
-                                If devObj.CheckOutStatus = RenleRo.CheckOutStatus.checkedout Or devObj.CheckOutStatus = RenleRo.CheckOutStatus.checkedoutWithChildren Then
-                                    devObj.SetVisibleType(RenleRo.ImageIndexes.spareChecked)
+                                If devObj.CheckOutStatus = RenleRo.CheckOutStatus.USERLOCKED Or devObj.CheckOutStatus = RenleRo.CheckOutStatus.SYSTEMLOCKED Then
+                                    devObj.SetVisibleType(RenleRo.ImageIndexes.SPARE_CHECKOUT)
                                 Else
-                                    devObj.SetVisibleType(RenleRo.ImageIndexes.spare) 'Other device with some spares-8
+                                    devObj.SetVisibleType(RenleRo.ImageIndexes.SPARE) 'Other device with some spares-8
                                 End If
                             End If
                         Else
                             If Not IsDBNull(dbRdr("ISACTIVE")) Then
                                 If Not CBool(dbRdr("ISACTIVE")) Then
-                                    If devObj.CheckOutStatus = RenleRo.CheckOutStatus.checkedout Or devObj.CheckOutStatus = RenleRo.CheckOutStatus.checkedoutWithChildren Then
-                                        devObj.SetVisibleType(RenleRo.ImageIndexes.inactiveWarehouseChecked) ' inactive warehouse with dev checked out- 54
+                                    If devObj.CheckOutStatus = RenleRo.CheckOutStatus.USERLOCKED Or devObj.CheckOutStatus = RenleRo.CheckOutStatus.SYSTEMLOCKED Then
+                                        devObj.SetVisibleType(RenleRo.ImageIndexes.INACTIVE_DEV_CHECKOUT) ' inactive warehouse with dev checked out- 54
                                     Else
-                                        devObj.SetVisibleType(RenleRo.ImageIndexes.inactiveWarehouse) 'InActive Device with no functions-31
+                                        devObj.SetVisibleType(RenleRo.ImageIndexes.INACTIVE_DEV) 'InActive Device with no functions-31
                                     End If
                                 Else
-                                    If devObj.CheckOutStatus = RenleRo.CheckOutStatus.checkedout Or devObj.CheckOutStatus = RenleRo.CheckOutStatus.checkedoutWithChildren Then
-                                        devObj.SetVisibleType(RenleRo.ImageIndexes.warehouseChecked)  '49
+                                    If devObj.CheckOutStatus = RenleRo.CheckOutStatus.USERLOCKED Or devObj.CheckOutStatus = RenleRo.CheckOutStatus.SYSTEMLOCKED Then
+                                        devObj.SetVisibleType(RenleRo.ImageIndexes.DEV_CHECKOUT)  '49
                                     Else
-                                        devObj.SetVisibleType(RenleRo.ImageIndexes.warehouse) 'Independent device with no function-5
+                                        devObj.SetVisibleType(RenleRo.ImageIndexes.DEV) 'Independent device with no function-5
                                     End If
                                 End If
                             Else
-                                If devObj.CheckOutStatus = RenleRo.CheckOutStatus.checkedout Or devObj.CheckOutStatus = RenleRo.CheckOutStatus.checkedoutWithChildren Then
-                                    devObj.SetVisibleType(RenleRo.ImageIndexes.warehouseChecked) '49
+                                If devObj.CheckOutStatus = RenleRo.CheckOutStatus.USERLOCKED Or devObj.CheckOutStatus = RenleRo.CheckOutStatus.SYSTEMLOCKED Then
+                                    devObj.SetVisibleType(RenleRo.ImageIndexes.DEV_CHECKOUT) '49
                                 Else
-                                    devObj.SetVisibleType(RenleRo.ImageIndexes.warehouse) 'Independent device with no function-5
+                                    devObj.SetVisibleType(RenleRo.ImageIndexes.DEV) 'Independent device with no function-5
                                 End If
                             End If
                         End If
@@ -769,23 +769,23 @@ Public Class DbhPosition
 
                 If Not IsDBNull(dbRdr("ISACTIVE")) Then
                     If Not CBool(dbRdr("ISACTIVE")) Then
-                        If devObj.CheckOutStatus = RenleRo.CheckOutStatus.checkedout Or devObj.CheckOutStatus = RenleRo.CheckOutStatus.checkedoutWithChildren Then
-                            devObj.SetVisibleType(RenleRo.ImageIndexes.inactiveSpareChecked) ' inactive spare with dev checked out  - 56
+                        If devObj.CheckOutStatus = RenleRo.CheckOutStatus.USERLOCKED Or devObj.CheckOutStatus = RenleRo.CheckOutStatus.SYSTEMLOCKED Then
+                            devObj.SetVisibleType(RenleRo.ImageIndexes.INACTIVE_SPARE_CHECKOUT) ' inactive spare with dev checked out  - 56
                         Else
-                            devObj.SetVisibleType(RenleRo.ImageIndexes.inactiveSpare) 'inactive spare device-32
+                            devObj.SetVisibleType(RenleRo.ImageIndexes.INACTIVE_SPARE) 'inactive spare device-32
                         End If
                     Else
-                        If devObj.CheckOutStatus = RenleRo.CheckOutStatus.checkedout Or devObj.CheckOutStatus = RenleRo.CheckOutStatus.checkedoutWithChildren Then
-                            devObj.SetVisibleType(RenleRo.ImageIndexes.spareChecked)
+                        If devObj.CheckOutStatus = RenleRo.CheckOutStatus.USERLOCKED Or devObj.CheckOutStatus = RenleRo.CheckOutStatus.SYSTEMLOCKED Then
+                            devObj.SetVisibleType(RenleRo.ImageIndexes.SPARE_CHECKOUT)
                         Else
-                            devObj.SetVisibleType(RenleRo.ImageIndexes.spare) 'spare device-8
+                            devObj.SetVisibleType(RenleRo.ImageIndexes.SPARE) 'spare device-8
                         End If
                     End If
                 Else
-                    If devObj.CheckOutStatus = RenleRo.CheckOutStatus.checkedout Or devObj.CheckOutStatus = RenleRo.CheckOutStatus.checkedoutWithChildren Then
-                        devObj.SetVisibleType(RenleRo.ImageIndexes.spareChecked)
+                    If devObj.CheckOutStatus = RenleRo.CheckOutStatus.USERLOCKED Or devObj.CheckOutStatus = RenleRo.CheckOutStatus.SYSTEMLOCKED Then
+                        devObj.SetVisibleType(RenleRo.ImageIndexes.SPARE_CHECKOUT)
                     Else
-                        devObj.SetVisibleType(RenleRo.ImageIndexes.spare) 'spare device-8
+                        devObj.SetVisibleType(RenleRo.ImageIndexes.SPARE) 'spare device-8
                     End If
                 End If
                 devObj.MayHaveChildren = False
@@ -823,10 +823,10 @@ Public Class DbhPosition
                         ' bDeleteDevice is True. Spare and warehouse devices remain, unlinked by
                         ' the UnLink above.
                         If TypeOf ChildrenList(i) Is RenleRo.Dev AndAlso (bDeleteDevice _
-                            And (DirectCast(ChildrenList(i), RenleRo.Dev).ImageIndex = RenleRo.ImageIndexes.installed _
-                            Or DirectCast(ChildrenList(i), RenleRo.Dev).ImageIndex = RenleRo.ImageIndexes.inactiveInstalled _
-                            Or DirectCast(ChildrenList(i), RenleRo.Dev).ImageIndex = RenleRo.ImageIndexes.installedChecked _
-                            Or DirectCast(ChildrenList(i), RenleRo.Dev).ImageIndex = RenleRo.ImageIndexes.inactiveInstalledChecked)) Then
+                            And (DirectCast(ChildrenList(i), RenleRo.Dev).ImageIndex = RenleRo.ImageIndexes.DEV_POS _
+                            Or DirectCast(ChildrenList(i), RenleRo.Dev).ImageIndex = RenleRo.ImageIndexes.INACTIVE_DEV_POS _
+                            Or DirectCast(ChildrenList(i), RenleRo.Dev).ImageIndex = RenleRo.ImageIndexes.DEV_POS_CHECKOUT _
+                            Or DirectCast(ChildrenList(i), RenleRo.Dev).ImageIndex = RenleRo.ImageIndexes.INACTIVE_DEV_POS_CHECKOUT)) Then
 
                             dbhDevice.DeleteDevice(DirectCast(ChildrenList(i), RenleRo.Dev), dataConnection)
                         End If
@@ -838,8 +838,8 @@ Public Class DbhPosition
             dbCmd.ExecuteNonQuery()
 
             'Clear Signatures and patch level versions related to position being deleted, if exists
-            If DbhSignature.GetSignatureCount(BxConst.QSignatureTargets.Position, posObj.PosCode, dataConnection) > 0 Then
-                DbhSignature.ClearSignatures(BxConst.QSignatureTargets.Position, posObj.PosCode, dataConnection)
+            If DbhSignature.GetSignatureCount(BxConst.QSignatureTargets.POSCODE, posObj.PosCode, dataConnection) > 0 Then
+                DbhSignature.ClearSignatures(BxConst.QSignatureTargets.POSCODE, posObj.PosCode, dataConnection)
             End If
 
             dbCmd = New OleDbCommand("DELETE FROM POSITION WHERE POSCODE = " & posObj.PosCode, dataConnection.DbConnection, dataConnection.DbTransaction)
@@ -848,7 +848,7 @@ Public Class DbhPosition
             ' False.
             bSucceeded = True
 
-            auditTrailLog.AddNewRecordToLog(posObj, posObj.ToString, "", AuditTrail.ActionNotes.Delete, "", "", "")
+            auditTrailLog.AddNewRecordToLog(posObj, posObj.ToString, "", AuditTrail.ActionNotes.Deleted, "", "", "")
 
             ' Update the EventHistory table to make it so that the position table number is unencumbered.
             Call DbhGeneral.UpdateFieldInTable(posObj.PosCode, Nothing, "EVENTHISTORY", "POSCODE", dataConnection)
@@ -859,7 +859,7 @@ Public Class DbhPosition
                 ' still be logged.
                 For Each woNumber As String In sWoNumbers
                     auditTrailLog.AddNewRecordToLog(uiText.GetUniversalText("FolderWorkOrders", "Work Orders"), woNumber, "" _
-                                                     , AuditTrail.ActionNotes.Delete, "", "", posObj.ToString)
+                                                     , AuditTrail.ActionNotes.Deleted, "", "", posObj.ToString)
                 Next
                 ' Delete Pendig work orders related to the Position
                 dbCmd = New OleDbCommand("DELETE FROM WOPENDINGCALPROCEDURE WHERE WOCODE IN (SELECT CODE FROM WORKORDERPENDING WHERE POSITIONID =  N'" & DuplicateApostrophe(CType(posObj, RenleRo.Base).ToString) & "')", _
@@ -970,7 +970,7 @@ Public Class DbhPosition
                                          iDevFuncCode, dataConnection.DbConnection, dataConnection.DbTransaction)
                         devFuncObj = New RenleRo.DevFunc("", iDevFuncCode, False)
                         auditTrailLog.AddNewRecordToLog(uiText.GetUniversalText("DEVICE", "Device") & "/" & uiText.GetUniversalText("FUNC", "Function"), _
-                                            dbhFunction.ObjectKeyFieldValue(devFuncObj, dataConnection), "", AuditTrail.ActionNotes.Create, "", "", "")
+                                            dbhFunction.ObjectKeyFieldValue(devFuncObj, dataConnection), "", AuditTrail.ActionNotes.Created, "", "", "")
                     Next
                 End If
             ElseIf posFuncObjs.Length > 0 Then
@@ -1197,7 +1197,7 @@ Public Class DbhPosition
                 If TypeOf aSubItems(i) Is RenleRo.PosFunc Then
                     Dim functionCode As Integer = dbhFunction.CreateFunctionForPosition(DirectCast(aSubItems(i), RenleRo.PosFunc).FuncCode, toPosCode, connection, transaction)
                     Dim posFuncObj As New RenleRo.PosFunc("", functionCode, False)
-                    auditTrailLog.AddNewRecordToLog(posFuncObj, dbhFunction.ObjectKeyFieldValue(posFuncObj, DataConnection), "", AuditTrail.ActionNotes.Create, "", "", "")
+                    auditTrailLog.AddNewRecordToLog(posFuncObj, dbhFunction.ObjectKeyFieldValue(posFuncObj, DataConnection), "", AuditTrail.ActionNotes.Created, "", "", "")
                     ' With DevCode 0 only the functions are copied. Otherwise the device linked to
                     ' the first linked function sets the reference. Only functions linked to that
                     ' same device get a device function on DevCode and a link. For example, with
@@ -1212,13 +1212,13 @@ Public Class DbhPosition
                                 Dim devFuncCode As Integer = dbhFunction.CreateFunctionForDevice(functionCode, DevCode, _
                                         connection, transaction)
                                 Dim devFuncObj As New RenleRo.DevFunc("", devFuncCode, False)
-                                auditTrailLog.AddNewRecordToLog(devFuncObj, dbhFunction.ObjectKeyFieldValue(devFuncObj, DataConnection), "", AuditTrail.ActionNotes.Create, "", "", "")
+                                auditTrailLog.AddNewRecordToLog(devFuncObj, dbhFunction.ObjectKeyFieldValue(devFuncObj, DataConnection), "", AuditTrail.ActionNotes.Created, "", "", "")
                                 dbhFunction.Link(False, _
                                                     New RenleRo.PosFunc("", functionCode, False), _
                                                     New RenleRo.DevFunc("", devFuncCode, False), _
                                                     connection, transaction)
                                 auditTrailLog.AddNewRecordToLog(sLinkObject, dbhFunction.ObjectKeyFieldValue(posFuncObj, DataConnection) & " <> " & dbhFunction.ObjectKeyFieldValue(devFuncObj, DataConnection), _
-                                                                    "", AuditTrail.ActionNotes.Create, "", "", "")
+                                                                    "", AuditTrail.ActionNotes.Created, "", "", "")
 
                             End If
                         End If
@@ -1631,7 +1631,7 @@ Public Class DbhPosition
                 .Connection = DataConnection.DbConnection
                 .Transaction = DataConnection.DbTransaction
                 .Parameters("POSCODE").Value = posObj.PosCode
-                .Parameters("STATUS").Value = RenleRo.CheckOutStatus.checkedout
+                .Parameters("STATUS").Value = RenleRo.CheckOutStatus.USERLOCKED
                 .Parameters("STATUSUSER").Value = user.UserID
                 .Parameters("STATUSTIME").Value = timestamp
                 .Parameters("STATUSUTCTIME").Value = timestamp.ToUniversalTime
@@ -1640,7 +1640,7 @@ Public Class DbhPosition
                 ' that is already checked out. The row count is then 0 and no audit entry is
                 ' written. A NULL STATUS never satisfies "<>", so such a row is not updated
                 ' either.
-                .Parameters("STATUS_BEFORE").Value = RenleRo.CheckOutStatus.checkedout
+                .Parameters("STATUS_BEFORE").Value = RenleRo.CheckOutStatus.USERLOCKED
                 If cmdUpdatePositionStatus.ExecuteNonQuery > 0 Then
                     auditTrailLog.AddNewRecordToLog(uiText.GetUniversalText("Check_Out_Position", "Check Out Position"), CType(posObj, RenleRo.Base).ToString, "" _
                                                          , uiText.GetUniversalText("MODIFIED", "Modified"))
@@ -1655,22 +1655,22 @@ Public Class DbhPosition
                         ' With a channel, only functions on that channel become checkedout.
                         If nChannelID = 0 Then
                             If bUpdateSubItems Then
-                                dbhFunction.ChangeFunctionStatus(DirectCast(ChildrenList(i), RenleRo.FuncBase), RenleRo.CheckOutStatus.checkedout)
+                                dbhFunction.ChangeFunctionStatus(DirectCast(ChildrenList(i), RenleRo.FuncBase), RenleRo.CheckOutStatus.USERLOCKED)
                             Else
-                                dbhFunction.ChangeFunctionStatus(DirectCast(ChildrenList(i), RenleRo.FuncBase), RenleRo.CheckOutStatus.checkedoutWithChildren)
+                                dbhFunction.ChangeFunctionStatus(DirectCast(ChildrenList(i), RenleRo.FuncBase), RenleRo.CheckOutStatus.SYSTEMLOCKED)
                             End If
                         Else
                             ' Every FuncBase child must be a PosFunc here. Any other type fails
                             ' this cast.
                             If nChannelID = dbhFunction.GetFunctionChannel(CType(ChildrenList(i), RenleRo.PosFunc).FuncCode) Then
-                                dbhFunction.ChangeFunctionStatus(DirectCast(ChildrenList(i), RenleRo.FuncBase), RenleRo.CheckOutStatus.checkedout)
+                                dbhFunction.ChangeFunctionStatus(DirectCast(ChildrenList(i), RenleRo.FuncBase), RenleRo.CheckOutStatus.USERLOCKED)
                             Else
-                                dbhFunction.ChangeFunctionStatus2(DirectCast(ChildrenList(i), RenleRo.FuncBase), RenleRo.CheckOutStatus.checkedoutWithChildren, RenleRo.CheckOutStatus.checkedin)
+                                dbhFunction.ChangeFunctionStatus2(DirectCast(ChildrenList(i), RenleRo.FuncBase), RenleRo.CheckOutStatus.SYSTEMLOCKED, RenleRo.CheckOutStatus.FREE)
                             End If
                         End If
-                    ElseIf TypeOf ChildrenList(i) Is RenleRo.Dev AndAlso (DirectCast(ChildrenList(i), RenleRo.Dev).ImageIndex = RenleRo.ImageIndexes.installed _
-                        Or DirectCast(ChildrenList(i), RenleRo.Dev).ImageIndex = RenleRo.ImageIndexes.inactiveInstalled _
-                        Or DirectCast(ChildrenList(i), RenleRo.Dev).ImageIndex = RenleRo.ImageIndexes.installedChecked) Then
+                    ElseIf TypeOf ChildrenList(i) Is RenleRo.Dev AndAlso (DirectCast(ChildrenList(i), RenleRo.Dev).ImageIndex = RenleRo.ImageIndexes.DEV_POS _
+                        Or DirectCast(ChildrenList(i), RenleRo.Dev).ImageIndex = RenleRo.ImageIndexes.INACTIVE_DEV_POS _
+                        Or DirectCast(ChildrenList(i), RenleRo.Dev).ImageIndex = RenleRo.ImageIndexes.DEV_POS_CHECKOUT) Then
                         ' Installed devices are checked out only when bUpdateSubItems is True.
                         If bUpdateSubItems Then
                             dbhDevice.CheckOutDevice(False, DirectCast(ChildrenList(i), RenleRo.Dev), 0, user, sCheckOutBy)
@@ -1694,9 +1694,9 @@ Public Class DbhPosition
                 For nCntr As Integer = 0 To SubItems.Length - 1
                     If TypeOf SubItems(nCntr) Is RenleRo.FuncBase Then
                         If nChannelID = 0 Then
-                            dbhFunction.ChangeFunctionStatus(DirectCast(SubItems(nCntr), RenleRo.FuncBase), RenleRo.CheckOutStatus.checkedin)
+                            dbhFunction.ChangeFunctionStatus(DirectCast(SubItems(nCntr), RenleRo.FuncBase), RenleRo.CheckOutStatus.FREE)
                         ElseIf nChannelID = dbhFunction.GetFunctionChannel(CType(SubItems(nCntr), RenleRo.PosFunc).FuncCode) Then
-                            dbhFunction.ChangeFunctionStatus(DirectCast(SubItems(nCntr), RenleRo.FuncBase), RenleRo.CheckOutStatus.checkedoutWithChildren)
+                            dbhFunction.ChangeFunctionStatus(DirectCast(SubItems(nCntr), RenleRo.FuncBase), RenleRo.CheckOutStatus.SYSTEMLOCKED)
                         End If
                     End If
                 Next nCntr
@@ -1706,7 +1706,7 @@ Public Class DbhPosition
             'nChannelID = 0 means connection model is set to Off - check out functions
             If Not nChannelID = 0 Then
                 For i As Integer = 0 To SubItems.Length - 1
-                    If TypeOf SubItems(i) Is RenleRo.FuncBase AndAlso dbhFunction.GetFunctionStatus(DirectCast(SubItems(i), RenleRo.FuncBase).FuncCode) = RenleRo.CheckOutStatus.checkedout Then
+                    If TypeOf SubItems(i) Is RenleRo.FuncBase AndAlso dbhFunction.GetFunctionStatus(DirectCast(SubItems(i), RenleRo.FuncBase).FuncCode) = RenleRo.CheckOutStatus.USERLOCKED Then
                         bCheckInPostion = False       'Checkin position only when all of its functions are checkin
                         Exit For
                     End If
@@ -1717,7 +1717,7 @@ Public Class DbhPosition
                 If nChannelID <> 0 Then
                     For i As Integer = 0 To SubItems.Length - 1
                         If TypeOf SubItems(i) Is RenleRo.FuncBase Then
-                            dbhFunction.ChangeFunctionStatus(DirectCast(SubItems(i), RenleRo.FuncBase), RenleRo.CheckOutStatus.checkedin)
+                            dbhFunction.ChangeFunctionStatus(DirectCast(SubItems(i), RenleRo.FuncBase), RenleRo.CheckOutStatus.FREE)
                         End If
                     Next
                 End If
@@ -1726,14 +1726,14 @@ Public Class DbhPosition
                     .Connection = DataConnection.DbConnection
                     .Transaction = DataConnection.DbTransaction
                     .Parameters("POSCODE").Value = posObj.PosCode
-                    .Parameters("STATUS").Value = RenleRo.CheckOutStatus.checkedin
+                    .Parameters("STATUS").Value = RenleRo.CheckOutStatus.FREE
                     .Parameters("STATUSUSER").Value = DBNull.Value
                     .Parameters("STATUSTIME").Value = DBNull.Value
                     .Parameters("STATUSUTCTIME").Value = DBNull.Value
                     .Parameters("STATUSLOCATION").Value = DBNull.Value
                     ' As at check-out, a position already checked in is not updated and not
                     ' logged.
-                    .Parameters("STATUS_BEFORE").Value = RenleRo.CheckOutStatus.checkedin
+                    .Parameters("STATUS_BEFORE").Value = RenleRo.CheckOutStatus.FREE
                     If .ExecuteNonQuery > 0 Then
                         auditTrailLog.AddNewRecordToLog(uiText.GetUniversalText("Check_In_Position", "Check In Position"), CType(posObj, RenleRo.Base).ToString _
                                              , "", uiText.GetUniversalText("MODIFIED", "Modified"))
@@ -1742,8 +1742,8 @@ Public Class DbhPosition
                 If bUpdateSubItems Then
                     For i As Integer = 0 To SubItems.Length - 1
                         ' Only devices whose icon shows them checked out are checked in here.
-                        If TypeOf SubItems(i) Is RenleRo.Dev AndAlso (DirectCast(SubItems(i), RenleRo.Dev).ImageIndex = RenleRo.ImageIndexes.installedChecked _
-                            Or DirectCast(SubItems(i), RenleRo.Dev).ImageIndex = RenleRo.ImageIndexes.inactiveInstalledChecked) Then
+                        If TypeOf SubItems(i) Is RenleRo.Dev AndAlso (DirectCast(SubItems(i), RenleRo.Dev).ImageIndex = RenleRo.ImageIndexes.DEV_POS_CHECKOUT _
+                            Or DirectCast(SubItems(i), RenleRo.Dev).ImageIndex = RenleRo.ImageIndexes.INACTIVE_DEV_POS_CHECKOUT) Then
                             dbhDevice.CheckInDevice(False, DirectCast(SubItems(i), RenleRo.Dev), 0)
                         End If
                     Next

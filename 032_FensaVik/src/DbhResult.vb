@@ -228,21 +228,21 @@ Public Class DbhResult
                 ' approved valid event gets ValidWithArrow, while an approved invalid one keeps
                 ' MinorCorrections and is still marked approved.
                 If resultObj.IsValid Then
-                    resultObj.SetVisibleType(ImageIndexes.Valid)
+                    resultObj.SetVisibleType(ImageIndexes.RESULT)
                 Else
-                    resultObj.SetVisibleType(ImageIndexes.MinorCorrections)
+                    resultObj.SetVisibleType(ImageIndexes.INACTIVE_RESULT)
                 End If
                 If ReadDb.GetBool(Reader, "LOCKED") Then
-                    resultObj.SetVisibleType(ImageIndexes.Locked)
-                    resultObj.ResultLockedStatus = ResultLockedStatus.lockedDefModifiedEvent
+                    resultObj.SetVisibleType(ImageIndexes.RESULT_LOCK)
+                    resultObj.ResultLockedStatus = ResultLockedStatus.LOCKED
                 Else
                     If ReadDb.GetBool(Reader, "ISAPPROVED") Then
                         If ReadDb.GetBool(Reader, "ISVALIDEVENT") Then
-                            resultObj.SetVisibleType(ImageIndexes.ValidWithArrow)
+                            resultObj.SetVisibleType(ImageIndexes.RESULT_APPROVE)
                         End If
                         resultObj.ResultLockedStatus = ResultLockedStatus.approved
                     Else
-                        resultObj.ResultLockedStatus = ResultLockedStatus.unlocked
+                        resultObj.ResultLockedStatus = ResultLockedStatus.DRAFT
                     End If
                 End If
 
@@ -478,7 +478,7 @@ Public Class DbhResult
     Public Sub DeleteCalibration(ByVal resObj As Result, ByVal dataConnection As IDataConnection)
         Dim sBuffer As New System.Text.StringBuilder
         '1.0 Log the delete
-        auditTrailLog.AddNewRecordToLog(resObj, ObjectKeyFieldValue(resObj, dataConnection), "", ActionNotes.DeleteCalibration, "", "", "", "", "")
+        auditTrailLog.AddNewRecordToLog(resObj, ObjectKeyFieldValue(resObj, dataConnection), "", ActionNotes.Deleted, "", "", "", "", "")
 
         DeleteCalibrationFromDatabase(resObj.EventCode, dataConnection)
     End Sub
@@ -705,11 +705,11 @@ Public Class DbhResult
             DeleteFromHistory("EVENTHISTORY", eventCode)
 
             'delete all TI, SC, WI, PO Documents that existed in EventCode
-            DbhDocumentLink.DeleteAllDocumentsForParent(eventCode, DocumentParentType.CalibrationEvent, dataConnection)
-            DbhDocumentLink.DeleteAllDocumentsForParent(eventCode, DocumentParentType.DeviceCalEvent, dataConnection)
-            DbhDocumentLink.DeleteAllDocumentsForParent(eventCode, DocumentParentType.DevFuncCalEvent, dataConnection)
-            DbhDocumentLink.DeleteAllDocumentsForParent(eventCode, DocumentParentType.PosCalEvent, dataConnection)
-            DbhDocumentLink.DeleteAllDocumentsForParent(eventCode, DocumentParentType.PosFuncCalEvent, dataConnection)
+            DbhDocumentLink.DeleteAllDocumentsForParent(eventCode, ValtaRa.Constants.ParentTypes.EVENTHISTORY, dataConnection)
+            DbhDocumentLink.DeleteAllDocumentsForParent(eventCode, ValtaRa.Constants.ParentTypes.DEVICEHISTORY, dataConnection)
+            DbhDocumentLink.DeleteAllDocumentsForParent(eventCode, ValtaRa.Constants.ParentTypes.FUNCHISTORY, dataConnection)
+            DbhDocumentLink.DeleteAllDocumentsForParent(eventCode, ValtaRa.Constants.ParentTypes.POSITIONHISTORY, dataConnection)
+            DbhDocumentLink.DeleteAllDocumentsForParent(eventCode, ValtaRa.Constants.ParentTypes.FUNCHISTORY, dataConnection)
         Catch ex As OleDb.OleDbException
             Console.WriteLine(ex.Message)
 
@@ -860,7 +860,7 @@ Public Class DbhResult
                     ' even when it cannot be logged.
                     Try
                         Dim resultObj As New Result("", 0, lEventCode)
-                        auditTrailLog.AddNewRecordToLog(resultObj, ObjectKeyFieldValue(resultObj, dataConnection), "", ActionNotes.DeleteCalibration, "", "", "", "", "")
+                        auditTrailLog.AddNewRecordToLog(resultObj, ObjectKeyFieldValue(resultObj, dataConnection), "", ActionNotes.Deleted, "", "", "", "", "")
                     Catch
                     End Try
                     DeleteCalibrationFromDatabase(lEventCode, dataConnection)

@@ -247,7 +247,7 @@ Public Class DbhSet
 
         ' POSITION holds 1 for position-based sets and 0 for device-based sets. Every query on
         ' SETDESCRIPTION uses this same mapping.
-        If SetType = RenleRo.SetTypes.Position Then
+        If SetType = RenleRo.SetTypes.POS_SET Then
             cmdGetSetsList.Parameters("POSITION").Value = 1
         Else
             cmdGetSetsList.Parameters("POSITION").Value = 0
@@ -550,7 +550,7 @@ Public Class DbhSet
 
         cmdIsExistingSetName.Parameters("NAME").Value = sName
 
-        If setType = RenleRo.SetTypes.Position Then
+        If setType = RenleRo.SetTypes.POS_SET Then
             cmdIsExistingSetName.Parameters("POSITION").Value = 1
         Else
             cmdIsExistingSetName.Parameters("POSITION").Value = 0
@@ -588,7 +588,7 @@ Public Class DbhSet
 
         cmdFunctionExists.Parameters("NAME").Value = sName
 
-        If setType = RenleRo.SetTypes.Position Then
+        If setType = RenleRo.SetTypes.POS_SET Then
             cmdFunctionExists.Parameters("POSITION").Value = 1
         Else
             cmdFunctionExists.Parameters("POSITION").Value = 0
@@ -628,7 +628,7 @@ Public Class DbhSet
 
         cmdGetSetCodeByName.Parameters("NAME").Value = sName
 
-        If setType = ValleRo.SetTypes.Position Then
+        If setType = ValleRo.SetTypes.PositionSet Then
             cmdGetSetCodeByName.Parameters("POSITION").Value = 1
         Else
             cmdGetSetCodeByName.Parameters("POSITION").Value = 0
@@ -739,7 +739,7 @@ Public Class DbhSet
             cmdInsertSet.Connection = MyBase.DataConnection.DbConnection
             cmdInsertSet.Transaction = MyBase.DataConnection.DbTransaction
 
-            cmdInsertSet.Parameters("POSITION").Value = (setType = ValleRo.SetTypes.Position)
+            cmdInsertSet.Parameters("POSITION").Value = (setType = ValleRo.SetTypes.PositionSet)
             cmdInsertSet.Parameters("NAME").Value = sName
             ' The description comes from the localized UI text, with the English fallback shown.
             cmdInsertSet.Parameters("DESCRIPTION").Value = uiText.GetUniversalText("AUTOCREATEDSET", "Automatically created set.")
@@ -750,7 +750,7 @@ Public Class DbhSet
         cmdGetSetCodeByName.Connection = MyBase.DataConnection.DbConnection
         cmdGetSetCodeByName.Transaction = MyBase.DataConnection.DbTransaction
 
-        cmdGetSetCodeByName.Parameters("POSITION").Value = (setType = ValleRo.SetTypes.Position)
+        cmdGetSetCodeByName.Parameters("POSITION").Value = (setType = ValleRo.SetTypes.PositionSet)
         cmdGetSetCodeByName.Parameters("NAME").Value = sName
 
         ' The code is read back by name so that the same path works both for a set inserted just
@@ -760,15 +760,15 @@ Public Class DbhSet
         For Each eventInfo In eventInfoList
             ' Position sets take the position-side function of each joint, and device sets take
             ' the device-side function.
-            If setType = ValleRo.SetTypes.Position Then
+            If setType = ValleRo.SetTypes.PositionSet Then
                 If Not eventInfo Is Nothing Then
-                    If Not FunctionExists(sName, ValleRo.RenleRo.SetTypes.Position, eventInfo.JointInfo.PosFuncCode) Then
+                    If Not FunctionExists(sName, ValleRo.RenleRo.SetTypes.POS_SET, eventInfo.JointInfo.PosFuncCode) Then
                         AddFunctionToSet(nSetCode, eventInfo.JointInfo.PosFuncCode)
                     End If
                 End If
             Else
                 If Not eventInfo Is Nothing Then
-                    If Not FunctionExists(sName, ValleRo.RenleRo.SetTypes.Device, eventInfo.JointInfo.DevFuncCode) Then
+                    If Not FunctionExists(sName, ValleRo.RenleRo.SetTypes.DEV_SET, eventInfo.JointInfo.DevFuncCode) Then
                         AddFunctionToSet(nSetCode, eventInfo.JointInfo.DevFuncCode)
                     End If
                 End If
@@ -777,19 +777,19 @@ Public Class DbhSet
 
         ' The audit text reads, for example, "Position Sets" or "Device Sets", using the localized
         ' words.
-        If setType = ValleRo.SetTypes.Position Then
+        If setType = ValleRo.SetTypes.PositionSet Then
             sDescription = uiText.GetUniversalText("POSITION", "Position")
         Else
             sDescription = uiText.GetUniversalText("DEVICE", "Device")
         End If
 
-        newSetObj = New ValleRo.RenleRo.SetObj(sName, nSetCode, ValleRo.RenleRo.SetTypes.Position)
+        newSetObj = New ValleRo.RenleRo.SetObj(sName, nSetCode, ValleRo.RenleRo.SetTypes.POS_SET)
         ' The audit key is built from the set code alone, so the set type given to the SetObj
         ' above does not affect it.
         newSetObjKey = ObjectKeyFieldValue(newSetObj, MyBase.DataConnection)
 
         auditTrailLog.AddNewRecordToLog(sDescription & " " & uiText.GetUniversalText("SETDESCRIPTION", "Sets"), newSetObjKey, "",
-                                        ValleRo.AuditTrail.ActionNotes.Auto, "", "", "", "", "")
+                                        ValleRo.AuditTrail.ActionNotes.Created, "", "", "", "", "")
     End Sub
 
     Public Overloads Function ObjectKeyFieldValue(ByVal setObj As SetObj, ByVal dataConnection As IDataConnection) As String Implements ISetServices.ObjectKeyFieldValue

@@ -205,7 +205,7 @@ Public Class DbhSignature
         ' A non-empty POSFUNCCODE selects the position path, otherwise the device path. The
         ' results build "ID/abbreviation/time", for example "P-101/FT/" followed by the formatted
         ' event time.
-        If signatureParent = BxConst.QSignatureTargets.EventHistory Then
+        If signatureParent = BxConst.QSignatureTargets.EVENTCODE Then
             sPosFuncCode = DbhGeneral.GetValueWhereX(dbcode, "POSFUNCCODE", "EVENTHISTORY",
                                                      "EVENTCODE", dataConnection)
 
@@ -229,10 +229,10 @@ Public Class DbhSignature
         End If
 
         ' A save requested without a target gets an empty description and runs no query.
-        If signatureParent = BxConst.QSignatureTargets.Unknown Then
+        If signatureParent = BxConst.QSignatureTargets.NONE Then
             'This is to handle the situation where a signature saving is request without a target
             Return ""
-        ElseIf signatureParent = BxConst.QSignatureTargets.PosAndDev Then
+        ElseIf signatureParent = BxConst.QSignatureTargets.POSDEVCODE Then
             With sqlString
                 .Append("SELECT POSITION.POSID AS SIGNTARGET FROM POSITION WHERE POSCODE = ")
                 .Append(dbcode)
@@ -265,11 +265,11 @@ Public Class DbhSignature
         Else
             With sqlString
                 Select Case signatureParent
-                    Case BxConst.QSignatureTargets.Position
+                    Case BxConst.QSignatureTargets.POSCODE
                         .Append("SELECT POSITION.POSID AS SIGNTARGET FROM POSITION WHERE POSCODE = ")
-                    Case BxConst.QSignatureTargets.Device
+                    Case BxConst.QSignatureTargets.DEVCODE
                         .Append("SELECT DEVICE.DEVID AS SIGNTARGET FROM DEVICE WHERE DEVCODE = ")
-                    Case BxConst.QSignatureTargets.EventHistory
+                    Case BxConst.QSignatureTargets.EVENTCODE
                         .Append("SELECT EVENTHISTORY.EVENTTIME AS SIGNTARGET FROM EVENTHISTORY WHERE EVENTCODE = ")
                 End Select
                 .Append(dbcode)
@@ -282,7 +282,7 @@ Public Class DbhSignature
                 ' If the target row or its value is missing, the function returns Nothing, not "".
                 If Not targetObject Is Nothing AndAlso targetObject IsNot DBNull.Value Then
 
-                    If signatureParent = BxConst.QSignatureTargets.EventHistory Then
+                    If signatureParent = BxConst.QSignatureTargets.EVENTCODE Then
                         Dim tempUTC As String =
                             DbhGeneral.GetValueWhereX(dbcode, "UTCTIME", "EVENTHISTORY",
                                                       "EVENTCODE", dataConnection)

@@ -32,7 +32,7 @@ Public Class dalCalibModuleModel
 
     Friend WithEvents dbConnection As System.Data.OleDb.OleDbConnection
     Public WithEvents daCalibModuleModel As System.Data.OleDb.OleDbDataAdapter
-    Public WithEvents DsCalibModuleModel1 As ValleRo.dsCalibModuleModel
+    Public WithEvents DsCalibModuleModel1 As FensaVik.dsCalibModuleModel
 
     'Component can be modified using the Component Designer.
     'Do not modify using the code editor.
@@ -54,7 +54,7 @@ Public Class dalCalibModuleModel
         Me.OleDbInsertCommand1 = New System.Data.OleDb.OleDbCommand()
         Me.OleDbSelectCommand1 = New System.Data.OleDb.OleDbCommand()
         Me.OleDbUpdateCommand1 = New System.Data.OleDb.OleDbCommand()
-        Me.DsCalibModuleModel1 = New ValleRo.dsCalibModuleModel()
+        Me.DsCalibModuleModel1 = New FensaVik.dsCalibModuleModel()
         CType(Me.DsCalibModuleModel1, System.ComponentModel.ISupportInitialize).BeginInit()
         '
         'daCalibModuleModel

@@ -6,6 +6,7 @@ namespace Ipc.Tests
     /// <summary>
     /// Conv packs message fields into the 128-byte info block of a mailslot message.
     /// </summary>
+    [Collection("Conv code page")]
     public class ConvTests
     {
         [Fact]

@@ -13,7 +13,7 @@ namespace ValleRo.RenleRo
 		public CalProcedure(string sText, int nDbCode)
 			: base(sText, nDbCode)
 		{
-			visibleType = ImageIndexes.FUNCT;
+			visibleType = ImageIndexes.ITEM;
 		}
 
 		public ImageIndexes ImageIndex
@@ -26,6 +26,11 @@ namespace ValleRo.RenleRo
 			get { return sTip; }
 			set { sTip = value; }
 		}
+
+		/// <summary>
+		/// Status of the work order of the procedure.
+		/// </summary>
+		public ValtaRa.Constants.WorkOrderStatuses WorkOrderStatus { get; set; }
 
 		public override bool Equals(object obj)
 		{

@@ -27,6 +27,36 @@ namespace ValleRo.RenleRo
 			set { sTip = value; }
 		}
 
+		/// <summary>
+		/// Code of the object the document belongs to.
+		/// </summary>
+		public int ParentCode { get; set; }
+		/// <summary>
+		/// Kind of that object, a ValtaRa.Constants.ParentTypes value.
+		/// </summary>
+		public int ParentType { get; set; }
+		/// <summary>
+		/// The document: a file path or name.
+		/// </summary>
+		public string Name
+		{
+			get { return sText; }
+			set { sText = value; }
+		}
+		public string Description { get; set; }
+		/// <summary>
+		/// True when the document goes to the calibrator with the procedure.
+		/// </summary>
+		public bool SendToCalibrator { get; set; }
+		/// <summary>
+		/// True when the file itself is kept in the database.
+		/// </summary>
+		public bool FileStoredInDatabase { get; set; }
+		/// <summary>
+		/// The file contents to store in the database.
+		/// </summary>
+		public byte[] FileToStore { get; set; }
+
 		public override bool Equals(object obj)
 		{
 			// Objects of this type match on DbCode alone.

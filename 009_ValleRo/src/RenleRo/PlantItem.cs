@@ -44,6 +44,11 @@ namespace ValleRo.RenleRo
 			set { sPath = value; }
 		}
 
+		/// <summary>
+		/// Code of the parent item; 0 at the top of the plant structure.
+		/// </summary>
+		public int ParentCode { get; set; }
+
 		public ImageIndexes ImageIndex
 		{
 			get { return visibleType; }

@@ -27,6 +27,31 @@ namespace ValleRo.RenleRo
 			set { sTip = value; }
 		}
 
+		/// <summary>
+		/// Code of the signed position, device or event (the column GetList names).
+		/// </summary>
+		public int SignTargetCode { get; set; }
+		public DateTime SignTime { get; set; }
+		public DateTime SignUtcTime { get; set; }
+		/// <summary>
+		/// Code of the audit trail row written with the signature.
+		/// </summary>
+		public int AuditTrailRef { get; set; }
+		public string SignVersion { get; set; }
+		/// <summary>
+		/// Code of the chosen signature status (pick list SIGNSTATUS), 0 for none.
+		/// </summary>
+		public int SignStatusCode { get; set; }
+		/// <summary>
+		/// Text of the signature status.
+		/// </summary>
+		public string SignStatus { get; set; }
+		public bool Approved { get; set; }
+		public string SignedByID { get; set; }
+		public string SignedByName { get; set; }
+		public string SignedByTitle { get; set; }
+		public string CertificateNo { get; set; }
+
 		public override bool Equals(object obj)
 		{
 			// Objects of this type match on DbCode alone.

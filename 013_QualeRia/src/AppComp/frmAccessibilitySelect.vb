@@ -18,7 +18,7 @@ Public Class frmAccessibilitySelect
 		' Must be False while GroupListRefresh sets check marks, so the ItemCheck guard does not
 		' undo them.
 		_isLoaded = False
-		UserGroupList1.Session = Bxb.Session
+		UserGroupList1.Session = Talbedex.Session
 		UserGroupListView.BxUpdateFromSource()
 		UserGroupListView.SmallImageList = ilsObjects
 		GroupListRefresh(sGroups)

@@ -11,7 +11,7 @@ Public Class frmLink
 		Me.posObj = posObj
 		Me.devObj = devObj
 		' Hide keeps the dialog alive, so the caller can read chkSpareDevice afterwards.
-		lblAction.Text = BxbLang.LangMan.GetDialogText("install_device", _
+		lblAction.Text = TalbedexLang.LangMan.GetDialogText("install_device", _
 				"Installing device '%1' in position '%2'.", _
 				devObj.ToString, posObj.ToString)
 		' When linking is not possible, installing as a spare is preselected.

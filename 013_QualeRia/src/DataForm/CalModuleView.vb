@@ -1,12 +1,12 @@
 Imports BrideLia
 Imports RenmeNia
 Imports AlmeTor
-Imports BxbLang
+Imports TalbedexLang
 Imports ValleRo.RenleRo
 Imports ValtaRa
 Imports ValtaRa.Constants
 Imports BrideLia.DataAware
-Imports BxbLang.LangMan
+Imports TalbedexLang.LangMan
 Imports ValleRo
 
 Namespace DataForm
@@ -30,7 +30,7 @@ Public Class CalModuleView
         InitializeComponent()
         'Add any initialization after the InitializeComponent() call
 
-        Me.CalibModuleViewData1.Session = Bxb.Session
+        Me.CalibModuleViewData1.Session = Talbedex.Session
 
         ' The designer leaves these list sources as Nothing, so they must be assigned after
         ' InitializeComponent.
@@ -46,7 +46,7 @@ Public Class CalModuleView
         butAccessibility.Visible = txtAccessibility.Visible()
 
         ' Document links are shown only when the session allows the DOCUMENTS action.
-        Me.DocumentLinkView.Visible = CType(Bxb.Session, BrideLia.Session).ActionAllowed(ValleRo.BxConst.QActions.DOCUMENTS)
+        Me.DocumentLinkView.Visible = CType(Talbedex.Session, BrideLia.Session).ActionAllowed(ValleRo.BxConst.QActions.DOCUMENTS)
 
         BxReCreateLayout()
 
@@ -125,8 +125,8 @@ Public Class CalModuleView
             ' Both periods are converted to days before comparing. For example, if the due-within
             ' setting converts to 30 days and the interval to 14 days, then 30 > 14 and the
             ' question is shown. Equal values pass without a question.
-            If Bxb.Session.AppSettings.ConvertToDays(Bxb.Session.AppSettings.DueForCalibratorCalibration.Interval, Bxb.Session.AppSettings.DueForCalibratorCalibration.IntervalUnit) > _
-                Bxb.Session.AppSettings.ConvertToDays(CInt(Me.txtCalPeriod.Text), CType(Me.cboCalPeriod.SelectedItem, ValleRo.RenleRo.ListObj).DbCode) Then
+            If Talbedex.Session.AppSettings.ConvertToDays(Talbedex.Session.AppSettings.DueForCalibratorCalibration.Interval, Talbedex.Session.AppSettings.DueForCalibratorCalibration.IntervalUnit) > _
+                Talbedex.Session.AppSettings.ConvertToDays(CInt(Me.txtCalPeriod.Text), CType(Me.cboCalPeriod.SelectedItem, ValleRo.RenleRo.ListObj).DbCode) Then
                 Dim caption As String = LangMan.GetuniversalText("DueWithinViolation_caption", "Due within period violation")
                 Dim msg As String = LangMan.GetDialogText("DueWithinViolation_message", "Calibration Interval is shorter than Due within period defined in Options. This is not recommended, because it can generate wrong due date if calibrations are not saved in chronological order. Do you want to continue saving?")
                 Dim proceed As DialogResult = MessageBox.Show(msg, caption, MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation)
@@ -325,7 +325,7 @@ Public Class CalModuleView
         Dim addNewFrm As frmAddNew = Nothing
         Try
             Try
-                If Bxb.AppMode = Bxb.AppModes.CLIENT_SERVER Then Me.cboModuleModel.DiscardUpdate = True
+                If Talbedex.AppMode = Talbedex.AppModes.CLIENT_SERVER Then Me.cboModuleModel.DiscardUpdate = True
 
                 addNewFrm = New frmAddNew(modelModuleModelView, _ImageList)
                 If Not Me.cboManufacturer.SelectedItem Is Nothing Then

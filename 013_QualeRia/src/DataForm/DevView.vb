@@ -33,7 +33,7 @@ Partial Public Class DevView
 
         InitializeComponent()
 
-        Me.DevViewData1.Session = Bxb.Session
+        Me.DevViewData1.Session = Talbedex.Session
 
         Me.cboModel.BxListSource = Me.DevViewData1.ModelList
         Me.cboDeviceOwnerGroup.BxListSource = Me.DevViewData1.PersonGroupList
@@ -41,20 +41,20 @@ Partial Public Class DevView
 
         Me.BxElectronicSignatureTarget = ValleRo.BxConst.QSignatureTargets.DEVICE
 
-        Me.SignStatusList.Session = Bxb.Session
+        Me.SignStatusList.Session = Talbedex.Session
 
         ' Sign. Object Visibility
-        If Bxb.Session.AppSettings.AuditTrail.ElectronicSignature Then
+        If Talbedex.Session.AppSettings.AuditTrail.ElectronicSignature Then
             Me.SignatureView1.ApproveType = ValleRo.BxConst.ApproveTypes.ApproveByDev
             Me.SignatureView1.Visible = True
         Else
             Me.SignatureView1.Visible = False
         End If
         ' Either of the two action rights enables the sign button.
-        SignatureView1.SignButtonEnabled = Bxb.Session.ActionAllowed(-7200) Or Bxb.Session.ActionAllowed(-9320)
+        SignatureView1.SignButtonEnabled = Talbedex.Session.ActionAllowed(-7200) Or Talbedex.Session.ActionAllowed(-9320)
 
         'Document Link View
-        Me.DocumentLinkView.Visible = Bxb.Session.ActionAllowed(-551)
+        Me.DocumentLinkView.Visible = Talbedex.Session.ActionAllowed(-551)
 
         'Accessibility visibility
         Me.txtAccessibility.Visible = Me.DevViewData1.IsAccessibilityViewAllowed
@@ -69,7 +69,7 @@ Partial Public Class DevView
         Me.chkCheckedOut.BxFieldId = ""
         Me.chkCheckedOut.BxTableId = ""
 
-        Me._sBxCaption = BxbLang.LangMan.GetFormText("DevView", "Device", BxbLang.LangMan.ReturnTextTypes.FORM_TITLE)
+        Me._sBxCaption = TalbedexLang.LangMan.GetFormText("DevView", "Device", TalbedexLang.LangMan.ReturnTextTypes.FORM_TITLE)
 
         ' The layout is rebuilt because visibility was changed above.
         Me.BxReCreateLayout()
@@ -130,7 +130,7 @@ Partial Public Class DevView
             Me.txtAccessibility.Text = Me.DevViewData1.InheritPositionAccessibility(_position.PosCode)
         End If
         If Not Me.DevViewData1.DevObj Is Nothing Then
-            If Bxb.Session.AppSettings.AuditTrail.ElectronicSignature Then
+            If Talbedex.Session.AppSettings.AuditTrail.ElectronicSignature Then
                 Me.SignatureView1.dbCode = Me.DevViewData1.DevObj.DevCode
                 Me.SignatureView1.BxUpdateFromSource()
             End If
@@ -152,7 +152,7 @@ Partial Public Class DevView
         Me.SetAccessibilityPermission()
         Me._origIsActive = CType(Me.chkActiveDev.Checked, Boolean)
         DevViewData1.UpdateProcedureActivation(False)
-        If Bxb.Session.AppSettings.AuditTrail.ElectronicSignature Then
+        If Talbedex.Session.AppSettings.AuditTrail.ElectronicSignature Then
             ' A new device has no code yet, so the signature view is loaded for code 0.
             Me.SignatureView1.dbCode = 0
             Me.SignatureView1.BxUpdateFromSource()
@@ -168,7 +168,7 @@ Partial Public Class DevView
         DevViewData1.UpdateProcedureActivation(False)
 
         Me.SetAccessibilityPermission()
-        If Bxb.Session.AppSettings.AuditTrail.ElectronicSignature Then
+        If Talbedex.Session.AppSettings.AuditTrail.ElectronicSignature Then
             Me.SignatureView1.BxBeginEdit()
         End If
         ' The active flag can always be switched on. An active device can only be switched off
@@ -182,7 +182,7 @@ Partial Public Class DevView
         'die änderungen des letzten abgebrochenen Dialoges übenommen werden!!!
         Me.cboModel.BxUpdateFromSource()
         MyBase.BxCancelEdit()
-        If Bxb.Session.AppSettings.AuditTrail.ElectronicSignature Then
+        If Talbedex.Session.AppSettings.AuditTrail.ElectronicSignature Then
             Me.SignatureView1.BxCancelEdit()
         End If
         ' Cancelling drops the wizard position and the copied ID, like a completed save does.
@@ -276,7 +276,7 @@ Partial Public Class DevView
             ' In the wizard the signature view is not ended here. _bWizarded is cleared just
             ' below.
             If Not _bWizarded Then
-                If Bxb.Session.AppSettings.AuditTrail.ElectronicSignature Then
+                If Talbedex.Session.AppSettings.AuditTrail.ElectronicSignature Then
                     Me.SignatureView1.BxEndEdit()
                     Me.SignatureView1.BxUpdateFromSource()
                 End If
@@ -301,7 +301,7 @@ Partial Public Class DevView
 
     Public Overrides Sub BxClear()
         MyBase.BxClear()
-        If Bxb.Session.AppSettings.AuditTrail.ElectronicSignature Then
+        If Talbedex.Session.AppSettings.AuditTrail.ElectronicSignature Then
             Me.SignatureView1.BxClear()
         End If
     End Sub
@@ -342,8 +342,8 @@ Partial Public Class DevView
             ' Only this OLE DB error code is reported as a locked record. Other codes are
             ' rethrown.
             If ex.ErrorCode = -2147217871 Then
-                Dim sCaption As String = BxbLang.LangMan.GetuniversalText("save_failed_caption", "Saving error")
-                Dim sText As String = BxbLang.LangMan.GetDialogText("RecordLocked", "Record is locked by another user.")
+                Dim sCaption As String = TalbedexLang.LangMan.GetuniversalText("save_failed_caption", "Saving error")
+                Dim sText As String = TalbedexLang.LangMan.GetDialogText("RecordLocked", "Record is locked by another user.")
                 MessageBox.Show(sText, sCaption, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Else
                 Throw ex
@@ -369,7 +369,7 @@ Partial Public Class DevView
         Me.DocumentLinkView.Visible = False
         Me.SignatureView1.Visible = False
 
-        If Bxb.Session.AppSettings.AuditTrail.ElectronicSignature Then
+        If Talbedex.Session.AppSettings.AuditTrail.ElectronicSignature Then
             Me.chkApproved.Visible = True
             Me.cboSignStatus.Visible = True
         End If
@@ -390,7 +390,7 @@ Partial Public Class DevView
             'Wenn Status = 0 leeren String für _sCheckedBy aus dem Record holen,
             'sonst Constant "Checked Out by " in String schreiben
             If Not value Is Nothing AndAlso CType(value, Integer) <> 0 Then
-                _sCheckedBy = BxbLang.LangMan.GetuniversalText("checked_out_by", "Checked Out by ")
+                _sCheckedBy = TalbedexLang.LangMan.GetuniversalText("checked_out_by", "Checked Out by ")
             Else
                 _sCheckedBy = ""
             End If
@@ -403,7 +403,7 @@ Partial Public Class DevView
         ElseIf sTable = "DEVICE" And sField = "STATUSUTCTIME" Then
             If Not value Is Nothing Then _sCheckedBy &=
                 RTrim(ValleRo.DateTimeHandler.ShowDateTimeWithUTCOffset(_statusTime, CType(value, Date),
-                                                                          Bxb.Session.AppSettings.GeneralSettings.ShowUTCOffset))
+                                                                          Talbedex.Session.AppSettings.GeneralSettings.ShowUTCOffset))
         End If
         ' Always reports the value as handled, also for fields not listed here.
         Return True
@@ -424,10 +424,10 @@ Partial Public Class DevView
     Public Sub Delete() Implements ValleRo.IDeletable.Delete
         If Not Me.ConfirmDelete Then Exit Sub
         Dim bElectronicSignOK As Boolean = False
-        If Bxb.Session.AppSettings.AuditTrail.ElectronicSignature Then
+        If Talbedex.Session.AppSettings.AuditTrail.ElectronicSignature Then
             ' DevObj must be set here. With electronic signatures on, the device is only deleted
             ' after the signature is saved.
-            bElectronicSignOK = Bxb.SaveElectronicSignature(ValleRo.BxConst.QSignatureTargets.DEVICE, Me.DevViewData1.DevObj.DevCode, 0)
+            bElectronicSignOK = Talbedex.SaveElectronicSignature(ValleRo.BxConst.QSignatureTargets.DEVICE, Me.DevViewData1.DevObj.DevCode, 0)
         Else
             bElectronicSignOK = True
         End If
@@ -479,9 +479,9 @@ Partial Public Class DevView
 #End Region
 
     Public Function GetDescription() As String Implements ValleRo.IDescriptible.GetDescription
-        Return BxbLang.LangMan.GetToolTipText("device_description",
+        Return TalbedexLang.LangMan.GetToolTipText("device_description",
                                               "A device object is the physical device containing the function blocks to calibrate or maintain",
-                                              BxbLang.LangMan.ReturnTextTypes.FORM_TITLE)
+                                              TalbedexLang.LangMan.ReturnTextTypes.FORM_TITLE)
     End Function
 
     Private Sub cboDeviceOwnerGroup_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) _
@@ -508,7 +508,7 @@ Partial Public Class DevView
     End Function
 
     Public Overrides Function ToString() As String
-        Return BxbLang.LangMan.GetFormText("DevView", "Device", BxbLang.LangMan.ReturnTextTypes.FORM_TITLE)
+        Return TalbedexLang.LangMan.GetFormText("DevView", "Device", TalbedexLang.LangMan.ReturnTextTypes.FORM_TITLE)
     End Function
 
     Private Sub chkActiveDev_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkActiveDev.CheckedChanged
@@ -516,19 +516,19 @@ Partial Public Class DevView
         ' below re-enters this handler but finds no change, so no second prompt appears.
         If Not Me.BxEditActiveFlag Then Exit Sub
         If Not Me.chkActiveDev.Checked = Me._origIsActive Then
-            Dim sCaption As String = BxbLang.LangMan.GetuniversalText("Activation_change", "Activation change")
+            Dim sCaption As String = TalbedexLang.LangMan.GetuniversalText("Activation_change", "Activation change")
             Dim sMessage As String
-            If Bxb.Session.DeviceHasProcedures(Me.DevViewData1.DevObj) Then
+            If Talbedex.Session.DeviceHasProcedures(Me.DevViewData1.DevObj) Then
                 ' Without procedure edit rights the change is undone when the device has
                 ' procedures. The confirmation is then not asked.
-                If Not Bxb.Session.ActionAllowed(-2150) Then
-                    sMessage = BxbLang.LangMan.GetDialogText("PosDev_Activation_change_rights", "Changing this activation will also correspondingly change the activation for all underlying procedures. You do not have edit rights for procedure!")
+                If Not Talbedex.Session.ActionAllowed(-2150) Then
+                    sMessage = TalbedexLang.LangMan.GetDialogText("PosDev_Activation_change_rights", "Changing this activation will also correspondingly change the activation for all underlying procedures. You do not have edit rights for procedure!")
                     MessageBox.Show(sMessage, sCaption, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                     Me.chkActiveDev.Checked = Me._origIsActive
                     Exit Sub
                 End If
             End If
-            sMessage = BxbLang.LangMan.GetDialogText("PosDev_Activation_change_confirm", "Changing this activation will also correspondingly change the activation for all underlying procedures. Do you want to change the activation?")
+            sMessage = TalbedexLang.LangMan.GetDialogText("PosDev_Activation_change_confirm", "Changing this activation will also correspondingly change the activation for all underlying procedures. Do you want to change the activation?")
             Dim drRes As DialogResult = MessageBox.Show(sMessage, sCaption, MessageBoxButtons.YesNo, MessageBoxIcon.Warning)
             If drRes = DialogResult.No Then
                 Me.chkActiveDev.Checked = Me._origIsActive

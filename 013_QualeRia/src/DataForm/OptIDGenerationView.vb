@@ -2,7 +2,7 @@ Option Explicit On
 Option Strict On
 Imports RenmeNia
 Imports JalriZo
-Imports BxbLang
+Imports TalbedexLang
 Imports ValleRo
 Imports FenlaTec
 Imports System.Windows.Forms.Form
@@ -36,32 +36,32 @@ Public Class OptIDGenerationView
     End Sub
 
     Public Sub PutDataInFields()
-        chkPosIDGen.Checked = Bxb.Session.AppSettings.IDGeneration.GenPosID
-        chkCopyPosID.Checked = Bxb.Session.AppSettings.IDGeneration.CopyPosID
-        chkDevIDGen.Checked = Bxb.Session.AppSettings.IDGeneration.GenDevID
+        chkPosIDGen.Checked = Talbedex.Session.AppSettings.IDGeneration.GenPosID
+        chkCopyPosID.Checked = Talbedex.Session.AppSettings.IDGeneration.CopyPosID
+        chkDevIDGen.Checked = Talbedex.Session.AppSettings.IDGeneration.GenDevID
     End Sub
 
     Public Sub GetDataFromFields()
         ' Logging must run before the settings are overwritten below, because each check compares
         ' the stored value with the box.
-        If Bxb.Session.AppSettings.AuditTrail.Enabled Then
-            If Bxb.Session.AppSettings.IDGeneration.GenPosID <> chkPosIDGen.Checked Then
-                Bxb.Session.ProcessAuditTrailLog(LangMan.GetuniversalText("Options", "Options"), LangMan.GetuniversalText("ID_Generation", "ID Generation"), Bxb.Session.User.DbCode, "", LangMan.GetuniversalText("MODIFIED", "Modified"), "", "", Me.lblPosIDGen.Text, Bxb.Session.AppSettings.IDGeneration.GenPosID, chkPosIDGen.Checked.ToString, False)
+        If Talbedex.Session.AppSettings.AuditTrail.Enabled Then
+            If Talbedex.Session.AppSettings.IDGeneration.GenPosID <> chkPosIDGen.Checked Then
+                Talbedex.Session.ProcessAuditTrailLog(LangMan.GetuniversalText("Options", "Options"), LangMan.GetuniversalText("ID_Generation", "ID Generation"), Talbedex.Session.User.DbCode, "", LangMan.GetuniversalText("MODIFIED", "Modified"), "", "", Me.lblPosIDGen.Text, Talbedex.Session.AppSettings.IDGeneration.GenPosID, chkPosIDGen.Checked.ToString, False)
             End If
 
-            If Bxb.Session.AppSettings.IDGeneration.CopyPosID <> chkCopyPosID.Checked Then
-                Bxb.Session.ProcessAuditTrailLog(LangMan.GetuniversalText("Options", "Options"), LangMan.GetuniversalText("ID_Generation", "ID Generation"), Bxb.Session.User.DbCode, "", LangMan.GetuniversalText("MODIFIED", "Modified"), "", "", Me.lblCopyPosID.Text, Bxb.Session.AppSettings.IDGeneration.CopyPosID, chkCopyPosID.Checked.ToString, False)
+            If Talbedex.Session.AppSettings.IDGeneration.CopyPosID <> chkCopyPosID.Checked Then
+                Talbedex.Session.ProcessAuditTrailLog(LangMan.GetuniversalText("Options", "Options"), LangMan.GetuniversalText("ID_Generation", "ID Generation"), Talbedex.Session.User.DbCode, "", LangMan.GetuniversalText("MODIFIED", "Modified"), "", "", Me.lblCopyPosID.Text, Talbedex.Session.AppSettings.IDGeneration.CopyPosID, chkCopyPosID.Checked.ToString, False)
             End If
 
-            If Bxb.Session.AppSettings.IDGeneration.GenDevID <> chkDevIDGen.Checked Then
-                Bxb.Session.ProcessAuditTrailLog(LangMan.GetuniversalText("Options", "Options"), LangMan.GetuniversalText("ID_Generation", "ID Generation"), Bxb.Session.User.DbCode, "", LangMan.GetuniversalText("MODIFIED", "Modified"), "", "", Me.lblDevIDGen.Text, Bxb.Session.AppSettings.IDGeneration.GenDevID, chkDevIDGen.Checked.ToString, False)
+            If Talbedex.Session.AppSettings.IDGeneration.GenDevID <> chkDevIDGen.Checked Then
+                Talbedex.Session.ProcessAuditTrailLog(LangMan.GetuniversalText("Options", "Options"), LangMan.GetuniversalText("ID_Generation", "ID Generation"), Talbedex.Session.User.DbCode, "", LangMan.GetuniversalText("MODIFIED", "Modified"), "", "", Me.lblDevIDGen.Text, Talbedex.Session.AppSettings.IDGeneration.GenDevID, chkDevIDGen.Checked.ToString, False)
             End If
 
         End If
 
-        Bxb.Session.AppSettings.IDGeneration.GenPosID = chkPosIDGen.Checked
-        Bxb.Session.AppSettings.IDGeneration.CopyPosID = chkCopyPosID.Checked
-        Bxb.Session.AppSettings.IDGeneration.GenDevID = chkDevIDGen.Checked
+        Talbedex.Session.AppSettings.IDGeneration.GenPosID = chkPosIDGen.Checked
+        Talbedex.Session.AppSettings.IDGeneration.CopyPosID = chkCopyPosID.Checked
+        Talbedex.Session.AppSettings.IDGeneration.GenDevID = chkDevIDGen.Checked
     End Sub
 
     Public Overrides Sub BxBeginEdit()

@@ -18,7 +18,7 @@ Public Class QueryDueForCalView
         InitializeComponent()
 
         'Add any initialization after the InitializeComponent() call.
-        UnitList1.Session = Bxb.Session
+        UnitList1.Session = Talbedex.Session
         ' This runs after Session is set on UnitList1, the combo's list source.
         cboIntervalUnit.BxUpdateFromSource()
 
@@ -31,23 +31,23 @@ Public Class QueryDueForCalView
 
     Private Sub PutDataInFields()
 
-        Me.txtQueryName.Text = BxbLang.LangMan.GetuniversalText("QueryDueForCal", "Due for calibration")
+        Me.txtQueryName.Text = TalbedexLang.LangMan.GetuniversalText("QueryDueForCal", "Due for calibration")
 
-        Me.txtQueryDescr.Text = BxbLang.LangMan.GetuniversalText("QueryDueForCalDesc", "Query returns functions due for calibration")
+        Me.txtQueryDescr.Text = TalbedexLang.LangMan.GetuniversalText("QueryDueForCalDesc", "Query returns functions due for calibration")
 
-        Me.txtInterval.Text = Bxb.Session.AppSettings.DueForCalibration.Interval.ToString
+        Me.txtInterval.Text = Talbedex.Session.AppSettings.DueForCalibration.Interval.ToString
 
         ' If no item has the stored unit code, the current selection is kept.
         For Each q As Object In Me.cboIntervalUnit.Items
             If TypeOf (q) Is ValleRo.RenleRo.ListObj Then
-                If DirectCast(q, ValleRo.RenleRo.ListObj).DbCode = Bxb.Session.AppSettings.DueForCalibration.IntervalUnit Then
+                If DirectCast(q, ValleRo.RenleRo.ListObj).DbCode = Talbedex.Session.AppSettings.DueForCalibration.IntervalUnit Then
                     Me.cboIntervalUnit.SelectedItem = q
                     Exit For
                 End If
             End If
         Next
 
-        Me.chkDueDateRecalculation.Checked = Bxb.Session.AppSettings.DueForCalibration.RecalculateDueDate
+        Me.chkDueDateRecalculation.Checked = Talbedex.Session.AppSettings.DueForCalibration.RecalculateDueDate
       
     End Sub
 
@@ -67,39 +67,39 @@ Public Class QueryDueForCalView
 
         ' Audit entries compare against the stored settings, so they must be written before the
         ' settings are overwritten below.
-        If Bxb.Session.AppSettings.AuditTrail.Enabled Then
+        If Talbedex.Session.AppSettings.AuditTrail.Enabled Then
 
-            If Not Bxb.Session.AppSettings.DueForCalibration.Interval = CInt(Me.txtInterval.Text) Then
+            If Not Talbedex.Session.AppSettings.DueForCalibration.Interval = CInt(Me.txtInterval.Text) Then
 
-                Bxb.Session.ProcessAuditTrailLog( _
-                    BxbLang.LangMan.GetuniversalText("Options", "Options"), _
-                    BxbLang.LangMan.GetuniversalText("Function_Due_List", "Function Due List"), _
-                    Bxb.Session.User.DbCode, _
+                Talbedex.Session.ProcessAuditTrailLog( _
+                    TalbedexLang.LangMan.GetuniversalText("Options", "Options"), _
+                    TalbedexLang.LangMan.GetuniversalText("Function_Due_List", "Function Due List"), _
+                    Talbedex.Session.User.DbCode, _
                     "", _
-                    BxbLang.LangMan.GetuniversalText("MODIFIED", "Modified"), _
+                    TalbedexLang.LangMan.GetuniversalText("MODIFIED", "Modified"), _
                     "", "", _
                     Me.lblInterval.Text, _
-                    Bxb.Session.AppSettings.DueForCalibration.Interval, _
+                    Talbedex.Session.AppSettings.DueForCalibration.Interval, _
                     Me.txtInterval.Text, _
                     False)
 
             End If
 
-            If Not Me.cboIntervalUnit.SelectedItem Is Nothing AndAlso Not Bxb.Session.AppSettings.DueForCalibration.IntervalUnit = DirectCast(Me.cboIntervalUnit.SelectedItem, ValleRo.RenleRo.ListObj).DbCode Then
+            If Not Me.cboIntervalUnit.SelectedItem Is Nothing AndAlso Not Talbedex.Session.AppSettings.DueForCalibration.IntervalUnit = DirectCast(Me.cboIntervalUnit.SelectedItem, ValleRo.RenleRo.ListObj).DbCode Then
                 ' This stays Nothing when the stored unit code is not in the list.
                 sPreviousVal = Nothing
                 For Each q In Me.cboIntervalUnit.Items
-                    If q.DbCode = Bxb.Session.AppSettings.DueForCalibration.IntervalUnit Then
+                    If q.DbCode = Talbedex.Session.AppSettings.DueForCalibration.IntervalUnit Then
                         sPreviousVal = q.ToString
                         Exit For
                     End If
                 Next
-                Bxb.Session.ProcessAuditTrailLog( _
-                    BxbLang.LangMan.GetuniversalText("Options", "Options"), _
-                    BxbLang.LangMan.GetuniversalText("Function_Due_List", "Function Due List"), _
-                    Bxb.Session.User.DbCode, _
+                Talbedex.Session.ProcessAuditTrailLog( _
+                    TalbedexLang.LangMan.GetuniversalText("Options", "Options"), _
+                    TalbedexLang.LangMan.GetuniversalText("Function_Due_List", "Function Due List"), _
+                    Talbedex.Session.User.DbCode, _
                     "", _
-                    BxbLang.LangMan.GetuniversalText("MODIFIED", "Modified"), _
+                    TalbedexLang.LangMan.GetuniversalText("MODIFIED", "Modified"), _
                     "", "", _
                     Me.lblInterval.Text, _
                     sPreviousVal, _
@@ -107,17 +107,17 @@ Public Class QueryDueForCalView
                     False)
             End If
 
-            If Not Bxb.Session.AppSettings.DueForCalibration.RecalculateDueDate = Me.chkDueDateRecalculation.Checked Then
+            If Not Talbedex.Session.AppSettings.DueForCalibration.RecalculateDueDate = Me.chkDueDateRecalculation.Checked Then
 
-                Bxb.Session.ProcessAuditTrailLog( _
-                    BxbLang.LangMan.GetuniversalText("Options", "Options"), _
-                    BxbLang.LangMan.GetuniversalText("Function_Due_List", "Function Due List"), _
-                    Bxb.Session.User.DbCode, _
+                Talbedex.Session.ProcessAuditTrailLog( _
+                    TalbedexLang.LangMan.GetuniversalText("Options", "Options"), _
+                    TalbedexLang.LangMan.GetuniversalText("Function_Due_List", "Function Due List"), _
+                    Talbedex.Session.User.DbCode, _
                     "", _
-                    BxbLang.LangMan.GetuniversalText("MODIFIED", "Modified"), _
+                    TalbedexLang.LangMan.GetuniversalText("MODIFIED", "Modified"), _
                     "", "", _
                     Me.lblDueDateRecalculation.Text, _
-                    Bxb.Session.AppSettings.DueForCalibration.RecalculateDueDate, _
+                    Talbedex.Session.AppSettings.DueForCalibration.RecalculateDueDate, _
                     Me.chkDueDateRecalculation.Checked.ToString, _
                     False)
 
@@ -125,11 +125,11 @@ Public Class QueryDueForCalView
         End If
 
         ' CInt rounds fractional text, so 2.5 becomes 2.
-        Bxb.Session.AppSettings.DueForCalibration.Interval = CInt(Me.txtInterval.Text)
+        Talbedex.Session.AppSettings.DueForCalibration.Interval = CInt(Me.txtInterval.Text)
         If Not Me.cboIntervalUnit.SelectedItem Is Nothing Then
-            Bxb.Session.AppSettings.DueForCalibration.IntervalUnit = DirectCast(Me.cboIntervalUnit.SelectedItem, ValleRo.RenleRo.ListObj).DbCode
+            Talbedex.Session.AppSettings.DueForCalibration.IntervalUnit = DirectCast(Me.cboIntervalUnit.SelectedItem, ValleRo.RenleRo.ListObj).DbCode
         End If
-        Bxb.Session.AppSettings.DueForCalibration.RecalculateDueDate = Me.chkDueDateRecalculation.Checked
+        Talbedex.Session.AppSettings.DueForCalibration.RecalculateDueDate = Me.chkDueDateRecalculation.Checked
     End Sub
 
     Public Overrides Function EditAllowed() As Boolean
@@ -156,8 +156,8 @@ Public Class QueryDueForCalView
         ' Empty text passes. Otherwise the value must be numeric and between 0 and 32767
         ' (Short.MaxValue) before the unit-based date check runs.
         If txtInterval.Text.Length > 0 And (Not IsNumeric(Me.txtInterval.Text) Or Val(txtInterval.Text) < 0 Or Val(txtInterval.Text) > Short.MaxValue) Then
-            myError = BxbLang.LangMan.GetuniversalText("invalid_data", "Invalid Data")
-            Dim mystring As String = BxbLang.LangMan.GetDialogText("wrong_data", "Wrong data! The data entered in field can't be formatted to correct type.")
+            myError = TalbedexLang.LangMan.GetuniversalText("invalid_data", "Invalid Data")
+            Dim mystring As String = TalbedexLang.LangMan.GetDialogText("wrong_data", "Wrong data! The data entered in field can't be formatted to correct type.")
             MessageBox.Show(Me, mystring, myError, MessageBoxButtons.OK, MessageBoxIcon.Error)
             e.Cancel = True
         Else
@@ -214,8 +214,8 @@ Public Class QueryDueForCalView
         End Try
 
         If sResult.Equals(Date.MinValue) Then
-            myError = BxbLang.LangMan.GetuniversalText("invalid_data", "Invalid Data")
-            Dim mystring As String = BxbLang.LangMan.GetDialogText("wrong_value", "Illegal value! The data entered in field can't be used.")
+            myError = TalbedexLang.LangMan.GetuniversalText("invalid_data", "Invalid Data")
+            Dim mystring As String = TalbedexLang.LangMan.GetDialogText("wrong_value", "Illegal value! The data entered in field can't be used.")
             MessageBox.Show(Me, mystring, myError, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Me.txtInterval.Focus()
             Return False

@@ -1,4 +1,4 @@
-Imports BxbLang
+Imports TalbedexLang
 Imports ValleRo.RenleRo
 Imports BrideLia.DataAware
 Imports ValleRo
@@ -38,7 +38,7 @@ Partial Public Class SetView
 
         'Add any initialization after the InitializeComponent() call
 
-        SetViewData1.Session = Bxb.Session
+        SetViewData1.Session = Talbedex.Session
 
     End Sub
 

@@ -1,7 +1,7 @@
 Imports NorleRen
 Imports RenmeNia
 Imports JalriZo
-Imports BxbLang
+Imports TalbedexLang
 Imports ValleRo
 Imports ValtaRa
 Imports QualeRia.DataForm
@@ -19,7 +19,7 @@ Public Class UserGroupView
         'This call is required by the Windows Form Designer.
         InitializeComponent()
         ' The session must be set before the next line reads AppSettings through it.
-        UserGroupViewData1.Session = Bxb.Session
+        UserGroupViewData1.Session = Talbedex.Session
 
         chkIsSiteGroup.Visible = CType(UserGroupViewData1.Session, BrideLia.Session).AppSettings.UserSecurity.SiteGroupEnabled
         ' The label is hidden together with the check box so no orphan caption remains.
@@ -27,7 +27,7 @@ Public Class UserGroupView
 
         'Add any initialization after the InitializeComponent() call
 
-        DocumentLinkView.Visible = CType(Bxb.Session, BrideLia.Session).ActionAllowed(-551)
+        DocumentLinkView.Visible = CType(Talbedex.Session, BrideLia.Session).ActionAllowed(-551)
 
         ' Runs after the visibility changes so the layout reflects the hidden controls.
         BxReCreateLayout()

@@ -1,6 +1,6 @@
 #Region "  Imports  "
 
-Imports BxbLang
+Imports TalbedexLang
 Imports ValleRo
 Imports ValleRo.RenleRo
 Imports BrideLia

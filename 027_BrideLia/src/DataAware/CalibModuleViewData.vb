@@ -230,7 +230,7 @@ Public NotInheritable Class CalibModuleViewData : Inherits DataFormBase : Implem
                 ' The database assigns the new CODE. It is read on the same connection and
                 ' transaction, and the dataset is then cleared and refilled so that it holds only
                 ' the new row.
-                iCode = Helpers.GetCodeForLastAddedRecord("CALMODULE", "CODE", _session.DbConnection, _session.DbTransaction)
+                iCode = ValleRo.Helpers.GetCodeForLastAddedRecord("CALMODULE", "CODE", _session.DbConnection, _session.DbTransaction)
 
                 dalCalibModule.DsCalibModule1.Clear()
                 dalCalibModule.daCalibModule.SelectCommand.Parameters("CODE").Value = iCode

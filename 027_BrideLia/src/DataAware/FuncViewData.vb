@@ -518,7 +518,7 @@ Namespace DataAware
                     ' done. The code of the last added row is read back inside the same
                     ' transaction, and the dataset is refilled with that one row, so FUNC(0)
                     ' carries the stored key from here on.
-                    Dim tgtCode As Integer = Helpers.GetCodeForLastAddedRecord("FUNC", "FUNCCODE", _session.DbConnection, _session.DbTransaction)
+                    Dim tgtCode As Integer = ValleRo.Helpers.GetCodeForLastAddedRecord("FUNC", "FUNCCODE", _session.DbConnection, _session.DbTransaction)
                     ' Bind the data to the UI
                     _dalFunction.DsFunction1.Clear()
                     _dalFunction.daFunction.SelectCommand.Parameters("FUNCCODE").Value = tgtCode

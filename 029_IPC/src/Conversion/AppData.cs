@@ -109,7 +109,7 @@ namespace Conversion
 					TestPointsDef points = data.Device != null ? data.Device.TestPoint : null;
 					if (points != null)
 						for (int i = 0; i < points.Count; i++)
-							xmtr.CalnPoints.Add(new CalnPoint((double)points[i].X));
+							xmtr.AddCalnPnt(new CalnPoint((double)points[i].X));
 					proc = xmtr;
 				}
 				StrategyDef strategy = data.Device != null ? data.Device.Strategy : null;

@@ -7,6 +7,7 @@ using ValleRo;
 using ValleRo.Communication;
 
 using ValtaRa;
+using Constants = ValtaRa.Constants;
 
 using TeldaBex;
 

@@ -1,0 +1,383 @@
+// Stand-in for the CWSI web socket server (the calibrator synchronization service), which is not
+// to be had here. It is no rebuilt server: it accepts the web socket handshake on loopback, pushes
+// the first ConnectCb, answers the client list, relays client-to-client messages, and plays one
+// device client whose calibrators come from Devices.xml. Messages use the framing of
+// ProtobufNetSerializer and the contracts of Vellelia.CWSI.Domain.CommonApi.
+using System;
+using System.Collections.Generic;
+using System.IO;
+using System.Linq;
+using System.Net;
+using System.Net.Sockets;
+using System.Security.Cryptography;
+using System.Text;
+using System.Threading;
+using System.Xml.Serialization;
+using Vellelia.CWSI.Domain.ClientApi.Entities;
+using Vellelia.CWSI.Domain.CommonApi;
+using Vellelia.CWSI.Domain.CommonApi.Entities;
+using Vellelia.CWSI.Domain.CommonApi.Assembly;
+using Vellelia.CWSI.Infrastructure.Configuration.CustomSections;
+using Vellelia.CWSI.Infrastructure.Configuration.Utilities;
+using Vellelia.CWSI.Infrastructure.Serialization;
+using File = System.IO.File;
+using HttpStatusCode = Vellelia.CWSI.Domain.CommonApi.Entities.HttpStatusCode;
+
+namespace CwsiServer
+{
+    public sealed class CwsiServerStandIn : IDisposable
+    {
+        private const string WebSocketGuid = "258EAFA5-E914-47DA-95CA-C5AB0DC85B11";
+
+        /// <summary>
+        /// Every message is packed with the server API version of the common API assembly.
+        /// </summary>
+        private static readonly byte ServerApiVersion =
+            AssemblyAttributeResolver<ServerApiVersionAttribute>.GetAttributeFromAssembly(typeof(ServerApiVersionAttribute).Assembly).Version;
+
+        private readonly TcpListener _listener;
+        private readonly string[] _subprotocols;
+        private readonly CalibratorInfoCollection _devices;
+        private readonly List<Connection> _connections = new List<Connection>();
+        private Thread _acceptThread;
+        private volatile bool _stopping;
+
+        /// <summary>
+        /// The device client that answers for the calibrators of Devices.xml.
+        /// </summary>
+        public Client Device { get; }
+
+        public int Port => ((IPEndPoint)_listener.LocalEndpoint).Port;
+
+        public CwsiServerStandIn(string address, int port, IEnumerable<string> subprotocols, CalibratorInfoCollection devices)
+        {
+            _listener = new TcpListener(IPAddress.Parse(address), port);
+            _subprotocols = subprotocols.ToArray();
+            _devices = devices;
+            Device = new Client { ClientId = Guid.NewGuid(), ClientType = ClientType.Calibrator, Description = "CWSI stand-in device", IsSecretRequired = false };
+        }
+
+        /// <summary>
+        /// Built from the CWSIServer section of the configuration file and Devices.xml beside it.
+        /// </summary>
+        public static CwsiServerStandIn FromConfiguration()
+        {
+            var settings = ServerConfiguration.Settings;
+            var devicesFile = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Devices.xml");
+            return new CwsiServerStandIn(settings.Location.Address, settings.Location.Port,
+                settings.Subprotocols.Cast<Vellelia.CWSI.Infrastructure.Configuration.ConfigurationElements.SubprotocolElement>().Select(s => s.Name),
+                LoadDevices(devicesFile));
+        }
+
+        public static CalibratorInfoCollection LoadDevices(string fileName)
+        {
+            using (var stream = File.OpenRead(fileName))
+            {
+                return (CalibratorInfoCollection)new XmlSerializer(typeof(CalibratorInfoCollection)).Deserialize(stream);
+            }
+        }
+
+        public void Start()
+        {
+            _listener.Start();
+            _acceptThread = new Thread(AcceptLoop) { IsBackground = true, Name = "CWSI stand-in" };
+            _acceptThread.Start();
+        }
+
+        public void Stop()
+        {
+            _stopping = true;
+            _listener.Stop();
+            lock (_connections)
+            {
+                foreach (var connection in _connections.ToArray()) connection.Socket.Close();
+            }
+        }
+
+        public void Dispose() => Stop();
+
+        private void AcceptLoop()
+        {
+            while (!_stopping)
+            {
+                TcpClient socket;
+                try { socket = _listener.AcceptTcpClient(); }
+                catch (SocketException) { return; }
+                catch (ObjectDisposedException) { return; }
+                new Thread(() => Serve(socket)) { IsBackground = true }.Start();
+            }
+        }
+
+        private void Serve(TcpClient socket)
+        {
+            Connection connection = null;
+            try
+            {
+                var stream = socket.GetStream();
+                var headers = ReadHandshake(stream);
+                if (headers == null) return;
+                connection = Accept(socket, stream, headers);
+                if (connection == null) return;
+
+                // The first message a client gets describes the client itself.
+                var connectMetadata = new MessageMetadata
+                {
+                    ServerMethod = ServerMethod.ConnectCb,
+                    SourceGuid = Guid.Empty,
+                    DestinationGuid = connection.Client.ClientId,
+                    Status = new Status { Code = HttpStatusCode.Ok }
+                };
+                var clientList = new ClientList();
+                clientList.Clients.Add(connection.Client);
+                connection.Send(connection.Serializer.PackMessage(connectMetadata, clientList));
+
+                byte[] message;
+                while ((message = connection.ReadMessage()) != null)
+                {
+                    Dispatch(connection, message);
+                }
+            }
+            catch (IOException) { }
+            catch (ObjectDisposedException) { }
+            finally
+            {
+                if (connection != null) lock (_connections) _connections.Remove(connection);
+                socket.Close();
+            }
+        }
+
+        private static Dictionary<string, string> ReadHandshake(NetworkStream stream)
+        {
+            var bytes = new List<byte>();
+            while (bytes.Count < 4 || bytes[bytes.Count - 4] != '\r' || bytes[bytes.Count - 3] != '\n' || bytes[bytes.Count - 2] != '\r' || bytes[bytes.Count - 1] != '\n')
+            {
+                var b = stream.ReadByte();
+                if (b < 0) return null;
+                bytes.Add((byte)b);
+            }
+            var lines = Encoding.ASCII.GetString(bytes.ToArray()).Split(new[] { "\r\n" }, StringSplitOptions.RemoveEmptyEntries);
+            var headers = new Dictionary<string, string>(StringComparer.OrdinalIgnoreCase);
+            foreach (var line in lines.Skip(1))
+            {
+                var colon = line.IndexOf(':');
+                if (colon > 0) headers[line.Substring(0, colon).Trim()] = line.Substring(colon + 1).Trim();
+            }
+            return headers;
+        }
+
+        private Connection Accept(TcpClient socket, NetworkStream stream, Dictionary<string, string> headers)
+        {
+            if (!headers.TryGetValue("Sec-WebSocket-Key", out var key))
+            {
+                var refusal = Encoding.ASCII.GetBytes("HTTP/1.1 400 Bad Request\r\nConnection: close\r\n\r\n");
+                stream.Write(refusal, 0, refusal.Length);
+                return null;
+            }
+
+            string accept;
+            using (var sha1 = SHA1.Create())
+            {
+                accept = Convert.ToBase64String(sha1.ComputeHash(Encoding.ASCII.GetBytes(key + WebSocketGuid)));
+            }
+            var response = new StringBuilder("HTTP/1.1 101 Switching Protocols\r\nUpgrade: websocket\r\nConnection: Upgrade\r\n");
+            response.Append("Sec-WebSocket-Accept: ").Append(accept).Append("\r\n");
+            if (headers.TryGetValue("Sec-WebSocket-Protocol", out var requested))
+            {
+                var protocol = requested.Split(',').Select(p => p.Trim()).FirstOrDefault(p => _subprotocols.Contains(p, StringComparer.OrdinalIgnoreCase));
+                if (protocol != null) response.Append("Sec-WebSocket-Protocol: ").Append(protocol).Append("\r\n");
+            }
+            response.Append("\r\n");
+            var responseBytes = Encoding.ASCII.GetBytes(response.ToString());
+            stream.Write(responseBytes, 0, responseBytes.Length);
+
+            // A reconnecting client names its earlier id in the Guid header.
+            var client = new Client
+            {
+                ClientId = headers.TryGetValue(HandshakeHeaders.Guid, out var id) && Guid.TryParse(id, out var guid) ? guid : Guid.NewGuid(),
+                ClientType = headers.TryGetValue(HandshakeHeaders.ClientType, out var type) && Enum.TryParse(type, true, out ClientType clientType) ? clientType : ClientType.Undefined,
+                Description = headers.TryGetValue(HandshakeHeaders.Description, out var description) ? description : null,
+                UserId = headers.TryGetValue(HandshakeHeaders.UserName, out var userName) ? userName : null,
+                IsSecretRequired = headers.TryGetValue(HandshakeHeaders.Secret, out var secret) && !string.IsNullOrEmpty(secret)
+            };
+            var connection = new Connection(socket, stream, client, new ProtobufNetSerializer(ServerApiVersion));
+            lock (_connections) _connections.Add(connection);
+            return connection;
+        }
+
+        private void Dispatch(Connection sender, byte[] message)
+        {
+            var metadata = sender.Serializer.GetMessageMetadata(message);
+
+            if (metadata.ServerMethod == ServerMethod.GetServerClientList)
+            {
+                var request = sender.Serializer.GetPayload<ClientListRequest>(message) ?? new ClientListRequest();
+                var clients = new ClientList();
+                clients.Clients.AddRange(KnownClients().Where(c => Matches(c, request)));
+                var reply = new MessageMetadata
+                {
+                    ServerMethod = ServerMethod.GetServerClientListCb,
+                    SourceGuid = Guid.Empty,
+                    DestinationGuid = sender.Client.ClientId,
+                    SequenceNumber = metadata.SequenceNumber,
+                    Status = new Status { Code = HttpStatusCode.Ok }
+                };
+                sender.Send(sender.Serializer.PackMessage(reply, clients));
+                return;
+            }
+
+            if (metadata.ClientMethod == ClientMethod.UndefinedClientMethod) return;
+
+            // Client-to-client calls go to their destination as they are.
+            var destination = metadata.DestinationGuid;
+            Connection target;
+            lock (_connections) target = _connections.FirstOrDefault(c => c.Client.ClientId == destination);
+            if (target != null)
+            {
+                target.Send(message);
+                return;
+            }
+
+            metadata.BounceBack();
+            metadata.SetCallbackForClientErrorReturn();
+            if (destination == Device.ClientId)
+            {
+                AnswerAsDevice(sender, metadata);
+                return;
+            }
+            metadata.Status = new Status { Code = HttpStatusCode.NotFound, Message = "The destination client is not connected." };
+            sender.Send(sender.Serializer.PackNoPayloadMessage(metadata));
+        }
+
+        /// <summary>
+        /// The device lists its calibrators and describes one of them; any other call is answered
+        /// as not implemented, so that no caller waits for ever.
+        /// </summary>
+        private void AnswerAsDevice(Connection sender, MessageMetadata reply)
+        {
+            reply.Status = new Status { Code = HttpStatusCode.Ok };
+            switch (reply.ClientMethod)
+            {
+                case ClientMethod.GetCalibratorInfoListCb:
+                    sender.Send(sender.Serializer.PackMessage(reply, _devices));
+                    return;
+                case ClientMethod.GetCalibratorInfoCb:
+                    var item = _devices.Items.FirstOrDefault(i => i.CalibratorId == reply.CalibratorId);
+                    if (item != null)
+                    {
+                        var info = new CalibratorInfo { CalibratorId = item.CalibratorId, Manufacturer = item.Manufacturer, Model = item.Model, SerialNumber = item.SerialNumber, Reserved = item.Reserved };
+                        sender.Send(sender.Serializer.PackMessage(reply, info));
+                        return;
+                    }
+                    reply.Status = new Status { Code = HttpStatusCode.NotFound, Message = "No such calibrator." };
+                    break;
+                default:
+                    reply.Status = new Status { Code = HttpStatusCode.NotImplemented, Message = "The CWSI stand-in device does not serve this call." };
+                    break;
+            }
+            sender.Send(sender.Serializer.PackNoPayloadMessage(reply));
+        }
+
+        private IEnumerable<Client> KnownClients()
+        {
+            lock (_connections) return _connections.Select(c => c.Client).Concat(new[] { Device }).ToList();
+        }
+
+        private static bool Matches(Client client, ClientListRequest request)
+        {
+            var typeMatches = request.ClientType == ClientType.Undefined || request.ClientType == ClientType.All || client.ClientType == request.ClientType;
+            var userMatches = request.UserId == null || client.UserId == null || client.UserId == request.UserId;
+            return typeMatches && userMatches;
+        }
+
+        /// <summary>
+        /// One web socket connection: reads masked client frames, writes unmasked server frames.
+        /// </summary>
+        private sealed class Connection
+        {
+            private readonly NetworkStream _stream;
+            private readonly object _sendLock = new object();
+
+            public Connection(TcpClient socket, NetworkStream stream, Client client, ProtobufNetSerializer serializer)
+            {
+                Socket = socket;
+                _stream = stream;
+                Client = client;
+                Serializer = serializer;
+            }
+
+            public TcpClient Socket { get; }
+            public Client Client { get; }
+            public ProtobufNetSerializer Serializer { get; }
+
+            /// <summary>
+            /// The next whole binary or text message, or null when the client closes.
+            /// </summary>
+            public byte[] ReadMessage()
+            {
+                var message = new MemoryStream();
+                while (true)
+                {
+                    var head = ReadExactly(2);
+                    var fin = (head[0] & 0x80) != 0;
+                    var opcode = head[0] & 0x0F;
+                    long length = head[1] & 0x7F;
+                    if (length == 126) length = (ReadExactly(1)[0] << 8) | ReadExactly(1)[0];
+                    else if (length == 127) length = ReadExactly(8).Aggregate(0L, (total, b) => (total << 8) | b);
+                    var mask = (head[1] & 0x80) != 0 ? ReadExactly(4) : null;
+                    var payload = ReadExactly((int)length);
+                    if (mask != null) for (var i = 0; i < payload.Length; i++) payload[i] ^= mask[i % 4];
+
+                    switch (opcode)
+                    {
+                        case 0x8:
+                            Write(0x8, payload);
+                            return null;
+                        case 0x9:
+                            Write(0xA, payload);
+                            continue;
+                        case 0xA:
+                            continue;
+                    }
+                    message.Write(payload, 0, payload.Length);
+                    if (fin) return message.ToArray();
+                }
+            }
+
+            public void Send(byte[] message) => Write(0x2, message);
+
+            private void Write(int opcode, byte[] payload)
+            {
+                var frame = new MemoryStream();
+                frame.WriteByte((byte)(0x80 | opcode));
+                if (payload.Length < 126) frame.WriteByte((byte)payload.Length);
+                else if (payload.Length <= ushort.MaxValue)
+                {
+                    frame.WriteByte(126);
+                    frame.WriteByte((byte)(payload.Length >> 8));
+                    frame.WriteByte((byte)payload.Length);
+                }
+                else
+                {
+                    frame.WriteByte(127);
+                    for (var shift = 56; shift >= 0; shift -= 8) frame.WriteByte((byte)((long)payload.Length >> shift));
+                }
+                frame.Write(payload, 0, payload.Length);
+                var bytes = frame.ToArray();
+                lock (_sendLock) _stream.Write(bytes, 0, bytes.Length);
+            }
+
+            private byte[] ReadExactly(int count)
+            {
+                var buffer = new byte[count];
+                var read = 0;
+                while (read < count)
+                {
+                    var n = _stream.Read(buffer, read, count - read);
+                    if (n == 0) throw new IOException("The client closed the connection.");
+                    read += n;
+                }
+                return buffer;
+            }
+        }
+    }
+}

@@ -1,0 +1,80 @@
+using System;
+using System.Collections.Generic;
+using System.IO;
+using System.Linq;
+using System.Threading;
+using System.Threading.Tasks;
+using CwsiServer;
+using Vellelia.CWSI.Clients.Consumer;
+using Vellelia.CWSI.Domain.ClientApi.Interfaces;
+using Vellelia.CWSI.Domain.CommonApi.Entities;
+using Xunit;
+
+namespace Cwsi.Tests
+{
+    public class ConsumerClientTests
+    {
+        /// <summary>
+        /// Client settings as the program gives them: the server location, the subprotocol and the
+        /// handshake headers that name this client.
+        /// </summary>
+        private sealed class ClientSettings : ICWSIClientConfiguration
+        {
+            public ClientSettings(int port)
+            {
+                Location = "ws://127.0.0.1:" + port;
+                CustomHeaders = new List<KeyValuePair<string, string>>
+                {
+                    new KeyValuePair<string, string>("UserName", "tester"),
+                    new KeyValuePair<string, string>("ClientType", "Elvilix"),
+                    new KeyValuePair<string, string>("Description", "ELVILIX CWSI"),
+                    new KeyValuePair<string, string>("ServerApiVersion", "1"),
+                    new KeyValuePair<string, string>("Secret", "")
+                };
+            }
+
+            public string Location { get; }
+            public string SubProtocol => "cwsi";
+            public List<KeyValuePair<string, string>> CustomHeaders { get; }
+            public string Secret => "";
+            public byte ServerApiVersion => 1;
+            public string ClientApiVersion => "1.0";
+            public int ReconnectAttempts => 1;
+            public int ReconnectTimeout => 1;
+        }
+
+        private static T Wait<T>(Task<T> task)
+        {
+            Assert.True(task.Wait(TimeSpan.FromSeconds(20)), "no answer from the CWSI stand-in");
+            return task.Result;
+        }
+
+        [Fact]
+        public void ConsumerConnectsListsClientsAndGetsTheDevicesCalibrators()
+        {
+            var devices = CwsiServerStandIn.LoadDevices(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Devices.xml"));
+            using (var server = new CwsiServerStandIn("127.0.0.1", 0, new[] { "cwsi" }, devices))
+            {
+                server.Start();
+                using (var client = new ConsumerClient(new ClientSettings(server.Port)))
+                {
+                    var status = Wait(client.ConnectAsync());
+                    Assert.Equal(HttpStatusCode.Ok, status.Code);
+                    Assert.Equal("tester", client.ConnectionInfo.UserName);
+                    Assert.Equal(ClientType.Elvilix, client.ConnectionInfo.ClientType);
+
+                    var clients = Wait(client.GetServerClientListAsync(new ClientListRequest { ClientType = ClientType.Calibrator, UserId = "tester" }));
+                    var device = Assert.Single(clients.Clients);
+                    Assert.Equal(server.Device.ClientId, device.ClientId);
+
+                    var calibrators = Wait(client.GetCalibratorInfoListAsync(device.ClientId, ""));
+                    Assert.Equal(HttpStatusCode.Ok, calibrators.Status.Code);
+                    var calibrator = Assert.Single(calibrators.DtoResult.Items);
+                    Assert.Equal(devices.Items[0].SerialNumber, calibrator.SerialNumber);
+
+                    client.Shutdown();
+                }
+            }
+        }
+    }
+}
