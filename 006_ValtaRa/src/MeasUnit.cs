@@ -43,6 +43,13 @@ namespace ValtaRa
 			_const=cnst;
 			_refUnit=refUnitCode;
 		}
+		/// <summary>
+		/// A unit known only by its codes; symbol and factors are read later (SetUnit).
+		/// </summary>
+		public MeasUnit(int qtyCode, int unitCode)
+			: this(qtyCode, unitCode, "", 1.0, 0.0, 0)
+		{
+		}
 		public MeasUnit(MeasUnit mu)
 					:this(mu.QuantityCode,
 					mu.UnitCode,

@@ -285,10 +285,10 @@ Partial Public Class DbIOCalProcedure
             .InErrCalcn = GetBool(rdr, "ECALCULATE")
             .MaxDeviation = GetDouble(rdr, "MAXDEV")
             .ReqStability = GetDouble(rdr, "STABILITY")
-            .Remark = GetString(rdr, "REMARK")
-            .UsrDefValue1 = GetString(rdr, "USERVALUE1")
-            .UsrDefValue2 = GetString(rdr, "USERVALUE2")
-            .UsrDefValue3 = GetString(rdr, "USERVALUE3")
+            .Remark = AldeNex.ReadDb.GetString(rdr, "REMARK")
+            .UsrDefValue1 = AldeNex.ReadDb.GetString(rdr, "USERVALUE1")
+            .UsrDefValue2 = AldeNex.ReadDb.GetString(rdr, "USERVALUE2")
+            .UsrDefValue3 = AldeNex.ReadDb.GetString(rdr, "USERVALUE3")
             .RepeatType = CType(GetInt32(rdr, "REPEATTYPECODE"), RepeatTypes)
         End With
         Return calpntVal
@@ -517,7 +517,7 @@ Partial Public Class DbIOCalProcedure
 
         ' A DB null group name reads back as an empty string, matching what the save writes for an
         ' empty name.
-        oCheckListGroup.Name = If(GetString(rdr, "GROUPNAME") Is Nothing, "", GetString(rdr, "GROUPNAME"))
+        oCheckListGroup.Name = If(AldeNex.ReadDb.GetString(rdr, "GROUPNAME") Is Nothing, "", AldeNex.ReadDb.GetString(rdr, "GROUPNAME"))
         oCheckListGroup.Index = GetInt32(rdr, "GROUPORDERINDEX")
 
         oCheckListGroup.CheckListItems = New Generic.List(Of CheckListItem)()
@@ -548,9 +548,9 @@ Partial Public Class DbIOCalProcedure
     Private Function GetCheckListItems(ByVal itemReader As IDataReader) As CheckListItem
         Dim oCheckListItems As New CheckListItem()
 
-        oCheckListItems.ID = If(GetString(itemReader, "ID") Is Nothing, "", GetString(itemReader, "ID"))
+        oCheckListItems.ID = If(AldeNex.ReadDb.GetString(itemReader, "ID") Is Nothing, "", AldeNex.ReadDb.GetString(itemReader, "ID"))
         oCheckListItems.Index = GetInt32(itemReader, "ITEMINDEX")
-        oCheckListItems.Description = If(GetString(itemReader, "DESCRIPTION") Is Nothing, "", GetString(itemReader, "DESCRIPTION"))
+        oCheckListItems.Description = If(AldeNex.ReadDb.GetString(itemReader, "DESCRIPTION") Is Nothing, "", AldeNex.ReadDb.GetString(itemReader, "DESCRIPTION"))
 
         Return oCheckListItems
     End Function

@@ -317,7 +317,7 @@ Partial Public Class DbIOCalibrator
                         modle.DueCaln.DueDateDatabase = ReadDb.GetDateTime(rdr, "DUEDATE")
                     End If
                 Else
-                    modle.DueCaln = New CalnIntrvlFixed(ReadDb.GetDateTime(rdr, "CALDATE"), 0, ValtaRa.Constants.Units.MONTH)
+                    modle.DueCaln = New CalnIntrvlFixed(ReadDb.GetDateTime(rdr, "CALDATE"), 0, CInt(ValtaRa.Constants.Units.MONTH))
                     If rdr("DUEDATE") IsNot DBNull.Value Then
                         modle.DueCaln.DueDateDatabase = ReadDb.GetDateTime(rdr, "DUEDATE")
                     End If

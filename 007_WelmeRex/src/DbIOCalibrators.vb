@@ -200,6 +200,7 @@ Partial Public Class DbIOCalibrator
             ' the result is DBNull.
             Dim oDA As New OleDbDataAdapter(cmd.ToString, CType(connection, OleDbConnection))
             oDA.SelectCommand.Transaction = CType(transaction, OleDbTransaction)
+            AddAccessParameter(oDA.SelectCommand, user)
             oDA.Fill(dsAllCalModuleCode)
             oDA.Dispose()
 

@@ -181,7 +181,7 @@ Public Class DbIOPosition
             End If
 
             ' A new position always starts offline, with no status user, time or location.
-            myCommand.Parameters.Item("STATUS").Value = CInt(ValleRo.RenleRo.EObjectStatus.offline)
+            myCommand.Parameters.Item("STATUS").Value = CInt(ValleRo.RenleRo.CheckOutStatus.FREE)
             myCommand.Parameters.Item("STATUSUSER").Value = DBNull.Value
             myCommand.Parameters.Item("STATUSTIME").Value = DBNull.Value
             myCommand.Parameters.Item("STATUSUTCTIME").Value = DBNull.Value

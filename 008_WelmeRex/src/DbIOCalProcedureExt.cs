@@ -7,6 +7,7 @@ using System.Linq;
 using System.Text;
 using AldeNex;
 using ValtaRa;
+using Constants = ValtaRa.Constants;
 using PrivoTia;
 
 namespace WelmeRex

@@ -5,6 +5,7 @@ using System.Data;
 using System.Data.OleDb;
 using AldeNex;
 using ValtaRa;
+using Constants = ValtaRa.Constants;
 using ValleRo.AuditTrail;
 using ValleRo.RenleRo;
 using Microsoft.VisualBasic;

@@ -2,6 +2,7 @@ using System.Data.OleDb;
 using System.Data;
 using AldeNex;
 using ValtaRa;
+using Constants = ValtaRa.Constants;
 using PrivoTia;
 using Microsoft.VisualBasic;
 using System.ComponentModel;

@@ -13,6 +13,7 @@ namespace WelmeRex
 
     using AldeNex;
     using ValtaRa;
+    using Constants = ValtaRa.Constants;
     using PrivoTia;
     using Information = Microsoft.VisualBasic.Information;
 

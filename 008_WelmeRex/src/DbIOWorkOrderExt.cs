@@ -6,6 +6,7 @@ using System.Diagnostics;
 using System.Text;
 using AldeNex;
 using ValtaRa;
+using Constants = ValtaRa.Constants;
 using ValleRo;
 using ValleRo.BxData;
 using PrivoTia;

@@ -30,5 +30,9 @@ namespace ValleRo
         /// </summary>
         void ValidateChanges(TableDataCollection td);
         void SetChanges(TableDataCollection td);
+        /// <summary>
+        /// True while an object is being edited or created.
+        /// </summary>
+        bool IsEditing();
     }
 }

@@ -126,6 +126,26 @@ namespace ValleRo
 
         Database GetDatabaseInfo(System.Guid guid);
 
+        // Calibration points and check lists of a procedure
+        CalnPointsList GetCalPointsListByProcCode(int procCode, bool pointsFixed, Constants.RepeatTypes repeatType);
+        System.Collections.Generic.List<CheckListGroup> GetCheckListGroupsByProcCode(int procCode);
+        void CopyCalPointsListByProcCode(int fromProcCode, bool pointsFixed, int toProcCode, Constants.RepeatTypes repeatType);
+        void CopyCheckListByProcCode(int fromProcCode, int toProcCode);
+        void SaveCalPoints(int calProcCode, CalnPointsList calpointList, Constants.RepeatTypes repeatType);
+        void SaveCheckList(int calProcCode, System.Collections.Generic.List<CheckListGroup> checkList);
+
+        InstruFunsList GetInstrumentFunctionList(int[] funcCodeArray);
+        int GetProcedureCodeByFuncCode(int funcCode);
+        /// <summary>
+        /// The saved calibration event; typed as object like the other lookups by code.
+        /// </summary>
+        object GetEventResultObject(int eventCode);
+        /// <summary>
+        /// Stores the work order number in the history of the event's position or procedure.
+        /// </summary>
+        void SetPositionWONumberHistory(int eventCode, string woNumber);
+        void SetProcedureWONumberHistory(int eventCode, string woNumber);
+
         #endregion
     }
 }

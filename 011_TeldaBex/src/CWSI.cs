@@ -22,7 +22,7 @@ using VeltaRia;
 using System.IO;
 using System.Windows.Forms;
 using System.IO.Compression;
-using BxbLang;
+using TalbedexLang;
 
 
 namespace TeldaBex
@@ -217,7 +217,7 @@ namespace TeldaBex
 
                 if (_consumerClient == null || Disposed)
                 {
-                    throw new CommonInterface.CommunicationException(ComStatus.ErrorOpening);
+                    throw new DordaLixInterface.CommunicationException(ComStatus.ErrorOpening);
                 }
 
                 ICWSIResponse<CalibratorInfoCollection> calibratorList = await _consumerClient.GetCalibratorInfoListAsync(destinationId, _secret,  GetCancellationToken());
@@ -481,10 +481,10 @@ namespace TeldaBex
             EventResult eventResult = null;
             _commonInterfaceUser.CommonInterface_StartReceiving();
             AppSettings appSettings = _instrumentServices.GetAppSettings();
-            ICWSIResponse<CommonInterface.Result> results = await DoReceiveResults(rli.ResultId, destinationId, deleteInstruments, doNotAllowResultsDeletedUntilAllReceived);
+            ICWSIResponse<DordaLixInterface.Result> results = await DoReceiveResults(rli.ResultId, destinationId, deleteInstruments, doNotAllowResultsDeletedUntilAllReceived);
             if (results != null && results.Status.Code == HttpStatusCode.OK)
             {
-                CommonInterface.Result result = results.DtoResult;
+                DordaLixInterface.Result result = results.DtoResult;
                 if (result == null)
                 {
                     return null;
@@ -505,7 +505,7 @@ namespace TeldaBex
                 {
                     eventResult = ConvertResult.ConvertResultToEventResult(_currentCalibrator, result, _instrumentServices, procedure, true);
                 }
-                catch (CommonInterface.CommunicationException ex)
+                catch (DordaLixInterface.CommunicationException ex)
                 {
                     // The message caption is PositionID, or DeviceID when PositionID is null or
                     // empty.
@@ -599,10 +599,10 @@ namespace TeldaBex
         {
             try
             {
-                ICWSIResponse<CommonInterface.Result> results = await DoReceiveResults(resultId, destinationId, deleteInstrument, doNotAllowResultsDeletedUntilAllReceived);
+                ICWSIResponse<DordaLixInterface.Result> results = await DoReceiveResults(resultId, destinationId, deleteInstrument, doNotAllowResultsDeletedUntilAllReceived);
                 if (results.Status.Code == HttpStatusCode.OK)
                 {
-                    CommonInterface.Result result = results.DtoResult;
+                    DordaLixInterface.Result result = results.DtoResult;
                     CalnProcedure procedure = _instrumentServices.GetProcedure(result.Instrument.PositionID, result.Instrument.DeviceID, result.Instrument.FunctionNumber, true);
                     EventResult eventResult = ConvertResult.ConvertResultToEventResult(_currentCalibrator, result, _instrumentServices, procedure, true);
 
@@ -615,7 +615,7 @@ namespace TeldaBex
                 {
                     if (results.Status.ComStatusCode.HasValue)
                     {
-                        CommonInterface.CommunicationException ComEx = new CommonInterface.CommunicationException(results.Status.ComStatusParameter, (ComStatus)results.Status.ComStatusCode.Value);
+                        DordaLixInterface.CommunicationException ComEx = new DordaLixInterface.CommunicationException(results.Status.ComStatusParameter, (ComStatus)results.Status.ComStatusCode.Value);
                         await CloseConnection(destinationId);
                         throw ComEx;
                     }
@@ -634,7 +634,7 @@ namespace TeldaBex
         /// the user, or asks whether to go on. Refusing throws ErrorNotConnected, which
         /// ReceiveResult treats as a reconnect-and-retry case.
         /// </summary>
-        private async Task<ICWSIResponse<CommonInterface.Result>> DoReceiveResults(string resultId, Guid destinationId, bool deleteInstruments, bool doNotAllowResultsDeletedUntilAllReceived)
+        private async Task<ICWSIResponse<DordaLixInterface.Result>> DoReceiveResults(string resultId, Guid destinationId, bool deleteInstruments, bool doNotAllowResultsDeletedUntilAllReceived)
         {
             IResultAdapter adapter = CommonInterfaceAdapterFactory.GetResultAdapter();
 
@@ -657,7 +657,7 @@ namespace TeldaBex
                     {
                         msgTextChoice = LangMan.GetDialogText("incompleteresultfail", "The Instrument contains incomplete calibration results and can therefore not be deleted after receive, please complete the calibration before receiving the results.");
                         _commonInterfaceUser.ShowMessageBox(msgTextChoice, LangMan.GetuniversalText("error_heading", "Error"), MessageBoxButtons.OK, MessageBoxIcon.Error);
-                        throw new CommonInterface.CommunicationException(ComStatus.ErrorNotConnected);
+                        throw new DordaLixInterface.CommunicationException(ComStatus.ErrorNotConnected);
                     }
                     else
                     {
@@ -676,14 +676,14 @@ namespace TeldaBex
                         // deleted unseen.
                         if (_commonInterfaceUser.ShowMessageBox(msg, LangMan.GetuniversalText("information", "Information"), MessageBoxButtons.YesNo, MessageBoxIcon.Information) != DialogResult.Yes)
                         {
-                            throw new CommonInterface.CommunicationException(ComStatus.ErrorNotConnected);
+                            throw new DordaLixInterface.CommunicationException(ComStatus.ErrorNotConnected);
                         }
                     }
                 }
             }
 
 
-            CommonInterface.Result ciResult = adapter.Adapt(cwsiResult.DtoResult);
+            DordaLixInterface.Result ciResult = adapter.Adapt(cwsiResult.DtoResult);
             /*
              * If RCI failed to get the instrument from device, as in most cases, then we need to get the instrument
              * from the local database. To get the instrument from the local database we must use the instrument key.
@@ -709,7 +709,7 @@ namespace TeldaBex
                 CalnProcedure tempProc = _instrumentServices.GetProcedureCI(instrumentKey, selectedCalibrator);
                 ciResult.Instrument = ConvertInstrument.ConvCalnProcToInstrument(_instrumentServices, tempProc);
             }
-            return new CWSIResponse<CommonInterface.Result>(cwsiResult.Status, ciResult);
+            return new CWSIResponse<DordaLixInterface.Result>(cwsiResult.Status, ciResult);
 
 
         }
@@ -788,15 +788,15 @@ namespace TeldaBex
                                 continue;
                             }
 
-                            CommonInterface.Instrument instrumentExistsInCalibrator = null;
+                            DordaLixInterface.Instrument instrumentExistsInCalibrator = null;
 
                             // Create an Instrument 
-                            CommonInterface.Instrument ciInstr;
+                            DordaLixInterface.Instrument ciInstr;
                             try
                             {
                                 ciInstr = ConvertInstrument.ConvCalnProcToInstrument(_instrumentServices, calnProc);
                             }
-                            catch (CommonInterface.CommunicationException ex)
+                            catch (DordaLixInterface.CommunicationException ex)
                             {
                                 _commonInterfaceUser.CommonInterface_SendStatus(null, index, false);
                                 _commonInterfaceUser.ShowMessageBox(Helpers.GetErrorText(ex.Status) + " " + ex.Message, GetInstrumentCaptionForErrorMessage(calnProc), MessageBoxButtons.OK, MessageBoxIcon.Information);
@@ -1081,7 +1081,7 @@ namespace TeldaBex
                     cwsiTimeoutHappened = true;
                     canceledException = canceledEx;
                 }
-                catch (CommonInterface.CommunicationException ex)
+                catch (DordaLixInterface.CommunicationException ex)
                 {
                     _commonInterfaceUser.CommonInterface_SendStatus(null, index, false);
                     _commonInterfaceUser.ShowMessageBox(Helpers.GetErrorText(ex.Status) + " " + ex.Message, LangMan.GetuniversalText("error_heading", "Error"), MessageBoxButtons.OK, MessageBoxIcon.Information);
@@ -1112,7 +1112,7 @@ namespace TeldaBex
         /// again with the new key. Any error other than cancellation returns the status so far,
         /// which is null if the add never answered.
         /// </summary>
-        private async Task<Status> DoDownloadInstrument(CommonInterface.Instrument ciInstr, ICWSIResponse<Vellelia.CWSI.Domain.ClientApi.Entities.Instrument> instrumentExistsMessage, System.Guid destinationId)
+        private async Task<Status> DoDownloadInstrument(DordaLixInterface.Instrument ciInstr, ICWSIResponse<Vellelia.CWSI.Domain.ClientApi.Entities.Instrument> instrumentExistsMessage, System.Guid destinationId)
         {
             Status cwsiStatus = null;
             try
@@ -1179,7 +1179,7 @@ namespace TeldaBex
             // instrument is deleted twice.
             foreach (CWSIResultItem cri in receiveList.GroupBy(r => r.InstrumentId).Select(g => g.First()).ToList())
             {
-                CommonInterface.Instrument removeInstrument;
+                DordaLixInterface.Instrument removeInstrument;
                 removeInstrument = ConvertInstrument.ConvCalnProcToInstrument(_instrumentServices, cri.EventResult.CalnProcedure);
                 ICWSIResponse cwsiResult = await _consumerClient.DeleteCalibratorInstrumentAsync(destinationId, _secret, SelectedDevice.CommunicationID, cri.InstrumentId);
 
@@ -1248,9 +1248,9 @@ namespace TeldaBex
             }
             catch (Exception ex)
             {
-                if (ex is CommonInterface.CommunicationException)
+                if (ex is DordaLixInterface.CommunicationException)
                 {
-                    throw new CommonInterface.CommunicationException(ex.Message, new Exception(Helpers.GetErrorText(((CommonInterface.CommunicationException)ex).Status)));
+                    throw new DordaLixInterface.CommunicationException(ex.Message, new Exception(Helpers.GetErrorText(((DordaLixInterface.CommunicationException)ex).Status)));
                 }
                 else
                 {
@@ -1285,9 +1285,9 @@ namespace TeldaBex
             }
             catch (Exception ex)
             {
-                if (ex is CommonInterface.CommunicationException)
+                if (ex is DordaLixInterface.CommunicationException)
                 {
-                    throw new CommonInterface.CommunicationException(ex.Message, new Exception(Helpers.GetErrorText(((CommonInterface.CommunicationException)ex).Status)));
+                    throw new DordaLixInterface.CommunicationException(ex.Message, new Exception(Helpers.GetErrorText(((DordaLixInterface.CommunicationException)ex).Status)));
                 }
                 else
                 {
@@ -1317,9 +1317,9 @@ namespace TeldaBex
             }
             catch (Exception ex)
             {
-                if (ex is CommonInterface.CommunicationException)
+                if (ex is DordaLixInterface.CommunicationException)
                 {
-                    throw new CommonInterface.CommunicationException(ex.Message, new Exception(Helpers.GetErrorText(((CommonInterface.CommunicationException)ex).Status)));
+                    throw new DordaLixInterface.CommunicationException(ex.Message, new Exception(Helpers.GetErrorText(((DordaLixInterface.CommunicationException)ex).Status)));
                 }
                 else
                 {
@@ -1343,9 +1343,9 @@ namespace TeldaBex
             }
             catch (Exception ex)
             {
-                if (ex is CommonInterface.CommunicationException)
+                if (ex is DordaLixInterface.CommunicationException)
                 {
-                    throw new CommonInterface.CommunicationException(ex.Message, new Exception(Helpers.GetErrorText(((CommonInterface.CommunicationException)ex).Status)));
+                    throw new DordaLixInterface.CommunicationException(ex.Message, new Exception(Helpers.GetErrorText(((DordaLixInterface.CommunicationException)ex).Status)));
                 }
                 else
                 {
@@ -1364,7 +1364,7 @@ namespace TeldaBex
             // The returned settings are not used here.
             _instrumentServices.GetAppSettings();
 
-            CommonInterface.Instrument instrumentIn = ConvertInstrument.ConvCalnProcToInstrument(_instrumentServices, instrument);
+            DordaLixInterface.Instrument instrumentIn = ConvertInstrument.ConvCalnProcToInstrument(_instrumentServices, instrument);
             Vellelia.CWSI.Domain.ClientApi.Entities.Instrument cWSI_Instrument = CommonInterfaceAdapterFactory.GetInstrumentAdapter().Adapt(instrumentIn);
             ICWSIResponse cwsiResponse = await _consumerClient.UpdateCalibratorInstrumentAsync(destinationId, _secret, SelectedDevice.CommunicationID, instrumentId, cWSI_Instrument, GetCancellationToken());
             return cwsiResponse.Status;
@@ -1429,7 +1429,7 @@ namespace TeldaBex
         {
             if (_selectedDevice == null)
             {
-                throw new CommonInterface.CommunicationException(LangMan.GetuniversalText("ERR_UNSELECTED_CALIBRATOR", "No device (calibrator) selected from Calibrator selection list."));
+                throw new DordaLixInterface.CommunicationException(LangMan.GetuniversalText("ERR_UNSELECTED_CALIBRATOR", "No device (calibrator) selected from Calibrator selection list."));
             }
 
             if (_consumerClient == null || Disposed)
@@ -1603,11 +1603,11 @@ namespace TeldaBex
             {
                 if (cwsiStatus.ComStatusParameter != null)
                 {
-                    throw new CommunicationException(cwsiStatus.ComStatusParameter, (CommonInterface.ComStatus)cwsiStatus.ComStatusCode);
+                    throw new CommunicationException(cwsiStatus.ComStatusParameter, (DordaLixInterface.ComStatus)cwsiStatus.ComStatusCode);
                 }
                 else
                 {
-                    throw new CommunicationException((CommonInterface.ComStatus)cwsiStatus.ComStatusCode);
+                    throw new CommunicationException((DordaLixInterface.ComStatus)cwsiStatus.ComStatusCode);
                 }
             }
             else
@@ -1618,7 +1618,7 @@ namespace TeldaBex
                 }
                 else
                 {
-                    throw new CommunicationException(CommonInterface.ComStatus.ErrorNotConnected);
+                    throw new CommunicationException(DordaLixInterface.ComStatus.ErrorNotConnected);
                 }
             }
         }

@@ -1,6 +1,7 @@
 namespace TeldaBex
 {
     using ValtaRa;
+    using Constants = ValtaRa.Constants;
     using System;
     using System.Collections.Generic;
     using ValleRo;

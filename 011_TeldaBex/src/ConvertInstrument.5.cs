@@ -1,7 +1,7 @@
 using System;
 using System.Collections;
 using ValtaRa;
-using BxbLang;
+using TalbedexLang;
 using ValleRo;
 using SelsaRel;
 using DordaLixInterface;

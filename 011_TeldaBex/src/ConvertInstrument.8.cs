@@ -8,19 +8,12 @@ using System.Windows.Forms;
 using Vellelia.CWSI.Domain.ClientApi;
 using Vellelia.CWSI.Domain.CommonApi;
 
-using TalbedexLang = SelsaRel.TalbedexLangManager.Lang;
 
 using DordaLixInterface;       
 using ValtaRa;
 
-using PermissionDef = Vellelia.CWSI.Domain.CommonApi.AuthorizationDef;
 using Vellelia.CWSI.Domain.CommonApi;
-using Vellelia.CWSI.Infrastructure.Adapter.CommonInterface.Security;
-using Vellelia.CWSI.Infrastructure.Adapter.CommonInterface.Security.Exceptions;
-using Vellelia.Security;
-using Vellelia.Security.Exceptions;
 using Vellelia.CWSI.Infrastructure.Adapter.CommonInterface;
-using Vellelia.CWSI.Infrastructure.Adapter.CommonInterface.ClientApi;
 
 namespace TeldaBex
 {

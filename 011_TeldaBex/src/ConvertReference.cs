@@ -2,6 +2,7 @@ using System;
 using System.Collections.Generic;
 using System.Linq;
 using ValtaRa;
+using Constants = ValtaRa.Constants;
 using DordaLixInterface;
 using ValleRo;
 using TalbedexLang;

@@ -1,5 +1,5 @@
 using ValtaRa;
-using BxbLang;
+using TalbedexLang;
 using System;
 namespace TeldaBex
 {

@@ -1,7 +1,7 @@
 Option Strict On
 Option Explicit On
 
-
+Namespace My.Resources
 '''<summary>
 '''  A strongly-typed resource class, for looking up localized strings, etc.
 '''</summary>
@@ -114,3 +114,4 @@ Friend Class Resources
         End Get
     End Property
 End Class
+End Namespace

@@ -447,12 +447,12 @@ Partial Public Class InstrumentServices
                                         If Not DirectCast(eventResult.InstruFunction, ValtaRa.Instrument).PositionID = "" And _
                                         isPopToChange = True Then
                                             ' receive for positions
-                                            PosSignature = _session.ElectronicSignatureServices.VerifySignature(BxConst.ApproveTypes.saveApprove, BxConst.QSignatureTargets.updatedInstrument, DirectCast(eventResult.InstruFunction, ValtaRa.Instrument).PositionID)
+                                            PosSignature = _session.ElectronicSignatureServices.VerifySignature(BxConst.ApproveTypes.ElectronicSignature, BxConst.QSignatureTargets.POSCODE, DirectCast(eventResult.InstruFunction, ValtaRa.Instrument).PositionID)
                                         End If
                                         If Not DirectCast(eventResult.InstruFunction, ValtaRa.Instrument).DeviceID = "" And _
                                            isDevToChange = True Then
                                             ' receive for devices
-                                            DevSignature = _session.ElectronicSignatureServices.VerifySignature(BxConst.ApproveTypes.saveApprove, BxConst.QSignatureTargets.device, DirectCast(eventResult.InstruFunction, ValtaRa.Instrument).DeviceID)
+                                            DevSignature = _session.ElectronicSignatureServices.VerifySignature(BxConst.ApproveTypes.ElectronicSignature, BxConst.QSignatureTargets.DEVCODE, DirectCast(eventResult.InstruFunction, ValtaRa.Instrument).DeviceID)
                                         End If
                                     End If
 
@@ -708,7 +708,7 @@ Partial Public Class InstrumentServices
                 'Electronic Signature 
                 If _session.AppSettings.AuditTrail.ElectronicSignature Then
                     If eventResult.Repeats.Count > 0 Then
-                        CalReoultSignature = _session.ElectronicSignatureServices.VerifySignature(BxConst.ApproveTypes.saveApprove, BxConst.QSignatureTargets.calibrationResult, DateTimeHandler.ShowDateTimeWithUTCOffset(eventResult.Time, eventResult.CalibrationTimeUTCOffsetIncludingDayLightSaving, _session.AppSettings.GeneralSettings.ShowUTCOffset, eventResult.ShowDateOnly))
+                        CalReoultSignature = _session.ElectronicSignatureServices.VerifySignature(BxConst.ApproveTypes.ElectronicSignature, BxConst.QSignatureTargets.EVENTCODE, DateTimeHandler.ShowDateTimeWithUTCOffset(eventResult.Time, eventResult.CalibrationTimeUTCOffsetIncludingDayLightSaving, _session.AppSettings.GeneralSettings.ShowUTCOffset, eventResult.ShowDateOnly))
                     End If
                 End If
 
@@ -985,10 +985,10 @@ Partial Public Class InstrumentServices
                             Else
                                 strName = DirectCast(eventResult.InstruFunction, ValtaRa.Instrument).DeviceID
                             End If
-                            PosSignature = _session.ElectronicSignatureServices.VerifySignature(BxConst.ApproveTypes.saveApprove, BxConst.QSignatureTargets.addInstrument, DirectCast(eventResult.InstruFunction, ValtaRa.Instrument).PositionID + " + " + strName)
+                            PosSignature = _session.ElectronicSignatureServices.VerifySignature(BxConst.ApproveTypes.ElectronicSignature, BxConst.QSignatureTargets.POSCODE, DirectCast(eventResult.InstruFunction, ValtaRa.Instrument).PositionID + " + " + strName)
                         Else
                             If Not DirectCast(eventResult.InstruFunction, ValtaRa.Instrument).DeviceID = "" Then
-                                DevSignature = _session.ElectronicSignatureServices.VerifySignature(BxConst.ApproveTypes.saveApprove, BxConst.QSignatureTargets.device, DirectCast(eventResult.InstruFunction, ValtaRa.Instrument).DeviceID)
+                                DevSignature = _session.ElectronicSignatureServices.VerifySignature(BxConst.ApproveTypes.ElectronicSignature, BxConst.QSignatureTargets.DEVCODE, DirectCast(eventResult.InstruFunction, ValtaRa.Instrument).DeviceID)
                             End If
                         End If
                     End If
@@ -1108,7 +1108,7 @@ Partial Public Class InstrumentServices
                     _session.BeginTransaction(Session.Islationlevel.ReadCommitted)
                     'Electronic Signature 
                     If eventResult.Repeats.Count > 0 Then
-                        PosDevAppSignature = _session.ElectronicSignatureServices.VerifySignature(BxConst.ApproveTypes.saveApprove, BxConst.QSignatureTargets.calibrationResult, DateTimeHandler.ShowDateTimeWithUTCOffset(eventResult.Time, eventResult.CalibrationTimeUTCOffsetIncludingDayLightSaving, _session.AppSettings.GeneralSettings.ShowUTCOffset, eventResult.ShowDateOnly))
+                        PosDevAppSignature = _session.ElectronicSignatureServices.VerifySignature(BxConst.ApproveTypes.ElectronicSignature, BxConst.QSignatureTargets.EVENTCODE, DateTimeHandler.ShowDateTimeWithUTCOffset(eventResult.Time, eventResult.CalibrationTimeUTCOffsetIncludingDayLightSaving, _session.AppSettings.GeneralSettings.ShowUTCOffset, eventResult.ShowDateOnly))
                     End If
 
                     Dim dueForCalInterval As QuantityValue = New QuantityValue(New MeasUnit(-5, _session.AppSettings.DueForCalibration.IntervalUnit, "", 1.0, 0.0, _session.AppSettings.DueForCalibration.IntervalUnit), _

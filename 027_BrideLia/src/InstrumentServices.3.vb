@@ -156,11 +156,11 @@ Partial Public Class InstrumentServices
     End Function
 
 
-    Public Function GetUserList() As User() Implements ValleRo.IInstrumentServices.GetUserList
+    Public Function GetUserList() As ValleRo.RenleRo.User() Implements ValleRo.IInstrumentServices.GetUserList
         Return _session.DbhUser.GetUsersList(_session.AppSettings.UserSecurity.SiteGroupEnabled, _session.User, False, _session)
     End Function
 
-    Public Function GetCurrentUser() As User Implements ValleRo.IInstrumentServices.GetCurrentUser
+    Public Function GetCurrentUser() As ValleRo.RenleRo.User Implements ValleRo.IInstrumentServices.GetCurrentUser
         Return _session.User
     End Function
 
@@ -172,7 +172,7 @@ Partial Public Class InstrumentServices
         dbioCalProcedure.SaveCheckListByProcCode(calProcCode, checkList, _session.DbConnection, _session.DbTransaction)
     End Sub
 
-    Public Sub SaveDownloadedInstr(ByVal Instr As Instrument, ByVal calibID As Calibrator, ByVal AreaNo As String, ByVal bcpikXML As String) Implements IInstrumentServices.SaveDownloadedInstr
+    Public Sub SaveDownloadedInstr(ByVal Instr As ValtaRa.Instrument, ByVal calibID As ValtaRa.Calibrator, ByVal AreaNo As String, ByVal bcpikXML As String) Implements IInstrumentServices.SaveDownloadedInstr
         ' The download record is saved first, inside the session transaction. The optional
         ' check-out below only happens once this call has returned without throwing.
         dbioInstrument.SaveDownloadedInstr(Instr, calibID, AreaNo, bcpikXML, _session.AppSettings.Calibration.IdLenghtHandling, _session.DbConnection, _session.DbTransaction)
@@ -197,7 +197,7 @@ Partial Public Class InstrumentServices
         End If
     End Sub
 
-    Public Sub DeleteDownloadedInstr(ByVal Instr As String, ByVal calibID As Calibrator, ByVal areaNo As String) Implements ValleRo.IInstrumentServices.DeleteDownloadedInstr
+    Public Sub DeleteDownloadedInstr(ByVal Instr As String, ByVal calibID As ValtaRa.Calibrator, ByVal areaNo As String) Implements ValleRo.IInstrumentServices.DeleteDownloadedInstr
         dbioInstrument.DeleteDownloadedInstr(Instr, calibID, areaNo, _session.DbConnection, _session.DbTransaction)
     End Sub
 
@@ -254,7 +254,7 @@ Partial Public Class InstrumentServices
     ''' <param name="instr">instrument</param>
     ''' <param name="calibID">calibrator serial number</param>
     ''' <returns>Id's of instrument in the case it is downloaded, otherway Nothing.</returns>
-    Public Function GetPosDevData(ByVal instr As Instrument, ByVal calibID As Calibrator, ByVal areaNo As String) As Instrument Implements IInstrumentServices.GetPosDevData
+    Public Function GetPosDevData(ByVal instr As ValtaRa.Instrument, ByVal calibID As ValtaRa.Calibrator, ByVal areaNo As String) As ValtaRa.Instrument Implements IInstrumentServices.GetPosDevData
         Return dbioInstrument.GetPosDevData(instr, calibID, areaNo, _session.DbConnection, _session.DbTransaction)
     End Function
 
@@ -266,7 +266,7 @@ Partial Public Class InstrumentServices
     ''' <param name="channelNumber">channel code</param>
     ''' <param name="calibID">calibrator serial number</param>
     ''' <param name="locationInCalibrator">Location in a calibrator. Usually areaNo (booth)</param>
-    Public Sub SaveDownloadedInstrCI(ByVal posID As String, ByVal devID As String, ByVal channelNumber As Integer, ByVal calibID As Calibrator, ByVal locationInCalibrator As String) Implements IInstrumentServices.SaveDownloadedInstrCI
+    Public Sub SaveDownloadedInstrCI(ByVal posID As String, ByVal devID As String, ByVal channelNumber As Integer, ByVal calibID As ValtaRa.Calibrator, ByVal locationInCalibrator As String) Implements IInstrumentServices.SaveDownloadedInstrCI
         dbioInstrument.SaveDownloadedInstrCI(posID, devID, channelNumber, calibID, locationInCalibrator, _session.DbConnection, _session.DbTransaction)
     End Sub
 
@@ -276,11 +276,11 @@ Partial Public Class InstrumentServices
     ''' <param name="deviceID">device ID</param>
     ''' <param name="channelNumber">Channel number</param>
     ''' <param name="calibID">Calibrator id (serial no)</param>
-    Public Sub DeleteDownloadedInstrCI(ByVal deviceID As String, ByVal channelNumber As Integer, ByVal calibID As Calibrator) Implements IInstrumentServices.DeleteDownloadedInstrCI
+    Public Sub DeleteDownloadedInstrCI(ByVal deviceID As String, ByVal channelNumber As Integer, ByVal calibID As ValtaRa.Calibrator) Implements IInstrumentServices.DeleteDownloadedInstrCI
         dbioInstrument.DeleteDownloadedInstrCI(deviceID, channelNumber, calibID, _session.DbConnection, _session.DbTransaction)
     End Sub
 
-    Public Function GetProcedureCI(ByVal locationInCalibrator As String, ByVal calibID As Calibrator) As CalnProcedure Implements ValleRo.IInstrumentServices.GetProcedureCI
+    Public Function GetProcedureCI(ByVal locationInCalibrator As String, ByVal calibID As ValtaRa.Calibrator) As CalnProcedure Implements ValleRo.IInstrumentServices.GetProcedureCI
         Dim posId As String = Nothing
         Dim devId As String = Nothing
         Dim channel As Integer

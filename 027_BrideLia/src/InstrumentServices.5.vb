@@ -509,7 +509,7 @@ Partial Public Class InstrumentServices
     ''' <param name="sKey">Key to look up.</param>
     ''' <returns>Value as string</returns>
     ''' <remarks>// #4374 TTP 50323</remarks>
-    Public Function GetUserDefinedData(ByVal sKey As String) As String Implements ValleRo.IInstrumentServices.GetUserDefinedData
+    Public Function GetUserDefinedData(ByVal sKey As String) As String Implements DordaLixInterface.ICallback.GetUserDefinedData
         Return dbIOGeneral.GetUserDefinedData(sKey, _session.DbConnection, _session.DbTransaction)
     End Function
 
@@ -519,7 +519,7 @@ Partial Public Class InstrumentServices
     ''' </summary>
     ''' <returns>Key list.</returns>
     ''' <remarks>// #4374 TTP 50323</remarks>
-    Public Function GetUserDefinedKeys() As String() Implements ValleRo.IInstrumentServices.GetUserDefinedKeys
+    Public Function GetUserDefinedKeys() As String() Implements DordaLixInterface.ICallback.GetUserDefinedKeys
         Return dbIOGeneral.GetUserDefinedKeys(_session.DbConnection, _session.DbTransaction).ToArray
     End Function
 
@@ -531,7 +531,7 @@ Partial Public Class InstrumentServices
     ''' <param name="sKey">Key to remove.</param>
     ''' <returns>Removing flag.</returns>
     ''' <remarks>// #4374 TTP 50323</remarks>
-    Public Function RemoveUserDefinedData(ByVal sKey As String) As Boolean Implements ValleRo.IInstrumentServices.RemoveUserDefinedData
+    Public Function RemoveUserDefinedData(ByVal sKey As String) As Boolean Implements DordaLixInterface.ICallback.RemoveUserDefinedData
         Return dbIOGeneral.RemoveUserDefinedData(sKey, _session.DbConnection, _session.DbTransaction)
     End Function
 
@@ -542,7 +542,7 @@ Partial Public Class InstrumentServices
     ''' <param name="sKey">Key.</param>
     ''' <param name="sValue">Value.</param>
     ''' <remarks>// #4374 TTP 50323</remarks>
-    Public Sub SetUserDefinedData(ByVal sKey As String, ByVal sValue As String) Implements ValleRo.IInstrumentServices.SetUserDefinedData
+    Public Sub SetUserDefinedData(ByVal sKey As String, ByVal sValue As String) Implements DordaLixInterface.ICallback.SetUserDefinedData
         dbIOGeneral.SetUserDefinedData(sKey, sValue, _session.DbConnection, _session.DbTransaction)
     End Sub
 

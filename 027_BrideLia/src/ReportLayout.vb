@@ -91,7 +91,7 @@ Partial Public Class ReportLayout
     End Function
 
     Public Function GetAuditTrailList() As ValleRo.BxData.ReportItem() Implements ValleRo.IReportLayoutServices.GetAuditTrailList
-        Return CType(GetList(ValleRo.ReportTypes.ChangeManagement).ToArray(GetType(ValleRo.BxData.ReportItem)), ValleRo.BxData.ReportItem())
+        Return CType(GetList(ValleRo.ReportTypes.AUDITTRAIL).ToArray(GetType(ValleRo.BxData.ReportItem)), ValleRo.BxData.ReportItem())
     End Function
 
     Public Function GetFileData(ByVal bExport As Boolean, ByVal report As ValleRo.BxData.ReportItem) As String Implements ValleRo.IReportLayoutServices.GetFileData

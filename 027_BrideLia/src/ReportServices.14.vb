@@ -289,7 +289,7 @@ Partial Public Class ReportServices
 
         Dim TrFunType As TrFunTypes = 0
 
-        Dim cmd As CytaTor.BxbDbCommand
+        Dim cmd As CytaTor.TalbedexDbCommand
 
         Dim SqlSelect As New StringBuilder
 
@@ -299,7 +299,7 @@ Partial Public Class ReportServices
             .Append("WHERE  (EVENTHISTORY.EVENTCODE = " & eventcode & ") ")
         End With
 
-        cmd = New CytaTor.BxbDbCommand(SqlSelect.ToString, dataConnection.DbConnection, Nothing)
+        cmd = New CytaTor.TalbedexDbCommand(SqlSelect.ToString, dataConnection.DbConnection, Nothing)
         Dim dbReader As IDataReader = cmd.ExecuteReader(CommandBehavior.SingleRow)
 
         If dbReader.Read Then
@@ -354,7 +354,7 @@ Partial Public Class ReportServices
     ''' event. No row or a null value gives 0. No fields are changed.
     ''' </summary>
     Function GetCurTransferFunction(dataConnection As IDataConnection, funcCode As Integer) As Constants.TrFunTypes
-        Dim cmd As CytaTor.BxbDbCommand
+        Dim cmd As CytaTor.TalbedexDbCommand
         Dim SqlSelect As New StringBuilder
         Dim TrFunType As TrFunTypes = 0
 
@@ -363,7 +363,7 @@ Partial Public Class ReportServices
             .Append("WHERE  (FUNC.FUNCCODE = " & funcCode & ") ")
         End With
 
-        cmd = New CytaTor.BxbDbCommand(SqlSelect.ToString, dataConnection.DbConnection, Nothing)
+        cmd = New CytaTor.TalbedexDbCommand(SqlSelect.ToString, dataConnection.DbConnection, Nothing)
         Dim dbReader As IDataReader = cmd.ExecuteReader(CommandBehavior.SingleRow)
 
         If dbReader.Read Then
@@ -385,7 +385,7 @@ Partial Public Class ReportServices
     ''' </summary>
     Function GetEventClassByRepeatCode(dataConnection As IDataConnection, repeatCode As Integer) As Integer
         Try
-            cmdGetEventClass.BxbDbSetDbInfo(dataConnection.DbConnection, Nothing)
+            cmdGetEventClass.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
             cmdGetEventClass.Parameters("CODE").Value = repeatCode
             Dim EventClass As Integer = CType(cmdGetEventClass.ExecuteScalar, Integer)
 
@@ -428,7 +428,7 @@ Partial Public Class ReportServices
             ' A repeatCode below 1 switches the lookup to the function's class via funcCode.
             If repeatCode < 1 Then
 
-                cmdGetEventClassFromFuncCode.BxbDbSetDbInfo(dataConnection.DbConnection, Nothing)
+                cmdGetEventClassFromFuncCode.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
                 cmdGetEventClassFromFuncCode.Parameters("FUNCCODE").Value = funcCode
                 EventClass = CType(cmdGetEventClassFromFuncCode.ExecuteScalar, Integer)
 
@@ -454,7 +454,7 @@ Partial Public Class ReportServices
                     _bStandardCalibration = True
                 End If
             Else
-                cmdGetEventClass.BxbDbSetDbInfo(dataConnection.DbConnection, Nothing)
+                cmdGetEventClass.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
                 cmdGetEventClass.Parameters("CODE").Value = repeatCode
                 EventClass = CType(cmdGetEventClass.ExecuteScalar, Integer)
 

@@ -193,7 +193,7 @@ Partial Public Class ReportServices
     ''' Loads the transfer-function points stored for the result's RepeatCode. Here the rounding and
     ''' interpolation columns are read without a table-name check.
     ''' </summary>
-    Public Function GetUserDefinedTransfersFunctionPoints(ByVal dataConnection As ValleRo.IDataConnection, ByVal resObj As ValleRo.RenleRo.Result) As ValtaRa.TrUserDefinedCalPoints
+    Public Function GetUserDefinedTransfersFunctionPoints(ByVal dataConnection As ValleRo.IDataConnection, ByVal resObj As ValleRo.RenleRo.Result) As ValtaRa.TrUserDefinedCalPoints Implements ValleRo.IReportServices.GetUserDefinedTransfersFunctionPoints
         Dim calPoints As New ValtaRa.TrUserDefinedCalPoints()
         Dim points As ArrayList = Nothing
         Dim reader As IDataReader = Nothing

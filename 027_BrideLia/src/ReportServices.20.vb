@@ -74,7 +74,7 @@ Partial Public Class ReportServices
             ' Each scale point is queried on its own. Results merge into the outer strings, so
             ' a weight used at several points is listed once.
             For Each code As Integer In allSingleCodesList
-                cmdGetScaleWeightsByCode.BxbDbSetDbInfo(dataConnection.DbConnection, Nothing)
+                cmdGetScaleWeightsByCode.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
                 CType(cmdGetScaleWeightsByCode.Parameters("CODE"), IDataParameter).Value = code
                 rdr = cmdGetScaleWeightsByCode.ExecuteReader(CommandBehavior.SingleResult)
                 Dim slWISM As New System.Collections.ArrayList

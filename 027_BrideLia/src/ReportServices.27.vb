@@ -19,7 +19,7 @@ Partial Public Class ReportServices
     '* read from Function, Device and Position  *
     '*   Calibration information (Historical)   *
     '********************************************
-    cmdSelectExcludeVars.BxbDbSetDbInfo(dataConnection.DbConnection)
+    cmdSelectExcludeVars.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
     ' The twelve table names select which variables are excluded. The resulting list is passed
     ' to every field reader below, for both historical and current data.
     cmdSelectExcludeVars.Parameters("TABLENAME").Value = "POSITION"
@@ -42,24 +42,24 @@ Partial Public Class ReportServices
     Dim instrCodes As InstrumentCodes = GetInstrumentCodesByRepeatCode(repeatObj.RepeatCode, dataConnection.DbConnection)
 
     ' Device Position
-    cmdSelResHisPosition.BxbDbSetDbInfo(dataConnection.DbConnection)
+    cmdSelResHisPosition.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
     cmdSelResHisPosition.Parameters("CODE").Value = repeatObj.RepeatCode
     recobjs.AddRange(ReadFieldsFromDataset("Calibration.Position", cmdSelResHisPosition.ExecuteReader(CommandBehavior.SingleResult), dummy, excludeVariables))
     recobjs.AddRange(GetDocumentLinks(instrCodes.EventCode, ValtaRa.Constants.ParentTypes.HistoryDevicePosition, "Calibration.Position", dataConnection))
 
     ' Calib Device
-    cmdSelResHisDevice.BxbDbSetDbInfo(dataConnection.DbConnection)
+    cmdSelResHisDevice.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
     cmdSelResHisDevice.Parameters("CODE").Value = repeatObj.RepeatCode
     recobjs.AddRange(ReadFieldsFromDataset("Calibration.Device", cmdSelResHisDevice.ExecuteReader(CommandBehavior.SingleResult), dummy, excludeVariables))
     recobjs.AddRange(GetDocumentLinks(instrCodes.EventCode, ValtaRa.Constants.ParentTypes.HistoryDevice, "Calibration.Device", dataConnection))
 
     ' Calib Event
-    cmdSelResHisEvent.BxbDbSetDbInfo(dataConnection.DbConnection)
+    cmdSelResHisEvent.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
     cmdSelResHisEvent.Parameters("CODE").Value = repeatObj.RepeatCode
     recobjs.AddRange(ReadFieldsFromDataset("Calibration.Results", cmdSelResHisEvent.ExecuteReader(CommandBehavior.SingleResult), dummy, excludeVariables))
 
     ' Calib Signature
-    cmdSelResHisSignature.BxbDbSetDbInfo(dataConnection.DbConnection)
+    cmdSelResHisSignature.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
     cmdSelResHisSignature.Parameters("CODE").Value = repeatObj.RepeatCode
     recobjs.AddRange(ReadFieldsFromDataset("Calibration.Results", cmdSelResHisSignature.ExecuteReader(CommandBehavior.SingleResult), dummy, excludeVariables))
     recobjs.AddRange(GetDocumentLinks(instrCodes.EventCode, ValtaRa.Constants.ParentTypes.Event, "Calibration.Results", dataConnection))
@@ -82,13 +82,13 @@ Partial Public Class ReportServices
         recobjs.AddRange(GetMaxUncertaintyForRegularPoints(cmdGetAverageTestpointsByEventCode.ExecuteReader(CommandBehavior.SingleResult)))
       Else
         'Test Point
-        cmdGetTestPointsByRepeatCode.BxbDbSetDbInfo(dataConnection.DbConnection)
+        cmdGetTestPointsByRepeatCode.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
         cmdGetTestPointsByRepeatCode.Parameters("REPEATCODE").Value = repeatObj.RepeatCode
 
         recobjs.AddRange(GetMaxUncertaintyForRegularPoints(cmdGetTestPointsByRepeatCode.ExecuteReader(CommandBehavior.SingleResult)))
 
         ' Calib Regular Input
-        cmdSelResRegInputCalib.BxbDbSetDbInfo(dataConnection.DbConnection)
+        cmdSelResRegInputCalib.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
         cmdSelResRegInputCalib.Parameters("CODE").Value = repeatObj.RepeatCode
         recobjs.AddRange(ReadFieldsFromDataset("Calibration.Results", cmdSelResRegInputCalib.ExecuteReader(CommandBehavior.SingleResult), dummy, excludeVariables))
         ' The reference flags pair up across the branches. The first argument is False for
@@ -98,7 +98,7 @@ Partial Public Class ReportServices
         recobjs.AddRange(ReferenceVariables(False, True, inputCalibrationCodes))
 
         ' Calib Regular Output
-        cmdSelResRegOutputCalib.BxbDbSetDbInfo(dataConnection.DbConnection)
+        cmdSelResRegOutputCalib.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
         cmdSelResRegOutputCalib.Parameters("CODE").Value = repeatObj.RepeatCode
         recobjs.AddRange(ReadFieldsFromDataset("Calibration.Results", cmdSelResRegOutputCalib.ExecuteReader(CommandBehavior.SingleResult), dummy, excludeVariables))
         Dim outputCalibrationCodes As ArrayList = GetRegularReferencesForCertificateVariables(repeatObj.RepeatCode, False, dataConnection)
@@ -122,20 +122,20 @@ Partial Public Class ReportServices
         recobjs.AddRange(GetMaxUncertaintyForSwitchPoints(cmdGetAverageSwitchpointsByEventCode.ExecuteReader(CommandBehavior.SingleResult)))
       Else
         ' Switch Point by repeat code
-        cmdGetSwitchPointsByRepeatCode.BxbDbSetDbInfo(dataConnection.DbConnection)
+        cmdGetSwitchPointsByRepeatCode.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
         cmdGetSwitchPointsByRepeatCode.Parameters("REPEATCODE").Value = repeatObj.RepeatCode
 
         recobjs.AddRange(GetMaxUncertaintyForSwitchPoints(cmdGetSwitchPointsByRepeatCode.ExecuteReader(CommandBehavior.SingleResult)))
 
         ' Calib Switch Setting
-        cmdSelResSwiSetCalib.BxbDbSetDbInfo(dataConnection.DbConnection)
+        cmdSelResSwiSetCalib.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
         cmdSelResSwiSetCalib.Parameters("CODE").Value = repeatObj.RepeatCode
         recobjs.AddRange(ReadFieldsFromDataset("Calibration.Results", cmdSelResSwiSetCalib.ExecuteReader(CommandBehavior.SingleResult), dummy, excludeVariables))
         Dim switchCodes As ArrayList = GetSwitchReferencesForCertificateVariables(repeatObj.RepeatCode, True, dataConnection)
         recobjs.AddRange(ReferenceVariables(True, True, switchCodes))
 
         ' Calib Switch ReSetting
-        cmdSelResSwiResetCalib.BxbDbSetDbInfo(dataConnection.DbConnection)
+        cmdSelResSwiResetCalib.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
         cmdSelResSwiResetCalib.Parameters("CODE").Value = repeatObj.RepeatCode
         recobjs.AddRange(ReadFieldsFromDataset("Calibration.Results", cmdSelResSwiResetCalib.ExecuteReader(CommandBehavior.SingleResult), dummy, excludeVariables))
         Dim resetSwitchCodes As ArrayList = GetSwitchReferencesForCertificateVariables(repeatObj.RepeatCode, False, dataConnection)
@@ -149,7 +149,7 @@ Partial Public Class ReportServices
     '********************************************
     If dummy Or _bScale Then
       ' Scale Point by RepeatCode 
-      cmdGetScalePointsByRepeatCode.BxbDbSetDbInfo(dataConnection.DbConnection)
+      cmdGetScalePointsByRepeatCode.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
       cmdGetScalePointsByRepeatCode.Parameters("REPEATCODE").Value = repeatObj.RepeatCode
 
       ' Scale points have no averaged variant and reuse the regular-point uncertainty reader.
@@ -168,12 +168,12 @@ Partial Public Class ReportServices
       If ValleRo.Helpers.IsOracle Then
         ' The Oracle and non-Oracle average commands take the same EVENTCODE and ASFOUND
         ' parameters and the same prefix. Changes to one must be mirrored in the other.
-        cmdSelResAverageOracle.BxbDbSetDbInfo(dataConnection.DbConnection)
+        cmdSelResAverageOracle.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
         cmdSelResAverageOracle.Parameters("EVENTCODE").Value = instrCodes.EventCode
         cmdSelResAverageOracle.Parameters("ASFOUND").Value = repeatObj.AsFound
         recobjs.AddRange(ReadFieldsFromDataset("Calibration.Results", cmdSelResAverageOracle.ExecuteReader(CommandBehavior.SingleResult), dummy, excludeVariables))
       Else
-        cmdSelResAverage.BxbDbSetDbInfo(dataConnection.DbConnection)
+        cmdSelResAverage.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
         cmdSelResAverage.Parameters("EVENTCODE").Value = instrCodes.EventCode
         cmdSelResAverage.Parameters("ASFOUND").Value = repeatObj.AsFound
         recobjs.AddRange(ReadFieldsFromDataset("Calibration.Results", cmdSelResAverage.ExecuteReader(CommandBehavior.SingleResult), dummy, excludeVariables))
@@ -187,7 +187,7 @@ Partial Public Class ReportServices
     If dummy Or repeatObj.IsAverage = False Then
       ' The per-repeat record is read only when the result is not averaged. When dummy is True,
       ' both this and the average record are read.
-      cmdSelResHisCalrepeat.BxbDbSetDbInfo(dataConnection.DbConnection)
+      cmdSelResHisCalrepeat.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
       cmdSelResHisCalrepeat.Parameters("CODE").Value = repeatObj.RepeatCode
       recobjs.AddRange(ReadFieldsFromDataset("Calibration.Results", cmdSelResHisCalrepeat.ExecuteReader(CommandBehavior.SingleResult), dummy, excludeVariables))
     End If
@@ -198,7 +198,7 @@ Partial Public Class ReportServices
     recobjs = DefineCalibrationVariablesForReport(dummy, includeTestPoints, repeatObj, testPointCode, nominalTestPointCode, recobjs, excludeVariables, dataConnection)
 
     ' test points regular
-    cmdGetTestPointsByRepeatCode.BxbDbSetDbInfo(dataConnection.DbConnection)
+    cmdGetTestPointsByRepeatCode.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
     ' The static regular, switch and scale point variables are always read, whatever dummy,
     ' _bSwitch, _bScale or IsAverage are. These commands may already have run above with the
     ' same repeat code.
@@ -206,12 +206,12 @@ Partial Public Class ReportServices
     recobjs.AddRange(GetStaticRegularPoints(cmdGetTestPointsByRepeatCode.ExecuteReader(CommandBehavior.SingleResult)))
 
     ' test points switch
-    cmdGetSwitchPointsByRepeatCode.BxbDbSetDbInfo(dataConnection.DbConnection)
+    cmdGetSwitchPointsByRepeatCode.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
     cmdGetSwitchPointsByRepeatCode.Parameters("REPEATCODE").Value = repeatObj.RepeatCode
     recobjs.AddRange(GetStaticSwitchPoints(cmdGetSwitchPointsByRepeatCode.ExecuteReader(CommandBehavior.SingleResult)))
 
     ' test points scale
-    cmdGetScalePointsByRepeatCode.BxbDbSetDbInfo(dataConnection.DbConnection)
+    cmdGetScalePointsByRepeatCode.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
     cmdGetScalePointsByRepeatCode.Parameters("REPEATCODE").Value = repeatObj.RepeatCode
     recobjs.AddRange(GetStaticScalePoints(cmdGetScalePointsByRepeatCode.ExecuteReader(CommandBehavior.SingleResult)))
 
@@ -221,7 +221,7 @@ Partial Public Class ReportServices
     '*    Procedure information (Historical)    *
     '********************************************
     ' Historical Entity
-    cmdSelResHisRepeatEntity.BxbDbSetDbInfo(dataConnection.DbConnection)
+    cmdSelResHisRepeatEntity.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
     cmdSelResHisRepeatEntity.Parameters("CODE").Value = repeatObj.RepeatCode
     ' TestIfDataExist runs the repeat-level entity query once just to check for rows, and it is
     ' executed a second time to read them. If there are no rows, the entity comes from
@@ -229,23 +229,23 @@ Partial Public Class ReportServices
     If TestIfDataExist(cmdSelResHisRepeatEntity.ExecuteReader(CommandBehavior.SingleResult)) Then
       recobjs.AddRange(ReadEntityFieldsFromDataset("Calibration.Results", cmdSelResHisRepeatEntity.ExecuteReader(CommandBehavior.SingleResult), dummy, excludeVariables))
     Else
-      cmdSelResHisEntity.BxbDbSetDbInfo(dataConnection.DbConnection)
+      cmdSelResHisEntity.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
       cmdSelResHisEntity.Parameters("CODE").Value = repeatObj.RepeatCode
       recobjs.AddRange(ReadEntityFieldsFromDataset("Calibration.Results", cmdSelResHisEntity.ExecuteReader(CommandBehavior.SingleResult), dummy, excludeVariables))
     End If
 
     ' instrument entity
-    cmdSelResHisEntity.BxbDbSetDbInfo(dataConnection.DbConnection)
+    cmdSelResHisEntity.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
     cmdSelResHisEntity.Parameters("CODE").Value = repeatObj.RepeatCode
     recobjs.AddRange(ReadEntityFieldsFromDataset("Calibration.Function", cmdSelResHisEntity.ExecuteReader(CommandBehavior.SingleResult), dummy, excludeVariables))
 
     ' function
-    cmdSelResHisFunction.BxbDbSetDbInfo(dataConnection.DbConnection)
+    cmdSelResHisFunction.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
     cmdSelResHisFunction.Parameters("CODE").Value = repeatObj.RepeatCode
     recobjs.AddRange(ReadFieldsFromDataset("Calibration.Function", cmdSelResHisFunction.ExecuteReader(CommandBehavior.SingleResult), dummy, excludeVariables))
     recobjs.AddRange(GetDocumentLinks(instrCodes.EventCode, ValtaRa.Constants.ParentTypes.HistoryFunction, "Calibration.Function", dataConnection))
     ' Procedure
-    cmdSelResHisProcedure.BxbDbSetDbInfo(dataConnection.DbConnection)
+    cmdSelResHisProcedure.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
     cmdSelResHisProcedure.Parameters("CODE").Value = repeatObj.RepeatCode
     recobjs.AddRange(ReadFieldsFromDataset("Calibration.Procedure", cmdSelResHisProcedure.ExecuteReader(CommandBehavior.SingleResult), dummy, excludeVariables))
     ' REJECTIFERROR is always added with an empty string value, whether or not the procedure
@@ -258,7 +258,7 @@ Partial Public Class ReportServices
     ' missing row, a NULL and an event code of 0 all mean "none" and fall back to SetEventClass
     ' by repeat and function code.
     Dim EventCodeFromEventHis As Integer = 0
-    cmdSelResHisEvent.BxbDbSetDbInfo(dataConnection.DbConnection)
+    cmdSelResHisEvent.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
     cmdSelResHisEvent.Parameters("CODE").Value = repeatObj.RepeatCode
     Dim readerCmdSelResHisEvent = cmdSelResHisEvent.ExecuteReader(CommandBehavior.SingleResult)
     If readerCmdSelResHisEvent.Read Then
@@ -286,7 +286,7 @@ Partial Public Class ReportServices
       ' OutputPoints stays False when there is no row or the column is NULL. In that case the
       ' current-units path is taken.
       Dim OutputPoints As Boolean
-      cmdSelResHisNominalPoints.BxbDbSetDbInfo(dataConnection.DbConnection)
+      cmdSelResHisNominalPoints.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
       cmdSelResHisNominalPoints.Parameters("CODE").Value = repeatObj.RepeatCode
       cmdSelResHisNominalPoints.Parameters("ENTITYROLECODE").Value = ValtaRa.Constants.EntityRoles.Instrument
       Dim readerCmdSelResHisNominalPoints = cmdSelResHisNominalPoints.ExecuteReader(CommandBehavior.SingleResult)
@@ -304,12 +304,12 @@ Partial Public Class ReportServices
       ' is kept, so GetNominalPoints must return at least one record. Slope is passed as 0 here
       ' because only this single value is needed.
       If OutputPoints = False Then ' in currents units
-        cmdSelResHisNominalPoints.BxbDbSetDbInfo(dataConnection.DbConnection)
+        cmdSelResHisNominalPoints.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
         cmdSelResHisNominalPoints.Parameters("CODE").Value = repeatObj.RepeatCode
         cmdSelResHisNominalPoints.Parameters("ENTITYROLECODE").Value = ValtaRa.Constants.EntityRoles.InstrumentCurrent
         NominalInput = CType(GetNominalPoints("Calibration.Procedure", True, cmdSelResHisNominalPoints.ExecuteReader(CommandBehavior.SingleResult), 0)(0), ValleRo.BxData.RecordObj).Value.ToString
       Else 'OutputPoints = True   ' in measured units
-        cmdSelResHisNominalPoints.BxbDbSetDbInfo(dataConnection.DbConnection)
+        cmdSelResHisNominalPoints.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
         cmdSelResHisNominalPoints.Parameters("CODE").Value = repeatObj.RepeatCode
         cmdSelResHisNominalPoints.Parameters("ENTITYROLECODE").Value = ValtaRa.Constants.EntityRoles.Instrument
         NominalInput = CType(GetNominalPoints("Calibration.Procedure", False, cmdSelResHisNominalPoints.ExecuteReader(CommandBehavior.SingleResult), 0)(0), ValleRo.BxData.RecordObj).Value.ToString
@@ -328,45 +328,45 @@ Partial Public Class ReportServices
       ' One historical slope is applied to both the input and the output nominal points.
       Dim Slope As Double = GetResHisSlope(dataConnection, repeatObj.RepeatCode)
       ' nominal points input
-      cmdSelResHisNominalPoints.BxbDbSetDbInfo(dataConnection.DbConnection)
+      cmdSelResHisNominalPoints.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
       cmdSelResHisNominalPoints.Parameters("CODE").Value = repeatObj.RepeatCode
       cmdSelResHisNominalPoints.Parameters("ENTITYROLECODE").Value = ValtaRa.Constants.EntityRoles.InstrumentCurrent
       recobjs.AddRange(GetNominalPoints("Calibration.Procedure", True, cmdSelResHisNominalPoints.ExecuteReader(CommandBehavior.SingleResult), Slope))
 
       ' nominal points output
-      cmdSelResHisNominalPoints.BxbDbSetDbInfo(dataConnection.DbConnection)
+      cmdSelResHisNominalPoints.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
       cmdSelResHisNominalPoints.Parameters("CODE").Value = repeatObj.RepeatCode
       cmdSelResHisNominalPoints.Parameters("ENTITYROLECODE").Value = ValtaRa.Constants.EntityRoles.Instrument
       recobjs.AddRange(GetNominalPoints("Calibration.Procedure", False, cmdSelResHisNominalPoints.ExecuteReader(CommandBehavior.SingleResult), Slope))
     End If
     ' Device
-    cmdSelectDevDevice.BxbDbSetDbInfo(dataConnection.DbConnection)
+    cmdSelectDevDevice.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
     ' From here on, current data is keyed by the joint's device, position and function codes
     ' rather than by the repeat code.
     cmdSelectDevDevice.Parameters("DEVCODE").Value = Joints.DevCode
     recobjs.AddRange(ReadFieldsFromDataset("Current.Device", cmdSelectDevDevice.ExecuteReader(CommandBehavior.SingleResult), dummy, excludeVariables))
 
     ' Device Signature
-    cmdSelectDevDeviceSign.BxbDbSetDbInfo(dataConnection.DbConnection)
+    cmdSelectDevDeviceSign.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
     cmdSelectDevDeviceSign.Parameters("DEVCODE").Value = Joints.DevCode
     recobjs.AddRange(ReadFieldsFromDataset("Current.Device", cmdSelectDevDeviceSign.ExecuteReader(CommandBehavior.SingleResult), dummy, excludeVariables))
     recobjs.AddRange(GetDocumentLinks(Joints.DevCode, ValtaRa.Constants.ParentTypes.Device, "Current.Device", dataConnection))
 
     ' Position
-    cmdSelectDevPosition.BxbDbSetDbInfo(dataConnection.DbConnection)
+    cmdSelectDevPosition.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
     cmdSelectDevPosition.Parameters("POSCODE").Value = Joints.PosCode
     cmdSelectDevPosition.Parameters("DEVCODE").Value = Joints.DevCode
     recobjs.AddRange(ReadFieldsFromDataset("Current.Position", cmdSelectDevPosition.ExecuteReader(CommandBehavior.SingleResult), dummy, excludeVariables))
 
     ' Position Signature
-    cmdSelectDevPosSign.BxbDbSetDbInfo(dataConnection.DbConnection)
+    cmdSelectDevPosSign.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
     cmdSelectDevPosSign.Parameters("POSCODE").Value = Joints.PosCode
     cmdSelectDevPosSign.Parameters("DEVCODE").Value = Joints.DevCode
     recobjs.AddRange(ReadFieldsFromDataset("Current.Position", cmdSelectDevPosSign.ExecuteReader(CommandBehavior.SingleResult), dummy, excludeVariables))
     recobjs.AddRange(GetDocumentLinks(Joints.PosCode, ValtaRa.Constants.ParentTypes.DevicePosition, "Current.Position", dataConnection))
 
     ' Get Plant Structure 
-    cmdGetDevPosPlantcode.BxbDbSetDbInfo(dataConnection.DbConnection)
+    cmdGetDevPosPlantcode.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
     cmdGetDevPosPlantcode.Parameters("POSCODE").Value = Joints.PosCode
     cmdGetDevPosPlantcode.Parameters("DEVCODE").Value = Joints.DevCode
     ' This is the only reader opened with SingleRow. Plant levels are joined with
@@ -374,20 +374,20 @@ Partial Public Class ReportServices
     recobjs.AddRange(GetPlantStructure("Current.Position", _sPlantSeparator, cmdGetDevPosPlantcode.ExecuteReader(CommandBehavior.SingleRow), dataConnection.DbConnection))
 
     ' Function
-    cmdSelectDevFunction.BxbDbSetDbInfo(dataConnection.DbConnection)
+    cmdSelectDevFunction.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
     cmdSelectDevFunction.Parameters("DEVCODE").Value = Joints.DevCode
     cmdSelectDevFunction.Parameters("FUNCCODE").Value = Joints.DevFuncCode
     recobjs.AddRange(ReadFieldsFromDataset("Current.Function", cmdSelectDevFunction.ExecuteReader(CommandBehavior.SingleResult), dummy, excludeVariables))
     recobjs.AddRange(GetDocumentLinks(Joints.DevFuncCode, ValtaRa.Constants.ParentTypes.Function, "Current.Function", dataConnection))
 
     ' Function Entity
-    cmdSelectDevFuncEntity.BxbDbSetDbInfo(dataConnection.DbConnection)
+    cmdSelectDevFuncEntity.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
     cmdSelectDevFuncEntity.Parameters("DEVCODE").Value = Joints.DevCode
     cmdSelectDevFuncEntity.Parameters("FUNCCODE").Value = Joints.DevFuncCode
     recobjs.AddRange(ReadEntityFieldsFromDataset("Current.Function", cmdSelectDevFuncEntity.ExecuteReader(CommandBehavior.SingleResult), dummy, excludeVariables))
 
     ' Procedure
-    cmdSelectDevCalProcedure.BxbDbSetDbInfo(dataConnection.DbConnection)
+    cmdSelectDevCalProcedure.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
     cmdSelectDevCalProcedure.Parameters("DEVCODE").Value = Joints.DevCode
     cmdSelectDevCalProcedure.Parameters("FUNCCODE").Value = Joints.DevFuncCode
     recobjs.AddRange(ReadFieldsFromDataset("Current.Procedure", cmdSelectDevCalProcedure.ExecuteReader(CommandBehavior.SingleResult), dummy, excludeVariables))
@@ -398,7 +398,7 @@ Partial Public Class ReportServices
     ' DBNull scalar cannot convert to Integer and lands here. A scalar of Nothing (no rows)
     ' converts to 0 without an exception, so both cases request links for 0.
     Try
-      cmdGetProcCodeByFuncCode.BxbDbSetDbInfo(dataConnection.DbConnection)
+      cmdGetProcCodeByFuncCode.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
       cmdGetProcCodeByFuncCode.Parameters("FUNCCODE").Value = Joints.DevFuncCode
       procCode = cmdGetProcCodeByFuncCode.ExecuteScalar()
       recobjs.AddRange(GetDocumentLinks(procCode, ValtaRa.Constants.ParentTypes.Procedure, "Current.Procedure", dataConnection))
@@ -411,7 +411,7 @@ Partial Public Class ReportServices
     If GetCurTransferFunction(dataConnection, Joints.DevFuncCode) = ValtaRa.Constants.TrFunTypes.UserDefinedProfile Then
       ' calibration procedure is used for setting range
       Dim OutputPoints As Boolean
-      cmdGetDevCurNominalPoints.BxbDbSetDbInfo(dataConnection.DbConnection)
+      cmdGetDevCurNominalPoints.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
       cmdGetDevCurNominalPoints.Parameters("DEVCODE").Value = Joints.DevCode
       cmdGetDevCurNominalPoints.Parameters("FUNCCODE").Value = Joints.DevFuncCode
       cmdGetDevCurNominalPoints.Parameters("ENTITYROLECODE").Value = ValtaRa.Constants.EntityRoles.Instrument
@@ -425,13 +425,13 @@ Partial Public Class ReportServices
 
       Dim NominalInput As String
       If OutputPoints = False Then ' in currents units
-        cmdGetDevCurNominalPoints.BxbDbSetDbInfo(dataConnection.DbConnection)
+        cmdGetDevCurNominalPoints.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
         cmdGetDevCurNominalPoints.Parameters("DEVCODE").Value = Joints.DevCode
         cmdGetDevCurNominalPoints.Parameters("FUNCCODE").Value = Joints.DevFuncCode
         cmdGetDevCurNominalPoints.Parameters("ENTITYROLECODE").Value = ValtaRa.Constants.EntityRoles.InstrumentCurrent
         NominalInput = CType(GetNominalPoints("Current.Procedure", True, cmdGetDevCurNominalPoints.ExecuteReader(CommandBehavior.SingleResult), 0)(0), ValleRo.BxData.RecordObj).Value.ToString
       Else 'OutputPoints = True   ' in measured units
-        cmdGetDevCurNominalPoints.BxbDbSetDbInfo(dataConnection.DbConnection)
+        cmdGetDevCurNominalPoints.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
         cmdGetDevCurNominalPoints.Parameters("DEVCODE").Value = Joints.DevCode
         cmdGetDevCurNominalPoints.Parameters("FUNCCODE").Value = Joints.DevFuncCode
         cmdGetDevCurNominalPoints.Parameters("ENTITYROLECODE").Value = ValtaRa.Constants.EntityRoles.Instrument
@@ -460,14 +460,14 @@ Partial Public Class ReportServices
     Else
       Dim Slope As Double = GetCurDevSlope(dataConnection, Joints.DevCode, Joints.DevFuncCode)
       ' nominal points input
-      cmdGetDevCurNominalPoints.BxbDbSetDbInfo(dataConnection.DbConnection)
+      cmdGetDevCurNominalPoints.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
       cmdGetDevCurNominalPoints.Parameters("DEVCODE").Value = Joints.DevCode
       cmdGetDevCurNominalPoints.Parameters("FUNCCODE").Value = Joints.DevFuncCode
       cmdGetDevCurNominalPoints.Parameters("ENTITYROLECODE").Value = ValtaRa.Constants.EntityRoles.InstrumentCurrent
       recobjs.AddRange(GetNominalPoints("Current.Procedure", True, cmdGetDevCurNominalPoints.ExecuteReader(CommandBehavior.SingleResult), Slope))
 
       ' nominal points output
-      cmdGetDevCurNominalPoints.BxbDbSetDbInfo(dataConnection.DbConnection)
+      cmdGetDevCurNominalPoints.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
       cmdGetDevCurNominalPoints.Parameters("DEVCODE").Value = Joints.DevCode
       cmdGetDevCurNominalPoints.Parameters("FUNCCODE").Value = Joints.DevFuncCode
       cmdGetDevCurNominalPoints.Parameters("ENTITYROLECODE").Value = ValtaRa.Constants.EntityRoles.Instrument

@@ -252,7 +252,7 @@ Partial Public Class ReportServices
 
         ' runs a select statement to fill in documentsXML
         Dim sSelect As New StringBuilder
-        Dim dbCommand As CytaTor.BxbDbCommand
+        Dim dbCommand As CytaTor.TalbedexDbCommand
         Dim dbReader As Data.IDataReader
         Dim documentsXML As String = ""
 
@@ -269,7 +269,7 @@ Partial Public Class ReportServices
             End With
 
             ' initialize db Command
-            dbCommand = New CytaTor.BxbDbCommand(sSelect.ToString, dataConnection.DbConnection, dataConnection.DbTransaction)
+            dbCommand = New CytaTor.TalbedexDbCommand(sSelect.ToString, dataConnection.DbConnection, dataConnection.DbTransaction)
             'now read the stuff to document XML which will later be stored
             dbReader = dbCommand.ExecuteReader(Data.CommandBehavior.SingleResult)
 

@@ -18,7 +18,7 @@ Partial Public Class ReportServices
 
     ''' <summary>Возвращает для истории последние события Pos - функции</summary>
     Public Function GetLastPosEventsWithAverageRepeats(ByVal dataConnection As ValleRo.IDataConnection, ByVal posFuncCode As Integer, _
-    ByVal showAverage As Boolean) As System.Collections.ArrayList
+    ByVal showAverage As Boolean) As System.Collections.ArrayList Implements ValleRo.IReportServices.GetLastPosEventsWithAverageRepeats
 
         Dim events As New System.Collections.ArrayList()
 
@@ -224,7 +224,7 @@ Partial Public Class ReportServices
 
     ''' <summary>Возвращает для истории последние события из всех Dev - функций, связанных с данной Pos - функцией</summary>
     Public Function GetLastDevEvents(ByVal dataConnection As ValleRo.IDataConnection, _
-        ByVal posFuncCode As Integer) As System.Collections.ArrayList
+        ByVal posFuncCode As Integer) As System.Collections.ArrayList Implements ValleRo.IReportServices.GetLastDevEvents
 
         Dim events As New System.Collections.ArrayList()
 
@@ -263,7 +263,7 @@ Partial Public Class ReportServices
     ''' с расчетом количества повторений и сохраненими средних значений для видимости функций в неинтерактивных отчетах.
     ''' </summary>
     Public Function GetLastDevEventsWithAverageRepeats(ByVal dataConnection As ValleRo.IDataConnection, _
-     ByVal devFuncCode As Integer, ByVal showAverage As Boolean) As System.Collections.ArrayList
+     ByVal devFuncCode As Integer, ByVal showAverage As Boolean) As System.Collections.ArrayList Implements ValleRo.IReportServices.GetLastDevEventsWithAverageRepeats
 
         Dim events As New System.Collections.ArrayList()
 

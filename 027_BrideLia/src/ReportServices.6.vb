@@ -49,7 +49,7 @@ Partial Public Class ReportServices
 
     ' The exclude list from these twelve table names is passed to every field reader below, so
     ' it must be filled first.
-    cmdSelectExcludeVars.BxbDbSetDbInfo(dataConnection.DbConnection)
+    cmdSelectExcludeVars.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
     CType(cmdSelectExcludeVars.Parameters("TABLENAME"), IDataParameter).Value = "POSITION"
     CType(cmdSelectExcludeVars.Parameters("TABLENAME1"), IDataParameter).Value = "DEVICE"
     CType(cmdSelectExcludeVars.Parameters("TABLENAME2"), IDataParameter).Value = "FUNC"
@@ -65,7 +65,7 @@ Partial Public Class ReportServices
     arlExcludeVars = ReadExcludeVars(cmdSelectExcludeVars.ExecuteReader(CommandBehavior.SingleResult))
 
     ' getting TestEventCode to get attachments from EventHistory
-    cmdSelResHisEvent.BxbDbSetDbInfo(dataConnection.DbConnection)
+    cmdSelResHisEvent.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
     CType(cmdSelResHisEvent.Parameters("CODE"), IDataParameter).Value = repeatCode
     reader = cmdSelResHisEvent.ExecuteReader(CommandBehavior.SingleResult)
     ' Only the first row's EVENTCODE is used; any further rows are read and discarded before the
@@ -80,14 +80,14 @@ Partial Public Class ReportServices
     End If
     If Not (reader.IsClosed) Then reader.Close()
 
-    cmdSelResHisPosition.BxbDbSetDbInfo(dataConnection.DbConnection)
+    cmdSelResHisPosition.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
     CType(cmdSelResHisPosition.Parameters("CODE"), IDataParameter).Value = repeatCode
     arlObj.AddRange(ReadFieldsFromDataset("Calibration.Position", cmdSelResHisPosition.ExecuteReader(CommandBehavior.SingleResult), _
                                               dummy, arlExcludeVars))
     arlObj.AddRange(GetDocumentLinks(TestEventCode, _
                                              ParentTypes.Calibration_Position, "Calibration.Position", dataConnection))
 
-    cmdSelResHisDevice.BxbDbSetDbInfo(dataConnection.DbConnection)
+    cmdSelResHisDevice.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
     CType(cmdSelResHisDevice.Parameters("CODE"), IDataParameter).Value = repeatCode
     arlObj.AddRange(ReadFieldsFromDataset("Calibration.Device", cmdSelResHisDevice.ExecuteReader(CommandBehavior.SingleResult), _
                                               dummy, arlExcludeVars))
@@ -96,13 +96,13 @@ Partial Public Class ReportServices
 
     ' This is the same event history query used for TestEventCode, run again here to read its
     ' fields into the results section.
-    cmdSelResHisEvent.BxbDbSetDbInfo(dataConnection.DbConnection)
+    cmdSelResHisEvent.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
     CType(cmdSelResHisEvent.Parameters("CODE"), IDataParameter).Value = repeatCode
     arlObj.AddRange(ReadFieldsFromDataset("Calibration.Results", cmdSelResHisEvent.ExecuteReader(CommandBehavior.SingleResult), _
                                               dummy, arlExcludeVars))
 
     'reading signatures for Calibration.Results - like readingevent for Cal.Results
-    cmdSelResHisSignature.BxbDbSetDbInfo(dataConnection.DbConnection)
+    cmdSelResHisSignature.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
     CType(cmdSelResHisSignature.Parameters("CODE"), IDataParameter).Value = repeatCode
     ' Signature fields are added under the same "Calibration.Results" prefix as the event
     ' fields.
@@ -116,14 +116,14 @@ Partial Public Class ReportServices
     If (dummy) Or (Not _bSwitch And Not _bScale) Then
       ' Regular test points are read when dummy is set or when neither the switch flag nor the
       ' scale flag is set.
-      cmdGetTestPointsByRepeatCode.BxbDbSetDbInfo(dataConnection.DbConnection)
+      cmdGetTestPointsByRepeatCode.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
       CType(cmdGetTestPointsByRepeatCode.Parameters("REPEATCODE"), IDataParameter).Value = repeatCode
       arlObj.AddRange(GetMaxUncertaintyForRegularPoints(cmdGetTestPointsByRepeatCode.ExecuteReader(CommandBehavior.SingleResult)))
     End If
 
     If (dummy) Or (_bSwitch) Then
       ' Switch points are read when dummy is set or when _bSwitch is set.
-      cmdGetSwitchPointsByRepeatCode.BxbDbSetDbInfo(dataConnection.DbConnection)
+      cmdGetSwitchPointsByRepeatCode.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
       CType(cmdGetSwitchPointsByRepeatCode.Parameters("REPEATCODE"), IDataParameter).Value = repeatCode
       arlObj.AddRange(GetMaxUncertaintyForSwitchPoints(cmdGetSwitchPointsByRepeatCode.ExecuteReader(CommandBehavior.SingleResult)))
     End If
@@ -131,7 +131,7 @@ Partial Public Class ReportServices
     If (_bScale) Then
       ' Scale points depend only on _bScale, even when dummy is set. They go through the same
       ' uncertainty reader as the regular test points.
-      cmdGetScalePointsByRepeatCode.BxbDbSetDbInfo(dataConnection.DbConnection)
+      cmdGetScalePointsByRepeatCode.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
       CType(cmdGetScalePointsByRepeatCode.Parameters("REPEATCODE"), IDataParameter).Value = repeatCode
       arlObj.AddRange(GetMaxUncertaintyForRegularPoints(cmdGetScalePointsByRepeatCode.ExecuteReader(CommandBehavior.SingleResult)))
     End If
@@ -139,33 +139,33 @@ Partial Public Class ReportServices
     If _bSwitch Then
       ' Switch functions read set and reset calibration data; all other functions read input and
       ' output calibration data instead.
-      cmdSelResSwiSetCalib.BxbDbSetDbInfo(dataConnection.DbConnection)
+      cmdSelResSwiSetCalib.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
       CType(cmdSelResSwiSetCalib.Parameters("CODE"), IDataParameter).Value = repeatCode
       arlObj.AddRange(ReadFieldsFromDataset("Calibration.Results", cmdSelResSwiSetCalib.ExecuteReader(CommandBehavior.SingleResult), _
                                                   dummy, arlExcludeVars))
 
-      cmdSelResSwiResetCalib.BxbDbSetDbInfo(dataConnection.DbConnection)
+      cmdSelResSwiResetCalib.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
       CType(cmdSelResSwiResetCalib.Parameters("CODE"), IDataParameter).Value = repeatCode
       arlObj.AddRange(ReadFieldsFromDataset("Calibration.Results", cmdSelResSwiResetCalib.ExecuteReader(CommandBehavior.SingleResult), _
                                                   dummy, arlExcludeVars))
     Else
-      cmdSelResRegInputCalib.BxbDbSetDbInfo(dataConnection.DbConnection)
+      cmdSelResRegInputCalib.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
       CType(cmdSelResRegInputCalib.Parameters("CODE"), IDataParameter).Value = repeatCode
       arlObj.AddRange(ReadFieldsFromDataset("Calibration.Results", cmdSelResRegInputCalib.ExecuteReader(CommandBehavior.SingleResult), _
                                                   dummy, arlExcludeVars))
 
-      cmdSelResRegOutputCalib.BxbDbSetDbInfo(dataConnection.DbConnection)
+      cmdSelResRegOutputCalib.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
       CType(cmdSelResRegOutputCalib.Parameters("CODE"), IDataParameter).Value = repeatCode
       arlObj.AddRange(ReadFieldsFromDataset("Calibration.Results", cmdSelResRegOutputCalib.ExecuteReader(CommandBehavior.SingleResult), _
                                                   dummy, arlExcludeVars))
     End If
 
-    cmdSelResHisCalrepeat.BxbDbSetDbInfo(dataConnection.DbConnection)
+    cmdSelResHisCalrepeat.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
     CType(cmdSelResHisCalrepeat.Parameters("CODE"), IDataParameter).Value = repeatCode
     arlObj.AddRange(ReadFieldsFromDataset("Calibration.Results", cmdSelResHisCalrepeat.ExecuteReader(CommandBehavior.SingleResult), _
                                               dummy, arlExcludeVars))
 
-    cmdSelResHisRepeatEntity.BxbDbSetDbInfo(dataConnection.DbConnection)
+    cmdSelResHisRepeatEntity.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
     CType(cmdSelResHisRepeatEntity.Parameters("CODE"), IDataParameter).Value = repeatCode
     ' This query runs twice: once here to test whether any repeat-entity rows exist, and again
     ' below to read them. When there are none, the device entity from cmdSelResHisEntity is used
@@ -175,7 +175,7 @@ Partial Public Class ReportServices
                                                   dummy, arlExcludeVars))
     Else
       'If EntityHistory is empty for this calibration, take Entity of the device (used in Verification Diagnosis)
-      cmdSelResHisEntity.BxbDbSetDbInfo(dataConnection.DbConnection)
+      cmdSelResHisEntity.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
       CType(cmdSelResHisEntity.Parameters("CODE"), IDataParameter).Value = repeatCode
       arlObj.AddRange(ReadEntityFieldsFromDataset("Calibration.Results", cmdSelResHisEntity.ExecuteReader(CommandBehavior.SingleResult), _
                                                   dummy, arlExcludeVars))
@@ -184,12 +184,12 @@ Partial Public Class ReportServices
     ' cmdSelResHisEntity runs here unconditionally for the function section. When the fallback
     ' above was taken, the same query therefore runs twice with the same code, and its rows
     ' appear under both "Calibration.Results" and "Calibration.Function".
-    cmdSelResHisEntity.BxbDbSetDbInfo(dataConnection.DbConnection)
+    cmdSelResHisEntity.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
     CType(cmdSelResHisEntity.Parameters("CODE"), IDataParameter).Value = repeatCode
     arlObj.AddRange(ReadEntityFieldsFromDataset("Calibration.Function", cmdSelResHisEntity.ExecuteReader(CommandBehavior.SingleResult), _
                                                 dummy, arlExcludeVars))
 
-    cmdSelResHisFunction.BxbDbSetDbInfo(dataConnection.DbConnection)
+    cmdSelResHisFunction.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
     CType(cmdSelResHisFunction.Parameters("CODE"), IDataParameter).Value = repeatCode
     arlObj.AddRange(ReadFieldsFromDataset("Calibration.Function", cmdSelResHisFunction.ExecuteReader(CommandBehavior.SingleResult), _
                                     dummy, arlExcludeVars))
@@ -197,7 +197,7 @@ Partial Public Class ReportServices
     arlObj.AddRange(GetDocumentLinks(TestEventCode, _
                                              ParentTypes.Calibration_Function, "Calibration.Function", dataConnection))
 
-    cmdSelResHisProcedure.BxbDbSetDbInfo(dataConnection.DbConnection)
+    cmdSelResHisProcedure.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
     CType(cmdSelResHisProcedure.Parameters("CODE"), IDataParameter).Value = repeatCode
     arlObj.AddRange(ReadFieldsFromDataset("Calibration.Procedure", cmdSelResHisProcedure.ExecuteReader(CommandBehavior.SingleResult), _
                                           dummy, arlExcludeVars))
@@ -224,7 +224,7 @@ Partial Public Class ReportServices
     Dim CalHisDeviceInputpoints As Boolean
     If _bUserDefinedTrFuncPoints Then
 
-      cmdSelResHisNominalPoints.BxbDbSetDbInfo(dataConnection.DbConnection)
+      cmdSelResHisNominalPoints.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
       CType(cmdSelResHisNominalPoints.Parameters("CODE"), IDataParameter).Value = repeatCode
       CType(cmdSelResHisNominalPoints.Parameters("ENTITYROLECODE"), IDataParameter).Value = EntityRoles.BxbDevice
       reader = cmdSelResHisNominalPoints.ExecuteReader(CommandBehavior.SingleResult)
@@ -242,7 +242,7 @@ Partial Public Class ReportServices
 
       Dim SignedNumDecSep As String
       If Not CalHisDeviceInputpoints Then
-        cmdSelResHisNominalPoints.BxbDbSetDbInfo(dataConnection.DbConnection)
+        cmdSelResHisNominalPoints.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
         CType(cmdSelResHisNominalPoints.Parameters("CODE"), IDataParameter).Value = repeatCode
         CType(cmdSelResHisNominalPoints.Parameters("ENTITYROLECODE"), IDataParameter).Value = EntityRoles.BxbUnit
         ' Only the first record from GetNominalPoints is kept, and its Value becomes
@@ -251,7 +251,7 @@ Partial Public Class ReportServices
         SignedNumDecSep = CType(GetNominalPoints("Calibration.Procedure", True, cmdSelResHisNominalPoints.ExecuteReader(CommandBehavior.SingleResult))(0), _
                                 RecordObj).Value.ToString()
       Else
-        cmdSelResHisNominalPoints.BxbDbSetDbInfo(dataConnection.DbConnection)
+        cmdSelResHisNominalPoints.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
         CType(cmdSelResHisNominalPoints.Parameters("CODE"), IDataParameter).Value = repeatCode
         CType(cmdSelResHisNominalPoints.Parameters("ENTITYROLECODE"), IDataParameter).Value = EntityRoles.BxbDevice
         SignedNumDecSep = CType(GetNominalPoints("Calibration.Procedure", False, cmdSelResHisNominalPoints.ExecuteReader(CommandBehavior.SingleResult))(0), _
@@ -272,13 +272,13 @@ Partial Public Class ReportServices
       Dim ResHisTrFunSlope As Double = GetResHisSlope(dataConnection, repeatCode)
 
       ' Calibration unit points for HIS OasisSet procedure
-      cmdSelResHisNominalPoints.BxbDbSetDbInfo(dataConnection.DbConnection)
+      cmdSelResHisNominalPoints.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
       CType(cmdSelResHisNominalPoints.Parameters("CODE"), IDataParameter).Value = repeatCode
       CType(cmdSelResHisNominalPoints.Parameters("ENTITYROLECODE"), IDataParameter).Value = EntityRoles.BxbUnit
       arlObj.AddRange(GetNominalPoints("Calibration.Procedure", True, cmdSelResHisNominalPoints.ExecuteReader(CommandBehavior.SingleResult), ResHisTrFunSlope))
 
       ' Device points for HIS OasisSet procedure
-      cmdSelResHisNominalPoints.BxbDbSetDbInfo(dataConnection.DbConnection)
+      cmdSelResHisNominalPoints.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
       CType(cmdSelResHisNominalPoints.Parameters("CODE"), IDataParameter).Value = repeatCode
       CType(cmdSelResHisNominalPoints.Parameters("ENTITYROLECODE"), IDataParameter).Value = EntityRoles.BxbDevice
       arlObj.AddRange(GetNominalPoints("Calibration.Procedure", False, cmdSelResHisNominalPoints.ExecuteReader(CommandBehavior.SingleResult), ResHisTrFunSlope))
@@ -286,13 +286,13 @@ Partial Public Class ReportServices
 
     ' Get data from CurrentData Tables
     ' Position
-    cmdSelectDevPosition.BxbDbSetDbInfo(dataConnection.DbConnection)
+    cmdSelectDevPosition.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
     CType(cmdSelectDevPosition.Parameters("POSCODE"), IDataParameter).Value = Joints.PosCode
     CType(cmdSelectDevPosition.Parameters("DEVCODE"), IDataParameter).Value = Joints.DevCode
     arlObj.AddRange(ReadFieldsFromDataset("Current.Position", cmdSelectDevPosition.ExecuteReader(CommandBehavior.SingleResult), _
                                             dummy, arlExcludeVars))
     'Position sign
-    cmdSelectDevPosSign.BxbDbSetDbInfo(dataConnection.DbConnection)
+    cmdSelectDevPosSign.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
     CType(cmdSelectDevPosSign.Parameters("POSCODE"), IDataParameter).Value = Joints.PosCode
     CType(cmdSelectDevPosSign.Parameters("DEVCODE"), IDataParameter).Value = Joints.DevCode
     arlObj.AddRange(ReadFieldsFromDataset("Current.Position", cmdSelectDevPosSign.ExecuteReader(CommandBehavior.SingleResult), _
@@ -301,7 +301,7 @@ Partial Public Class ReportServices
     'reading linked documents:
     arlObj.AddRange(GetDocumentLinks(Joints.PosCode, ParentTypes.Current_Position, "Current.Position", dataConnection))
 
-    cmdGetDevPosPlantcode.BxbDbSetDbInfo(dataConnection.DbConnection)
+    cmdGetDevPosPlantcode.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
     CType(cmdGetDevPosPlantcode.Parameters("POSCODE"), IDataParameter).Value = Joints.PosCode
     CType(cmdGetDevPosPlantcode.Parameters("DEVCODE"), IDataParameter).Value = Joints.DevCode
     ' SingleRow tells the provider that only one row is expected from the plant code query.
@@ -309,13 +309,13 @@ Partial Public Class ReportServices
                                   dataConnection.DbConnection))
 
     ' Device
-    cmdSelectDevDevice.BxbDbSetDbInfo(dataConnection.DbConnection)
+    cmdSelectDevDevice.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
     CType(cmdSelectDevDevice.Parameters("DEVCODE"), IDataParameter).Value = Joints.DevCode
     arlObj.AddRange(ReadFieldsFromDataset("Current.Device", cmdSelectDevDevice.ExecuteReader(CommandBehavior.SingleResult), _
                                             dummy, arlExcludeVars))
 
     'Device Sign
-    cmdSelectDevDeviceSign.BxbDbSetDbInfo(dataConnection.DbConnection)
+    cmdSelectDevDeviceSign.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
     CType(cmdSelectDevDeviceSign.Parameters("DEVCODE"), IDataParameter).Value = Joints.DevCode
     arlObj.AddRange(ReadFieldsFromDataset("Current.Device", cmdSelectDevDeviceSign.ExecuteReader(CommandBehavior.SingleResult), _
                                             dummy, arlExcludeVars))
@@ -324,13 +324,13 @@ Partial Public Class ReportServices
     arlObj.AddRange(GetDocumentLinks(Joints.DevCode, ParentTypes.Current_Device, "Current.Device", dataConnection))
 
     ' Device Functions
-    cmdSelectDevFunction.BxbDbSetDbInfo(dataConnection.DbConnection)
+    cmdSelectDevFunction.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
     CType(cmdSelectDevFunction.Parameters("DEVCODE"), IDataParameter).Value = Joints.DevCode
     CType(cmdSelectDevFunction.Parameters("FUNCCODE"), IDataParameter).Value = Joints.DevFuncCode
     arlObj.AddRange(ReadFieldsFromDataset("Current.Function", cmdSelectDevFunction.ExecuteReader(CommandBehavior.SingleResult), _
                                             dummy, arlExcludeVars))
     ' Function Entities
-    cmdSelectDevFuncEntity.BxbDbSetDbInfo(dataConnection.DbConnection)
+    cmdSelectDevFuncEntity.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
     CType(cmdSelectDevFuncEntity.Parameters("DEVCODE"), IDataParameter).Value = Joints.DevCode
     CType(cmdSelectDevFuncEntity.Parameters("FUNCCODE"), IDataParameter).Value = Joints.DevFuncCode
     arlObj.AddRange(ReadEntityFieldsFromDataset("Current.Function", cmdSelectDevFuncEntity.ExecuteReader(CommandBehavior.SingleResult), _
@@ -340,7 +340,7 @@ Partial Public Class ReportServices
     arlObj.AddRange(GetDocumentLinks(Joints.PosFuncCode, ParentTypes.Current_Function, "Current.Function", dataConnection))
 
     ' Cal-Procedure
-    cmdSelectDevCalProcedure.BxbDbSetDbInfo(dataConnection.DbConnection)
+    cmdSelectDevCalProcedure.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
     CType(cmdSelectDevCalProcedure.Parameters("DEVCODE"), IDataParameter).Value = Joints.DevCode
     CType(cmdSelectDevCalProcedure.Parameters("FUNCCODE"), IDataParameter).Value = Joints.DevFuncCode
     arlObj.AddRange(ReadFieldsFromDataset("Current.Procedure", cmdSelectDevCalProcedure.ExecuteReader(CommandBehavior.SingleResult), _
@@ -354,7 +354,7 @@ Partial Public Class ReportServices
     ' reads procedure links again with code 0. A query that returns no row gives Nothing, which
     ' converts to 0 without an exception.
     Try
-      cmdGetProcCodeByFuncCode.BxbDbSetDbInfo(dataConnection.DbConnection)
+      cmdGetProcCodeByFuncCode.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
       CType(cmdGetProcCodeByFuncCode.Parameters("FUNCCODE"), IDataParameter).Value = Joints.DevFuncCode
       CalProcedureCode = CType(cmdGetProcCodeByFuncCode.ExecuteScalar, Integer)
       arlObj.AddRange(GetDocumentLinks(CalProcedureCode, _
@@ -369,7 +369,7 @@ Partial Public Class ReportServices
     ' function type, not by _bUserDefinedTrFuncPoints, which governs the history branch above.
     If GetCurTransferFunction(dataConnection, Joints.DevFuncCode) = TrFunTypes.BxbCurUserDefinedTrFunc Then
 
-      cmdGetDevCurNominalPoints.BxbDbSetDbInfo(dataConnection.DbConnection)
+      cmdGetDevCurNominalPoints.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
       CType(cmdGetDevCurNominalPoints.Parameters("DEVCODE"), IDataParameter).Value = Joints.DevCode
       CType(cmdGetDevCurNominalPoints.Parameters("FUNCCODE"), IDataParameter).Value = Joints.DevFuncCode
       CType(cmdGetDevCurNominalPoints.Parameters("ENTITYROLECODE"), IDataParameter).Value = EntityRoles.BxbDevice
@@ -385,14 +385,14 @@ Partial Public Class ReportServices
 
       Dim CurSignedNumDecSep As String
       If Not CalCurDeviceInputpoints Then
-        cmdGetDevCurNominalPoints.BxbDbSetDbInfo(dataConnection.DbConnection)
+        cmdGetDevCurNominalPoints.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
         CType(cmdGetDevCurNominalPoints.Parameters("DEVCODE"), IDataParameter).Value = Joints.DevCode
         CType(cmdGetDevCurNominalPoints.Parameters("FUNCCODE"), IDataParameter).Value = Joints.DevFuncCode
         CType(cmdGetDevCurNominalPoints.Parameters("ENTITYROLECODE"), IDataParameter).Value = EntityRoles.BxbUnit
         CurSignedNumDecSep = CType(GetNominalPoints("Current.Procedure", True, cmdGetDevCurNominalPoints.ExecuteReader(CommandBehavior.SingleResult))(0), _
                                      RecordObj).Value.ToString()
       Else
-        cmdGetDevCurNominalPoints.BxbDbSetDbInfo(dataConnection.DbConnection)
+        cmdGetDevCurNominalPoints.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
         CType(cmdGetDevCurNominalPoints.Parameters("DEVCODE"), IDataParameter).Value = Joints.DevCode
         CType(cmdGetDevCurNominalPoints.Parameters("FUNCCODE"), IDataParameter).Value = Joints.DevFuncCode
         CType(cmdGetDevCurNominalPoints.Parameters("ENTITYROLECODE"), IDataParameter).Value = EntityRoles.BxbDevice
@@ -427,14 +427,14 @@ Partial Public Class ReportServices
       Dim CurrFunSlope As Double = GetCurDevSlope(dataConnection, Joints.DevCode, Joints.DevFuncCode)
 
       ' Calibration unit points for Current Data procedure
-      cmdGetDevCurNominalPoints.BxbDbSetDbInfo(dataConnection.DbConnection)
+      cmdGetDevCurNominalPoints.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
       CType(cmdGetDevCurNominalPoints.Parameters("DEVCODE"), IDataParameter).Value = Joints.DevCode
       CType(cmdGetDevCurNominalPoints.Parameters("FUNCCODE"), IDataParameter).Value = Joints.DevFuncCode
       CType(cmdGetDevCurNominalPoints.Parameters("ENTITYROLECODE"), IDataParameter).Value = EntityRoles.BxbUnit
       arlObj.AddRange(GetNominalPoints("Current.Procedure", True, cmdGetDevCurNominalPoints.ExecuteReader(CommandBehavior.SingleResult), CurrFunSlope))
 
       ' Device points  for Current Data procedure
-      cmdGetDevCurNominalPoints.BxbDbSetDbInfo(dataConnection.DbConnection)
+      cmdGetDevCurNominalPoints.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
       CType(cmdGetDevCurNominalPoints.Parameters("DEVCODE"), IDataParameter).Value = Joints.DevCode
       CType(cmdGetDevCurNominalPoints.Parameters("FUNCCODE"), IDataParameter).Value = Joints.DevFuncCode
       CType(cmdGetDevCurNominalPoints.Parameters("ENTITYROLECODE"), IDataParameter).Value = EntityRoles.BxbDevice

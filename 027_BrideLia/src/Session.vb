@@ -147,35 +147,35 @@ Partial Public MustInherit Class Session
         Throw New NotImplementedException("Method should be overriden")
     End Function
 
-    Public Function GetSAMModuleOptions() As VeltaRia.TOptions Implements IDataConnection.GetSAMModuleOptions
+    Public Function GetSAMModuleOptions() As VeltaRia.TOptions
         Return licSession.GetSAMModuleOptions()
     End Function
 
-    Public Function GetSAMModuleInformation() As VeltaRia.TProtectionKeyInfomation Implements IDataConnection.GetSAMModuleInformation
+    Public Function GetSAMModuleInformation() As VeltaRia.TProtectionKeyInfomation
         Return licSession.GetSAMModuleInformation()
     End Function
 
-    Public ReadOnly Property LicenseSession As LicenseSession Implements IDataConnection.LicenseSession
+    Public ReadOnly Property LicenseSession As LicenseSession
         Get
             Return Me.licSession
         End Get
     End Property
 #End Region
 
-    Public Sub IdleTimeCounterLock()
+    Public Sub IdleTimeCounterLock() Implements IKeepUserLoggedInServices.IdleTimeCounterLock
         If licSession IsNot Nothing Then
             licSession.IdleTimeCounterLock()
         End If
     End Sub
 
-    Public Sub IdleTimeCounterRelease()
+    Public Sub IdleTimeCounterRelease() Implements IKeepUserLoggedInServices.IdleTimeCounterRelease
         If licSession IsNot Nothing Then
             licSession.IdleTimeCounterRelease()
         End If
     End Sub
 
-    Public Event TransactionCommitted As EventHandler
-    Public Event TransactionRollback As EventHandler
+    Public Event TransactionCommitted As EventHandler Implements IDataConnection.TransactionCommitted
+    Public Event TransactionRollback As EventHandler Implements IDataConnection.TransactionRollback
     Public Event TransactionStarted As TransactionStartedEventHandler
 
 

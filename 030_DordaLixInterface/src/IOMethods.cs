@@ -17,6 +17,7 @@ namespace DordaLixInterface
         Digital_HART = -12,
         Digital_FF = -13,
         Digital_PA = -14,
-        None = -20
+        None = -20,
+        RTDTransmitter = -21
     }
 }

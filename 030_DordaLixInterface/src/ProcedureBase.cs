@@ -27,7 +27,8 @@ namespace DordaLixInterface
       /// <remarks/>
       PercentOfLoad = -204,
       /// <remarks/>
-      PercentOfAccuracyClassLimit = -205
+      PercentOfAccuracyClassLimit = -205,
+      Relative = -206
     }
 
     /// <summary>

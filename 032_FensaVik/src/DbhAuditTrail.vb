@@ -476,14 +476,14 @@ Public Class DbhAuditTrail
         sqlquery.Append(" AFTERVALUE, REVIEWTIME, REVIEWEDBY, FRIENDLYFIELDNAME, LOGUTCTIME, REVIEWUTCTIME FROM DBLOG ")
         ' For any other state there is no REVIEWED filter, which is why the next clauses choose
         ' between WHERE and AND.
-        If state = AuditTrailStates.Unreviewed Then
+        If state = AuditTrailStates.NOTREVIEWED Then
             sqlquery.Append(" WHERE REVIEWED = 0 ")
         ElseIf state = AuditTrailStates.Reviewed Then
             sqlquery.Append(" WHERE REVIEWED <> 0 ")
         End If
 
         If selectedID = 0 Then
-            If (state = AuditTrailStates.Unreviewed) Or (state = AuditTrailStates.Reviewed) Then
+            If (state = AuditTrailStates.NOTREVIEWED) Or (state = AuditTrailStates.Reviewed) Then
                 sqlquery.Append(" AND ")
             Else
                 sqlquery.Append(" WHERE ")
@@ -507,7 +507,7 @@ Public Class DbhAuditTrail
                 sqlquery.Append("', 'MM-dd-yyyy'))")
             End If
         Else
-            If (state = AuditTrailStates.Unreviewed) Or (state = AuditTrailStates.Reviewed) Then
+            If (state = AuditTrailStates.NOTREVIEWED) Or (state = AuditTrailStates.Reviewed) Then
                 ' The parentheses keep the OR chain under the REVIEWED filter. AND binds tighter
                 ' than OR, so without them the review state would apply to the first alternative
                 ' only.
@@ -525,7 +525,7 @@ Public Class DbhAuditTrail
             sqlquery.Append(" OR OBJECTREF LIKE N'" & Helpers.DuplicateApostrophe(selectedPosDevId) & ":%'")
             sqlquery.Append(" OR OBJECTREF LIKE N'% <> " & Helpers.DuplicateApostrophe(selectedPosDevId) & ":%'")
             sqlquery.Append(" OR OBJECTREF LIKE N'" & Helpers.DuplicateApostrophe(selectedPosDevId) & "/%'")
-            If (state = AuditTrailStates.Unreviewed) Or (state = AuditTrailStates.Reviewed) Then sqlquery.Append(")")
+            If (state = AuditTrailStates.NOTREVIEWED) Or (state = AuditTrailStates.Reviewed) Then sqlquery.Append(")")
         End If
 
         ' Newest entries first.
@@ -648,7 +648,7 @@ Public Class DbhAuditTrail
         ' With a nonzero selectedID this returns 0 and leaves the stored dates as they are.
         If selectedID = 0 Then
             sqlquery.Append("SELECT COUNT(*) AS AT FROM DBLOG ")
-            If state = AuditTrailStates.Unreviewed Then
+            If state = AuditTrailStates.NOTREVIEWED Then
                 sqlquery.Append(" WHERE REVIEWED = 0 ")
             ElseIf state = AuditTrailStates.Reviewed Then
                 sqlquery.Append(" WHERE REVIEWED <> 0 ")
@@ -685,13 +685,13 @@ Public Class DbhAuditTrail
         Dim sqlquery As New StringBuilder
         If selectedID = 0 Then
             sqlquery.Append("SELECT COUNT(*) AS AT FROM DBLOG ")
-            If state = AuditTrailStates.Unreviewed Then
+            If state = AuditTrailStates.NOTREVIEWED Then
                 sqlquery.Append(" WHERE REVIEWED = 0 ")
             ElseIf state = AuditTrailStates.Reviewed Then
                 sqlquery.Append(" WHERE REVIEWED <> 0 ")
             End If
 
-            If (state = AuditTrailStates.Unreviewed) Or (state = AuditTrailStates.Reviewed) Then
+            If (state = AuditTrailStates.NOTREVIEWED) Or (state = AuditTrailStates.Reviewed) Then
                 sqlquery.Append(" AND ")
             Else
                 sqlquery.Append(" WHERE ")

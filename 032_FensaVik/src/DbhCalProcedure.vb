@@ -1639,14 +1639,14 @@ Public Class DbhCalProcedure
                instrumentFunction.ScaleInstrument.ScaleDivision4Range0 = Double.NaN
             End If
 
-            Dim calProcedureScale As New TalbedexAppData.CalnProcedureScale(CType(instrumentFunction, ValtaRa.ICalibratableFunction), 0, String.Empty, _
+            Dim calProcedureScale As New TalbedexAppData.CalnProcedureScale(CType(instrumentFunction, ValtaRa.InstrumentFunction), 0, String.Empty, _
                scalabilityMode)
             calProcedureScale.AccuracyClass = iAccClassCode
             calProcedureScale.ScaleErrorLimits = New TalbedexAppData.ScaleErrorLimits(Nothing, instrumentFunction.ErrCalculation)
             calProcedureScale.ScaleErrorLimits.ValuesType = iErrTypeCode
             calProcedureScale.ServiceErrors = bSrvcErrors
 
-            Dim eventResult As New TalbedexAppData.EventResult(CType(calProcedureScale, ValtaRa.ICalibrationProcedure))
+            Dim eventResult As New TalbedexAppData.EventResult(CType(calProcedureScale, ValtaRa.CalnProcedure))
 
             Dim coordinates As ArrayList = instrumentFunction.ErrCalculation.ScaleErrorLimitCoordinates(eventResult)
 
@@ -2037,7 +2037,7 @@ Public Class DbhCalProcedure
          While drUserDefPoints.Read
             ' With bCheckDB set, reading stops at the first point whose TRANSFCODE is not linear.
             ' That point and every later one are left out of all checks below.
-            If bCheckDB AndAlso CInt(drUserDefPoints("TRANSFCODE")) <> TransferTypes.Linear Then
+            If bCheckDB AndAlso CInt(drUserDefPoints("TRANSFCODE")) <> ValtaRa.Constants.TrFunTypes.Linear Then
                Exit While
             End If
             Dim onePoint As New ValtaRa.ResultPointXmtr

@@ -495,7 +495,7 @@ Public Class DbhDevice
                 ' delete pending WOs 
                 For Each workOrderNumber As String In workOrderNumberList
                     auditTrailLog.AddNewRecordToLog(uiText.GetUniversalText("FolderWorkOrders", "Work Orders"), workOrderNumber, "",
-                                                ActionNotes.Deleted, "", "", devObj.ToString)
+                                                ActionNotes.Deleted, "", "", devObj.ToString, Nothing, "")
                 Next workOrderNumber
                 ' Child calibration-procedure rows are deleted before their WORKORDERPENDING
                 ' parents. Apostrophes in the device ID are doubled so the ID stays inside the
@@ -694,18 +694,18 @@ Public Class DbhDevice
                     nFuncCode = dbhFunction.CreateFunctionForDevice(CType(itemList(I), ValleRo.RenleRo.DevFunc).FuncCode,
                                                                     toDevCode, connection, transaction)
                     funObj = New ValleRo.RenleRo.DevFunc("", nFuncCode, False)
-                    auditTrailLog.AddNewRecordToLog(funObj, dbhFunction.ObjectKeyFieldValue(funObj, DataConnection))
+                    auditTrailLog.AddNewRecordToLog(funObj, dbhFunction.ObjectKeyFieldValue(funObj, DataConnection), "", AuditTrail.ActionNotes.Created, "", "", "", Nothing, "")
                     'copy link object
                     If posCode <> 0 AndAlso CType(itemList(I), ValleRo.RenleRo.DevFunc).IsLinked = True Then
                         nPosFuncCode = dbhFunction.CreateFunctionForPosition(nFuncCode, posCode, connection, transaction)
                         PosFuncObj = New ValleRo.RenleRo.PosFunc("", nPosFuncCode, False)
-                        auditTrailLog.AddNewRecordToLog(PosFuncObj, dbhFunction.ObjectKeyFieldValue(PosFuncObj, DataConnection))
+                        auditTrailLog.AddNewRecordToLog(PosFuncObj, dbhFunction.ObjectKeyFieldValue(PosFuncObj, DataConnection), "", AuditTrail.ActionNotes.Created, "", "", "", Nothing, "")
                         ' copy only the relationship at db level 
                         dbhFunction.Link(False, New ValleRo.RenleRo.PosFunc("", nPosFuncCode, False), _
                                    New ValleRo.RenleRo.DevFunc("", nFuncCode, False), _
                                    connection, transaction)
                         auditTrailLog.AddNewRecordToLog(sLinkObject, dbhFunction.ObjectKeyFieldValue(PosFuncObj, DataConnection) & " <> " & _
-                                                         dbhFunction.ObjectKeyFieldValue(funObj, DataConnection))
+                                                         dbhFunction.ObjectKeyFieldValue(funObj, DataConnection), "", AuditTrail.ActionNotes.Created, "", "", "", Nothing, "")
                     End If
                 End If
             Next I

@@ -20,7 +20,7 @@ Partial Public Class DbhFunction
         Try
             cmdGetOutputCathegoryCode.Parameters("FUNCCODE").Value = funcCode
             o = cmdGetOutputCathegoryCode.ExecuteScalar
-            If Not o Is Nothing AndAlso Not IsDBNull(o) AndAlso CInt(o) = TalbedexQuantityType.TalbedexStatus Then
+            If Not o Is Nothing AndAlso Not IsDBNull(o) AndAlso CInt(o) = ValtaRa.Constants.Quantities.STATE Then
                 Return True
             End If
         Catch myException As OleDbException
@@ -41,7 +41,7 @@ Partial Public Class DbhFunction
         Try
             cmdGetInputQuantityCode.Parameters("FUNCCODE").Value = funcCode
             o = cmdGetInputQuantityCode.ExecuteScalar
-            If Not o Is Nothing AndAlso Not IsDBNull(o) AndAlso CInt(o) = TalbedexQuantityType.talbedexAnalogScale Then
+            If Not o Is Nothing AndAlso Not IsDBNull(o) AndAlso CInt(o) = ValtaRa.Constants.Quantities.MASS Then
                 Return True
             End If
         Catch myException As OleDbException
@@ -61,7 +61,7 @@ Partial Public Class DbhFunction
         Try
             cmdGetInputQuantityCode.Parameters("FUNCCODE").Value = funcCode
             o = cmdGetInputQuantityCode.ExecuteScalar
-            If Not o Is Nothing AndAlso Not IsDBNull(o) AndAlso CInt(o) = TalbedexQuantityType.talbedexCheckList Then
+            If Not o Is Nothing AndAlso Not IsDBNull(o) AndAlso CInt(o) = ValtaRa.Constants.Quantities.CHECKLIST Then
                 Return True
             End If
         Catch myException As OleDbException
@@ -197,7 +197,7 @@ Partial Public Class DbhFunction
 
 
     ''' <summary>
-    ''' Deletes only the joints of this device whose status is StateRemoved. Database errors are
+    ''' Deletes only the joints of this device whose status is SPARE. Database errors are
     ''' rethrown as BxInvalidOperationExeption rather than swallowed, unlike the query methods
     ''' above.
     ''' </summary>
@@ -209,7 +209,7 @@ Partial Public Class DbhFunction
             .Append("DELETE FROM JOINT WHERE DEVCODE = ")
             .Append(devObj.DevCode.ToString())
             .Append(" AND JOINTSTATUS = ")
-            .Append(TalbedexJointStatus.StateRemoved)
+            .Append(CInt(ValtaRa.Constants.JointStatus.SPARE))
         End With
         command = New OleDbCommand(jointStr.ToString(), dataConnection.DbConnection, dataConnection.DbTransaction)
         Try

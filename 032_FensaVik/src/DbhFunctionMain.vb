@@ -216,7 +216,7 @@ Partial Public Class DbhFunction
         Try
             'Get Range Limits for the INPUT
             cmdGetFunctionCore.Parameters("FUNCCODE").Value = funcCode
-            cmdGetFunctionCore.Parameters("ENTITYROLECODE").Value = ValtaRa.Constants.EntityRoles.FunctionFromLink
+            cmdGetFunctionCore.Parameters("ENTITYROLECODE").Value = ValtaRa.Constants.EntityRoles.Input
 
             dbReader = cmdGetFunctionCore.ExecuteReader(CommandBehavior.SingleRow)
             dbReader.Read()
@@ -230,11 +230,11 @@ Partial Public Class DbhFunction
             dbReader.Close()
 
             ' When the quantity is not set, Output keeps its default Min and Max. Input always
-            ' comes from the FunctionFromLink role and Output from the FunctionToLink role.
-            If quantityCode <> QuantityTypes.NotSet Then
+            ' comes from the Input entity role and Output from the Output role.
+            If quantityCode <> ValtaRa.Constants.Quantities.UNDEFINED Then
                 'Get Range limits for the OUTPUT only if the quantity code of the function is defined 
 
-                cmdGetFunctionCore.Parameters("ENTITYROLECODE").Value = ValtaRa.Constants.EntityRoles.FunctionToLink
+                cmdGetFunctionCore.Parameters("ENTITYROLECODE").Value = ValtaRa.Constants.EntityRoles.Output
                 dbReader = cmdGetFunctionCore.ExecuteReader(CommandBehavior.SingleRow)
 
                 dbReader.Read()
@@ -661,7 +661,7 @@ Partial Public Class DbhFunction
             For Each procCode As Integer In procCodes
                 ' Document links from every procedure of the source function are added to the one
                 ' target procedure.
-                DbhDocumentLink.CopyDocumentList(procCode, toProcCode, ParentTypes.Procedure, connection, transaction)
+                DbhDocumentLink.CopyDocumentList(procCode, toProcCode, ParentTypes.CALPROCEDURE, connection, transaction)
             Next
         End If
 

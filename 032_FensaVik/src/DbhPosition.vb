@@ -848,7 +848,7 @@ Public Class DbhPosition
             ' False.
             bSucceeded = True
 
-            auditTrailLog.AddNewRecordToLog(posObj, posObj.ToString, "", AuditTrail.ActionNotes.Deleted, "", "", "")
+            auditTrailLog.AddNewRecordToLog(posObj, posObj.ToString, "", AuditTrail.ActionNotes.Deleted, "", "", "", Nothing, "")
 
             ' Update the EventHistory table to make it so that the position table number is unencumbered.
             Call DbhGeneral.UpdateFieldInTable(posObj.PosCode, Nothing, "EVENTHISTORY", "POSCODE", dataConnection)
@@ -859,7 +859,7 @@ Public Class DbhPosition
                 ' still be logged.
                 For Each woNumber As String In sWoNumbers
                     auditTrailLog.AddNewRecordToLog(uiText.GetUniversalText("FolderWorkOrders", "Work Orders"), woNumber, "" _
-                                                     , AuditTrail.ActionNotes.Deleted, "", "", posObj.ToString)
+                                                     , AuditTrail.ActionNotes.Deleted, "", "", posObj.ToString, Nothing, "")
                 Next
                 ' Delete Pendig work orders related to the Position
                 dbCmd = New OleDbCommand("DELETE FROM WOPENDINGCALPROCEDURE WHERE WOCODE IN (SELECT CODE FROM WORKORDERPENDING WHERE POSITIONID =  N'" & DuplicateApostrophe(CType(posObj, RenleRo.Base).ToString) & "')", _
@@ -970,7 +970,7 @@ Public Class DbhPosition
                                          iDevFuncCode, dataConnection.DbConnection, dataConnection.DbTransaction)
                         devFuncObj = New RenleRo.DevFunc("", iDevFuncCode, False)
                         auditTrailLog.AddNewRecordToLog(uiText.GetUniversalText("DEVICE", "Device") & "/" & uiText.GetUniversalText("FUNC", "Function"), _
-                                            dbhFunction.ObjectKeyFieldValue(devFuncObj, dataConnection), "", AuditTrail.ActionNotes.Created, "", "", "")
+                                            dbhFunction.ObjectKeyFieldValue(devFuncObj, dataConnection), "", AuditTrail.ActionNotes.Created, "", "", "", Nothing, "")
                     Next
                 End If
             ElseIf posFuncObjs.Length > 0 Then
@@ -1024,7 +1024,7 @@ Public Class DbhPosition
                     CmdInstallAsSpare.Connection = dataConnection.DbConnection
                     CmdInstallAsSpare.Transaction = dataConnection.DbTransaction
                     CmdInstallAsSpare.Parameters("JOINTTIME").Value = DateTime.Now
-                    CmdInstallAsSpare.Parameters("JOINTSTATUS").Value = ValtaRa.Constants.JointStatus.SpareMatch
+                    CmdInstallAsSpare.Parameters("JOINTSTATUS").Value = ValtaRa.Constants.JointStatus.SPARE
                     CmdInstallAsSpare.Parameters("DEVCODE").Value = devObj.DevCode
                     CmdInstallAsSpare.Parameters("POSCODE").Value = posObj.PosCode
                     CmdInstallAsSpare.ExecuteNonQuery()
@@ -1197,7 +1197,7 @@ Public Class DbhPosition
                 If TypeOf aSubItems(i) Is RenleRo.PosFunc Then
                     Dim functionCode As Integer = dbhFunction.CreateFunctionForPosition(DirectCast(aSubItems(i), RenleRo.PosFunc).FuncCode, toPosCode, connection, transaction)
                     Dim posFuncObj As New RenleRo.PosFunc("", functionCode, False)
-                    auditTrailLog.AddNewRecordToLog(posFuncObj, dbhFunction.ObjectKeyFieldValue(posFuncObj, DataConnection), "", AuditTrail.ActionNotes.Created, "", "", "")
+                    auditTrailLog.AddNewRecordToLog(posFuncObj, dbhFunction.ObjectKeyFieldValue(posFuncObj, DataConnection), "", AuditTrail.ActionNotes.Created, "", "", "", Nothing, "")
                     ' With DevCode 0 only the functions are copied. Otherwise the device linked to
                     ' the first linked function sets the reference. Only functions linked to that
                     ' same device get a device function on DevCode and a link. For example, with
@@ -1212,13 +1212,13 @@ Public Class DbhPosition
                                 Dim devFuncCode As Integer = dbhFunction.CreateFunctionForDevice(functionCode, DevCode, _
                                         connection, transaction)
                                 Dim devFuncObj As New RenleRo.DevFunc("", devFuncCode, False)
-                                auditTrailLog.AddNewRecordToLog(devFuncObj, dbhFunction.ObjectKeyFieldValue(devFuncObj, DataConnection), "", AuditTrail.ActionNotes.Created, "", "", "")
+                                auditTrailLog.AddNewRecordToLog(devFuncObj, dbhFunction.ObjectKeyFieldValue(devFuncObj, DataConnection), "", AuditTrail.ActionNotes.Created, "", "", "", Nothing, "")
                                 dbhFunction.Link(False, _
                                                     New RenleRo.PosFunc("", functionCode, False), _
                                                     New RenleRo.DevFunc("", devFuncCode, False), _
                                                     connection, transaction)
                                 auditTrailLog.AddNewRecordToLog(sLinkObject, dbhFunction.ObjectKeyFieldValue(posFuncObj, DataConnection) & " <> " & dbhFunction.ObjectKeyFieldValue(devFuncObj, DataConnection), _
-                                                                    "", AuditTrail.ActionNotes.Created, "", "", "")
+                                                                    "", AuditTrail.ActionNotes.Created, "", "", "", Nothing, "")
 
                             End If
                         End If

@@ -743,11 +743,11 @@ Public Class DbhResult
     ''' Each value is fetched by a separate query.
     ''' </summary>
     Public Overloads Function ObjectKeyFieldValue(ByVal repeatCode As Integer, ResultObj As Result, ByVal funcAbbr As String, ByVal dataConnection As IDataConnection) As String
-        Dim asFound As String = GetValueWhereX(repeatCode, "ASFOUND", "CALREPEATHISTORY", "CODE", dataConnection)
-        Dim repeatNo As String = GetValueWhereX(repeatCode, "REPEATNO", "CALREPEATHISTORY", "CODE", dataConnection)
-        Dim repeatTime As String = GetValueWhereX(repeatCode, "REPEATTIME", "CALREPEATHISTORY", "CODE", dataConnection)
+        Dim asFound As String = DbhGeneral.GetValueWhereX(repeatCode, "ASFOUND", "CALREPEATHISTORY", "CODE", dataConnection)
+        Dim repeatNo As String = DbhGeneral.GetValueWhereX(repeatCode, "REPEATNO", "CALREPEATHISTORY", "CODE", dataConnection)
+        Dim repeatTime As String = DbhGeneral.GetValueWhereX(repeatCode, "REPEATTIME", "CALREPEATHISTORY", "CODE", dataConnection)
 
-        Dim sUtcTime As String = GetValueWhereX(repeatCode, "UTCTIME", "CALREPEATHISTORY", "CODE", dataConnection)
+        Dim sUtcTime As String = DbhGeneral.GetValueWhereX(repeatCode, "UTCTIME", "CALREPEATHISTORY", "CODE", dataConnection)
         Dim utcTime As DateTime = Nothing
         If Not String.IsNullOrEmpty(sUtcTime) Then
             utcTime = CType(sUtcTime, DateTime)
@@ -755,7 +755,7 @@ Public Class DbhResult
 
         ' REPEATTIME and SHOWDATEONLY must hold values that convert to DateTime and Boolean; an
         ' empty value throws here. An empty UTCTIME leaves utcTime at the default DateTime.
-        Dim showDateOnly As Boolean = CBool(GetValueWhereX(repeatCode, "SHOWDATEONLY", "CALREPEATHISTORY", "CODE", dataConnection))
+        Dim showDateOnly As Boolean = CBool(DbhGeneral.GetValueWhereX(repeatCode, "SHOWDATEONLY", "CALREPEATHISTORY", "CODE", dataConnection))
         repeatTime = ShowDateTimeWithUTCOffset(CType(repeatTime, DateTime), utcTime, _getShowUtcOffset.Invoke(), showDateOnly)
 
 
@@ -796,31 +796,31 @@ Public Class DbhResult
         reader.Close()
 
 
-        funcName = GetValueWhereX(resobj.EventCode, "NAME", "FUNCHISTORY", "EVENTCODE", dataConnection)
+        funcName = DbhGeneral.GetValueWhereX(resobj.EventCode, "NAME", "FUNCHISTORY", "EVENTCODE", dataConnection)
 
 
         ' posCode stays Nothing when the column is NULL, and Nothing compares equal to "" here.
         ' The position ID is used when POSCODE is set, then the device ID when DEVCODE is set;
         ' otherwise position history is tried first and device history after it.
         If posCode <> "" Then
-            eventName = GetValueWhereX(resobj.EventCode, "POSID", "POSITIONHISTORY", "EVENTCODE", dataConnection)
+            eventName = DbhGeneral.GetValueWhereX(resobj.EventCode, "POSID", "POSITIONHISTORY", "EVENTCODE", dataConnection)
         ElseIf devCode <> "" Then
-            eventName = GetValueWhereX(resobj.EventCode, "DEVID", "DEVICEHISTORY", "EVENTCODE", dataConnection)
+            eventName = DbhGeneral.GetValueWhereX(resobj.EventCode, "DEVID", "DEVICEHISTORY", "EVENTCODE", dataConnection)
         Else
-            eventName = GetValueWhereX(resobj.EventCode, "POSID", "POSITIONHISTORY", "EVENTCODE", dataConnection)
+            eventName = DbhGeneral.GetValueWhereX(resobj.EventCode, "POSID", "POSITIONHISTORY", "EVENTCODE", dataConnection)
             If eventName = "" Then
-                eventName = GetValueWhereX(resobj.EventCode, "DEVID", "DEVICEHISTORY", "EVENTCODE", dataConnection)
+                eventName = DbhGeneral.GetValueWhereX(resobj.EventCode, "DEVID", "DEVICEHISTORY", "EVENTCODE", dataConnection)
             End If
         End If
 
-        Dim eventTime As String = GetValueWhereX(resobj.EventCode, "EVENTTIME", "EVENTHISTORY", "EVENTCODE", dataConnection)
-        Dim sUtcTime As String = GetValueWhereX(resobj.EventCode, "UTCTIME", "EVENTHISTORY", "EVENTCODE", dataConnection)
+        Dim eventTime As String = DbhGeneral.GetValueWhereX(resobj.EventCode, "EVENTTIME", "EVENTHISTORY", "EVENTCODE", dataConnection)
+        Dim sUtcTime As String = DbhGeneral.GetValueWhereX(resobj.EventCode, "UTCTIME", "EVENTHISTORY", "EVENTCODE", dataConnection)
         Dim utcTime As DateTime = Nothing
         If Not String.IsNullOrEmpty(sUtcTime) Then
             utcTime = CType(sUtcTime, DateTime)
         End If
 
-        Dim showDateOnly As Boolean = CBool(GetValueWhereX(resobj.EventCode, "SHOWDATEONLY", "EVENTHISTORY", "EVENTCODE", dataConnection))
+        Dim showDateOnly As Boolean = CBool(DbhGeneral.GetValueWhereX(resobj.EventCode, "SHOWDATEONLY", "EVENTHISTORY", "EVENTCODE", dataConnection))
 
         If Not String.IsNullOrEmpty(eventTime) Then
             result = eventName & "/" & funcName & "/" & ShowDateTimeWithUTCOffset(CType(eventTime, Date), utcTime, _getShowUtcOffset.Invoke(), showDateOnly)

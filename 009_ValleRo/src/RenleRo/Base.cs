@@ -20,10 +20,20 @@ namespace ValleRo.RenleRo
 		protected ImageIndexes visibleType = ImageIndexes.UNDEFINED;
 
 		private DueStatus dueState = DueStatus.NOTDUEFOR;
+		private int nDbCode;
 
 		public Base(string sText)
 		{
 			this.sText = sText;
+		}
+
+		/// <summary>
+		/// The database code of the object; 0 for objects that are no table row.
+		/// </summary>
+		public int DbCode
+		{
+			get { return nDbCode; }
+			set { nDbCode = value; }
 		}
 
 		public DueStatus DueState

@@ -14,6 +14,10 @@ namespace ValleRo.RenleRo
         /// </summary>
         FREE = 0,
         USERLOCKED = 1,
-        SYSTEMLOCKED = 2		
+        SYSTEMLOCKED = 2,
+        /// <summary>
+        /// The status could not be read; not a stored value.
+        /// </summary>
+        StatusError = -1
     }
 }

@@ -9,24 +9,16 @@ namespace ValleRo.RenleRo
 	[Serializable()]
 	public class ListObj : Base, IDbKey
 	{
-		private int nDbCode;
-
 		public ListObj(string sText, int nDbCode)
 			: base(sText)
 		{
-			this.nDbCode = nDbCode;
-		}
-
-		public int DbCode
-		{
-			get { return nDbCode; }
-			set { nDbCode = value; }
+			DbCode = nDbCode;
 		}
 
 		// IDbKey
 		public int Code
 		{
-			get { return nDbCode; }
+			get { return DbCode; }
 		}
 	}
 }

@@ -12,7 +12,7 @@ namespace ValleRo.RenleRo
 		private int eventCode;
 		private int asFound;
 		private int repeatNr;
-		private int pointCount;
+		private int testPoints;
 		private bool isAverage;
 		private bool isValid = true;
 		private string sTip;
@@ -38,7 +38,7 @@ namespace ValleRo.RenleRo
 			this.eventCode = eventCode;
 			this.asFound = asFound;
 			this.repeatNr = repeatNr;
-			this.pointCount = pointCount;
+			this.testPoints = pointCount;
 			this.isAverage = isAverage;
 			visibleType = ImageIndexes.RESULT;
 		}
@@ -67,10 +67,13 @@ namespace ValleRo.RenleRo
 			set { repeatNr = value; }
 		}
 
-		public int PointCount
+		/// <summary>
+		/// Number of test points of the repeat.
+		/// </summary>
+		public int TestPoints
 		{
-			get { return pointCount; }
-			set { pointCount = value; }
+			get { return testPoints; }
+			set { testPoints = value; }
 		}
 
 		public bool IsAverage

@@ -13,6 +13,8 @@ Namespace AppComp
         Sub ObjectPrintCertificate(ByVal printObj As CarrierNode)
         Sub ObjectPrintLabel(ByVal printObj As CarrierNode)
         Sub ObjectPrintHistoryTrend(ByVal printObj As CarrierNode)
+        Function IsAuditTrailDescriptionNeeded() As Boolean
+        Sub UpdateCopyOfSettings()
     End Interface
 
     Public Interface IBxAddObject

@@ -43,19 +43,21 @@ namespace Vellelia.CWSI.Infrastructure.Adapter.CommonInterface.Profiles
 
         protected override void ConfigureFromCWSI()
         {
+            // A missing value gives the default struct, as an unset field holds.
             CreateMap<ClientApi.Value, Value>()
-                .ConvertUsing(s => s.Resolution.HasValue
+                .ConvertUsing(s => s == null ? default(Value) : s.Resolution.HasValue
                     ? new Value(s.Reading.GetValueOrDefault(), s.Resolution.Value)
                     : new Value(s.Reading.GetValueOrDefault()));
 
-            // The local clock time of the stamp; a stamp without Utc gives DateTime.MinValue.
+            // The local clock time of the stamp; a missing stamp or one without Utc gives
+            // DateTime.MinValue.
             CreateMap<ClientApi.TimeStamp, DateTime>()
-                .ConvertUsing(s => s.Utc.HasValue
+                .ConvertUsing(s => s != null && s.Utc.HasValue
                     ? DateTime.SpecifyKind(UnixEpoch.AddSeconds(s.Utc.Value + s.LocalOffset.GetValueOrDefault()), DateTimeKind.Unspecified)
                     : DateTime.MinValue);
 
             CreateMap<ClientApi.FreeField, UserDefinedFieldBase>()
-                .ConvertUsing(s => ToUserDefinedField(s));
+                .ConvertUsing(s => s == null ? null : ToUserDefinedField(s));
         }
 
         private static UserDefinedFieldBase ToUserDefinedField(ClientApi.FreeField field)

@@ -865,7 +865,7 @@ Namespace DataAware
             calnProc = Me.Session.DbhFunction.GetSubItemsForFunc(New ValleRo.RenleRo.PosFunc("", funcCode, False))
             Dim it As ValleRo.RenleRo.Base
             For Each it In calnProc
-                If DirectCast(it, CalProcedure).ImageIndex = ImageIndexes.AreaSafe Then
+                If DirectCast(it, CalProcedure).ImageIndex = ImageIndexes.ITEM Then
                     pCode = DirectCast(it, CalProcedure).DbCode
                     Exit For
                 End If

@@ -127,7 +127,7 @@ Namespace DataAware
         ''' <param name = "doOldUpdates">
         ''' Determines if old updates should be forced immediately. If set to FALSE the
         ''' flagging of old updates are muted.</param>
-        Public Sub AllowUpdates(ByVal doOldUpdates As Boolean)
+        Public Sub AllowUpdates(ByVal doOldUpdates As Boolean) Implements ValleRo.IDataAware.AllowUpdates
             ' The pending flag is cleared in every case. With doOldUpdates False, a request made
             ' while frozen is dropped.
             _updatesFrozen = False
@@ -213,7 +213,7 @@ Namespace DataAware
         ''' <summary>
         '''     Session object that this object should work in.</summary>
         <Browsable(False)> _
-        Public Overridable Property Session() As DataAwareSession Implements ValleRo.IDataAware.Session
+        Public Overridable Property Session() As DataAwareSession
             Get
                 Return _session
             End Get

@@ -38,7 +38,7 @@ Namespace DataAware
             _SessionState = SessionStates.LOGGED_IN
 
             _User = DbhUser.GetAndValidateUserAtLogin(loginData, Me, GetConnectionString())
-            res = DbhUser.GetUserSecurityStatus(LoginLevel.Action, _User, Me)
+            res = DbhUser.GetUserSecurityStatus(LoginLevel.STARTUP, _User, Me)
 
             If res = TalbedexStatusCodes.TalbedexNoSuchUser Or res = TalbedexStatusCodes.TalbedexBadPassword Or res = TalbedexStatusCodes.TalbedexPasswordChangeRequired Or res = TalbedexStatusCodes.TalbedexNotAuthorized Then
                 _SessionState = SessionStates.INITIAL_STATE
@@ -521,7 +521,7 @@ Namespace DataAware
             previousPosCode = DbhFunction.GetOwnerCode(funcObj.FuncCode, previousPosFuncCode)
             DbhFunction.DeleteFunction(funcObj, Me)
             ' Link status only needs refreshing when the function belonged to a position.
-            If previousPosFuncCode = BxConst.QSignatureTargets.SigPOS Then
+            If previousPosFuncCode = BxConst.QSignatureTargets.POSCODE Then
                 RefreshLinkStatusForNewPositionList(New ValleRo.RenleRo.Pos(String.Empty, previousPosCode))
             End If
             DbhResult.DeleteUnreferencedEvents(Me)
@@ -728,7 +728,7 @@ Namespace DataAware
         End Sub
 
         Public Sub AddNewRecordToLog(ByVal sObject As String, ByVal sObjectRef As String, ByVal sDesc As String, ByVal action As ActionNotes, ByVal sTable As String,
-                                     ByVal sField As String, ByVal sUserFriendlyFieldName As String, ByVal valueBefore As Object, ByVal sValueAfter As String)
+                                     ByVal sField As String, ByVal sUserFriendlyFieldName As String, ByVal valueBefore As Object, ByVal sValueAfter As String) Implements ValleRo.AuditTrail.IAuditTrailEmbedder.AddNewRecordToLog
 
             If AppSettings.AuditTrail.Enabled Then
                 ' The enum name is both the text key and the fallback text, so renaming an
@@ -739,7 +739,7 @@ Namespace DataAware
         End Sub
 
         Public Sub AddNewRecordToLog(ByVal renleRo As ValleRo.RenleRo.Base, ByVal sObjectRef As String, ByVal sDesc As String, ByVal action As ActionNotes, ByVal sTable As String,
-                                     ByVal sField As String, ByVal sUserFriendlyFieldName As String, ByVal valueBefore As Object, ByVal sValueAfter As String)
+                                     ByVal sField As String, ByVal sUserFriendlyFieldName As String, ByVal valueBefore As Object, ByVal sValueAfter As String) Implements ValleRo.AuditTrail.IAuditTrailEmbedder.AddNewRecordToLog
 
             If AppSettings.AuditTrail.Enabled Then
                 Dim sObject As String = DbhAuditTrail.GetFriendlyObjectName(renleRo)
@@ -749,7 +749,7 @@ Namespace DataAware
         End Sub
 
         Public Sub AddNewRecordToLog(ByVal renleRo As ValleRo.RenleRo.Base, ByVal sObjectRef As String, ByVal sDesc As String, ByVal sAction As String, ByVal sTable As String,
-                                     ByVal sField As String, ByVal sUserFriendlyFieldName As String, ByVal valueBefore As Object, ByVal sValueAfter As String)
+                                     ByVal sField As String, ByVal sUserFriendlyFieldName As String, ByVal valueBefore As Object, ByVal sValueAfter As String) Implements ValleRo.AuditTrail.IAuditTrailEmbedder.AddNewRecordToLog
 
             If AppSettings.AuditTrail.Enabled Then
                 Dim sObject As String = DbhAuditTrail.GetFriendlyObjectName(renleRo)
@@ -759,7 +759,7 @@ Namespace DataAware
         End Sub
 
         Public Sub AddNewRecordToLog(ByVal sObject As String, ByVal sObjectRef As String, ByVal sDesc As String, ByVal action As String, ByVal sTable As String,
-                                     ByVal sField As String, ByVal sUserFriendlyFieldName As String, ByVal valueBefore As Object, ByVal sValueAfter As String)
+                                     ByVal sField As String, ByVal sUserFriendlyFieldName As String, ByVal valueBefore As Object, ByVal sValueAfter As String) Implements ValleRo.AuditTrail.IAuditTrailEmbedder.AddNewRecordToLog
 
             If AppSettings.AuditTrail.Enabled Then
                 Dim userCode As Integer
@@ -775,7 +775,7 @@ Namespace DataAware
 
         End Sub
 
-        Public Sub AddNewRecordToLog(ByVal renleRo As ValleRo.RenleRo.Base, ByVal sObjectRef As String, ByVal sDesc As String, ByVal action As String)
+        Public Sub AddNewRecordToLog(ByVal renleRo As ValleRo.RenleRo.Base, ByVal sObjectRef As String, ByVal sDesc As String, ByVal action As String) Implements ValleRo.AuditTrail.IAuditTrailEmbedder.AddNewRecordToLog
             If AppSettings.AuditTrail.Enabled Then
                 Dim sObject As String = DbhAuditTrail.GetFriendlyObjectName(renleRo)
                 AddNewRecordToLog(sObject, sObjectRef, sDesc, action)
@@ -783,7 +783,7 @@ Namespace DataAware
 
         End Sub
 
-        Public Sub AddNewRecordToLog(ByVal sObject As String, ByVal sObjectRef As String, ByVal sDesc As String, ByVal action As String)
+        Public Sub AddNewRecordToLog(ByVal sObject As String, ByVal sObjectRef As String, ByVal sDesc As String, ByVal action As String) Implements ValleRo.AuditTrail.IAuditTrailEmbedder.AddNewRecordToLog
 
             If AppSettings.AuditTrail.Enabled Then
 
@@ -828,7 +828,7 @@ Namespace DataAware
         ''' ChangeDescription.
         ''' </summary>
         Public Sub AddNewRecordToLog(ByVal sObject As String, ByVal sObjectRef As String, ByVal action As String, ByVal sTable As String,
-                                     ByVal sField As String, ByVal sUserFriendlyFieldName As String)
+                                     ByVal sField As String, ByVal sUserFriendlyFieldName As String) Implements ValleRo.AuditTrail.IAuditTrailEmbedder.AddNewRecordToLog
 
             If AppSettings.AuditTrail.Enabled Then
 
@@ -1176,7 +1176,7 @@ Namespace DataAware
             ' This checks signature credentials at the Electronic level and leaves the session
             ' user unchanged. It applies the same minimum-length rule as Login.
             userObj = DbhUser.GetAndValidateUserLogin(False, signData, Me, GetConnectionString())
-            res = DbhUser.GetUserSecurityStatus(LoginLevel.Electronic, userObj, Me)
+            res = DbhUser.GetUserSecurityStatus(LoginLevel.CONFIRMATION, userObj, Me)
 
             If res = TalbedexStatusCodes.TalbedexNoError Then
                 If AppSettings.UserSecurity.Password AndAlso signData.EnteredPasswordLength < AppSettings.UserSecurity.PasswordLenght Then res = TalbedexStatusCodes.TalbedexTooShortPassword
@@ -1201,7 +1201,7 @@ Namespace DataAware
             ' This is read before SaveSignature, so it holds the signature prior to this one and
             ' becomes the audit "before" value.
             ls = DbhSignature.GetLastSignature(signatureParent, signObj.SignTargetCode, Me)
-            If signatureParent = QSignatureTargets.SigCAL Then
+            If signatureParent = QSignatureTargets.EVENTCODE Then
                 signObj.CertificateNo = DbhResult.GetCertificateNumber(signObj.SignTargetCode)
             End If
             signObj.SignedByName = uname
@@ -1216,9 +1216,9 @@ Namespace DataAware
 
                 ' psObjecttyp stays Nothing for targets other than position, device and
                 ' calibration.
-                If signatureParent = QSignatureTargets.SigPOS Then psObjecttyp = UIText.GetuniversalText("POSITION", "Position")
-                If signatureParent = QSignatureTargets.SigDev Then psObjecttyp = UIText.GetuniversalText("DEVICE", "Device")
-                If signatureParent = QSignatureTargets.SigCAL Then psObjecttyp = UIText.GetuniversalText("Calibration", "Calibration")
+                If signatureParent = QSignatureTargets.POSCODE Then psObjecttyp = UIText.GetuniversalText("POSITION", "Position")
+                If signatureParent = QSignatureTargets.DEVCODE Then psObjecttyp = UIText.GetuniversalText("DEVICE", "Device")
+                If signatureParent = QSignatureTargets.EVENTCODE Then psObjecttyp = UIText.GetuniversalText("Calibration", "Calibration")
                 ' The audit "after" value is "Approved" for approvals, and otherwise the
                 ' signature's own status text.
                 If signObj.Approved Then
@@ -1227,7 +1227,7 @@ Namespace DataAware
                     psNewstat = signObj.SignStatus
                 End If
 
-                If approveType = ApproveTypes.Signature Then
+                If approveType = ApproveTypes.ElectronicSignature Then
                     psActionType = UIText.GetuniversalText("ElectronicSignature", "Electronic Signature")
                     DbhAuditTrail.ProcessAuditTrailLog(psObjecttyp, SignatureTarget(signatureParent, signObj.SignTargetCode).ToString, DbhUser.GetUserCode(signObj.SignedByID), String.Empty, UIText.GetuniversalText("CREATED", "Created"),
                                                        String.Empty, String.Empty, psActionType, ls, psNewstat, False, actionNumber, False)

@@ -444,7 +444,7 @@ Namespace DataAware
         ''' but rather read from the answer of the database. Example: A new document is created
         ''' It e.g. has an add-new link to a device. 
         ''' </summary>
-        Public Overridable Sub AfterTransactionProcessing()
+        Public Overridable Sub AfterTransactionProcessing() Implements ValleRo.IDtViewDataSource.AfterTransactionProcessing
         End Sub
 
 #End Region

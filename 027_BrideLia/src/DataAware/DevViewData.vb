@@ -118,7 +118,7 @@ Public NotInheritable Class DevViewData
         ' TestItemCountLimits throws when the device limit is reached. Any exception, from it or
         ' from the rights check, turns into False instead of propagating.
         Try
-            Session.TestItemCountLimits(Helpers.TargetTypes.Device)
+            Session.TestItemCountLimits(TargetTypes.Device)
             Return _session.ActionAllowed(ValleRo.Actions.DevAddMdi)
         Catch ex As Exception
             Return False
@@ -179,7 +179,7 @@ Public NotInheritable Class DevViewData
         Dim sDevId As String = dataFromUI.Item("DEVICE")("DEVID").ToString
         If sDevId = "" Then Throw New ValleRo.BxInvalidDataException("DEVICE", "DEVID", _session.UIText.GetMessageText("err_empty_field", "Field not allowed to be empty."))
         If currentState = States.ADD_NEW Then
-            Session.TestItemCountLimits(Helpers.TargetTypes.Device)
+            Session.TestItemCountLimits(TargetTypes.Device)
         End If
         Dim bIDAlreadyExists As Boolean
         ' With no device object yet, any row with this DEVID counts as a duplicate. Otherwise the

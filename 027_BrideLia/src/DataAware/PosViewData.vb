@@ -15,7 +15,7 @@ Public NotInheritable Class PosViewData
     Implements IDeletable
 
     Private _Wizarded As Boolean = False
-    Private _ImageIndex As ImageIndexes = ImageIndexes.NonCon
+    Private _ImageIndex As ImageIndexes = ImageIndexes.UNDEFINED
     Private _ProcessMediumList As GeneralListBuilder
     Private _ProcessConnectionList As GeneralListBuilder
     Private _ModelManufList As ModelManufList

@@ -44,7 +44,7 @@ Public Class SetContentsTreeView
 
         ElseIf TypeOf parent Is ValleRo.RenleRo.SetObj Then
             ' SETPOS sets hold positions. Every other set type is treated as a device set.
-            If CType(parent, ValleRo.RenleRo.SetObj).SetType = ValleRo.RenleRo.SetTypes.SETPOS Then
+            If CType(parent, ValleRo.RenleRo.SetObj).SetType = ValleRo.RenleRo.SetTypes.POS_SET Then
                 Return _session.DbhSet.GetPositionsBySet(Me.Session.User, CType(parent, ValleRo.RenleRo.SetObj))
             Else
                 Return _session.DbhSet.GetDevicesBySet(Me.Session.User, CType(parent, ValleRo.RenleRo.SetObj))
@@ -124,7 +124,7 @@ Public Class SetContentsTreeView
     ''' </summary>
     Private ReadOnly Property GetIfPosDev() As String
         Get
-            If SetObj.SetType = ValleRo.RenleRo.SetTypes.SETPOS Then
+            If SetObj.SetType = ValleRo.RenleRo.SetTypes.POS_SET Then
                 Return Session.UIText.GetuniversalText("POSITION", "Position")
             Else
                 Return Session.UIText.GetuniversalText("DEVICE", "Device")

@@ -100,7 +100,7 @@ Public NotInheritable Class SetViewData
             ' device sets.
             tmprow = dalSet.DsSet1.SETDESCRIPTION.NewSETDESCRIPTIONRow
             tmprow.NAME = ""
-            If _setType = RenleRo.SetTypes.SETPOS Then
+            If _setType = RenleRo.SetTypes.POS_SET Then
                 tmprow.POSITION = CByte(1)
             Else
                 tmprow.POSITION = CByte(0)
@@ -169,7 +169,7 @@ Public NotInheritable Class SetViewData
             ' Save Audit Trail
             If Me.Session.AppSettings.AuditTrail.Enabled = True Then
                 Dim posordevstring As String
-                If Me._setType = Vallero.RenleRo.SetTypes.SETPOS Then
+                If Me._setType = Vallero.RenleRo.SetTypes.POS_SET Then
                     posordevstring = Session.UIText.GetuniversalText("POSITION", "Position")
                 Else
                     posordevstring = Session.UIText.GetuniversalText("DEVICE", "Device")

@@ -47,7 +47,7 @@ Namespace DataAware
         ''' If 'parent' is null, then nodes representing roots are requested.
         ''' </param>
         ''' <returns>All child nodes to the parent node as RenleRo's.</returns>
-        Public Overridable Function GetNodes(ByVal parent As ValleRo.RenleRo.Base) As ValleRo.RenleRo.Base()
+        Public Overridable Function GetNodes(ByVal parent As ValleRo.RenleRo.Base) As ValleRo.RenleRo.Base() Implements ValleRo.ITreeDataSource.GetNodes
             ' Only the two-argument overload is bound to ITreeDataSource.GetNodes. Calls made
             ' through the interface reach this one-argument version only if a subclass forwards to
             ' it.
