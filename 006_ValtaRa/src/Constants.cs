@@ -204,10 +204,7 @@ namespace ValtaRa
             Eccentricity	= 2,
             Repeatability	= 3,
             MinimumWeight	= 4,
-            DetermineHysteresis = 5,
-            IUOUT = 6,
-            InputErrorFromIUOUT = 7,
-            USP41Repeatability = 8
+            DetermineHysteresis = 5
         }
 
         /// <summary>
@@ -286,8 +283,7 @@ namespace ValtaRa
         public enum ScalabilityModes{
             Undefined	= 0,
             Fixed		= -1,
-            Scalable	= -2,
-            ScaleTypePlan = -3
+            Scalable	= -2
         }
 
         /// <summary>

@@ -316,7 +316,7 @@ Partial Public Class DbIOCalProcedure
                 If Not CType(calnProcedure, ValtaRa.CalnProcedureXmtr).Scalability = Nothing Then
                     .Parameters("SCALABILITYCODE").Value = CType(calnProcedure, ValtaRa.CalnProcedureXmtr).Scalability
                 Else
-                    .Parameters("SCALABILITYCODE").Value = ValtaRa.Constants.ScalabilityModes.ScaleTypePlan
+                    .Parameters("SCALABILITYCODE").Value = ValtaRa.Constants.ScalabilityModes.Scalable
                 End If
 
                 If Not CType(calnProcedure, ValtaRa.CalnProcedureXmtr).Scale = Nothing Then
@@ -405,7 +405,7 @@ Partial Public Class DbIOCalProcedure
                 If Not CType(calnProcedure, ValtaRa.CalnProcedureScale).Scalability = Nothing Then
                     .Parameters("SCALABILITYCODE").Value = CType(calnProcedure, ValtaRa.CalnProcedureScale).Scalability
                 Else
-                    .Parameters("SCALABILITYCODE").Value = ValtaRa.Constants.ScalabilityModes.ScaleTypePlan
+                    .Parameters("SCALABILITYCODE").Value = ValtaRa.Constants.ScalabilityModes.Scalable
                 End If
 
                 If Not CType(calnProcedure, ValtaRa.CalnProcedureScale).Scale = Nothing Then
@@ -1260,7 +1260,7 @@ Partial Public Class DbIOCalProcedure
             ' With ScaleTypePlan, points are converted through ToStd against the input range when
             ' CalnPointsRef is Input, and against the output range for any other role. Other
             ' scalability modes store the points unchanged.
-            If CType(calnProcedure, ValtaRa.CalnProcedureXmtr).Scalability = ValtaRa.Constants.ScalabilityModes.ScaleTypePlan Then
+            If CType(calnProcedure, ValtaRa.CalnProcedureXmtr).Scalability = ValtaRa.Constants.ScalabilityModes.Scalable Then
 
                 If calnProcedure.CalnPointsRef = Constants.EntityRoles.Input Then
                     calPoints = CType(calnProcedure, ValtaRa.CalnProcedureXmtr).CalnPoints.ToStd(calnProcedure.InstruFunction.Input.Range)
@@ -1288,7 +1288,7 @@ Partial Public Class DbIOCalProcedure
                 'if scale by process range insert the scaled cal points
                 'The Repeatability needs to be saved back to level 1 as this behaves like level 2 in the scale.
 
-                If CType(calnProcedure, ValtaRa.CalnProcedureScale).Scalability = ValtaRa.Constants.ScalabilityModes.ScaleTypePlan Then
+                If CType(calnProcedure, ValtaRa.CalnProcedureScale).Scalability = ValtaRa.Constants.ScalabilityModes.Scalable Then
                     If calnProcedure.CalnPointsRef = Constants.EntityRoles.Input Then
                         If Not CType(calnProcedure, ValtaRa.CalnProcedureScale).LinearityCalnPoints Is Nothing Then
                             linearityCalnPoints = CType(calnProcedure, ValtaRa.CalnProcedureScale).LinearityCalnPoints.ToStd(calnProcedure.InstruFunction.Input.Range)
@@ -1338,7 +1338,7 @@ Partial Public Class DbIOCalProcedure
                 If Not repeatabilityCalnPoints Is Nothing Then
                     ' Repeatability points are saved under the USP41Repeatability repeat type, not
                     ' a plain repeatability type.
-                    SaveCalPointsListByProcCode(newCode, repeatabilityCalnPoints, ValtaRa.Constants.RepeatTypes.USP41Repeatability, connection, transaction, Nothing)
+                    SaveCalPointsListByProcCode(newCode, repeatabilityCalnPoints, ValtaRa.Constants.RepeatTypes.Repeatability, connection, transaction, Nothing)
                 End If
                 If Not linearityCalnPoints Is Nothing Then
                     SaveCalPointsListByProcCode(newCode, linearityCalnPoints, ValtaRa.Constants.RepeatTypes.Linearity, connection, transaction, Nothing)

@@ -1540,18 +1540,18 @@ Partial Public Class DbIOCalProcedure
 
                     ' PDA, CI and Import saves compare against the old points.
                     SaveCalPointsListByProcCode(calnProcedure.DbCode, _
-                    calPointsList, Constants.RepeatTypes.IUOUT, connection, _
+                    calPointsList, Constants.RepeatTypes.Linearity, connection, _
                       transaction, oldCalPoints)
                 ElseIf saveSource = Constants.SaveSources.Undefined Then
 
                     ' SS_Null saves write the points without comparing against the old ones,
                     ' and the Else branch below makes the same call.
                     SaveCalPointsListByProcCode(calnProcedure.DbCode, _
-                      calPointsList, Constants.RepeatTypes.IUOUT, connection, _
+                      calPointsList, Constants.RepeatTypes.Linearity, connection, _
                       transaction, Nothing)
                 Else
                     SaveCalPointsListByProcCode(calnProcedure.DbCode, _
-                      calPointsList, Constants.RepeatTypes.IUOUT, connection, _
+                      calPointsList, Constants.RepeatTypes.Linearity, connection, _
                       transaction, Nothing)
                 End If
 
@@ -1667,7 +1667,7 @@ Partial Public Class DbIOCalProcedure
                     If Not eccCalPoints Is Nothing Then
 
                         SaveCalPointsListByProcCode(calnProcedure.DbCode,
-                                                            eccCalPoints, Constants.RepeatTypes.InputErrorFromIUOUT, connection,
+                                                            eccCalPoints, Constants.RepeatTypes.Eccentricity, connection,
                                                             transaction, Nothing)
                     End If
                     If Not repeatCalPoints Is Nothing Then
@@ -1680,7 +1680,7 @@ Partial Public Class DbIOCalProcedure
                     If Not linCalPoints Is Nothing Then
 
                         SaveCalPointsListByProcCode(calnProcedure.DbCode,
-                                                        linCalPoints, Constants.RepeatTypes.IUOUT, connection,
+                                                        linCalPoints, Constants.RepeatTypes.Linearity, connection,
                                                         transaction, Nothing)
                     End If
                     If Not minimumWtCalPoints Is Nothing Then
