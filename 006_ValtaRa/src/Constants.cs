@@ -19,7 +19,15 @@ namespace ValtaRa
             FiguresOfMerit_Percentage = -206,
             FiguresOfMerit_Ratio = -207,
             InstrumentError = -208,
-            PrecisionError = -209
+            PrecisionError = -209,
+            // Read by TeldaBex (011)
+            RelError = -210,
+            GainAdj = -211,
+            DiffAdj = -212,
+            NonLinErr = -213,
+            Relative = -214,
+            Independent = -215,
+            ConformityMaxValue = -216,
         }
 
         [Serializable]
@@ -96,7 +104,12 @@ namespace ValtaRa
             Undefined	= 0,
             Free		= -1,
             Supervised	= -2,
-            ByReading = -3
+            ByReading = -3,
+            // Read by TeldaBex (011)
+            None = -4,
+            Automatic = -5,
+            TTVV = -6,
+            TCCS = -7,
         }
 
 
@@ -137,7 +150,20 @@ namespace ValtaRa
             MASS        = -15,
             CHECKLIST   = -16,
             Other = -17,
-            UserdefinedQuantity = -18
+            UserdefinedQuantity = -18,
+            // Read by TeldaBex (011)
+            Invalid = -19,
+            TALBEDEX_QNTY_UNSPECIFIED = -20,
+        }
+
+        /// <summary>
+        /// Reference junction modes as the integer RefJunction.Mode holds them.
+        /// </summary>
+        public static class ReferenceModes
+        {
+            public const int Measured = (int)RJModes.INTERNAL;
+            public const int ExtManual = (int)RJModes.MANUAL;
+            public const int Automatic = (int)RJModes.TALBEDEX_RJ_AUTOMATIC;
         }
 
         [Serializable]
@@ -151,14 +177,20 @@ namespace ValtaRa
             EXTERNAL		= -1,
             MANUAL			= -3,
             MANUAL_0C		= -4,
-            EXTERNAL_R2		= -5
+            EXTERNAL_R2		= -5,
+            // Read by TeldaBex (011)
+            TALBEDEX_RJ_AUTOMATIC = -6,
         }
 
         [Serializable]
         public enum RdngAccModes{
             Undefined	= 0,
             Manual		= -2,
-            Automatic	= -1
+            Automatic	= -1,
+            // Read by TeldaBex (011)
+            Disabled = -3,
+            MTTV = -4,
+            MTCS = -5,
         }
 
         /// <summary>
@@ -195,7 +227,21 @@ namespace ValtaRa
             /// equality before any mask test.
             /// </summary>
             SkippedValue            = 0xFFFF,
-            NotDefined = 65536
+            // Read by TeldaBex (011)
+            RAW_STATUS = 65537,
+            NOT_NULLIFIED = 65538,
+            UNCOMPENSATED = 65539,
+            DEFAULTED = 65540,
+            CLAMPED = 65541,
+            NOT_IN_SYNC = 65542,
+            ABOVE_LRV = 65543,
+            BELOW_LRV = 65544,
+            ABOVE_URV = 65545,
+            OK = 65546,
+            MARKED = 65547,
+            ACTUAL_MARKED = 65548,
+            INVALID = 65549,
+            NEED_INDICATED_VALUE = 65550,
         }
 
         public enum RepeatTypes{
@@ -204,7 +250,9 @@ namespace ValtaRa
             Eccentricity	= 2,
             Repeatability	= 3,
             MinimumWeight	= 4,
-            DetermineHysteresis = 5
+            DetermineHysteresis = 5,
+            // Read by TeldaBex (011)
+            CALN = 6,
         }
 
         /// <summary>
@@ -256,34 +304,52 @@ namespace ValtaRa
             BusinessBridge  = 0x0040,
             WebService		= 0x0080,
             MobileWorker	= 0x0100,
-            AsShownTab = 0x0200,
-            CIUserDefined = 0x0400,
-            CompleteDevicebase = 0x0800,
-            DCTAddIOBlock = 0x1000,
-            DCTCopyIOBlock = 0x2000,
-            DCTImportIOBlocks = 0x4000,
-            DCTImportSaveIOBlocks = 0x8000,
-            DCTModifyIOBlock = 0x10000,
-            DCTSaveIOBlocks = 0x20000,
-            InstallDeviceDll = 0x40000,
-            InstallFirmware = 0x80000,
-            InstallInstrumentLib = 0x100000,
-            MultiCalibratorSwitchDevice = 0x200000,
-            MultiCalibratorTransmitter = 0x400000,
-            MultiCalibratorTransmitterDevice = 0x800000,
-            SS_Import = 0x1000000,
-            SS_Import_CI = 0x2000000,
-            SS_PDA_CI_Merge = 0x4000000,
-            ScaledAnalogDefinition = 0x8000000,
-            eCATS = 0x10000000,
-            CreatedBySyncronization = 0x20000000
+            /// <summary>
+            /// The sources below are single values handed to the save routines and never combined
+            /// with the flags above; their negative values keep them apart from any combination.
+            /// </summary>
+            AsShownTab = -1,
+            CIUserDefined = -2,
+            CompleteDevicebase = -3,
+            DCTAddIOBlock = -4,
+            DCTCopyIOBlock = -5,
+            DCTImportIOBlocks = -6,
+            DCTImportSaveIOBlocks = -7,
+            DCTModifyIOBlock = -8,
+            DCTSaveIOBlocks = -9,
+            InstallDeviceDll = -10,
+            InstallFirmware = -11,
+            InstallInstrumentLib = -12,
+            MultiCalibratorSwitchDevice = -13,
+            MultiCalibratorTransmitter = -14,
+            MultiCalibratorTransmitterDevice = -15,
+            SS_Import = -16,
+            SS_Import_CI = -17,
+            SS_PDA_CI_Merge = -18,
+            ScaledAnalogDefinition = -19,
+            eCATS = -20,
+            CreatedBySyncronization = 0x20000000,
+            DialogEvent = -21,
+            DialogInitCalCount = -22,
+            DialogLoaded = -23,
+            DialogStatisticsLoaded = -24,
+            TaskEvent = -25,
+            // Read by TeldaBex (011)
+            SRC_APP_STATION = -26,
+            SRC_API = -27,
         }
 
         [Serializable]
         public enum ScalabilityModes{
             Undefined	= 0,
             Fixed		= -1,
-            Scalable	= -2
+            Scalable	= -2,
+            // Read by TeldaBex (011)
+            Voltage = -3,
+            ElecCurrent = -4,
+            FixTestPnts = -5,
+            ksmIncrementScalable = -6,
+            ksmNone = -7,
         }
 
         /// <summary>
@@ -463,6 +529,9 @@ namespace ValtaRa
             /// </summary>
             DEFAULT = 0,
             TC30X_TEMP_SPECS = 1,
+            // Read by TeldaBex (011)
+            Linear = 2,
+            Difference = 3,
         }
 
         [Serializable]
@@ -498,7 +567,9 @@ namespace ValtaRa
             Maximum = 2,
             PntToPnt = 3,
             RSS = 4,
-            WurzelNichtNegativUnterEinsHoch3 = 5
+            WurzelNichtNegativUnterEinsHoch3 = 5,
+            // Read by TeldaBex (011)
+            Square = 6,
         }
 
         [Serializable]
@@ -511,7 +582,12 @@ namespace ValtaRa
             /// even though the type lacks a Flags attribute.
             /// </summary>
             All = 3,//scale_temp_ITS90+scale_temp_IPTS68
-            C = 4
+            // Read by TeldaBex (011)
+            C = 4,
+            Intl = 5,
+            K = 6,
+            F = 7,
+            R = 8,
         }
 
 		[Serializable]
@@ -535,7 +611,13 @@ namespace ValtaRa
             Polynomial3 = 0x0800,
             RelnUsesCustomCurve = 0x1000,
             UserDefined = 0x2000,
-            UserSpecific = 0x4000
+            UserSpecific = 0x4000,
+			// Read by TeldaBex (011)
+			STEPPED = 16385,
+			Power = 16386,
+			Logarithmic = 16387,
+			None = 16388,
+			LinearYis0 = 16389,
 		}
 
         /// <summary>
@@ -653,7 +735,13 @@ namespace ValtaRa
             /// cannot clash with any other unit code and must not be shifted or negated, because
             /// -int.MinValue overflows.
             /// </summary>
-            EXTRA_UNIT          = -2147483648
+            EXTRA_UNIT          = -2147483648,
+			// Read by TeldaBex (011)
+			NanoVolt = -161,
+			HertzGiga = -162,
+			GigaHertz = -163,
+			CymPerSecond = -164,
+			Rpm = -165,
 		}
 
         [Serializable]

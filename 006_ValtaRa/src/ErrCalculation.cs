@@ -16,7 +16,12 @@ namespace ValtaRa
             UNDEFINED = 0,
             INPUT = 1,
             OUTPUT = 2,
-            PROJECTEDINPUT = 3
+            PROJECTEDINPUT = 3,
+            // Read by TeldaBex (011)
+            MeasSide = 4,
+            RefSide = 5,
+            InpPntSide = 6,
+            Sensor = 7,
         }
 
         /// <summary>

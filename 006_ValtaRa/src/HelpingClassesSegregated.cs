@@ -78,7 +78,10 @@ namespace ValtaRa.Constants
 		STANDARDIZED = 2,
 		PERCENT = 3,
 		Fixed = 4,
-		Variable = 5
+		Variable = 5,
+		// Read by TeldaBex (011)
+		kcp10Points = 6,
+		kcpUserDefined = 7,
 	}
 
 	[Serializable]
@@ -151,7 +154,8 @@ namespace ValtaRa.Constants
 	{
 		None = 0,
 		Fixed = 1,
-		Estimated = 2
+		Estimated = 2,
+		Restart = 3
 	}
 
 	[Serializable]
@@ -160,7 +164,10 @@ namespace ValtaRa.Constants
 		Undefined = 0,
 		AsFound = 1,
 		AsLeft = 2,
-		AsReturned = 3
+		AsReturned = 3,
+		// Read by TeldaBex (011)
+		DOWNSCALE = 4,
+		UPSCALE = 5,
 	}
 
 	/// <summary>
@@ -172,7 +179,10 @@ namespace ValtaRa.Constants
 	{
 		Undefined = 0,
 		RangeUnits = -1,
-		PercentOfSpan = -2
+		PercentOfSpan = -2,
+		// Read by TeldaBex (011)
+		kcsUndefined = -3,
+		kcsAutoSpan = -4,
 	}
 
 	[Serializable]
@@ -202,7 +212,13 @@ namespace ValtaRa.Constants
 		PIDIndicator = -11,
 		Pressure = -12,
 		Pulse = -13,
-		Temperature = -14
+		Temperature = -14,
+		// Read by TeldaBex (011)
+		Weight = -15,
+		TALBEDEX_CATEGORY_READOUT = -16,
+		TALBEDEX_CATEGORY_INFO = -17,
+		TALBEDEX_CATEGORY_DIGITAL_OUT = -18,
+		TALBEDEX_CATEGORY_DIGITAL_IN = -19,
 	}
 
 	[Serializable]
@@ -223,7 +239,10 @@ namespace ValtaRa.Constants
 		DryContactLow = 2,	// NC contact
 		DryContactHigh = 3,	// NO contact
 		// Older stored name for a dry contact; IOBlockState maps it on read to DryContactLow or WetContact.
-		DryContact = 4
+		DryContact = 4,
+		// Read by TeldaBex (011)
+		PhotoElectric = 5,
+		RELAY = 6,
 	}
 
 	[Serializable]
@@ -279,7 +298,11 @@ namespace ValtaRa.Constants
 		Reference = 24,
 		Repairer = 25,
 		TechnicalIO = 26,
-		WorkRequester = 27
+		WorkRequester = 27,
+		// Read by TeldaBex (011)
+		kerInput = 28,
+		kerOutput = 29,
+		Primary = 30,
 	}
 
 	[Serializable]
@@ -351,7 +374,12 @@ namespace ValtaRa.Constants
 		GENERAL_MAINTENANCE_EVENT = 5,
 		CALIBRATOR_CALIBRATION = 6,
 		LOOP_CALIBRATION = 7,
-		Reference = 8
+		Reference = 8,
+		// Read by TeldaBex (011)
+		EVT_CHKL = 9,
+		EVT_SWCH = 10,
+		EVT_SCAL = 11,
+		EVT_TRFR = 12,
 	}
 
 	[Serializable]
@@ -397,7 +425,31 @@ namespace ValtaRa.Constants
 		PreCalibrated = -23,
 		Pulse = -24,
 		Total = -25,
-		UserDefinedSelectionAndEntries = -26
+		UserDefinedSelectionAndEntries = -26,
+		// Read by TeldaBex (011)
+		OUTPUT_PULSES = -27,
+		INPUT_PULSES = -28,
+		SIMULATION_TEMPERATURE = -29,
+		SIMULATION_AI_UNLINEARIZED = -30,
+		ACTUAL_TEMPERATURE = -31,
+		SIMULATION_UVQ = -32,
+		ACTUAL_FREQ = -33,
+		STATE_CONTROL = -34,
+		NA = -35,
+		None = -36,
+		// Read by TeldaBex (011)
+		TALBEDEX_IOMETHOD_SIMULATED_ACTUAL = -37,
+		TALBEDEX_IOMETHOD_SIMULATED = -38,
+		TALBEDEX_IOMETHOD_PROTOCOL = -39,
+		TALBEDEX_IOMETHOD_COMMUNICATION = -40,
+		TALBEDEX_IOMETHOD_CHECKLIST = -41,
+		TALBEDEX_IOMETHOD_FREQ_AMPLITUDE = -42,
+		TALBEDEX_IOMETHOD_FREQ_PULSECNT = -43,
+		TALBEDEX_IOMETHOD_FREQ_CONTACT = -44,
+		TALBEDEX_IOMETHOD_MANUAL = -45,
+		kiom2Wire = -46,
+		// Read by CalteRix (010)
+		Indirect = -47,
 	}
 
 	[Serializable]
@@ -436,7 +488,17 @@ namespace ValtaRa.Constants
 		Supply24V = OFF + 1,
 		Supply24V_HART = Supply24V + 1,
 		Supply24V_FIELDBUS = Supply24V_HART + 1,
-		Supply28V_HART = Supply24V_FIELDBUS + 1
+		Supply28V_HART = Supply24V_FIELDBUS + 1,
+		// Read by TeldaBex (011)
+		External = 5,
+		External_HighPowered = 6,
+		External_Ripple = 7,
+		Internal = 8,
+		Internal_SenseWire = 9,
+		Loop_Not_Powered = 10,
+		Loop_Not_Powered_Equipm_Pow = 11,
+		Loop_Powered = 12,
+		Loop_Powered_Equipm_Pow = 13,
 	}
 
 	[Serializable]

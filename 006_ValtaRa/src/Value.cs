@@ -562,6 +562,14 @@ namespace ValtaRa
 
         #endregion
 
+        /// <summary>
+        /// The highest resolution (digits after the separator) a value is built with.
+        /// </summary>
+        public static int GetMaxResolution()
+        {
+            return 25;
+        }
+
         public static string FormatByResolution(double val, int resulution, bool awayFromZeroRounding)
         {
             Value V = new Value(val, resulution, awayFromZeroRounding);

@@ -135,7 +135,7 @@ Partial Public Class DbIOInstrument
             Case -3
                 ms = New SensorPH(sType)
                 ' pH sensors always use the C scale, and TEMPSCALECODE is ignored for them.
-                ms.TempScale = Constants.TempScales.C
+                ms.TempScale = Constants.TempScales.None
             Case -4
                 ms = New SensorCallendarVanDusen(sType)
                 Dim rtd As SensorCallendarVanDusen = CType(ms, SensorCallendarVanDusen)

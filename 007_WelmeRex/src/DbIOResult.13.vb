@@ -289,7 +289,7 @@ Partial Public Class DbIOResult
                     .Parameters.Item("AVERAGEREPEATCODE").Value = repeatCode
 
                     '+++ SET POINT
-                    If Not rp.SetPoint.Value.IsIllegalValue AndAlso rp.SetPoint.ReadingStatus = ReadingStatuses.NotDefined Then
+                    If Not rp.SetPoint.Value.IsIllegalValue AndAlso rp.SetPoint.ReadingStatus = ReadingStatuses.NoError Then
                         ' Value and resolution are written only for a legal reading whose status
                         ' is NotDefined. Any other status stores both as NULL.
                         .Parameters.Item("SETVALUE").Value = rp.SetPoint.Value.RawReading
@@ -584,7 +584,7 @@ Partial Public Class DbIOResult
                     .Parameters.Item("AVERAGEREPEATCODE").Value = repeatCode
 
                     '+++ INPUT +++
-                    If Not rp.InputVar.Value.IsIllegalValue AndAlso rp.InputVar.ReadingStatus = ReadingStatuses.NotDefined Then
+                    If Not rp.InputVar.Value.IsIllegalValue AndAlso rp.InputVar.ReadingStatus = ReadingStatuses.NoError Then
                         .Parameters.Item("INPUT").Value = rp.InputVar.Value.RawReading
                         .Parameters.Item("INPUTRESOL").Value = rp.InputVar.Value.Resolution
                     Else
@@ -593,7 +593,7 @@ Partial Public Class DbIOResult
                     End If
 
                     '+++ OUTPUT +++
-                    If Not rp.OutputVar.Value.IsIllegalValue AndAlso rp.OutputVar.ReadingStatus = ReadingStatuses.NotDefined Then
+                    If Not rp.OutputVar.Value.IsIllegalValue AndAlso rp.OutputVar.ReadingStatus = ReadingStatuses.NoError Then
                         .Parameters.Item("OUTPUT").Value = rp.OutputVar.Value.RawReading
                         .Parameters.Item("OUTPUTRESOL").Value = rp.OutputVar.Value.Resolution
                     Else
@@ -658,7 +658,7 @@ Partial Public Class DbIOResult
                         ' The input uncertainty is recomputed only for a NotDefined reading whose
                         ' uncertainty still reads zero, and only when a calibrator list exists.
                         ' Otherwise the uncertainty already on the point is kept.
-                        If rp.InputVar.ReadingStatus = ReadingStatuses.NotDefined AndAlso rp.InputVar.Uncertainty.Reading = 0.0 And _calibratorList IsNot Nothing Then
+                        If rp.InputVar.ReadingStatus = ReadingStatuses.NoError AndAlso rp.InputVar.Uncertainty.Reading = 0.0 And _calibratorList IsNot Nothing Then
                             Try
                                 rp.InputVar.ModuleUncertainty = New List(Of Value)
                                 If rp.InputVar.CalibratorID IsNot Nothing And rp.InputVar.ModuleID IsNot Nothing Then
@@ -734,7 +734,7 @@ Partial Public Class DbIOResult
                         End If
                         ' The output side mirrors the input side, but uses the output quantity,
                         ' unit and output calibrator temperature.
-                        If rp.OutputVar.ReadingStatus = ReadingStatuses.NotDefined AndAlso rp.OutputVar.Uncertainty.Reading = 0.0 And _calibratorList IsNot Nothing Then
+                        If rp.OutputVar.ReadingStatus = ReadingStatuses.NoError AndAlso rp.OutputVar.Uncertainty.Reading = 0.0 And _calibratorList IsNot Nothing Then
                             Try
                                 rp.OutputVar.ModuleUncertainty = New List(Of Value)
                                 If rp.OutputVar.CalibratorID IsNot Nothing And rp.OutputVar.ModuleID IsNot Nothing Then

@@ -231,29 +231,29 @@ namespace WelmeRex
 			// returned as null.
 			if (calnProcedure is CalnProcedureXmtr)
 			{
-				bool bMeasurePoints = (((CalnProcedureXmtr)calnProcedure).Scalability == Constants.ScalabilityModes.MeasurementPointsOnly);
+				bool bMeasurePoints = (((CalnProcedureXmtr)calnProcedure).Scalability == Constants.ScalabilityModes.Fixed);
 				((CalnProcedureXmtr)calnProcedure).CalnPoints =
-						DbIOCalProcedure.GetCalPointsListByProcCode(calnProcedure.DbCode, bMeasurePoints, Constants.RepeatTypes.NotApplicable, connection, transaction);
+						DbIOCalProcedure.GetCalPointsListByProcCode(calnProcedure.DbCode, bMeasurePoints, Constants.RepeatTypes.Linearity, connection, transaction);
 
 				((BxCalnProcedureXmtr)calnProcedure).ProcedureDocumentLinks =
-						DbIOGeneralExt.GetDocumentList(calnProcedure.DbCode, (int)Constants.DocumentHostTables.CalibrationProcedure, connection, transaction);
+						DbIOGeneralExt.GetDocumentList(calnProcedure.DbCode, (int)Constants.ParentTypes.CALPROCEDURE, connection, transaction);
 
 			
 			}
 			else if (calnProcedure is CalnProcedureScale)
 			{
-				bool bMeasurePoints = (((CalnProcedureScale)calnProcedure).Scalability == Constants.ScalabilityModes.MeasurementPointsOnly);
+				bool bMeasurePoints = (((CalnProcedureScale)calnProcedure).Scalability == Constants.ScalabilityModes.Fixed);
 				((CalnProcedureScale)calnProcedure).LinearityCalnPoints =
 						DbIOCalProcedure.GetCalPointsListByProcCode(calnProcedure.DbCode, bMeasurePoints, Constants.RepeatTypes.Linearity, connection, transaction);
 				((CalnProcedureScale)calnProcedure).EccentricityCalnPoints =
 						DbIOCalProcedure.GetCalPointsListByProcCode(calnProcedure.DbCode, bMeasurePoints, Constants.RepeatTypes.Eccentricity, connection, transaction);
 				((CalnProcedureScale)calnProcedure).RepeatabilityCalnPoints =
-						DbIOCalProcedure.GetCalPointsListByProcCode(calnProcedure.DbCode, bMeasurePoints, Constants.RepeatTypes.Repeat, connection, transaction);
+						DbIOCalProcedure.GetCalPointsListByProcCode(calnProcedure.DbCode, bMeasurePoints, Constants.RepeatTypes.Repeatability, connection, transaction);
 				((CalnProcedureScale)calnProcedure).MinimumWeightCalnPoints =
 						DbIOCalProcedure.GetCalPointsListByProcCode(calnProcedure.DbCode, bMeasurePoints, Constants.RepeatTypes.MinimumWeight, connection, transaction);
 	
 				((BxCalnProcedureScale)calnProcedure).ProcedureDocumentLinks =
-						DbIOGeneralExt.GetDocumentList(calnProcedure.DbCode, (int)Constants.DocumentHostTables.CalibrationProcedure, connection, transaction);
+						DbIOGeneralExt.GetDocumentList(calnProcedure.DbCode, (int)Constants.ParentTypes.CALPROCEDURE, connection, transaction);
 
 			}
 
@@ -261,7 +261,7 @@ namespace WelmeRex
 			{
 
 				((BxCalnProcedureSwitch)calnProcedure).ProcedureDocumentLinks =
-						DbIOGeneralExt.GetDocumentList(calnProcedure.DbCode, (int)Constants.DocumentHostTables.CalibrationProcedure, connection, transaction);
+						DbIOGeneralExt.GetDocumentList(calnProcedure.DbCode, (int)Constants.ParentTypes.CALPROCEDURE, connection, transaction);
 			}
 			else if (calnProcedure is BxCalnProcedureCheckList)
 			{
@@ -269,7 +269,7 @@ namespace WelmeRex
 						DbIOCalProcedure.GetCheckListGroupByProcCode(calnProcedure.DbCode, connection, transaction);
 
 				((BxCalnProcedureCheckList)calnProcedure).ProcedureDocumentLinks =
-						DbIOGeneralExt.GetDocumentList(calnProcedure.DbCode, (int)Constants.DocumentHostTables.CalibrationProcedure, connection, transaction);
+						DbIOGeneralExt.GetDocumentList(calnProcedure.DbCode, (int)Constants.ParentTypes.CALPROCEDURE, connection, transaction);
 			}
 
 			return calnProcedure;
@@ -357,35 +357,35 @@ namespace WelmeRex
 
 				if (calnProcedure is CalnProcedureXmtr)
 				{
-					bool bMeasurePoints = (((CalnProcedureXmtr)calnProcedure).Scalability == Constants.ScalabilityModes.MeasurementPointsOnly);
+					bool bMeasurePoints = (((CalnProcedureXmtr)calnProcedure).Scalability == Constants.ScalabilityModes.Fixed);
 					((CalnProcedureXmtr)calnProcedure).CalnPoints =
 						DbIOCalProcedure.GetCalPointsListByProcCode(calnProcedure.DbCode, bMeasurePoints,
-						Constants.RepeatTypes.NotApplicable, connection, transaction);
+						Constants.RepeatTypes.Linearity, connection, transaction);
 
 					((BxCalnProcedureXmtr)calnProcedure).ProcedureDocumentLinks =
-						DbIOGeneralExt.GetDocumentList(calnProcedure.DbCode, (int)Constants.DocumentHostTables.CalibrationProcedure, connection, transaction);
+						DbIOGeneralExt.GetDocumentList(calnProcedure.DbCode, (int)Constants.ParentTypes.CALPROCEDURE, connection, transaction);
 				}
 
 				else if (calnProcedure is CalnProcedureScale)
 				{
-					bool bMeasurePoints = (((CalnProcedureScale)calnProcedure).Scalability == Constants.ScalabilityModes.MeasurementPointsOnly);
+					bool bMeasurePoints = (((CalnProcedureScale)calnProcedure).Scalability == Constants.ScalabilityModes.Fixed);
 					((CalnProcedureScale)calnProcedure).LinearityCalnPoints =
 							DbIOCalProcedure.GetCalPointsListByProcCode(calnProcedure.DbCode, bMeasurePoints, Constants.RepeatTypes.Linearity, connection, transaction);
 					((CalnProcedureScale)calnProcedure).EccentricityCalnPoints =
 							DbIOCalProcedure.GetCalPointsListByProcCode(calnProcedure.DbCode, bMeasurePoints, Constants.RepeatTypes.Eccentricity, connection, transaction);
 					((CalnProcedureScale)calnProcedure).RepeatabilityCalnPoints =
-							DbIOCalProcedure.GetCalPointsListByProcCode(calnProcedure.DbCode, bMeasurePoints, Constants.RepeatTypes.Repeat, connection, transaction);
+							DbIOCalProcedure.GetCalPointsListByProcCode(calnProcedure.DbCode, bMeasurePoints, Constants.RepeatTypes.Repeatability, connection, transaction);
 					((CalnProcedureScale)calnProcedure).MinimumWeightCalnPoints =
 							DbIOCalProcedure.GetCalPointsListByProcCode(calnProcedure.DbCode, bMeasurePoints, Constants.RepeatTypes.MinimumWeight, connection, transaction);
 
 					((BxCalnProcedureScale)calnProcedure).ProcedureDocumentLinks =
-							DbIOGeneralExt.GetDocumentList(calnProcedure.DbCode, (int)Constants.DocumentHostTables.CalibrationProcedure, connection, transaction);
+							DbIOGeneralExt.GetDocumentList(calnProcedure.DbCode, (int)Constants.ParentTypes.CALPROCEDURE, connection, transaction);
 				}
 
 				else if (calnProcedure is BxCalnProcedureSwitch)
 				{
 					((BxCalnProcedureSwitch)calnProcedure).ProcedureDocumentLinks =
-							DbIOGeneralExt.GetDocumentList(calnProcedure.DbCode, (int)Constants.DocumentHostTables.CalibrationProcedure, connection, transaction);
+							DbIOGeneralExt.GetDocumentList(calnProcedure.DbCode, (int)Constants.ParentTypes.CALPROCEDURE, connection, transaction);
 				}
 				else if (calnProcedure is BxCalnProcedureCheckList)
 				{
@@ -393,7 +393,7 @@ namespace WelmeRex
 							DbIOCalProcedure.GetCheckListGroupByProcCode(calnProcedure.DbCode, connection, transaction);
 
 					((BxCalnProcedureCheckList)calnProcedure).ProcedureDocumentLinks =
-							DbIOGeneralExt.GetDocumentList(calnProcedure.DbCode, (int)Constants.DocumentHostTables.CalibrationProcedure, connection, transaction);
+							DbIOGeneralExt.GetDocumentList(calnProcedure.DbCode, (int)Constants.ParentTypes.CALPROCEDURE, connection, transaction);
 				}
 
 				// With notActive true, the non-active query runs only when no active procedure row
@@ -444,36 +444,36 @@ namespace WelmeRex
 
 					if (calnProcedure is CalnProcedureXmtr)
 					{
-						bool bMeasurePoints = (((CalnProcedureXmtr)calnProcedure).Scalability == Constants.ScalabilityModes.MeasurementPointsOnly);
+						bool bMeasurePoints = (((CalnProcedureXmtr)calnProcedure).Scalability == Constants.ScalabilityModes.Fixed);
 						((CalnProcedureXmtr)calnProcedure).CalnPoints =
 							DbIOCalProcedure.GetCalPointsListByProcCode(calnProcedure.DbCode, bMeasurePoints,
-							Constants.RepeatTypes.NotApplicable, connection, transaction);
+							Constants.RepeatTypes.Linearity, connection, transaction);
 
 						((BxCalnProcedureXmtr)calnProcedure).ProcedureDocumentLinks =
-							DbIOGeneralExt.GetDocumentList(calnProcedure.DbCode, (int)Constants.DocumentHostTables.CalibrationProcedure, connection, transaction);
+							DbIOGeneralExt.GetDocumentList(calnProcedure.DbCode, (int)Constants.ParentTypes.CALPROCEDURE, connection, transaction);
 					}
 
 					else if (calnProcedure is CalnProcedureScale)
 					{
-						bool bMeasurePoints = (((CalnProcedureScale)calnProcedure).Scalability == Constants.ScalabilityModes.MeasurementPointsOnly);
+						bool bMeasurePoints = (((CalnProcedureScale)calnProcedure).Scalability == Constants.ScalabilityModes.Fixed);
 						((CalnProcedureScale)calnProcedure).LinearityCalnPoints =
 								DbIOCalProcedure.GetCalPointsListByProcCode(calnProcedure.DbCode, bMeasurePoints, Constants.RepeatTypes.Linearity, connection, transaction);
 						((CalnProcedureScale)calnProcedure).EccentricityCalnPoints =
 								DbIOCalProcedure.GetCalPointsListByProcCode(calnProcedure.DbCode, bMeasurePoints, Constants.RepeatTypes.Eccentricity, connection, transaction);
 						((CalnProcedureScale)calnProcedure).RepeatabilityCalnPoints =
-								DbIOCalProcedure.GetCalPointsListByProcCode(calnProcedure.DbCode, bMeasurePoints, Constants.RepeatTypes.Repeat, connection, transaction);
+								DbIOCalProcedure.GetCalPointsListByProcCode(calnProcedure.DbCode, bMeasurePoints, Constants.RepeatTypes.Repeatability, connection, transaction);
 						((CalnProcedureScale)calnProcedure).MinimumWeightCalnPoints =
 								DbIOCalProcedure.GetCalPointsListByProcCode(calnProcedure.DbCode, bMeasurePoints, Constants.RepeatTypes.MinimumWeight, connection, transaction);
 
 						((BxCalnProcedureScale)calnProcedure).ProcedureDocumentLinks =
-								DbIOGeneralExt.GetDocumentList(calnProcedure.DbCode, (int)Constants.DocumentHostTables.CalibrationProcedure, connection, transaction);
+								DbIOGeneralExt.GetDocumentList(calnProcedure.DbCode, (int)Constants.ParentTypes.CALPROCEDURE, connection, transaction);
 					}
 
 
 					else if (calnProcedure is BxCalnProcedureSwitch)
 					{
 						((BxCalnProcedureSwitch)calnProcedure).ProcedureDocumentLinks =
-								DbIOGeneralExt.GetDocumentList(calnProcedure.DbCode, (int)Constants.DocumentHostTables.CalibrationProcedure, connection, transaction);
+								DbIOGeneralExt.GetDocumentList(calnProcedure.DbCode, (int)Constants.ParentTypes.CALPROCEDURE, connection, transaction);
 					}
 
 
@@ -482,7 +482,7 @@ namespace WelmeRex
 						((CalnProcedureCheckList)(BxCalnProcedureCheckList)calnProcedure).CheckListGroups =
 								DbIOCalProcedure.GetCheckListGroupByProcCode(calnProcedure.DbCode, connection, transaction);
 						((BxCalnProcedureCheckList)calnProcedure).ProcedureDocumentLinks =
-								DbIOGeneralExt.GetDocumentList(calnProcedure.DbCode, (int)Constants.DocumentHostTables.CalibrationProcedure, connection, transaction);
+								DbIOGeneralExt.GetDocumentList(calnProcedure.DbCode, (int)Constants.ParentTypes.CALPROCEDURE, connection, transaction);
 					}
 
 					return calnProcedure;
@@ -525,7 +525,7 @@ namespace WelmeRex
 
 						// Switch procedures always take their points from the master side. Only
 						// scales and transmitters read OUTPUTPOINTS.
-						calnProcedureSwitch.CalnPointsRef = Constants.EntityRoles.Master;
+						calnProcedureSwitch.CalnPointsRef = Constants.EntityRoles.Input;
 						calnProcedureSwitch.AutoTest = ReadDb.GetBool(dbReader, "SWAUTOTESTING");
 						calnProcedureSwitch.Prescanning = ReadDb.GetBool(dbReader, "SWPRESCANNING");
 						// A NULL scan limit leaves the property at the object's own value.
@@ -585,9 +585,9 @@ namespace WelmeRex
 						// OUTPUTPOINTS true refers the calibration points to the indicator, and
 						// false refers them to the master.
 						if (ReadDb.GetBool(dbReader, "OUTPUTPOINTS"))
-							calnProcedureScale.CalnPointsRef = Constants.EntityRoles.Indicator;
+							calnProcedureScale.CalnPointsRef = Constants.EntityRoles.Output;
 						else
-							calnProcedureScale.CalnPointsRef = Constants.EntityRoles.Master;
+							calnProcedureScale.CalnPointsRef = Constants.EntityRoles.Input;
 						
 						calnProcedureScale.RdnAcc = (Constants.RdngAccModes)(ReadDb.GetInt32(dbReader, "ACCEPTANCECODE"));
 						calnProcedureScale.PntAdv = (Constants.PntAdvModes)(ReadDb.GetInt32(dbReader, "ADVANCEMENTCODE"));
@@ -673,9 +673,9 @@ namespace WelmeRex
 						BxCalnProcedureXmtr calnProcedureXmtr = new BxCalnProcedureXmtr(instruFun, CalnProcedureCode, CalnProcedureName, scalabilityMode);
 
 						if (ReadDb.GetBool(dbReader, "OUTPUTPOINTS"))
-							calnProcedureXmtr.CalnPointsRef = Constants.EntityRoles.Indicator;
+							calnProcedureXmtr.CalnPointsRef = Constants.EntityRoles.Output;
 						else
-							calnProcedureXmtr.CalnPointsRef = Constants.EntityRoles.Master;
+							calnProcedureXmtr.CalnPointsRef = Constants.EntityRoles.Input;
 						
 						calnProcedureXmtr.RdnAcc = (Constants.RdngAccModes)(ReadDb.GetInt32(dbReader, "ACCEPTANCECODE"));
 						calnProcedureXmtr.PntAdv = (Constants.PntAdvModes)(ReadDb.GetInt32(dbReader, "ADVANCEMENTCODE"));

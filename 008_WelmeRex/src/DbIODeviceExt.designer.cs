@@ -184,11 +184,11 @@ namespace WelmeRex
 
 					if (bHistory)
 					{
-						instruFuncExt.DeviceDocumentLinks = DbIOGeneralExt.GetDocumentList(eventCode, (int)ObjectType.HistoryInstrument, connection, transaction);
+						instruFuncExt.DeviceDocumentLinks = DbIOGeneralExt.GetDocumentList(eventCode, (int)ValtaRa.Constants.ParentTypes.DEVICEHISTORY, connection, transaction);
 					}
 					else
 					{
-						instruFuncExt.DeviceDocumentLinks = DbIOGeneralExt.GetDocumentList(AldeNex.ReadDb.GetInt32(reader, "DEVCODE"), (int)ObjectType.Instrument, connection, transaction);
+						instruFuncExt.DeviceDocumentLinks = DbIOGeneralExt.GetDocumentList(AldeNex.ReadDb.GetInt32(reader, "DEVCODE"), (int)ValtaRa.Constants.ParentTypes.DEVICE, connection, transaction);
 					}
 				}
 				else

@@ -241,7 +241,7 @@ namespace WelmeRex
 					DocumentLink aDoc = new DocumentLink("", ReadDb.GetInt32(dr, "CODE"));
 					aDoc.DbCode = ReadDb.GetInt32(dr, "CODE");
 					aDoc.ParentCode = ReadDb.GetInt32(dr, "PARENTCODE");
-					aDoc.ParentType = (Constants.ParentTypes)ReadDb.GetInt32(dr, "PARENTTYPECODE");
+					aDoc.ParentType = ReadDb.GetInt32(dr, "PARENTTYPECODE");
 					aDoc.Description = ReadDb.GetString(dr, "DESCRIPTION");
 					aDoc.Name = ReadDb.GetString(dr, "NAME");
 					aDoc.SendToCalibrator = ReadDb.GetBool(dr, "SENDTOCALIBRATOR");

@@ -601,7 +601,7 @@ namespace WelmeRex
 
                 // Scale data is only loaded after the additional data, because EventClass is read
                 // from the row and may be adjusted there.
-                if (bxInstruFunc.EventClass == ValtaRa.Constants.EventClasses.Scale)
+                if (bxInstruFunc.EventClass == ValtaRa.Constants.EventClasses.SCALE_CALIBRATION)
                 {
                     Parameters = cmdSelectScaleData.Parameters;
                     Helpers.ClearParameters(ref Parameters);
@@ -687,7 +687,7 @@ namespace WelmeRex
                     }
                     catch
                     {
-                        instruFun.RepeatabilityFormula = Constants.RepeatabilityFormula.Standard;
+                        instruFun.RepeatabilityFormula = Constants.RepeatabilityFormula.RESULTS;
                     }
                     instruFun.ChannelNumber = ReadDb.GetInt32(dbReader, "CHANNELNUMBER");
                     dataBasket.Type = (ValtaRa.Constants.TrFunTypes)ReadDb.GetInt32(dbReader, "TRANSFCODE");
@@ -703,7 +703,7 @@ namespace WelmeRex
                         }
                         else
                         {
-                            dataBasket.ErrorReferenceSide = ValtaRa.ErrCalculation.ReferenceSides.Input;
+                            dataBasket.ErrorReferenceSide = ValtaRa.ErrCalculation.ReferenceSides.INPUT;
                         }
                     }
                     catch
@@ -712,16 +712,16 @@ namespace WelmeRex
                         {
                             if (ReadDb.GetBool(dbReader, "OUTPUTERR"))
                             {
-                                dataBasket.ErrorReferenceSide = ValtaRa.ErrCalculation.ReferenceSides.Input;
+                                dataBasket.ErrorReferenceSide = ValtaRa.ErrCalculation.ReferenceSides.INPUT;
                             }
                             else
                             {
-                                dataBasket.ErrorReferenceSide = ValtaRa.ErrCalculation.ReferenceSides.Output;
+                                dataBasket.ErrorReferenceSide = ValtaRa.ErrCalculation.ReferenceSides.OUTPUT;
                             }
                         }
                         catch
                         {
-                            dataBasket.ErrorReferenceSide = ValtaRa.ErrCalculation.ReferenceSides.Input;
+                            dataBasket.ErrorReferenceSide = ValtaRa.ErrCalculation.ReferenceSides.INPUT;
                         }
                     }
                     dataBasket.DispErrType = (ValtaRa.Constants.MeasErrorTypes)ReadDb.GetInt32(dbReader, "ERRORTYPECODE");
@@ -796,7 +796,7 @@ namespace WelmeRex
                 {
                     // A non-switch function always gets the first polynomial degree, whatever it
                     // had before; a switch gets NULL.
-                    cmdUpdateFunction.Parameters["POLYDEGREECODE"].Value = Constants.PolyDegrees.first;
+                    cmdUpdateFunction.Parameters["POLYDEGREECODE"].Value = Constants.PolyDegrees.First;
                 }
                 else
                 {
@@ -1016,7 +1016,7 @@ namespace WelmeRex
                 {
                     this.DbIOInstrument.UpdateFuncScale(SaveSource, instruFunc.ScaleInstrument, funcCode, connection, transaction);
                 }
-                if (instruFunc.Relationship != null && instruFunc.Relationship.TrFunType == ValtaRa.Constants.TrFunTypes.userDefinedCalPoints)
+                if (instruFunc.Relationship != null && instruFunc.Relationship.TrFunType == ValtaRa.Constants.TrFunTypes.UserDefined)
                 {
                     this.DbIOInstrument.SaveUserDefinedTransferFunctionPoints(funcCode, (instruFunc.Relationship as ValtaRa.TrUserDefinedCalPoints).TransferFunctionPoints, connection, transaction);
                 }

@@ -223,11 +223,11 @@ namespace WelmeRex
                     // live row. The table flag tells the two key kinds apart.
                     if (bHistory == true)
                     {
-                        instruFuncExt.PositionDocumentLinks = DbIOGeneralExt.GetDocumentList(eventCode, (int)PrivoTia.AppConstXT.EventCrudTabFlagsENUM.xPos, connection, transaction);
+                        instruFuncExt.PositionDocumentLinks = DbIOGeneralExt.GetDocumentList(eventCode, (int)ValtaRa.Constants.ParentTypes.POSITIONHISTORY, connection, transaction);
                     }
                     else
                     {
-                        instruFuncExt.PositionDocumentLinks = DbIOGeneralExt.GetDocumentList(AldeNex.ReadDb.GetInt32(PosDataReader, "POSCODE"), (int)AppConst.CrudRoutTabFlags.CrudPos, connection, transaction);
+                        instruFuncExt.PositionDocumentLinks = DbIOGeneralExt.GetDocumentList(AldeNex.ReadDb.GetInt32(PosDataReader, "POSCODE"), (int)ValtaRa.Constants.ParentTypes.POSITION, connection, transaction);
                     }
                 }
 

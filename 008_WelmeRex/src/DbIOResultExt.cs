@@ -92,7 +92,7 @@ namespace WelmeRex
             //end SELECT Entites
 
             // Start SELECT Scale Data
-            if (instrumentFunction.EventClass == Constants.EventClasses.cEventClassScale)
+            if (instrumentFunction.EventClass == Constants.EventClasses.SCALE_CALIBRATION)
             {
                 cmdSelectParameters = this.cmdSelectFuncScaleHistory.Parameters;
                 AldeNex.Helpers.ClearParameters(ref cmdSelectParameters);
@@ -341,7 +341,7 @@ namespace WelmeRex
 
                     // A checklist repeat carries only an overall status derived from CALPASSED:
                     // true gives cCheckOk and false gives cCheckError.
-                    calnResult = new CalnRepeatResult(eventResult, (ReadDb.GetBool(dbReader, "CALPASSED") ? Constants.CheckStatus.cCheckOk : Constants.CheckStatus.cCheckError), incompleteCalibration);
+                    calnResult = new CalnRepeatResult(eventResult, (ReadDb.GetBool(dbReader, "CALPASSED") ? Constants.CheckStatus.Passed : Constants.CheckStatus.Failed), incompleteCalibration);
                 }
                 else
                 {
@@ -363,11 +363,11 @@ namespace WelmeRex
                 // Only a stored 1 means as-found. Zero or any other value is treated as as-left.
                 if (ReadDb.GetInt32(dbReader, "ASFOUND") == 1)
                 {
-                    calnResult.CalnPhase = Constants.CalnPhases.cAsFound;
+                    calnResult.CalnPhase = Constants.CalnPhases.AsFound;
                 }
                 else
                 {
-                    calnResult.CalnPhase = Constants.CalnPhases.cAsLeft;
+                    calnResult.CalnPhase = Constants.CalnPhases.AsLeft;
                 }
 
                 calnResult.RepeatType = (Constants.RepeatTypes)ReadDb.GetInt32(dbReader, "REPEATTYPECODE");
@@ -1229,7 +1229,7 @@ namespace WelmeRex
             {
                 // Start SELECT switch result point
                 EventResult eventResult = new EventResult(new CalnProcedureSwitch(instruFun, 0, ""));
-                calnResult = new CalnRepeatResult(new EventResult(), val, val, val, val, val, val, val, val, val, val, val, val, val, val, val, val, val, val, val, val, val, val, val, false, Constants.AdditionalErrorStatuses.ADDITIONALERRORSTATUS_NOSTATUS);
+                calnResult = new CalnRepeatResult(new EventResult(), val, val, val, val, val, val, val, val, val, val, val, val, val, val, val, val, val, val, val, val, val, val, val, false, Constants.AdditionalErrorStatuses.NoAdditionalError);
                 calnResult.RepeatCode = lRepeatCode;
                 this.GetSwitchPoints(eventResult, calnResult, uncertaintyDecimals, connection);
                 // End SELECT switch result point
@@ -1237,8 +1237,8 @@ namespace WelmeRex
             else if (instruFun.IsScale())
             {
                 // Start SELECT scale result point
-                EventResult eventResult = new EventResult(new CalnProcedureScale(instruFun, 0, "", Constants.ScalabilityModes.cUndiscovered));
-                calnResult = new CalnRepeatResult(eventResult, val, val, val, val, val, val, val, val, val, val, val, false, Constants.AdditionalErrorStatuses.ADDITIONALERRORSTATUS_NOSTATUS);
+                EventResult eventResult = new EventResult(new CalnProcedureScale(instruFun, 0, "", Constants.ScalabilityModes.Undefined));
+                calnResult = new CalnRepeatResult(eventResult, val, val, val, val, val, val, val, val, val, val, val, false, Constants.AdditionalErrorStatuses.NoAdditionalError);
                 calnResult.RepeatCode = lRepeatCode;
                 this.GetScalePoints(eventResult, calnResult, uncertaintyDecimals, connection);
                 // End SELECT scale result point
@@ -1246,8 +1246,8 @@ namespace WelmeRex
             else
             {
                 // Start SELECT regular result point
-                EventResult eventResult = new EventResult(new CalnProcedureXmtr(instruFun, 0, "", Constants.ScalabilityModes.cNaScale));
-                calnResult = new CalnRepeatResult(new EventResult(), val, val, val, val, val, false, Constants.AdditionalErrorStatuses.ADDITIONALERRORSTATUS_NOSTATUS);
+                EventResult eventResult = new EventResult(new CalnProcedureXmtr(instruFun, 0, "", Constants.ScalabilityModes.Undefined));
+                calnResult = new CalnRepeatResult(new EventResult(), val, val, val, val, val, false, Constants.AdditionalErrorStatuses.NoAdditionalError);
                 calnResult.RepeatCode = lRepeatCode;
                 this.GetRegularPoints(eventResult, calnResult, uncertaintyDecimals, connection);
                 // End SELECT regular result point
@@ -1417,11 +1417,11 @@ namespace WelmeRex
                     calnResult.RepeatCode = ReadDb.GetInt32(dbReader, "CODE");
                     if (ReadDb.GetInt32(dbReader, "ASFOUND") == 1)
                     {
-                        calnResult.CalnPhase = Constants.CalnPhases.cAsFound;
+                        calnResult.CalnPhase = Constants.CalnPhases.AsFound;
                     }
                     else
                     {
-                        calnResult.CalnPhase = Constants.CalnPhases.cAsLeft;
+                        calnResult.CalnPhase = Constants.CalnPhases.AsLeft;
                     }
 
                     // The trend reads no uncertainties, user fields or pass flag, only summary,

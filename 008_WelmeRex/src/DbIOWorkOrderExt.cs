@@ -803,7 +803,7 @@ namespace WelmeRex
 			// One instant feeds both the local and the UTC column, so the two always describe the
 			// same moment.
 			DateTime woDate = DateTime.Now;
-			cmdInsertWorkOrder.Parameters["WORKORDERSTATUSCODE"].Value = ValtaRa.Constants.WorkOrderStatuses.OPEN;
+			cmdInsertWorkOrder.Parameters["WORKORDERSTATUSCODE"].Value = ValtaRa.Constants.WorkOrderStatuses.Open;
 			cmdInsertWorkOrder.Parameters["WORKORDERTIME"].Value = woDate;
 			cmdInsertWorkOrder.Parameters["WORKORDERUTCTIME"].Value = woDate.ToUniversalTime();
 			cmdInsertWorkOrder.Parameters["RETURNTIME"].Value = DBNull.Value;
@@ -932,7 +932,7 @@ namespace WelmeRex
 				// For closing statuses the start time is kept and the return time is stamped now.
 				// For any other status the start time restarts now and the return time is kept.
 				// Both local and UTC pairs come from the same instant.
-				if ((woStatus == ValtaRa.Constants.WorkOrderStatuses.COMPLETED || woStatus == ValtaRa.Constants.WorkOrderStatuses.DELIVERED || woStatus == ValtaRa.Constants.WorkOrderStatuses.FAILED)) //NOT THE FIRST COLUMN
+				if ((woStatus == ValtaRa.Constants.WorkOrderStatuses.Completed || woStatus == ValtaRa.Constants.WorkOrderStatuses.Delivered || woStatus == ValtaRa.Constants.WorkOrderStatuses.Failed)) //NOT THE FIRST COLUMN
 				{
 					cmdUpdateWoStatus.Parameters["WORKORDERTIME"].Value = previousWoTime;
 					cmdUpdateWoStatus.Parameters["WORKORDERUTCTIME"].Value = previousWoUTCTime;
@@ -950,14 +950,14 @@ namespace WelmeRex
 
                 // Procedures are reset to NA only at procedure level and only on COMPLETED. A
                 // procedure code of 0 is skipped.
-                if (procLevel && (woStatus == ValtaRa.Constants.WorkOrderStatuses.COMPLETED) && procCodesList != null && procCodesList.Count > 0)
+                if (procLevel && (woStatus == ValtaRa.Constants.WorkOrderStatuses.Completed) && procCodesList != null && procCodesList.Count > 0)
                 {
 					//UPDATE THE PROCEDURE WORK ORDER IF PROC LEVEL!! 
                     foreach (var procCode in procCodesList)
                     {
                         if (procCode != 0)
                         {
-                            UpdateProcedureWorkorderStatus(procCode, ValtaRa.Constants.WorkOrderStatuses.NA, connection, transaction);
+                            UpdateProcedureWorkorderStatus(procCode, ValtaRa.Constants.WorkOrderStatuses.NotAvailable, connection, transaction);
                         }
                     }
                 }
@@ -974,7 +974,7 @@ namespace WelmeRex
 				int eventCode = 0;
 				// An OPEN work order takes the latest event code. Any other status reuses the
 				// event code already stored for the position or device.
-				if (woStatus == ValtaRa.Constants.WorkOrderStatuses.OPEN)
+				if (woStatus == ValtaRa.Constants.WorkOrderStatuses.Open)
 				{
 					eventCode = GetLatestEventCode(connection, transaction);
 				} else {
@@ -985,7 +985,7 @@ namespace WelmeRex
 				DateTime? returnTime = null;
 				// Unlike the status-only branch, this branch keeps nothing from the stored row.
 				// The time pair not stamped now is written as NULL.
-				if ((woStatus == ValtaRa.Constants.WorkOrderStatuses.COMPLETED || woStatus == ValtaRa.Constants.WorkOrderStatuses.DELIVERED || woStatus == ValtaRa.Constants.WorkOrderStatuses.FAILED)) //NOT THE FIRST COLUMN
+				if ((woStatus == ValtaRa.Constants.WorkOrderStatuses.Completed || woStatus == ValtaRa.Constants.WorkOrderStatuses.Delivered || woStatus == ValtaRa.Constants.WorkOrderStatuses.Failed)) //NOT THE FIRST COLUMN
 				{
 					returnTime = DateTime.Now;
 				} else {
@@ -1204,9 +1204,9 @@ namespace WelmeRex
 					// A row with no event (code 0) is dropped unless it is cancelled. At procedure
 					// level, a row whose status is not DONE is dropped under the same rule.
 					// Cancelled rows are always kept, and so is every other row with an event.
-					if (woObj.EventHistoryCode == 0 || (woNumberLevel.Contains("PROCEDURE") && woObj.WoStatusCode != (int)ValtaRa.Constants.WorkOrderStatuses.DONE))
+					if (woObj.EventHistoryCode == 0 || (woNumberLevel.Contains("PROCEDURE") && woObj.WoStatusCode != (int)ValtaRa.Constants.WorkOrderStatuses.Done))
                     {
-                        if (woObj.WoStatusCode != (int)ValtaRa.Constants.WorkOrderStatuses.CANCELED)
+                        if (woObj.WoStatusCode != (int)ValtaRa.Constants.WorkOrderStatuses.Cancelled)
                         {
                             //THIS CASE IS FOR WO NEVER USED, SO NO CONSIDERED INCOMING
 							//OUTGOING AND INCOMMING, ARE RELATED TO THEIR WORKORDER STATUS
@@ -1258,7 +1258,7 @@ namespace WelmeRex
 					{
 						// Cancelled work orders skip the approval query and always stay in the
 						// result.
-						if (preparedWo.WoStatusCode != (int)ValtaRa.Constants.WorkOrderStatuses.CANCELED)
+						if (preparedWo.WoStatusCode != (int)ValtaRa.Constants.WorkOrderStatuses.Cancelled)
 						{
 							//CANCELED WO ARE OK
 							cmdIsLastSignatureApproved.Connection = (OleDbConnection)connection;
@@ -1524,11 +1524,11 @@ namespace WelmeRex
 				StringBuilder strCmdText = new StringBuilder();
 				strCmdText.Length = 0;
 				strCmdText.Append("UPDATE WORKORDERPENDING SET WORKORDERSTATUSCODE = ");
-				strCmdText.Append(((int)ValtaRa.Constants.WorkOrderStatuses.OPEN).ToString());
+				strCmdText.Append(((int)ValtaRa.Constants.WorkOrderStatuses.Open).ToString());
 				strCmdText.Append(" WHERE WORKORDERSTATUSCODE = ");
-				strCmdText.Append(((int)ValtaRa.Constants.WorkOrderStatuses.DELIVERED).ToString());
+				strCmdText.Append(((int)ValtaRa.Constants.WorkOrderStatuses.Delivered).ToString());
 				strCmdText.Append(" OR WORKORDERSTATUSCODE = ");
-				strCmdText.Append(((int)ValtaRa.Constants.WorkOrderStatuses.FAILED).ToString());
+				strCmdText.Append(((int)ValtaRa.Constants.WorkOrderStatuses.Failed).ToString());
 				ExecuteConversionSentence(strCmdText.ToString(), connection, transaction);
 			}
 			return workOrderList;

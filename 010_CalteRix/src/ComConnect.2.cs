@@ -327,17 +327,17 @@ namespace CalteRix
 
             for (int i = 0; i < _calibratorList.Count; i++)
             {
-                if (_calibratorList[i].ManufacturerID == IPC.Calibrator.Manufacturers.Fluke && !_options.OptionFlukeComm)
+                if (_calibratorList[i].ManufacturerID == IPC.Calibrator.Manufacturers.FLUKE && !_options.OptionFlukeComm)
                 {
                     // The post-decrement keeps i on the same slot after removal, so the element
                     // that shifted down is still checked.
                     _calibratorList.RemoveAt(i--);
                 }
-                else if (_calibratorList[i].ManufacturerID == IPC.Calibrator.Manufacturers.Druck && !_options.OptionDruckComm)
+                else if (_calibratorList[i].ManufacturerID == IPC.Calibrator.Manufacturers.DRUCK && !_options.OptionDruckComm)
                 {
                     _calibratorList.RemoveAt(i--);
                 }
-                else if (_calibratorList[i].ManufacturerID == IPC.Calibrator.Manufacturers.Omega && !_options.OptionOmegaComm)
+                else if (_calibratorList[i].ManufacturerID == IPC.Calibrator.Manufacturers.OMEGA && !_options.OptionOmegaComm)
                 {
                     _calibratorList.RemoveAt(i--);
                 }
@@ -497,17 +497,17 @@ namespace CalteRix
         /// </summary>
         private void CalibratorOptionCheck(object sender, Conversion.CalibratorInfoDef calibrator, ref bool BreakCommunication)
         {
-            if (new IPC.Calibrator(calibrator).ManufacturerID == IPC.Calibrator.Manufacturers.Fluke && !_options.OptionFlukeComm)
+            if (new IPC.Calibrator(calibrator).ManufacturerID == IPC.Calibrator.Manufacturers.FLUKE && !_options.OptionFlukeComm)
             {
                 BreakCommunication = true;
             }
 
-            if (new IPC.Calibrator(calibrator).ManufacturerID == IPC.Calibrator.Manufacturers.Druck && !_options.OptionDruckComm)
+            if (new IPC.Calibrator(calibrator).ManufacturerID == IPC.Calibrator.Manufacturers.DRUCK && !_options.OptionDruckComm)
             {
                 BreakCommunication = true;
             }
 
-            if (new IPC.Calibrator(calibrator).ManufacturerID == IPC.Calibrator.Manufacturers.Omega && !_options.OptionOmegaComm)
+            if (new IPC.Calibrator(calibrator).ManufacturerID == IPC.Calibrator.Manufacturers.OMEGA && !_options.OptionOmegaComm)
             {
                 BreakCommunication = true;
             }
@@ -636,7 +636,7 @@ namespace CalteRix
                         ValtaRa.CalibratorList reccCalibratorList = new ValtaRa.CalibratorList();
                         if (weightList == null)
                         {
-                            weightList = _calibratorServices.GetCalibratorsList(false, true, true, ValtaRa.Constants.CalibratorSortOrder.Model);
+                            weightList = _calibratorServices.GetCalibratorsList(false, true, true, ValtaRa.Constants.CalibratorSortOrder.MODEL);
                         }
                         // Each recommended code takes the first calibrator with that database
                         // code. Codes without a match are dropped silently.
@@ -661,7 +661,7 @@ namespace CalteRix
                         ValtaRa.CalibratorList reccCalibratorList = new ValtaRa.CalibratorList();
                         if (weightListInDevice == null)
                         {
-                            weightListInDevice = _calibratorServices.GetCalibratorsList(false, false, false, ValtaRa.Constants.CalibratorSortOrder.Model);
+                            weightListInDevice = _calibratorServices.GetCalibratorsList(false, false, false, ValtaRa.Constants.CalibratorSortOrder.MODEL);
                         }
                         foreach (int idNbr in calIdList)
                         {
@@ -722,8 +722,8 @@ namespace CalteRix
             }
             else if (nothing)
             {
-                ValtaRa.CalibratorList tmpWghtLst = _calibratorServices.GetCalibratorsList(false, false, false, ValtaRa.Constants.CalibratorSortOrder.Model);
-                referencesList = _calibratorServices.GetCalibratorsList(false, true, true, ValtaRa.Constants.CalibratorSortOrder.Model);
+                ValtaRa.CalibratorList tmpWghtLst = _calibratorServices.GetCalibratorsList(false, false, false, ValtaRa.Constants.CalibratorSortOrder.MODEL);
+                referencesList = _calibratorServices.GetCalibratorsList(false, true, true, ValtaRa.Constants.CalibratorSortOrder.MODEL);
                 foreach (ValtaRa.Calibrator calib in tmpWghtLst)
                 {
                     referencesList.Add(calib);
@@ -831,7 +831,7 @@ namespace CalteRix
 
             // Units for every quantity, all users, temperature sensors and free field texts are
             // always written to the device, whatever is being sent.
-            foreach (ValtaRa.Constants.Quantities q in ValtaRa.CFHelpers.EnumToArray(ValtaRa.Constants.Quantities.All))
+            foreach (ValtaRa.Constants.Quantities q in ValtaRa.CFHelpers.EnumToArray(ValtaRa.Constants.Quantities.UNDEFINED))
             {
                 foreach (ValtaRa.MeasUnit unit in _instrumentServices.GetMeasUnitsList(q))
                 {
@@ -950,7 +950,7 @@ namespace CalteRix
                                 // User-defined transfer functions must have all points defined,
                                 // except for switches.
                                 if ((!((ValtaRa.CalnProcedure)allProcedures[i]).InstruFunction.IsSwitch()) &&
-                                    (((ValtaRa.CalnProcedure)allProcedures[i]).InstruFunction.Relationship.TrFunType == ValtaRa.Constants.TrFunTypes.USER_DEFINED) &&
+                                    (((ValtaRa.CalnProcedure)allProcedures[i]).InstruFunction.Relationship.TrFunType == ValtaRa.Constants.TrFunTypes.UserDefined) &&
                                     (!((ValtaRa.TrUserDefinedCalPoints)((ValtaRa.CalnProcedure)allProcedures[i]).InstruFunction.Relationship).PointsCompletelyDefined()))
                                 {
                                     string instrName = ((ValtaRa.CalnProcedure)allProcedures[i]).InstruFunction.PositionID;
@@ -1109,7 +1109,7 @@ namespace CalteRix
                         {
                             if (weightList == null)
                             {
-                                weightList = _calibratorServices.GetCalibratorsList(false, true, true, ValtaRa.Constants.CalibratorSortOrder.Model);
+                                weightList = _calibratorServices.GetCalibratorsList(false, true, true, ValtaRa.Constants.CalibratorSortOrder.MODEL);
                             }
 
                             foreach (int idNbr in calIdList)
@@ -1128,7 +1128,7 @@ namespace CalteRix
                         {
                             if (ctsList == null)
                             {
-                                ctsList = _calibratorServices.GetCalibratorsList(false, false, false, ValtaRa.Constants.CalibratorSortOrder.Model);
+                                ctsList = _calibratorServices.GetCalibratorsList(false, false, false, ValtaRa.Constants.CalibratorSortOrder.MODEL);
                             }
                             foreach (int idNbr in calIdList)
                             {
@@ -2001,12 +2001,12 @@ namespace CalteRix
             int chnlId = 0;
             if (list[index] is ValtaRa.CalnProcedure)
             {
-                instrument = (ValtaRa.CalnProcedure)list[index];
+                instrument = (ValtaRa.Instrument)(ValtaRa.CalnProcedure)list[index];
                 chnlId = ((ValtaRa.CalnProcedure)list[index]).InstruFunction.ChannelNumber;
             }
             else if (list[index] is Conversion.InstrumentIk)
             {
-                instrument = (Conversion.InstrumentIk)list[index];
+                instrument = (ValtaRa.Instrument)(Conversion.InstrumentIk)list[index];
                 chnlId = ((Conversion.InstrumentIk)list[index]).BcpIk.ChnlId;
             }
             try { SendReceiveError(this, instrument, index, chnlId, null); } catch { }
@@ -2035,12 +2035,12 @@ namespace CalteRix
             int chnlId = 0;
             if (list[index] is ValtaRa.CalnProcedure)
             {
-                instrument = (ValtaRa.CalnProcedure)list[index];
+                instrument = (ValtaRa.Instrument)(ValtaRa.CalnProcedure)list[index];
                 chnlId = ((ValtaRa.CalnProcedure)list[index]).InstruFunction.ChannelNumber;
             }
             else if (list[index] is Conversion.InstrumentIk)
             {
-                instrument = (Conversion.InstrumentIk)list[index];
+                instrument = (ValtaRa.Instrument)(Conversion.InstrumentIk)list[index];
                 chnlId = ((Conversion.InstrumentIk)list[index]).BcpIk.ChnlId;
             }
             try { SendReceiveStart(this, instrument, index, chnlId, null); } catch { }
@@ -2069,12 +2069,12 @@ namespace CalteRix
             int chnlId = 0;
             if (list[index] is ValtaRa.CalnProcedure)
             {
-                instrument = (ValtaRa.CalnProcedure)list[index];
+                instrument = (ValtaRa.Instrument)(ValtaRa.CalnProcedure)list[index];
                 chnlId = ((ValtaRa.CalnProcedure)list[index]).InstruFunction.ChannelNumber;
             }
             else if (list[index] is Conversion.InstrumentIk)
             {
-                instrument = (Conversion.InstrumentIk)list[index];
+                instrument = (ValtaRa.Instrument)(Conversion.InstrumentIk)list[index];
                 chnlId = ((Conversion.InstrumentIk)list[index]).BcpIk.ChnlId;
             }
 

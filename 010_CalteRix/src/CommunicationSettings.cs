@@ -16,8 +16,8 @@ namespace CalteRix
 			CommunicationPort = "COM1:";
 			// Display text comes from the language manager, so the stored default depends on the
 			// active language when first created.
-			Calibrator = BxbLang.LangMan.GetuniversalText("AUTODETECT", "AUTO DETECT");
-			Manufacturer = BxbLang.LangMan.GetuniversalText("ALL","ALL");			
+			Calibrator = TalbedexLang.LangMan.GetuniversalText("AUTODETECT", "AUTO DETECT");
+			Manufacturer = TalbedexLang.LangMan.GetuniversalText("ALL","ALL");			
 			DeleteInstrumentsAfterReceive=false;
 			AddMissingInstrumentToDatabase=true;
 			ConfirmCalibratorReference = false;

@@ -9,7 +9,7 @@ using System.Reflection;
 using System.Xml;
 using ValtaRa;
 using ValleRo;
-using BxbLang;
+using TalbedexLang;
 using IPC;
 namespace CalteRix
 {
@@ -272,283 +272,283 @@ namespace CalteRix
 				// listed here falls to the default "Unknown error occurred." message.
 				switch (error.ErrorId)
 				{
-					case ErrorId.ERR_SUCCESS:
+					case ErrorId.NO_ERROR:
 						text = LangMan.GetuniversalText("COMCONNECTERR001", "No error!");
 						break;
-					case ErrorId.ERR_MAILSLOT_NO_ANSWER:
+					case ErrorId.CALIBINT_NO_RESPONSE:
 						text = LangMan.GetuniversalText("COMCONNECTERR002", "MailSlot: No answer from CalibInt.");
 						break;
-					case ErrorId.ERR_MAILSLOT_INVALID_DATA:
+					case ErrorId.INVALID_DATA:
 						text = LangMan.GetuniversalText("COMCONNECTERR003", "MailSlot: Invalid data.");
 						break;
-					case ErrorId.ERR_MAILSLOT_INVALID_HANDLE:
+					case ErrorId.INVALID_HANDLE:
 						text = LangMan.GetuniversalText("COMCONNECTERR004", "MailSlot: Invalid handle.");
 						break;
-					case ErrorId.ERR_MAILSLOT_MEMORY_ERROR:
+					case ErrorId.MEMORY_ERROR:
 						text = LangMan.GetuniversalText("COMCONNECTERR005", "MailSlot: Memory error.");
 						break;
-					case ErrorId.ERR_MAILSLOT_READ_ERROR:
+					case ErrorId.READ_ERROR:
 						text = LangMan.GetuniversalText("COMCONNECTERR006", "MailSlot: Read error.");
 						break;
-					case ErrorId.ERR_MAILSLOT_WRITE_ERROR:
+					case ErrorId.WRITE_ERROR:
 						text = LangMan.GetuniversalText("COMCONNECTERR007", "MailSlot: Write error");
 						break;
-					case ErrorId.ERR_MAILSLOT_NO_CALIBINT_FOUND:
+					case ErrorId.CALIBINT_EXE_NOT_FOUND:
 						text = LangMan.GetuniversalText("COMCONNECTERR008", "MailSlot: CalibInt not found.");
 						break;
-					case ErrorId.ERR_SELECTED_INSTRUMENT_TYPE_MUST_USE_COM1:
+					case ErrorId.FLUKE_PORT:
 						text = LangMan.GetuniversalText("COMCONNECTERR009", "Selected calibrator type is able to communicate only trough COM1 port.");
 						break;
-					case ErrorId.ERR_CALIBINT_ALREADY_STARTED:
+					case ErrorId.CONNECTION_ALREADY_OPEN:
 						text = LangMan.GetuniversalText("COMCONNECTERR010", "CalibInt already started.");
 						break;
-					case ErrorId.ERR_CALIBINT_DRIVERNOTSTARTED:
+					case ErrorId.CONNECTION_NOT_OPEN:
 						text = LangMan.GetuniversalText("COMCONNECTERR011", "CalibInt driver is not started.");
 						break;
-					case ErrorId.ERR_DRIVERINIT_DRIVERNOTDEFINED:
+					case ErrorId.REQUIRED_DRIVER_NOT_DEFINED:
 						text = LangMan.GetuniversalText("COMCONNECTERR012", "Required driver is not defined in the system.");
 						break;
-					case ErrorId.ERR_DRIVERINIT_SERIALPORTINIT:
+					case ErrorId.SERIALPORT_INITIALIZATION:
 						text = LangMan.GetuniversalText("COMCONNECTERR013", "Serial port initialization failed.");
 						break;
-					case ErrorId.ERR_DRIVERINIT_DLLFILENOTFOUND:
+					case ErrorId.REQUIRED_DLL_NOT_FOUND:
 						text = LangMan.GetuniversalText("COMCONNECTERR014", "Required dll cannot be found.");
 						break;
-					case ErrorId.ERR_DRIVERINIT_INITDLLFUNCTIONNOTFOUND:
+					case ErrorId.INITIALIZATION_FUNCTION_MISSING:
 						text = LangMan.GetuniversalText("COMCONNECTERR015", "Initialization function is missing from the dll.");
 						break;
-					case ErrorId.ERR_DRIVERINIT_CLOSEDLLFUNCTIONNOTFOUND:
+					case ErrorId.CLOSING_FUNCTION_MISSING:
 						text = LangMan.GetuniversalText("COMCONNECTERR016", "Closing function is missing from the dll.");
 						break;
-					case ErrorId.ERR_DRIVERINIT_CONTROLDLLFUNCTIONNOTFOUND:
+					case ErrorId.DRIVER_FUNCTION_MISSING:
 						text = LangMan.GetuniversalText("COMCONNECTERR017", "Driver control function is missing from the dll.");
 						break;
-					case ErrorId.ERR_DRIVERINIT_TICONTROLDLLFUNCTIONNOTFOUND:
+					case ErrorId.TRANSFERRING_FUNCTION_MISSING:
 						text = LangMan.GetuniversalText("COMCONNECTERR018", "Driver transfer function is missing from the dll.");
 						break;
-					case ErrorId.ERR_DRIVERINIT_CALNOTRESPONDING:
+					case ErrorId.CALIBRATOR_NO_RESPONSE:
 						text = LangMan.GetuniversalText("COMCONNECTERR019", "No response from the calibrator.");
 						break;
-					case ErrorId.ERR_DRIVERINIT_DRIVERNOTSUPPORTCALIB:
+					case ErrorId.DRIVER_DOESNT_SUPPORT_CALIBRATOR:
 						text = LangMan.GetuniversalText("COMCONNECTERR020", "Required driver doesn't support a calibrator connected to the serial port.");
 						break;
-					case ErrorId.ERR_DRIVERINIT_BADSWVERSION:
+					case ErrorId.UNSUPPORTED_CALIBRATOR_VERSION:
 						text = LangMan.GetuniversalText("COMCONNECTERR021", "The driver doesn't support connected calibrator software version.");
 						break;
-					case ErrorId.ERR_DRIVERINIT_BCPERROR:
+					case ErrorId.INITIALIZATION_BCP_ERROR:
 						text = LangMan.GetuniversalText("COMCONNECTERR022", "BCP error during initialization.");
 						break;
-					case ErrorId.ERR_DRIVERINIT_HWERROR:
+					case ErrorId.HARDWARE_ERROR:
 						text = LangMan.GetuniversalText("COMCONNECTERR023", "Hardware error. Make sure calibrator is connected.");
 						break;
-					case ErrorId.ERR_DRIVERINIT_QCALNOTSUPPORTED:
+					case ErrorId.NO_QCAL_OPTION:
 						text = LangMan.GetuniversalText("COMCONNECTERR024", "QCAL option is not installed on the calibrator.");
 						break;
-					case ErrorId.ERR_DRIVERINIT_AUTODETECT_ERROR:
+					case ErrorId.AUTODETECT_UNKNOWN_MODEL:
 						text = LangMan.GetuniversalText("COMCONNECTERR025", "Autodetection failed, unknown calibrator model or calibrator not connected.");
 						break;
-					case ErrorId.ERR_DRIVER_NOREQUIREDDRIVER:
+					case ErrorId.IPCE_NODRV:
 						text = LangMan.GetuniversalText("COMCONNECTERR026", "There is no driver running in required communication port.");
 						break;
-					case ErrorId.ERR_DRIVER_NOCALIBRATOR:
+					case ErrorId.IPCE_CALIBOFF:
 						text = LangMan.GetuniversalText("COMCONNECTERR027", "Calibrator is off or its type doesn't match the driver running in the communication port.");
 						break;
-					case ErrorId.ERR_DRIVER_TIMEOUTERROR:
+					case ErrorId.IPCE_QRY_TIME_OUT:
 						text = LangMan.GetuniversalText("COMCONNECTERR028", "Time-out occurred.");
 						break;
-					case ErrorId.ERR_DRIVER_DRIVERERROR:
+					case ErrorId.IPCE_CALIB_ERROR:
 						text = LangMan.GetuniversalText("COMCONNECTERR029", "Error has been generated by calibrator.");
 						break;
-					case ErrorId.ERR_DRIVER_DATADOWNLOADINGSTILLACTIVE:
+					case ErrorId.IPCE_DOWNLOAD_ACT:
 						text = LangMan.GetuniversalText("COMCONNECTERR030", "Data downloading session is still active.");
 						break;
-					case ErrorId.ERR_DRIVER_DATAUPLOADINGSTILLACTIVE:
+					case ErrorId.IPCE_UPLOAD_ACT:
 						text = LangMan.GetuniversalText("COMCONNECTERR031", "Data uploading session is still active.");
 						break;
-					case ErrorId.ERR_DRIVER_NOUPLOADABLEDATAAVAILABLE:
+					case ErrorId.IPCE_UPLOAD_NO_DATA:
 						text = LangMan.GetuniversalText("COMCONNECTERR032", "There is no data in the calibrator that can be uploaded.");
 						break;
-					case ErrorId.ERR_DRIVER_WRONGNUMBEROFRESULTPOINTS:
+					case ErrorId.IPCE_WRONG_NUMBER_RESULT_POINTS:
 						text = LangMan.GetuniversalText("COMCONNECTERR033", "Wrong number of result points has been read from the calibrator.");
 						break;
-					case ErrorId.ERR_DRIVER_SPECIALSTATUS:
+					case ErrorId.IPCE_UNKNOWN_STATUS:
 						text = LangMan.GetuniversalText("COMCONNECTERR034", "Calibrator is in unknown status. It has to be reset manually.");
 						break;
-					case ErrorId.ERR_DRIVER_CRCERROR:
+					case ErrorId.IPCE_DATA_INTEGRITY:
 						text = LangMan.GetuniversalText("COMCONNECTERR035", "Integrity of data being saved on the calibrator has been destroyed.");
 						break;
-					case ErrorId.ERR_DRIVER_CALIB_REQUIRED_IS_NOT_SAME_WITH_CONNECTED_CALIB:
+					case ErrorId.IPCE_WRNG_CALIB:
 						text = LangMan.GetuniversalText("COMCONNECTERR036", "The calibrator connected to the serial port does not match the driver.");
 						break;
-					case ErrorId.ERR_DRIVER_UNKNOWN_LENGTH:
+					case ErrorId.IPCE_UNEXPECTED_MSGE:
 						text = LangMan.GetuniversalText("COMCONNECTERR037", "Unexpected message arrived from calibrator.");
 						break;
-					case ErrorId.ERR_DRIVER_COMM_ERROR:
+					case ErrorId.IPCE_COMM_ERROR:
 						text = LangMan.GetuniversalText("COMCONNECTERR038", "Communication error.");
 						break;
-					case ErrorId.ERR_DRIVER_NONDOCKINGCALIB:
+					case ErrorId.IPCE_NON_DOCKING:
 						text = LangMan.GetuniversalText("COMCONNECTERR039", "This is non-docking calibrator. No messages can be sent to it.");
 						break;
-					case ErrorId.ERR_DRIVERMESSAGE_CALIBRATION_SETUP_ERROR:
+					case ErrorId.IPCE_ONLINE_SETUP:
 						text = LangMan.GetuniversalText("COMCONNECTERR040", "This error message informs that data for set-up of the calibrator are not correct.");
 						break;
-					case ErrorId.ERR_DRIVER_SCP_PORT_NUM_MAX_PORTS_EXCEEDED_FOR_CALIBRATOR:
+					case ErrorId.IPCE_WRONG_COMMPORT:
 						text = LangMan.GetuniversalText("COMCONNECTERR041", "Wrong number of communication port. Contact the dealer.");
 						break;
-					case ErrorId.ERR_DRIVER_NOT_READY_YET:
+					case ErrorId.IPCE_DRVR_NOT_READY:
 						text = LangMan.GetuniversalText("COMCONNECTERR042", "Driver is not ready yet. Some initialisation procedures are still active.");
 						break;
-					case ErrorId.ERR_DRIVER_INIT_PHASE_FAILED:
+					case ErrorId.IPCE_INIT_FAILED:
 						text = LangMan.GetuniversalText("COMCONNECTERR043", "Initialisation phase failed.");
 						break;
-					case ErrorId.ERR_DRIVER_SIGNAL_NOT_ALLOWED_UPLOAD:
+					case ErrorId.IPCE_DUT_UPLD:
 						text = LangMan.GetuniversalText("COMCONNECTERR044", "Uploading of field-defined DUT is not supported.");
 						break;
-					case ErrorId.ERR_DRIVER_FUNCTION_NOT_SUPPORTED:
+					case ErrorId.CALIBR_SUPPORTED_FUNCTION:
 						text = LangMan.GetuniversalText("COMCONNECTERR045", "The calibrator does not support required function.");
 						break;
-					case ErrorId.ERR_DRIVER_OPEN_INI_FILE_FAILED:
+					case ErrorId.SYSTEM_ERROR_ASCII_FILE:
 						text = LangMan.GetuniversalText("COMCONNECTERR046", "System error. Ascii file cannot be opened.");
 						break;
-					case ErrorId.ERR_DRIVER_REQUEST_OCCUPIED_NO_ACTION_TAKEN:
+					case ErrorId.MEMORY_ALREADY_OCCUPIED:
 						text = LangMan.GetuniversalText("COMCONNECTERR047", "Required memory area is already occupied.");
 						break;
-					case ErrorId.ERR_DRIVER_REQUEST_OCCUPIED_NO_MORE_SPACE:
+					case ErrorId.CALIBR_NO_SPACE_FOR_DATA:
 						text = LangMan.GetuniversalText("COMCONNECTERR048", "There is no space for data in the calibrator.");
 						break;
-					case ErrorId.ERR_DRIVER_DATA_TRANSFER_ABORTED_ERROR_CONDITION:
+					case ErrorId.CALIBR_IN_ERROR_STATE:
 						text = LangMan.GetuniversalText("COMCONNECTERR049", "Data for batch calibration cannot be transferred to the calibrator because it is found in error state.");
 						break;
-					case ErrorId.ERR_DRIVER_DATA_TRANSFER_ABORTED_CALIBRATION_ERROR:
+					case ErrorId.CALIBR_TRANSMISSION_ERROR:
 						text = LangMan.GetuniversalText("COMCONNECTERR050", "Transmission of data for batch calibration has been completed with an error.");
 						break;
-					case ErrorId.ERR_DRIVER_INST_SETUP_INCONSISTENT_DATA:
+					case ErrorId.CALIBR_WRONG_DATA_SETTING:
 						text = LangMan.GetuniversalText("COMCONNECTERR051", "Data settings are wrong.");
 						break;
-					case ErrorId.ERR_DRIVER_DATA_TRANSFER_ABORTED_SIGNAL:
+					case ErrorId.DATA_TRANSMISSION_ABORTED:
 						text = LangMan.GetuniversalText("COMCONNECTERR052", "Data transfer to an instrument has been aborted by third-part software.");
 						break;
-					case ErrorId.ERR_DRIVER_DRIVER_CANNOT_GET_HANDLE:
+					case ErrorId.CALIBR_MEMORY_HANDLE:
 						text = LangMan.GetuniversalText("COMCONNECTERR053", "Memory area handle cannot be obtained from the calibrator.");
 						break;
-					case ErrorId.ERR_DRIVER_TARGET_AREA_CONTAINS_CAL_RESULTS:
+					case ErrorId.MEM_AREA_CONTAINS_RESULTS:
 						text = LangMan.GetuniversalText("COMCONNECTERR054", "The required memory area contains results of calibration.");
 						break;
-					case ErrorId.ERR_DRIVER_INST_SETUP_PROC_LIMITS_SET:
+					case ErrorId.ERROR_LIMITS:
 						text = LangMan.GetuniversalText("COMCONNECTERR055", "Procedure error limits cannot be sent to calibrator!");
 						break;
-					case ErrorId.ERR_DRIVER_INST_SETUP_TFUNCTION_UNKNOWN:
+					case ErrorId.ERROR_TRANSFER_FUNCTION:
 						text = LangMan.GetuniversalText("COMCONNECTERR056", "Unknown transfer function is used in procedure.");
 						break;
-					case ErrorId.ERR_DRIVER_INST_SETUP_INPUT_METHOD_UNKNOWN:
+					case ErrorId.ERROR_INPUT_METHOD:
 						text = LangMan.GetuniversalText("COMCONNECTERR057", "Unsupported input method in procedure.");
 						break;
-					case ErrorId.ERR_DRIVER_INST_SETUP_OUTPUT_METHOD_UNKNOWN:
+					case ErrorId.ERROR_OUTPUT_METHOD:
 						text = LangMan.GetuniversalText("COMCONNECTERR058", "Unsupported output method in procedure.");
 						break;
-					case ErrorId.ERR_DRIVER_INST_SETUP_QUANTITY_NOT_SUPPORTED:
+					case ErrorId.ERROR_QUANTITY:
 						text = LangMan.GetuniversalText("COMCONNECTERR059", "Unsupported quantity used in procedure.");
 						break;
-					case ErrorId.ERR_DRIVER_INST_SETUP_UNIT_NOT_SUPPORTED:
+					case ErrorId.ERROR_UNIT:
 						text = LangMan.GetuniversalText("COMCONNECTERR060", "Unsupported unit used in procedure.");
 						break;
-					case ErrorId.ERR_DRIVER_INST_SETUP_UNSUPPORTED_SENSOR:
+					case ErrorId.ERROR_SENSOR:
 						text = LangMan.GetuniversalText("COMCONNECTERR061", "Unsupported sensor used in procedure.");
 						break;
-					case ErrorId.ERR_DRIVER_INST_SETUP_INCOMPATIBLE_ITEM:
+					case ErrorId.ERROR_EXCEPTION:
 						text = LangMan.GetuniversalText("COMCONNECTERR062", "Exception: AppDataConv conversions.");
 						break;
-					case ErrorId.ERR_DRIVER_PROTOCOL_NO_RESULTS:
+					case ErrorId.ERROR_NO_DATA:
 						text = LangMan.GetuniversalText("COMCONNECTERR063", "No results to receive. Instrument has no calibration results.");
 						break;
-					case ErrorId.ERR_DRIVER_PROTOCOL_NON_VELLELIA_UNSUPPORTED:
+					case ErrorId.ERROR_DETECT:
 						text = LangMan.GetuniversalText("COMCONNECTERR064", "Calibrator detection works only with Contoso calibrators!");
 						break;
-					case ErrorId.ERR_DRIVER_NO_CPS:
+					case ErrorId.ERROR_NO_TESTPOINTS:
 						text = LangMan.GetuniversalText("COMCONNECTERR065", "No testpoints defined for instrument!");
 						break;
-					case ErrorId.ERR_SECURITY_OPTION_NOT_ACTIVATED:
+					case ErrorId.ERROR_NO_OPTION:
 						text = LangMan.GetuniversalText("COMCONNECTERR067", "Communication cancelled, no option installed!");
 						break;
-					case ErrorId.ERR_DATABASE_ERROR:
+					case ErrorId.ERROR_DBOLE_EXCEPTION:
 						text = LangMan.GetuniversalText("COMCONNECTERR068", "Database error!");
 						break;
-					case ErrorId.ERR_ILLEGAL_CHARACTERS_IN_POSID:
+					case ErrorId.ERROR_POSID_CHARS:
 						text = LangMan.GetuniversalText("COMCONNECTERR069", "Position ID contains illegal characters!");
 						break;
-					case ErrorId.ERR_ILLEGAL_CHARACTERS_IN_DEVID:
+					case ErrorId.ERROR_DEVID_CHARS:
 						text = LangMan.GetuniversalText("COMCONNECTERR070", "Device ID contains illegal characters!");
 						break;
-					case ErrorId.ERR_ILLEGAL_DATE_RECEIVED:
+					case ErrorId.ERROR_DATETIME:
 						text = LangMan.GetuniversalText("COMCONNECTERR071", "Invalid Date/Time received from calibrator!");
 						break;
-					case ErrorId.ERR_ILLEGAL_POINT_SR:
+					case ErrorId.ERROR_SET_RESET_POINT:
 						text = LangMan.GetuniversalText("COMCONNECTERR072", "Illegal Set / Reset point value!");
 						break;
-					case ErrorId.ERR_ILLEGAL_POINT_SCAN:
+					case ErrorId.ERROR_SCAN_HIGH_LOW:
 						text = LangMan.GetuniversalText("COMCONNECTERR073", "Illegal Scan Hi / Lo limit!");
 						break;
-					case ErrorId.ERR_MISSING_PROCEDURE:
+					case ErrorId.ERROR_NO_PROCEDURE_EXIST:
 						text = LangMan.GetuniversalText("COMCONNECTERR074", "Procedure is missing, something has changed in position or device!");
 						break;
-					case ErrorId.ERR_SCALE_NOT_SUPPORTED:
+					case ErrorId.CALIBR_SUPPORTED_SCALEFUNCTION:
 						text = LangMan.GetuniversalText("COMCONNECTERR075", "The calibrator does not support Scale functions.");
 						break;
-					case ErrorId.ERR_DATA_ALREADY_CHECKED_OUT:
+					case ErrorId.OBJECT_CHECKED_OUT:
 						text = LangMan.GetuniversalText("COMCONNECTERR076", "Another user has Checked Out the item your were about to Send/Receive. Please wait until the item is Checked In again.");
 						break;
-					case ErrorId.ERR_WIOPTIONMISSING:
+					case ErrorId.NO_WI_OPTION:
 						text = LangMan.GetuniversalText("COMCONNECTERR077", "Instrument can not be received, because Weighing Instrument option is missing.");
 						break;
-					case ErrorId.ERR_CALIB_POSID_TOO_LONG:
+					case ErrorId.ERROR_POSID_TOOLONG:
 						text = LangMan.GetuniversalText("COMCONNECTERR079", "Position ID is longer than what the connected calibrator supports.");
 						break;
-					case ErrorId.ERR_CALIB_DEVID_TOO_LONG:
+					case ErrorId.ERROR_DEVID_TOOLONG:
 						text = LangMan.GetuniversalText("COMCONNECTERR080", "Device ID is longer than what the connected calibrator supports.");
 						break;
-					case ErrorId.ERR_CALIB_POSID_INDEX_LIMIT:
+					case ErrorId.ERROR_POSID_MAXUNIQUEINDEX:
 						text = LangMan.GetuniversalText("COMCONNECTERR081", "Max number (99) of unique shortened Position ID's is already used with the connected calibrator, the instrument cannot be sent.");
 						break;
-					case ErrorId.ERR_CALIB_DEVID_INDEX_LIMIT:
+					case ErrorId.ERROR_DEVID_MAXUNIQUEINDEX:
 						text = LangMan.GetuniversalText("COMCONNECTERR082", "Max number (99) of unique shortened Device ID's is already used with the connected calibrator, the instrument cannot be sent.");
 						break;
-					case ErrorId.ERR_CALIB_POSID_BEGINNING_WHITESPACE:
+					case ErrorId.ERROR_POSID_LEADINGSPACE:
 						text = LangMan.GetuniversalText("COMCONNECTERR083", "The connected calibrator does not support spaces in the beginning of the Position ID.");
 						break;
-					case ErrorId.ERR_CALIB_DEVID_BEGINNING_WHITESPACE:
+					case ErrorId.ERROR_DEVID_LEADINGSPACE:
 						text = LangMan.GetuniversalText("COMCONNECTERR084", "The connected calibrator does not support spaces in the beginning of the Device ID.");
 						break;
-					case ErrorId.ERR_CALIB_POSID_ENDING_WHITESPACE:
+					case ErrorId.ERROR_POSID_TRAILINGSPACE:
 						text = LangMan.GetuniversalText("COMCONNECTERR085", "The connected calibrator does not support spaces in the end of the Position ID.");
 						break;
-					case ErrorId.ERR_CALIB_DEVID_ENDING_WHITESPACE:
+					case ErrorId.ERROR_DEVID_TRAILINGSPACE:
 						text = LangMan.GetuniversalText("COMCONNECTERR086", "The connected calibrator does not support spaces in the end of the Device ID.");
 						break;
-					case ErrorId.ERR_CALIB_ONLY_POS_LIMTS_CALCULATED_FROM:
+					case ErrorId.ERROR_REFERENCESIDE:
 						text = LangMan.GetuniversalText("COMCONNECTERR087", "The 'Error Limits Calculated from' setting is not supported by this calibrator.");
 						break;
-					case ErrorId.ERR_CALIB_NOT_ALLOWED_CONTACT_TYPE:
+					case ErrorId.ERROR_CONTACT_TYPE:
 						text = LangMan.GetuniversalText("COMCONNECTERR088", "The selected Contact Type is not supported by this calibrator.");
 						break;
-					case ErrorId.ERR_CALIB_TLOSS_NOT_SUPPORTED:
+					case ErrorId.ERROR_COMBINED_ERROR_LIMITS:
 						text = LangMan.GetuniversalText("COMCONNECTERR089", "Combined Error Limits are not supported by this calibrator.");
 						break;
-					case ErrorId.ERR_CALIB_NOT_ALLOWED_RJ_MODE:
+					case ErrorId.ERROR_RJ_MODE:
 						text = LangMan.GetuniversalText("COMCONNECTERR090", "The selected RJ Mode is not supported by this calibrator.");
 						break;
-					case ErrorId.ERR_CALIB_SET_ACTION_NOT_SUPPORTED:
+					case ErrorId.ERROR_SET_ACTION:
 						text = LangMan.GetuniversalText("COMCONNECTERR091", "The selected Set Action is not supported by this calibrator.");
 						break;
-					case ErrorId.ERR_CALIB_MIOPTIONMISSING:
+					case ErrorId.NO_MAINTENANCE_OPTION:
 						text = LangMan.GetuniversalText("COMCONNECTERR092", "Receiving Instrument failed. Maintenance Inspection option is missing.");
 						break;
-					case ErrorId.ERR_BEFORE_CAL_NOTE_TOO_LONG:
+					case ErrorId.ERROR_BEFORE_CAL_NOTE_TOOLONG:
 						text = LangMan.GetuniversalText("ERROR_BEFORE_CAL_NOTE_TOOLONG", "Before Calibration Note is too long, max 512 characters are supported.");
 						break;
-					case ErrorId.ERR_ADJUSTMENT_NOTE_TOO_LONG:
+					case ErrorId.ERROR_ADJUSTMENT_NOTE_TOOLONG:
 						text = LangMan.GetuniversalText("ERROR_ADJUSTMENT_NOTE_TOOLONG", "Adjustment Note is too long, max 512 characters are supported.");
 						break;
-					case ErrorId.ERR_AFTER_CAL_NOTE_TOO_LONG:
+					case ErrorId.ERROR_AFTER_CAL_NOTE_TOOLONG:
 						text = LangMan.GetuniversalText("ERROR_AFTER_CAL_NOTE_TOOLONG", "After Calibration Note is too long, max 512 characters are supported.");
 						break;
 					default:
@@ -560,7 +560,7 @@ namespace CalteRix
 				// index from 0 to 44. For every other error the text already carried in
 				// ExtraMessage is used.
 				ErrorId errorId = error.ErrorId;
-				if (errorId == ErrorId.ERR_DRIVER_COMM_ERROR)
+				if (errorId == ErrorId.IPCE_COMM_ERROR)
 				{
 					// Only the codes 1 and 150-156 have texts. Any other ExtraData leaves the
 					// detail line empty, but the number still appears in the codes line.
@@ -594,7 +594,7 @@ namespace CalteRix
 							break;
 					}
 				}
-				else if (errorId == ErrorId.ERR_DRIVER_FUNCTION_NOT_SUPPORTED || errorId == ErrorId.ERR_DRIVER_INST_SETUP_INCONSISTENT_DATA || errorId == ErrorId.ERR_DRIVER_DATA_TRANSFER_ABORTED_SIGNAL)
+				else if (errorId == ErrorId.CALIBR_SUPPORTED_FUNCTION || errorId == ErrorId.CALIBR_WRONG_DATA_SETTING || errorId == ErrorId.DATA_TRANSMISSION_ABORTED)
 				{
 					// The reason index is shared by these three error ids. A value outside 0-44
 					// leaves the detail line empty.

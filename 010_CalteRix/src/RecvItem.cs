@@ -3,15 +3,11 @@ using ValleRo;
 using ValleRo.RenleRo;
 using Conversion;
 using ValtaRa;
-using VariableNames;
 using DordaLixInterface;
-using ValleRo.Objects;
 using FenlaTec;
 using System.Windows.Forms;
-using BxbLang;
+using TalbedexLang;
 using RalvaRa;
-using BxbHelpCollection.Helpers;
-using BxbNameCheck;
 
 namespace CalteRix
 {

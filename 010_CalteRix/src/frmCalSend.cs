@@ -8,12 +8,12 @@ using System.Windows.Forms;
 using Conversion;
 using ValleRo;
 using ValtaRa;
-using VariableNames;
 using ValleRo.RenleRo;
-using BxbHelpCollection;
 using ValtaRa.Exceptions;
-using Vellelia.CWSI.Mobile.ClientDto.V3.Request;
+//MOBILE
 using RalvaRa;
+using TalbedexLang;
+using Calibrator = ValtaRa.Calibrator;
 using static CalteRix.DisplayInstrumentToOperatorHelper;
 
 namespace CalteRix

@@ -57,13 +57,13 @@ namespace CalteRix
 			// An input reference is needed when the input is calibrator controlled over COM or
 			// indirect. An output reference is needed only when the output is calibrator
 			// controlled over COM.
-			if ((_result.InstruFunction.Input.DataIOMethod == ValtaRa.Constants.DataIOMethod.ComCalibratorControlled) ||
-				(_result.InstruFunction.Input.DataIOMethod == ValtaRa.Constants.DataIOMethod.Indirect))
+			if ((_result.InstruFunction.Input.DataIOMethod == ValtaRa.Constants.IOMethods.CONTROLLED) ||
+				(_result.InstruFunction.Input.DataIOMethod == ValtaRa.Constants.IOMethods.Indirect))
 			{
 				_bInRefNeeded = true;
 			}
 
-			if (_result.InstruFunction.Output.DataIOMethod == ValtaRa.Constants.DataIOMethod.ComCalibratorControlled)
+			if (_result.InstruFunction.Output.DataIOMethod == ValtaRa.Constants.IOMethods.CONTROLLED)
 			{
 				_bOutRefNeeded = true;
 			}

@@ -177,9 +177,9 @@ namespace TeldaBex
                 // When already connected, a made-up OK status is returned with the list, since no
                 // connect call was made this time.
                 connectStatus = new Status();
-                connectStatus.Code = HttpStatusCode.OK;
+                connectStatus.Code = HttpStatusCode.Ok;
             }
-            if (_cwsiClientConnected || (connectStatus != null && connectStatus.Code == HttpStatusCode.OK))
+            if (_cwsiClientConnected || (connectStatus != null && connectStatus.Code == HttpStatusCode.Ok))
             {
                 _cwsiClientConnected = true;
                 ClientListRequest clientListRequest = new ClientListRequest();
@@ -233,7 +233,7 @@ namespace TeldaBex
                     // The client has not registered any devices:
                     return await Task.FromResult<CWSICalibratorListItem[]>(new List<CWSICalibratorListItem>().ToArray());
                 }
-                else if (calibratorList.Status.Code == HttpStatusCode.OK)
+                else if (calibratorList.Status.Code == HttpStatusCode.Ok)
                 {
                     List<CWSICalibratorListItem> calibrators = new List<CWSICalibratorListItem>();
 
@@ -354,7 +354,7 @@ namespace TeldaBex
         {
             isCanceled = false;
             Status cwsiStatus = await MakeSureConnectionIsOpen(destinationId);
-            if (cwsiStatus.Code == HttpStatusCode.OK)
+            if (cwsiStatus.Code == HttpStatusCode.Ok)
             {
                 if (_consumerClient == null || Disposed)
                 {
@@ -362,7 +362,7 @@ namespace TeldaBex
                 }
 
                 ICWSIResponse<CalibratorInfo> calibratorInfo = await _consumerClient.GetCalibratorInfoAsync(destinationId, _secret, SelectedDevice.CommunicationID, GetCancellationToken());
-                if (calibratorInfo.Status.Code == HttpStatusCode.OK)
+                if (calibratorInfo.Status.Code == HttpStatusCode.Ok)
                 {
                     ICalibratorAdapter adapter = CommonInterfaceAdapterFactory.GetCalibratorAdapter();
                     return ConvertReference.ConvCICalibratorToCalibrator(adapter.Adapt(calibratorInfo.DtoResult), _instrumentServices);
@@ -417,7 +417,7 @@ namespace TeldaBex
             await MakeSureConnectionIsOpen(destinationId);
             await SetDatabaseInfo(destinationId);
             ICWSIResponse<InstrumentCollection> cwsiResponse = await _consumerClient.GetCalibratorInstrumentListAsync(destinationId, _secret, SelectedDevice.CommunicationID);
-            if (cwsiResponse.Status.Code != HttpStatusCode.OK)
+            if (cwsiResponse.Status.Code != HttpStatusCode.Ok)
             {
                 ThrowComException(cwsiResponse.Status);
             }
@@ -482,7 +482,7 @@ namespace TeldaBex
             _commonInterfaceUser.CommonInterface_StartReceiving();
             AppSettings appSettings = _instrumentServices.GetAppSettings();
             ICWSIResponse<DordaLixInterface.Result> results = await DoReceiveResults(rli.ResultId, destinationId, deleteInstruments, doNotAllowResultsDeletedUntilAllReceived);
-            if (results != null && results.Status.Code == HttpStatusCode.OK)
+            if (results != null && results.Status.Code == HttpStatusCode.Ok)
             {
                 DordaLixInterface.Result result = results.DtoResult;
                 if (result == null)
@@ -528,7 +528,7 @@ namespace TeldaBex
             }
             else
             {
-                if (results != null && results.Status.Code != HttpStatusCode.OK && results.Status.ComStatusCode.HasValue)
+                if (results != null && results.Status.Code != HttpStatusCode.Ok && results.Status.ComStatusCode.HasValue)
                 {
                     // The only status retried: close, reopen, then receive again. .Result blocks
                     // this method until the retry finishes.
@@ -571,7 +571,7 @@ namespace TeldaBex
                 }
                 else
                 {
-                    if (results != null && results.Status.Code != HttpStatusCode.OK)
+                    if (results != null && results.Status.Code != HttpStatusCode.Ok)
                     {
                         string positionID = "";
                         if (rli.PositionID != null)
@@ -600,7 +600,7 @@ namespace TeldaBex
             try
             {
                 ICWSIResponse<DordaLixInterface.Result> results = await DoReceiveResults(resultId, destinationId, deleteInstrument, doNotAllowResultsDeletedUntilAllReceived);
-                if (results.Status.Code == HttpStatusCode.OK)
+                if (results.Status.Code == HttpStatusCode.Ok)
                 {
                     DordaLixInterface.Result result = results.DtoResult;
                     CalnProcedure procedure = _instrumentServices.GetProcedure(result.Instrument.PositionID, result.Instrument.DeviceID, result.Instrument.FunctionNumber, true);
@@ -739,7 +739,7 @@ namespace TeldaBex
                     }
 
                     cwsiStatus = await MakeSureConnectionIsOpen(destinationId);
-                    if (cwsiStatus.Code == HttpStatusCode.OK)
+                    if (cwsiStatus.Code == HttpStatusCode.Ok)
                     {
                         await SetDatabaseInfo(destinationId);
 
@@ -844,7 +844,7 @@ namespace TeldaBex
                                     ICWSIResponse instrResultExistsMessage = await _consumerClient.DoesCalibratorInstrumentWithResultExistAsync(destinationId, _secret, SelectedDevice.CommunicationID, compressedInstrument, GetCancellationToken());
                                     if (instrResultExistsMessage.Status != null)
                                     {
-                                        if (instrResultExistsMessage.Status.Code == HttpStatusCode.OK || instrResultExistsMessage.Status.Code == HttpStatusCode.PartialContent)
+                                        if (instrResultExistsMessage.Status.Code == HttpStatusCode.Ok || instrResultExistsMessage.Status.Code == HttpStatusCode.PartialContent)
                                         {
                                             _commonInterfaceUser.ShowMessageBox(LangMan.GetDialogText("InstrumentHasResults_message", "The instrument '%1' is not allowed to be overwritten because it has results.", Helpers.CreateFriendlyName(calnProc)),
                                                 LangMan.GetuniversalText("InstrumentHasResults_caption", "Instrument Has Results"), MessageBoxButtons.OK, MessageBoxIcon.Information);
@@ -919,7 +919,7 @@ namespace TeldaBex
                                 }
                             }
 
-                            if (cwsiStatus.Code != HttpStatusCode.OK && cwsiStatus.ComStatusCode.HasValue)
+                            if (cwsiStatus.Code != HttpStatusCode.Ok && cwsiStatus.ComStatusCode.HasValue)
                             {
                                 // ErrorNotConnected gets one reconnect and resend. After a second
                                 // failure the device is reserved again so the remaining
@@ -929,7 +929,7 @@ namespace TeldaBex
                                     cwsiStatus = await CloseConnection(destinationId);
                                     cwsiStatus = await MakeSureConnectionIsOpen(destinationId);
                                     cwsiStatus = await DoDownloadInstrument(ciInstr, instrumentExistsMessage, destinationId);
-                                    if (cwsiStatus.Code != HttpStatusCode.OK)
+                                    if (cwsiStatus.Code != HttpStatusCode.Ok)
                                     {
                                         _commonInterfaceUser.CommonInterface_SendStatus(calnProc, index, false);
                                         ShowErrorMessage(calnProc, cwsiStatus);
@@ -1001,7 +1001,7 @@ namespace TeldaBex
                                     }
                                 }
                             }
-                            else if (cwsiStatus.Code != HttpStatusCode.OK)
+                            else if (cwsiStatus.Code != HttpStatusCode.Ok)
                             {
                                 _commonInterfaceUser.CommonInterface_SendStatus(calnProc, index, false);
                                 string caption = "";
@@ -1122,7 +1122,7 @@ namespace TeldaBex
                 Vellelia.CWSI.Domain.ClientApi.Entities.Instrument cwsiInstrument = instrAdapter.Adapt(ciInstr);
                 // instrumentExistsMessage is null for FcIntF, and the IsFcIntF test must come
                 // first to skip it.
-                if (!SelectedDevice.IsFcIntF && instrumentExistsMessage.Status.Code == HttpStatusCode.OK)
+                if (!SelectedDevice.IsFcIntF && instrumentExistsMessage.Status.Code == HttpStatusCode.Ok)
                 {
                     // The instrument already exists in the calibrator, so we need to delete it first.
                     // 1. Try to delete the instrument in the calibrator
@@ -1136,7 +1136,7 @@ namespace TeldaBex
                 }
                 ICWSIResponse<Vellelia.CWSI.Domain.ClientApi.Entities.InstrumentCollectionItem> restRes = await _consumerClient.AddCalibratorInstrumentAsync(destinationId, _secret, SelectedDevice.CommunicationID, cwsiInstrument, GetCancellationToken());
                 cwsiStatus = restRes.Status;
-                if (restRes.Status.Code == HttpStatusCode.OK)
+                if (restRes.Status.Code == HttpStatusCode.Ok)
                 {
                     // When the instrument is successfully downloaded, submit the status to the disk db dl table.
                     ValtaRa.Calibrator cal = new ValtaRa.Calibrator();
@@ -1183,7 +1183,7 @@ namespace TeldaBex
                 removeInstrument = ConvertInstrument.ConvCalnProcToInstrument(_instrumentServices, cri.EventResult.CalnProcedure);
                 ICWSIResponse cwsiResult = await _consumerClient.DeleteCalibratorInstrumentAsync(destinationId, _secret, SelectedDevice.CommunicationID, cri.InstrumentId);
 
-                if (cwsiResult.Status.Code == HttpStatusCode.OK)
+                if (cwsiResult.Status.Code == HttpStatusCode.Ok)
                     {
                         ValtaRa.Calibrator cal = new ValtaRa.Calibrator();
                         cal.Manufacturer = _selectedDevice.CalManufacturer;
@@ -1223,13 +1223,13 @@ namespace TeldaBex
             {
                 Status cwsiStatus = null;
                 cwsiStatus = await MakeSureConnectionIsOpen(destinationId);
-                if (cwsiStatus.Code != HttpStatusCode.OK)
+                if (cwsiStatus.Code != HttpStatusCode.Ok)
                 {
                     ThrowComException(cwsiStatus);
                 }
                 ICWSIResponse<FileCollection> cwsiResponse = await _consumerClient.GetCalibratorFileListAsync(destinationId, _secret, SelectedDevice.CommunicationID, GetCancellationToken());
 
-                if (cwsiResponse.Status.Code == HttpStatusCode.OK)
+                if (cwsiResponse.Status.Code == HttpStatusCode.Ok)
                 {
                     List<string> fileNames = new List<string>();
                     if (cwsiResponse.DtoResult != null)
@@ -1269,12 +1269,12 @@ namespace TeldaBex
             {
                 Status cwsiStatus = null;
                 cwsiStatus = await MakeSureConnectionIsOpen(destinationId);
-                if (cwsiStatus.Code != HttpStatusCode.OK)
+                if (cwsiStatus.Code != HttpStatusCode.Ok)
                 {
                     ThrowComException(cwsiStatus);
                 }
                 ICWSIResponse<Vellelia.CWSI.Domain.ClientApi.Entities.File> cwsiResponse = await _consumerClient.GetCalibratorFileAsync(destinationId, _secret, SelectedDevice.CommunicationID, fileId, GetCancellationToken());
-                if (cwsiResponse.Status.Code == HttpStatusCode.OK && cwsiResponse.DtoResult != null)
+                if (cwsiResponse.Status.Code == HttpStatusCode.Ok && cwsiResponse.DtoResult != null)
                 {
                     return DeCompress(System.Convert.FromBase64String(cwsiResponse.DtoResult.Data));
                 }
@@ -1305,7 +1305,7 @@ namespace TeldaBex
             {
                 Status cwsiStatus = null;
                 cwsiStatus = await MakeSureConnectionIsOpen(destinationId);
-                if (cwsiStatus.Code != HttpStatusCode.OK)
+                if (cwsiStatus.Code != HttpStatusCode.Ok)
                 {
                     ThrowComException(cwsiStatus);
                 }
@@ -1334,7 +1334,7 @@ namespace TeldaBex
             {
                 Status cwsiStatus = null;
                 cwsiStatus = await MakeSureConnectionIsOpen(destinationId);
-                if (cwsiStatus.Code != HttpStatusCode.OK)
+                if (cwsiStatus.Code != HttpStatusCode.Ok)
                 {
                     ThrowComException(cwsiStatus);
                 }
@@ -1442,7 +1442,7 @@ namespace TeldaBex
                 //Reserve calibrator            
                 ICWSIResponse response = await _consumerClient.ReserveCalibratorAsync(destinationId, _secret, _selectedDevice.CommunicationID, GetCancellationToken());
                 cwsiStatus = response.Status;
-                if (response.Status.Code == HttpStatusCode.OK)
+                if (response.Status.Code == HttpStatusCode.Ok)
                 {
                     // Set connection status to Active
                     Communication parameters = new Communication();

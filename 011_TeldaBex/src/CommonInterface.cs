@@ -6,6 +6,8 @@ using System.Linq;
 using System.IO;
 using System.Reflection;
 using DordaLixInterface;
+using Constants = ValtaRa.Constants;
+using IOBlockTemperature = ValtaRa.IOBlockTemperature;
 using ValleRo;
 
 #endregion
@@ -276,10 +278,10 @@ namespace TeldaBex
                             // function, not once after the loop. Any scale other than Cel,
                             // including Intl, is sent as Fhr.
                             DordaLixInterface.ICalibrator ci = _driver as DordaLixInterface.ICalibrator;
-                            if (tempS == Constants.TempScales.Cel)
-                                ci.SetTemperatureScaling(DordaLixInterface.TemperatureScales.Cel);
+                            if (tempS == Constants.TempScales.C)
+                                ci.SetTemperatureScaling(DordaLixInterface.TemperatureScales.C);
                             else
-                                ci.SetTemperatureScaling(DordaLixInterface.TemperatureScales.Fhr);
+                                ci.SetTemperatureScaling(DordaLixInterface.TemperatureScales.F);
                         }
                     }
                 }

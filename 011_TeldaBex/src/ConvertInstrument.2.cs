@@ -2,6 +2,7 @@ namespace TeldaBex
 {
     using ValtaRa;
     using Constants = ValtaRa.Constants;
+    using Calibrator = ValtaRa.Calibrator;
     using System;
     using System.Collections.Generic;
     using ValleRo;
@@ -132,10 +133,10 @@ namespace TeldaBex
         {
             switch (cp.InstruFunction.ErrCalculation.DisplayErrorType)
             {
-                case ValtaRa.Constants.MeasErrorTypes.AbsError:
-                    return ProcedureBase.ErrorTypes.AbsError;
+                case ValtaRa.Constants.MeasErrorTypes.Absolute:
+                    return ProcedureBase.ErrorTypes.Absolute;
                 case ValtaRa.Constants.MeasErrorTypes.RelError:
-                    return ProcedureBase.ErrorTypes.RelError;
+                    return ProcedureBase.ErrorTypes.Relative;
                 case ValtaRa.Constants.MeasErrorTypes.GainAdj:
                     return ProcedureBase.ErrorTypes.GainAdj;
                 case ValtaRa.Constants.MeasErrorTypes.DiffAdj:
@@ -193,27 +194,27 @@ namespace TeldaBex
 
         private static bool IsVoltage(ValtaRa.Constants.Units unitCode)
         {
-            return ((unitCode == ValtaRa.Constants.Units.Volt) || (unitCode == ValtaRa.Constants.Units.MilliVolt) ||
-                    (unitCode == ValtaRa.Constants.Units.MicroVolt) || (unitCode == ValtaRa.Constants.Units.NanoVolt));
+            return ((unitCode == ValtaRa.Constants.Units.V) || (unitCode == ValtaRa.Constants.Units.MV) ||
+                    (unitCode == ValtaRa.Constants.Units.MICRO_V) || (unitCode == ValtaRa.Constants.Units.NanoVolt));
         }
 
         private static bool IsFrequency(ValtaRa.Constants.Units unitCode)
         {
             // Rpm and the per-hour and per-second rate units are counted as frequency here, so
             // they map to Frequency under the electrical quantity.
-            return ((unitCode == ValtaRa.Constants.Units.Hertz) || (unitCode == ValtaRa.Constants.Units.KiloHertz) || (unitCode == ValtaRa.Constants.Units.MegaHertz) ||
+            return ((unitCode == ValtaRa.Constants.Units.HZ) || (unitCode == ValtaRa.Constants.Units.KHZ) || (unitCode == ValtaRa.Constants.Units.MHZ) ||
                     (unitCode == ValtaRa.Constants.Units.GigaHertz) || (unitCode == ValtaRa.Constants.Units.HertzGiga) ||
-                    (unitCode == ValtaRa.Constants.Units.Rpm) || (unitCode == ValtaRa.Constants.Units.CymPerHour) || (unitCode == ValtaRa.Constants.Units.CymPerSecond));
+                    (unitCode == ValtaRa.Constants.Units.Rpm) || (unitCode == ValtaRa.Constants.Units.CPH) || (unitCode == ValtaRa.Constants.Units.CymPerSecond));
         }
 
         private static bool IsResistance(ValtaRa.Constants.Units unitCode)
         {
-            return ((unitCode == ValtaRa.Constants.Units.Ohm) || (unitCode == ValtaRa.Constants.Units.KiloOhm));
+            return ((unitCode == ValtaRa.Constants.Units.OHM) || (unitCode == ValtaRa.Constants.Units.KOHM));
         }
 
         private static bool IsCurrent(ValtaRa.Constants.Units unitCode)
         {
-            return ((unitCode == ValtaRa.Constants.Units.Ampere) || (unitCode == ValtaRa.Constants.Units.MilliAmpere) || (unitCode == ValtaRa.Constants.Units.MicroAmpere));
+            return ((unitCode == ValtaRa.Constants.Units.A) || (unitCode == ValtaRa.Constants.Units.MA) || (unitCode == ValtaRa.Constants.Units.MICRO_A));
         }
 
         /// <summary>
@@ -227,28 +228,28 @@ namespace TeldaBex
             {
                 case Constants.Quantities.Other:
                     return KeyedValueQuantity.Other;
-                case Constants.Quantities.Temperature:
-                    return KeyedValueQuantity.Temperature;
-                case Constants.Quantities.ElecBase:
+                case Constants.Quantities.TEMPERATURE:
+                    return KeyedValueQuantity.TEMPERATURE;
+                case Constants.Quantities.ELECTRICAL:
                     // The order of the checks matters only if one unit code appeared in more than
                     // one helper; as the helpers stand their sets do not overlap.
                     if (IsVoltage((Constants.Units)unit.UnitCode))
-                        return KeyedValueQuantity.Voltage;
+                        return KeyedValueQuantity.VOLTAGE;
                     if (IsFrequency((Constants.Units)unit.UnitCode))
-                        return KeyedValueQuantity.Frequency;
+                        return KeyedValueQuantity.FREQUENCY;
                     if (IsResistance((Constants.Units)unit.UnitCode))
-                        return KeyedValueQuantity.Resistance;
+                        return KeyedValueQuantity.RESISTANCE;
                     if (IsCurrent((Constants.Units)unit.UnitCode))
-                        return KeyedValueQuantity.Current;
+                        return KeyedValueQuantity.CURRENT;
                     break;
-                case Constants.Quantities.Pressure:
-                    return KeyedValueQuantity.Pressure;
+                case Constants.Quantities.PRESSURE:
+                    return KeyedValueQuantity.PRESSURE;
                 default:
                     // Quantity codes not listed here become Generic, whereas an unmatched
                     // electrical unit becomes NotSet, so the two cases stay distinguishable.
                     return KeyedValueQuantity.Generic;
             }
-            return KeyedValueQuantity.NotSet;
+            return KeyedValueQuantity.NONE;
         }
 
         /// <summary>
@@ -260,23 +261,23 @@ namespace TeldaBex
         {
             switch (keyedValueQuantity)
             {
-                case KeyedValueQuantity.NotSet:
+                case KeyedValueQuantity.NONE:
                     return Constants.Quantities.Invalid;
-                case KeyedValueQuantity.Temperature:
-                    return Constants.Quantities.Temperature;
-                case KeyedValueQuantity.Voltage:
-                case KeyedValueQuantity.Current:
-                case KeyedValueQuantity.Resistance:
-                case KeyedValueQuantity.Frequency:
+                case KeyedValueQuantity.TEMPERATURE:
+                    return Constants.Quantities.TEMPERATURE;
+                case KeyedValueQuantity.VOLTAGE:
+                case KeyedValueQuantity.CURRENT:
+                case KeyedValueQuantity.RESISTANCE:
+                case KeyedValueQuantity.FREQUENCY:
                 case KeyedValueQuantity.HighFrequency:
                 case KeyedValueQuantity.ElectricalCharge:
-                    return Constants.Quantities.ElecBase;
-                case KeyedValueQuantity.Pressure:
+                    return Constants.Quantities.ELECTRICAL;
+                case KeyedValueQuantity.PRESSURE:
                 case KeyedValueQuantity.Percentage:
                 case KeyedValueQuantity.RelativeHumidity:
-                    return Constants.Quantities.Pressure;
+                    return Constants.Quantities.PRESSURE;
                 case KeyedValueQuantity.Mass:
-                    return Constants.Quantities.Mass;
+                    return Constants.Quantities.MASS;
                 case KeyedValueQuantity.Generic:
                 case KeyedValueQuantity.Other:
                     return Constants.Quantities.Other;

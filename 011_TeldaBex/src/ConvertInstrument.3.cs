@@ -2,6 +2,7 @@ using System;
 using System.ComponentModel;
 using System.Windows.Forms;
 using ValtaRa;
+using Constants = ValtaRa.Constants;
 using DordaLixInterface;
 using VelleliaCIClientConsumer = Vellelia.CWSI.Clients.Consumer;
 
@@ -54,7 +55,7 @@ namespace TeldaBex
                     ioBlockBase = (DordaLixInterface.IOBlockBase)aiBlock;
                 }
             }
-            else if ((iob.Category == ValtaRa.Constants.Categories.Digital) && !(iob is ValtaRa.IOBlockMass))
+            else if ((iob.Category == ValtaRa.Constants.Categories.DigitalVariable) && !(iob is ValtaRa.IOBlockMass))
             {
                 if (iob.DataIOMethod != ValtaRa.Constants.IOMethods.SIMULATION_AI_UNLINEARIZED)
                 {
@@ -113,7 +114,7 @@ namespace TeldaBex
 
                         // Waveform and duty cycle are copied only for output pulses. Input pulses
                         // and other methods leave them at the block defaults.
-                        frequencyBlock.WaveForm = ((ValtaRa.IOBlockElectrical)iob).WaveForm;
+                        frequencyBlock.WaveForm = (DordaLixInterface.IOBlockFrequency.WaveForms)((ValtaRa.IOBlockElectrical)iob).WaveForm;
                         frequencyBlock.FreqPulseDutyCycle = ((ValtaRa.IOBlockElectrical)iob).FrequencyDutyCycle;
                     }
                     else if (iob.DataIOMethod == ValtaRa.Constants.IOMethods.INPUT_PULSES)
@@ -123,7 +124,7 @@ namespace TeldaBex
                         // type alone.
                         if (((ValtaRa.IOBlockElectrical)iob).ContactType == Constants.ContactTypes.PhotoElectric)
                         {
-                            frequencyBlock.ContactType = ((ValtaRa.IOBlockElectrical)iob).ContactType;
+                            frequencyBlock.ContactType = (DordaLixInterface.ContactTypes)((ValtaRa.IOBlockElectrical)iob).ContactType;
 
                             if (((ValtaRa.IOBlockElectrical)iob).TriggerLevel != null)
                             {
@@ -137,7 +138,7 @@ namespace TeldaBex
                         }
                         else
                         {
-                            frequencyBlock.ContactType = ((ValtaRa.IOBlockElectrical)iob).ContactType;
+                            frequencyBlock.ContactType = (DordaLixInterface.ContactTypes)((ValtaRa.IOBlockElectrical)iob).ContactType;
                         }
                     }
 
@@ -224,7 +225,7 @@ namespace TeldaBex
                     }
                     else
                     {
-                        ((DordaLixInterface.IOBlockTemperatureTC)temperatureBlock).RJMode = IOBlockTemperatureTC.RJModes.NONE;
+                        ((DordaLixInterface.IOBlockTemperatureTC)temperatureBlock).RJMode = IOBlockTemperatureTC.RJModes.UNDEFINED;
                     }
                 }
                 else if (((ValtaRa.IOBlockTemperature)iob).TempSensor == null)
@@ -288,16 +289,16 @@ namespace TeldaBex
                 stateInstrumentBlock.ReSetPoint = new DordaLixInterface.Value((double)(double)((ValtaRa.IOBlockState)iob).ReSetPoint);
 
                 // A state block must name the state to set. None is rejected.
-                if (((ValtaRa.IOBlockState)iob).SetState == ValtaRa.Constants.States.None)
+                if (((ValtaRa.IOBlockState)iob).SetState == ValtaRa.Constants.States.UNDEFINED)
                 {
-                    throw new DordaLixInterface.CommunicationException(ValtaRa.Constants.States.None.ToString(), DordaLixInterface.ComStatus.BX_ERROR_STATE_MODE);
+                    throw new DordaLixInterface.CommunicationException(ValtaRa.Constants.States.UNDEFINED.ToString(), DordaLixInterface.ComStatus.BX_ERROR_STATE_MODE);
                 }
 
-                stateInstrumentBlock.SetState = ((ValtaRa.IOBlockState)iob).SetState;
+                stateInstrumentBlock.SetState = (DordaLixInterface.IOBlockState.States)((ValtaRa.IOBlockState)iob).SetState;
 
                 if (((ValtaRa.IOBlockState)iob).ContactType == Constants.ContactTypes.PhotoElectric)
                 {
-                    stateInstrumentBlock.ContactType = ((ValtaRa.IOBlockState)iob).ContactType;
+                    stateInstrumentBlock.ContactType = (DordaLixInterface.ContactTypes)((ValtaRa.IOBlockState)iob).ContactType;
 
                     if (((ValtaRa.IOBlockState)iob).TriggerLevel != null)
                     {
@@ -312,7 +313,7 @@ namespace TeldaBex
                 }
                 else
                 {
-                    stateInstrumentBlock.ContactType = ((ValtaRa.IOBlockState)iob).ContactType;
+                    stateInstrumentBlock.ContactType = (DordaLixInterface.ContactTypes)((ValtaRa.IOBlockState)iob).ContactType;
                 }
 
                 stateInstrumentBlock.InvertOpenClose = ((ValtaRa.IOBlockState)iob).InvertOpenClose;
@@ -408,10 +409,10 @@ namespace TeldaBex
             switch (tf)
             {
                 // public enum TrFunTypes : short { LINEAR = 0x02, SQRT = 0x08, SQUARED = 0x01, POWER_15 = 0x04, STEPPED = 0X10 };
-                case ValtaRa.Constants.TrFunTypes.LINEAR: return TransferFunctions.LINEAR;
-                case ValtaRa.Constants.TrFunTypes.SQRT: return TransferFunctions.SQRT;
-                case ValtaRa.Constants.TrFunTypes.SQUARED: return TransferFunctions.SQUARED;
-                case ValtaRa.Constants.TrFunTypes.POWER_15: return TransferFunctions.POWER_15;
+                case ValtaRa.Constants.TrFunTypes.Linear: return TransferFunctions.Linear;
+                case ValtaRa.Constants.TrFunTypes.SquarRoot: return TransferFunctions.SquarRoot;
+                case ValtaRa.Constants.TrFunTypes.Square: return TransferFunctions.Square;
+                case ValtaRa.Constants.TrFunTypes.Pow3SqRoot: return TransferFunctions.Pow3SqRoot;
                 case ValtaRa.Constants.TrFunTypes.STEPPED: return TransferFunctions.STEPPED;
                 default: throw new DordaLixInterface.CommunicationException(tf.ToString(), DordaLixInterface.ComStatus.BX_ERROR_WRONG_TRF_TYPE);
             }
@@ -427,7 +428,7 @@ namespace TeldaBex
             switch (ts)
             {
                 case ValtaRa.Constants.TempScales.K: return TemperatureScales.K;
-                case ValtaRa.Constants.TempScales.none: return TemperatureScales.NONE;
+                case ValtaRa.Constants.TempScales.None: return TemperatureScales.None;
                 case ValtaRa.Constants.TempScales.C: return TemperatureScales.C;
                 case ValtaRa.Constants.TempScales.F: return TemperatureScales.F;
                 default: throw new DordaLixInterface.CommunicationException(ts.ToString(), DordaLixInterface.ComStatus.BX_ERROR_WRONG_TEMP_SCALE);

@@ -3,6 +3,9 @@ namespace TeldaBex
     using ValtaRa;
     using ValleRo;
     using DordaLixInterface;
+    using Constants = ValtaRa.Constants;
+    using IOBlockElectrical = DordaLixInterface.IOBlockElectrical;
+    using IOBlockDigital = DordaLixInterface.IOBlockDigital;
     using System;
 
     internal static partial class ConvertInstrument
@@ -658,7 +661,7 @@ namespace TeldaBex
                     // again into a reused checklist procedure would add every group a second time.
                     GetProcedureFields(instrumentServices, cpmain, (instr as InstrumentCheckList).CalibrationProcedure);
                     (cpmain as CalnProcedureCheckList).CheckListDescription = (instr as InstrumentCheckList).CalibrationProcedure.Description;
-                    (cpmain as CalnProcedureCheckList).RequireResultNote = (instr as InstrumentCheckList).CalibrationProcedure.RequireResultsNote;
+                    (cpmain as CalnProcedureCheckList).RequireResultNote = (ValtaRa.Constants.RequireResultNote)((instr as InstrumentCheckList).CalibrationProcedure.RequireResultsNote);
                     (cpmain as CalnProcedureCheckList).CheckListGroups.Clear();
                     // Groups and items keep the order of the source lists. Each one also records
                     // its position as an explicit Index.

@@ -5,6 +5,9 @@ using TalbedexLang;
 using ValleRo;
 using SelsaRel;
 using DordaLixInterface;
+using Constants = ValtaRa.Constants;
+using Value = ValtaRa.Value;
+using Calibrator = ValtaRa.Calibrator;
 using System.Collections.Generic;
 
 namespace TeldaBex
@@ -149,7 +152,7 @@ namespace TeldaBex
 
                 if (cp is CalnProcedureXmtr)
                 {
-                    (cp as CalnProcedureXmtr).DelayTime = new TimeInterval((ciProcedureBase as ProcedureXmtr).SetPointDelayTime, Constants.Units.kusSecond, DateTime.Now);
+                    (cp as CalnProcedureXmtr).DelayTime = new TimeInterval((ciProcedureBase as ProcedureXmtr).SetPointDelayTime, Constants.Units.S, DateTime.Now);
                     (cp as CalnProcedureXmtr).RequireStableOutput = (ciProcedureBase as ProcedureXmtr).RequireStableOutputSignal;
                     (cp as CalnProcedureXmtr).RdnAcc = GetRdngAccMode((ciProcedureBase as ProcedureXmtr).CalibrationMethod);
 
@@ -318,7 +321,7 @@ namespace TeldaBex
 
                     // Prescan settings are copied only when the input is not 2-wire. For 2-wire
                     // inputs the values already on cp stay.
-                    if (cp.InstruFunction.Input.DataIOMethod != Constants.DataIOMethods.kiom2Wire)
+                    if (cp.InstruFunction.Input.DataIOMethod != Constants.IOMethods.kiom2Wire)
                     {
                         (cp as CalnProcedureSwitch).Prescanning = (ciProcedureBase as ProcedureSwitch).Prescanning;
                         (cp as CalnProcedureSwitch).ScanHighLimit = (ciProcedureBase as ProcedureSwitch).ScanHighLimit;
@@ -326,21 +329,21 @@ namespace TeldaBex
                     }
 
                     (cp as CalnProcedureSwitch).ResetErrMult = (ciProcedureBase as ProcedureSwitch).ResetErrMult;
-                    (cp as CalnProcedureSwitch).ErrDirecnSet = (ciProcedureBase as ProcedureSwitch).ErrDirecnSet;
-                    (cp as CalnProcedureSwitch).ErrDirecnReset = (ciProcedureBase as ProcedureSwitch).ErrDirecnReset;
+                    (cp as CalnProcedureSwitch).ErrDirecnSet = (ValtaRa.CalnProcedureSwitch.ErrorDirections)((ciProcedureBase as ProcedureSwitch).ErrDirecnSet);
+                    (cp as CalnProcedureSwitch).ErrDirecnReset = (ValtaRa.CalnProcedureSwitch.ErrorDirections)((ciProcedureBase as ProcedureSwitch).ErrDirecnReset);
                     // A delay of zero means "not given" and leaves the existing interval. The
                     // source values are milliseconds.
                     if ((ciProcedureBase as ProcedureSwitch).PrescanStepDelay != 0)
                     {
-                        (cp as CalnProcedureSwitch).PrescanPntDelay = new TimeInterval((ciProcedureBase as ProcedureSwitch).PrescanStepDelay, Constants.Units.kusMilliSecond, DateTime.Now);
+                        (cp as CalnProcedureSwitch).PrescanPntDelay = new TimeInterval((ciProcedureBase as ProcedureSwitch).PrescanStepDelay, Constants.Units.MS, DateTime.Now);
                     }
                     if ((ciProcedureBase as ProcedureSwitch).TravelTime != 0)
                     {
-                        (cp as CalnProcedureSwitch).TravelTime = new TimeInterval((ciProcedureBase as ProcedureSwitch).TravelTime, Constants.Units.kusMilliSecond, DateTime.Now);
+                        (cp as CalnProcedureSwitch).TravelTime = new TimeInterval((ciProcedureBase as ProcedureSwitch).TravelTime, Constants.Units.MS, DateTime.Now);
                     }
                     if ((ciProcedureBase as ProcedureSwitch).FinalRampDelay != 0)
                     {
-                        (cp as CalnProcedureSwitch).FinalRampDelay = new TimeInterval((ciProcedureBase as ProcedureSwitch).FinalRampDelay, Constants.Units.kusMilliSecond, DateTime.Now);
+                        (cp as CalnProcedureSwitch).FinalRampDelay = new TimeInterval((ciProcedureBase as ProcedureSwitch).FinalRampDelay, Constants.Units.MS, DateTime.Now);
                     }
 
 
@@ -406,12 +409,12 @@ namespace TeldaBex
                     (cp as CalnProcedureScale).ScaleErrorRange10 = (ciProcedureBase as ProcedureWeighing).ErrorLimits[9].TransitionPoint.Reading;
 
                 (cp as CalnProcedureScale).ServiceErrors = (ciProcedureBase as ProcedureWeighing).ServiceErrors;
-                (cp as CalnProcedureScale).UncertaintyAtNoLoadPoint = (ciProcedureBase as ProcedureWeighing).UncertaintyAtNoLoadPointMode;
+                (cp as CalnProcedureScale).UncertaintyAtNoLoadPoint = (ValtaRa.Constants.UncertaintyAtNoLoadPointModes)((ciProcedureBase as ProcedureWeighing).UncertaintyAtNoLoadPointMode);
                 (cp as CalnProcedureScale).UseHystInUncertCalc = (ciProcedureBase as ProcedureWeighing).HysteresisInUncertainty;
-                (cp as CalnProcedureScale).EccentricityUncertainty = (ciProcedureBase as ProcedureWeighing).EccentricityUncertaintyMode;
-                (cp as CalnProcedureScale).Mass = (ciProcedureBase as ProcedureWeighing).MassMode;
-                (cp as CalnProcedureScale).NoLoadUncertaintyFormula = (ciProcedureBase as ProcedureWeighing).NoLoadUncertaintyFormula;
-                (cp as CalnProcedureScale).AccuracyClass = (ciProcedureBase as ProcedureWeighing).AccuracyClass;
+                (cp as CalnProcedureScale).EccentricityUncertainty = (ValtaRa.Constants.EccentricityUncertaintyModes)((ciProcedureBase as ProcedureWeighing).EccentricityUncertaintyMode);
+                (cp as CalnProcedureScale).Mass = (ValtaRa.Constants.MassModes)((ciProcedureBase as ProcedureWeighing).MassMode);
+                (cp as CalnProcedureScale).NoLoadUncertaintyFormula = (ValtaRa.Constants.NoLoadUncertaintyFormulas)((ciProcedureBase as ProcedureWeighing).NoLoadUncertaintyFormula);
+                (cp as CalnProcedureScale).AccuracyClass = (ValtaRa.Constants.AccuracyClasses)((ciProcedureBase as ProcedureWeighing).AccuracyClass);
                 (cp as CalnProcedureScale).USP41RepeatabilityTest = (ciProcedureBase as ProcedureWeighing).USP41Repeatability;
 
                 (cp as CalnProcedureScale).ScaleErrorLimits.USP41RepeatabilityAccuracyLimit = new Value((ciProcedureBase as ProcedureWeighing).USP41RepeatabilityAccuracyLimit.GetRawReading(), (ciProcedureBase as ProcedureWeighing).USP41RepeatabilityAccuracyLimit.Resolution, Value.UseAwayFromZeroRounding);
@@ -738,7 +741,7 @@ namespace TeldaBex
             else if (ciProcedureBase is ProcedureCheckList)
             {
                 (cp as CalnProcedureCheckList).CheckListDescription = (ciProcedureBase as ProcedureCheckList).Description;
-                (cp as CalnProcedureCheckList).RequireResultNote = (ciProcedureBase as ProcedureCheckList).RequireResultsNote;
+                (cp as CalnProcedureCheckList).RequireResultNote = (ValtaRa.Constants.RequireResultNote)((ciProcedureBase as ProcedureCheckList).RequireResultsNote);
                 (cp as CalnProcedureCheckList).CheckListGroups = new List<ValtaRa.CheckListGroup>();
                 // The checklist groups are rebuilt from scratch, so groups already on cp are
                 // discarded.
@@ -780,7 +783,7 @@ namespace TeldaBex
                 {
                     // With no earlier interval, the last calibration date starts at
                     // DateTime.MinValue.
-                    cp.CalnIntrvl = new CalnIntrvlFixed(DateTime.MinValue, (double)ciProcedureBase.CalibrationPeriod, Constants.Units.kusDay);
+                    cp.CalnIntrvl = new CalnIntrvlFixed(DateTime.MinValue, (double)ciProcedureBase.CalibrationPeriod, Constants.Units.DAY);
                 }
                 else if (ciProcedureBase.CalibrationPeriodDisplayValue != 0 && ciProcedureBase.CalibrationPeriodUnit != null && ciProcedureBase.CalibrationPeriodUnit != "")
                 {
@@ -794,7 +797,7 @@ namespace TeldaBex
                 // so the next due date still counts from it.
                 if (ciProcedureBase.CalibrationPeriod != 0 && string.IsNullOrEmpty(ciProcedureBase.CalibrationPeriodUnit))
                 {
-                    cp.CalnIntrvl = new CalnIntrvlFixed(cp.CalnIntrvl.LastCalnDate, (double)ciProcedureBase.CalibrationPeriod, Constants.Units.kusDay);
+                    cp.CalnIntrvl = new CalnIntrvlFixed(cp.CalnIntrvl.LastCalnDate, (double)ciProcedureBase.CalibrationPeriod, Constants.Units.DAY);
                 }
                 else if (ciProcedureBase.CalibrationPeriodDisplayValue != 0 && ciProcedureBase.CalibrationPeriodUnit != null && ciProcedureBase.CalibrationPeriodUnit != "")
                 {

@@ -364,7 +364,7 @@ namespace TeldaBex
                 tempInstrF.Input = GetIOBlock(tempInstrXmtr.Input, instrumentServices, tempInputIOBlock);
                 // The category and required resolution of the input are reset on every conversion,
                 // even when the block is reused.
-                tempInstrF.Input.Category = ValtaRa.Constants.Categories.None;
+                tempInstrF.Input.Category = ValtaRa.Constants.Categories.Undefined;
                 tempInstrF.Input.RequiredResolution = double.NaN;
 
                 tempInstrF.Output = GetIOBlock(tempInstrXmtr.Output, instrumentServices, tempOutpuIOBlock);
@@ -376,20 +376,20 @@ namespace TeldaBex
                     && (tempInstrXmtr.Input as DordaLixInterface.IOBlockPressure).SensorSupply > 0)
                 {
                     tempInstrF.Supply = new ValtaRa.IOBlockElectrical();
-                    tempInstrF.Supply.Category = ValtaRa.Constants.Categories.None;
+                    tempInstrF.Supply.Category = ValtaRa.Constants.Categories.Undefined;
                     tempInstrF.Supply.DataIOMethod = ValtaRa.Constants.IOMethods.None;
                     tempInstrF.Supply.Range = new ValtaRa.Range();
                     ValtaRa.Constants.Units tempUnit = GetUnitCodeByName((tempInstrXmtr.Input as DordaLixInterface.IOBlockPressure).SensorSupplyUnit);
                     // Units the software recognises take their data from the services. Any other
                     // unit name is wrapped in an OTHER-category unit with factor 1 and offset 0,
                     // so the value is stored unconverted.
-                    if (tempUnit != ValtaRa.Constants.Units.None)
+                    if (tempUnit != ValtaRa.Constants.Units.UNDEFINED)
                     {
                         tempInstrF.Supply.Range.Unit = instrumentServices.GetUnitData((int)tempUnit);
                     }
                     else
                     {
-                        tempInstrF.Supply.Range.Unit = new ValtaRa.MeasUnit((int)ValtaRa.Constants.UnitCategories.OTHER, Int32.MinValue, (tempInstrXmtr.Input as DordaLixInterface.IOBlockPressure).SensorSupplyUnit, (double)1, (double)0, Int32.MinValue);
+                        tempInstrF.Supply.Range.Unit = new ValtaRa.MeasUnit((int)ValtaRa.Constants.Quantities.Other, Int32.MinValue, (tempInstrXmtr.Input as DordaLixInterface.IOBlockPressure).SensorSupplyUnit, (double)1, (double)0, Int32.MinValue);
                     }
                     // Low and High are the same value, which gives a single-point supply range.
                     tempInstrF.Supply.Range.Low = new ValtaRa.Value((tempInstrXmtr.Input as DordaLixInterface.IOBlockPressure).SensorSupply, ValtaRa.Value.UseAwayFromZeroRounding);
@@ -397,14 +397,14 @@ namespace TeldaBex
                 }
                 // The reference side defaults to Output when ErrorCalcSide matches none of the
                 // listed values.
-                ValtaRa.ErrCalculation.ReferenceSides tempReferenceSide = ValtaRa.ErrCalculation.ReferenceSides.Output;
+                ValtaRa.ErrCalculation.ReferenceSides tempReferenceSide = ValtaRa.ErrCalculation.ReferenceSides.OUTPUT;
                 if ((instr as DordaLixInterface.InstrumentXmtr).CalibrationProcedure.ErrorCalcSide == DordaLixInterface.ProcedureBase.ErrorCalcSides.Input)
                 {
-                    tempReferenceSide = ValtaRa.ErrCalculation.ReferenceSides.Input;
+                    tempReferenceSide = ValtaRa.ErrCalculation.ReferenceSides.INPUT;
                 }
                 else if ((instr as DordaLixInterface.InstrumentXmtr).CalibrationProcedure.ErrorCalcSide == DordaLixInterface.ProcedureBase.ErrorCalcSides.Output)
                 {
-                    tempReferenceSide = ValtaRa.ErrCalculation.ReferenceSides.Output;
+                    tempReferenceSide = ValtaRa.ErrCalculation.ReferenceSides.OUTPUT;
                 }
                 else if ((instr as DordaLixInterface.InstrumentXmtr).CalibrationProcedure.ErrorCalcSide == DordaLixInterface.ProcedureBase.ErrorCalcSides.Sensor)
                 {
@@ -420,8 +420,8 @@ namespace TeldaBex
                     case DordaLixInterface.ProcedureBase.ErrorTypes.Relative:
                         tempInstrF.ErrCalculation = new ValtaRa.ErrCalculation(tempInstrF, tempReferenceSide, ValtaRa.Constants.MeasErrorTypes.Relative);
                         break;
-                    case DordaLixInterface.ProcedureBase.ErrorTypes.ReadingError:
-                        tempInstrF.ErrCalculation = new ValtaRa.ErrCalculation(tempInstrF, tempReferenceSide, ValtaRa.Constants.MeasErrorTypes.ReadingError);
+                    case DordaLixInterface.ProcedureBase.ErrorTypes.PercentOfReading:
+                        tempInstrF.ErrCalculation = new ValtaRa.ErrCalculation(tempInstrF, tempReferenceSide, ValtaRa.Constants.MeasErrorTypes.PercentOfReading);
                         break;
                     case DordaLixInterface.ProcedureBase.ErrorTypes.Independent:
                         tempInstrF.ErrCalculation = new ValtaRa.ErrCalculation(tempInstrF, tempReferenceSide, ValtaRa.Constants.MeasErrorTypes.Independent);
@@ -434,7 +434,7 @@ namespace TeldaBex
                 if ((instr as DordaLixInterface.InstrumentXmtr).TransferFunction is DordaLixInterface.TransferFunctionFree)
                 {
                     tempInstrF.Relationship = new ValtaRa.TrUserDefinedCalPoints();
-                    (tempInstrF.Relationship as ValtaRa.TrUserDefinedCalPoints).InterpolationMode = ((instr as DordaLixInterface.InstrumentXmtr).TransferFunction as DordaLixInterface.TransferFunctionFree).InterpolationMode;
+                    (tempInstrF.Relationship as ValtaRa.TrUserDefinedCalPoints).InterpolationMode = (ValtaRa.Constants.InterpolationModes)(((instr as DordaLixInterface.InstrumentXmtr).TransferFunction as DordaLixInterface.TransferFunctionFree).InterpolationMode);
                     (tempInstrF.Relationship as ValtaRa.TrUserDefinedCalPoints).TransferFunctionPoints = new ArrayList();
                     // Point order is preserved in TransferFunctionPoints.
                     foreach (DordaLixInterface.TransferPoint pt in ((instr as DordaLixInterface.InstrumentXmtr).TransferFunction as DordaLixInterface.TransferFunctionFree).TransferPoints)
@@ -472,7 +472,7 @@ namespace TeldaBex
                     {
                         case DordaLixInterface.TransferFunctions.Linear: tempInstrF.Relationship = new ValtaRa.StandardTransferFunction(ValtaRa.Constants.TrFunTypes.Linear); break;
                         case DordaLixInterface.TransferFunctions.Power: tempInstrF.Relationship = new ValtaRa.StandardTransferFunction(ValtaRa.Constants.TrFunTypes.Power); break;
-                        case DordaLixInterface.TransferFunctions.SquareRoot: tempInstrF.Relationship = new ValtaRa.StandardTransferFunction(ValtaRa.Constants.TrFunTypes.SquareRoot); break;
+                        case DordaLixInterface.TransferFunctions.SquarRoot: tempInstrF.Relationship = new ValtaRa.StandardTransferFunction(ValtaRa.Constants.TrFunTypes.SquarRoot); break;
                         case DordaLixInterface.TransferFunctions.Logarithmic: tempInstrF.Relationship = new ValtaRa.StandardTransferFunction(ValtaRa.Constants.TrFunTypes.Logarithmic); break;
                         case DordaLixInterface.TransferFunctions.Exponential: tempInstrF.Relationship = new ValtaRa.StandardTransferFunction(ValtaRa.Constants.TrFunTypes.Exponential); break;
                         case DordaLixInterface.TransferFunctions.None: tempInstrF.Relationship = new ValtaRa.StandardTransferFunction(ValtaRa.Constants.TrFunTypes.None); break;
@@ -488,15 +488,15 @@ namespace TeldaBex
                 tempInstrF.Output = GetIOBlock(tempInstrSwitch.Output, instrumentServices, tempOutpuIOBlock);
                 // A switch always uses Input as the error reference side. Error types other than
                 // the three listed leave ErrCalculation unchanged.
-                ValtaRa.ErrCalculation.ReferenceSides tempReferenceSide = ValtaRa.ErrCalculation.ReferenceSides.Input;
+                ValtaRa.ErrCalculation.ReferenceSides tempReferenceSide = ValtaRa.ErrCalculation.ReferenceSides.INPUT;
 
                 switch ((instr as DordaLixInterface.InstrumentSwitch).CalibrationProcedure.ErrorType)
                 {
                     case DordaLixInterface.ProcedureBase.ErrorTypes.Absolute:
                         tempInstrF.ErrCalculation = new ValtaRa.ErrCalculation(tempInstrF, tempReferenceSide, ValtaRa.Constants.MeasErrorTypes.Absolute);
                         break;
-                    case DordaLixInterface.ProcedureBase.ErrorTypes.ReadingError:
-                        tempInstrF.ErrCalculation = new ValtaRa.ErrCalculation(tempInstrF, tempReferenceSide, ValtaRa.Constants.MeasErrorTypes.ReadingError);
+                    case DordaLixInterface.ProcedureBase.ErrorTypes.PercentOfReading:
+                        tempInstrF.ErrCalculation = new ValtaRa.ErrCalculation(tempInstrF, tempReferenceSide, ValtaRa.Constants.MeasErrorTypes.PercentOfReading);
                         break;
                     case DordaLixInterface.ProcedureBase.ErrorTypes.Relative:
                         tempInstrF.ErrCalculation = new ValtaRa.ErrCalculation(tempInstrF, tempReferenceSide, ValtaRa.Constants.MeasErrorTypes.Relative);
@@ -521,21 +521,21 @@ namespace TeldaBex
                     tempInstrF.Output.Category = ValtaRa.Constants.Categories.Weight;
                 }
                 // For weighing, the reference side defaults to Output. Sensor is not mapped.
-                ValtaRa.ErrCalculation.ReferenceSides tempReferenceSide = ValtaRa.ErrCalculation.ReferenceSides.Output;
+                ValtaRa.ErrCalculation.ReferenceSides tempReferenceSide = ValtaRa.ErrCalculation.ReferenceSides.OUTPUT;
                 if ((instr as DordaLixInterface.InstrumentWeighing).CalibrationProcedure.ErrorCalcSide == DordaLixInterface.ProcedureBase.ErrorCalcSides.Input)
                 {
-                    tempReferenceSide = ValtaRa.ErrCalculation.ReferenceSides.Input;
+                    tempReferenceSide = ValtaRa.ErrCalculation.ReferenceSides.INPUT;
                 }
                 else if ((instr as DordaLixInterface.InstrumentWeighing).CalibrationProcedure.ErrorCalcSide == DordaLixInterface.ProcedureBase.ErrorCalcSides.Output)
                 {
-                    tempReferenceSide = ValtaRa.ErrCalculation.ReferenceSides.Output;
+                    tempReferenceSide = ValtaRa.ErrCalculation.ReferenceSides.OUTPUT;
                 }
                 // An unknown weighing error type throws CommunicationException, unlike the
                 // transmitter and switch cases.
                 switch ((instr as DordaLixInterface.InstrumentWeighing).CalibrationProcedure.ErrorType)
                 {
-                    case DordaLixInterface.ProcedureBase.ErrorTypes.Span:
-                        tempInstrF.ErrCalculation = new ValtaRa.ErrCalculation(tempInstrF, tempReferenceSide, ValtaRa.Constants.MeasErrorTypes.Span);
+                    case DordaLixInterface.ProcedureBase.ErrorTypes.PercentOfSpan:
+                        tempInstrF.ErrCalculation = new ValtaRa.ErrCalculation(tempInstrF, tempReferenceSide, ValtaRa.Constants.MeasErrorTypes.PercentOfSpan);
                         break;
                     case DordaLixInterface.ProcedureBase.ErrorTypes.ConformityMaxValue:
                         tempInstrF.ErrCalculation = new ValtaRa.ErrCalculation(tempInstrF, tempReferenceSide, ValtaRa.Constants.MeasErrorTypes.ConformityMaxValue);
@@ -554,7 +554,7 @@ namespace TeldaBex
                 // A checklist has only an Input block. Output is cleared even on an existing
                 // record, and ErrCalculation and Relationship are not touched.
                 tempInstrF.Input = GetIOBlock(tempInstrCheck.Input, instrumentServices, tempInputIOBlock);
-                tempInstrF.Input.Category = ValtaRa.Constants.Categories.None;
+                tempInstrF.Input.Category = ValtaRa.Constants.Categories.Undefined;
                 tempInstrF.Input.RequiredResolution = double.NaN;
                 tempInstrF.Output = null;
 

@@ -57,7 +57,7 @@ namespace TeldaBex
                 {
                     ((ValtaRa.IOBlockPressure)r).PressureType = (int)((DordaLixInterface.IOBlockPressure)iobb).PressureType;
                 }
-                r.Category = Constants.Categories.TALBEDEX_CATEGORY_UNDEFINED;
+                r.Category = Constants.Categories.Undefined;
             }
             else if (iobb is DordaLixInterface.IOBlockElectrical)
             {
@@ -71,7 +71,7 @@ namespace TeldaBex
                     r = new ValtaRa.IOBlockElectrical();
                 }
                 ((ValtaRa.IOBlockElectrical)r).Port = ((DordaLixInterface.IOBlockElectrical)iobb).ChannelNumber;
-                r.Category = Constants.Categories.TALBEDEX_CATEGORY_UNDEFINED;
+                r.Category = Constants.Categories.Undefined;
             }
             else if (iobb is IOBlockFrequency)
             {
@@ -119,10 +119,10 @@ namespace TeldaBex
                     }
                     MeasUnit mu = instrumentServices.GetUnitData((int)GetUnitCodeByName(((IOBlockFrequency)iobb).AmplitudeUnit));
                     ((ValtaRa.IOBlockElectrical)r).Amplitude = new QuantityValue(mu, new Value(((IOBlockFrequency)iobb).Amplitude, Value.UseAwayFromZeroRounding));
-                    ((ValtaRa.IOBlockElectrical)r).WaveForm = ((IOBlockFrequency)iobb).WaveForm;
+                    ((ValtaRa.IOBlockElectrical)r).WaveForm = (ValtaRa.Constants.WaveFormTypes)((IOBlockFrequency)iobb).WaveForm;
                     ((ValtaRa.IOBlockElectrical)r).FrequencyDutyCycle = ((IOBlockFrequency)iobb).FreqPulseDutyCycle;
                 }
-                r.Category = Constants.Categories.TALBEDEX_CATEGORY_UNDEFINED;
+                r.Category = Constants.Categories.Undefined;
             }
             else if (iobb is IOBlockTemperatureBase)
             {
@@ -160,17 +160,17 @@ namespace TeldaBex
                     }
                 }
 
-                ((IOBlockTemperature)r).Category = Constants.Categories.TALBEDEX_CATEGORY_UNDEFINED;
+                ((IOBlockTemperature)r).Category = Constants.Categories.Undefined;
 
                 if (iobb is IOBlockTemperatureTC)
                 {
                     RefJunction rj;
                     // Automatic mode is represented as an ExternalRJ built with the automatic mode
                     // code, so both modes share the external-sensor handling below.
-                    var r_2 = ((IOBlockTemperatureTC)iobb).RJMode == RJModes.TALBEDEX_RJ_EXTERNAL || ((IOBlockTemperatureTC)iobb).RJMode == RJModes.TALBEDEX_RJ_AUTOMATIC;
+                    var r_2 = ((IOBlockTemperatureTC)iobb).RJMode == IOBlockTemperatureTC.RJModes.EXTERNAL || ((IOBlockTemperatureTC)iobb).RJMode == IOBlockTemperatureTC.RJModes.AUTOMATIC;
                     if (r_2)
                     {
-                        if (((IOBlockTemperatureTC)iobb).RJMode == RJModes.TALBEDEX_RJ_EXTERNAL)
+                        if (((IOBlockTemperatureTC)iobb).RJMode == IOBlockTemperatureTC.RJModes.EXTERNAL)
                         {
                             rj = new ExternalRJ();
                         }
@@ -219,7 +219,7 @@ namespace TeldaBex
                             }
                         }
                     }
-                    else if (((IOBlockTemperatureTC)iobb).RJMode == RJModes.TALBEDEX_RJ_MANUAL)
+                    else if (((IOBlockTemperatureTC)iobb).RJMode == IOBlockTemperatureTC.RJModes.MANUAL)
                     {
                         rj = new ManualRJ();
                         // The manual junction temperature is interpreted in the block's own range
@@ -228,13 +228,13 @@ namespace TeldaBex
                         MeasUnit mu = instrumentServices.GetUnitData((int)GetUnitCodeByName(((IOBlockSpanBase)iobb).Unit.ToString()));
                         ((ManualRJ)rj).Temperature = new QuantityValue(mu, new Value(((IOBlockTemperatureTC)iobb).ManualRJTemperature, Value.UseAwayFromZeroRounding));
                     }
-                    else if (((IOBlockTemperatureTC)iobb).RJMode == RJModes.TALBEDEX_RJ_INTERNAL)
+                    else if (((IOBlockTemperatureTC)iobb).RJMode == IOBlockTemperatureTC.RJModes.INTERNAL)
                     {
-                        rj = new RefJunction((int)Constants.RJModes.TALBEDEX_RJ_INTERNAL);
+                        rj = new RefJunction((int)Constants.RJModes.INTERNAL);
                     }
-                    else if (((IOBlockTemperatureTC)iobb).RJMode == RJModes.TALBEDEX_RJ_NONE)
+                    else if (((IOBlockTemperatureTC)iobb).RJMode == IOBlockTemperatureTC.RJModes.UNDEFINED)
                     {
-                        rj = new RefJunction((int)Constants.RJModes.TALBEDEX_RJ_NONE);
+                        rj = new RefJunction((int)Constants.RJModes.UNDEFINED);
                     }
                     else
                     {
@@ -309,11 +309,11 @@ namespace TeldaBex
                 r.Range = new Range();
                 r.Range.Low = new Value(0d, Value.UseAwayFromZeroRounding);
                 r.Range.High = new Value(1d, Value.UseAwayFromZeroRounding);
-                r.Range.Unit = instrumentServices.GetUnitData((int)Constants.Units.TALBEDEX_UNIT_STATE);
+                r.Range.Unit = instrumentServices.GetUnitData((int)Constants.Units.STATUS);
 
                 ((ValtaRa.IOBlockState)r).SetPoint = new Value((double)((DordaLixInterface.IOBlockState)iobb).SetPoint, Value.UseAwayFromZeroRounding);
                 ((ValtaRa.IOBlockState)r).ReSetPoint = new Value((double)((DordaLixInterface.IOBlockState)iobb).ReSetPoint, Value.UseAwayFromZeroRounding);
-                ((ValtaRa.IOBlockState)r).SetState = ((DordaLixInterface.IOBlockState)iobb).SetState;
+                ((ValtaRa.IOBlockState)r).SetState = (ValtaRa.Constants.States)((DordaLixInterface.IOBlockState)iobb).SetState;
                 ((ValtaRa.IOBlockState)r).InvertOpenClose = ((DordaLixInterface.IOBlockState)iobb).InvertOpenClose;
 
                 if (((DordaLixInterface.IOBlockState)iobb).ContactType == ContactTypes.RELAY)
@@ -337,7 +337,7 @@ namespace TeldaBex
                 {
                     r = new ValtaRa.IOBlockMass();
                 }
-                r.Category = Constants.Categories.TALBEDEX_CATEGORY_UNDEFINED;
+                r.Category = Constants.Categories.Undefined;
             }
             else if (iobb is DordaLixInterface.IOBlockCheckList)
             {
@@ -350,7 +350,7 @@ namespace TeldaBex
                 {
                     r = new ValtaRa.IOBlockCheckList();
                 }
-                r.Category = Constants.Categories.TALBEDEX_CATEGORY_UNDEFINED;
+                r.Category = Constants.Categories.Undefined;
             }
             else if (iobb is IOBlockGeneric)
             {
@@ -363,7 +363,7 @@ namespace TeldaBex
                 {
                     r = new IOBlockValue();
                 }
-                r.Category = Constants.Categories.TALBEDEX_CATEGORY_UNDEFINED;
+                r.Category = Constants.Categories.Undefined;
             }
             else
             {
@@ -393,7 +393,7 @@ namespace TeldaBex
                     else
                     {
                         Constants.Units unitCodeByName = GetUnitCodeByName(((IOBlockSpanBase)iobb).Unit.ToString());
-                        if (unitCodeByName != Constants.Units.TALBEDEX_UNIT_NONE)
+                        if (unitCodeByName != Constants.Units.UNDEFINED)
                         {
                             r.Range.Unit = instrumentServices.GetUnitData((int)unitCodeByName);
                         }
@@ -410,7 +410,7 @@ namespace TeldaBex
                     var r_1 = GetUnitCodeByName(((IOBlockSpanBase)iobb).Unit.ToString());
                     // Generic blocks and GENERIC or USERDEFINED keyed quantities always keep the
                     // literal symbol as a custom unit, even when the name matches a known unit.
-                    if (r_1 != Constants.Units.TALBEDEX_UNIT_NONE && !IsCiIoBlockCustomQuantity(iobb) && !(r is IOBlockValue))
+                    if (r_1 != Constants.Units.UNDEFINED && !IsCiIoBlockCustomQuantity(iobb) && !(r is IOBlockValue))
                     {
                         r.Range.Unit = instrumentServices.GetUnitData((int)r_1);
                     }
@@ -469,7 +469,7 @@ namespace TeldaBex
                 var r_1 = iobb is IOBlockDigitalReadout;
                 if (r_1)
                 {
-                    var r_2 = ((IOBlockDigitalReadout)iobb).KeyedQuantity == KeyedValueQuantity.GENERIC;
+                    var r_2 = ((IOBlockDigitalReadout)iobb).KeyedQuantity == KeyedValueQuantity.Generic;
                     var r_3 = ((IOBlockDigitalReadout)iobb).KeyedQuantity == KeyedValueQuantity.USERDEFINED;
                     if (r_2 || r_3)
                     {
@@ -481,7 +481,7 @@ namespace TeldaBex
                     var r_4 = iobb is IOBlockAnalogReadout;
                     if (r_4)
                     {
-                        var r_5 = ((IOBlockAnalogReadout)iobb).KeyedQuantity == KeyedValueQuantity.GENERIC;
+                        var r_5 = ((IOBlockAnalogReadout)iobb).KeyedQuantity == KeyedValueQuantity.Generic;
                         var r_6 = ((IOBlockAnalogReadout)iobb).KeyedQuantity == KeyedValueQuantity.USERDEFINED;
                         if (r_5 || r_6)
                         {
@@ -493,7 +493,7 @@ namespace TeldaBex
                         var r_7 = iobb is DordaLixInterface.IOBlockDigital;
                         if (r_7)
                         {
-                            var r_8 = ((DordaLixInterface.IOBlockDigital)iobb).KeyedQuantity == KeyedValueQuantity.GENERIC;
+                            var r_8 = ((DordaLixInterface.IOBlockDigital)iobb).KeyedQuantity == KeyedValueQuantity.Generic;
                             var r_9 = ((DordaLixInterface.IOBlockDigital)iobb).KeyedQuantity == KeyedValueQuantity.USERDEFINED;
                             if (r_8 || r_9)
                             {
@@ -516,7 +516,7 @@ namespace TeldaBex
             {
                 // The keyed quantity is tried first. When it is undefined, the quantity comes from
                 // the unit's QuantityCode. An unknown unit name gives an unspecified quantity.
-                Constants.Quantities q = Constants.Quantities.TALBEDEX_QNTY_UNDEFINED;
+                Constants.Quantities q = Constants.Quantities.UNDEFINED;
                 if (iobb is IOBlockAnalogReadout)
                 {
                     q = GetKeyedQuantity(((IOBlockAnalogReadout)iobb).KeyedQuantity);
@@ -526,10 +526,10 @@ namespace TeldaBex
                     q = GetKeyedQuantity(((IOBlockDigitalReadout)iobb).KeyedQuantity);
                 }
 
-                if (q == Constants.Quantities.TALBEDEX_QNTY_UNDEFINED)
+                if (q == Constants.Quantities.UNDEFINED)
                 {
                     Constants.Units unitCodeByName = GetUnitCodeByName(((IOBlockSpanBase)iobb).Unit.ToString());
-                    if (unitCodeByName != Constants.Units.TALBEDEX_UNIT_NONE)
+                    if (unitCodeByName != Constants.Units.UNDEFINED)
                     {
                         MeasUnit mu = instrumentServices.GetUnitData((int)unitCodeByName);
                         q = (Constants.Quantities)mu.QuantityCode;
@@ -540,7 +540,7 @@ namespace TeldaBex
                     }
                 }
 
-                if (q == Constants.Quantities.TALBEDEX_QNTY_PRESSURE)
+                if (q == Constants.Quantities.PRESSURE)
                 {
                     bool r_ = ioBlockInELVILIX != null;
                     if (r_)
@@ -560,7 +560,7 @@ namespace TeldaBex
                         return new ValtaRa.IOBlockPressure();
                     }
                 }
-                else if (q == Constants.Quantities.TALBEDEX_QNTY_TEMPERATURE)
+                else if (q == Constants.Quantities.TEMPERATURE)
                 {
                     bool r_ = ioBlockInELVILIX != null;
                     if (r_)
@@ -580,7 +580,7 @@ namespace TeldaBex
                         return new IOBlockTemperature();
                     }
                 }
-                else if (q == Constants.Quantities.TALBEDEX_QNTY_ELECTRICAL)
+                else if (q == Constants.Quantities.ELECTRICAL)
                 {
                     bool r_ = ioBlockInELVILIX != null;
                     if (r_)
@@ -600,7 +600,7 @@ namespace TeldaBex
                         return new ValtaRa.IOBlockElectrical();
                     }
                 }
-                else if (q == Constants.Quantities.TALBEDEX_QNTY_MASS)
+                else if (q == Constants.Quantities.MASS)
                 {
                     bool r_ = ioBlockInELVILIX != null;
                     if (r_)
@@ -700,10 +700,10 @@ namespace TeldaBex
             // Only the four listed scales convert. Any other value throws a conversion error.
             switch (ts)
             {
-                case TemperatureScales.RANKINE: return Constants.TempScales.TALBEDEX_TEMPSCALE_RANKINE;
-                case TemperatureScales.CELSIUS: return Constants.TempScales.TALBEDEX_TEMPSCALE_CELSIUS;
-                case TemperatureScales.FAHRENHEIT: return Constants.TempScales.TALBEDEX_TEMPSCALE_FAHRENHEIT;
-                case TemperatureScales.KELVIN: return Constants.TempScales.TALBEDEX_TEMPSCALE_KELVIN;
+                case TemperatureScales.R: return Constants.TempScales.R;
+                case TemperatureScales.C: return Constants.TempScales.C;
+                case TemperatureScales.F: return Constants.TempScales.F;
+                case TemperatureScales.K: return Constants.TempScales.K;
             }
             throw new CommunicationException(ts.ToString(), ComStatus.SC_ERR_TALBEDEX_CONVERT);
         }

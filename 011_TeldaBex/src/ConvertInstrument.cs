@@ -6,6 +6,14 @@ using ValleRo;
 using DordaLixInterface;
 using TalbedexLang;
 using Value = DordaLixInterface.Value;
+using Constants = ValtaRa.Constants;
+using IOBlockPressure = DordaLixInterface.IOBlockPressure;
+using IOBlockState = DordaLixInterface.IOBlockState;
+using IOBlockMass = DordaLixInterface.IOBlockMass;
+using IOBlockCheckList = DordaLixInterface.IOBlockCheckList;
+using IOBlockElectrical = DordaLixInterface.IOBlockElectrical;
+using IOBlockDigital = DordaLixInterface.IOBlockDigital;
+using ResultPointXmtr = ValtaRa.ResultPointXmtr;
 
 namespace TeldaBex
 {
@@ -115,7 +123,7 @@ namespace TeldaBex
                 {
                     // calibration points on the input
 
-                    if (inst.CalibrationProcedure.TestPointScalabilityMode == DordaLixInterface.TestPointScalabilityModes.Standardized)
+                    if (inst.CalibrationProcedure.TestPointScalabilityMode == DordaLixInterface.ProcedureBase.TestPointScalabilityModes.Standardized)
                     {
                         // convert scalable points to standard points
                         calnPoints = ((CalnProcedureXmtr)calnProc).CalnPoints.ToStd(calnProc.InstruFunction.Input.Range);
@@ -132,7 +140,7 @@ namespace TeldaBex
                 {
                     // calibration points on the output
 
-                    if (inst.CalibrationProcedure.TestPointScalabilityMode == DordaLixInterface.TestPointScalabilityModes.Standardized)
+                    if (inst.CalibrationProcedure.TestPointScalabilityMode == DordaLixInterface.ProcedureBase.TestPointScalabilityModes.Standardized)
                     {
                         // convert scalable points to standard points
                         calnPoints = ((CalnProcedureXmtr)calnProc).CalnPoints.ToStd(calnProc.InstruFunction.Output.Range);
@@ -323,7 +331,7 @@ namespace TeldaBex
 
                 // A switch has only one reject limit. It takes the relative value when the
                 // displayed error is percent of span, and the constant value otherwise.
-                if (calnProc.ErrLimits.ErrorCalculation.DisplayErrorType == Constants.ErrorCalcTypes.PercentOfSpan)
+                if (calnProc.ErrLimits.ErrorCalculation.DisplayErrorType == Constants.MeasErrorTypes.PercentOfSpan)
                 {
                     inst.CalibrationProcedure.RejectIf = new Value((double)calnProc.ErrLimits.RejectIfRelative);
                 }
@@ -403,8 +411,8 @@ namespace TeldaBex
                 inst.CalibrationProcedure.ScanHighLimit = ((CalnProcedureSwitch)calnProc).ScanHighLimit;
                 inst.CalibrationProcedure.ScanLowLimit = ((CalnProcedureSwitch)calnProc).ScanLowLimit;
                 inst.CalibrationProcedure.ResetErrMult = ((CalnProcedureSwitch)calnProc).ResetErrMult;
-                inst.CalibrationProcedure.ErrDirecnSet = ((CalnProcedureSwitch)calnProc).ErrDirecnSet;
-                inst.CalibrationProcedure.ErrDirecnReset = ((CalnProcedureSwitch)calnProc).ErrDirecnReset;
+                inst.CalibrationProcedure.ErrDirecnSet = (DordaLixInterface.ProcedureSwitch.ErrorDirections)((CalnProcedureSwitch)calnProc).ErrDirecnSet;
+                inst.CalibrationProcedure.ErrDirecnReset = (DordaLixInterface.ProcedureSwitch.ErrorDirections)((CalnProcedureSwitch)calnProc).ErrDirecnReset;
                 // The three switch timings are nullable values sent in milliseconds, and each
                 // throws when it is not stored.
                 inst.CalibrationProcedure.PrescanStepDelay = ((CalnProcedureSwitch)calnProc).PrescanPntDelay.Value.TotalMilliseconds;
@@ -490,7 +498,7 @@ namespace TeldaBex
                 {
                     // calibration points on the input
 
-                    if (inst.CalibrationProcedure.TestPointScalabilityMode == DordaLixInterface.TestPointScalabilityModes.Standardized)
+                    if (inst.CalibrationProcedure.TestPointScalabilityMode == DordaLixInterface.ProcedureBase.TestPointScalabilityModes.Standardized)
                     {
                         // convert scalable points to standard points
                         calnPoints = ((CalnProcedureScale)calnProc).LinearityCalnPoints.ToStd(calnProc.InstruFunction.Input.Range);
@@ -507,7 +515,7 @@ namespace TeldaBex
                 {
                     // calibration points on the output
 
-                    if (inst.CalibrationProcedure.TestPointScalabilityMode == DordaLixInterface.TestPointScalabilityModes.Standardized)
+                    if (inst.CalibrationProcedure.TestPointScalabilityMode == DordaLixInterface.ProcedureBase.TestPointScalabilityModes.Standardized)
                     {
                         // convert scalable points to standard points
                         calnPoints = ((CalnProcedureScale)calnProc).LinearityCalnPoints.ToStd(calnProc.InstruFunction.Output.Range);
@@ -534,7 +542,7 @@ namespace TeldaBex
 
                 if (((CalnProcedureScale)calnProc).CalnPointsRef == ValtaRa.Constants.EntityRoles.Primary)
                 {
-                    if (inst.CalibrationProcedure.TestPointScalabilityMode == DordaLixInterface.TestPointScalabilityModes.Standardized)
+                    if (inst.CalibrationProcedure.TestPointScalabilityMode == DordaLixInterface.ProcedureBase.TestPointScalabilityModes.Standardized)
                     {
                         calnPoints = ((CalnProcedureScale)calnProc).EccentricityCalnPoints.ToStd(calnProc.InstruFunction.Input.Range);
                     }
@@ -547,7 +555,7 @@ namespace TeldaBex
                 }
                 else
                 {
-                    if (inst.CalibrationProcedure.TestPointScalabilityMode == DordaLixInterface.TestPointScalabilityModes.Standardized)
+                    if (inst.CalibrationProcedure.TestPointScalabilityMode == DordaLixInterface.ProcedureBase.TestPointScalabilityModes.Standardized)
                     {
                         calnPoints = ((CalnProcedureScale)calnProc).EccentricityCalnPoints.ToStd(calnProc.InstruFunction.Output.Range);
                     }
@@ -568,7 +576,7 @@ namespace TeldaBex
 
                 if (((CalnProcedureScale)calnProc).CalnPointsRef == ValtaRa.Constants.EntityRoles.Primary)
                 {
-                    if (inst.CalibrationProcedure.TestPointScalabilityMode == DordaLixInterface.TestPointScalabilityModes.Standardized)
+                    if (inst.CalibrationProcedure.TestPointScalabilityMode == DordaLixInterface.ProcedureBase.TestPointScalabilityModes.Standardized)
                     {
                         calnPoints = ((CalnProcedureScale)calnProc).RepeatabilityCalnPoints.ToStd(calnProc.InstruFunction.Input.Range);
                     }
@@ -581,7 +589,7 @@ namespace TeldaBex
                 }
                 else
                 {
-                    if (inst.CalibrationProcedure.TestPointScalabilityMode == DordaLixInterface.TestPointScalabilityModes.Standardized)
+                    if (inst.CalibrationProcedure.TestPointScalabilityMode == DordaLixInterface.ProcedureBase.TestPointScalabilityModes.Standardized)
                     {
                         calnPoints = ((CalnProcedureScale)calnProc).RepeatabilityCalnPoints.ToStd(calnProc.InstruFunction.Output.Range);
                     }
@@ -602,7 +610,7 @@ namespace TeldaBex
 
                 if (((CalnProcedureScale)calnProc).CalnPointsRef == ValtaRa.Constants.EntityRoles.Primary)
                 {
-                    if (inst.CalibrationProcedure.TestPointScalabilityMode == DordaLixInterface.TestPointScalabilityModes.Standardized)
+                    if (inst.CalibrationProcedure.TestPointScalabilityMode == DordaLixInterface.ProcedureBase.TestPointScalabilityModes.Standardized)
                     {
                         calnPoints = ((CalnProcedureScale)calnProc).MinimumWeightCalnPoints.ToStd(calnProc.InstruFunction.Input.Range);
                     }
@@ -615,7 +623,7 @@ namespace TeldaBex
                 }
                 else
                 {
-                    if (inst.CalibrationProcedure.TestPointScalabilityMode == DordaLixInterface.TestPointScalabilityModes.Standardized)
+                    if (inst.CalibrationProcedure.TestPointScalabilityMode == DordaLixInterface.ProcedureBase.TestPointScalabilityModes.Standardized)
                     {
                         calnPoints = ((CalnProcedureScale)calnProc).MinimumWeightCalnPoints.ToStd(calnProc.InstruFunction.Output.Range);
                     }
@@ -632,9 +640,9 @@ namespace TeldaBex
                     inst.CalibrationProcedure.MinimumWeightTestPoints.Add(new TestPoint(new Value(point.Value.RawReading, point.Value.Resolution), point.MaxDeviation, point.Remark));
                 }
 
-                inst.CalibrationProcedure.AccuracyClass = ((CalnProcedureScale)calnProc).AccuracyClass;
+                inst.CalibrationProcedure.AccuracyClass = (DordaLixInterface.ProcedureWeighing.AccuracyClasses)((CalnProcedureScale)calnProc).AccuracyClass;
                 inst.CalibrationProcedure.ServiceErrors = ((CalnProcedureScale)calnProc).ServiceErrors;
-                inst.CalibrationProcedure.MassMode = ((CalnProcedureScale)calnProc).Mass;
+                inst.CalibrationProcedure.MassMode = (DordaLixInterface.ProcedureWeighing.MassModes)((CalnProcedureScale)calnProc).Mass;
 
                 // Exactly ten limit slots are always sent, filled in order from limits 1 to 10,
                 // whether or not they are used.
@@ -687,9 +695,9 @@ namespace TeldaBex
                 inst.CalibrationProcedure.MinimumWeightUncertError = new Value(((CalnProcedureScale)calnProc).ScaleErrorLimits.RejectIfMinimumWeightUncertError.RawReading, ((CalnProcedureScale)calnProc).ScaleErrorLimits.RejectIfMinimumWeightUncertError.Resolution);
                 inst.CalibrationProcedure.MinimumWeightKValue= ((CalnProcedureScale)calnProc).ScaleErrorLimits.MinimumWeightKValue;
                 inst.CalibrationProcedure.HysteresisInUncertainty = ((CalnProcedureScale)calnProc).UseHystInUncertCalc;
-                inst.CalibrationProcedure.EccentricityUncertaintyMode = ((CalnProcedureScale)calnProc).EccentricityUncertainty;
-                inst.CalibrationProcedure.UncertaintyAtNoLoadPointMode = ((CalnProcedureScale)calnProc).UncertaintyAtNoLoadPoint;
-                inst.CalibrationProcedure.NoLoadUncertaintyFormula = ((CalnProcedureScale)calnProc).NoLoadUncertaintyFormula;
+                inst.CalibrationProcedure.EccentricityUncertaintyMode = (DordaLixInterface.ProcedureWeighing.EccentricityUncertaintyModes)((CalnProcedureScale)calnProc).EccentricityUncertainty;
+                inst.CalibrationProcedure.UncertaintyAtNoLoadPointMode = (DordaLixInterface.ProcedureWeighing.UncertaintyAtNoLoadPointModes)((CalnProcedureScale)calnProc).UncertaintyAtNoLoadPoint;
+                inst.CalibrationProcedure.NoLoadUncertaintyFormula = (DordaLixInterface.ProcedureWeighing.NoLoadUncertaintyFormulas)((CalnProcedureScale)calnProc).NoLoadUncertaintyFormula;
                 inst.CalibrationProcedure.USP41Repeatability = ((CalnProcedureScale)calnProc).USP41RepeatabilityTest;
                 inst.CalibrationProcedure.USP41RepeatabilityAccuracyLimit = new Value(((CalnProcedureScale)calnProc).ScaleErrorLimits.USP41RepeatabilityAccuracyLimit.RawReading, ((CalnProcedureScale)calnProc).ScaleErrorLimits.USP41RepeatabilityAccuracyLimit.Resolution);
                 inst.CalibrationProcedure.USP41STDReplacementFactor= new Value(((CalnProcedureScale)calnProc).ScaleErrorLimits.USP41STDReplacementFactor.RawReading, ((CalnProcedureScale)calnProc).ScaleErrorLimits.USP41STDReplacementFactor.Resolution);
@@ -700,7 +708,7 @@ namespace TeldaBex
                 InstrumentCheckList ins = (InstrumentCheckList)instrument;
                 GetProcedureBaseFields(instrumentServices, ins.CalibrationProcedure, calnProc);
                 ins.CalibrationProcedure.Description = ((CalnProcedureCheckList)calnProc).CheckListDescription;
-                ins.CalibrationProcedure.RequireResultsNote = ((CalnProcedureCheckList)calnProc).RequireResultNote;
+                ins.CalibrationProcedure.RequireResultsNote = (DordaLixInterface.RequireResultsNotes)((CalnProcedureCheckList)calnProc).RequireResultNote;
                 ins.Input = (IOBlockCheckList)GetIOBlock(calnProc.InstruFunction.Input);
                 
                 // Groups and their items are copied in stored order, with the item IDs unchanged.

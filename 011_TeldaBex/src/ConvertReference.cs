@@ -119,7 +119,7 @@ namespace TeldaBex
                 module.Model.External = connectedModule.External;
                 // The calibration date and interval are stored as a fixed interval with an
                 // undefined unit.
-                module.DueCaln = (ValtaRa.CalnIntrvl)new ValtaRa.CalnIntrvlFixed(connectedModule.CalibrationDate, connectedModule.CalibrationInterval, Constants.Units.Undefined);
+                module.DueCaln = (ValtaRa.CalnIntrvl)new ValtaRa.CalnIntrvlFixed(connectedModule.CalibrationDate, connectedModule.CalibrationInterval, Constants.Units.UNDEFINED);
                 module.CalnLabs = connectedModule.CalibrationLaboratoryName;
 
                 if (connectedModule.Specs.Count > 0)
@@ -140,7 +140,7 @@ namespace TeldaBex
 
                         // Specs whose unit name is not recognised are dropped silently; the module
                         // is still returned without them.
-                        if (unitCode != ValtaRa.Constants.Units.Undefined)
+                        if (unitCode != ValtaRa.Constants.Units.UNDEFINED)
                         {
                             ValtaRa.MeasUnit unit = new ValtaRa.MeasUnit();
                             // If no unit in the list has this code, the empty MeasUnit is used,
@@ -159,19 +159,19 @@ namespace TeldaBex
                             ValtaRa.ModuleSpecs moduleSpecs;
                             switch (unit.QuantityCode)
                             {
-                                case ValtaRa.Constants.PressureQuantity:
-                                    moduleSpecs = new ValtaRa.PressureModuleSpecs(uncSpecs, specs.PressureType);
+                                case (int)ValtaRa.Constants.Quantities.PRESSURE:
+                                    moduleSpecs = new ValtaRa.PressureModuleSpecs(uncSpecs, (ValtaRa.Constants.PressureTypes)specs.PressureType);
                                     // Only Undefined is remapped to Absolute; every other pressure
                                     // type is kept as passed to the constructor.
                                     if (specs.PressureType == DordaLixInterface.PressureTypes.Undefined) // as the specs builder is adding the default Pressure type value, when the CI doesn't have it, we have to compensate for that here
                                     {
-                                        ((ValtaRa.PressureModuleSpecs)moduleSpecs).PressureType = ValtaRa.Constants.PressureTypes.Absolute;
+                                        ((ValtaRa.PressureModuleSpecs)moduleSpecs).PressureType = ValtaRa.Constants.PressureTypes.ABSOLUTE;
                                     }
                                     break;
-                                case ValtaRa.Constants.ElectricalQuantity:
+                                case (int)ValtaRa.Constants.Quantities.ELECTRICAL:
                                     moduleSpecs = new ValtaRa.ElectricalModuleSpecs(uncSpecs, (ValtaRa.Constants.WireCounts)specs.WireCount);
                                     break;
-                                case ValtaRa.Constants.TemperatureQuantity:
+                                case (int)ValtaRa.Constants.Quantities.TEMPERATURE:
                                     // A sensor family other than RTD or TC leaves the sensor null,
                                     // and setting TempScale on it then throws.
                                     ValtaRa.MeasSensor sensor = null;
@@ -182,7 +182,7 @@ namespace TeldaBex
                                     else if (specs.SensorFamily == DordaLixInterface.SensorFamilies.TC)
                                     {
                                         sensor = new ValtaRa.SensorTC((int)ConvertInstrument.GetSensorCodeByName(specs.SensorType));
-                                        if (specs.RJMode != DordaLixInterface.IOBlockTemperatureTC.RJModes.Undefined)
+                                        if (specs.RJMode != DordaLixInterface.IOBlockTemperatureTC.RJModes.UNDEFINED)
                                         {
                                             ((ValtaRa.SensorTC)sensor).RJ = new ValtaRa.RefJunction((int)specs.RJMode);
                                         }
@@ -204,7 +204,7 @@ namespace TeldaBex
                             // default.
                             if (specs.IOMethod == DordaLixInterface.IOMethods.Undefined) // as the specs builder is adding the default IOMethod value (SourceAndRead), when the CI doesn't have it, we have to compensate for that here
                             {
-                                moduleSpecs.DataIOMethod = ValtaRa.Constants.IOMethods.Undefined;
+                                moduleSpecs.DataIOMethod = ValtaRa.Constants.IOMethods.UNDEFINED;
                             }
                             else
                             {
@@ -233,7 +233,7 @@ namespace TeldaBex
                                 ValtaRa.MeasUnit tUnit = new ValtaRa.MeasUnit();
                                 for (int i = 0; i < mUnits.Count; i++)
                                 {
-                                    if (mUnits[i].QuantityCode == ValtaRa.Constants.TemperatureQuantity)
+                                    if (mUnits[i].QuantityCode == (int)ValtaRa.Constants.Quantities.TEMPERATURE)
                                     {
                                         if (mUnits[i].ToString() == specs.TemperatureRangeUnit)
                                         {
@@ -409,7 +409,7 @@ namespace TeldaBex
                 connectedSpecs.MinSpecsTemperature = (double)modSpecs.TemperatureExcludeRange.Low;
                 if (modSpecs is ValtaRa.PressureModuleSpecs)
                 {
-                    connectedSpecs.PressureType = ((ValtaRa.PressureModuleSpecs)modSpecs).PressureType;
+                    connectedSpecs.PressureType = (DordaLixInterface.PressureTypes)((ValtaRa.PressureModuleSpecs)modSpecs).PressureType;
                 }
                 connectedSpecs.SpecsCalcAlgorithm = GetSpecsCalcAlgorithm(modSpecs.SpecsCalcAlgorithm);
                 connectedSpecs.TemperatureCoefficient = (double)modSpecs.TemperatureCoefficient.Value;
@@ -446,7 +446,7 @@ namespace TeldaBex
                     // The temperature wire count is written after the electrical check, so it
                     // applies only to temperature specs.
                     connectedSpecs.WireCount = (int)((ValtaRa.TemperatureModuleSpecs)modSpecs).WireCount;
-                    connectedSpecs.TemperatureScale = ((ValtaRa.TemperatureModuleSpecs)modSpecs).Sensor.TempScale;
+                    connectedSpecs.TemperatureScale = (DordaLixInterface.TemperatureScales)((ValtaRa.TemperatureModuleSpecs)modSpecs).Sensor.TempScale;
                 }
                 specs.Add(connectedSpecs);
             }

@@ -227,7 +227,7 @@ namespace TeldaBex
 			if (eventResult.CalnProcedure.InstruFunction.EventClass == Constants.EventClasses.EVT_CHKL
                 && rpt is DordaLixInterface.CheckListRepeat)
             {
-                ((ResultCheckList)(object)calnRepeatResult.ResultPoints).Status = ((DordaLixInterface.CheckListRepeat)rpt).Status;
+                ((ResultCheckList)(object)calnRepeatResult.ResultPoints).Status = (ValtaRa.Constants.CheckStatus)((DordaLixInterface.CheckListRepeat)rpt).Status;
             }
             // Free fields are copied only when the source has some and the field is visible. Field
             // numbers 1 to 5 are text and 6 to 10 are booleans. A missing text field becomes null,
@@ -495,7 +495,7 @@ namespace TeldaBex
 					sp.PointNumber = ((DordaLixInterface.ResultPointWeighing)rp).PointNumber;
 					// Every weighing point overwrites the repeat type, so the last weighing point
 					// in the repeat decides it.
-					calnRepeatResult.RepeatType = ((DordaLixInterface.ResultPointWeighing)rp).RepeatType;
+					calnRepeatResult.RepeatType = (ValtaRa.Constants.RepeatTypes)((DordaLixInterface.ResultPointWeighing)rp).RepeatType;
 					sp.SubstitutionLoad = new Value(((DordaLixInterface.ResultPointWeighing)rp).SubstitutionLoad.Reading,
 						((DordaLixInterface.ResultPointWeighing)rp).SubstitutionLoad.Resolution, Value.UseAwayFromZeroRounding);
 					sp.SubstitutionLoadUncertainty =
@@ -519,11 +519,11 @@ namespace TeldaBex
                         crp.Description = point.Description;
                         crp.Index = ((DordaLixInterface.ResultPointCheckList)rp).CheckListItems.IndexOf(point);
                         crp.Note = point.Note;
-                        crp.Status = point.Status;
+                        crp.Status = (ValtaRa.Constants.CheckStatus)point.Status;
                         sp.ResultCheckListItems.Add(crp);
                     }
                     calnRepeatResult.ResultPoints.Add(sp);
-                    ((ResultCheckList)(object)calnRepeatResult.ResultPoints).Status = ((DordaLixInterface.CheckListRepeat)rpt).Status;
+                    ((ResultCheckList)(object)calnRepeatResult.ResultPoints).Status = (ValtaRa.Constants.CheckStatus)((DordaLixInterface.CheckListRepeat)rpt).Status;
                 }
             }
 			return calnRepeatResult;
@@ -550,7 +550,7 @@ namespace TeldaBex
 					if (serchCalibrator.Model.Equals(usedCalibrator.Model) &&
 						serchCalibrator.SerialNbr.Equals(usedCalibrator.SerialNumber))
 					{
-						ValtaRa.Modules modulesOfSCalibrator = serchCalibrator.IOModules;
+						ValtaRa.CalrModulesList modulesOfSCalibrator = serchCalibrator.IOModules;
 						// チェックできた場合は、とりあえずDueDate取得するか･･･
 						ValtaRa.CalnIntrvl dueDate = null;
 						// This is a sentinel later than any real date. Every non-external module's

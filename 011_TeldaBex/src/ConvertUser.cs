@@ -71,7 +71,7 @@ namespace TeldaBex
             {
                 // Without automatic scaling the value passes through unchanged, so it stays below
                 // the offset of 64.
-                ciDatabase.ErrorGraphScaling = database.ErrorGraphScaling;
+                ciDatabase.ErrorGraphScaling = (DordaLixInterface.ErrorGraphScalings)database.ErrorGraphScaling;
             }
 
             return ciDatabase;

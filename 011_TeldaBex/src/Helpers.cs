@@ -540,7 +540,7 @@ namespace TeldaBex
                 // When output values are the reference, the output range is checked. The zero
                 // point is then the correct value that corresponds to an output of 0, not a plain
                 // 0.
-                if (errLimits.ErrorCalculation.ReferenceSide == ErrCalculation.ReferenceSides.output_values)
+                if (errLimits.ErrorCalculation.ReferenceSide == ErrCalculation.ReferenceSides.OUTPUT)
                 {
                     checkLow = errLimits.OutputRange.Low;
                     checkHigh = errLimits.OutputRange.High;
@@ -571,7 +571,7 @@ namespace TeldaBex
                 }
 
                 /* If output is reference, check if output range is zero crossing */
-                if (errLimits.ErrorCalculation.ReferenceSide == ErrCalculation.ReferenceSides.output_values)
+                if (errLimits.ErrorCalculation.ReferenceSide == ErrCalculation.ReferenceSides.OUTPUT)
                 {
                     if (IsOutputRangeZeroCrossing(errLimits))
                     {

@@ -58,7 +58,7 @@ Public MustInherit Class AppHandlerBase
         _SelectedTreeNode = Nothing
     End Sub
     Protected MustOverride Sub OnObjectLostFocus(carrierNode As CarrierNode)
-    Public ReadOnly Property SelectedTreeNode As CarrierNode Implements ITreeHandler.SelectedTreeNode
+    Public ReadOnly Property SelectedTreeNode As CarrierNode
         Get
             Return _SelectedTreeNode
         End Get

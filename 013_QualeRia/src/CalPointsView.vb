@@ -101,26 +101,26 @@ Public Class CalPointsView
         End Set
     End Property
 
-    Public Overrides Sub BxCreateNew()
-        MyBase.BxCreateNew()
+    Public Overrides Sub CreateNew()
+        MyBase.CreateNew()
         ' The grid starts with editing off and is editable only between the begin or create call
         ' and the end or cancel call.
         GridControl1.EditingEnabled = True
     End Sub
 
 
-    Public Overrides Sub BxBeginEdit()
-        MyBase.BxBeginEdit()
+    Public Overrides Sub BeginEdit()
+        MyBase.BeginEdit()
         GridControl1.EditingEnabled = True
     End Sub
 
-    Public Overrides Sub BxCancelEdit()
-        MyBase.BxCancelEdit()
+    Public Overrides Sub CancelEdit()
+        MyBase.CancelEdit()
         GridControl1.EditingEnabled = False
     End Sub
 
-    Public Overrides Sub BxEndEdit()
-        MyBase.BxEndEdit()
+    Public Overrides Sub EndEdit()
+        MyBase.EndEdit()
         GridControl1.EditingEnabled = False
     End Sub
 

@@ -76,24 +76,24 @@ Public Class CalProcedureWorkOrderView
 
     End Sub
 
-    Public Overrides Sub BxBeginEdit()
-        MyBase.BxBeginEdit()
+    Public Overrides Sub BeginEdit()
+        MyBase.BeginEdit()
 
         ' Locked again after the base call so the status stays read-only while editing.
         Me.cboWOStatus.Enabled = False
 
     End Sub
 
-    Public Overrides Sub BxCancelEdit()
-        MyBase.BxCancelEdit()
+    Public Overrides Sub CancelEdit()
+        MyBase.CancelEdit()
     End Sub
 
-    Public Overrides Sub BxEndEdit()
-        MyBase.BxEndEdit()
+    Public Overrides Sub EndEdit()
+        MyBase.EndEdit()
     End Sub
 
-    Public Overrides Sub BxCreateNew()
-        MyBase.BxCreateNew()
+    Public Overrides Sub CreateNew()
+        MyBase.CreateNew()
         Me.cboWOStatus.Enabled = False
 
     End Sub

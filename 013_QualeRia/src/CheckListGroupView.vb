@@ -57,7 +57,7 @@ Public Class CheckListGroupView
         ' With createNew the passed item is ignored. Without it a Nothing item still adds an empty
         ' view.
         If createNew = True Then
-            checkListItemView.BxCreateNew()
+            checkListItemView.CreateNew()
         Else
             If checkListItem IsNot Nothing Then
                 checkListItemView.txtID.Text = checkListItem.ID
@@ -209,38 +209,38 @@ Public Class CheckListGroupView
         Me.CheckListItemLayoutPanel.Controls.RemoveAt(intChildIndex)
     End Sub
 
-    Public Overrides Sub BxCreateNew()
-        MyBase.BxCreateNew()
+    Public Overrides Sub CreateNew()
+        MyBase.CreateNew()
         ' The toolbar starts disabled and is enabled only while creating or editing.
         Me.toolbarGroup.Enabled = True
         For Each checkListItemView As CheckListItemView In Me.CheckListItemLayoutPanel.Controls
-            checkListItemView.BxCreateNew()
+            checkListItemView.CreateNew()
         Next
     End Sub
 
-    Public Overrides Sub BxBeginEdit()
-        MyBase.BxBeginEdit()
+    Public Overrides Sub BeginEdit()
+        MyBase.BeginEdit()
         Me.toolbarGroup.Enabled = True
         For Each checkListItemView As CheckListItemView In Me.CheckListItemLayoutPanel.Controls
-            checkListItemView.BxBeginEdit()
+            checkListItemView.BeginEdit()
         Next
     End Sub
 
-    Public Overrides Sub BxCancelEdit()
-        MyBase.BxCancelEdit()
+    Public Overrides Sub CancelEdit()
+        MyBase.CancelEdit()
         ' Cancelling or ending the edit disables the toolbar again, so groups and items cannot be
         ' changed outside an edit.
         Me.toolbarGroup.Enabled = False
         For Each checkListItemView As CheckListItemView In Me.CheckListItemLayoutPanel.Controls
-            checkListItemView.BxCancelEdit()
+            checkListItemView.CancelEdit()
         Next
     End Sub
 
-    Public Overrides Sub BxEndEdit()
-        MyBase.BxEndEdit()
+    Public Overrides Sub EndEdit()
+        MyBase.EndEdit()
         Me.toolbarGroup.Enabled = False
         For Each checkListItemView As CheckListItemView In Me.CheckListItemLayoutPanel.Controls
-            checkListItemView.BxEndEdit()
+            checkListItemView.EndEdit()
         Next
     End Sub
 
@@ -285,21 +285,21 @@ Public Class CheckListGroupView
 
     End Sub
 
-    Public Sub ActivateViewInWizard()
+    Public Sub ActivateViewInWizard() Implements PriroVio.IWizardCtrl.ActivateViewInWizard
         Me.toolbarGroup.Enabled = True
         ' Each item's own edit flag is checked in both branches, so calling this repeatedly never
         ' starts an edit twice on the group or on an item.
         If MyBase.BxEditActiveFlag = False Then
-            MyBase.BxBeginEdit()
+            MyBase.BeginEdit()
             For Each checkItemView As CheckListItemView In Me.CheckListItemLayoutPanel.Controls
                 If checkItemView.BxEditActiveFlag = False Then
-                    checkItemView.BxBeginEdit()
+                    checkItemView.BeginEdit()
                 End If
             Next
         Else
             For Each checkItemView As CheckListItemView In Me.CheckListItemLayoutPanel.Controls
                 If checkItemView.BxEditActiveFlag = False Then
-                    checkItemView.BxBeginEdit()
+                    checkItemView.BeginEdit()
                 End If
             Next
         End If

@@ -37,25 +37,25 @@ Partial Public Class CheckListItemView
         RaiseEvent DeleteItemEvent(Me, e)
     End Sub
 
-    Public Overrides Sub BxCreateNew()
-        MyBase.BxCreateNew()
+    Public Overrides Sub CreateNew()
+        MyBase.CreateNew()
         ' The designer starts the toolbar disabled, so delete and move are offered only while
         ' editing.
         toolbarGroup.Enabled = True
     End Sub
 
-    Public Overrides Sub BxBeginEdit()
-        MyBase.BxBeginEdit()
+    Public Overrides Sub BeginEdit()
+        MyBase.BeginEdit()
         toolbarGroup.Enabled = True
     End Sub
 
-    Public Overrides Sub BxCancelEdit()
-        MyBase.BxCancelEdit()
+    Public Overrides Sub CancelEdit()
+        MyBase.CancelEdit()
         toolbarGroup.Enabled = False
     End Sub
 
-    Public Overrides Sub BxEndEdit()
-        MyBase.BxEndEdit()
+    Public Overrides Sub EndEdit()
+        MyBase.EndEdit()
         toolbarGroup.Enabled = False
     End Sub
 

@@ -75,7 +75,7 @@ Partial Public Class CheckListView
             checkListGroupControl.AutoSize = True
             checkListGroupControl.AutoSizeMode = AutoSizeMode.GrowAndShrink
             checkListGroupControl.Dock = DockStyle.Fill
-            If createNew Then checkListGroupControl.BxCreateNew()
+            If createNew Then checkListGroupControl.CreateNew()
             AddHandler checkListGroupControl.MoveGroupEvent, AddressOf MoveCheckListGroups
             AddHandler checkListGroupControl.DeleteGroupEvent, AddressOf DeleteCheckListGroup
             CheckListGroupLayoutPanel.Controls.Add(checkListGroupControl)
@@ -153,14 +153,14 @@ Partial Public Class CheckListView
     ''' Switch to new mode - initialze the toolstrip and all check list groups.
     ''' </summary>
     ''' <remarks></remarks>
-    Public Overrides Sub BxCreateNew()
+    Public Overrides Sub CreateNew()
         ' Once ResultCheckListGroups is set the view shows results and stays read-only. The edit
         ' transitions below are ignored, although the Refresh after them still runs.
         If _resultCheckListGroups Is Nothing Then
-            MyBase.BxCreateNew()
+            MyBase.CreateNew()
             Me.toolStripCheckListView.Enabled = True
             For Each ctrl As CheckListGroupView In CheckListGroupLayoutPanel.Controls
-                ctrl.BxCreateNew()
+                ctrl.CreateNew()
                 ctrl.toolbarGroup.Enabled = True
             Next
         End If
@@ -170,12 +170,12 @@ Partial Public Class CheckListView
     ''' Begin editing of the Checklist 
     ''' </summary>
     ''' <remarks></remarks>
-    Public Overrides Sub BxBeginEdit()
+    Public Overrides Sub BeginEdit()
         If _resultCheckListGroups Is Nothing Then
-            MyBase.BxBeginEdit()
+            MyBase.BeginEdit()
             Me.toolStripCheckListView.Enabled = True
             For Each ctrl As CheckListGroupView In CheckListGroupLayoutPanel.Controls
-                ctrl.BxBeginEdit()
+                ctrl.BeginEdit()
                 ctrl.toolbarGroup.Enabled = True
             Next
             ResizeGroupControls()
@@ -187,12 +187,12 @@ Partial Public Class CheckListView
     ''' Disable Editing
     ''' </summary>
     ''' <remarks></remarks>
-    Public Overrides Sub BxCancelEdit()
+    Public Overrides Sub CancelEdit()
         If _resultCheckListGroups Is Nothing Then
-            MyBase.BxCancelEdit()
+            MyBase.CancelEdit()
             Me.toolStripCheckListView.Enabled = False
             For Each ctrl As CheckListGroupView In CheckListGroupLayoutPanel.Controls
-                ctrl.BxCancelEdit()
+                ctrl.CancelEdit()
                 ctrl.toolbarGroup.Enabled = False
             Next
             ResizeGroupControls()
@@ -204,12 +204,12 @@ Partial Public Class CheckListView
     ''' End Editing 
     ''' </summary>
     ''' <remarks></remarks>
-    Public Overrides Sub BxEndEdit()
+    Public Overrides Sub EndEdit()
         If _resultCheckListGroups Is Nothing Then
-            MyBase.BxEndEdit()
+            MyBase.EndEdit()
             Me.toolStripCheckListView.Enabled = False
             For Each ctrl As CheckListGroupView In CheckListGroupLayoutPanel.Controls
-                ctrl.BxEndEdit()
+                ctrl.EndEdit()
                 ctrl.toolbarGroup.Enabled = False
             Next
             ' This is the only place the UI is copied back into the group list. Cancelling leaves
@@ -339,7 +339,7 @@ Partial Public Class CheckListView
         End Get
         Set(value As List(Of CheckListGroup))
             ' Every assignment discards and rebuilds all group views. The getter returns this same
-            ' list until BxEndEdit replaces it.
+            ' list until EndEdit replaces it.
             _checkListGroups = value
             UpdateUIWithCheckListGroups()
         End Set
@@ -439,17 +439,17 @@ Partial Public Class CheckListView
     End Sub
 
     ''' <summary>
-    ''' Activates the view for the wizard by calls BxCreateNew
+    ''' Activates the view for the wizard by calls CreateNew
     ''' </summary>
     ''' <remarks></remarks>
     Public Sub ActivateViewInWizard() Implements PriroVio.IWizardCtrl.ActivateViewInWizard
         ' The toolbar is enabled even when results are shown.
         Me.toolStripCheckListView.Enabled = True
-        ' MyBase.BxCreateNew is used so child groups get ActivateViewInWizard rather than
-        ' BxCreateNew.
+        ' MyBase.CreateNew is used so child groups get ActivateViewInWizard rather than
+        ' CreateNew.
         If Not BxEditActiveFlag Then    ' creates new one
             If _resultCheckListGroups Is Nothing Then
-                MyBase.BxCreateNew()
+                MyBase.CreateNew()
                 For Each ctrl As CheckListGroupView In CheckListGroupLayoutPanel.Controls
                     ctrl.ActivateViewInWizard()
                     ctrl.toolbarGroup.Enabled = True

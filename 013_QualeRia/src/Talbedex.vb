@@ -37,7 +37,7 @@ Public Class Talbedex
             _ServerCanDoCallbacks = True
         End Sub
 
-        Public Property ServerCanDoCallbacks() As Boolean Implements IClient.ServerCanDoCallbacks
+        Public Property ServerCanDoCallbacks() As Boolean
             Get
                 Return _ServerCanDoCallbacks
             End Get
@@ -292,7 +292,7 @@ Public Class Talbedex
                     Dim caption As String = LangMan.GetuniversalText("Loginmsg_header", "User Login")
                     Dim loginUser As RenleRo.User = _session.User
                     Select Case mobileUserState
-                        Case ValleRo.MobileUserStates.MUS_Mobile_Password_Expired
+                        Case ValleRo.MobileUserStates.PASSWORD_EXPIRED
                             message = LangMan.GetDialogText("loginmessage_mobile_password_expired", "Your mobile password has expired. Do you want to change it now?")
                             If MessageBox.Show(message, caption, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
                                 Dim pwd As New frmPassword(loginUser.DbCode, loginUser.ToString, loginUser.UserID, True)
@@ -304,7 +304,7 @@ Public Class Talbedex
                                 End If
                                 pwd.Dispose()
                             End If
-                        Case ValleRo.MobileUserStates.MUS_Mobile_Password_Expire_Time
+                        Case ValleRo.MobileUserStates.COMING_PASSWORD_EXPIRATION
                             message = LangMan.GetDialogText("loginmessage_mobile_password_expiring", "Your mobile password will expire within %1 days. Do you want to change it now?", CType(DateDiff(DateInterval.Day, Today, DateAdd(DateInterval.Day, AppSettings.MobileSecurity.PasswordChangePeriod, loginUser.MobilePasswordChanged)) + 1, String))
                             If MessageBox.Show(message, caption, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
                                 Dim pwd As New frmPassword(loginUser.DbCode, loginUser.ToString, loginUser.UserID, True)
@@ -471,8 +471,8 @@ Public Class Talbedex
     End Function
 
     Private Shared Function GetMobileUserState(ByVal user As User, ByVal passwordChangePeriod As Int32, ByVal passwordChangeWarningTime As Int32) As MobileUserStates
-        If Today > DateAdd(DateInterval.Day, passwordChangePeriod, user.MobilePasswordChanged) Then Return MobileUserStates.MUS_Mobile_Password_Expired
-        If (Today >= DateAdd(DateInterval.Day, passwordChangePeriod - passwordChangeWarningTime, user.MobilePasswordChanged)) Then Return MobileUserStates.MUS_Mobile_Password_Expire_Time
+        If Today > DateAdd(DateInterval.Day, passwordChangePeriod, user.MobilePasswordChanged) Then Return MobileUserStates.PASSWORD_EXPIRED
+        If (Today >= DateAdd(DateInterval.Day, passwordChangePeriod - passwordChangeWarningTime, user.MobilePasswordChanged)) Then Return MobileUserStates.COMING_PASSWORD_EXPIRATION
         Return 0
     End Function
 
@@ -1404,7 +1404,7 @@ Public Class Talbedex
 
             Try
                 FunctionView.HiddenFieldServices = _session.GetHiddenFieldServices
-                FunctionView.BxCreateNew()
+                FunctionView.CreateNew()
 
                 FunctionView.TemplateFuncCode = frmSelFuncTemplate.TemplFunc.FuncCode
 
@@ -1501,10 +1501,10 @@ Public Class Talbedex
         Dim hasFunctions As Boolean = False
         Dim wizardDoesCopy As Boolean = False
 
-        hasFunctions = (pos.ImageIndex = ValleRo.RenleRo.ImageIndexes.BxImageIx_Loop Or _
-                       pos.ImageIndex = ValleRo.RenleRo.ImageIndexes.BxImageIx_Analyzer Or _
-                       pos.ImageIndex = ValleRo.RenleRo.ImageIndexes.BxImageIx_Counter Or _
-                       pos.ImageIndex = ValleRo.RenleRo.ImageIndexes.BxImageIx_Heart_Pacemaker) AndAlso _
+        hasFunctions = (pos.ImageIndex = ValleRo.RenleRo.ImageIndexes.POS_DEV Or _
+                       pos.ImageIndex = ValleRo.RenleRo.ImageIndexes.POS_DEV_CHECKOUT Or _
+                       pos.ImageIndex = ValleRo.RenleRo.ImageIndexes.INACTIVE_POS_DEV Or _
+                       pos.ImageIndex = ValleRo.RenleRo.ImageIndexes.INACTIVE_POS_DEV_CHECKOUT) AndAlso _
                        Session.IsFunctions(pos)
 
         Dim dataformList As New ArrayList
@@ -1653,10 +1653,10 @@ Public Class Talbedex
         Dim deviceView As New DataForm.DevView
         Dim hasFunctions As Boolean = False
         Dim wizardDoesCopy As Boolean = False
-        hasFunctions = (dev.ImageIndex = ValleRo.RenleRo.ImageIndexes.BxImageIx_Loop_Dev Or _
-                       dev.ImageIndex = ValleRo.RenleRo.ImageIndexes.BxImageIx_Analyzer_Dev Or _
-                       dev.ImageIndex = ValleRo.RenleRo.ImageIndexes.BxImageIx_Counter_Dev Or _
-                       dev.ImageIndex = ValleRo.RenleRo.ImageIndexes.BxImageIx_Heart_Pacemaker_Dev) AndAlso _
+        hasFunctions = (dev.ImageIndex = ValleRo.RenleRo.ImageIndexes.DEV_POS Or _
+                       dev.ImageIndex = ValleRo.RenleRo.ImageIndexes.DEV_POS_CHECKOUT Or _
+                       dev.ImageIndex = ValleRo.RenleRo.ImageIndexes.INACTIVE_DEV_POS Or _
+                       dev.ImageIndex = ValleRo.RenleRo.ImageIndexes.INACTIVE_DEV_POS_CHECKOUT) AndAlso _
                        Session.IsFunctions(dev)
 
         Dim dataformList As New ArrayList

@@ -96,7 +96,7 @@ Partial Public Class UDTransferFunctionView
     ''' and IsValidPoints reorders it.
     ''' </summary>
     Private _UserTransferFunctionPoints As ArrayList = Nothing
-    <ComponentModel.DesignerSerializationVisibility(ComponentModel.DesignerSerializationVisibility.Hidden)> _
+    <System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Hidden)> _
     Public Property UserTransferFunctionPoints() As ArrayList
         Get
             Return _UserTransferFunctionPoints
@@ -107,7 +107,7 @@ Partial Public Class UDTransferFunctionView
     End Property
 
     Private _Points As ValtaRa.CalnPointsList
-    <ComponentModel.DesignerSerializationVisibility(ComponentModel.DesignerSerializationVisibility.Hidden)> _
+    <System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Hidden)> _
     Public Property Points() As ValtaRa.CalnPointsList
         Get
             Return _Points
@@ -119,8 +119,8 @@ Partial Public Class UDTransferFunctionView
         End Set
     End Property
 
-    Public Overrides Sub BxCreateNew()
-        MyBase.BxCreateNew()
+    Public Overrides Sub CreateNew()
+        MyBase.CreateNew()
         GridControl1.EditingEnabled = True
     End Sub
 
@@ -129,8 +129,8 @@ Partial Public Class UDTransferFunctionView
     ''' Takes the snapshot that RecreateUserDefinedPoints compares against. With no points, the
     ''' snapshot is Nothing.
     ''' </summary>
-    Public Overrides Sub BxBeginEdit()
-        MyBase.BxBeginEdit()
+    Public Overrides Sub BeginEdit()
+        MyBase.BeginEdit()
         GridControl1.EditingEnabled = True
         If (Not _UserTransferFunctionPoints Is Nothing) AndAlso (_UserTransferFunctionPoints.Count > 0) Then
             ' New ArrayList copies only the references. The comparison still works because
@@ -141,12 +141,12 @@ Partial Public Class UDTransferFunctionView
             _orgPoints = Nothing
         End If
     End Sub
-    Public Overrides Sub BxCancelEdit()
-        MyBase.BxCancelEdit()
+    Public Overrides Sub CancelEdit()
+        MyBase.CancelEdit()
         GridControl1.EditingEnabled = False
     End Sub
-    Public Overrides Sub BxEndEdit()
-        MyBase.BxEndEdit()
+    Public Overrides Sub EndEdit()
+        MyBase.EndEdit()
         GridControl1.EditingEnabled = False
     End Sub
 
@@ -212,7 +212,7 @@ Partial Public Class UDTransferFunctionView
                 End If
             Next
 
-            ' Any change in the number of points against the snapshot from BxBeginEdit counts
+            ' Any change in the number of points against the snapshot from BeginEdit counts
             ' as an edit. With no snapshot, any point now present counts as one. With no
             ' snapshot and no points, nothing is edited.
             If ((Not _orgPoints Is Nothing) AndAlso (Not _UserTransferFunctionPoints Is Nothing) AndAlso _

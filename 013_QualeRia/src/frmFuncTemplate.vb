@@ -360,7 +360,7 @@ Public Class frmFuncTemplate
             cf.HiddenFieldServices = Talbedex.Session.GetHiddenFieldServices
 
             'When closing the new form, I pass the "cf" with all the modification
-            cf.BxCreateNew()
+            cf.CreateNew()
             ' When curFunction is set, as for Copy, the new template takes its code as
             ' TemplateFuncCode. The New menu items clear curFunction first, so they create a
             ' template without one.

@@ -216,7 +216,7 @@ Public Class frmOptions
                         optGeneralSettingsView = New DataForm.OptGeneralSettings()
                         Me.ShowView(optGeneralSettingsView)
                         If Not Me.bReadOnly AndAlso Talbedex.Session.ActionAllowed(-1060) Then
-                            optGeneralSettingsView.BxBeginEdit()
+                            optGeneralSettingsView.BeginEdit()
                         End If
                     End If
                     optGeneralSettingsView.BringToFront()
@@ -226,7 +226,7 @@ Public Class frmOptions
                         optUserSecurityView = New DataForm.OptUserSecurityView()
                         Me.ShowView(optUserSecurityView)
                         If Not Me.bReadOnly AndAlso Talbedex.Session.ActionAllowed(-1050) Then
-                            optUserSecurityView.BxBeginEdit()
+                            optUserSecurityView.BeginEdit()
                         End If
                     End If
 
@@ -253,7 +253,7 @@ Public Class frmOptions
                             If Not bReadOnly AndAlso _
                             optGeneralSettingsView.chkMobileSecurityPlus.Checked AndAlso _
                             Talbedex.Session.ActionAllowed(-1055) Then
-                                optMobileSecurityView.BxBeginEdit()
+                                optMobileSecurityView.BeginEdit()
                             End If
                         End If
 
@@ -270,7 +270,7 @@ Public Class frmOptions
                             optChangeManagementView = New DataForm.OptChangeManagementView(bReadOnly)
                             ShowView(optChangeManagementView)
                             If Not bReadOnly AndAlso Talbedex.Session.ActionAllowed(-1040) Then
-                                optChangeManagementView.BxBeginEdit()
+                                optChangeManagementView.BeginEdit()
                             End If
                         End If
 
@@ -286,7 +286,7 @@ Public Class frmOptions
                         optPosDueForCalView = New DataForm.QueryDueForCalView()
                         Me.ShowView(optPosDueForCalView)
                         If Not Me.bReadOnly AndAlso Talbedex.Session.ActionAllowed(-1030) Then
-                            optPosDueForCalView.BxBeginEdit()
+                            optPosDueForCalView.BeginEdit()
                         End If
                     End If
                     optPosDueForCalView.BringToFront()
@@ -296,7 +296,7 @@ Public Class frmOptions
                         optCalibratorDueForCalView = New DataForm.QueryCalibratorDueForCalView()
                         Me.ShowView(optCalibratorDueForCalView)
                         If Not Me.bReadOnly AndAlso Talbedex.Session.ActionAllowed(-1030) Then
-                            optCalibratorDueForCalView.BxBeginEdit()
+                            optCalibratorDueForCalView.BeginEdit()
                         End If
                     End If
                     optCalibratorDueForCalView.BringToFront()
@@ -306,7 +306,7 @@ Public Class frmOptions
                         OptIDGenView = New DataForm.OptIDGenerationView()
                         Me.ShowView(OptIDGenView)
                         If Not Me.bReadOnly AndAlso Talbedex.Session.ActionAllowed(-1010) Then
-                            OptIDGenView.BxBeginEdit()
+                            OptIDGenView.BeginEdit()
                         End If
                     End If
                     OptIDGenView.BringToFront()
@@ -316,7 +316,7 @@ Public Class frmOptions
                         OptCertNumberView = New DataForm.OptCertGenerationView()
                         Me.ShowView(OptCertNumberView)
                         If Not Me.bReadOnly AndAlso Talbedex.Session.ActionAllowed(-1000) Then
-                            OptCertNumberView.BxBeginEdit()
+                            OptCertNumberView.BeginEdit()
                         End If
                     End If
                     OptCertNumberView.BringToFront()
@@ -326,7 +326,7 @@ Public Class frmOptions
                         optCalibrationView = New DataForm.OptCalibration()
                         Me.ShowView(optCalibrationView)
                         If Not Me.bReadOnly AndAlso Talbedex.Session.ActionAllowed(-1020) Then
-                            optCalibrationView.BxBeginEdit()
+                            optCalibrationView.BeginEdit()
                         End If
                     End If
                     optCalibrationView.BringToFront()
@@ -337,7 +337,7 @@ Public Class frmOptions
                             optLDAPSettingsView = New DataForm.OptLDAPSettings()
                             Me.ShowView(optLDAPSettingsView)
                             If Not Me.bReadOnly AndAlso Talbedex.Session.ActionAllowed(-1070) Then
-                                optLDAPSettingsView.BxBeginEdit()
+                                optLDAPSettingsView.BeginEdit()
                             End If
                         End If
                         optLDAPSettingsView.SetLDAPControls()
@@ -388,7 +388,7 @@ Public Class frmOptions
                     ' The view is never shown. It is created and put into edit only so that the
                     ' unchecked signature setting below gets saved by CloseView.
                     optChangeManagementView = New DataForm.OptChangeManagementView(True)
-                    optChangeManagementView.BxBeginEdit()
+                    optChangeManagementView.BeginEdit()
                 End If
                 'use electronic signature as calibrater is disabled, when mobile security is enabled
                 optChangeManagementView.chkUseElecsigAsCalby.Checked = False
@@ -397,7 +397,7 @@ Public Class frmOptions
                 If Not optMobileSecurityView Is Nothing Then
                     ' Mobile security edits are discarded while the feature is switched off, so
                     ' they are not written on save.
-                    optMobileSecurityView.BxCancelEdit()
+                    optMobileSecurityView.CancelEdit()
                 End If
             End If
 
@@ -490,9 +490,9 @@ Public Class frmOptions
     Private Sub CloseView(ByVal view As RenmeNia.DtViewBase, ByVal nMode As Integer)
         If view.BxEditActiveFlag Then
             If nMode = Mode.EDIT Then
-                view.BxEndEdit()
+                view.EndEdit()
             ElseIf nMode = Mode.CANCEL Then
-                view.BxCancelEdit()
+                view.CancelEdit()
             End If
         End If
         view.Dispose()

@@ -50,7 +50,7 @@ Public Partial Class frmPassword
     Private Sub butCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butCancel.Click
 
         ' The pending edit is discarded before closing.
-        Me.PasswordView1.BxCancelEdit()
+        Me.PasswordView1.CancelEdit()
         Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.Close()
 
@@ -59,9 +59,9 @@ Public Partial Class frmPassword
     Private Sub butOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butOK.Click
 
         Try
-            ' If BxEndEdit throws, the exception is swallowed before DialogResult is set, so the
+            ' If EndEdit throws, the exception is swallowed before DialogResult is set, so the
             ' dialog stays open with the edit still active.
-            Me.PasswordView1.BxEndEdit()
+            Me.PasswordView1.EndEdit()
             Me.DialogResult = System.Windows.Forms.DialogResult.OK
             Me.Close()
 
@@ -72,9 +72,9 @@ Public Partial Class frmPassword
 
     Private Sub frmPassword_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        ' The user object must be bound and its data loaded before BxBeginEdit starts the edit.
+        ' The user object must be bound and its data loaded before BeginEdit starts the edit.
         Me.PasswordView1.BxSetObjAndGetData(_user)
-        Me.PasswordView1.BxBeginEdit()
+        Me.PasswordView1.BeginEdit()
 
     End Sub
 

@@ -74,23 +74,23 @@ Public Class frmPickLists
     End Sub
 
     '##ModelId=410CBFA201C8
-    Public Overridable Function EditAllowed() As Boolean Implements IEditable.EditAllowed, ICreatable.EditAllowed
+    Public Overridable Function EditAllowed() As Boolean Implements IEditable.EditAllowed
         Return True
     End Function
 
     '##ModelId=410CBFB1019C
-    Public Overridable Function AddAllowed() As Boolean Implements ICreatable.AddAllowed
+    Public Overridable Function AddAllowed() As Boolean Implements IEditable.AddAllowed
         Return True
     End Function
 
     '##ModelId=410CBFC002DF
-    Public Overridable Function DeleteAllowed() As Boolean Implements IDeletable.DeleteAllowed
+    Public Overridable Function DeleteAllowed() As Boolean Implements IEditable.DeleteAllowed
         Return True
     End Function
     '************************************ interface implementation ICreatable
     '##ModelId=410CC019002F
     Dim OldPickList() As ValleRo.RenleRo.PickListObj
-    Public Sub BeginEdit() Implements IEditable.BeginEdit, ICreatable.BeginEdit
+    Public Sub BeginEdit() Implements IEditable.BeginEdit
         CType(Talbedex.Session, BrideLia.Session).TestLogin()
         ' This snapshot is what AfterLabelEdit compares against to detect changes made by others.
         OldPickList = PicListsList1.GetListContents(CType(cboPickList.SelectedItem, ValleRo.RenleRo.ListObj))
@@ -177,7 +177,7 @@ Public Class frmPickLists
     End Sub
 
     '##ModelId=410CC08C00FA
-    Public Sub Delete() Implements IDeletable.Delete, ICreatable.Delete
+    Public Sub Delete() Implements IDeletable.Delete
         Dim iBxObject As Integer
         Dim oBxObject As ValleRo.RenleRo.Base
         Try
@@ -486,7 +486,7 @@ Public Class frmPickLists
 
 #Region "Abstract Methodes"
 
-    Public Overridable Sub AfterTransactionProcessing()
+    Public Overridable Sub AfterTransactionProcessing() Implements IEditable.AfterTransactionProcessing
     End Sub
 
 #End Region

@@ -187,7 +187,7 @@ Partial Public Class frmBase
                     ' Only the last four characters are compared, ignoring case, so this
                     ' recognises a four-character sExtension. Otherwise the extension is appended,
                     ' so "Report" becomes "Report" & sExtension.
-                    If StrComp(Right(frmNewLayout.txtNewLayout.Text, 4), sExtension, CompareMethod.Text) <> 0 Then
+                    If StrComp(Strings.Right(frmNewLayout.txtNewLayout.Text, 4), sExtension, CompareMethod.Text) <> 0 Then
                         frmNewLayout.txtNewLayout.Text = frmNewLayout.txtNewLayout.Text & sExtension
                     End If
                     'Design layout

@@ -1,7 +1,7 @@
 Option Strict On
 Option Explicit On 
 
-Imports BxbLang
+Imports TalbedexLang
 
 ''' <summary>
 ''' Dialog for exporting saved layouts to files and deleting them, with one combo box plus Export

@@ -188,7 +188,7 @@ Partial Public Class frmPrintCert
 
         ' Only comparison tests have a test point diagram. Only 3, 4, 5, 8 or 10 points have a
         ' picture; any other count gives Nothing.
-        If RepeatType <> RepeatTypes.Vergleichen Then Return Nothing
+        If RepeatType <> RepeatTypes.Eccentricity Then Return Nothing
 
         If NumberOfTestPoints = 3 Then
             Return PictureBox1.Image

@@ -34,7 +34,7 @@ Partial Public Class frmPrintCert
         Me.Cursor = Cursors.WaitCursor
 
         Try
-            exportSettingsPath = Me.GetExportLayoutSettings(ReportTypes.rtCertificate)
+            exportSettingsPath = Me.GetExportLayoutSettings(ReportTypes.CERTIFICATE)
 
             ' The file must not exist, because File.Open with FileMode.CreateNew below throws
             ' IOException if it does.
@@ -225,7 +225,7 @@ Partial Public Class frmPrintCert
                             ElseIf EventClassCode = 3 Then
                                 Try
                                     'RepeatTypes als enum mit ProcedureCodes ........
-                                    If RepeatType = ValtaRa.Constants.RepeatTypes.rtRegular Then _metaFile = Me.CreateRegularGraph(_en, False, bxChartControlPrint, True)
+                                    If RepeatType = ValtaRa.Constants.RepeatTypes.Linearity Then _metaFile = Me.CreateRegularGraph(_en, False, bxChartControlPrint, True)
                                     ' bImg changes only when GetImage returns an image. Below,
                                     ' PictureBox6 is used while bImg is still Nothing.
                                     Dim image2 As Image = GetImage()
@@ -587,7 +587,7 @@ Partial Public Class frmPrintCert
                                 ' The report key always starts with "CBO-1-", followed by
                                 ' LayoutName with special characters removed.
                                 Dim report As New ReportItem(LayoutName, LayoutDescription, 0, "CBO-" & CType(1, Integer) & "-" & Helpers.RemoveSpecialCharacters(LayoutName))
-                                reportLayoutServices.InsertReport(False, report, ReportTypes.rtCertificate, layoutData)
+                                reportLayoutServices.InsertReport(False, report, ReportTypes.CERTIFICATE, layoutData)
                                 ' The list is reloaded from the store and the first entry is
                                 ' selected. That entry is not necessarily the new layout.
                                 Me.CboLayout.Items.Clear()

@@ -170,20 +170,20 @@ Partial Public Class frmPrintCert
                             ' code therefore counts as not set, and the raw value is shown. A code
                             ' that CInt cannot convert throws, and the variable is skipped.
                             If CLB_ERRORTYPECODE <> Nothing Then
-                                ' For a percent-of-input-signal error type, the printed text is a
+                                ' For an absolute error type, the printed text is a
                                 ' unit rather than a formula name. It is the input unit when the
-                                ' reference side is Input or Setpoint, and the output unit
+                                ' reference side is INPUT or PROJECTEDINPUT, and the output unit
                                 ' otherwise.
-                                If CInt(CLB_ERRORTYPECODE) = ValtaRa.Constants.ErrorTypes.PercentOfInputSignal Then
-                                    If CalReferenceSideOut = ValtaRa.Constants.ReferenceSides.Input Or CalReferenceSideOut = ValtaRa.Constants.ReferenceSides.Setpoint Then
+                                If CInt(CLB_ERRORTYPECODE) = ValtaRa.Constants.MeasErrorTypes.Absolute Then
+                                    If CalReferenceSideOut = ValtaRa.ErrCalculation.ReferenceSides.INPUT Or CalReferenceSideOut = ValtaRa.ErrCalculation.ReferenceSides.PROJECTEDINPUT Then
                                         Me.LL.Variables.Add(sbField.ToString, InputUnit, combit.ListLabel20.LlFieldType.String)
                                     Else
                                         Me.LL.Variables.Add(sbField.ToString, OutputUnit, combit.ListLabel20.LlFieldType.String)
                                     End If
-                                ElseIf CInt(CLB_ERRORTYPECODE) <> ValtaRa.Constants.ErrorTypes.NotSet Then
+                                ElseIf CInt(CLB_ERRORTYPECODE) <> ValtaRa.Constants.MeasErrorTypes.Undefined Then
                                     ' Other set codes are looked up by prefix plus code, with the
                                     ' raw value passed as the fallback text. For example, code "2"
-                                    ' gives the key "CBO-FORMULA2". A NotSet code prints the raw
+                                    ' gives the key "CBO-FORMULA2". An Undefined code prints the raw
                                     ' value.
                                     Me.LL.Variables.Add(sbField.ToString, TalbedexLang.LangMan.GetuniversalText("CBO-FORMULA" & CLB_ERRORTYPECODE, sDefaultValue), combit.ListLabel20.LlFieldType.String)
                                 Else
@@ -197,13 +197,13 @@ Partial Public Class frmPrintCert
                             ' Calibration one. It uses the reference side and units of the current
                             ' record.
                             If CUR_ERRORTYPECODE <> Nothing Then
-                                If CInt(CUR_ERRORTYPECODE) = ValtaRa.Constants.ErrorTypes.PercentOfInputSignal Then
-                                    If CurrentReferenceSideOut = ValtaRa.Constants.ReferenceSides.Input Or CurrentReferenceSideOut = ValtaRa.Constants.ReferenceSides.Setpoint Then
+                                If CInt(CUR_ERRORTYPECODE) = ValtaRa.Constants.MeasErrorTypes.Absolute Then
+                                    If CurrentReferenceSideOut = ValtaRa.ErrCalculation.ReferenceSides.INPUT Or CurrentReferenceSideOut = ValtaRa.ErrCalculation.ReferenceSides.PROJECTEDINPUT Then
                                         Me.LL.Variables.Add(sbField.ToString, CurrentInputUnit, combit.ListLabel20.LlFieldType.String)
                                     Else
                                         Me.LL.Variables.Add(sbField.ToString, CurrentOutputUnit, combit.ListLabel20.LlFieldType.String)
                                     End If
-                                ElseIf CInt(CUR_ERRORTYPECODE) <> ValtaRa.Constants.ErrorTypes.NotSet Then
+                                ElseIf CInt(CUR_ERRORTYPECODE) <> ValtaRa.Constants.MeasErrorTypes.Undefined Then
                                     Me.LL.Variables.Add(sbField.ToString, TalbedexLang.LangMan.GetuniversalText("CBO-FORMULA" & CUR_ERRORTYPECODE, sDefaultValue), combit.ListLabel20.LlFieldType.String)
                                 Else
                                     Me.LL.Variables.Add(sbField.ToString, sDefaultValue, combit.ListLabel20.LlFieldType.String)
@@ -678,14 +678,14 @@ Partial Public Class frmPrintCert
 
                         ElseIf sbField.ToString = "Current.Function.REPEATABILITYFORMULA" Then
                             ' Repeatability formulas share the "CBO-FORMULA" list with error
-                            ' types. The NotSet code is excluded and prints the raw value.
-                            If CUR_REPEATABILITYFORMULACODE <> Nothing AndAlso CInt(CUR_REPEATABILITYFORMULACODE) <> ValtaRa.Constants.RepeatabilityFormulas.NotSet Then
+                            ' types. Code 0 (not set) is excluded and prints the raw value.
+                            If CUR_REPEATABILITYFORMULACODE <> Nothing AndAlso CInt(CUR_REPEATABILITYFORMULACODE) <> 0 Then
                                 Me.LL.Variables.Add(sbField.ToString, TalbedexLang.LangMan.GetuniversalText("CBO-FORMULA" & CUR_REPEATABILITYFORMULACODE, sDefaultValue), combit.ListLabel20.LlFieldType.String)
                             Else
                                 Me.LL.Variables.Add(sbField.ToString, sDefaultValue, combit.ListLabel20.LlFieldType.String)
                             End If
                         ElseIf sbField.ToString = "Calibration.Function.REPEATABILITYFORMULA" Then
-                            If CLB_REPEATABILITYFORMULACODE <> Nothing AndAlso CInt(CLB_REPEATABILITYFORMULACODE) <> ValtaRa.Constants.RepeatabilityFormulas.NotSet Then
+                            If CLB_REPEATABILITYFORMULACODE <> Nothing AndAlso CInt(CLB_REPEATABILITYFORMULACODE) <> 0 Then
                                 Me.LL.Variables.Add(sbField.ToString, TalbedexLang.LangMan.GetuniversalText("CBO-FORMULA" & CLB_REPEATABILITYFORMULACODE, sDefaultValue), combit.ListLabel20.LlFieldType.String)
                             Else
                                 Me.LL.Variables.Add(sbField.ToString, sDefaultValue, combit.ListLabel20.LlFieldType.String)
@@ -707,17 +707,17 @@ Partial Public Class frmPrintCert
 
                         ElseIf sbField.ToString = "Calibration.Procedure.REJECTIFERROR" Then
                             ' The unit is resolved as for ERRORTYPE, except that an unset or
-                            ' NotSet error type leaves the unit empty instead of falling back to
+                            ' Undefined error type leaves the unit empty instead of falling back to
                             ' the raw value.
                             Dim sUnit As String = ""
                             If CLB_ERRORTYPECODE <> Nothing Then
-                                If CInt(CLB_ERRORTYPECODE) = ValtaRa.Constants.ErrorTypes.PercentOfInputSignal Then
-                                    If CalReferenceSideOut = ValtaRa.Constants.ReferenceSides.Input Or CalReferenceSideOut = ValtaRa.Constants.ReferenceSides.Setpoint Then
+                                If CInt(CLB_ERRORTYPECODE) = ValtaRa.Constants.MeasErrorTypes.Absolute Then
+                                    If CalReferenceSideOut = ValtaRa.ErrCalculation.ReferenceSides.INPUT Or CalReferenceSideOut = ValtaRa.ErrCalculation.ReferenceSides.PROJECTEDINPUT Then
                                         sUnit = InputUnit
                                     Else
                                         sUnit = OutputUnit
                                     End If
-                                ElseIf CInt(CLB_ERRORTYPECODE) <> ValtaRa.Constants.ErrorTypes.NotSet Then
+                                ElseIf CInt(CLB_ERRORTYPECODE) <> ValtaRa.Constants.MeasErrorTypes.Undefined Then
                                     sUnit = TalbedexLang.LangMan.GetuniversalText("CBO-FORMULA" & CLB_ERRORTYPECODE, "")
                                 End If
                             End If
@@ -742,13 +742,13 @@ Partial Public Class frmPrintCert
                             ' The Current-table rejection text uses the same rules. It draws on
                             ' the current record's error type, units and limits.
                             If CUR_ERRORTYPECODE <> Nothing Then
-                                If CInt(CUR_ERRORTYPECODE) = ValtaRa.Constants.ErrorTypes.PercentOfInputSignal Then
-                                    If CurrentReferenceSideOut = ValtaRa.Constants.ReferenceSides.Input Or CurrentReferenceSideOut = ValtaRa.Constants.ReferenceSides.Setpoint Then
+                                If CInt(CUR_ERRORTYPECODE) = ValtaRa.Constants.MeasErrorTypes.Absolute Then
+                                    If CurrentReferenceSideOut = ValtaRa.ErrCalculation.ReferenceSides.INPUT Or CurrentReferenceSideOut = ValtaRa.ErrCalculation.ReferenceSides.PROJECTEDINPUT Then
                                         sUnit = CurrentInputUnit
                                     Else
                                         sUnit = CurrentOutputUnit
                                     End If
-                                ElseIf CInt(CUR_ERRORTYPECODE) <> ValtaRa.Constants.ErrorTypes.NotSet Then
+                                ElseIf CInt(CUR_ERRORTYPECODE) <> ValtaRa.Constants.MeasErrorTypes.Undefined Then
                                     sUnit = TalbedexLang.LangMan.GetuniversalText("CBO-FORMULA" & CUR_ERRORTYPECODE, "")
                                 End If
                             End If
@@ -769,9 +769,9 @@ Partial Public Class frmPrintCert
                             ' value.
                             If CLB_ADDITIONALERRORSTATUSCODE <> Nothing Then
                                 Select Case CType(CInt(CLB_ADDITIONALERRORSTATUSCODE), ValtaRa.Constants.AdditionalErrorStatuses)
-                                    Case ValtaRa.Constants.AdditionalErrorStatuses.Adjust
+                                    Case ValtaRa.Constants.AdditionalErrorStatuses.PassedAdjust
                                         Me.LL.Variables.Add(sbField.ToString, TalbedexLang.LangMan.GetuniversalText("adjust_text", "ADJUST"), combit.ListLabel20.LlFieldType.String)
-                                    Case ValtaRa.Constants.AdditionalErrorStatuses.DoNotAdjust
+                                    Case ValtaRa.Constants.AdditionalErrorStatuses.PassedDoNotAdjust
                                         Me.LL.Variables.Add(sbField.ToString, TalbedexLang.LangMan.GetuniversalText("do_not_adjust_text", "DO NOT ADJUST"), combit.ListLabel20.LlFieldType.String)
                                     Case Else
                                         Me.LL.Variables.Add(sbField.ToString, "", combit.ListLabel20.LlFieldType.String)

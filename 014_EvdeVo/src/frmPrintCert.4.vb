@@ -8,7 +8,6 @@ Imports TalbedexControls = FenlaTec
 Imports TalbedexAppControls = FenlaTec.Defs
 Imports QualeRia = QualeRia.Lib
 Imports TalbedexAppBxLibDef = ValleRo.BxLibDef
-Imports TalbedexLang = TalbedexLang.MessageDef
 Imports FenlaTec.Language
 
 Partial Public Class frmPrintCert : Inherits frmBase
@@ -267,7 +266,7 @@ Partial Public Class frmPrintCert : Inherits frmBase
                ' printed through the accuracy-error text. Its own _STRING is then registered
                ' empty, so exactly one of the pair carries text. The target accuracy-error name is
                ' chosen from the Repeat1 or Repeat2 substring in sName.
-               If ScaleUSP41Repeatability AndAlso Me.RepeatType = ValtaRa.Constants.RepeatTypes.NonAutomatic Then
+               If ScaleUSP41Repeatability AndAlso Me.RepeatType = ValtaRa.Constants.RepeatTypes.Repeatability Then
                   If sName.Contains("Repeat1") Then
                      ' This text is formatted from sValue with the accuracy-limit resolution. The
                      ' settings resolution and the error code picked above do not apply here.

@@ -77,10 +77,10 @@ Partial Public Class frmPrintCert
         ' match wins.
         If resultArray Is Nothing Then
             'find the propery resolution for the name in the variables
-            recordObjPropertyResolution = variablesArray.Where(Function(r) r.Name = searchField).FirstOrDefault
+            recordObjPropertyResolution = variablesArray.Where(Function(r) r.Field = searchField).FirstOrDefault
         Else
             'find the propery resolution for the name in the results
-            recordObjPropertyResolution = resultArray.Where(Function(r) r.Name = searchField).FirstOrDefault
+            recordObjPropertyResolution = resultArray.Where(Function(r) r.Field = searchField).FirstOrDefault
         End If
 
         'find the value record that matches the propery name
@@ -116,7 +116,7 @@ Partial Public Class frmPrintCert
 
     Public Overrides Sub NewLayout()
 
-       NewLayout(ReportTypes.Certificates, reportLayoutServices.GetCertificateList(), ".lst")
+       NewLayout(ReportTypes.CERTIFICATE, reportLayoutServices.GetCertificateList(), ".lst")
 
     End Sub 'NewLayout
 
@@ -131,7 +131,7 @@ Partial Public Class frmPrintCert
     End Sub
 
     Public Overrides Sub RenameLayout()
-        RenameLayout(ReportTypes.Certificates, reportLayoutServices.GetCertificateList(), ".lst")
+        RenameLayout(ReportTypes.CERTIFICATE, reportLayoutServices.GetCertificateList(), ".lst")
 
         ' The list is refreshed after every rename attempt, including one that changed nothing.
         RefreshLayoutNameList(reportLayoutServices.GetCertificateList())

@@ -336,9 +336,9 @@ Partial Public Class frmPrintCert
                     ' This text is printed in place of the ADDITIONALERRORSTATUS field, so
                     ' this record has to come before that field.
                     Select Case CType(dataRecord.Value, AdditionalErrorStatuses)
-                        Case AdditionalErrorStatuses.ADJUST	        '#4260 2018-04-20
+                        Case AdditionalErrorStatuses.PassedAdjust	        '#4260 2018-04-20
                             sAdditionalStatTxt = LangMan.GetuniversalText("adjust_text", "ADJUST")
-                        Case AdditionalErrorStatuses.NOADJUST
+                        Case AdditionalErrorStatuses.PassedDoNotAdjust
                             sAdditionalStatTxt = LangMan.GetuniversalText("do_not_adjust_text", "DO NOT ADJUST")
                         Case Else
                             sAdditionalStatTxt = ""

@@ -221,7 +221,7 @@ Partial Public Class frmPrintCert
                     BxSeries.SeriesName = CaptionAsFound & " (" & repeatNr & ")"
                 End If
 
-                BxSeries.SeriesType = Series_Type.ASF_HORIZONTAL_SERIES
+                BxSeries.SeriesType = Series_Type.AsFound
             Else
 
                 Dim CaptionAsLeft As String = LangMan.GetUniversalText("AsLeft", "As Left")
@@ -232,12 +232,12 @@ Partial Public Class frmPrintCert
                 Else
                     BxSeries.SeriesName = CaptionAsLeft & " (" & repeatNr & ")"
                 End If
-                BxSeries.SeriesType = Series_Type.ASL_HORIZONTAL_SERIES
+                BxSeries.SeriesType = Series_Type.AsLeft
             End If
         Else
             Dim CaptionAsFound As String = LangMan.GetUniversalText("AsFound", "As Found")
             BxSeries.SeriesName = CaptionAsFound & " (" & repeatNr & ")"
-            BxSeries.SeriesType = Series_Type.ASF_HORIZONTAL_SERIES
+            BxSeries.SeriesType = Series_Type.AsFound
         End If
 
         If bDummy = True Then
@@ -471,7 +471,7 @@ Partial Public Class frmPrintCert
             Dim CaptionAsFound As String = LangMan.GetUniversalText("AsFound", "As Found")
 
             BxSeries.SeriesName = CaptionAsFound & " (" & repeatNr & ")"
-            BxSeries.SeriesType = Series_Type.ASF_SWITCH_SERIES
+            BxSeries.SeriesType = Series_Type.SwitchAsFound
         Else
 
             If CType(CType(en.Current, FenlaTec.List.CarrierItem).RenleRo, ValleRo.RenleRo.Result).AsFound Then
@@ -482,7 +482,7 @@ Partial Public Class frmPrintCert
                 Else
                     BxSeries.SeriesName = CaptionAsFound & " (" & repeatNr & ")"
                 End If
-                BxSeries.SeriesType = Series_Type.ASF_SWITCH_SERIES
+                BxSeries.SeriesType = Series_Type.SwitchAsFound
             Else
                 Dim CaptionAsLeft As String = LangMan.GetUniversalText("AsLeft", "As Left")
                 Dim CaptionAvg As String = LangMan.GetUniversalText("graph_AVG", "AVG")
@@ -491,7 +491,7 @@ Partial Public Class frmPrintCert
                 Else
                     BxSeries.SeriesName = CaptionAsLeft & " (" & repeatNr & ")"
                 End If
-                BxSeries.SeriesType = Series_Type.ASL_SWITCH_SERIES
+                BxSeries.SeriesType = Series_Type.SwitchAsLeft
             End If
         End If
 

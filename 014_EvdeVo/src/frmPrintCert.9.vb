@@ -2,7 +2,7 @@ Option Strict Off
 Option Explicit On
 
 Imports BxChartControlLibrary
-Imports BxbLang
+Imports TalbedexLang
 Imports FenlaTec.List
 Imports ValtaRa
 
@@ -28,11 +28,11 @@ Partial Public Class frmPrintCert
 		BxChartControl1.BottomGridPenWidth = 0.5!
 
 		'create the boundary curve
-		crveLimits.SeriesType = Series_Type.Measured
+		crveLimits.SeriesType = Series_Type.Undefined
 		crveLimits.LineStyle = Drawing2D.DashStyle.Solid
 		crveLimits.LineColor = Color.Blue
 		crveLimits.LineWidth = 2
-		crveLimits2.SeriesType = Series_Type.Measured
+		crveLimits2.SeriesType = Series_Type.Undefined
 		crveLimits2.LineStyle = Drawing2D.DashStyle.Solid
 		crveLimits2.LineColor = Color.Blue
 		crveLimits2.LineWidth = 2
@@ -74,7 +74,7 @@ Partial Public Class frmPrintCert
 				ElseIf CInt(CLB_ERRORTYPECODE) <> 0 Then
 					' Any other non-zero code shows localized formula text. Its fallback is
 					' empty, so an unknown code shows empty brackets.
-					BxChartControl1.LeftAxisLabel = lgCaption & " [" & BxbLang.LangMan.GetuniversalText("CBO-FORMULA" & CLB_ERRORTYPECODE, "") & "]"
+					BxChartControl1.LeftAxisLabel = lgCaption & " [" & TalbedexLang.LangMan.GetuniversalText("CBO-FORMULA" & CLB_ERRORTYPECODE, "") & "]"
 				Else
 					BxChartControl1.LeftAxisLabel = lgCaption
 				End If
@@ -99,13 +99,13 @@ Partial Public Class frmPrintCert
 			' Relationship types not listed here leave Relationship unset before
 			' ErrCalculation is built.
 			Select Case Me.RelationShip
-				Case ValtaRa.Constants.TrFunTypes.Linear, ValtaRa.Constants.TrFunTypes.LN, ValtaRa.Constants.TrFunTypes.LOG,
-				     ValtaRa.Constants.TrFunTypes.Power, ValtaRa.Constants.TrFunTypes.Sqrt
+				Case ValtaRa.Constants.TrFunTypes.Linear, ValtaRa.Constants.TrFunTypes.Pow3SqRoot, ValtaRa.Constants.TrFunTypes.Square,
+				     ValtaRa.Constants.TrFunTypes.Pow5SqRoot, ValtaRa.Constants.TrFunTypes.SquarRoot
 					'Instru Function
 					TSCal.InstruFunction.Relationship = New StandardTransferFunction(Me.RelationShip)
 
 				Case ValtaRa.Constants.TrFunTypes.Sensor
-					TSCal.InstruFunction.Relationship = New TrSensor(-1, -67, TSCal.InstruFunction.Input.Range, ValtaRa.Constants.TempScales.IPTS90)
+					TSCal.InstruFunction.Relationship = New TrSensor(-1, -67, TSCal.InstruFunction.Input.Range, ValtaRa.Constants.TempScales.ITS90)
 				Case ValtaRa.Constants.TrFunTypes.UserDefined
 					' en.Current must be a CarrierItem whose RenleRo is a Result. Otherwise
 					' DirectCast throws InvalidCastException.
@@ -172,11 +172,11 @@ Partial Public Class frmPrintCert
 					  "Adjust If")
 					crveLimits.SeriesName = Title
 					crveLimits2.SeriesName = Title
-					crveLimits.SeriesType = Series_Type.Measured
+					crveLimits.SeriesType = Series_Type.Undefined
 					crveLimits.LineColor = Color.Brown
 					crveLimits.LineWidth = 1
 					crveLimits.LineStyle = Drawing2D.DashStyle.Solid
-					crveLimits2.SeriesType = Series_Type.Measured
+					crveLimits2.SeriesType = Series_Type.Undefined
 					crveLimits2.LineColor = Color.Brown
 					crveLimits2.LineWidth = 1
 					crveLimits2.LineStyle = Drawing2D.DashStyle.Solid
@@ -204,11 +204,11 @@ Partial Public Class frmPrintCert
 					  "Adjust To")
 					crveLimits.SeriesName = Title
 					crveLimits2.SeriesName = Title
-					crveLimits.SeriesType = Series_Type.Measured
+					crveLimits.SeriesType = Series_Type.Undefined
 					crveLimits.LineColor = Color.SandyBrown
 					crveLimits.LineWidth = 1
 					crveLimits.LineStyle = Drawing2D.DashStyle.Solid
-					crveLimits2.SeriesType = Series_Type.Measured
+					crveLimits2.SeriesType = Series_Type.Undefined
 					crveLimits2.LineColor = Color.SandyBrown
 					crveLimits2.LineWidth = 1
 					crveLimits2.LineStyle = Drawing2D.DashStyle.Solid
@@ -235,11 +235,11 @@ Partial Public Class frmPrintCert
 					  "Do Not Adjust If")
 					crveLimits.SeriesName = Title
 					crveLimits2.SeriesName = Title
-					crveLimits.SeriesType = Series_Type.Measured
+					crveLimits.SeriesType = Series_Type.Undefined
 					crveLimits.LineColor = Color.Chocolate
 					crveLimits.LineWidth = 1
 					crveLimits.LineStyle = Drawing2D.DashStyle.Solid
-					crveLimits2.SeriesType = Series_Type.Measured
+					crveLimits2.SeriesType = Series_Type.Undefined
 					crveLimits2.LineColor = Color.Chocolate
 					crveLimits2.LineWidth = 1
 					crveLimits2.LineStyle = Drawing2D.DashStyle.Solid
@@ -279,7 +279,7 @@ Partial Public Class frmPrintCert
 						BxChartControl1.LeftAxisLabel = lgCaption & " [" & OutputUnit & "]"
 					End If
 				ElseIf CInt(CLB_ERRORTYPECODE) <> 0 Then
-					BxChartControl1.LeftAxisLabel = lgCaption & " [" & BxbLang.LangMan.GetuniversalText("CBO-FORMULA" & CLB_ERRORTYPECODE, "") & "]"
+					BxChartControl1.LeftAxisLabel = lgCaption & " [" & TalbedexLang.LangMan.GetuniversalText("CBO-FORMULA" & CLB_ERRORTYPECODE, "") & "]"
 				Else
 					BxChartControl1.LeftAxisLabel = lgCaption
 				End If

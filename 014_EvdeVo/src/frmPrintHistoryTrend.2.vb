@@ -938,9 +938,9 @@ Partial Public Class frmPrintHistoryTrend
                             ' CInt must succeed on the stored code. Any status other than ADJUST
                             ' or DO_NOT_ADJUST registers an empty field, not the raw value.
                             Select Case CType(CInt(CLB_ADDITIONALERRORSTATUSCODE), ValtaRa.Constants.AdditionalErrorStatuses)
-                                Case ValtaRa.Constants.AdditionalErrorStatuses.ADJUST
+                                Case ValtaRa.Constants.AdditionalErrorStatuses.PassedAdjust
                                     LL.Fields.Add(strFieldName.ToString, LangMan.GetuniversalText("adjust_text", "ADJUST"), LlFieldType.Text)
-                                Case ValtaRa.Constants.AdditionalErrorStatuses.DO_NOT_ADJUST
+                                Case ValtaRa.Constants.AdditionalErrorStatuses.PassedDoNotAdjust
                                     LL.Fields.Add(strFieldName.ToString, LangMan.GetuniversalText("do_not_adjust_text", "DO NOT ADJUST"), LlFieldType.Text)
                                 Case Else
                                     LL.Fields.Add(strFieldName.ToString, "", LlFieldType.Text)

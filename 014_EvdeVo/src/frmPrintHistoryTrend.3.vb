@@ -914,9 +914,9 @@ Partial Public Class frmPrintHistoryTrend
                         ' prints empty text. An unset code keeps the stored text.
                         If CLB_ADDITIONALERRORSTATUSCODE <> Nothing Then
                             Select Case CType(CLB_ADDITIONALERRORSTATUSCODE, ValtaRa.Constants.AdditionalErrorStatuses)
-                                Case ValtaRa.Constants.AdditionalErrorStatuses.AdjustmentMade
+                                Case ValtaRa.Constants.AdditionalErrorStatuses.PassedAdjust
                                     LL.Variables.Add(ObjectName.ToString, TalbedexLang.LangMan.GetuniversalText("adjust_text", "ADJUST"), LlFieldType.Text)
-                                Case ValtaRa.Constants.AdditionalErrorStatuses.NoAdjustmentRequired
+                                Case ValtaRa.Constants.AdditionalErrorStatuses.PassedDoNotAdjust
                                     LL.Variables.Add(ObjectName.ToString, TalbedexLang.LangMan.GetuniversalText("do_not_adjust_text", "DO NOT ADJUST"), LlFieldType.Text)
                                 Case Else
                                     LL.Variables.Add(ObjectName.ToString, "", LlFieldType.Text)

@@ -2,7 +2,7 @@ Imports ValleRo.RenleRo
 Imports System.Data.OleDb
 Imports ValtaRa
 Imports ValleRo
-Imports BxbLang
+Imports TalbedexLang
 Imports NorleRen
 Imports System.Text
 Imports JalriZo.List
@@ -77,11 +77,11 @@ Partial Public Class frmPrintHistoryTrend
 
 
     Public Overrides Sub NewLayout()
-        Me.NewLayout(ReportTypes.HistoryTrendList, reportLayoutServices.GetHistoryTrendList(), ".lst")
+        Me.NewLayout(ReportTypes.HISTORYTREND, reportLayoutServices.GetHistoryTrendList(), ".lst")
     End Sub
 
     Public Overrides Sub RenameLayout()
-        Me.RenameLayout(ReportTypes.HistoryTrendList, reportLayoutServices.GetHistoryTrendList(), ".lst")
+        Me.RenameLayout(ReportTypes.HISTORYTREND, reportLayoutServices.GetHistoryTrendList(), ".lst")
         ' Refreshes the list so the new name shows at once.
         RefreshLayoutNameList(reportLayoutServices.GetHistoryTrendList())
     End Sub

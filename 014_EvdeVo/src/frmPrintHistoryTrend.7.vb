@@ -489,14 +489,14 @@ Partial Public Class frmPrintHistoryTrend
             SeriesSwStdDevDeadband.LineWidth = 1
             SeriesSwMinDeadBand.LineWidth = 1
 
-            SeriesSwMaxPosSetErr.SeriesType = BxChartControlLibrary.Series_Type.series_lines
-            SeriesSwMaxNegSetErr.SeriesType = BxChartControlLibrary.Series_Type.series_lines
-            SeriesSwMaxPosResetErr.SeriesType = BxChartControlLibrary.Series_Type.series_lines
-            SeriesSwMaxNegResetErr.SeriesType = BxChartControlLibrary.Series_Type.series_lines
-            SeriesSwMaxDeadBand.SeriesType = BxChartControlLibrary.Series_Type.series_lines
-            SeriesSwAvgDeadBand.SeriesType = BxChartControlLibrary.Series_Type.series_lines
-            SeriesSwStdDevDeadband.SeriesType = BxChartControlLibrary.Series_Type.series_lines
-            SeriesSwMinDeadBand.SeriesType = BxChartControlLibrary.Series_Type.series_lines
+            SeriesSwMaxPosSetErr.SeriesType = BxChartControlLibrary.Series_Type.Undefined
+            SeriesSwMaxNegSetErr.SeriesType = BxChartControlLibrary.Series_Type.Undefined
+            SeriesSwMaxPosResetErr.SeriesType = BxChartControlLibrary.Series_Type.Undefined
+            SeriesSwMaxNegResetErr.SeriesType = BxChartControlLibrary.Series_Type.Undefined
+            SeriesSwMaxDeadBand.SeriesType = BxChartControlLibrary.Series_Type.Undefined
+            SeriesSwAvgDeadBand.SeriesType = BxChartControlLibrary.Series_Type.Undefined
+            SeriesSwStdDevDeadband.SeriesType = BxChartControlLibrary.Series_Type.Undefined
+            SeriesSwMinDeadBand.SeriesType = BxChartControlLibrary.Series_Type.Undefined
 
             ChartHist.SeriesCollection.AddSeries(SeriesSwErrLimit)
             ChartHist.SeriesCollection.AddSeries(SeriesSwErrLimit2)
@@ -539,11 +539,11 @@ Partial Public Class frmPrintHistoryTrend
             HistSeriesZero.LineWidth = 1
             HistSeriesSpan.LineWidth = 1
 
-            HistSeriesLimit.SeriesType = BxChartControlLibrary.Series_Type.series_lines
-            HistSeriesHyst.SeriesType = BxChartControlLibrary.Series_Type.series_lines
-            HistSeriesNonlin.SeriesType = BxChartControlLibrary.Series_Type.series_lines
-            HistSeriesZero.SeriesType = BxChartControlLibrary.Series_Type.series_lines
-            HistSeriesSpan.SeriesType = BxChartControlLibrary.Series_Type.series_lines
+            HistSeriesLimit.SeriesType = BxChartControlLibrary.Series_Type.Undefined
+            HistSeriesHyst.SeriesType = BxChartControlLibrary.Series_Type.Undefined
+            HistSeriesNonlin.SeriesType = BxChartControlLibrary.Series_Type.Undefined
+            HistSeriesZero.SeriesType = BxChartControlLibrary.Series_Type.Undefined
+            HistSeriesSpan.SeriesType = BxChartControlLibrary.Series_Type.Undefined
 
             ChartHist.SeriesCollection.AddSeries(HistSeriesLimit)
             If iEventClass = 1 Then
@@ -602,9 +602,9 @@ Partial Public Class frmPrintHistoryTrend
         ChartHistSummary.Refresh()
 
         '*** Activate the legend
-        ChartHist.LegendType = BxChartControlLibrary.Legend_Type.legend_rectangle
-        ChartHistSetError.LegendType = BxChartControlLibrary.Legend_Type.legend_rectangle
-        ChartHistSummary.LegendType = BxChartControlLibrary.Legend_Type.legend_rectangle
+        ChartHist.LegendType = BxChartControlLibrary.Legend_Type.Right
+        ChartHistSetError.LegendType = BxChartControlLibrary.Legend_Type.Right
+        ChartHistSummary.LegendType = BxChartControlLibrary.Legend_Type.Right
 
         ArHistoryGraphs = New ArrayList
         ' The caller receives the images in this fixed order: main error chart, then set error

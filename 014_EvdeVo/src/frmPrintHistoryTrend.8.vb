@@ -2,7 +2,7 @@ Imports System.Math
 Imports combit.ListLabel20
 Imports System.Data.OleDb
 Imports FenlaTec.BxbCtrlDataAware
-Imports BxbLang
+Imports TalbedexLang
 
 Partial Public Class frmPrintHistoryTrend
     Inherits frmBase

@@ -2,7 +2,7 @@ Option Strict Off
 Option Explicit On
 
 Imports ValleRo.DordaLix
-Imports BxbLang
+Imports TalbedexLang
 Imports combit
 Imports System.ComponentModel
 Imports System.IO

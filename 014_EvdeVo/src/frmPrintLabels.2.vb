@@ -1068,9 +1068,9 @@ Partial Public Class frmPrintLabels
                             ' set code defines the variable as empty text. When no code is set at
                             ' all, the stored text is printed.
                             Select Case CInt(CLB_ADDITIONALERRORSTATUSCODE)
-                                Case ValtaRa.Constants.AdditionalErrorStatuses.ADJUST
+                                Case ValtaRa.Constants.AdditionalErrorStatuses.PassedAdjust
                                     LL.Variables.Add(PropertyNameSB.ToString, LangMan.GetuniversalText("adjust_text", "ADJUST"), combit.ListLabel20.LlFieldType.Text)
-                                Case ValtaRa.Constants.AdditionalErrorStatuses.DONOTADJUST
+                                Case ValtaRa.Constants.AdditionalErrorStatuses.PassedDoNotAdjust
                                     LL.Variables.Add(PropertyNameSB.ToString, LangMan.GetuniversalText("do_not_adjust_text", "DO NOT ADJUST"), combit.ListLabel20.LlFieldType.Text)
                                 Case Else
                                     LL.Variables.Add(PropertyNameSB.ToString, "", combit.ListLabel20.LlFieldType.Text)

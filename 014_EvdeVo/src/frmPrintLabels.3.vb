@@ -38,9 +38,9 @@ Partial Public Class frmPrintLabels
     If name.Contains("ABSOLUTERESETSTDDEVOFAVERAGE") Then name = name.Replace("ABSOLUTERESETSTDDEVOFAVERAGE", "ABSOLUTERESETSTDDEVOFAVG") : GoTo Label01
 
 Label01:
-    ' Only the first record whose PropertyMatch accepts the name is used. Later records with the
+    ' Only the first record whose Field is the name is used. Later records with the
     ' same name are ignored.
-    Dim record = (From rec As ValleRo.BxData.RecordObj In recordArray Where rec.PropertyMatch(name)).FirstOrDefault
+    Dim record = (From rec As ValleRo.BxData.RecordObj In recordArray Where rec.Field = name).FirstOrDefault
 
     ' A missing record, or a value whose text is empty, counts as unresolved. The caller gets
     ' False and Integer.MinValue.

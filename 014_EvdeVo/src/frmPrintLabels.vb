@@ -3,7 +3,7 @@ Option Explicit On
 Imports System.IO
 Imports ValtaRa
 Imports JalriZo
-Imports BxbLang
+Imports TalbedexLang
 Imports ValleRo
 Imports QualeRia
 Imports FenlaTec
@@ -132,8 +132,8 @@ Partial Public Class frmPrintLabels
             CboLayout.Items.AddRange(reportLayoutServices.GetLabelList)
             If reportLayoutServices.GetInvalidLayoutNames <> "" Then
                 Dim invalidMsg As String = System.Environment.NewLine + System.Environment.NewLine + reportLayoutServices.GetInvalidLayoutNames + System.Environment.NewLine
-                Dim msg As String = BxbLang.LangMan.GetDialogText("list_population_error", "The Layout name(s): %1" + "The Layout name(s) contains invalid characters and will not be displayed. Please, contact Northwind Help Desk (helpdesk@northwind.example).", invalidMsg)
-                MessageBox.Show(msg, BxbLang.LangMan.GetuniversalText("error_heading", "Error"), MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                Dim msg As String = TalbedexLang.LangMan.GetDialogText("list_population_error", "The Layout name(s): %1" + "The Layout name(s) contains invalid characters and will not be displayed. Please, contact Northwind Help Desk (helpdesk@northwind.example).", invalidMsg)
+                MessageBox.Show(msg, TalbedexLang.LangMan.GetuniversalText("error_heading", "Error"), MessageBoxButtons.OK, MessageBoxIcon.Warning)
             End If
             ' With no layouts, the missing-layouts message is shown only outside design mode. Any
             ' exception while loading is swallowed and the form opens with whatever was added.
@@ -141,8 +141,8 @@ Partial Public Class frmPrintLabels
                 CboLayout.SelectedIndex = 0
             Else
                 If Not design Then
-                    Dim msgHeader As String = BxbLang.LangMan.GetuniversalText("Report_layout_missing_header", "Report Layouts missing")
-                    Dim msg As String = BxbLang.LangMan.GetDialogText("Report_layout_missing", "There are no report layouts available for this report type in this database. Import them from the ELVILIX installation source by using menu commands: File, Import, Document Layouts...")
+                    Dim msgHeader As String = TalbedexLang.LangMan.GetuniversalText("Report_layout_missing_header", "Report Layouts missing")
+                    Dim msg As String = TalbedexLang.LangMan.GetDialogText("Report_layout_missing", "There are no report layouts available for this report type in this database. Import them from the ELVILIX installation source by using menu commands: File, Import, Document Layouts...")
                     MessageBox.Show(msg, msgHeader, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 End If
             End If
@@ -357,8 +357,8 @@ Partial Public Class frmPrintLabels
                                     CboLayout.SelectedIndex = 0
                                 End If
                             Catch
-                                Dim msg1 As String = BxbLang.LangMan.GetDialogText("print_error_saving", "Error saving new layout, ")
-                                Dim msg2 As String = BxbLang.LangMan.GetDialogText("print_error_saving2", " saved in temp-directory")
+                                Dim msg1 As String = TalbedexLang.LangMan.GetDialogText("print_error_saving", "Error saving new layout, ")
+                                Dim msg2 As String = TalbedexLang.LangMan.GetDialogText("print_error_saving2", " saved in temp-directory")
                                 MessageBox.Show(msg1 + TmpFile + msg2)
                             End Try
                         Else
@@ -420,11 +420,11 @@ Partial Public Class frmPrintLabels
                         If status <> "" Then
                             ' An exception thrown here is caught in PrintObjects, which ends the
                             ' started job and deletes the temp file.
-                            Throw New Exception(BxbLang.LangMan.GetDialogText("print_invalid_filename", "The file name used when exporting contains the invalid character: ") + status)
+                            Throw New Exception(TalbedexLang.LangMan.GetDialogText("print_invalid_filename", "The file name used when exporting contains the invalid character: ") + status)
                         End If
                         status = ValidatePath(exportLayoutSettings.exportPath)
                         If status <> "" Then
-                            Throw New Exception(BxbLang.LangMan.GetDialogText("print_invalid_path", "The path used when exporting contains the invalid character: ") + status)
+                            Throw New Exception(TalbedexLang.LangMan.GetDialogText("print_invalid_path", "The path used when exporting contains the invalid character: ") + status)
                         End If
                     End If
                 End If

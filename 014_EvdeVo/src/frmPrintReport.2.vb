@@ -31,7 +31,7 @@ Partial Public Class frmPrintReport
         Dim liErrorResolution2 As Integer = Integer.MinValue
         ' Both status texts survive across records in this call and are never cleared. Once a
         ' status has been read it replaces every later empty reading on its side, and makes later
-        ' empty error fields show the LD_ALLZERO text.
+        ' empty error fields show the ValueNotAvailable text.
         Dim sInputReadStatus As String = ""
         Dim sOutputReadStatus As String = ""
         Dim liTotalUncertaintyDecimals As Integer
@@ -190,16 +190,16 @@ Partial Public Class frmPrintReport
 
             ' Recomputed on every record so it picks up the resolutions read earlier in the loop.
             ' Example: INPUTRESOLUTION 3 and _uncertaintyDecimals "2" give
-            ' liExpandedUncertDecimals 5. The Calibration branch and the final Else compute the
-            ' same values, and Current_ fills only the set/reset pair. The group that is not
+            ' liExpandedUncertDecimals 5. The STANDARD_CALIBRATION branch and the final Else compute the
+            ' same values, and SWITCH_CALIBRATION fills only the set/reset pair. The group that is not
             ' filled keeps its starting 0, so uncertainty fields of that group are capped to zero
             ' decimals.
             If bUncertaintyDecimalsNumeric = True Then
-                If EventClassCode = ValtaRa.Constants.EventClasses.Calibration Then
+                If EventClassCode = ValtaRa.Constants.EventClasses.STANDARD_CALIBRATION Then
                     liTotalUncertaintyDecimals = liErrorResolution1 + CInt(Me._uncertaintyDecimals)
                     liExpandedUncertDecimals = liInputResolution + CInt(Me._uncertaintyDecimals)
                     liModuleUncertDecimals = liOutputResolution + CInt(Me._uncertaintyDecimals)
-                ElseIf EventClassCode = ValtaRa.Constants.EventClasses.Current_ Then
+                ElseIf EventClassCode = ValtaRa.Constants.EventClasses.SWITCH_CALIBRATION Then
                     liSetTotalUncertaintyDecimals = liSetResolution + CInt(Me._uncertaintyDecimals)
                     liSetExpandedUncertDecimals = liResetResolution + CInt(Me._uncertaintyDecimals)
                 Else
@@ -209,13 +209,13 @@ Partial Public Class frmPrintReport
                 End If
             Else
 
-                ' Fixed caps when _uncertaintyDecimals is not numeric: 7 for Calibration, and 5
-                ' for Current_ and every other event class.
-                If EventClassCode = ValtaRa.Constants.EventClasses.Calibration Then
+                ' Fixed caps when _uncertaintyDecimals is not numeric: 7 for STANDARD_CALIBRATION, and 5
+                ' for SWITCH_CALIBRATION and every other event class.
+                If EventClassCode = ValtaRa.Constants.EventClasses.STANDARD_CALIBRATION Then
                     liTotalUncertaintyDecimals = 7
                     liExpandedUncertDecimals = 7
                     liModuleUncertDecimals = 7
-                ElseIf EventClassCode = ValtaRa.Constants.EventClasses.Current_ Then
+                ElseIf EventClassCode = ValtaRa.Constants.EventClasses.SWITCH_CALIBRATION Then
                     liSetTotalUncertaintyDecimals = 5
                     liSetExpandedUncertDecimals = 5
                 Else
@@ -311,23 +311,23 @@ Partial Public Class frmPrintReport
                             End If
 
                         Else
-                            ' An empty error value shows the LD_ALLZERO status text whenever
+                            ' An empty error value shows the ValueNotAvailable status text whenever
                             ' either side has a status. With no status it stays empty.
                             If sInputReadStatus <> "" Or sOutputReadStatus <> "" Then
-                                sDefineErr = Talbedex.GetReadingStatusText(ValtaRa.Constants.ReadingStatuses.LD_ALLZERO)
+                                sDefineErr = Talbedex.GetReadingStatusText(ValtaRa.Constants.ReadingStatuses.ValueNotAvailable)
                             End If
                             LL.Fields.Add(sRecRecord.ToString(), sDefineErr, combit.ListLabel20.LlFieldType.Text)
                         End If
                     ElseIf sRecRecord.ToString = "Calibration.Calibration_Points_in_Colums.Process_Instruments.ERRORLIMIT" Then
                         ' ERRORLIMIT is added twice: as a Numeric field with the raw text, and as
                         ' a _STRING Text field. The _STRING copy is not formatted. It holds the
-                        ' raw text or, when empty, the LD_ALLZERO text.
+                        ' raw text or, when empty, the ValueNotAvailable text.
                         LL.Fields.Add(sRecRecord.ToString(), sDefineErr, combit.ListLabel20.LlFieldType.Numeric)
                         If sDefineErr <> "" Then
                             LL.Fields.Add(sRecRecord.ToString & "_STRING", sDefineErr, combit.ListLabel20.LlFieldType.Text)
                         Else
                             If sInputReadStatus <> "" Or sOutputReadStatus <> "" Then
-                                sDefineErr = Talbedex.GetReadingStatusText(ValtaRa.Constants.ReadingStatuses.LD_ALLZERO)
+                                sDefineErr = Talbedex.GetReadingStatusText(ValtaRa.Constants.ReadingStatuses.ValueNotAvailable)
                             End If
                             LL.Fields.Add(sRecRecord.ToString & "_STRING", sDefineErr, combit.ListLabel20.LlFieldType.Text)
                         End If
@@ -341,13 +341,13 @@ Partial Public Class frmPrintReport
                             LL.Fields.Add(sRecRecord.ToString & "_STRING", ValtaRa.Value.FormatByResolution(CType(sDefineErr, Double), 1, _bRoundAwayFromZero), combit.ListLabel20.LlFieldType.Text)
                         Else
                             If sInputReadStatus <> "" Or sOutputReadStatus <> "" Then
-                                sDefineErr = Talbedex.GetReadingStatusText(ValtaRa.Constants.ReadingStatuses.LD_ALLZERO)
+                                sDefineErr = Talbedex.GetReadingStatusText(ValtaRa.Constants.ReadingStatuses.ValueNotAvailable)
                             End If
                             LL.Fields.Add(sRecRecord.ToString & "_STRING", sDefineErr, combit.ListLabel20.LlFieldType.Text)
                         End If
                     ElseIf sRecRecord.ToString = "Calibration.Calibration_Points_in_Colums.Process_Instruments.ABSOLUTEERROR" Then
                         ' ABSOLUTEERROR follows ERRORVALUE: the per-field resolution first, then
-                        ' ERRORVALUERESOL, and the LD_ALLZERO text when empty with a status.
+                        ' ERRORVALUERESOL, and the ValueNotAvailable text when empty with a status.
                         If sDefineErr <> "" Then
                             If Not rec.Value Is Nothing AndAlso rec.Value.ToString.Length > 0 Then
                                 If Me.PropertyResolutionExists(sRecRecord.ToString, liErrorResolution2) Then
@@ -361,7 +361,7 @@ Partial Public Class frmPrintReport
 
                         Else
                             If sInputReadStatus <> "" Or sOutputReadStatus <> "" Then
-                                sDefineErr = Talbedex.GetReadingStatusText(ValtaRa.Constants.ReadingStatuses.LD_ALLZERO)
+                                sDefineErr = Talbedex.GetReadingStatusText(ValtaRa.Constants.ReadingStatuses.ValueNotAvailable)
                             End If
                             LL.Fields.Add(sRecRecord.ToString(), sDefineErr, combit.ListLabel20.LlFieldType.Text)
                         End If
@@ -537,7 +537,7 @@ Partial Public Class frmPrintReport
 
                         Else
                             If sInputReadStatus <> "" Or sOutputReadStatus <> "" Then
-                                sDefineErr = Talbedex.GetReadingStatusText(ValtaRa.Constants.ReadingStatuses.LD_ALLZERO)
+                                sDefineErr = Talbedex.GetReadingStatusText(ValtaRa.Constants.ReadingStatuses.ValueNotAvailable)
                             End If
                             LL.Fields.Add(sRecRecord.ToString, sDefineErr, combit.ListLabel20.LlFieldType.Text)
                         End If
@@ -707,7 +707,7 @@ Partial Public Class frmPrintReport
 
                         Else
                             If sInputReadStatus <> "" Or sOutputReadStatus <> "" Then
-                                sDefineErr = Talbedex.GetReadingStatusText(ValtaRa.Constants.ReadingStatuses.LD_ALLZERO)
+                                sDefineErr = Talbedex.GetReadingStatusText(ValtaRa.Constants.ReadingStatuses.ValueNotAvailable)
                             End If
                             LL.Fields.Add(sRecRecord.ToString, sDefineErr, combit.ListLabel20.LlFieldType.Text)
                         End If
@@ -750,7 +750,7 @@ Partial Public Class frmPrintReport
                         'set Error
                     ElseIf sRecRecord.ToString = "Calibration.Calibration_Points_in_Colums.Switches.SETERRORVALUE" Then
                         ' Set errors fall back to SETERRORVALUERESOL unless a per-field resolution
-                        ' exists. An empty value with a status on either side shows LD_ALLZERO.
+                        ' exists. An empty value with a status on either side shows ValueNotAvailable.
                         If sDefineErr <> "" Then
                             If Not rec.Value Is Nothing AndAlso rec.Value.ToString.Length > 0 Then
                                 If Me.PropertyResolutionExists(sRecRecord.ToString, liErrorResolution2) Then
@@ -763,7 +763,7 @@ Partial Public Class frmPrintReport
                             End If
                         Else
                             If sInputReadStatus <> "" Or sOutputReadStatus <> "" Then
-                                sDefineErr = Talbedex.GetReadingStatusText(ValtaRa.Constants.ReadingStatuses.LD_ALLZERO)
+                                sDefineErr = Talbedex.GetReadingStatusText(ValtaRa.Constants.ReadingStatuses.ValueNotAvailable)
                             End If
                             LL.Fields.Add(sRecRecord.ToString, sDefineErr, combit.ListLabel20.LlFieldType.Text)
                         End If
@@ -783,7 +783,7 @@ Partial Public Class frmPrintReport
                             End If
                         Else
                             If sInputReadStatus <> "" Or sOutputReadStatus <> "" Then
-                                sDefineErr = Talbedex.GetReadingStatusText(ValtaRa.Constants.ReadingStatuses.LD_ALLZERO)
+                                sDefineErr = Talbedex.GetReadingStatusText(ValtaRa.Constants.ReadingStatuses.ValueNotAvailable)
                             End If
                             LL.Fields.Add(sRecRecord.ToString, sDefineErr, combit.ListLabel20.LlFieldType.Text)
                         End If
@@ -802,7 +802,7 @@ Partial Public Class frmPrintReport
                             End If
                         Else
                             If sInputReadStatus <> "" Or sOutputReadStatus <> "" Then
-                                sDefineErr = Talbedex.GetReadingStatusText(ValtaRa.Constants.ReadingStatuses.LD_ALLZERO)
+                                sDefineErr = Talbedex.GetReadingStatusText(ValtaRa.Constants.ReadingStatuses.ValueNotAvailable)
                             End If
                             LL.Fields.Add(sRecRecord.ToString, sDefineErr, combit.ListLabel20.LlFieldType.Text)
                         End If
@@ -821,7 +821,7 @@ Partial Public Class frmPrintReport
                             End If
                         Else
                             If sInputReadStatus <> "" Or sOutputReadStatus <> "" Then
-                                sDefineErr = Talbedex.GetReadingStatusText(ValtaRa.Constants.ReadingStatuses.LD_ALLZERO)
+                                sDefineErr = Talbedex.GetReadingStatusText(ValtaRa.Constants.ReadingStatuses.ValueNotAvailable)
                             End If
 
                             LL.Fields.Add(sRecRecord.ToString, sDefineErr, combit.ListLabel20.LlFieldType.Text)
@@ -830,7 +830,7 @@ Partial Public Class frmPrintReport
                     ElseIf sRecRecord = "Calibration.Calibration_Points_in_Colums.Switches.SETUNCERT" Then
                         ' Set-side uncertainties cap at liSetTotalUncertaintyDecimals and
                         ' reset-side ones at liSetExpandedUncertDecimals. Both are filled only for
-                        ' the Current_ event class and stay 0 for any other class.
+                        ' the SWITCH_CALIBRATION event class and stay 0 for any other class.
                         If sDefineErr <> "" Then
                             Dim oValue As New ValtaRa.Value(sDefineErr, _bRoundAwayFromZero)
                             If oValue.Resolution > liSetTotalUncertaintyDecimals Then
@@ -1094,12 +1094,12 @@ Partial Public Class frmPrintReport
                                     End If
                                 End If
                                 ' When CLB_USP41REPEATABILITY is True and the repeat type is
-                                ' ABSOLUTE_ERROR_DURING_CALIBRATION, the maximum error goes to
+                                ' Repeatability, the maximum error goes to
                                 ' SCAMAXACCURACYERROR_STRING and MAXERROR_STRING is Nothing.
                                 ' Otherwise it is the other way round. Both fields are defined on
                                 ' every path, including the empty one below, so a layout can
                                 ' reference either in every record.
-                                If CLB_USP41REPEATABILITY = True AndAlso CLB_REPEATTYPE = ValtaRa.Constants.RepeatTypes.ABSOLUTE_ERROR_DURING_CALIBRATION Then
+                                If CLB_USP41REPEATABILITY = True AndAlso CLB_REPEATTYPE = ValtaRa.Constants.RepeatTypes.Repeatability Then
                                     ' This text is formatted from sDefineErr with
                                     ' CLB_SCAREPACCURACYLIMITRESOL. The per-field resolution and
                                     ' CLB_ERRORRESOLUTIONCODE applied to oValue above have no
@@ -1778,7 +1778,7 @@ Partial Public Class frmPrintReport
                         End If
                     ElseIf sRecRecord.ToString = "Calibration_Points.Switches.SETMODULEUNCERTAINTY" Then
                         ' Set side: capped by liSetTotalUncertaintyDecimals, which is 0 unless the
-                        ' event class is Current_.
+                        ' event class is SWITCH_CALIBRATION.
                         If sDefineErr <> "" And sDefineErr <> "-VALUE-" And sDefineErr <> "-Text-" Then
                             Try
                                 If sDefineErr.Contains(";") Then
@@ -1801,7 +1801,7 @@ Partial Public Class frmPrintReport
                         End If
                     ElseIf sRecRecord.ToString = "Calibration_Points.Switches.RESETMODULEUNCERTAINTY" Then
                         ' Reset side: capped by liSetExpandedUncertDecimals, with the same
-                        ' Current_ condition.
+                        ' SWITCH_CALIBRATION condition.
                         If sDefineErr <> "" And sDefineErr <> "-VALUE-" And sDefineErr <> "-Text-" Then
                             Try
                                 If sDefineErr.Contains(";") Then
@@ -2045,9 +2045,9 @@ Partial Public Class frmPrintReport
                             ' Only the two adjust statuses produce text. Any other code gives an
                             ' empty field rather than the stored text.
                             Select Case CInt(CLB_ADDITIONALERRORSTATUSCODE)
-                                Case ValtaRa.Constants.AdditionalErrorStatuses.TEST_BXAEADJUST
+                                Case ValtaRa.Constants.AdditionalErrorStatuses.PassedAdjust
                                     LL.Fields.Add(sRecRecord.ToString, LangMan.GetuniversalText("adjust_text", ("ADJUST")), combit.ListLabel20.LlFieldType.Text)
-                                Case ValtaRa.Constants.AdditionalErrorStatuses.TEST_BXAEDONTADJUST
+                                Case ValtaRa.Constants.AdditionalErrorStatuses.PassedDoNotAdjust
                                     LL.Fields.Add(sRecRecord.ToString, LangMan.GetuniversalText("do_not_adjust_text", "DO NOT ADJUST"), combit.ListLabel20.LlFieldType.Text)
                                 Case Else
                                     LL.Fields.Add(sRecRecord.ToString, "", combit.ListLabel20.LlFieldType.Text)

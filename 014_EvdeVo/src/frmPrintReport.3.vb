@@ -1,7 +1,7 @@
 Imports ValleRo
 Imports ValleRo.BxData
 Imports ValleRo.RenleRo
-Imports BxbLang.LangMan
+Imports TalbedexLang.LangMan
 Imports combit.ListLabel20
 Imports FenlaTec.List
 Imports FenlaTec.Tree
@@ -103,14 +103,14 @@ Partial Public Class frmPrintReport
 #Region " Functions "
 
     Public Overrides Sub NewLayout()
-        NewLayout(ReportTypes.LSTReport, reportLayoutServices.GetReportList(), ".lst")
+        NewLayout(ReportTypes.REPORT, reportLayoutServices.GetReportList(), ".lst")
     End Sub
 
     ''' <summary>
     ''' The layout names are reloaded after every rename attempt.
     ''' </summary>
     Public Overrides Sub RenameLayout()
-        RenameLayout(ReportTypes.LSTReport, reportLayoutServices.GetReportList(), ".lst")
+        RenameLayout(ReportTypes.REPORT, reportLayoutServices.GetReportList(), ".lst")
         RefreshLayoutNameList(reportLayoutServices.GetReportList())
     End Sub
 
@@ -303,10 +303,10 @@ Partial Public Class frmPrintReport
 
         Dim recordObject As RecordObj = Nothing
 
-        ' The match on FieldName is exact and case-sensitive. If records share a name, the first
+        ' The match on Field is exact and case-sensitive. If records share a name, the first
         ' one in recordArray wins.
         recordObject = (From record In recordArray
-            Where record.FieldName = sFieldName).FirstOrDefault()
+            Where record.Field = sFieldName).FirstOrDefault()
 
         ' An empty value counts as missing. Callers get False and Int32.MinValue, never a real
         ' resolution.

@@ -107,6 +107,15 @@ Partial Public Class frmPrintReport
         ' Enabled here even with an empty list, because Design falls back to defaultFieldsArray.
         Me.butDesign.Enabled = True
     End Sub
+
+    Private Sub frmPrintReport_Shown(sender As Object, e As EventArgs) Handles Me.Shown
+        ' Refresh lets the form paint before InitializeVariables blocks the UI thread under the
+        ' wait cursor.
+        Me.Refresh()
+        Me.Cursor = Cursors.WaitCursor
+        InitializeVariables()
+        Me.Cursor = Cursors.Default
+    End Sub
 #End Region
 
 #Region "Public Methods"

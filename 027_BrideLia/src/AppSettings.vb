@@ -26,7 +26,7 @@ Partial Public Class AppSettings
         Private _RememberPlantSelection As Boolean = False
         Private _PlantLevelNumber As Integer = 3
         Private _PlantSeparator As Char = "/"c
-        Private _DefaultTemperatureUnit As Integer = Constants.Units.Temp_C
+        Private _DefaultTemperatureUnit As Integer = Constants.Units.DEG_C
         Private _MaxNumberOfResults As Integer = 3000
         Private _AutomaticCheckOut As Boolean = False
         Private _AllowFileStoringInDatabase As Boolean = False
@@ -478,7 +478,7 @@ Partial Public Class AppSettings
         ''' With the default Days unit, this gives a limit 30 days from today.
         ''' </summary>
         Private _Interval As Integer = 30
-        Private _IntervalUnit As Integer = Constants.Units.Days
+        Private _IntervalUnit As Integer = Constants.Units.DAY
         Private _RecalculateDueDate As Boolean = False
 
         Property Interval() As Integer
@@ -510,13 +510,13 @@ Partial Public Class AppSettings
         Friend Function CalculateLimitDate() As Date
             Try
                 Select Case _IntervalUnit
-                    Case Constants.Units.Days
+                    Case Constants.Units.DAY
                         Return System.DateTime.Today.AddDays(_Interval)
-                    Case Constants.Units.Weeks
+                    Case Constants.Units.WEEK
                         Return System.DateTime.Today.AddDays(7 * _Interval)
-                    Case Constants.Units.Months
+                    Case Constants.Units.MONTH
                         Return System.DateTime.Today.AddMonths(_Interval)
-                    Case Constants.Units.Years
+                    Case Constants.Units.YEAR
                         Return System.DateTime.Today.AddYears(_Interval)
                 End Select
             Catch exc As Exception
@@ -555,7 +555,7 @@ Partial Public Class AppSettings
         ''' With the default Days unit, GetDueDate adds 90 days to LastReviewDate.
         ''' </summary>
         Private _ReviewPeriod As Integer = 90
-        Private _ReviewPeriodUnit As Integer = Constants.Units.Days
+        Private _ReviewPeriodUnit As Integer = Constants.Units.DAY
         ''' <summary>
         ''' The stored due date is kept as set and is not recomputed when LastReviewDate or the
         ''' period changes. GetDueDate derives its own value.
@@ -640,13 +640,13 @@ Partial Public Class AppSettings
         Public Function GetDueDate() As Date
             Dim dDueDate As Date
             Select Case _ReviewPeriodUnit
-                Case Constants.Units.Days
+                Case Constants.Units.DAY
                     dDueDate = _LastReviewDate.AddDays(_ReviewPeriod)
-                Case Constants.Units.Weeks
+                Case Constants.Units.WEEK
                     dDueDate = _LastReviewDate.AddDays(7 * _ReviewPeriod)
-                Case Constants.Units.Months
+                Case Constants.Units.MONTH
                     dDueDate = _LastReviewDate.AddMonths(_ReviewPeriod)
-                Case Constants.Units.Years
+                Case Constants.Units.YEAR
                     dDueDate = _LastReviewDate.AddYears(_ReviewPeriod)
 
             End Select
@@ -725,11 +725,11 @@ Partial Public Class AppSettings
         ''' <summary>
         ''' The default per2 matches the fallback factor of 2 in GetErrorGraphScalingMultiplier.
         ''' </summary>
-        Private _ErrorGraphScaling As Constants.ErrorGraphScaling = Constants.ErrorGraphScaling.per2
-        Private _IdLenghtHandling As Constants.IdLenghtHandling = Constants.IdLenghtHandling.remove
-        Private _calibratorSortOrder As Constants.CalibratorSortOrder = Constants.CalibratorSortOrder.serialnr
+        Private _ErrorGraphScaling As Constants.ErrorGraphScaling = Constants.ErrorGraphScaling.X2
+        Private _IdLenghtHandling As Constants.IdLenghtHandling = Constants.IdLenghtHandling.MAX
+        Private _calibratorSortOrder As Constants.CalibratorSortOrder = Constants.CalibratorSortOrder.SERIALNUMBER
         Private _SwitchPosAndFunc As Boolean = False
-        Private _CalibratorOverdue As Constants.CalibratorOverdueWarning = Constants.CalibratorOverdueWarning.fail
+        Private _CalibratorOverdue As Constants.CalibratorOverdueWarning = Constants.CalibratorOverdueWarning.NO
         Property CalibratorReferenceRequired() As Boolean
             Get
                 Return _CalibratorReferenceRequired
@@ -856,21 +856,21 @@ Partial Public Class AppSettings
         ''' </summary>
         Function GetErrorGraphScalingMultiplier() As Double
             Select Case _ErrorGraphScaling
-                Case Constants.ErrorGraphScaling.per0_25
+                Case Constants.ErrorGraphScaling.QUARTER
                     Return 0.25
-                Case Constants.ErrorGraphScaling.per0_5
+                Case Constants.ErrorGraphScaling.HALF
                     Return 0.5
-                Case Constants.ErrorGraphScaling.per1
+                Case Constants.ErrorGraphScaling.X1
                     Return 1
-                Case Constants.ErrorGraphScaling.per1_5
+                Case Constants.ErrorGraphScaling.X1ANDHALF
                     Return 1.5
-                Case Constants.ErrorGraphScaling.per2
+                Case Constants.ErrorGraphScaling.X2
                     Return 2
-                Case Constants.ErrorGraphScaling.per4
+                Case Constants.ErrorGraphScaling.X4
                     Return 4
-                Case Constants.ErrorGraphScaling.per5
+                Case Constants.ErrorGraphScaling.X5
                     Return 5
-                Case Constants.ErrorGraphScaling.per10
+                Case Constants.ErrorGraphScaling.X10
                     Return 10
                 Case Else
                     Return 2
@@ -1234,13 +1234,13 @@ Partial Public Class AppSettings
     ''' </summary>
     Function ConvertToDays(ByVal intervalValue As Integer, ByVal intervalUnit As Integer) As Integer
         Select Case intervalUnit
-            Case Constants.Units.Days
+            Case Constants.Units.DAY
                 Return intervalValue
-            Case Constants.Units.Weeks
+            Case Constants.Units.WEEK
                 Return intervalValue * 7
-            Case Constants.Units.Months
+            Case Constants.Units.MONTH
                 Return intervalValue * 30
-            Case Constants.Units.Years
+            Case Constants.Units.YEAR
                 Return intervalValue * 365
             Case Else
                 Return intervalValue

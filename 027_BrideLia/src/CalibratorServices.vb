@@ -102,7 +102,7 @@ Public Class CalibratorServices
     ''' <summary>
     ''' When no sort order is given, it defaults to eCalibratorModel.
     ''' </summary>
-    Public Function GetCalibratorsList(ByVal getOnlyCalibrators As Boolean, ByVal getWeightSets As Boolean, ByVal getSpecs As Boolean, Optional ByVal calibratorSortOrder As ValtaRa.Constants.CalibratorSortOrder = ValtaRa.Constants.CalibratorSortOrder.eCalibratorModel) As ValtaRa.CalibratorList Implements ValleRo.ICalibratorServices.GetCalibratorsList
+    Public Function GetCalibratorsList(ByVal getOnlyCalibrators As Boolean, ByVal getWeightSets As Boolean, ByVal getSpecs As Boolean, Optional ByVal calibratorSortOrder As ValtaRa.Constants.CalibratorSortOrder = ValtaRa.Constants.CalibratorSortOrder.MODEL) As ValtaRa.CalibratorList Implements ValleRo.ICalibratorServices.GetCalibratorsList
         separateDbConnection.Open()
         Try
             Return dbIOCalibrator.GetCalibratorsList(True, CType(Me.dataConnection, DataAware.DataAwareSession).User, Me.separateDbConnection, getOnlyCalibrators, getWeightSets, getSpecs, False, Nothing, calibratorSortOrder)
@@ -120,7 +120,7 @@ Public Class CalibratorServices
     ''' <param name="getSpecs">True or false, get calibrator specifications information from database.   </param>
     ''' <param name="bDBConversion">True, change default DBServer date time English_US, and used by DB Conversion tool to retrieve Calibrators</param>
     ''' <param name="calibratorSortOrder">CalibratorSortOrder Enum that specifies the sorting order of the calibrator item.</param>
-    Public Function GetCalibratorsList(ByVal getOnlyCalibrators As Boolean, ByVal getWeightSets As Boolean, ByVal getSpecs As Boolean, ByVal bDBConversion As Boolean, Optional ByVal calibratorSortOrder As ValtaRa.Constants.CalibratorSortOrder = ValtaRa.Constants.CalibratorSortOrder.eCalibratorModel) As ValtaRa.CalibratorList Implements ValleRo.ICalibratorServices.GetCalibratorsList
+    Public Function GetCalibratorsList(ByVal getOnlyCalibrators As Boolean, ByVal getWeightSets As Boolean, ByVal getSpecs As Boolean, ByVal bDBConversion As Boolean, Optional ByVal calibratorSortOrder As ValtaRa.Constants.CalibratorSortOrder = ValtaRa.Constants.CalibratorSortOrder.MODEL) As ValtaRa.CalibratorList Implements ValleRo.ICalibratorServices.GetCalibratorsList
         separateDbConnection.Open()
         Try
             ' This is the only overload that passes bDBConversion through; all others pass
@@ -179,7 +179,7 @@ Public Class CalibratorServices
     ''' <param name="getOnlyCalibrators">True or false, calibrators or only calibration tools. 
     ''' True if calibrators, otherwise false</param>
     Public Function GetRecommendedCalibratorsList(ByVal getOnlyCalibrators As Boolean, ByVal getWeightSets As Boolean, _
-        ByVal procCode As Integer, Optional ByVal calibratorSortOrder As ValtaRa.Constants.CalibratorSortOrder = ValtaRa.Constants.CalibratorSortOrder.eCalibratorModel) As ValtaRa.CalibratorList Implements ValleRo.ICalibratorServices.GetRecommendedCalibratorsList
+        ByVal procCode As Integer, Optional ByVal calibratorSortOrder As ValtaRa.Constants.CalibratorSortOrder = ValtaRa.Constants.CalibratorSortOrder.MODEL) As ValtaRa.CalibratorList Implements ValleRo.ICalibratorServices.GetRecommendedCalibratorsList
         separateDbConnection.Open()
         Try
             Return dbIOCalibrator.GetRecommendedCalibratorsList(True, procCode, CType(Me.dataConnection, DataAware.DataAwareSession).User, Me.separateDbConnection, getOnlyCalibrators, getWeightSets, False, calibratorSortOrder)
@@ -194,7 +194,7 @@ Public Class CalibratorServices
     ''' <param name="getOnlyCalibrators">True or false, calibrators or only calibration tools. 
     ''' True if calibrators, otherwise false</param>
     Public Function GetRecommendedCalibratorsList(ByVal getOnlyCalibrators As Boolean, ByVal getWeightSets As Boolean, _
-        ByVal getSpecs As Boolean, ByVal procCode As Integer, Optional ByVal calibratorSortOrder As ValtaRa.Constants.CalibratorSortOrder = ValtaRa.Constants.CalibratorSortOrder.eCalibratorModel) As ValtaRa.CalibratorList Implements ValleRo.ICalibratorServices.GetRecommendedCalibratorsList
+        ByVal getSpecs As Boolean, ByVal procCode As Integer, Optional ByVal calibratorSortOrder As ValtaRa.Constants.CalibratorSortOrder = ValtaRa.Constants.CalibratorSortOrder.MODEL) As ValtaRa.CalibratorList Implements ValleRo.ICalibratorServices.GetRecommendedCalibratorsList
         separateDbConnection.Open()
         Try
             Return dbIOCalibrator.GetRecommendedCalibratorsList(True, procCode, CType(Me.dataConnection, DataAware.DataAwareSession).User, Me.separateDbConnection, getOnlyCalibrators, getWeightSets, getSpecs, calibratorSortOrder)

@@ -6,7 +6,7 @@ Imports FensaVik
 Imports PrivoTia
 Imports WelmeRex
 Imports WelmeRexExt
-Imports DordaLixInterface
+Imports ICallback = DordaLixInterface.ICallback
 Imports System.Data
 
 Partial Public Class InstrumentServices
@@ -88,7 +88,7 @@ Partial Public Class InstrumentServices
                 If _caliblist Is Nothing Then
                     ' Update sources use the preloaded _caliblist when it is set. Otherwise the
                     ' full calibrator list is read from the database for the current user.
-                    calibratorList = dbIOCalibrator.GetCalibratorsList(True, _session.User, _session.DbConnection, False, False, True, False, "", ValtaRa.Constants.CalibratorSortOrder.ByName)
+                    calibratorList = dbIOCalibrator.GetCalibratorsList(True, _session.User, _session.DbConnection, False, False, True, False, "", ValtaRa.Constants.CalibratorSortOrder.MODEL)
                 Else
                     calibratorList = _caliblist
                 End If
@@ -553,8 +553,8 @@ Partial Public Class InstrumentServices
                                 End If
                             Else ' auditTrailLogs.Count = 0 
                                 ' check if function has changed
-                                If eventResult.CalnProcedure.InstruFunction.Input.Category = ValtaRa.Constants.Categories.IOBlockDigital Or _
-                                (Not eventResult.CalnProcedure.InstruFunction.Output Is Nothing AndAlso eventResult.CalnProcedure.InstruFunction.Output.Category = ValtaRa.Constants.Categories.IOBlockDigital) Then
+                                If eventResult.CalnProcedure.InstruFunction.Input.Category = ValtaRa.Constants.Categories.DigitalVariable Or _
+                                (Not eventResult.CalnProcedure.InstruFunction.Output Is Nothing AndAlso eventResult.CalnProcedure.InstruFunction.Output.Category = ValtaRa.Constants.Categories.DigitalVariable) Then
                                     ' With no differences, only non-zero DigitalInstrumentData of
                                     ' digital input or output blocks is written, to each existing
                                     ' joint, in its own short transaction. This runs whatever the
@@ -593,7 +593,7 @@ Partial Public Class InstrumentServices
                         ' reload and written back afterwards, so the received mode is the one
                         ' kept. It is only restored if the relationship is still
                         ' TrUserDefinedCalPoints after the reload.
-                        Dim interpMode As ValtaRa.Constants.InterpolationModes = ValtaRa.Constants.InterpolationModes.Spline
+                        Dim interpMode As ValtaRa.Constants.InterpolationModes = ValtaRa.Constants.InterpolationModes.NaturalCubicSpline
                         If TypeOf (eventResult.InstruFunction.Relationship) Is ValtaRa.TrUserDefinedCalPoints Then
                             interpMode = CType(eventResult.InstruFunction.Relationship, ValtaRa.TrUserDefinedCalPoints).InterpolationMode
                         End If
@@ -631,10 +631,10 @@ Partial Public Class InstrumentServices
                         ' come from inside a Catch handler, so they leave this Try directly and
                         ' the sibling Catch below never sees them.
                         Dim bEAllowed As Boolean = _session.AppSettings.Calibration.AllowReceiveOnlyResults
-                        If Not _session.ActionAllowed(PredefinedUserFunctions.updateDeviceCalProcedure) _
-                        Or Not _session.ActionAllowed(PredefinedUserFunctions.updatePositionCalProcedure) _
-                        Or Not _session.ActionAllowed(PredefinedUserFunctions.updateDeviceData) _
-                        Or Not _session.ActionAllowed(PredefinedUserFunctions.updatePositionData) Then
+                        If Not _session.ActionAllowed(ActionCodes.CALIBRATION_PROCEDURE_EDIT) _
+                        Or Not _session.ActionAllowed(ActionCodes.CALIBRATION_PROCEDURE_EDIT) _
+                        Or Not _session.ActionAllowed(ActionCodes.DEVICE_EDIT) _
+                        Or Not _session.ActionAllowed(ActionCodes.POSITION_EDIT) Then
                             If eventResult.Repeats.Count > 0 And bEAllowed Then
                                 strDiff &= _session.UIText.GetMessageText("CancelUpdate_instrument_result", "Instrument data in Calibrator and ELVILIX database differs! You do not have permission to update the instrument in ELVILIX. Select 'Yes' to receive the results anyway. Then all error calculations will be recalculated according to the settings in ELVILIX's database. Select 'No' to leave the results/instrument in the calibrator.")
                                 If _session.IsTransactionPending Then
@@ -900,10 +900,10 @@ Partial Public Class InstrumentServices
                     _session.TestItemCountLimits(TargetTypes.PositionFunction)
                     _session.TestItemCountLimits(TargetTypes.DeviceFunction)
 
-                    If Not _session.ActionAllowed(PredefinedUserFunctions.addDevice) _
-                    Or Not _session.ActionAllowed(PredefinedUserFunctions.addPosition) _
-                    Or Not _session.ActionAllowed(PredefinedUserFunctions.addFunctionToPosition) _
-                    Or Not _session.ActionAllowed(PredefinedUserFunctions.addFunctionToDevice) Then
+                    If Not _session.ActionAllowed(ActionCodes.DEVICE_ADD) _
+                    Or Not _session.ActionAllowed(ActionCodes.POSITION_ADD) _
+                    Or Not _session.ActionAllowed(ActionCodes.FUNCTION_ADD) _
+                    Or Not _session.ActionAllowed(ActionCodes.FUNCTION_ADD) Then
                         Dim strAddPermission As String = _session.UIText.GetMessageText("No_add_permission", "You do not have permissions to add instruments in ELVILIX. The instrument cannot be received!")
                         Throw New BxErrorMessageException(strAddPermission)
                     End If
@@ -1069,7 +1069,7 @@ Partial Public Class InstrumentServices
                         ' received procedure is kept. Otherwise the same interpolation-mode
                         ' carry-over as on the update path applies. DevFuncNotActivePos is always
                         ' False in this branch.
-                        Dim oldInterpolationMode As ValtaRa.Constants.InterpolationModes = ValtaRa.Constants.InterpolationModes.Spline
+                        Dim oldInterpolationMode As ValtaRa.Constants.InterpolationModes = ValtaRa.Constants.InterpolationModes.NaturalCubicSpline
                         If TypeOf (eventResult.InstruFunction.Relationship) Is ValtaRa.TrUserDefinedCalPoints Then
                             oldInterpolationMode = CType(eventResult.InstruFunction.Relationship, ValtaRa.TrUserDefinedCalPoints).InterpolationMode
                         End If

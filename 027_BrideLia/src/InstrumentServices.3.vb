@@ -12,14 +12,14 @@ Imports AldeNex
 Imports ValleRo
 Imports ValleRo.AuditTrail
 
-Imports DordaLixInterface
+Imports ICallback = DordaLixInterface.ICallback
 
 Imports BxLibCS
 Imports SelsaRel
 
 Partial Public Class InstrumentServices
     Inherits MarshalByRefObject         'to support remoting
-    Implements ICallback
+    Implements ICallback, IClientFunctionCallsS2C
     Implements IInstrumentServices
 
 #Region " Class variables and constructors "
@@ -293,7 +293,7 @@ Partial Public Class InstrumentServices
         Return proc
     End Function
 
-    Public Function ObjectAllowedForCurrentUser(ByVal posID As String, ByVal devID As String) As Boolean
+    Public Function ObjectAllowedForCurrentUser(ByVal posID As String, ByVal devID As String) As Boolean Implements IInstrumentServices.ObjectAllowedForCurrentUser
         Dim allowed As Boolean
         ' The position takes precedence over the device. If both IDs are empty or whitespace,
         ' allowed keeps its default of False.

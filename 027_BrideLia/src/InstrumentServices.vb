@@ -11,7 +11,7 @@ Imports System.Data.OleDb
 Imports ElreTix.cSqlQueryStringsExt
 Imports ElreTix.cSqlQueryStrings
 Imports AldeNex
-Imports DordaLixInterface
+Imports ICallback = DordaLixInterface.ICallback
 Imports System.Windows.Forms
 
 
@@ -173,7 +173,7 @@ Partial Public Class InstrumentServices
 
             ' One AppSettings instance is shared by every function in the returned list.
             ' GetInstrumentFunction instead creates a new one for each call.
-            Dim appSettings As AppSettings = Me.GetAppSettings()
+            Dim appSettings As ValtaRa.AppSettings = Me.GetAppSettings()
 
             For Each instruFunc As InstrumentFunction In GetInstrumentFunctionList
                 instruFunc.AppSettings = appSettings
@@ -240,7 +240,7 @@ Partial Public Class InstrumentServices
     ''' <returns>WPelbeRia</returns>
     ''' <remarks></remarks>
     Public Function GetInstrumentFunction(ByVal funcCode As Integer, ByVal bIncludePlantPath As Boolean, _
-                                          ByVal notActive As Boolean) As InstrumentFunction
+                                          ByVal notActive As Boolean) As InstrumentFunction Implements IInstrumentServices.GetInstrumentFunction
 
 
         Dim bOpenedConnection As Boolean
@@ -282,11 +282,11 @@ Partial Public Class InstrumentServices
     ''' </summary>
     ''' <returns>a AppSettings object</returns>
     ''' <remarks></remarks>
-    Public Function GetAppSettings() As AppSettings Implements IInstrumentServices.GetAppSettings
+    Public Function GetAppSettings() As ValtaRa.AppSettings Implements IInstrumentServices.GetAppSettings
 
         ' A new AppSettings is built on every call, so each caller gets its own snapshot of
         ' the session settings. Later changes to the session are not reflected in it.
-        Dim params As New AppSettings()
+        Dim params As New ValtaRa.AppSettings()
 
         params.AllowSaveAsBoth = _session.AppSettings.Calibration.AllowSaveAsBoth
         params.CertGeneration = _session.AppSettings.CertGeneration.GenCert
@@ -301,7 +301,7 @@ Partial Public Class InstrumentServices
         params.IncludePlantPath = _session.AppSettings.Calibration.IncludePlantPath
         ' This is True only when the overdue setting equals Warning. Every other value gives
         ' False.
-        params.WarnIfCalibratorOverDue = CBool(_session.AppSettings.Calibration.CalibratorOverdue = Constants.CalibratorOverdueWarning.Warning)
+        params.WarnIfCalibratorOverDue = CBool(_session.AppSettings.Calibration.CalibratorOverdue = Constants.CalibratorOverdueWarning.YES)
         ' Both the general setting and the module option must be on, and AndAlso skips the
         ' module query when the setting is off.
         params.EnhancedWorkOrderHandlingEnabled = _session.AppSettings.GeneralSettings.EnhancedWorkOrderHandling _
@@ -394,7 +394,7 @@ Partial Public Class InstrumentServices
     ''' </summary>
     ''' <param name="funcCode">Function code</param>
     ''' <returns>WBXCalProcedure</returns>
-    Public Function GetProcedure(ByVal funcCode As Integer, ByVal bIncludePlantPath As Boolean, ByVal notActive As Boolean) As CalnProcedure
+    Public Function GetProcedure(ByVal funcCode As Integer, ByVal bIncludePlantPath As Boolean, ByVal notActive As Boolean) As CalnProcedure Implements IInstrumentServices.GetProcedure
 
         Dim bOpenedConnection As Boolean
 
@@ -445,7 +445,7 @@ Partial Public Class InstrumentServices
     ''' <param name="bIncludePlantPath">if the plant path shall be included</param>
     ''' <returns>WBXCalProcedure</returns>
     Public Function GetProcedure(ByVal posID As String, ByVal devID As String, ByVal channelNumber As Integer, _
-                                 ByVal bIncludePlantPath As Boolean) As CalnProcedure
+                                 ByVal bIncludePlantPath As Boolean) As CalnProcedure Implements IInstrumentServices.GetProcedure
         Dim bOpenedConnection As Boolean
 
         Try
@@ -512,7 +512,7 @@ Partial Public Class InstrumentServices
         End Try
     End Function
 
-    Public Function GetProcedureList(ByVal instruFunList As InstruFunsList) As CalnProcsList
+    Public Function GetProcedureList(ByVal instruFunList As InstruFunsList) As CalnProcsList Implements IInstrumentServices.GetProcedureList
 
         Dim bOpenedConnection As Boolean
 
@@ -532,7 +532,7 @@ Partial Public Class InstrumentServices
         End Try
     End Function
 
-    Public Function GetLastCalnRepeatResult(ByVal instruFunc As InstrumentFunction, ByVal repeatType As Constants.RepeatTypes) As CalnRepeatResult
+    Public Function GetLastCalnRepeatResult(ByVal instruFunc As InstrumentFunction, ByVal repeatType As Constants.RepeatTypes) As CalnRepeatResult Implements IInstrumentServices.GetLastCalnRepeatResult
 
         Dim bOpenedConnection As Boolean
 
@@ -554,7 +554,7 @@ Partial Public Class InstrumentServices
         End Try
     End Function
 
-    Public Function GetProcedureListByFuncCodes(ByVal funcCodeArray() As Integer) As CalnProcsList
+    Public Function GetProcedureListByFuncCodes(ByVal funcCodeArray() As Integer) As CalnProcsList Implements IInstrumentServices.GetProcedureListByFuncCodes
 
         Dim bOpenedConnection As Boolean
 
@@ -774,16 +774,16 @@ Partial Public Class InstrumentServices
     Public Function SaveEventResult(ByVal eventResult As EventResult, ByVal addInstr As Boolean, ByVal manEntry As Boolean, _
                         ByVal bIncludePlantPath As Boolean, ByVal MC5Family As Boolean, ByVal UpdateInstrument As Integer, ByVal MissingReferenceIsOK As Boolean) As EventInfo Implements IInstrumentServices.SaveEventResult
 
-        ' This overload passes SaveSources.None as the save source. All other arguments are
+        ' This overload passes SaveSources.Undefined as the save source. All other arguments are
         ' forwarded unchanged.
-        Return SaveEventResult(eventResult, addInstr, manEntry, bIncludePlantPath, MC5Family, Constants.SaveSources.None, UpdateInstrument, MissingReferenceIsOK)
+        Return SaveEventResult(eventResult, addInstr, manEntry, bIncludePlantPath, MC5Family, Constants.SaveSources.Undefined, UpdateInstrument, MissingReferenceIsOK)
 
 
     End Function
 #End Region
 
 
-    Public Sub SetCalibList(ByVal calibList As CalibratorList)
+    Public Sub SetCalibList(ByVal calibList As CalibratorList) Implements IInstrumentServices.SetCalibList
         _caliblist = calibList
     End Sub
 
@@ -815,7 +815,7 @@ Partial Public Class InstrumentServices
 
         ' And evaluates both operands, so ActionAllowed is always called even when the PDA
         ' update setting is off. Both must be True for the result to be True.
-        Return _session.ActionAllowed(CInt(ValleRo.AccessID.SyncCalibratoDataFromPDA)) _
+        Return _session.ActionAllowed(CInt(ActionCodes.RECEIVE_FROM_CALIBRATOR)) _
             And _session.AppSettings.Calibration.UpdateCalibratorDataFromPDA
 
     End Function

@@ -26,29 +26,29 @@ Partial Public Class ReportLayout
 
     Public Function IsLayoutDesignAllowed() As Boolean Implements ValleRo.IReportLayoutServices.IsLayoutDesignAllowed
         Return _session.GetSAMModuleOptions().OptionReportDesign AndAlso _
-         _session.ActionAllowed(ValleRo.UserActions.UIReportLayoutDesign)
+         _session.ActionAllowed(ActionCodes.DOCUMENT_LAYOUT_DESIGN)
     End Function
 
     Public Function IsATPrintingAllowed() As Boolean Implements ValleRo.IReportLayoutServices.IsATPrintingAllowed
         Return _session.GetSAMModuleOptions().OptionChangeManagement AndAlso _
-         _session.ActionAllowed(ValleRo.UserActions.UIReportATPrinting)
+         _session.ActionAllowed(ActionCodes.PRINTING_AUDIT_TRAIL)
     End Function
 
     Public Function IsHistoryTrendPrintingAllowed() As Boolean Implements ValleRo.IReportLayoutServices.IsHistoryTrendPrintingAllowed
         Return _session.GetSAMModuleOptions().OptionHistoryTrend AndAlso _
-         _session.ActionAllowed(ValleRo.UserActions.UIReportHistoryTrendPrinting)
+         _session.ActionAllowed(ActionCodes.PRINTING_HISTORY_TREND)
     End Function
 
     Public Function IsCertificatePrintingAllowed() As Boolean Implements ValleRo.IReportLayoutServices.IsCertificatePrintingAllowed
-        Return _session.ActionAllowed(ValleRo.UserActions.UIReportCertificatePrinting)
+        Return _session.ActionAllowed(ActionCodes.PRINTING_CALIBRATION_CERTIFICATE)
     End Function
 
     Public Function IsReportPrintingAllowed() As Boolean Implements ValleRo.IReportLayoutServices.IsReportPrintingAllowed
-        Return _session.ActionAllowed(ValleRo.UserActions.UIReportReportPrinting)
+        Return _session.ActionAllowed(ActionCodes.PRINTING_REPORTS)
     End Function
 
     Public Function IsLabelPrintingAllowed() As Boolean Implements ValleRo.IReportLayoutServices.IsLabelPrintingAllowed
-        Return _session.ActionAllowed(ValleRo.UserActions.UIReportLabelPrinting)
+        Return _session.ActionAllowed(ActionCodes.PRINTING_LABELS)
     End Function
 
     Public Function GetAutoScale() As Boolean Implements ValleRo.IReportLayoutServices.GetAutoScale

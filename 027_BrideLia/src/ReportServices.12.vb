@@ -49,11 +49,11 @@ Partial Public Class ReportServices
         reportVariables.AddRange(ReadFieldsFromDataset("Calibration.Position", cmdSelResHisPosition.ExecuteReader(CommandBehavior.SingleResult), dummy, excludeVariables))
         ' As-found document links are keyed by the event code. The current sections further down
         ' key them by the codes in instrCodes instead.
-        reportVariables.AddRange(GetDocumentLinks(resObj.EventCode, ParentTypes.parentAsFoundPosition, "Calibration.Position", dataConnection))
+        reportVariables.AddRange(GetDocumentLinks(resObj.EventCode, ParentTypes.POSITIONHISTORY, "Calibration.Position", dataConnection))
         cmdSelResHisDevice.talbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
         cmdSelResHisDevice.Parameters("CODE").Value = resObj.RepeatCode
         reportVariables.AddRange(ReadFieldsFromDataset("Calibration.Device", cmdSelResHisDevice.ExecuteReader(CommandBehavior.SingleResult), dummy, excludeVariables))
-        reportVariables.AddRange(GetDocumentLinks(resObj.EventCode, ParentTypes.parentAsFoundDevice, "Calibration.Device", dataConnection))
+        reportVariables.AddRange(GetDocumentLinks(resObj.EventCode, ParentTypes.DEVICEHISTORY, "Calibration.Device", dataConnection))
 
         cmdSelResHisEvent.talbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
         cmdSelResHisEvent.Parameters("CODE").Value = resObj.RepeatCode
@@ -61,7 +61,7 @@ Partial Public Class ReportServices
         cmdSelResHisSignature.talbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
         cmdSelResHisSignature.Parameters("CODE").Value = resObj.RepeatCode
         reportVariables.AddRange(ReadFieldsFromDataset("Calibration.Results", cmdSelResHisSignature.ExecuteReader(CommandBehavior.SingleResult), dummy, excludeVariables))
-        reportVariables.AddRange(GetDocumentLinks(resObj.EventCode, ParentTypes.parentResultEvents, "Calibration.Results", dataConnection))
+        reportVariables.AddRange(GetDocumentLinks(resObj.EventCode, ParentTypes.EVENTHISTORY, "Calibration.Results", dataConnection))
         ' dummy forces the regular-point uncertainties even for switch or scale results. Otherwise
         ' they are read only when the result is neither switch nor scale.
         If dummy Or Not (_bSwitch Or _bScale) Then
@@ -177,7 +177,7 @@ Partial Public Class ReportServices
         cmdSelResHisFunction.talbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
         cmdSelResHisFunction.Parameters("CODE").Value = resObj.RepeatCode
         reportVariables.AddRange(ReadFieldsFromDataset("Calibration.Function", cmdSelResHisFunction.ExecuteReader(CommandBehavior.SingleResult), dummy, excludeVariables))
-        reportVariables.AddRange(GetDocumentLinks(resObj.EventCode, ParentTypes.parentAsFoundFunction, "Calibration.Function", dataConnection))
+        reportVariables.AddRange(GetDocumentLinks(resObj.EventCode, ParentTypes.FUNCHISTORY, "Calibration.Function", dataConnection))
         cmdSelResHisProcedure.talbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
         cmdSelResHisProcedure.Parameters("CODE").Value = resObj.RepeatCode
         reportVariables.AddRange(ReadFieldsFromDataset("Calibration.Procedure", cmdSelResHisProcedure.ExecuteReader(CommandBehavior.SingleResult), dummy, excludeVariables))
@@ -186,7 +186,7 @@ Partial Public Class ReportServices
         cmdSelResHisCalPoints.Connection = dataConnection.DbConnection
         cmdSelResHisCalPoints.Parameters("CODE").Value = resObj.RepeatCode
         reportVariables.AddRange(GetNumberOfPoints("Calibration.Procedure", cmdSelResHisCalPoints.ExecuteReader(CommandBehavior.SingleResult)))
-        reportVariables.AddRange(GetDocumentLinks(resObj.EventCode, ParentTypes.parentAsFoundProcedure, "Calibration.Procedure", dataConnection))
+        reportVariables.AddRange(GetDocumentLinks(resObj.EventCode, ParentTypes.CALPROCEDUREHISTORY, "Calibration.Procedure", dataConnection))
         GetEventClass(dataConnection, resObj.EventCode)
 
         If _bUserDefinedTrFuncPoints Then
@@ -194,7 +194,7 @@ Partial Public Class ReportServices
             Dim bSignalpoints As Boolean
             cmdSelResHisNominalPoints.talbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
             cmdSelResHisNominalPoints.Parameters("CODE").Value = resObj.RepeatCode
-            cmdSelResHisNominalPoints.Parameters("ENTITYROLECODE").Value = EntityRoles.entOutput
+            cmdSelResHisNominalPoints.Parameters("ENTITYROLECODE").Value = EntityRoles.Output
             Dim reader1 As IDataReader = cmdSelResHisNominalPoints.ExecuteReader(CommandBehavior.SingleResult)
             ' Only the first row's OUTPUTPOINTS counts, and the remaining rows are drained before
             ' closing. A missing row or a null value leaves bSignalpoints False, so the nominal
@@ -215,7 +215,7 @@ Partial Public Class ReportServices
                 ' again before each execution. Only ENTITYROLECODE differs from the probe above.
                 cmdSelResHisNominalPoints.talbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
                 cmdSelResHisNominalPoints.Parameters("CODE").Value = resObj.RepeatCode
-                cmdSelResHisNominalPoints.Parameters("ENTITYROLECODE").Value = EntityRoles.entInput
+                cmdSelResHisNominalPoints.Parameters("ENTITYROLECODE").Value = EntityRoles.Input
                 ' Index 0 assumes GetNominalPoints returns at least one record; an empty point set
                 ' fails here. Slope 0 is passed, and only the first record's value is kept as the
                 ' nominal value.
@@ -223,7 +223,7 @@ Partial Public Class ReportServices
             Else
                 cmdSelResHisNominalPoints.talbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
                 cmdSelResHisNominalPoints.Parameters("CODE").Value = resObj.RepeatCode
-                cmdSelResHisNominalPoints.Parameters("ENTITYROLECODE").Value = EntityRoles.entOutput
+                cmdSelResHisNominalPoints.Parameters("ENTITYROLECODE").Value = EntityRoles.Output
                 nominalvalue = CType(GetNominalPoints("Calibration.Procedure", False, cmdSelResHisNominalPoints.ExecuteReader(CommandBehavior.SingleResult), 0)(0), BxData.RecordObj).Value.ToString()
             End If
 
@@ -242,11 +242,11 @@ Partial Public Class ReportServices
             Dim dAsFoundSlope As Double = GetResHisSlope(dataConnection, resObj.RepeatCode)
             cmdSelResHisNominalPoints.talbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
             cmdSelResHisNominalPoints.Parameters("CODE").Value = resObj.RepeatCode
-            cmdSelResHisNominalPoints.Parameters("ENTITYROLECODE").Value = EntityRoles.entInput
+            cmdSelResHisNominalPoints.Parameters("ENTITYROLECODE").Value = EntityRoles.Input
             reportVariables.AddRange(GetNominalPoints("Calibration.Procedure", True, cmdSelResHisNominalPoints.ExecuteReader(CommandBehavior.SingleResult), dAsFoundSlope))
             cmdSelResHisNominalPoints.talbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
             cmdSelResHisNominalPoints.Parameters("CODE").Value = resObj.RepeatCode
-            cmdSelResHisNominalPoints.Parameters("ENTITYROLECODE").Value = EntityRoles.entOutput
+            cmdSelResHisNominalPoints.Parameters("ENTITYROLECODE").Value = EntityRoles.Output
             reportVariables.AddRange(GetNominalPoints("Calibration.Procedure", False, cmdSelResHisNominalPoints.ExecuteReader(CommandBehavior.SingleResult), dAsFoundSlope))
         End If
 
@@ -277,7 +277,7 @@ Partial Public Class ReportServices
         cmdSelResCurPosition.Connection = dataConnection.DbConnection
         cmdSelResCurPosition.Parameters("CODE").Value = resObj.RepeatCode
         reportVariables.AddRange(ReadFieldsFromDataset("Current.Position", cmdSelResCurPosition.ExecuteReader(CommandBehavior.SingleResult), dummy, excludeVariables))
-        reportVariables.AddRange(GetDocumentLinks(instrCodes.PosCode, ParentTypes.parentCurrentPosition, "Current.Position", dataConnection))
+        reportVariables.AddRange(GetDocumentLinks(instrCodes.PosCode, ParentTypes.POSITION, "Current.Position", dataConnection))
 
         cmdGetPlantCode.talbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
         cmdGetPlantCode.Parameters("CODE").Value = resObj.RepeatCode
@@ -288,7 +288,7 @@ Partial Public Class ReportServices
         cmdSelResCurDevice.talbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
         cmdSelResCurDevice.Parameters("CODE").Value = resObj.RepeatCode
         reportVariables.AddRange(ReadFieldsFromDataset("Current.Device", cmdSelResCurDevice.ExecuteReader(CommandBehavior.SingleResult), dummy, excludeVariables))
-        reportVariables.AddRange(GetDocumentLinks(instrCodes.DevCode, ParentTypes.parentCurrentDevice, "Current.Device", dataConnection))
+        reportVariables.AddRange(GetDocumentLinks(instrCodes.DevCode, ParentTypes.DEVICE, "Current.Device", dataConnection))
 
         Dim funccode As Integer = 0
         cmdSelResCurPosFunction.talbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
@@ -302,7 +302,7 @@ Partial Public Class ReportServices
             cmdSelResCurPosFuncEntity.talbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
             cmdSelResCurPosFuncEntity.Parameters("CODE").Value = resObj.RepeatCode
             reportVariables.AddRange(ReadEntityFieldsFromDataset("Current.Function", cmdSelResCurPosFuncEntity.ExecuteReader(CommandBehavior.SingleResult), dummy, excludeVariables))
-            reportVariables.AddRange(GetDocumentLinks(instrCodes.PosFuncCode, ParentTypes.parentCurrentFunction, "Current.Function", dataConnection))
+            reportVariables.AddRange(GetDocumentLinks(instrCodes.PosFuncCode, ParentTypes.FUNC, "Current.Function", dataConnection))
 
             cmdSelResCurPosFuncProcedure.talbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
             cmdSelResCurPosFuncProcedure.Parameters("CODE").Value = resObj.RepeatCode
@@ -313,7 +313,7 @@ Partial Public Class ReportServices
             cmdSelResCurPosFuncProcedurePoints.Connection = dataConnection.DbConnection
             cmdSelResCurPosFuncProcedurePoints.Parameters("CODE").Value = resObj.RepeatCode
             reportVariables.AddRange(GetNumberOfPoints("Current.Procedure", cmdSelResCurPosFuncProcedurePoints.ExecuteReader(CommandBehavior.SingleResult)))
-            reportVariables.AddRange(GetDocumentLinks(instrCodes.PosFuncProcCode, ParentTypes.parentCurrentProcedure, "Current.Procedure", dataConnection))
+            reportVariables.AddRange(GetDocumentLinks(instrCodes.PosFuncProcCode, ParentTypes.CALPROCEDURE, "Current.Procedure", dataConnection))
 
             'get the current nominal points, also if they are not yet filled in cal procedure current!!!!
             'Note: at this moment we want to calibrate a device/function thru the connected position/function
@@ -336,12 +336,12 @@ Partial Public Class ReportServices
             ' _bUserDefinedTrFuncPoints. The history and current nominal points can therefore take
             ' different paths.
             TrFuncType = GetCurTransferFunction(dataConnection, PosJoint.PosFuncCode)
-            If TrFuncType = TrFunTypes.trfUserDefined Then
+            If TrFuncType = TrFunTypes.UserDefined Then
                 Dim bSignalpoints As Boolean
                 cmdGetPosCurNominalPoints.talbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
                 cmdGetPosCurNominalPoints.Parameters("POSCODE").Value = PosJoint.PosCode
                 cmdGetPosCurNominalPoints.Parameters("FUNCCODE").Value = PosJoint.PosFuncCode
-                cmdGetPosCurNominalPoints.Parameters("ENTITYROLECODE").Value = EntityRoles.entOutput
+                cmdGetPosCurNominalPoints.Parameters("ENTITYROLECODE").Value = EntityRoles.Output
                 reader = cmdGetPosCurNominalPoints.ExecuteReader(CommandBehavior.SingleResult)
                 If reader.Read Then 'in a forward only reader we only take the first line
                     If Not IsDBNull(reader("OUTPUTPOINTS")) Then
@@ -359,13 +359,13 @@ Partial Public Class ReportServices
                     cmdGetPosCurNominalPoints.talbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
                     cmdGetPosCurNominalPoints.Parameters("POSCODE").Value = PosJoint.PosCode
                     cmdGetPosCurNominalPoints.Parameters("FUNCCODE").Value = PosJoint.PosFuncCode
-                    cmdGetPosCurNominalPoints.Parameters("ENTITYROLECODE").Value = EntityRoles.entInput
+                    cmdGetPosCurNominalPoints.Parameters("ENTITYROLECODE").Value = EntityRoles.Input
                     nominalvalue = CType(GetNominalPoints("Current.Procedure", True, cmdGetPosCurNominalPoints.ExecuteReader(CommandBehavior.SingleResult), 0)(0), BxData.RecordObj).Value.ToString()
                 Else
                     cmdGetPosCurNominalPoints.talbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
                     cmdGetPosCurNominalPoints.Parameters("POSCODE").Value = PosJoint.PosCode
                     cmdGetPosCurNominalPoints.Parameters("FUNCCODE").Value = PosJoint.PosFuncCode
-                    cmdGetPosCurNominalPoints.Parameters("ENTITYROLECODE").Value = EntityRoles.entOutput
+                    cmdGetPosCurNominalPoints.Parameters("ENTITYROLECODE").Value = EntityRoles.Output
                     nominalvalue = CType(GetNominalPoints("Current.Procedure", False, cmdGetPosCurNominalPoints.ExecuteReader(CommandBehavior.SingleResult), 0)(0), BxData.RecordObj).Value.ToString()
                 End If
 
@@ -395,12 +395,12 @@ Partial Public Class ReportServices
                 cmdGetPosCurNominalPoints.talbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
                 cmdGetPosCurNominalPoints.Parameters("POSCODE").Value = PosJoint.PosCode
                 cmdGetPosCurNominalPoints.Parameters("FUNCCODE").Value = PosJoint.PosFuncCode
-                cmdGetPosCurNominalPoints.Parameters("ENTITYROLECODE").Value = EntityRoles.entInput
+                cmdGetPosCurNominalPoints.Parameters("ENTITYROLECODE").Value = EntityRoles.Input
                 reportVariables.AddRange(GetNominalPoints("Current.Procedure", True, cmdGetPosCurNominalPoints.ExecuteReader(CommandBehavior.SingleResult), dCalProcSlope))
                 cmdGetPosCurNominalPoints.talbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
                 cmdGetPosCurNominalPoints.Parameters("POSCODE").Value = PosJoint.PosCode
                 cmdGetPosCurNominalPoints.Parameters("FUNCCODE").Value = PosJoint.PosFuncCode
-                cmdGetPosCurNominalPoints.Parameters("ENTITYROLECODE").Value = EntityRoles.entOutput
+                cmdGetPosCurNominalPoints.Parameters("ENTITYROLECODE").Value = EntityRoles.Output
                 reportVariables.AddRange(GetNominalPoints("Current.Procedure", False, cmdGetPosCurNominalPoints.ExecuteReader(CommandBehavior.SingleResult), dCalProcSlope))
             End If
 
@@ -415,7 +415,7 @@ Partial Public Class ReportServices
             cmdSelResCurDevFuncEntity.talbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
             cmdSelResCurDevFuncEntity.Parameters("CODE").Value = resObj.RepeatCode
             reportVariables.AddRange(ReadEntityFieldsFromDataset("Current.Function", cmdSelResCurDevFuncEntity.ExecuteReader(CommandBehavior.SingleResult), dummy, excludeVariables))
-            reportVariables.AddRange(GetDocumentLinks(instrCodes.DevFuncCode, ParentTypes.parentCurrentFunction, "Current.Function", dataConnection))
+            reportVariables.AddRange(GetDocumentLinks(instrCodes.DevFuncCode, ParentTypes.FUNC, "Current.Function", dataConnection))
 
             cmdSelResCurDevFuncProcedure.talbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
             cmdSelResCurDevFuncProcedure.Parameters("CODE").Value = resObj.RepeatCode
@@ -426,7 +426,7 @@ Partial Public Class ReportServices
             cmdSelResCurDevFuncProcedurePoints.Connection = dataConnection.DbConnection
             cmdSelResCurDevFuncProcedurePoints.Parameters("CODE").Value = resObj.RepeatCode
             reportVariables.AddRange(GetNumberOfPoints("Current.Procedure", cmdSelResCurDevFuncProcedurePoints.ExecuteReader(CommandBehavior.SingleResult)))
-            reportVariables.AddRange(GetDocumentLinks(instrCodes.DevFuncProcCode, ParentTypes.parentCurrentProcedure, "Current.Procedure", dataConnection))
+            reportVariables.AddRange(GetDocumentLinks(instrCodes.DevFuncProcCode, ParentTypes.CALPROCEDURE, "Current.Procedure", dataConnection))
 
             'get the current nominal points, also if they are not yet filled in cal procedure current!!!!
             'Note: at this moment we want to calibrate a position/function thru the connected device/function
@@ -445,12 +445,12 @@ Partial Public Class ReportServices
             'check if current procedure is a uertdef curve and if points are available, if not take signal points, dtp 2818 for notes
             Dim TrFuncType As TrFunTypes
             TrFuncType = GetCurTransferFunction(dataConnection, DevJoint.DevFuncCode)
-            If TrFuncType = TrFunTypes.trfUserDefined Then
+            If TrFuncType = TrFunTypes.UserDefined Then
                 Dim bSignalpoints As Boolean
                 cmdGetDevCurNominalPoints.talbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
                 cmdGetDevCurNominalPoints.Parameters("DEVCODE").Value = DevJoint.DevCode
                 cmdGetDevCurNominalPoints.Parameters("FUNCCODE").Value = DevJoint.DevFuncCode
-                cmdGetDevCurNominalPoints.Parameters("ENTITYROLECODE").Value = EntityRoles.entOutput
+                cmdGetDevCurNominalPoints.Parameters("ENTITYROLECODE").Value = EntityRoles.Output
                 reader = cmdGetDevCurNominalPoints.ExecuteReader(CommandBehavior.SingleResult)
                 If reader.Read Then 'in a forward only reader we only take the first line
                     If Not IsDBNull(reader("OUTPUTPOINTS")) Then
@@ -467,13 +467,13 @@ Partial Public Class ReportServices
                     cmdGetDevCurNominalPoints.talbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
                     cmdGetDevCurNominalPoints.Parameters("DEVCODE").Value = DevJoint.DevCode
                     cmdGetDevCurNominalPoints.Parameters("FUNCCODE").Value = DevJoint.DevFuncCode
-                    cmdGetDevCurNominalPoints.Parameters("ENTITYROLECODE").Value = EntityRoles.entInput
+                    cmdGetDevCurNominalPoints.Parameters("ENTITYROLECODE").Value = EntityRoles.Input
                     nominalvalue = CType(GetNominalPoints("Current.Procedure", True, cmdGetDevCurNominalPoints.ExecuteReader(CommandBehavior.SingleResult), 0)(0), BxData.RecordObj).Value.ToString()
                 Else
                     cmdGetDevCurNominalPoints.talbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
                     cmdGetDevCurNominalPoints.Parameters("DEVCODE").Value = DevJoint.DevCode
                     cmdGetDevCurNominalPoints.Parameters("FUNCCODE").Value = DevJoint.DevFuncCode
-                    cmdGetDevCurNominalPoints.Parameters("ENTITYROLECODE").Value = EntityRoles.entOutput
+                    cmdGetDevCurNominalPoints.Parameters("ENTITYROLECODE").Value = EntityRoles.Output
                     nominalvalue = CType(GetNominalPoints("Current.Procedure", False, cmdGetDevCurNominalPoints.ExecuteReader(CommandBehavior.SingleResult), 0)(0), BxData.RecordObj).Value.ToString()
                 End If
 
@@ -499,12 +499,12 @@ Partial Public Class ReportServices
                 cmdGetDevCurNominalPoints.talbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
                 cmdGetDevCurNominalPoints.Parameters("DEVCODE").Value = DevJoint.DevCode
                 cmdGetDevCurNominalPoints.Parameters("FUNCCODE").Value = DevJoint.DevFuncCode
-                cmdGetDevCurNominalPoints.Parameters("ENTITYROLECODE").Value = EntityRoles.entInput
+                cmdGetDevCurNominalPoints.Parameters("ENTITYROLECODE").Value = EntityRoles.Input
                 reportVariables.AddRange(GetNominalPoints("Current.Procedure", True, cmdGetDevCurNominalPoints.ExecuteReader(CommandBehavior.SingleResult), dCalProcSlope))
                 cmdGetDevCurNominalPoints.talbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
                 cmdGetDevCurNominalPoints.Parameters("DEVCODE").Value = DevJoint.DevCode
                 cmdGetDevCurNominalPoints.Parameters("FUNCCODE").Value = DevJoint.DevFuncCode
-                cmdGetDevCurNominalPoints.Parameters("ENTITYROLECODE").Value = EntityRoles.entOutput
+                cmdGetDevCurNominalPoints.Parameters("ENTITYROLECODE").Value = EntityRoles.Output
                 reportVariables.AddRange(GetNominalPoints("Current.Procedure", False, cmdGetDevCurNominalPoints.ExecuteReader(CommandBehavior.SingleResult), dCalProcSlope))
 
             End If

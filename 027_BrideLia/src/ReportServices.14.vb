@@ -284,7 +284,7 @@ Partial Public Class ReportServices
     ''' EventClass stays 0, which maps to standard calibration. As a side effect this sets the class
     ''' flags and _bUserDefinedTrFuncPoints.
     ''' </summary>
-    Function GetEventClass(dataConnection As IDataConnection, eventcode As Integer) As Integer
+    Function GetEventClass(dataConnection As IDataConnection, eventcode As Integer) As Integer Implements ValleRo.IReportServices.GetEventClass
         Dim EventClass As Integer
 
         Dim TrFunType As TrFunTypes = 0
@@ -383,7 +383,7 @@ Partial Public Class ReportServices
     ''' including an invalid cast from a DBNull result, returns 1 instead. Both outcomes select
     ''' standard calibration.
     ''' </summary>
-    Function GetEventClassByRepeatCode(dataConnection As IDataConnection, repeatCode As Integer) As Integer
+    Function GetEventClassByRepeatCode(dataConnection As IDataConnection, repeatCode As Integer) As Integer Implements ValleRo.IReportServices.GetEventClassByRepeatCode
         Try
             cmdGetEventClass.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
             cmdGetEventClass.Parameters("CODE").Value = repeatCode

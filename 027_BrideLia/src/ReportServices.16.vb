@@ -52,7 +52,7 @@ Partial Public Class ReportServices
                 ' Non-scaleable rows are converted with the slope argument and _rangelow.
                 ' Scaleable rows (the Else branch) are converted with RANGE0/RANGE100 from the
                 ' first row.
-                If Not IsDBNull(dbreader("SCALABILITYCODE")) AndAlso CInt(dbreader("SCALABILITYCODE")) = ScalabilityTypes.NonScaleable Then
+                If Not IsDBNull(dbreader("SCALABILITYCODE")) AndAlso CInt(dbreader("SCALABILITYCODE")) = ValtaRa.Constants.ScalabilityModes.Fixed Then
                     Dim pointValue As Value
 
                     ' The four branches cover getInputPoints × OUTPUTPOINTS. If OUTPUTPOINTS
@@ -81,7 +81,7 @@ Partial Public Class ReportServices
                                         InputStringREMARK &= "; "
                                     End If
 
-                                ElseIf repeatTypecode = RepeatTypes.EccLoadsA Then
+                                ElseIf repeatTypecode = RepeatTypes.Eccentricity Then
                                     InputStringECCENTRICITY &= pointValue.ToString() & "; "
                                     If Not IsDBNull(dbreader("REMARK")) Then
                                         InputStringREMARK &= CStr(dbreader("REMARK")) & "; "
@@ -89,7 +89,7 @@ Partial Public Class ReportServices
                                         InputStringREMARK &= "; "
                                     End If
 
-                                ElseIf repeatTypecode = RepeatTypes.Repeatab Then
+                                ElseIf repeatTypecode = RepeatTypes.Repeatability Then
                                     InputStringREPEATABILITY &= pointValue.ToString() & "; "
                                     If Not IsDBNull(dbreader("REMARK")) Then
                                         InputStringREMARK &= CStr(dbreader("REMARK")) & "; "
@@ -97,7 +97,7 @@ Partial Public Class ReportServices
                                         InputStringREMARK &= "; "
                                     End If
 
-                                ElseIf repeatTypecode = RepeatTypes.MinDeadLoads1 Then
+                                ElseIf repeatTypecode = RepeatTypes.MinimumWeight Then
                                     InputStringMINWEIGHT &= pointValue.ToString() & "; "
                                     If Not IsDBNull(dbreader("REMARK")) Then
                                         InputStringREMARK &= CStr(dbreader("REMARK")) & "; "
@@ -138,11 +138,11 @@ Partial Public Class ReportServices
 
                                 If repeatTypecode = RepeatTypes.Linearity Then
                                     InputStringPOINTS &= pointValue.ToString() & "; "
-                                ElseIf repeatTypecode = RepeatTypes.EccLoadsA Then
+                                ElseIf repeatTypecode = RepeatTypes.Eccentricity Then
                                     InputStringECCENTRICITY &= pointValue.ToString() & "; "
-                                ElseIf repeatTypecode = RepeatTypes.Repeatab Then
+                                ElseIf repeatTypecode = RepeatTypes.Repeatability Then
                                     InputStringREPEATABILITY &= pointValue.ToString() & "; "
-                                ElseIf repeatTypecode = RepeatTypes.MinDeadLoads1 Then
+                                ElseIf repeatTypecode = RepeatTypes.MinimumWeight Then
                                     InputStringMINWEIGHT &= pointValue.ToString() & "; "
                                 End If
                             End If
@@ -161,11 +161,11 @@ Partial Public Class ReportServices
 
                                 If repeatTypecode = RepeatTypes.Linearity Then
                                     InputStringPOINTS &= pointValue.ToString() & "; "
-                                ElseIf repeatTypecode = RepeatTypes.EccLoadsA Then
+                                ElseIf repeatTypecode = RepeatTypes.Eccentricity Then
                                     InputStringECCENTRICITY &= pointValue.ToString() & "; "
-                                ElseIf repeatTypecode = RepeatTypes.Repeatab Then
+                                ElseIf repeatTypecode = RepeatTypes.Repeatability Then
                                     InputStringREPEATABILITY &= pointValue.ToString() & "; "
-                                ElseIf repeatTypecode = RepeatTypes.MinDeadLoads1 Then
+                                ElseIf repeatTypecode = RepeatTypes.MinimumWeight Then
                                     InputStringMINWEIGHT &= pointValue.ToString() & "; "
                                 End If
                             End If
@@ -195,7 +195,7 @@ Partial Public Class ReportServices
                                         InputStringREMARK &= "; "
                                     End If
 
-                                ElseIf repeatTypecode = RepeatTypes.EccLoadsA Then
+                                ElseIf repeatTypecode = RepeatTypes.Eccentricity Then
                                     InputStringECCENTRICITY &= pointValue.ToString() & "; "
                                     If Not IsDBNull(dbreader("REMARK")) Then
                                         InputStringREMARK &= CStr(dbreader("REMARK")) & "; "
@@ -203,7 +203,7 @@ Partial Public Class ReportServices
                                         InputStringREMARK &= "; "
                                     End If
 
-                                ElseIf repeatTypecode = RepeatTypes.Repeatab Then
+                                ElseIf repeatTypecode = RepeatTypes.Repeatability Then
                                     InputStringREPEATABILITY &= pointValue.ToString() & "; "
                                     If Not IsDBNull(dbreader("REMARK")) Then
                                         InputStringREMARK &= CStr(dbreader("REMARK")) & "; "
@@ -211,7 +211,7 @@ Partial Public Class ReportServices
                                         InputStringREMARK &= "; "
                                     End If
 
-                                ElseIf repeatTypecode = RepeatTypes.MinDeadLoads1 Then
+                                ElseIf repeatTypecode = RepeatTypes.MinimumWeight Then
                                     InputStringMINWEIGHT &= pointValue.ToString() & "; "
                                     If Not IsDBNull(dbreader("REMARK")) Then
                                         InputStringREMARK &= CStr(dbreader("REMARK")) & "; "
@@ -262,7 +262,7 @@ Partial Public Class ReportServices
                                         InputStringREMARK &= "; "
                                     End If
 
-                                ElseIf repeatTypecode = RepeatTypes.EccLoadsA Then
+                                ElseIf repeatTypecode = RepeatTypes.Eccentricity Then
                                     InputStringECCENTRICITY &= pointvalue2.ToString() & "; "
                                     If Not IsDBNull(dbreader("REMARK")) Then
                                         InputStringREMARK &= CStr(dbreader("REMARK")) & "; "
@@ -270,7 +270,7 @@ Partial Public Class ReportServices
                                         InputStringREMARK &= "; "
                                     End If
 
-                                ElseIf repeatTypecode = RepeatTypes.Repeatab Then
+                                ElseIf repeatTypecode = RepeatTypes.Repeatability Then
                                     InputStringREPEATABILITY &= pointvalue2.ToString() & "; "
                                     If Not IsDBNull(dbreader("REMARK")) Then
                                         InputStringREMARK &= CStr(dbreader("REMARK")) & "; "
@@ -278,7 +278,7 @@ Partial Public Class ReportServices
                                         InputStringREMARK &= "; "
                                     End If
 
-                                ElseIf repeatTypecode = RepeatTypes.MinDeadLoads1 Then
+                                ElseIf repeatTypecode = RepeatTypes.MinimumWeight Then
                                     InputStringMINWEIGHT &= pointvalue2.ToString() & "; "
                                     If Not IsDBNull(dbreader("REMARK")) Then
                                         InputStringREMARK &= CStr(dbreader("REMARK")) & "; "
@@ -329,11 +329,11 @@ Partial Public Class ReportServices
                                 repeatTypecode = CInt(dbreader("REPEATTYPECODE"))
                                 If repeatTypecode = RepeatTypes.Linearity Then
                                     InputStringPOINTS &= pointvalue2.ToString() & "; "
-                                ElseIf repeatTypecode = RepeatTypes.EccLoadsA Then
+                                ElseIf repeatTypecode = RepeatTypes.Eccentricity Then
                                     InputStringECCENTRICITY &= pointvalue2.ToString() & "; "
-                                ElseIf repeatTypecode = RepeatTypes.Repeatab Then
+                                ElseIf repeatTypecode = RepeatTypes.Repeatability Then
                                     InputStringREPEATABILITY &= pointvalue2.ToString() & "; "
-                                ElseIf repeatTypecode = RepeatTypes.MinDeadLoads1 Then
+                                ElseIf repeatTypecode = RepeatTypes.MinimumWeight Then
                                     InputStringMINWEIGHT &= pointvalue2.ToString() & "; "
                                 End If
 
@@ -366,11 +366,11 @@ Partial Public Class ReportServices
 
                                 If repeatTypecode = RepeatTypes.Linearity Then
                                     InputStringPOINTS &= pointvalue2.ToString() & "; "
-                                ElseIf repeatTypecode = RepeatTypes.EccLoadsA Then
+                                ElseIf repeatTypecode = RepeatTypes.Eccentricity Then
                                     InputStringECCENTRICITY &= pointvalue2.ToString() & "; "
-                                ElseIf repeatTypecode = RepeatTypes.Repeatab Then
+                                ElseIf repeatTypecode = RepeatTypes.Repeatability Then
                                     InputStringREPEATABILITY &= pointvalue2.ToString() & "; "
-                                ElseIf repeatTypecode = RepeatTypes.MinDeadLoads1 Then
+                                ElseIf repeatTypecode = RepeatTypes.MinimumWeight Then
                                     InputStringMINWEIGHT &= pointvalue2.ToString() & "; "
                                 End If
                             End If
@@ -413,7 +413,7 @@ Partial Public Class ReportServices
                                         InputStringREMARK &= "; "
                                     End If
 
-                                ElseIf repeatTypecode = RepeatTypes.EccLoadsA Then
+                                ElseIf repeatTypecode = RepeatTypes.Eccentricity Then
                                     InputStringECCENTRICITY &= pointValue.ToString() & "; "
                                     If Not IsDBNull(dbreader("REMARK")) Then
                                         InputStringREMARK &= CStr(dbreader("REMARK")) & "; "
@@ -421,7 +421,7 @@ Partial Public Class ReportServices
                                         InputStringREMARK &= "; "
                                     End If
 
-                                ElseIf repeatTypecode = RepeatTypes.Repeatab Then
+                                ElseIf repeatTypecode = RepeatTypes.Repeatability Then
                                     InputStringREPEATABILITY &= pointValue.ToString() & "; "
                                     If Not IsDBNull(dbreader("REMARK")) Then
                                         InputStringREMARK &= CStr(dbreader("REMARK")) & "; "
@@ -429,7 +429,7 @@ Partial Public Class ReportServices
                                         InputStringREMARK &= "; "
                                     End If
 
-                                ElseIf repeatTypecode = RepeatTypes.MinDeadLoads1 Then
+                                ElseIf repeatTypecode = RepeatTypes.MinimumWeight Then
                                     InputStringMINWEIGHT &= pointValue.ToString() & "; "
                                     If Not IsDBNull(dbreader("REMARK")) Then
                                         InputStringREMARK &= CStr(dbreader("REMARK")) & "; "

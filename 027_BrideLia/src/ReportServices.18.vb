@@ -61,7 +61,7 @@ Partial Public Class ReportServices
                                 resultPoint = New ValtaRa.Value(CDbl(dbReader("POINTVALUE")), round)
                                 ' With no transformation function every output point is reported
                                 ' as 0.0.
-                                If transformType = ValtaRa.Constants.TrFunTypes.none Or transformType = 0 Then
+                                If transformType = ValtaRa.Constants.TrFunTypes.UndefinedNonStandard Or transformType = 0 Then
                                     resultPoint = New ValtaRa.Value(0.0, round)
                                 Else
                                     ' The offset uses this row's RANGE0, while the subtracted low
@@ -163,7 +163,7 @@ Partial Public Class ReportServices
 
                                 Dim outpoint As New ValtaRa.Value(CDbl(dbReader("POINTVALUE")), round)
 
-                                If transformType = ValtaRa.Constants.TrFunTypes.none Or transformType = 0 Then
+                                If transformType = ValtaRa.Constants.TrFunTypes.UndefinedNonStandard Or transformType = 0 Then
                                     outpoint = New ValtaRa.Value(0.0, round)
                                 Else
                                     ' Here the transform takes the raw point value with no

@@ -204,7 +204,7 @@ Partial Public Class ReportServices
             For Each icode In lstw_weightingints
                 ' Calibrator links feed the set certificate column (stCalCert), not the weight
                 ' certificate column.
-                Dim itemDocLinks = GetDocumentLinks(icode, ParentTypes.CalCalibrator, "Calibration.Calibration_Points_in_Colums.Weighing_Instruments", "WEIGHTSETSDOCUMENTLINKXML", dataConnection)
+                Dim itemDocLinks = GetDocumentLinks(icode, ParentTypes.CALIBRATOR, "Calibration.Calibration_Points_in_Colums.Weighing_Instruments", "WEIGHTSETSDOCUMENTLINKXML", dataConnection)
                 lstw_certrefers.AddRange(itemDocLinks)
             Next
             icode = 0

@@ -222,12 +222,12 @@ Partial Public Class ReportServices
                 ' lUnit takes each stored code converted to Integer.
                 Dim lUnit As Integer = 0
                 For Each lUnit In slUnitsSet
-                    slUnitsSetDocLinks.AddRange(GetDocumentLinks(lUnit, ValtaRa.Constants.ParentTypes.UnitSet, "Calibration.Calibration_Points_in_Colums.Weighing_Instruments", "WEIGHTSETSDOCUMENTLINKXML", dataConnection))
+                    slUnitsSetDocLinks.AddRange(GetDocumentLinks(lUnit, ValtaRa.Constants.ParentTypes.CALIBRATOR, "Calibration.Calibration_Points_in_Colums.Weighing_Instruments", "WEIGHTSETSDOCUMENTLINKXML", dataConnection))
                 Next
 
                 lUnit = 0
                 For Each lUnit In slUnits
-                    slUnitsDocLinks.AddRange(GetDocumentLinks(lUnit, ValtaRa.Constants.ParentTypes.Unit, "Calibration.Calibration_Points_in_Colums.Weighing_Instruments", "WEIGHTSDOCUMENTLINKXML", dataConnection))
+                    slUnitsDocLinks.AddRange(GetDocumentLinks(lUnit, ValtaRa.Constants.ParentTypes.CALMODULE, "Calibration.Calibration_Points_in_Colums.Weighing_Instruments", "WEIGHTSDOCUMENTLINKXML", dataConnection))
                 Next
                 ' slWISM and strWISM hold weight sets, and slWSM and strWSM hold single
                 ' weights. The text built so far is passed in, and the result replaces it.

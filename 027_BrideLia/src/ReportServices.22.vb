@@ -280,11 +280,11 @@ Partial Public Class ReportServices
 					' This runs on every row for all codes gathered so far, so the same links can
 					' be fetched several times. The join after the loop drops the repeats.
 					For Each calibratorCode As Integer In alCAL_CALIBRATORCODE
-						alCAL_All_DocumentLinks.AddRange(GetDocumentLinks(calibratorCode, ValtaRa.Constants.ParentTypes.Common_PI_Calibrator, "Calibration.Calibration_Points_in_Colums.Process_Instruments", sColumnName & "CAL_DOCUMENTLINKXML", dataConnection))
+						alCAL_All_DocumentLinks.AddRange(GetDocumentLinks(calibratorCode, ValtaRa.Constants.ParentTypes.CALIBRATOR, "Calibration.Calibration_Points_in_Colums.Process_Instruments", sColumnName & "CAL_DOCUMENTLINKXML", dataConnection))
 					Next
 
 					For Each calibModuleCode As Integer In alMOD_CALMODULECODE
-						alMOD_All_DocumentLinks.AddRange(GetDocumentLinks(calibModuleCode, ValtaRa.Constants.ParentTypes.Common_PI_MeasuringModule, "Calibration.Calibration_Points_in_Colums.Process_Instruments", sColumnName & "MOD_DOCUMENTLINKXML", dataConnection))
+						alMOD_All_DocumentLinks.AddRange(GetDocumentLinks(calibModuleCode, ValtaRa.Constants.ParentTypes.CALMODULE, "Calibration.Calibration_Points_in_Colums.Process_Instruments", sColumnName & "MOD_DOCUMENTLINKXML", dataConnection))
 					Next
 
 				End While

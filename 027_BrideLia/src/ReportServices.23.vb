@@ -312,7 +312,7 @@ Partial Public Class ReportServices
                 ' codes are visited.
                 calKey = 0
                 For Each calKey In tempCalModuleCodes
-                    tempMoDocLinks.AddRange(Me.GetDocumentLinks(calKey, ValtaRa.Constants.ParentTypes.CalibrationModule, "Calibration.Calibration_Points_in_Colums.Process_Instruments", suffix & "MOD_DOCUMENTLINKXML", dataConnection))
+                    tempMoDocLinks.AddRange(Me.GetDocumentLinks(calKey, ValtaRa.Constants.ParentTypes.CALMODULE, "Calibration.Calibration_Points_in_Colums.Process_Instruments", suffix & "MOD_DOCUMENTLINKXML", dataConnection))
                 Next
             End While
 

@@ -307,12 +307,12 @@ Partial Public Class ReportServices : Inherits Component : Implements ValleRo.IR
                     For Each iCalibratorCode As Integer In alDischargeCalibratorCodes
                         ' sIsSetPoint prefixes the field name, giving "SETCAL_DOCUMENTLINKXML" or
                         ' "RESETCAL_DOCUMENTLINKXML".
-                        alDischargeDocumentLinks.AddRange(GetDocumentLinks(iCalibratorCode, ValtaRa.Constants.ParentTypes.CalibratorParent, "Calibration.Calibration_Points_in_Colums.Switches", sIsSetPoint & "CAL_DOCUMENTLINKXML", dataConnection))
+                        alDischargeDocumentLinks.AddRange(GetDocumentLinks(iCalibratorCode, ValtaRa.Constants.ParentTypes.CALIBRATOR, "Calibration.Calibration_Points_in_Colums.Switches", sIsSetPoint & "CAL_DOCUMENTLINKXML", dataConnection))
                     Next
                     For Each iModuleCode As Integer In alDischargeModuleCodes
                         ' Module links use CalibratorModuleParent, the "Process_Switches" path and
                         ' the field "SETMOD_DOCUMENTLINKXML" or "RESETMOD_DOCUMENTLINKXML".
-                        alDischargeModuleDocumentLinks.AddRange(GetDocumentLinks(iModuleCode, ValtaRa.Constants.ParentTypes.CalibratorModuleParent, "Calibration.Calibration_Points_in_Colums.Process_Switches", sIsSetPoint & "MOD_DOCUMENTLINKXML", dataConnection))
+                        alDischargeModuleDocumentLinks.AddRange(GetDocumentLinks(iModuleCode, ValtaRa.Constants.ParentTypes.CALMODULE, "Calibration.Calibration_Points_in_Colums.Process_Switches", sIsSetPoint & "MOD_DOCUMENTLINKXML", dataConnection))
                     Next
                 End While
                 ' Each call receives the string accumulated so far, and its result replaces that

@@ -69,14 +69,14 @@ Partial Public Class ReportServices
             allVariables.AddRange(Me.ReadFieldsFromDataset("Calibration.Position", .ExecuteReader(CommandBehavior.SingleResult), dummy, excludeVariables))
         End With 'cmdSelResultHistoryPosition
         ' Document links here are keyed on the event code, not on the position.
-        allVariables.AddRange(GetDocumentLinks(instrumentCodes.EventCode, ParentTypes.rp_resposition, "Calibration.Position", dataConnection))
+        allVariables.AddRange(GetDocumentLinks(instrumentCodes.EventCode, ParentTypes.POSITIONHISTORY, "Calibration.Position", dataConnection))
 
         With cmdSelResHisDevice
             .TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
             .Parameters("CODE").Value = repeatObj.RepeatCode
             allVariables.AddRange(Me.ReadFieldsFromDataset("Calibration.Device", .ExecuteReader(CommandBehavior.SingleResult), dummy, excludeVariables))
         End With 'cmdSelResultHistoryDevice
-        allVariables.AddRange(GetDocumentLinks(instrumentCodes.EventCode, ParentTypes.rp_resdevice, "Calibration.Device", dataConnection))
+        allVariables.AddRange(GetDocumentLinks(instrumentCodes.EventCode, ParentTypes.DEVICEHISTORY, "Calibration.Device", dataConnection))
 
         With cmdSelResHisEvent
             .TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
@@ -92,7 +92,7 @@ Partial Public Class ReportServices
         End With 'cmdSelResultHistorySignature
 
         'Get Documents
-        allVariables.AddRange(GetDocumentLinks(instrumentCodes.EventCode, ParentTypes.rp_result, "Calibration.Results", dataConnection))
+        allVariables.AddRange(GetDocumentLinks(instrumentCodes.EventCode, ParentTypes.EVENTHISTORY, "Calibration.Results", dataConnection))
 
 
         Dim svRrefInputAveragedValuesObj As ArrayList
@@ -305,7 +305,7 @@ Partial Public Class ReportServices
         End With
 
         ' Get Documents
-        allVariables.AddRange(GetDocumentLinks(instrumentCodes.EventCode, ParentTypes.rp_resfunction, "Calibration.Function", dataConnection))
+        allVariables.AddRange(GetDocumentLinks(instrumentCodes.EventCode, ParentTypes.FUNCHISTORY, "Calibration.Function", dataConnection))
 
         'Get calprocedure
         With cmdSelResHisProcedure
@@ -319,7 +319,7 @@ Partial Public Class ReportServices
 
 
         ' Get Documents
-        allVariables.AddRange(GetDocumentLinks(instrumentCodes.EventCode, ParentTypes.rp_resprocedure, "Calibration.Procedure", dataConnection))
+        allVariables.AddRange(GetDocumentLinks(instrumentCodes.EventCode, ParentTypes.CALPROCEDUREHISTORY, "Calibration.Procedure", dataConnection))
 
 
         ' This stays 0 when the event history has no row or EVENTCODE is null. In that case the
@@ -387,7 +387,7 @@ Partial Public Class ReportServices
 
                     .TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
                     .Parameters("CODE").Value = repeatObj.RepeatCode
-                    .Parameters("ENTITYROLECODE").Value = EntityRoles.rl_input
+                    .Parameters("ENTITYROLECODE").Value = EntityRoles.Input
 
                     ' The slope text comes from the first record that GetNominalPoints returns for
                     ' the input role. At least one record is expected back.
@@ -436,7 +436,7 @@ Partial Public Class ReportServices
                 ' The input role must be read before the main role. The shared command's
                 ' parameters are set again before the second read.
                 .Parameters("CODE").Value = repeatObj.RepeatCode
-                .Parameters("ENTITYROLECODE").Value = EntityRoles.rl_input
+                .Parameters("ENTITYROLECODE").Value = EntityRoles.Input
                 allVariables.AddRange(GetNominalPoints("Calibration.Procedure", True, .ExecuteReader(CommandBehavior.SingleResult), functionSlope))
                 .TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
                 .Parameters("CODE").Value = repeatObj.RepeatCode
@@ -464,7 +464,7 @@ Partial Public Class ReportServices
         End With
 
         ' Get Documents
-        allVariables.AddRange(GetDocumentLinks(Joints.PosCode, ParentTypes.rp_position, "Current.Position", dataConnection))
+        allVariables.AddRange(GetDocumentLinks(Joints.PosCode, ParentTypes.POSITION, "Current.Position", dataConnection))
 
         ' Read Planthiearchy
         With cmdGetPosPlantCode
@@ -491,7 +491,7 @@ Partial Public Class ReportServices
         End With
 
         ' Get Documents
-        allVariables.AddRange(GetDocumentLinks(Joints.DevCode, ParentTypes.rp_device, "Current.Device", dataConnection))
+        allVariables.AddRange(GetDocumentLinks(Joints.DevCode, ParentTypes.DEVICE, "Current.Device", dataConnection))
 
         'Get function
         With cmdSelectPosFunction
@@ -502,7 +502,7 @@ Partial Public Class ReportServices
         End With
 
         ' Get Documents
-        allVariables.AddRange(GetDocumentLinks(Joints.PosFuncCode, ParentTypes.rp_function, "Current.Function", dataConnection))
+        allVariables.AddRange(GetDocumentLinks(Joints.PosFuncCode, ParentTypes.FUNC, "Current.Function", dataConnection))
 
         'Get Function's Entity
         With cmdSelectPosFuncEntity
@@ -533,14 +533,14 @@ Partial Public Class ReportServices
                 ' CInt of an empty result gives 0. A DBNull result throws and lands in the Catch.
                 caProcCode = CInt(.ExecuteScalar())
             End With
-            allVariables.AddRange(GetDocumentLinks(caProcCode, ParentTypes.rp_procedure, "Current.Procedure", dataConnection))
+            allVariables.AddRange(GetDocumentLinks(caProcCode, ParentTypes.CALPROCEDURE, "Current.Procedure", dataConnection))
         Catch
-            allVariables.AddRange(GetDocumentLinks(0, ParentTypes.rp_procedure, "Current.Procedure", dataConnection))
+            allVariables.AddRange(GetDocumentLinks(0, ParentTypes.CALPROCEDURE, "Current.Procedure", dataConnection))
         End Try
 
 
         ' Determine if points are user defined
-        If GetCurTransferFunction(dataConnection, Joints.PosFuncCode) = TrFunTypes.tf_UserDefined Then
+        If GetCurTransferFunction(dataConnection, Joints.PosFuncCode) = TrFunTypes.UserDefined Then
 
             ' This mirrors the calibration-history branch above. Here, though, the spans are read
             ' from the function's current range columns rather than by repeat code.
@@ -573,7 +573,7 @@ Partial Public Class ReportServices
                     .TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
                     .Parameters("POSCODE").Value = Joints.PosCode
                     .Parameters("FUNCCODE").Value = Joints.PosFuncCode
-                    .Parameters("ENTITYROLECODE").Value = EntityRoles.rl_input
+                    .Parameters("ENTITYROLECODE").Value = EntityRoles.Input
 
                     slopeText = CType(GetNominalPoints("Current.Procedure", True, .ExecuteReader(CommandBehavior.SingleResult), 0)(0), ValleRo.BxData.RecordObj).Value.ToString
 
@@ -648,7 +648,7 @@ Partial Public Class ReportServices
                 .TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
                 .Parameters("POSCODE").Value = Joints.PosCode
                 .Parameters("FUNCCODE").Value = Joints.PosFuncCode
-                .Parameters("ENTITYROLECODE").Value = EntityRoles.rl_input
+                .Parameters("ENTITYROLECODE").Value = EntityRoles.Input
                 allVariables.AddRange(GetNominalPoints("Current.Procedure", True, .ExecuteReader(CommandBehavior.SingleResult), functionSlope))
                 .TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
                 .Parameters("POSCODE").Value = Joints.PosCode

@@ -45,13 +45,13 @@ Partial Public Class ReportServices
     cmdSelResHisPosition.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
     cmdSelResHisPosition.Parameters("CODE").Value = repeatObj.RepeatCode
     recobjs.AddRange(ReadFieldsFromDataset("Calibration.Position", cmdSelResHisPosition.ExecuteReader(CommandBehavior.SingleResult), dummy, excludeVariables))
-    recobjs.AddRange(GetDocumentLinks(instrCodes.EventCode, ValtaRa.Constants.ParentTypes.HistoryDevicePosition, "Calibration.Position", dataConnection))
+    recobjs.AddRange(GetDocumentLinks(instrCodes.EventCode, ValtaRa.Constants.ParentTypes.POSITIONHISTORY, "Calibration.Position", dataConnection))
 
     ' Calib Device
     cmdSelResHisDevice.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
     cmdSelResHisDevice.Parameters("CODE").Value = repeatObj.RepeatCode
     recobjs.AddRange(ReadFieldsFromDataset("Calibration.Device", cmdSelResHisDevice.ExecuteReader(CommandBehavior.SingleResult), dummy, excludeVariables))
-    recobjs.AddRange(GetDocumentLinks(instrCodes.EventCode, ValtaRa.Constants.ParentTypes.HistoryDevice, "Calibration.Device", dataConnection))
+    recobjs.AddRange(GetDocumentLinks(instrCodes.EventCode, ValtaRa.Constants.ParentTypes.DEVICEHISTORY, "Calibration.Device", dataConnection))
 
     ' Calib Event
     cmdSelResHisEvent.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
@@ -62,7 +62,7 @@ Partial Public Class ReportServices
     cmdSelResHisSignature.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
     cmdSelResHisSignature.Parameters("CODE").Value = repeatObj.RepeatCode
     recobjs.AddRange(ReadFieldsFromDataset("Calibration.Results", cmdSelResHisSignature.ExecuteReader(CommandBehavior.SingleResult), dummy, excludeVariables))
-    recobjs.AddRange(GetDocumentLinks(instrCodes.EventCode, ValtaRa.Constants.ParentTypes.Event, "Calibration.Results", dataConnection))
+    recobjs.AddRange(GetDocumentLinks(instrCodes.EventCode, ValtaRa.Constants.ParentTypes.EVENTHISTORY, "Calibration.Results", dataConnection))
 
     '********************************************
     '* read from  Calibration tables            *
@@ -243,7 +243,7 @@ Partial Public Class ReportServices
     cmdSelResHisFunction.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
     cmdSelResHisFunction.Parameters("CODE").Value = repeatObj.RepeatCode
     recobjs.AddRange(ReadFieldsFromDataset("Calibration.Function", cmdSelResHisFunction.ExecuteReader(CommandBehavior.SingleResult), dummy, excludeVariables))
-    recobjs.AddRange(GetDocumentLinks(instrCodes.EventCode, ValtaRa.Constants.ParentTypes.HistoryFunction, "Calibration.Function", dataConnection))
+    recobjs.AddRange(GetDocumentLinks(instrCodes.EventCode, ValtaRa.Constants.ParentTypes.FUNCHISTORY, "Calibration.Function", dataConnection))
     ' Procedure
     cmdSelResHisProcedure.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
     cmdSelResHisProcedure.Parameters("CODE").Value = repeatObj.RepeatCode
@@ -251,7 +251,7 @@ Partial Public Class ReportServices
     ' REJECTIFERROR is always added with an empty string value, whether or not the procedure
     ' query returned rows. The same holds for "Current.Procedure" below.
     recobjs.Add(New ValleRo.BxData.RecordObj("Calibration.Procedure", "REJECTIFERROR", System.Type.GetType("System.String"), "", 1))
-    recobjs.AddRange(GetDocumentLinks(instrCodes.EventCode, ValtaRa.Constants.ParentTypes.HistoryProcedure, "Calibration.Procedure", dataConnection))
+    recobjs.AddRange(GetDocumentLinks(instrCodes.EventCode, ValtaRa.Constants.ParentTypes.CALPROCEDUREHISTORY, "Calibration.Procedure", dataConnection))
 
     ' The event code is read again after the switch, scale and average reads. The event class is
     ' then reloaded, so _bUserDefinedTrFuncPoints is tested below only after this reload. A
@@ -363,7 +363,7 @@ Partial Public Class ReportServices
     cmdSelectDevPosSign.Parameters("POSCODE").Value = Joints.PosCode
     cmdSelectDevPosSign.Parameters("DEVCODE").Value = Joints.DevCode
     recobjs.AddRange(ReadFieldsFromDataset("Current.Position", cmdSelectDevPosSign.ExecuteReader(CommandBehavior.SingleResult), dummy, excludeVariables))
-    recobjs.AddRange(GetDocumentLinks(Joints.PosCode, ValtaRa.Constants.ParentTypes.DevicePosition, "Current.Position", dataConnection))
+    recobjs.AddRange(GetDocumentLinks(Joints.PosCode, ValtaRa.Constants.ParentTypes.POSITION, "Current.Position", dataConnection))
 
     ' Get Plant Structure 
     cmdGetDevPosPlantcode.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
@@ -378,7 +378,7 @@ Partial Public Class ReportServices
     cmdSelectDevFunction.Parameters("DEVCODE").Value = Joints.DevCode
     cmdSelectDevFunction.Parameters("FUNCCODE").Value = Joints.DevFuncCode
     recobjs.AddRange(ReadFieldsFromDataset("Current.Function", cmdSelectDevFunction.ExecuteReader(CommandBehavior.SingleResult), dummy, excludeVariables))
-    recobjs.AddRange(GetDocumentLinks(Joints.DevFuncCode, ValtaRa.Constants.ParentTypes.Function, "Current.Function", dataConnection))
+    recobjs.AddRange(GetDocumentLinks(Joints.DevFuncCode, ValtaRa.Constants.ParentTypes.FUNC, "Current.Function", dataConnection))
 
     ' Function Entity
     cmdSelectDevFuncEntity.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
@@ -401,14 +401,14 @@ Partial Public Class ReportServices
       cmdGetProcCodeByFuncCode.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
       cmdGetProcCodeByFuncCode.Parameters("FUNCCODE").Value = Joints.DevFuncCode
       procCode = cmdGetProcCodeByFuncCode.ExecuteScalar()
-      recobjs.AddRange(GetDocumentLinks(procCode, ValtaRa.Constants.ParentTypes.Procedure, "Current.Procedure", dataConnection))
+      recobjs.AddRange(GetDocumentLinks(procCode, ValtaRa.Constants.ParentTypes.CALPROCEDURE, "Current.Procedure", dataConnection))
     Catch
-      recobjs.AddRange(GetDocumentLinks(0, ValtaRa.Constants.ParentTypes.Procedure, "Current.Procedure", dataConnection))
+      recobjs.AddRange(GetDocumentLinks(0, ValtaRa.Constants.ParentTypes.CALPROCEDURE, "Current.Procedure", dataConnection))
     End Try
 
 
     'nominal test points
-    If GetCurTransferFunction(dataConnection, Joints.DevFuncCode) = ValtaRa.Constants.TrFunTypes.UserDefinedProfile Then
+    If GetCurTransferFunction(dataConnection, Joints.DevFuncCode) = ValtaRa.Constants.TrFunTypes.UserDefined Then
       ' calibration procedure is used for setting range
       Dim OutputPoints As Boolean
       cmdGetDevCurNominalPoints.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
@@ -447,10 +447,10 @@ Partial Public Class ReportServices
       If readerCmdSelFunctionSpanByFuncCode.Read Then
         ' Each span end is set only when the column is not NULL. A NULL leaves that end of the
         ' range as New Range() built it. Values are wrapped with away-from-zero rounding.
-        If IsDBNull(readerCmdSelFunctionSpanByFuncCode("INPUTRANGE0")) = False Then inputRange.Low = New ValtaRa.Value(readerCmdSelFunctionSpanByFuncCode("INPUTRANGE0"), ValtaRa.Value.UseAwayFromZeroRounding)
-        If IsDBNull(readerCmdSelFunctionSpanByFuncCode("INPUTRANGE100")) = False Then inputRange.High = New ValtaRa.Value(readerCmdSelFunctionSpanByFuncCode("INPUTRANGE100"), ValtaRa.Value.UseAwayFromZeroRounding)
-        If IsDBNull(readerCmdSelFunctionSpanByFuncCode("OUTPUTRANGE0")) = False Then outputRange.Low = New ValtaRa.Value(readerCmdSelFunctionSpanByFuncCode("OUTPUTRANGE0"), ValtaRa.Value.UseAwayFromZeroRounding)
-        If IsDBNull(readerCmdSelFunctionSpanByFuncCode("OUTPUTRANGE100")) = False Then outputRange.High = New ValtaRa.Value(readerCmdSelFunctionSpanByFuncCode("OUTPUTRANGE100"), ValtaRa.Value.UseAwayFromZeroRounding)
+        If IsDBNull(readerCmdSelFunctionSpanByFuncCode("INPUTRANGE0")) = False Then inputRange.Low = New ValtaRa.Value(CStr(readerCmdSelFunctionSpanByFuncCode("INPUTRANGE0")), ValtaRa.Value.UseAwayFromZeroRounding)
+        If IsDBNull(readerCmdSelFunctionSpanByFuncCode("INPUTRANGE100")) = False Then inputRange.High = New ValtaRa.Value(CStr(readerCmdSelFunctionSpanByFuncCode("INPUTRANGE100")), ValtaRa.Value.UseAwayFromZeroRounding)
+        If IsDBNull(readerCmdSelFunctionSpanByFuncCode("OUTPUTRANGE0")) = False Then outputRange.Low = New ValtaRa.Value(CStr(readerCmdSelFunctionSpanByFuncCode("OUTPUTRANGE0")), ValtaRa.Value.UseAwayFromZeroRounding)
+        If IsDBNull(readerCmdSelFunctionSpanByFuncCode("OUTPUTRANGE100")) = False Then outputRange.High = New ValtaRa.Value(CStr(readerCmdSelFunctionSpanByFuncCode("OUTPUTRANGE100")), ValtaRa.Value.UseAwayFromZeroRounding)
       End If
       If readerCmdSelFunctionSpanByFuncCode.IsClosed = False Then readerCmdSelFunctionSpanByFuncCode.Close()
 

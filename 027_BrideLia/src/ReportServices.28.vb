@@ -126,7 +126,7 @@ Partial Public Class ReportServices
     ''' <summary>
     ''' Возвращает параметры отчетных форм
     ''' </summary>
-    Public Function GetExportLayoutSettings(ByVal dataConnection As IDataConnection, ByVal repeatTypeCode As Integer) As OleDbDataReader
+    Public Function GetExportLayoutSettings(ByVal dataConnection As IDataConnection, ByVal repeatTypeCode As Integer) As OleDbDataReader Implements ValleRo.IReportServices.GetExportLayoutSettings
         Try
             ' Only the connection is assigned here; no transaction is set on this command.
             Me.cmdGetExportLayoutSettings.Connection = dataConnection.DbConnection
@@ -163,7 +163,7 @@ Partial Public Class ReportServices
             ' GetRecommendedCalibrators.
             Me.cmdGetNominalTestPointsByCode.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
             Me.cmdGetNominalTestPointsByCode.Parameters("CODE").Value = nominalPointCode
-            Me.cmdGetNominalTestPointsByCode.Parameters("ENTITYROLECODE").Value = ValtaRa.Constants.EntityRoles.SignalInputRole
+            Me.cmdGetNominalTestPointsByCode.Parameters("ENTITYROLECODE").Value = ValtaRa.Constants.EntityRoles.Input
             _dataReaderNpInput = Me.cmdGetNominalTestPointsByCode.ExecuteReader(CommandBehavior.SingleResult)
 
             Dim _signalInput0 As Double = 0
@@ -186,9 +186,9 @@ Partial Public Class ReportServices
 
             Me.cmdGetNominalTestPointsByCode.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
             Me.cmdGetNominalTestPointsByCode.Parameters("CODE").Value = nominalPointCode
-            Me.cmdGetNominalTestPointsByCode.Parameters("ENTITYROLECODE").Value = ValtaRa.Constants.EntityRoles.SignalOuputRole
+            Me.cmdGetNominalTestPointsByCode.Parameters("ENTITYROLECODE").Value = ValtaRa.Constants.EntityRoles.Output
             _dataReaderNpOutput = Me.cmdGetNominalTestPointsByCode.ExecuteReader(CommandBehavior.SingleResult)
-            Dim _transfCode As ValtaRa.Constants.TrFunTypes = ValtaRa.Constants.TrFunTypes.Undefined
+            Dim _transfCode As ValtaRa.Constants.TrFunTypes = ValtaRa.Constants.TrFunTypes.UndefinedNonStandard
             Dim _signalOutput0 As Double = 0
             Dim _bPointsOnOutput As Boolean
             If _dataReaderNpOutput.Read() Then
@@ -211,7 +211,7 @@ Partial Public Class ReportServices
             ' depends on Pow2N/PowN2 of that span, and Double division by zero gives Infinity or
             ' NaN instead of throwing.
             If inputSpan = 0 AndAlso outputSpan = 0 Then Return 0
-            If _transfCode = ValtaRa.Constants.TrFunTypes.NotSpecified Or _transfCode = 0 Then Return 0
+            If _transfCode = ValtaRa.Constants.TrFunTypes.UndefinedNonStandard Or _transfCode = 0 Then Return 0
 
             ' OUTPUTPOINTS picks the direction. When set, the slope is input span over
             ' Pow2N(output span) and the range low comes from the output. Otherwise it is output
@@ -250,7 +250,7 @@ Partial Public Class ReportServices
             Me.cmdGetDevCurNominalPoints.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
             Me.cmdGetDevCurNominalPoints.Parameters("DEVCODE").Value = devCode
             Me.cmdGetDevCurNominalPoints.Parameters("FUNCCODE").Value = devFuncCode
-            Me.cmdGetDevCurNominalPoints.Parameters("ENTITYROLECODE").Value = ValtaRa.Constants.EntityRoles.SignalInputRole
+            Me.cmdGetDevCurNominalPoints.Parameters("ENTITYROLECODE").Value = ValtaRa.Constants.EntityRoles.Input
             _dataReaderNpInput = Me.cmdGetDevCurNominalPoints.ExecuteReader(CommandBehavior.SingleResult)
 
             Dim _signalInput0 As Double = 0
@@ -267,9 +267,9 @@ Partial Public Class ReportServices
             Me.cmdGetDevCurNominalPoints.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
             Me.cmdGetDevCurNominalPoints.Parameters("DEVCODE").Value = devCode
             Me.cmdGetDevCurNominalPoints.Parameters("FUNCCODE").Value = devFuncCode
-            Me.cmdGetDevCurNominalPoints.Parameters("ENTITYROLECODE").Value = ValtaRa.Constants.EntityRoles.SignalOuputRole
+            Me.cmdGetDevCurNominalPoints.Parameters("ENTITYROLECODE").Value = ValtaRa.Constants.EntityRoles.Output
             _dataReaderNpOutput = Me.cmdGetDevCurNominalPoints.ExecuteReader(CommandBehavior.SingleResult)
-            Dim _transfCode As ValtaRa.Constants.TrFunTypes = ValtaRa.Constants.TrFunTypes.Undefined
+            Dim _transfCode As ValtaRa.Constants.TrFunTypes = ValtaRa.Constants.TrFunTypes.UndefinedNonStandard
             Dim _signalOutput0 As Double = 0
             Dim _bPointsOnOutput As Boolean
             If _dataReaderNpOutput.Read() Then
@@ -287,7 +287,7 @@ Partial Public Class ReportServices
             _inputspan = inputSpan
             _outputspan = outputSpan
             If inputSpan = 0 AndAlso outputSpan = 0 Then Return 0
-            If _transfCode = ValtaRa.Constants.TrFunTypes.NotSpecified Or _transfCode = 0 Then Return 0
+            If _transfCode = ValtaRa.Constants.TrFunTypes.UndefinedNonStandard Or _transfCode = 0 Then Return 0
 
             If _bPointsOnOutput Then
                 _rangelow = _signalOutput0
@@ -316,7 +316,7 @@ Partial Public Class ReportServices
             Me.cmdGetPosCurNominalPoints.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
             Me.cmdGetPosCurNominalPoints.Parameters("POSCODE").Value = posCode
             Me.cmdGetPosCurNominalPoints.Parameters("FUNCCODE").Value = posFuncCode
-            Me.cmdGetPosCurNominalPoints.Parameters("ENTITYROLECODE").Value = ValtaRa.Constants.EntityRoles.SignalInputRole
+            Me.cmdGetPosCurNominalPoints.Parameters("ENTITYROLECODE").Value = ValtaRa.Constants.EntityRoles.Input
             _dataReaderNpInput = Me.cmdGetPosCurNominalPoints.ExecuteReader(CommandBehavior.SingleResult)
 
             Dim inputSpan As Double
@@ -334,11 +334,11 @@ Partial Public Class ReportServices
             Me.cmdGetPosCurNominalPoints.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
             Me.cmdGetPosCurNominalPoints.Parameters("POSCODE").Value = posCode
             Me.cmdGetPosCurNominalPoints.Parameters("FUNCCODE").Value = posFuncCode
-            Me.cmdGetPosCurNominalPoints.Parameters("ENTITYROLECODE").Value = ValtaRa.Constants.EntityRoles.SignalOuputRole
+            Me.cmdGetPosCurNominalPoints.Parameters("ENTITYROLECODE").Value = ValtaRa.Constants.EntityRoles.Output
             _dataReaderNpOutput = Me.cmdGetPosCurNominalPoints.ExecuteReader(CommandBehavior.SingleResult)
 
             Dim outputSpan As Double
-            Dim _transfCode As ValtaRa.Constants.TrFunTypes = ValtaRa.Constants.TrFunTypes.Undefined
+            Dim _transfCode As ValtaRa.Constants.TrFunTypes = ValtaRa.Constants.TrFunTypes.UndefinedNonStandard
             Dim _signalOutput0 As Double = 0
             Dim bPointsOnOutput As Boolean
             ' With no output row this method returns 0 without touching _inputspan, _outputspan or
@@ -358,7 +358,7 @@ Partial Public Class ReportServices
                 _inputspan = inputSpan
                 _outputspan = outputSpan
                 If inputSpan = 0 AndAlso outputSpan = 0 Then Return 0
-                If _transfCode = ValtaRa.Constants.TrFunTypes.NotSpecified Or _transfCode = 0 Then Return 0
+                If _transfCode = ValtaRa.Constants.TrFunTypes.UndefinedNonStandard Or _transfCode = 0 Then Return 0
 
                 If bPointsOnOutput Then
                     _rangelow = _signalOutput0
@@ -398,7 +398,7 @@ Partial Public Class ReportServices
 
             Me.cmdSelResHisNominalPoints.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
             Me.cmdSelResHisNominalPoints.Parameters("CODE").Value = repeatCode
-            Me.cmdSelResHisNominalPoints.Parameters("ENTITYROLECODE").Value = ValtaRa.Constants.EntityRoles.SignalInputRole
+            Me.cmdSelResHisNominalPoints.Parameters("ENTITYROLECODE").Value = ValtaRa.Constants.EntityRoles.Input
             _dataReaderNpInput = Me.cmdSelResHisNominalPoints.ExecuteReader(CommandBehavior.SingleResult)
 
             Dim _signalInput0 As Double = 0
@@ -414,11 +414,11 @@ Partial Public Class ReportServices
 
             Me.cmdSelResHisNominalPoints.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
             Me.cmdSelResHisNominalPoints.Parameters("CODE").Value = repeatCode
-            Me.cmdSelResHisNominalPoints.Parameters("ENTITYROLECODE").Value = ValtaRa.Constants.EntityRoles.SignalOuputRole
+            Me.cmdSelResHisNominalPoints.Parameters("ENTITYROLECODE").Value = ValtaRa.Constants.EntityRoles.Output
             _dataReaderNpOutput = Me.cmdSelResHisNominalPoints.ExecuteReader(CommandBehavior.SingleResult)
 
             Dim outputSpan As Double
-            Dim _transfCode As ValtaRa.Constants.TrFunTypes = ValtaRa.Constants.TrFunTypes.Undefined
+            Dim _transfCode As ValtaRa.Constants.TrFunTypes = ValtaRa.Constants.TrFunTypes.UndefinedNonStandard
             Dim _signalOutput0 As Double = 0
             Dim _bPointsOnOutput As Boolean
             ' As in GetCurPosSlope, a missing output row returns 0 and leaves the span fields
@@ -437,7 +437,7 @@ Partial Public Class ReportServices
                 _inputspan = inputSpan
                 _outputspan = outputSpan
                 If inputSpan = 0 AndAlso outputSpan = 0 Then Return 0
-                If _transfCode = ValtaRa.Constants.TrFunTypes.NotSpecified Or _transfCode = 0 Then Return 0
+                If _transfCode = ValtaRa.Constants.TrFunTypes.UndefinedNonStandard Or _transfCode = 0 Then Return 0
 
                 If _bPointsOnOutput Then
                     _rangelow = _signalOutput0

@@ -416,9 +416,9 @@ Partial Public Class ReportServices
                     ' Links are fetched after the reader loop because the codes must first be
                     ' collected from all rows.
                     For Each nCalModCode In alCalibrators
-                        Dim arrReturnDocs() As ValleRo.BxData.RecordObj
+                        Dim arrReturnDocs As ArrayList
                         arrReturnDocs = Me.GetDocumentLinks(nCalModCode, _
-                                                    ValtaRa.Constants.ParentTypes.WeighingInstrument, _
+                                                    ValtaRa.Constants.ParentTypes.CALIBRATOR, _
                                                     "Calibration.Calibration_Points_in_Colums.Weighing_Instruments", _
                                                     "WEIGHTSETSDOCUMENTLINKXML", _
                                                     dataConnection)
@@ -427,7 +427,7 @@ Partial Public Class ReportServices
 
                     nCalModCode = 0
                     For Each nCalModCode In alCalModules
-                        Dim arrReturnDocs() As ValleRo.BxData.RecordObj
+                        Dim arrReturnDocs As ArrayList
                         arrReturnDocs = Me.GetDocumentLinks(nCalModCode, _
                                                     ValtaRa.Constants.ParentTypes.Calibration, _
                                                     "Calibration.Calibration_Points_in_Colums.Weighing_Instruments", _

@@ -349,7 +349,7 @@ Partial Public Class ReportServices
 				For Each i In iCalibratorCodes
 					' Links are looked up once per distinct calibrator code. The field name passed
 					' carries the same I/O prefix as the output field it fills.
-					aLinks.AddRange(Me.GetDocumentLinks(i, ValtaRa.Constants.ParentTypes.CalibratorProfile, _
+					aLinks.AddRange(Me.GetDocumentLinks(i, ValtaRa.Constants.ParentTypes.CALIBRATOR, _
 					  "Calibration.Calibration_Points_in_Colums.Process_Instruments", _
 					  bIsInput & "CAL_DOCUMENTLINKXML", dataConnection))
 				Next
@@ -358,7 +358,7 @@ Partial Public Class ReportServices
 				' Links are looked up once per distinct module code, under the module profile
 				' parent type.
 				For Each i In iModuleCodes
-					aModLinks.AddRange(Me.GetDocumentLinks(i, ValtaRa.Constants.ParentTypes.CalibratorModulProfile, _
+					aModLinks.AddRange(Me.GetDocumentLinks(i, ValtaRa.Constants.ParentTypes.CALMODULE, _
 					  "Calibration.Calibration_Points_in_Colums.Process_Instruments", _
 					  bIsInput & "MOD_DOCUMENTLINKXML", dataConnection))
 				Next

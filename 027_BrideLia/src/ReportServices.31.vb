@@ -438,7 +438,7 @@ Partial Public Class ReportServices
                 ' calibrator-or-dehumidifier parent type. The field key carries the SET/RESET
                 ' prefix so the links belong to this point's field.
                 For Each calCode In calibratorArray
-                    calDocumentLinkArray.AddRange(GetDocumentLinks(calCode, ValtaRa.Constants.ParentTypes.CalibratorOrDehumidifier, "Calibration.Calibration_Points_in_Colums.Switches", tempstring + "CAL_DOCUMENTLINKXML", dataConnection))
+                    calDocumentLinkArray.AddRange(GetDocumentLinks(calCode, ValtaRa.Constants.ParentTypes.CALIBRATOR, "Calibration.Calibration_Points_in_Colums.Switches", tempstring + "CAL_DOCUMENTLINKXML", dataConnection))
                 Next
 
                 ' dehumidifier documents 
@@ -447,7 +447,7 @@ Partial Public Class ReportServices
                     ' Dehumidifier links use the Dehumidifier parent type and the MOD_ key.
                     ' The shared loop variable is only reused here; its value from the
                     ' previous loop plays no part.
-                    dehumidDocumentLinkArray.AddRange(GetDocumentLinks(calCode, ValtaRa.Constants.ParentTypes.Dehumidifier, "Calibration.Calibration_Points_in_Colums.Switches", tempstring + "MOD_DOCUMENTLINKXML", dataConnection))
+                    dehumidDocumentLinkArray.AddRange(GetDocumentLinks(calCode, ValtaRa.Constants.ParentTypes.CALMODULE, "Calibration.Calibration_Points_in_Colums.Switches", tempstring + "MOD_DOCUMENTLINKXML", dataConnection))
                 Next
 
                 'cal building

@@ -78,11 +78,11 @@ Partial Public Class ReportServices
                 ' Rows with a null ENTITYROLECODE produce no records at all.
                 If IsDBNull(dbReader("ENTITYROLECODE")) = False Then
                     Select Case CInt(dbReader("ENTITYROLECODE"))
-                        Case EntityRoleTypes.InEntity
+                        Case ValtaRa.Constants.EntityRoles.Input
                             headerString = "IN_"
-                        Case EntityRoleTypes.OutEntity
+                        Case ValtaRa.Constants.EntityRoles.Output
                             headerString = "OUT_"
-                        Case EntityRoleTypes.SupplyEntity
+                        Case ValtaRa.Constants.EntityRoles.Supply
                             headerString = "SUPPLY_"
                             supplyFound = True
                         Case Else

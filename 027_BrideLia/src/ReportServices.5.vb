@@ -97,7 +97,7 @@ Partial Public Class ReportServices
     ''' Возвращает для Dev - функции события, а также прозрачности
     ''' </summary>
     Public Function GetDevEvents(ByVal dataConnection As ValleRo.IDataConnection, _
-         ByVal devFuncCode As Integer) As System.Collections.ArrayList
+         ByVal devFuncCode As Integer) As System.Collections.ArrayList Implements ValleRo.IReportServices.GetDevEvents
 
         Dim events As New System.Collections.ArrayList()
 
@@ -119,7 +119,7 @@ Partial Public Class ReportServices
     ''' Возвращает для Dev - функции события с ненулевой прозрачностью, а также если в PosFunc есть смена прозрачности, то для нее тоже
     ''' </summary>
     Public Function GetDevEventsForHistoryTrend(ByVal dataConnection As ValleRo.IDataConnection, _
-         ByVal devFuncCode As Integer) As System.Collections.ArrayList
+         ByVal devFuncCode As Integer) As System.Collections.ArrayList Implements ValleRo.IReportServices.GetDevEventsForHistoryTrend
 
         Dim events As New System.Collections.ArrayList()
 
@@ -144,7 +144,7 @@ Partial Public Class ReportServices
     ''' Возвращает для Dev - функции события с расчетом количества повторений и сохраненими средних значений для видимости функций в неинтерактивных отчетах.
     ''' </summary>
     Public Function GetDevEventsWithAverageRepeats(ByVal dataConnection As ValleRo.IDataConnection, _
-    ByVal devFuncCode As Integer, ByVal showAverage As Boolean) As System.Collections.ArrayList
+    ByVal devFuncCode As Integer, ByVal showAverage As Boolean) As System.Collections.ArrayList Implements ValleRo.IReportServices.GetDevEventsWithAverageRepeats
 
         Dim events As New System.Collections.ArrayList()
 
@@ -335,7 +335,7 @@ Partial Public Class ReportServices
     ''' содержащих коды таблиц POS и DEV для связки POS &lt;-&gt; DEV функций</summary>
     ''' <param name="devObj">Объект, содержащий инфорамцию о Dev теге</param>
     Public Function GetDevJoints(ByVal dataConnection As ValleRo.IDataConnection, _
-         ByVal devObj As ValleRo.RenleRo.Dev) As System.Collections.ArrayList
+         ByVal devObj As ValleRo.RenleRo.Dev) As System.Collections.ArrayList Implements ValleRo.IReportServices.GetDevJoints
 
         Dim joints As New System.Collections.ArrayList
 

@@ -85,14 +85,14 @@ Partial Public Class ReportServices
     arlObj.AddRange(ReadFieldsFromDataset("Calibration.Position", cmdSelResHisPosition.ExecuteReader(CommandBehavior.SingleResult), _
                                               dummy, arlExcludeVars))
     arlObj.AddRange(GetDocumentLinks(TestEventCode, _
-                                             ParentTypes.Calibration_Position, "Calibration.Position", dataConnection))
+                                             ParentTypes.POSITIONHISTORY, "Calibration.Position", dataConnection))
 
     cmdSelResHisDevice.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
     CType(cmdSelResHisDevice.Parameters("CODE"), IDataParameter).Value = repeatCode
     arlObj.AddRange(ReadFieldsFromDataset("Calibration.Device", cmdSelResHisDevice.ExecuteReader(CommandBehavior.SingleResult), _
                                               dummy, arlExcludeVars))
     arlObj.AddRange(GetDocumentLinks(TestEventCode, _
-                                             ParentTypes.Calibration_Device, "Calibration.Device", dataConnection))
+                                             ParentTypes.DEVICEHISTORY, "Calibration.Device", dataConnection))
 
     ' This is the same event history query used for TestEventCode, run again here to read its
     ' fields into the results section.
@@ -110,7 +110,7 @@ Partial Public Class ReportServices
                                               dummy, arlExcludeVars))
 
     arlObj.AddRange(GetDocumentLinks(TestEventCode, _
-                                             ParentTypes.Calibration_Results, "Calibration.Results", dataConnection))
+                                             ParentTypes.EVENTHISTORY, "Calibration.Results", dataConnection))
 
     ' union reading of Test and Scale Points
     If (dummy) Or (Not _bSwitch And Not _bScale) Then
@@ -195,7 +195,7 @@ Partial Public Class ReportServices
                                     dummy, arlExcludeVars))
 
     arlObj.AddRange(GetDocumentLinks(TestEventCode, _
-                                             ParentTypes.Calibration_Function, "Calibration.Function", dataConnection))
+                                             ParentTypes.FUNCHISTORY, "Calibration.Function", dataConnection))
 
     cmdSelResHisProcedure.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
     CType(cmdSelResHisProcedure.Parameters("CODE"), IDataParameter).Value = repeatCode
@@ -206,7 +206,7 @@ Partial Public Class ReportServices
     arlObj.Add(New RecordObj("Calibration.Procedure", "REJECTIFERROR", System.Type.GetType("System.String"), "", 1))
 
     arlObj.AddRange(GetDocumentLinks(TestEventCode, _
-                                             ParentTypes.Calibration_Procedure, "Calibration.Procedure", dataConnection))
+                                             ParentTypes.CALPROCEDUREHISTORY, "Calibration.Procedure", dataConnection))
 
     ' Get EventClass FunctionCode, EventType and EventEntity for reading
     If TestEventCode <> 0 Then
@@ -299,7 +299,7 @@ Partial Public Class ReportServices
                                             dummy, arlExcludeVars))
 
     'reading linked documents:
-    arlObj.AddRange(GetDocumentLinks(Joints.PosCode, ParentTypes.Current_Position, "Current.Position", dataConnection))
+    arlObj.AddRange(GetDocumentLinks(Joints.PosCode, ParentTypes.POSITION, "Current.Position", dataConnection))
 
     cmdGetDevPosPlantcode.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
     CType(cmdGetDevPosPlantcode.Parameters("POSCODE"), IDataParameter).Value = Joints.PosCode
@@ -321,7 +321,7 @@ Partial Public Class ReportServices
                                             dummy, arlExcludeVars))
 
     'reading linked documents:
-    arlObj.AddRange(GetDocumentLinks(Joints.DevCode, ParentTypes.Current_Device, "Current.Device", dataConnection))
+    arlObj.AddRange(GetDocumentLinks(Joints.DevCode, ParentTypes.DEVICE, "Current.Device", dataConnection))
 
     ' Device Functions
     cmdSelectDevFunction.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
@@ -337,7 +337,7 @@ Partial Public Class ReportServices
                                             dummy, arlExcludeVars))
 
     'reading linked documents:
-    arlObj.AddRange(GetDocumentLinks(Joints.PosFuncCode, ParentTypes.Current_Function, "Current.Function", dataConnection))
+    arlObj.AddRange(GetDocumentLinks(Joints.PosFuncCode, ParentTypes.FUNC, "Current.Function", dataConnection))
 
     ' Cal-Procedure
     cmdSelectDevCalProcedure.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
@@ -358,16 +358,16 @@ Partial Public Class ReportServices
       CType(cmdGetProcCodeByFuncCode.Parameters("FUNCCODE"), IDataParameter).Value = Joints.DevFuncCode
       CalProcedureCode = CType(cmdGetProcCodeByFuncCode.ExecuteScalar, Integer)
       arlObj.AddRange(GetDocumentLinks(CalProcedureCode, _
-                                        ParentTypes.Current_Procedure, "Current.Procedure", dataConnection))
+                                        ParentTypes.CALPROCEDURE, "Current.Procedure", dataConnection))
     Catch
-      arlObj.AddRange(GetDocumentLinks(0, ParentTypes.Current_Procedure, "Current.Procedure", dataConnection))
+      arlObj.AddRange(GetDocumentLinks(0, ParentTypes.CALPROCEDURE, "Current.Procedure", dataConnection))
     End Try
 
     ' User-defined Transfer Function Points for Current Data
     Dim CalCurDeviceInputpoints As Boolean
     ' For current data, the user-defined branch is chosen by the function's current transfer
     ' function type, not by _bUserDefinedTrFuncPoints, which governs the history branch above.
-    If GetCurTransferFunction(dataConnection, Joints.DevFuncCode) = TrFunTypes.BxbCurUserDefinedTrFunc Then
+    If GetCurTransferFunction(dataConnection, Joints.DevFuncCode) = TrFunTypes.UserDefined Then
 
       cmdGetDevCurNominalPoints.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
       CType(cmdGetDevCurNominalPoints.Parameters("DEVCODE"), IDataParameter).Value = Joints.DevCode

@@ -37,10 +37,10 @@ Partial Public Class ReportServices
             ' A DBNull result throws on CInt and ends up in the Catch below.
             usercodeID = CInt(cmdGetUserCodeByID.ExecuteScalar)
 
-            recordarray.AddRange(GetDocumentLinks(usercodeID, ParentTypes.CMXUser, "System.CMXUser", dataConnection))
+            recordarray.AddRange(GetDocumentLinks(usercodeID, ParentTypes.PERSON, "System.CMXUser", dataConnection))
         Catch
             ' Falls back to id 0 so the link step still runs.
-            recordarray.AddRange(GetDocumentLinks(0, ParentTypes.CMXUser, "System.CMXUser", dataConnection))
+            recordarray.AddRange(GetDocumentLinks(0, ParentTypes.PERSON, "System.CMXUser", dataConnection))
         End Try
 
         recordarray.AddRange(ReadSystemData(userId))

@@ -82,12 +82,12 @@ Partial Public Class ReportServices
         res.AddRange(ReadFieldsFromDataset("Calibration.Position", cmdSelResHisPosition.ExecuteReader(CommandBehavior.SingleResult), dummy, excludeVars))
         ' History document links are keyed by eventCode, not repeatCode. With no event found they
         ' are requested for code 0.
-        res.AddRange(GetDocumentLinks(eventCode, ValtaRa.Constants.ParentTypes.History_calibration_Position, "Calibration.Position", dataConnection))
+        res.AddRange(GetDocumentLinks(eventCode, ValtaRa.Constants.ParentTypes.POSITIONHISTORY, "Calibration.Position", dataConnection))
 
         cmdSelResHisDevice.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
         cmdSelResHisDevice.Parameters("CODE").Value = repeatCode
         res.AddRange(ReadFieldsFromDataset("Calibration.Device", cmdSelResHisDevice.ExecuteReader(CommandBehavior.SingleResult), dummy, excludeVars))
-        res.AddRange(GetDocumentLinks(eventCode, ValtaRa.Constants.ParentTypes.History_calibration_Device, "Calibration.Device", dataConnection))
+        res.AddRange(GetDocumentLinks(eventCode, ValtaRa.Constants.ParentTypes.DEVICEHISTORY, "Calibration.Device", dataConnection))
 
         cmdSelResHisEvent.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
         cmdSelResHisEvent.Parameters("CODE").Value = repeatCode
@@ -102,7 +102,7 @@ Partial Public Class ReportServices
         cmdSelResHisCalrepeat.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
         cmdSelResHisCalrepeat.Parameters("CODE").Value = repeatCode
         res.AddRange(ReadFieldsFromDataset("Calibration.Results", cmdSelResHisCalrepeat.ExecuteReader(CommandBehavior.SingleResult), dummy, excludeVars))
-        res.AddRange(GetDocumentLinks(eventCode, ValtaRa.Constants.ParentTypes.History_calibration_register, "Calibration.Results", dataConnection))
+        res.AddRange(GetDocumentLinks(eventCode, ValtaRa.Constants.ParentTypes.EVENTHISTORY, "Calibration.Results", dataConnection))
 
         ' The point sets follow the flags. Regular points load when neither switch nor scale
         ' applies, switch points for switches, and scale points for scales. With dummy set,
@@ -173,7 +173,7 @@ Partial Public Class ReportServices
         cmdSelResHisFunction.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
         cmdSelResHisFunction.Parameters("CODE").Value = repeatCode
         res.AddRange(ReadFieldsFromDataset("Calibration.Function", cmdSelResHisFunction.ExecuteReader(CommandBehavior.SingleResult), dummy, excludeVars))
-        res.AddRange(GetDocumentLinks(eventCode, ValtaRa.Constants.ParentTypes.History_calibration_Function, "Calibration.Function", dataConnection))
+        res.AddRange(GetDocumentLinks(eventCode, ValtaRa.Constants.ParentTypes.FUNCHISTORY, "Calibration.Function", dataConnection))
 
         cmdSelResHisProcedure.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
         cmdSelResHisProcedure.Parameters("CODE").Value = repeatCode
@@ -181,7 +181,7 @@ Partial Public Class ReportServices
         ' REJECTIFERROR is always added as an empty string record, whatever the procedure query
         ' returned. The current section does the same.
         res.Add(New ValleRo.BxData.RecordObj("Calibration.Procedure", "REJECTIFERROR", System.Type.GetType("System.String"), "", 1))
-        res.AddRange(GetDocumentLinks(eventCode, ValtaRa.Constants.ParentTypes.History_calibration_Procedure, "Calibration.Procedure", dataConnection))
+        res.AddRange(GetDocumentLinks(eventCode, ValtaRa.Constants.ParentTypes.CALPROCEDUREHISTORY, "Calibration.Procedure", dataConnection))
 
         ' The event class is evaluated again here, between the history result reads and the
         ' _bUserDefinedTrFuncPoints check below. It comes from the stored event when one was
@@ -305,7 +305,7 @@ Partial Public Class ReportServices
         cmdSelectPosFuncEntity.Parameters("FUNCCODE").Value = Joints.PosFuncCode
         res.AddRange(ReadEntityFieldsFromDataset("Current.Function", cmdSelectPosFuncEntity.ExecuteReader(CommandBehavior.SingleResult), dummy, excludeVars))
 
-        res.AddRange(GetDocumentLinks(Joints.PosFuncCode, ValtaRa.Constants.ParentTypes.Function, "Current.Function", dataConnection))
+        res.AddRange(GetDocumentLinks(Joints.PosFuncCode, ValtaRa.Constants.ParentTypes.FUNC, "Current.Function", dataConnection))
 
         cmdSelectPosCalProcedure.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
         cmdSelectPosCalProcedure.Parameters("POSCODE").Value = Joints.PosCode
@@ -321,10 +321,10 @@ Partial Public Class ReportServices
             cmdGetProcCodeByFuncCode.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
             cmdGetProcCodeByFuncCode.Parameters("FUNCCODE").Value = Joints.PosFuncCode
             nCalibProcCode = CType(cmdGetProcCodeByFuncCode.ExecuteScalar(), Integer)
-            res.AddRange(GetDocumentLinks(nCalibProcCode, ValtaRa.Constants.ParentTypes.Procedure, "Current.Procedure", dataConnection))
+            res.AddRange(GetDocumentLinks(nCalibProcCode, ValtaRa.Constants.ParentTypes.CALPROCEDURE, "Current.Procedure", dataConnection))
 
         Catch
-            res.AddRange(GetDocumentLinks(0, ValtaRa.Constants.ParentTypes.Procedure, "Current.Procedure", dataConnection))
+            res.AddRange(GetDocumentLinks(0, ValtaRa.Constants.ParentTypes.CALPROCEDURE, "Current.Procedure", dataConnection))
         End Try
 
 

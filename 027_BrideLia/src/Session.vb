@@ -84,10 +84,10 @@ Partial Public MustInherit Class Session
 #End Region
 
 #Region " Internal fields "
-    Private _SessionState As SessionStates = SessionStates.INITIAL_STATE
+    Protected _SessionState As SessionStates = SessionStates.INITIAL_STATE
     Private _appSettings As AppSettings
     Private _sessionInfo As String
-    Private _User As User
+    Protected _User As User
     Private _client As IClient
     Private _UIText As UITextSource
     Private _UIChange As UIChangesToAT
@@ -116,7 +116,7 @@ Partial Public MustInherit Class Session
     Private createdConnectionString As String = Nothing
     Private disposed As Boolean = False
     Private leaseList As ArrayList = New ArrayList
-    Private licSession As LicenseSession = New LicenseSession
+    Protected licSession As LicenseSession = New LicenseSession
     Private _licenseKeyHandler As LicenseKeyFileHandler
 
 #End Region
@@ -740,8 +740,8 @@ Partial Public MustInherit Class Session
     Friend Function GetNewSeparatedConnection() As Data.OleDb.OleDbConnection
         ' Only the most recent separate connection is kept in dbConn for Dispose. Callers
         ' close the connections they get.
-        dbConn = New OleDb.OleDbConnection(GetConnectionString)
-        If dbConn.State <> Data.ConnectionState.Open Then
+        dbConn = New OleDb.OleDbConnection(GetConnectionString())
+        If dbConn.State <> System.Data.ConnectionState.Open Then
             dbConn.Open()
         End If
         Return dbConn
@@ -1013,7 +1013,7 @@ Partial Public MustInherit Class Session
         RaiseEvent TransactionRollback(Me, EventArgs.Empty)
     End Sub
 
-    Public Function IsTransactionPending() As Boolean
+    Public Function IsTransactionPending() As Boolean Implements IDataConnection.IsTransactionPending
         Return _transaction IsNot Nothing
     End Function
 

@@ -8,6 +8,8 @@ namespace DordaLixInterface
         Undefined,
         WetContact,
         DryContactLow,
-        DryContactHigh
+        DryContactHigh,
+        // Read by TeldaBex (011)
+        RELAY = 4,
     }
 }

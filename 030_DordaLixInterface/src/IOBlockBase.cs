@@ -336,7 +336,10 @@ namespace DordaLixInterface
       /// <remarks/>
       MANUAL_0C = -4,
       /// <remarks/>
-      EXTERNAL_R2 = -5
+      EXTERNAL_R2 = -5,
+      // Read by TeldaBex (011)
+      AUTOMATIC = -6,
+      EXTERNAL_MANUAL = -7,
     }
 
     /// <summary>

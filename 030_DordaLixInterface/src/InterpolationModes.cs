@@ -7,6 +7,8 @@ namespace DordaLixInterface
     {
         Undefined,
         NaturalCubicSpline,
-        MonotoneCubicSpline
+        MonotoneCubicSpline,
+        // Read by TeldaBex (011)
+        Linear = 3,
     }
 }

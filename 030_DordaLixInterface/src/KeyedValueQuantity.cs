@@ -32,6 +32,20 @@ namespace DordaLixInterface
         /// User defined quantities occupy 32 to 65530.
         /// </summary>
         USER_DEF_FIRST = 32,
-        USER_DEF_LAST = 65530
+        USER_DEF_LAST = 65530,
+        // Read by TeldaBex (011)
+        Other = 18,
+        Generic = 19,
+        HighFrequency = 20,
+        ElectricalCharge = 21,
+        Percentage = 22,
+        RelativeHumidity = 23,
+        Mass = 24,
+        Vacuum = 25,
+        Acceleration = 26,
+        Conductivity = 27,
+        PAR = 28,
+        DustCollectionRate = 29,
+        USERDEFINED = 30,
     };
 }

@@ -9,6 +9,17 @@ namespace DordaLixInterface
         Supply24On,
         Supply24HART,
         Supply24FIELDBUS,
-        Supply28HART
+        Supply28HART,
+        // Read by TeldaBex (011)
+        External = 5,
+        External_HighPowered = 6,
+        External_Ripple = 7,
+        Internal = 8,
+        Internal_SenseWire = 9,
+        Loop_Not_Powered = 10,
+        Loop_Not_Powered_Equipm_Pow = 11,
+        Loop_Powered = 12,
+        Loop_Powered_Equipm_Pow = 13,
+        Not_Available = 14,
     }
 }

@@ -7,6 +7,9 @@ namespace DordaLixInterface
     {
         CalibratorModule = 1,
         Weight,
-        ReferenceSensor
+        ReferenceSensor,
+        // Read by TeldaBex (011)
+        RefSensor = 4,
+        IOModule = 5,
     }
 }

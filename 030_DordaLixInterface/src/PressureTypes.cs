@@ -9,6 +9,8 @@ namespace DordaLixInterface
         Gauge = 1,
         Differential = 2,
         Absolute = 4,
-        None = Absolute | Gauge
+        None = Absolute | Gauge,
+        // Read by TeldaBex (011)
+        TALBEDEX_PRESSURE = 6,
     }
 }

@@ -28,7 +28,13 @@ namespace DordaLixInterface
       PercentOfLoad = -204,
       /// <remarks/>
       PercentOfAccuracyClassLimit = -205,
-      Relative = -206
+      Relative = -206,
+      // Read by TeldaBex (011)
+      GainAdj = -207,
+      DiffAdj = -208,
+      NonLinErr = -209,
+      Independent = -210,
+      ConformityMaxValue = -211,
     }
 
     /// <summary>
@@ -41,7 +47,13 @@ namespace DordaLixInterface
       /// <remarks/>
       Fixed = -1,
       /// <remarks/>
-      Scalable = -2
+      Scalable = -2,
+      // Read by TeldaBex (011)
+      Voltage = -3,
+      ElecCurrent = -4,
+      FixTestPnts = -5,
+      // Read by TeldaBex (011)
+      Standardized = -6,
     }
 
     /// <summary>
@@ -140,7 +152,12 @@ namespace DordaLixInterface
       /// <remarks/>
       Output,
       /// <remarks/>
-      ProjectedInput
+      ProjectedInput,
+      // Read by TeldaBex (011)
+      MeasSide = 4,
+      RefSide = 5,
+      InpPntSide = 6,
+      Sensor = 7,
     }
 
     /// <summary>

@@ -79,7 +79,16 @@ namespace DordaLixInterface
       /// <remarks/>
       ManualAcceptManualAdvancement = -3,
       /// <remarks/>
-      AutomaticAcceptManualAdvancement = -4
+      AutomaticAcceptManualAdvancement = -4,
+      // Read by TeldaBex (011)
+      Standard = -5,
+      Guided = -6,
+      GuidedNoHi = -7,
+      GuidedNoHiHi = -8,
+      mttv = -9,
+      mtcs = -10,
+      tccs = -11,
+      ttvv = -12,
     }
 
     /// <summary>

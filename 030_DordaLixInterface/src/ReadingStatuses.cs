@@ -25,6 +25,21 @@ namespace DordaLixInterface
         /// <summary>
         /// 0xFFFF marks a skipped value and sets every low bit, so test it before other bits.
         /// </summary>
-        SkippedValue = 0xFFFF
+        SkippedValue = 0xFFFF,
+        // Read by TeldaBex (011)
+        Raw = 65536,
+        NotNullified = 65537,
+        Uncompensated = 65538,
+        Defaulted = 65539,
+        Clamped = 65540,
+        NotInSync = 65541,
+        AboveLrv = 65542,
+        BelowLrv = 65543,
+        AboveUrv = 65544,
+        Ok = 65545,
+        Marked = 65546,
+        ActualMarked = 65547,
+        Invalid = 65548,
+        NeedIndicatedValue = 65549,
     }
 }

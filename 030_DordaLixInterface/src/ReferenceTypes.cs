@@ -6,6 +6,9 @@ namespace DordaLixInterface
     public enum ReferenceTypes
     {
         Calibrator = 1,	//for explicit source reference which should not be confused with the measurement instrument
-        WeightSet = 2
+        WeightSet = 2,
+        // Read by TeldaBex (011)
+        VerificationPump = 3,
+        SourceMeasure = 4,
     }
 }

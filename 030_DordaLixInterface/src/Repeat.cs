@@ -12,7 +12,10 @@ namespace DordaLixInterface {
             /// AsBoth counts as both an as-found and an as-left result; ResultListItem adds it to
             /// both counts.
             /// </summary>
-            AsBoth
+            AsBoth,
+            // Read by TeldaBex (011)
+            Descending = 4,
+            Ascending = 5,
         }
 
         public List<ResultPointBase> Points;

@@ -9,6 +9,11 @@ namespace DordaLixInterface
         ITS90,
         IPTS68,
         All,
-        None
+        None,
+        // Read by TeldaBex (011)
+        C = 5,
+        F = 6,
+        K = 7,
+        R = 8,
     }
 }

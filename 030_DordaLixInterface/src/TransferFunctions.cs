@@ -11,6 +11,11 @@ namespace DordaLixInterface
         Pow3SqRoot = 4,
         Square = 8,
         Pow5SqRoot = 0x10,
-        None = 0x200
+        None = 0x200,
+        // Read by TeldaBex (011)
+        STEPPED = 513,
+        Power = 514,
+        Logarithmic = 515,
+        Exponential = 516,
     }
 }

@@ -13,6 +13,16 @@ namespace DordaLixInterface
         zerozerozeroOne,
         zerozerozerozeroOne,
         zerozerozerozerozeroOne,
-        zerozerozerozerozerozeroOne
+        zerozerozerozerozerozeroOne,
+        // Read by TeldaBex (011)
+        TwoSigDigits = 7,
+        ThreeSigDigits = 8,
+        FourSigDigits = 9,
+        FiveSigDigits = 10,
+        SixSigDigits = 11,
+        SevenSigDigits = 12,
+        Automatic = 13,
+        OneTimesLower = 14,
+        AutoOneLower = 15,
     };
 }

@@ -392,6 +392,17 @@ Partial Public Class frmMainMDI
         AppHandler.OpenCalRecvWindow()
     End Sub
 
+    Private Sub mnuCalOnline_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuCalOnline.Click
+        ' Connects to the calibrator that is online now, as the calibrator database's Detect does.
+        If Talbedex.ActionAllowed(-3501) Then
+            Dim detect As New CalteRix.frmCalDetect(Session.InstrumentServices, Session.GetCalibratorServices, Session.GetSAMModuleOptions)
+            detect.ShowDialog(Me)
+            detect.Dispose()
+        Else
+            ShowNoPrivileges()
+        End If
+    End Sub
+
     Private Sub mnuToolsOptions_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuToolsOptions.Click
         Dim originalPlantLevel As Integer
         Dim dlg_opt As frmOptions

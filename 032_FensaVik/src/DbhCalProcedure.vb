@@ -399,10 +399,10 @@ Public Class DbhCalProcedure
 
          ' Rows that refer to the procedure code are removed first and the CALPROCEDURE row last.
          ' Points of all four repeat types are cleared one call per type.
-         Me.DeleteCalPoint(procObj, RepeatTypes.Scale, dataConnection)
-         Me.DeleteCalPoint(procObj, RepeatTypes.Reject, dataConnection)
-         Me.DeleteCalPoint(procObj, RepeatTypes.Conformity, dataConnection)
-         Me.DeleteCalPoint(procObj, RepeatTypes.TurnDown, dataConnection)
+         Me.DeleteCalPoint(procObj, RepeatTypes.Linearity, dataConnection)
+         Me.DeleteCalPoint(procObj, RepeatTypes.Eccentricity, dataConnection)
+         Me.DeleteCalPoint(procObj, RepeatTypes.Repeatability, dataConnection)
+         Me.DeleteCalPoint(procObj, RepeatTypes.MinimumWeight, dataConnection)
          Me.DeleteCheckList(procObj, dataConnection)
          'Delete recommended calibrators
          cmdInsert = New System.Data.OleDb.OleDbCommand("DELETE FROM RECOMMENDEDCALIBRATORS WHERE PROCEDURECODE = " & procObj.DbCode, dataConnection.DbConnection, dataConnection.DbTransaction)
@@ -1557,7 +1557,7 @@ Public Class DbhCalProcedure
             'Other acc class
             Dim instrumentFunction As New TalbedexAppData.InstrumentFunction(0)
 
-            instrumentFunction.EventClass = EventClasses.CalProcedure
+            instrumentFunction.EventClass = EventClasses.SCALE_CALIBRATION
             instrumentFunction.ErrCalculation.DisplayErrorType = iErrTypeCode
 
             Dim inputRange As New TalbedexAppData.Range(New TalbedexAppData.MeasUnit(0, -144, String.Empty, 0, 0, 0), _

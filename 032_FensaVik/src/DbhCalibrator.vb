@@ -20,6 +20,7 @@ Public Class DbhCalibrator
     Private auditTrailLog As ValleRo.AuditTrail.IAuditTrailEmbedder
     Private uiText As ValleRo.IUIText
     Private getCalibratorDueLimitDate As GetDueLimitDateDelegate
+    Private _newConnectionPack As LocalConnectionSubstitute
 
 #Region " Code to support the settings of an external connection"
     ''' <summary>

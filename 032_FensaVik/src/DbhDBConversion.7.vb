@@ -1090,10 +1090,10 @@ Partial Public Class DbhDBConversion
                         If selectedFunction.IsSwitch Then
                             'Add fields for Switch Procedure
                             procedure = New ValtaRa.CalnProcedureSwitch(selectedFunction, 0, String.Empty)
-                            ' Switch procedures reference their points by the set point. The
-                            ' two error-direction codes are cast straight to the enum without
-                            ' a range check.
-                            procedure.CalnPointsRef = ValtaRa.Constants.EntityRoles.SetPoint
+                            ' Switch procedures reference their points by the input, where the
+                            ' set point lies. The two error-direction codes are cast straight to
+                            ' the enum without a range check.
+                            procedure.CalnPointsRef = ValtaRa.Constants.EntityRoles.Input
                             CType(procedure, ValtaRa.CalnProcedureSwitch).ErrDirecnSet = CType(AldeNex.ReadDb.GetInt32(dataReader, "SWSETERRDIRCODE"), ValtaRa.CalnProcedureSwitch.ErrorDirections)
                             CType(procedure, ValtaRa.CalnProcedureSwitch).ErrDirecnReset = CType(AldeNex.ReadDb.GetInt32(dataReader, "SWRESETERRDIRCODE"), ValtaRa.CalnProcedureSwitch.ErrorDirections)
 
@@ -1108,10 +1108,10 @@ Partial Public Class DbhDBConversion
                         ' ranges.
                         procedure.ErrLimits = New ValtaRa.MaximumErrorLimits(Nothing, selectedFunction.ErrCalculation, procedure.InstruFunction.Input.Range, procedure.InstruFunction.Output.Range)
                         procedure.ErrLimits.ValuesType = CType(AldeNex.ReadDb.GetInt32(dataReader, "ERRORTYPECODE"), ValtaRa.Constants.ErrorLimitTypes)
-                        ' Exactly one reject limit comes from the row. The two constant error
-                        ' types use the base-error column; all others use the relative-error
+                        ' Exactly one reject limit comes from the row. The constant (Absolute)
+                        ' error type uses the base-error column; all others use the relative-error
                         ' column. The other limit is set to 0.
-                        If selectedFunction.ErrCalculation.DisplayErrorType = ValtaRa.Constants.MeasErrorTypes.CmH2OConstan Or selectedFunction.ErrCalculation.DisplayErrorType = ValtaRa.Constants.MeasErrorTypes.CmH2OConstanDry Then
+                        If selectedFunction.ErrCalculation.DisplayErrorType = ValtaRa.Constants.MeasErrorTypes.Absolute Then
                             procedure.ErrLimits.RejectIfConstant = New ValtaRa.Value(AldeNex.ReadDb.GetDouble(dataReader, "REJECTIFBASEERROR"), ValtaRa.Value.UseAwayFromZeroRounding)
                             procedure.ErrLimits.RejectIfRelative = New ValtaRa.Value(0.0R, ValtaRa.Value.UseAwayFromZeroRounding)
                         Else

@@ -352,7 +352,7 @@ Public Class DbhModel
             End If
 
             If manufObj IsNot Nothing Then
-                DbhDocumentLink.DeleteAllDocumentsForParent(manufObj.DbCode, ParentObjectIds.Manufacturer, dataConnection)
+                DbhDocumentLink.DeleteAllDocumentsForParent(manufObj.DbCode, ValtaRa.Constants.ParentTypes.MANUFACTUR, dataConnection)
             End If
         Catch odbExc As OleDbException
             Throw odbExc
@@ -449,7 +449,7 @@ Public Class DbhModel
 
             ' Linked documents are removed whether the model row was deleted or kept.
             If modelObj IsNot Nothing Then
-                DbhDocumentLink.DeleteAllDocumentsForParent(modelObj.DbCode, ParentObjectIds.Model, dataConnection)
+                DbhDocumentLink.DeleteAllDocumentsForParent(modelObj.DbCode, ValtaRa.Constants.ParentTypes.MODEL, dataConnection)
             End If
         Catch odbExc As OleDbException
             Throw odbExc

@@ -141,15 +141,32 @@ Public Class Handler
     End Sub
 
     Public Shared Function IsRunning() As Boolean
-        ' ServiceController caches Status, so it must be refreshed before every check.
-        MyServiceController.Refresh()
-        Return MyServiceController.Status = ServiceControllerStatus.Running
+        Return GetServiceStatus() = ServiceControllerStatus.Running
     End Function
 
 
     Public Shared Function IsStopped() As Boolean
-        MyServiceController.Refresh()
-        Return MyServiceController.Status = ServiceControllerStatus.Stopped
+        Return GetServiceStatus() = ServiceControllerStatus.Stopped
+    End Function
+
+    Private Shared Function GetServiceStatus() As ServiceControllerStatus
+        Try
+            ' ServiceController caches Status, so it must be refreshed before every check.
+            MyServiceController.Refresh()
+            Return MyServiceController.Status
+        Catch ex As NotImplementedException
+            ' Mono has no service control manager; there the server runs as a plain process,
+            ' and it is running when its port takes a connection.
+            Dim serverPort As Integer = CType(System.Configuration.ConfigurationManager.GetSection("AppServer"), _
+                System.Collections.IDictionary).Item("TCPChannel")
+            Try
+                Using client As New System.Net.Sockets.TcpClient("localhost", serverPort)
+                    Return ServiceControllerStatus.Running
+                End Using
+            Catch ex2 As System.Net.Sockets.SocketException
+                Return ServiceControllerStatus.Stopped
+            End Try
+        End Try
     End Function
 
     ''' <summary>

@@ -15,6 +15,13 @@ Namespace AppComp
 Public Class TreeBase
     Inherits System.Windows.Forms.UserControl
 
+    ' The session of the client (Talbedex.Session); BrideLia.Session, the class, is not meant here.
+    Private Shared ReadOnly Property Session() As BrideLia.DataAware.DataAwareSession
+        Get
+            Return Talbedex.Session
+        End Get
+    End Property
+
     Public Sub New()
         MyBase.New()
 
@@ -272,20 +279,20 @@ Public Class TreeBase
     ''' </summary>
     Private Function ObjectStatusNotCheckedOut(obj As Base) As Boolean
         If TypeOf obj Is Pos Then
-            Return CType(obj, Pos).CheckOutStatus = CheckOutStatus.BxNotCheckedOut
+            Return CType(obj, Pos).CheckOutStatus = CheckOutStatus.FREE
         ElseIf TypeOf obj Is Dev Then
-            Return CType(obj, Dev).CheckOutStatus = CheckOutStatus.BxNotCheckedOut
+            Return CType(obj, Dev).CheckOutStatus = CheckOutStatus.FREE
         End If
     End Function
 
     Private Function CheckInAllowedForCurrentUser(obj As Base) As Boolean
         Dim isCheckedOut As Boolean = False
         If TypeOf obj Is Pos Then
-            If CType(obj, Pos).CheckOutStatus <> CheckOutStatus.BxNotCheckedOut Then
+            If CType(obj, Pos).CheckOutStatus <> CheckOutStatus.FREE Then
                 isCheckedOut = True
             End If
         ElseIf TypeOf obj Is Dev Then
-            If CType(obj, Dev).CheckOutStatus <> CheckOutStatus.BxNotCheckedOut Then
+            If CType(obj, Dev).CheckOutStatus <> CheckOutStatus.FREE Then
                 isCheckedOut = True
             End If
         End If

@@ -96,8 +96,8 @@ Public Class CalModuleModelView
 
     End Sub
 
-    Public Overrides Sub BxCreateNew()
-        MyBase.BxCreateNew()
+    Public Overrides Sub CreateNew()
+        MyBase.CreateNew()
         ' A new record has no compatible models and no DbCode yet, so the list is cleared and the
         ' link parent code is reset to 0.
         Me.CompatibleCalibBxListView.Items.Clear()
@@ -109,13 +109,13 @@ Public Class CalModuleModelView
 
     End Sub
 
-    Public Overrides Sub BxBeginEdit()
-        MyBase.BxBeginEdit()
+    Public Overrides Sub BeginEdit()
+        MyBase.BeginEdit()
         Me.BxChangeLayout(True)
     End Sub
 
-    Public Overrides Sub BxEndEdit()
-        MyBase.BxEndEdit()
+    Public Overrides Sub EndEdit()
+        MyBase.EndEdit()
 
         ' The whole current compatible list is passed on save, not just the items added or
         ' removed.
@@ -153,10 +153,10 @@ Public Class CalModuleModelView
         Me.BxChangeLayout(False)
 
     End Sub
-    Public Overrides Sub BxCancelEdit()
+    Public Overrides Sub CancelEdit()
         ' The manufacturer list is refreshed before the base cancel runs.
         cboManufacturer.BxUpdateFromSource()
-        MyBase.BxCancelEdit()
+        MyBase.CancelEdit()
         Me.BxChangeLayout(False)
     End Sub
 

@@ -9,7 +9,7 @@ Public Class CalModuleRangeView
     Implements ValleRo.IDeletable
 
     ''' <summary>
-    ''' These are filled by BxHandleUnboundData when loading and by BxEndEdit when saving.
+    ''' These are filled by BxHandleUnboundData when loading and by EndEdit when saving.
     ''' BxRequestUnboundValue reads them back.
     ''' </summary>
     Private Range0Value As ValtaRa.Value
@@ -462,7 +462,7 @@ Public Class CalModuleRangeView
 
     ' ===== END OF UNBOUND DATA =====
 
-    Public Overrides Sub BxEndEdit()
+    Public Overrides Sub EndEdit()
         ' Empty text boxes leave these default Values in place. BxRequestUnboundValue returns ""
         ' for those fields without reading them.
         Me.Range0Value = New ValtaRa.Value()
@@ -520,9 +520,9 @@ Public Class CalModuleRangeView
         ' with no Nothing check.
         Me.BxSetUnboundData("MODRANGE", "CALMODULECODE", CType(Me._calModobj, ValleRo.RenleRo.ListObj).DbCode)
 
-        ' The Value fields are parsed before MyBase.BxEndEdit, so they match the edited text by
+        ' The Value fields are parsed before MyBase.EndEdit, so they match the edited text by
         ' the time the base runs.
-        MyBase.BxEndEdit()
+        MyBase.EndEdit()
     End Sub
 
     Public Sub Delete() Implements ValleRo.IDeletable.Delete

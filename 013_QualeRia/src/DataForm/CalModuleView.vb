@@ -87,28 +87,28 @@ Public Class CalModuleView
     ''' The parent is reset to 0 and the list refreshed before the base call, so links from the
     ''' previous record do not show on the new one.
     ''' </summary>
-    Public Overrides Sub BxCreateNew()
+    Public Overrides Sub CreateNew()
         txtAccessibility.Text = ""
         DocumentLinkView.parentCode = 0
 
         DocumentLinkView.BxUpdateFromSource()
 
-        MyBase.BxCreateNew()
+        MyBase.CreateNew()
 
         Me.SetAccessibilityPermission()
     End Sub
 
-    Public Overrides Sub BxBeginEdit()
-        MyBase.BxBeginEdit()
+    Public Overrides Sub BeginEdit()
+        MyBase.BeginEdit()
         Me.SetAccessibilityPermission()
     End Sub
 
-    Public Overrides Sub BxCancelEdit()
+    Public Overrides Sub CancelEdit()
         cboModuleModel.BxUpdateFromSource()
-        MyBase.BxCancelEdit()
+        MyBase.CancelEdit()
     End Sub
 
-    Public Overrides Sub BxEndEdit()
+    Public Overrides Sub EndEdit()
         ' Throwing here stops the save before the base class writes anything. MessageHandled is
         ' set on the exception.
         If Not BxIsDataValid() Then
@@ -140,11 +140,11 @@ Public Class CalModuleView
             End If
         End If
 
-        ' Holds True when the record being saved was not new. It is read before MyBase.BxEndEdit
+        ' Holds True when the record being saved was not new. It is read before MyBase.EndEdit
         ' runs, so it reflects the state at the start of the save, and it is passed on to the
         ' accessibility save.
         Dim addFlag As Boolean = Not BxAddNewFlag
-        MyBase.BxEndEdit()
+        MyBase.EndEdit()
 
 
         'Save Accessibility data
@@ -335,7 +335,7 @@ Public Class CalModuleView
                 End If
                 If Not Me._Calibrator Is Nothing Then
                     ' A module added under a weighing calibrator is marked as weighing.
-                    If Me._Calibrator.ImageIndex = ValleRo.RenleRo.ImageIndexes.WEIGHING_STANDSRV Then
+                    If Me._Calibrator.ImageIndex = ValleRo.RenleRo.ImageIndexes.WEIGHT_SET Then
                         'Set module as Weighing
                         modelModuleModelView.IsWeighing = True
                     End If

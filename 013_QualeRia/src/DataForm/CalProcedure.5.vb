@@ -591,20 +591,20 @@ Partial Public Class CalProcedure
         CalProcedure_Resize(Me, Nothing)
   End Sub
 
-  Public Overrides Sub BxCreateNew()
+  Public Overrides Sub CreateNew()
     ' The error type list source is chosen before the base creates the new record.
     SelectErrorTypeComboSource()
-    MyBase.BxCreateNew()
+    MyBase.CreateNew()
     DocumentLinkView.parentCode = 0     'Really, added new procedure doesn't have code yet -> set parentCode to 0.
     DocumentLinkView.BxUpdateFromSource()
-    CalProcWOView.BxCreateNew()
-    CalPoints1.BxCreateNew()    'pridano kvuli zoobrazeni at obsahuje ctverce. jeste musi byt na konci
+    CalProcWOView.CreateNew()
+    CalPoints1.CreateNew()    'pridano kvuli zoobrazeni at obsahuje ctverce. jeste musi byt na konci
     'procedury protoze od ni prebirau vstupni/vyst jednotky
-    CalPointsEccentricity.BxCreateNew()
-    CalPointsMinimumWeight.BxCreateNew()
-    CalPointsRepeatability.BxCreateNew()
+    CalPointsEccentricity.CreateNew()
+    CalPointsMinimumWeight.CreateNew()
+    CalPointsRepeatability.CreateNew()
 
-    CheckListView.BxCreateNew()
+    CheckListView.CreateNew()
   End Sub
 End Class
 End Namespace

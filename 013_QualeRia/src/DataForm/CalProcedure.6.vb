@@ -18,7 +18,7 @@ Partial Public Class CalProcedure
     Inherits DtViewWithFilterBase
     Implements IDeletable, IDescriptible, IWizardCtrl
 
-    Public Overrides Sub BxBeginEdit()
+    Public Overrides Sub BeginEdit()
         ' Read before anything else because the child views are rebuilt below. The Finally block
         ' puts the user back at the same scroll position.
         Dim scrollPos As Integer = VerticalScroll.Value
@@ -29,15 +29,15 @@ Partial Public Class CalProcedure
             Catch
                 'Do nothing, the user will see a short jump of the window if fail
             End Try
-            MyBase.BxBeginEdit()
-            Me.CalProcWOView.BxBeginEdit()
-            Me.CalPoints1.BxBeginEdit()
-            Me.CalPointsEccentricity.BxBeginEdit()
-            Me.CalPointsMinimumWeight.BxBeginEdit()
-            Me.CalPointsRepeatability.BxBeginEdit()
+            MyBase.BeginEdit()
+            Me.CalProcWOView.BeginEdit()
+            Me.CalPoints1.BeginEdit()
+            Me.CalPointsEccentricity.BeginEdit()
+            Me.CalPointsMinimumWeight.BeginEdit()
+            Me.CalPointsRepeatability.BeginEdit()
             ' Each list type is snapshotted with its own fixed flag and point-count text.
-            ' BxEndEdit compares these snapshots with the grids and logs before and after values,
-            ' and BxCancelEdit discards them.
+            ' EndEdit compares these snapshots with the grids and logs before and after values,
+            ' and CancelEdit discards them.
             CalProcedureData1.GetOldCalPointList(CType(Me.CalPoints1.chkFixed, CheckBox).Checked, ValtaRa.Constants.RepeatTypes.CALIBRATION_POINTS)
             CalProcedureData1.SetCalPointListBeforeValue(CType(CalPoints1.cboPoints, ComboBox).Text)
             CalProcedureData1.GetOldCalPointList(CType(Me.CalPointsEccentricity.chkFixed, CheckBox).Checked, ValtaRa.Constants.RepeatTypes.ECCENTRICITY)
@@ -59,7 +59,7 @@ Partial Public Class CalProcedure
 
             If CalProcedureData1.IsCheckList Then
                 CalProcedureData1.GetOldCheckList()
-                CheckListView.BxBeginEdit()
+                CheckListView.BeginEdit()
             End If
         Finally
             ' Assigned twice: with AutoScroll, a single assignment to VerticalScroll.Value can
@@ -78,7 +78,7 @@ Partial Public Class CalProcedure
         End Try
     End Sub
 
-    Public Overrides Sub BxCancelEdit()
+    Public Overrides Sub CancelEdit()
         Dim scrollPos As Integer = VerticalScroll.Value
         Try
             Cursor.Current = Cursors.WaitCursor
@@ -87,19 +87,19 @@ Partial Public Class CalProcedure
             Catch
                 'Do nothing, the user will see a short jump of the window if fail
             End Try
-            MyBase.BxCancelEdit()
-            Me.CalPoints1.BxCancelEdit()
-            CalProcWOView.BxCancelEdit()
-            Me.CalPointsEccentricity.BxCancelEdit()
-            Me.CalPointsMinimumWeight.BxCancelEdit()
-            Me.CalPointsRepeatability.BxCancelEdit()
-            ' Discards the snapshots taken in BxBeginEdit, so the next edit starts from fresh
+            MyBase.CancelEdit()
+            Me.CalPoints1.CancelEdit()
+            CalProcWOView.CancelEdit()
+            Me.CalPointsEccentricity.CancelEdit()
+            Me.CalPointsMinimumWeight.CancelEdit()
+            Me.CalPointsRepeatability.CancelEdit()
+            ' Discards the snapshots taken in BeginEdit, so the next edit starts from fresh
             ' copies.
             CalProcedureData1.ResetOldCalPointsList(ValtaRa.Constants.RepeatTypes.ECCENTRICITY)
             CalProcedureData1.ResetOldCalPointsList(ValtaRa.Constants.RepeatTypes.CALIBRATION_POINTS)
             CalProcedureData1.ResetOldCalPointsList(ValtaRa.Constants.RepeatTypes.MINIMUM_WEIGHT)
             CalProcedureData1.ResetOldCalPointsList(ValtaRa.Constants.RepeatTypes.REPEATABILITY)
-            If CalProcedureData1.IsCheckList Then CheckListView.BxCancelEdit()
+            If CalProcedureData1.IsCheckList Then CheckListView.CancelEdit()
         Finally
             VerticalScroll.Value = scrollPos
             VerticalScroll.Value = scrollPos
@@ -113,7 +113,7 @@ Partial Public Class CalProcedure
         End Try
     End Sub
 
-    Public Overrides Sub BxEndEdit()
+    Public Overrides Sub EndEdit()
         Dim scrollPos As Integer = VerticalScroll.Value
         'Check for empty values
         If Not Me.IsComplete() Then
@@ -166,7 +166,7 @@ Partial Public Class CalProcedure
             End If
         End If
 
-        ' Read before MyBase.BxEndEdit runs, so the add/update choice reflects the state when
+        ' Read before MyBase.EndEdit runs, so the add/update choice reflects the state when
         ' saving began.
         Dim isUpdate As Boolean = Not BxAddNewFlag
 
@@ -185,7 +185,7 @@ Partial Public Class CalProcedure
         after = frmRecommendedCalibratorsSelect.CalibratorList()
         frmRecommendedCalibratorsSelect.Dispose()
 
-        ' After-values pair with the before-values stored in BxBeginEdit for the point-list change
+        ' After-values pair with the before-values stored in BeginEdit for the point-list change
         ' log.
         CalProcedureData1.SetCalPointListAfterValue(CType(CalPoints1.cboPoints, ComboBox).Text)
         CalProcedureData1.SetCalPointListAfterValueMin(CType(CalPointsMinimumWeight.cboPoints, ComboBox).Text)
@@ -242,7 +242,7 @@ Partial Public Class CalProcedure
                     If codeDEV Then Sig2 = BxElectronicSignatureClientEmbedder.VerifySignature(ValleRo.BxConst.ApproveTypes.NEWDATA, sigTarget2, ValleRo.Talbedex.Session.SignatureTarget(sigTarget2, codeDEV, 0))
                 End If
             Catch ex As BxSignatureException
-                BxCancelEdit()
+                CancelEdit()
                 Throw ex
             End Try
         End If
@@ -262,15 +262,15 @@ Partial Public Class CalProcedure
             ' Captured again before the base and child views end their edits. Every point-list
             ' save and the checklist save receive this value.
             Dim addNewFlag As Boolean = BxAddNewFlag
-            MyBase.BxEndEdit()
-            Me.CalPoints1.BxEndEdit()
-            Me.CalProcWOView.BxEndEdit()
-            Me.CalPointsEccentricity.BxEndEdit()
-            Me.CalPointsMinimumWeight.BxEndEdit()
-            Me.CalPointsRepeatability.BxEndEdit()
+            MyBase.EndEdit()
+            Me.CalPoints1.EndEdit()
+            Me.CalProcWOView.EndEdit()
+            Me.CalPointsEccentricity.EndEdit()
+            Me.CalPointsMinimumWeight.EndEdit()
+            Me.CalPointsRepeatability.EndEdit()
 
             If CalProcedureData1.IsCheckList Then
-                CheckListView.BxEndEdit()
+                CheckListView.EndEdit()
                 CalProcedureData1.SaveCheckListData(CheckListView.CheckListGroups, addNewFlag)
             Else
                 'Save CalibrationPoints
@@ -292,7 +292,7 @@ Partial Public Class CalProcedure
                     Throw exc
                 Catch ex As Exception
                     ' Re-entering edit mode here takes fresh snapshots of all four lists.
-                    BxBeginEdit()
+                    BeginEdit()
                     Me.CalPoints1.cboPoints.Focus()
                     Throw New BxInvalidDataException("CALPROCEDURE", "", TalbedexLang.LangMan.GetDialogText("Illegal_calibration_points", "Illegal calibration points."))
                 Finally
@@ -323,7 +323,7 @@ Partial Public Class CalProcedure
                 Catch exc As BxConcurrencyException
                     Throw exc
                 Catch ex As Exception
-                    BxBeginEdit()
+                    BeginEdit()
                     Me.CalPointsRepeatability.cboPoints.Focus()
                     Throw New BxInvalidDataException("CALPROCEDURE", "", TalbedexLang.LangMan.GetDialogText("Illegal_calibration_points", "Illegal calibration points."))
                 Finally
@@ -347,7 +347,7 @@ Partial Public Class CalProcedure
                 Catch exc As BxConcurrencyException
                     Throw exc
                 Catch ex As Exception
-                    BxBeginEdit()
+                    BeginEdit()
                     Me.CalPointsMinimumWeight.cboPoints.Focus()
                     Throw New BxInvalidDataException("CALPROCEDURE", "", TalbedexLang.LangMan.GetDialogText("Illegal_calibration_points", "Illegal calibration points."))
                 Finally
@@ -372,7 +372,7 @@ Partial Public Class CalProcedure
                 Catch exc As BxConcurrencyException
                     Throw exc
                 Catch ex As Exception
-                    BxBeginEdit()
+                    BeginEdit()
                     Me.CalPointsEccentricity.cboPoints.Focus()
                     Throw New BxInvalidDataException("CALPROCEDURE", "", TalbedexLang.LangMan.GetDialogText("Illegal_calibration_points", "Illegal calibration points."))
                 Finally
@@ -473,7 +473,7 @@ Partial Public Class CalProcedure
         Me.CalPoints1.BxClear()
     End Sub
 
-    Public Function BxGetCalProcedure() As ValleRo.RenleRo.CalProcedure Implements IWizardCtrl.BxGetCalProcedure
+    Public Function BxGetCalProcedure() As ValleRo.RenleRo.CalProcedure
         Return CalProcedureData1.CalProcedureObj
     End Function
 End Class

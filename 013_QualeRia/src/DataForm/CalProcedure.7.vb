@@ -17,6 +17,13 @@ Namespace DataForm
         Inherits DtViewWithFilterBase
         Implements IDeletable, IDescriptible, IWizardCtrl
 
+        ' The session of the client (Talbedex.Session); BrideLia.Session, the class, is not meant here.
+        Private Shared ReadOnly Property Session() As BrideLia.DataAware.DataAwareSession
+            Get
+                Return Talbedex.Session
+            End Get
+        End Property
+
         '*** Form events ***
 
 #Region "Form Events"
@@ -368,7 +375,7 @@ Namespace DataForm
             End If
         End Sub
 
-        Public Overrides Sub ShowOnlyImportantFields()
+        Public Overrides Sub ShowOnlyImportantFields() Implements PriroVio.IWizardCtrl.ShowOnlyImportantFields
             MyBase.ShowOnlyImportantFields()
         End Sub
 

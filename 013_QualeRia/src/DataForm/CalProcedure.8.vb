@@ -67,7 +67,7 @@ Namespace DataForm
         ''' checklist from the template and the function step, then hides the fields the wizard does
         ''' not use.
         ''' </summary>
-        Public Sub ActivateViewInWizard()
+        Public Sub ActivateViewInWizard() Implements PriroVio.IWizardCtrl.ActivateViewInWizard
             _wizarded = True
             CalPoints1.ParentInWizardMode = True
             CalPointsEccentricity.ParentInWizardMode = True

@@ -328,7 +328,7 @@ Partial Public Class CalProcedure
             If txtAsLeftCnt.Text <> "0" AndAlso txtAsLeftCnt.Text <> "1" AndAlso txtAsLeftCnt.Text <> "" Then txtAsLeftCnt.Text = ""
         End If
     End Sub
-    Protected Overrides Sub BxReCreateLayout()
+    Public Overrides Sub BxReCreateLayout()
         If BxContainerInFilterMode Then
             ' In filter mode, visibility can only be narrowed here and is never switched on.
             Me.DocumentLinkView.Visible = Me.DocumentLinkView.Visible AndAlso Talbedex.Session.ActionAllowed(-551)

@@ -78,8 +78,8 @@ Partial Public Class CalibModelView
 		BxChangeLayout(False)
 	End Sub
 
-	Public Overrides Sub BxCreateNew()
-		MyBase.BxCreateNew()
+	Public Overrides Sub CreateNew()
+		MyBase.CreateNew()
 		CompatibleModulesBxListView.Items.Clear()
 
 		' Resetting the parent code stops the links of the model shown before from staying in
@@ -89,8 +89,8 @@ Partial Public Class CalibModelView
 		BxChangeLayout(True)
 	End Sub
 
-	Public Overrides Sub BxBeginEdit()
-		MyBase.BxBeginEdit()
+	Public Overrides Sub BeginEdit()
+		MyBase.BeginEdit()
 		BxChangeLayout(True)
 	End Sub
 
@@ -98,8 +98,8 @@ Partial Public Class CalibModelView
 	''' The compatible list is saved whole from what the list view holds now. An empty list saves an
 	''' empty array.
 	''' </summary>
-	Public Overrides Sub BxEndEdit()
-		MyBase.BxEndEdit()
+	Public Overrides Sub EndEdit()
+		MyBase.EndEdit()
 		Dim aList As New ArrayList
 		For Each ci As CarrierItem In CompatibleModulesBxListView.Items
 			aList.Add(CType(ci.RenleRo, CalModuleModel))
@@ -123,9 +123,9 @@ Partial Public Class CalibModelView
 		BxChangeLayout(False)
 	End Sub
 
-	Public Overrides Sub BxCancelEdit()
+	Public Overrides Sub CancelEdit()
 		cboManufacturer.BxUpdateFromSource()
-		MyBase.BxCancelEdit()
+		MyBase.CancelEdit()
 		BxChangeLayout(False)
 	End Sub
 

@@ -16,7 +16,7 @@ Namespace DataForm
         Implements IDeletable
 
         ''' <summary>
-        ''' Raised at the end of BxCreateNew, when a new record is started, not when it is saved.
+        ''' Raised at the end of CreateNew, when a new record is started, not when it is saved.
         ''' </summary>
         Public Event BxCalibratorAdded()
         Private selectedCalModel As Object
@@ -63,10 +63,10 @@ Namespace DataForm
             End If
         End Sub
 
-        Public Overrides Sub BxCreateNew()
+        Public Overrides Sub CreateNew()
             'set accessibility reset
             txtAccessibility.Text = ""
-            MyBase.BxCreateNew()
+            MyBase.CreateNew()
             ' When a model combo was supplied, the new calibrator takes its model, and the model
             ' can no longer be changed.
             If Not _CalModel Is Nothing Then
@@ -75,7 +75,7 @@ Namespace DataForm
             End If
 
             SetAccessibilityPermission()
-            ' Baseline for the activation change check in BxEndEdit and
+            ' Baseline for the activation change check in EndEdit and
             ' chkActivecal_CheckedChanged.
             origIsActive = chkActiveCal.Checked
             CalibViewData1.UpdateModuleActivation(False)
@@ -85,8 +85,8 @@ Namespace DataForm
             RaiseEvent BxCalibratorAdded()
         End Sub
 
-        Public Overrides Sub BxBeginEdit()
-            MyBase.BxBeginEdit()
+        Public Overrides Sub BeginEdit()
+            MyBase.BeginEdit()
 
             SetAccessibilityPermission()
             origIsActive = chkActiveCal.Checked
@@ -94,7 +94,7 @@ Namespace DataForm
 
         End Sub
 
-        Public Overrides Sub BxEndEdit()
+        Public Overrides Sub EndEdit()
             If Not BxIsDataValid() Then
                 Throw New ValleRo.BxInvalidDataException("", "", "") With {.MessageHandled = True}
             End If
@@ -108,7 +108,7 @@ Namespace DataForm
                     Dim dueDateViolationCaptionText As String = TalbedexLang.LangMan.GetuniversalText("DueWithinViolation_caption", "Due within period violation")
                     Dim dueDateViolationText As String = TalbedexLang.LangMan.GetDialogText("DueWithinViolation_message", "Calibration Interval is shorter than Due within period defined in Options. This is not recommended, because it can generate wrong due date if calibrations are not saved in chronological order. Do you want to continue saving?")
                     If MessageBox.Show(dueDateViolationText, dueDateViolationCaptionText, MessageBoxButtons.YesNo, MessageBoxIcon.Warning) = DialogResult.No Then
-                        ' Throwing before MyBase.BxEndEdit keeps the record in edit mode and saves
+                        ' Throwing before MyBase.EndEdit keeps the record in edit mode and saves
                         ' nothing.
                         Throw New ValleRo.BxInvalidDataException("", "", "") With {.MessageHandled = True}
                     End If
@@ -122,7 +122,7 @@ Namespace DataForm
             If Not chkActiveCal.Checked = origIsActive Then
                 CalibViewData1.UpdateModuleActivation(True)
             End If
-            MyBase.BxEndEdit()
+            MyBase.EndEdit()
 
             ''save accessibility permission
             Dim dbAccessibility As String = CalibViewData1.CalibratorAccessibility()
@@ -143,7 +143,7 @@ Namespace DataForm
 
 
             ' The code is read after the base save. For a new record, parentCode stays 0 from
-            ' BxCreateNew until this line.
+            ' CreateNew until this line.
             If Not CalibViewData1.CalibObj Is Nothing Then
                 DocumentLinkView.parentCode = CalibViewData1.CalibObj.DbCode
             End If
@@ -162,9 +162,9 @@ Namespace DataForm
 
         End Sub
 
-        Public Overrides Sub BxCancelEdit()
+        Public Overrides Sub CancelEdit()
             cboCalModel.BxUpdateFromSource()
-            MyBase.BxCancelEdit()
+            MyBase.CancelEdit()
         End Sub
 
         Public Property ImageList() As System.Windows.Forms.ImageList
@@ -376,7 +376,7 @@ Namespace DataForm
         End Sub
 
         ''' <summary>
-        ''' Shared by the popup from butAccessibility and the parsing form in BxEndEdit; each use
+        ''' Shared by the popup from butAccessibility and the parsing form in EndEdit; each use
         ''' replaces the previous instance.
         ''' </summary>
         Private frmAccessibilitySelect As AppComp.frmAccessibilitySelect

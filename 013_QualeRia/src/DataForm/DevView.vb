@@ -142,13 +142,13 @@ Partial Public Class DevView
         End If
     End Sub
 
-    Public Overrides Sub BxCreateNew()
+    Public Overrides Sub CreateNew()
         Me.txtAccessibility.Text = ""
         ' The document links are reset before the base call so the previous record's links do not
         ' carry over to the new device.
         Me.DocumentLinkView.parentCode = 0
         Me.DocumentLinkView.BxUpdateFromSource()
-        MyBase.BxCreateNew()
+        MyBase.CreateNew()
         Me.SetAccessibilityPermission()
         Me._origIsActive = CType(Me.chkActiveDev.Checked, Boolean)
         DevViewData1.UpdateProcedureActivation(False)
@@ -156,20 +156,20 @@ Partial Public Class DevView
             ' A new device has no code yet, so the signature view is loaded for code 0.
             Me.SignatureView1.dbCode = 0
             Me.SignatureView1.BxUpdateFromSource()
-            Me.SignatureView1.BxBeginEdit()
+            Me.SignatureView1.BeginEdit()
         End If
     End Sub
 
-    Public Overrides Sub BxBeginEdit()
-        MyBase.BxBeginEdit()
-        ' This is the reference value used by chkActiveDev_CheckedChanged and BxEndEdit to detect
+    Public Overrides Sub BeginEdit()
+        MyBase.BeginEdit()
+        ' This is the reference value used by chkActiveDev_CheckedChanged and EndEdit to detect
         ' a change of activation.
         Me._origIsActive = CType(Me.chkActiveDev.Checked, Boolean)
         DevViewData1.UpdateProcedureActivation(False)
 
         Me.SetAccessibilityPermission()
         If Talbedex.Session.AppSettings.AuditTrail.ElectronicSignature Then
-            Me.SignatureView1.BxBeginEdit()
+            Me.SignatureView1.BeginEdit()
         End If
         ' The active flag can always be switched on. An active device can only be switched off
         ' when it is not installed.
@@ -177,13 +177,13 @@ Partial Public Class DevView
         _orgDevId = Me.txtDevID.Text
     End Sub
 
-    Public Overrides Sub BxCancelEdit()
+    Public Overrides Sub CancelEdit()
         'wird abgrebrochen EndEdit wird nicht aufgerufen und bOK wird auch nicht auf False gesetzt wodurch bei einem erneuete öffnen des dialoges
         'die änderungen des letzten abgebrochenen Dialoges übenommen werden!!!
         Me.cboModel.BxUpdateFromSource()
-        MyBase.BxCancelEdit()
+        MyBase.CancelEdit()
         If Talbedex.Session.AppSettings.AuditTrail.ElectronicSignature Then
-            Me.SignatureView1.BxCancelEdit()
+            Me.SignatureView1.CancelEdit()
         End If
         ' Cancelling drops the wizard position and the copied ID, like a completed save does.
         Me._position = Nothing
@@ -191,7 +191,7 @@ Partial Public Class DevView
         Me.chkActiveDev.Enabled = True
     End Sub
 
-    Public Overrides Sub BxEndEdit()
+    Public Overrides Sub EndEdit()
         ' While True, cboDeviceOwnerGroup_BxNothingSelected leaves the group and person list
         ' alone, so saving cannot clear the owner selection.
         bEndingEdit = True
@@ -237,7 +237,7 @@ Partial Public Class DevView
             End If
 
             Me.Cursor = Cursors.WaitCursor
-            MyBase.BxEndEdit()
+            MyBase.EndEdit()
 
             If signatureList.Count > 0 Then
                 Dim count As Integer = 0
@@ -251,7 +251,7 @@ Partial Public Class DevView
                 Next
             End If
 
-            ' _orgDevId is captured in BxBeginEdit. A changed device ID is carried over to pending
+            ' _orgDevId is captured in BeginEdit. A changed device ID is carried over to pending
             ' work orders under the new ID.
             If Not _orgDevId = Me.txtDevID.Text Then Me.DevViewData1.RenameDevicePendingWorkOrder(Me._orgDevId, Me.txtDevID.Text)
 
@@ -277,7 +277,7 @@ Partial Public Class DevView
             ' below.
             If Not _bWizarded Then
                 If Talbedex.Session.AppSettings.AuditTrail.ElectronicSignature Then
-                    Me.SignatureView1.BxEndEdit()
+                    Me.SignatureView1.EndEdit()
                     Me.SignatureView1.BxUpdateFromSource()
                 End If
             End If
@@ -436,7 +436,7 @@ Partial Public Class DevView
         End If
     End Sub
 
-    Public Overrides Sub ShowOnlyImportantFields()
+    Public Overrides Sub ShowOnlyImportantFields() Implements PriroVio.IWizardCtrl.ShowOnlyImportantFields
         MyBase.ShowOnlyImportantFields()
         Dim hiddenFields As ArrayList = Me.HiddenFieldServices.GetHiddenFieldsListForTable("DEVICE")
         Dim boolAccessibilityHidden As Boolean = hiddenFields.Contains("ACCESSIBILITY")
@@ -463,7 +463,7 @@ Partial Public Class DevView
         SetAccessibilityPermission()
     End Sub  'ActivateViewInWizard
 
-    Public Property BxWizardPosView() As PosView Implements IWizardCtrl.BxWizardPosView
+    Public Property BxWizardPosView() As PosView
 
 #End Region
 

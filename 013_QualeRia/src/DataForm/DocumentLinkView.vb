@@ -42,8 +42,8 @@ Public Class DocumentLinkView
 
         strDocument = New System.Data.DataColumn(LangMan.GetFormText("DocumentLinkView", "colDocument", "Document description", LangMan.ReturnTextTypes.Universal), GetType(System.String))
         strDocument.MaxLength = 512
-        ' Columns start read-only. BxBeginEdit unlocks only the description column, and
-        ' BxCancelEdit and BxEndEdit lock it again.
+        ' Columns start read-only. BeginEdit unlocks only the description column, and
+        ' CancelEdit and EndEdit lock it again.
         strDocument.ReadOnly = True
         dt.Columns.Add(strDocument)
 
@@ -564,8 +564,8 @@ Public Class DocumentLinkView
         Me.DocumentGridView.Columns(1).Width = DocumentGridView.Width - Me.DocumentGridView.Columns(0).Width - Me.DocumentGridView.Columns(3).Width - 3
     End Sub
 
-    Public Overrides Sub BxBeginEdit()
-        MyBase.BxBeginEdit()
+    Public Overrides Sub BeginEdit()
+        MyBase.BeginEdit()
         ConfigButtons()
         If dt.Columns.Count > 0 AndAlso Me.DocumentGridView.Columns.Count > 0 AndAlso (CType(Talbedex.Session, BrideLia.Session).ActionAllowed(-552) Or CType(Talbedex.Session, BrideLia.Session).ActionAllowed(-553)) Then
             ' Both the DataColumn and the grid column must be writable. A read-only DataColumn
@@ -575,8 +575,8 @@ Public Class DocumentLinkView
         End If
     End Sub
 
-    Public Overrides Sub BxCancelEdit()
-        MyBase.BxCancelEdit()
+    Public Overrides Sub CancelEdit()
+        MyBase.CancelEdit()
         ConfigButtons()
         If dt.Columns.Count > 0 AndAlso Me.DocumentGridView.Columns.Count > 0 Then
             Me.DocumentGridView.Columns(0).ReadOnly = True
@@ -584,8 +584,8 @@ Public Class DocumentLinkView
         End If
     End Sub
 
-    Public Overrides Sub BxEndEdit()
-        MyBase.BxEndEdit()
+    Public Overrides Sub EndEdit()
+        MyBase.EndEdit()
         ConfigButtons()
         If dt.Columns.Count > 0 AndAlso Me.DocumentGridView.Columns.Count > 0 Then
             Me.DocumentGridView.Columns(0).ReadOnly = True
@@ -593,9 +593,9 @@ Public Class DocumentLinkView
         End If
     End Sub
 
-    Public Overrides Sub BxCreateNew()
+    Public Overrides Sub CreateNew()
         Me.dt.Rows.Clear()
-        BxBeginEdit()
+        BeginEdit()
     End Sub
 
     Public Function GetFriendlyName() As String

@@ -11,7 +11,7 @@ Partial Public Class FuncIOEntityBase
 
 #End Region
 
-    Public Overrides Sub ShowOnlyImportantFields()
+    Public Overrides Sub ShowOnlyImportantFields() Implements PriroVio.IWizardCtrl.ShowOnlyImportantFields
         MyBase.ShowOnlyImportantFields()
     End Sub
 
@@ -31,14 +31,14 @@ Partial Public Class FuncIOEntityBase
 #Region "Manage TemplateEntity"
 
 
-    Public Overrides Sub BxCreateNew()
-        MyBase.BxCreateNew()
+    Public Overrides Sub CreateNew()
+        MyBase.CreateNew()
 
         cboTrigAmplUnit.BxEditable = False
     End Sub
 
-    Public Overrides Sub BxBeginEdit()
-        MyBase.BxBeginEdit()
+    Public Overrides Sub BeginEdit()
+        MyBase.BeginEdit()
 
         ' The cast is checked for Nothing first, so an empty category selection leaves quantity
         ' and DIO method editable. Category code -6 locks both fields.
@@ -53,8 +53,8 @@ Partial Public Class FuncIOEntityBase
     End Sub
 
 
-    Public Overrides Sub BxEndEdit()
-        MyBase.BxEndEdit()
+    Public Overrides Sub EndEdit()
+        MyBase.EndEdit()
 
         ' Ending an edit clears the wizard flag, so the view must be activated in the wizard again
         ' for the next edit.

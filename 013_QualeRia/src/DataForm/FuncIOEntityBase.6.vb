@@ -234,7 +234,7 @@ Namespace DataForm
             Return True
         End Function
 
-        Public Property DoNotCheckForEmptyFields As Boolean Implements PriroVio.IWizardCtrl.DoNotCheckForEmptyFields
+        Public Property DoNotCheckForEmptyFields As Boolean
             Get
                 ' Pure pass-through to funcIOEntityData, which must already be assigned before
                 ' this property is read or written.

@@ -25,13 +25,13 @@ Namespace DataForm
                 If Not Value Is Nothing Then
                     ' Each list is switched to output before it is bound, so the combo loads
                     ' output entries.
-                    MyBase.funcIOEntityData.QuantityList.InputOutput = ValleRo.InOutCodes.ioOutput
+                    MyBase.funcIOEntityData.QuantityList.InputOutput = ValleRo.InOutCodes.Output
                     Me.cboQuantity.BxListSource = MyBase.funcIOEntityData.QuantityList
 
-                    MyBase.funcIOEntityData.MethodList.InputOutput = ValleRo.InOutCodes.ioOutput
+                    MyBase.funcIOEntityData.MethodList.InputOutput = ValleRo.InOutCodes.Output
                     Me.cboDIOMethod.BxListSource = MyBase.funcIOEntityData.MethodList
 
-                    MyBase.funcIOEntityData.CategoryList.InputOutput = ValleRo.InOutCodes.ioOutput
+                    MyBase.funcIOEntityData.CategoryList.InputOutput = ValleRo.InOutCodes.Output
                     Me.cboCategory.BxListSource = MyBase.funcIOEntityData.CategoryList
                 End If
             End Set

@@ -5,7 +5,7 @@ Public Class FuncScaleView
     Implements PriroVio.IWizardCtrl
 
     ''' <summary>
-    ''' Set only by ActivateViewInWizard and cleared in BxEndEdit. It hides the verification fields
+    ''' Set only by ActivateViewInWizard and cleared in EndEdit. It hides the verification fields
     ''' and makes the actual values copy into them.
     ''' </summary>
     Private bWizarded As Boolean
@@ -25,7 +25,7 @@ Public Class FuncScaleView
         Me.cboScaleDivisions.Items.Add(New ValleRo.RenleRo.ListObj("4", 4))
     End Sub
 
-    Public Overrides Sub ShowOnlyImportantFields()
+    Public Overrides Sub ShowOnlyImportantFields() Implements PriroVio.IWizardCtrl.ShowOnlyImportantFields
         MyBase.ShowOnlyImportantFields()
     End Sub
 
@@ -39,18 +39,18 @@ Public Class FuncScaleView
         Me.BxChangeLayout()
     End Sub
 
-    Public Overrides Sub BxBeginEdit()
-        MyBase.BxBeginEdit()
+    Public Overrides Sub BeginEdit()
+        MyBase.BeginEdit()
     End Sub
 
-    Public Overrides Sub BxEndEdit()
+    Public Overrides Sub EndEdit()
         ' A view the user never saw is not saved: its pending edit is cancelled so untouched
         ' fields don't overwrite the record. Wizard mode ends with every edit, whether saved or
         ' cancelled.
         If Not _ViewVisible Then
-            MyBase.BxCancelEdit()
+            MyBase.CancelEdit()
         Else
-            MyBase.BxEndEdit()
+            MyBase.EndEdit()
         End If
         bWizarded = False
     End Sub
@@ -248,7 +248,7 @@ Public Class FuncScaleView
     Public Overrides Sub BxUpdateFromSource()
         Try
             ' In the wizard the fields are loaded only when the view is shown, which matches
-            ' BxEndEdit saving only visible views.
+            ' EndEdit saving only visible views.
             If Me.bWizarded Then
                 If Me._ViewVisible Then MyBase.BxUpdateFromSource()
             Else
@@ -497,7 +497,7 @@ Public Class FuncScaleView
         Return TalbedexLang.LangMan.GetFormText("FuncScaleView", "Partial Weighing Ranges", TalbedexLang.LangMan.ReturnTextTypes.Text)
     End Function
 
-    Public Function ShouldContainerAutoscroll() As Boolean Implements FenlaTec.ISupportsContainerAutoscroll.ShouldContainerAutoscroll
+    Public Function ShouldContainerAutoscroll() As Boolean Implements FenlaTec.ISupportsContainerAutoscroll.ShouldContainerAutoscroll, PriroVio.IWizardCtrl.ShouldContainerAutoscroll
         Return True
     End Function
 

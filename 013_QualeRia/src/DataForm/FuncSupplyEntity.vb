@@ -27,7 +27,7 @@ Public Class FuncSupplyEntity
     End Sub
 
 #Region "Public methods"
-    Public Overrides Sub ShowOnlyImportantFields()
+    Public Overrides Sub ShowOnlyImportantFields() Implements PriroVio.IWizardCtrl.ShowOnlyImportantFields
         MyBase.ShowOnlyImportantFields()
     End Sub
 
@@ -47,12 +47,12 @@ Public Class FuncSupplyEntity
         bWizarded = True
     End Sub
 
-    Public Overrides Sub BxBeginEdit()
-        MyBase.BxBeginEdit()
+    Public Overrides Sub BeginEdit()
+        MyBase.BeginEdit()
     End Sub
 
-    Public Overrides Sub BxEndEdit()
-        MyBase.BxEndEdit()
+    Public Overrides Sub EndEdit()
+        MyBase.EndEdit()
         bWizarded = False
     End Sub
 
@@ -160,7 +160,7 @@ Public Class FuncSupplyEntity
                 cboUnit.BxListSource = funcIOEntityData.SupplyUnitList
 
                 ' The quantity list is switched to output codes before it is bound to cboQuantity.
-                funcIOEntityData.QuantityList.InputOutput = ValleRo.InOutCodes.IOOutput
+                funcIOEntityData.QuantityList.InputOutput = ValleRo.InOutCodes.Output
                 cboQuantity.BxListSource = funcIOEntityData.QuantityList
             End If
         End Set
@@ -242,7 +242,7 @@ Public Class FuncSupplyEntity
         Return TalbedexLang.LangMan.GetFormText("SupplyEntity", "Sensor Supply", TalbedexLang.LangMan.ReturnTextTypes.Caption)
     End Function
 
-    Public Function ShouldContainerAutoscroll() As Boolean
+    Public Function ShouldContainerAutoscroll() As Boolean Implements PriroVio.IWizardCtrl.ShouldContainerAutoscroll
         Return True
     End Function
 

@@ -34,7 +34,7 @@ Public Class FuncTemplSelect
         End Set
     End Property
 
-    Public Overrides Sub ShowOnlyImportantFields()
+    Public Overrides Sub ShowOnlyImportantFields() Implements PriroVio.IWizardCtrl.ShowOnlyImportantFields
 
     End Sub
 
@@ -52,7 +52,7 @@ Public Class FuncTemplSelect
     End Function
 
 #Region "Property BxWizardFuncView of IWizardCtrl"
-    Public Property BxWizardFuncView() As QualeRia.DataForm.FuncView Implements PriroVio.IWizardCtrl.BxWizardFuncView
+    Public Property BxWizardFuncView() As QualeRia.DataForm.FuncView
         Get
             Return Me._BxWizardFuncView
         End Get
@@ -65,7 +65,7 @@ Public Class FuncTemplSelect
 
 
 #Region "Property BxWizardProcedureView of IWizardCtrl"
-    Public Property BxWizardProcedureView() As QualeRia.DataForm.CalProcedure Implements PriroVio.IWizardCtrl.BxWizardProcedureView
+    Public Property BxWizardProcedureView() As QualeRia.DataForm.CalProcedure
         Get
             Return Me._BxWizardProcedureView
         End Get

@@ -61,10 +61,10 @@ Public Class FuncView
     End Sub
 
     ''' <summary>
-    ''' Read by BxEndEdit for a new function under a position, to also sign for the device created
+    ''' Read by EndEdit for a new function under a position, to also sign for the device created
     ''' with it.
     ''' </summary>
-    Public Property LinkedElectronicSignature() As Boolean Implements ValleRo.IDeletable.LinkedElectronicSignature
+    Public Property LinkedElectronicSignature() As Boolean
         Get
             Return _LinkedElectronicSignature
         End Get
@@ -72,7 +72,7 @@ Public Class FuncView
             _LinkedElectronicSignature = Value
         End Set
     End Property
-    Public Property OwnerObj() As ValleRo.RenleRo.Base Implements ValleRo.IDeletable.OwnerObj
+    Public Property OwnerObj() As ValleRo.RenleRo.Base
         Get
             Return FuncViewData1.OwnerObj
         End Get
@@ -82,7 +82,7 @@ Public Class FuncView
     End Property
 
     <System.ComponentModel.Browsable(False)> _
-    Public Property FuncObj() As ValleRo.RenleRo.FuncBase Implements ValleRo.IDeletable.FuncObj
+    Public Property FuncObj() As ValleRo.RenleRo.FuncBase
         Get
             Return FuncViewData1.FuncObj
         End Get
@@ -91,7 +91,7 @@ Public Class FuncView
         End Set
     End Property
     ''' <summary>
-    ''' Templates skip electronic signatures in BxEndEdit and Delete.
+    ''' Templates skip electronic signatures in EndEdit and Delete.
     ''' </summary>
     Public ReadOnly Property FuncTemplate() As Boolean
         Get
@@ -108,8 +108,8 @@ Public Class FuncView
         ' would not be filled again.
         cboTransFunc.BxFieldId = "TRANSFCODE"
 
-        ' While BxCreateNew runs, a refresh only clears the user-defined points. The full refresh
-        ' happens once, at the end of BxCreateNew.
+        ' While CreateNew runs, a refresh only clears the user-defined points. The full refresh
+        ' happens once, at the end of CreateNew.
         If Not _createNew Then
             If Not FuncViewData1.FuncObj Is Nothing Then
                 DocumentLinkView.parentCode = FuncViewData1.FuncObj.FuncCode
@@ -164,7 +164,7 @@ Public Class FuncView
         End If
         FuncViewData1.SetOriginalFunctypeDefinitions()
     End Sub
-    Public Overrides Sub BxBeginEdit()
+    Public Overrides Sub BeginEdit()
         Try
             Cursor.Current = Cursors.WaitCursor
             Try
@@ -174,20 +174,20 @@ Public Class FuncView
                 SendMessage(Me.Handle, WM_SETREDRAW, New System.IntPtr(0), IntPtr.Zero)
             Catch
             End Try
-            MyBase.BxBeginEdit()
-            InputEntity.BxBeginEdit()
+            MyBase.BeginEdit()
+            InputEntity.BeginEdit()
             Try
                 ' A checklist has no output to edit. Errors from the output and supply views are
                 ' ignored here.
-                If Not FuncViewData1.IsCheckList Then OutputEntity.BxBeginEdit()
+                If Not FuncViewData1.IsCheckList Then OutputEntity.BeginEdit()
             Catch
             End Try
             Try
-                SupplyEntity.BxBeginEdit()
+                SupplyEntity.BeginEdit()
             Catch
             End Try
-            UdTransferFunctionView1.BxBeginEdit()
-            FuncScaleView.BxBeginEdit()
+            UdTransferFunctionView1.BeginEdit()
+            FuncScaleView.BeginEdit()
         Finally
             Try
                 SendMessage(Me.Handle, WM_SETREDRAW, New System.IntPtr(-1), IntPtr.Zero)
@@ -197,11 +197,11 @@ Public Class FuncView
             Cursor.Current = Cursors.Default
         End Try
     End Sub
-    Public Overrides Sub BxCreateNew()
+    Public Overrides Sub CreateNew()
 
         _createNew = True
 
-        MyBase.BxCreateNew()
+        MyBase.CreateNew()
         ' A new function starts with no template. The designer default for this code is -20.
         FuncViewData1.FuncTemplateCode = 0
 
@@ -212,13 +212,13 @@ Public Class FuncView
         ' With parentCode 0 the document list shows no links from the previous function.
         DocumentLinkView.BxUpdateFromSource()
 
-        InputEntity.BxCreateNew()
-        OutputEntity.BxCreateNew()
-        SupplyEntity.BxCreateNew()
+        InputEntity.CreateNew()
+        OutputEntity.CreateNew()
+        SupplyEntity.CreateNew()
 
-        UdTransferFunctionView1.BxCreateNew()
+        UdTransferFunctionView1.CreateNew()
 
-        FuncScaleView.BxCreateNew()
+        FuncScaleView.CreateNew()
 
         ' _createNew must be cleared before the final refresh. Otherwise BxUpdateFromSource would
         ' take the create-new branch again and only clear the user-defined points.
@@ -227,23 +227,23 @@ Public Class FuncView
         ' The panel is scrolled back to the top for the new record.
         Me.AutoScrollPosition = New Point(0, 0)
     End Sub
-    Public Overrides Sub BxCancelEdit()
+    Public Overrides Sub CancelEdit()
         Try
             Cursor.Current = Cursors.WaitCursor
             Try
                 SendMessage(Me.Handle, WM_SETREDRAW, New System.IntPtr(0), IntPtr.Zero)
             Catch
             End Try
-            MyBase.BxCancelEdit()
-            InputEntity.BxCancelEdit()
-            ' The output is only in edit mode if BxBeginEdit started it, which it does not for a
+            MyBase.CancelEdit()
+            InputEntity.CancelEdit()
+            ' The output is only in edit mode if BeginEdit started it, which it does not for a
             ' checklist.
             If OutputEntity.BxEditActiveFlag Then
-                OutputEntity.BxCancelEdit()
+                OutputEntity.CancelEdit()
             End If
-            SupplyEntity.BxCancelEdit()
-            UdTransferFunctionView1.BxCancelEdit()
-            FuncScaleView.BxCancelEdit()
+            SupplyEntity.CancelEdit()
+            UdTransferFunctionView1.CancelEdit()
+            FuncScaleView.CancelEdit()
         Finally
             Try
                 SendMessage(Me.Handle, WM_SETREDRAW, New System.IntPtr(-1), IntPtr.Zero)
@@ -253,7 +253,7 @@ Public Class FuncView
             Cursor.Current = Cursors.Default
         End Try
     End Sub
-    Public Overrides Sub BxEndEdit()
+    Public Overrides Sub EndEdit()
         ' A value of -1 means there is no signature target. Every signature step below is skipped
         ' while owner stays -1, for example in wizard mode or when the owner is neither a Pos nor
         ' a Dev.
@@ -326,7 +326,7 @@ Public Class FuncView
                          Talbedex.Session.SignatureTarget(OtherOwner, iOtherOwnerCode, 0))
                 End If
             Catch esx As ValleRo.BxSignatureException
-                BxCancelEdit()
+                CancelEdit()
                 Throw esx
             End Try
 
@@ -347,17 +347,17 @@ Public Class FuncView
             Catch
             End Try
 
-            InputEntity.BxEndEdit()
+            InputEntity.EndEdit()
             Try
                 If OutputEntity.BxEditActiveFlag Then
                     ' A checklist output entity may still be in edit mode without a unit. The
-                    ' first unit is picked so that its BxEndEdit has one.
+                    ' first unit is picked so that its EndEdit has one.
                     If InputEntity.Quantity = ValleRo.BxConst.Quantities.quChecklist Then
                         If OutputEntity.cboUnit.SelectedItem Is Nothing AndAlso OutputEntity.cboUnit.Items.Count > 0 Then
                             OutputEntity.cboUnit.SelectedIndex = 0
                         End If
                     End If
-                    OutputEntity.BxEndEdit()
+                    OutputEntity.EndEdit()
                 End If
             Catch ex As Exception
                 ' Concurrency errors pass through unchanged so the caller can react to them. Any
@@ -371,7 +371,7 @@ Public Class FuncView
                 End If
             End Try
             Try
-                SupplyEntity.BxEndEdit()
+                SupplyEntity.EndEdit()
             Catch ex As Exception
                 If TypeOf (ex) Is BrideLia.DataAware.BxConcurrencyException Then
                     Throw ex
@@ -381,7 +381,7 @@ Public Class FuncView
                 End If
             End Try
             Try
-                UdTransferFunctionView1.BxEndEdit()
+                UdTransferFunctionView1.EndEdit()
             Catch ex As Exception
                 If TypeOf (ex) Is BrideLia.DataAware.BxConcurrencyException Then
                     Throw ex
@@ -392,7 +392,7 @@ Public Class FuncView
             End Try
 
             Try
-                FuncScaleView.BxEndEdit()
+                FuncScaleView.EndEdit()
             Catch ex As Exception
                 If TypeOf (ex) Is BrideLia.DataAware.BxConcurrencyException Then
                     Throw ex
@@ -404,11 +404,11 @@ Public Class FuncView
 
             Try
                 ' A new function has no FuncObj until the base save creates it, so here
-                ' MyBase.BxEndEdit runs first and the following lines read FuncCode only after it.
+                ' MyBase.EndEdit runs first and the following lines read FuncCode only after it.
                 ' For an existing function the points and document links are saved first and the
                 ' base save comes last.
                 If FuncViewData1.FuncObj Is Nothing Then
-                    MyBase.BxEndEdit()
+                    MyBase.EndEdit()
                     If Not cboTransFunc.SelectedItem Is Nothing Then
                         'Save User-defined transfer function point
                         If DirectCast(cboTransFunc.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = 64 Then
@@ -448,7 +448,7 @@ Public Class FuncView
                                                                            DocumentLinkView.GetAfterDocumentList)
                         DocumentLinkView.BxUpdateFromSource()
                     End If
-                    MyBase.BxEndEdit()
+                    MyBase.EndEdit()
                 End If
 
                 ' Signatures are stored only after the data has been saved. The local OwnerObj
@@ -765,7 +765,7 @@ Public Class FuncView
                 FuncViewData1.IsScale = False
             End If
             ' Switching to a checklist blanks the output while editing. Switching away restarts
-            ' output editing, because BxBeginEdit skipped the output for a checklist.
+            ' output editing, because BeginEdit skipped the output for a checklist.
             If InputEntity.Quantity = ValleRo.BxConst.Quantities.quChecklist Then
                 FuncViewData1.IsCheckList = True
                 If BxEditActiveFlag AndAlso OutputEntity.BxEditActiveFlag Then
@@ -775,7 +775,7 @@ Public Class FuncView
             Else
                 FuncViewData1.IsCheckList = False
                 If BxEditActiveFlag AndAlso Not OutputEntity.BxEditActiveFlag Then
-                    OutputEntity.BxBeginEdit()
+                    OutputEntity.BeginEdit()
                 End If
             End If
             ' A checklist has no output, so empty output fields must not block IsComplete.
@@ -864,7 +864,7 @@ Public Class FuncView
 #End Region
 
 #Region "'Signatureverwaltung'"
-    Public Sub Delete()
+    Public Sub Delete() Implements ValleRo.IDeletable.Delete
         If Me.ConfirmDelete() Then
             Dim blsig As Boolean = False
             ' Templates and sessions without electronic signatures delete without signing. A
@@ -891,7 +891,7 @@ Public Class FuncView
         End If
     End Sub
 #End Region
-    Public Overrides Sub ShowOnlyImportantFields()
+    Public Overrides Sub ShowOnlyImportantFields() Implements PriroVio.IWizardCtrl.ShowOnlyImportantFields
         MyBase.ShowOnlyImportantFields()
         ' The input is always shown in important-only mode. The output is shown unless its
         ' category is cuno, or the template code is -20.
@@ -906,7 +906,7 @@ Public Class FuncView
     ''' visible, and the scale only when IsScale is set. Only the user-defined points show their own
     ''' message here.
     ''' </summary>
-    Public Function IsComplete() As Boolean
+    Public Function IsComplete() As Boolean Implements PriroVio.IWizardCtrl.IsComplete
         If Not InputEntity.IsComplete Then Return False
         If Not FuncViewData1.IsCheckList Then
             If Not OutputEntity.IsComplete Then Return False

@@ -26,11 +26,11 @@ Partial Public Class ManufacturView
         End If
     End Sub
 
-    Public Overrides Sub BxEndEdit()
+    Public Overrides Sub EndEdit()
 
         ' The parent code is read after the base end-edit, so it reflects the object as it stands
         ' after that call.
-        MyBase.BxEndEdit()
+        MyBase.EndEdit()
         'DocumentLink
         If Not ManufacturViewData1.ManufacturObj Is Nothing Then DocumentLinkView.parentCode = ManufacturViewData1.ManufacturObj.DbCode
         ' The type is set even when ManufacturObj is Nothing. parentCode then keeps its previous
@@ -53,8 +53,8 @@ Partial Public Class ManufacturView
     End Sub
 
 
-    Public Overrides Sub BxCreateNew()
-        MyBase.BxCreateNew()
+    Public Overrides Sub CreateNew()
+        MyBase.CreateNew()
         ' A new record has no code yet, and 0 keeps the previous manufacturer's links out of the
         ' view.
         DocumentLinkView.parentCode = 0

@@ -49,10 +49,10 @@ Partial Public Class ModelView
 
     End Sub
 
-    Public Overrides Sub BxCancelEdit()
+    Public Overrides Sub CancelEdit()
 
         cboManufacturer.BxUpdateFromSource()
-        MyBase.BxCancelEdit()
+        MyBase.CancelEdit()
 
     End Sub
 
@@ -70,9 +70,9 @@ Partial Public Class ModelView
 
     End Sub
 
-    Public Overrides Sub BxEndEdit()
+    Public Overrides Sub EndEdit()
 
-        MyBase.BxEndEdit()
+        MyBase.EndEdit()
 
         ' This runs after the base save, so parentCode takes the model's code as it stands after
         ' saving. Links are only written when the document view reports changes.
@@ -88,8 +88,8 @@ Partial Public Class ModelView
 
     End Sub
 
-    Public Overrides Sub BxCreateNew()
-        MyBase.BxCreateNew()
+    Public Overrides Sub CreateNew()
+        MyBase.CreateNew()
 
         ' A new model has no stored code yet, so the document links are reset to parent 0.
         DocumentLinkView.parentCode = 0

@@ -256,20 +256,20 @@ Partial Public Class OptCalibration
 
     End Sub
 
-    Public Overrides Sub BxBeginEdit()
-        MyBase.BxBeginEdit()
+    Public Overrides Sub BeginEdit()
+        MyBase.BeginEdit()
         ' Selects this tab after the base class has entered edit mode.
         Me.Select()
     End Sub
 
-    Public Overrides Sub BxCancelEdit()
+    Public Overrides Sub CancelEdit()
         ' Writes nothing back. The settings keep their values until the next BxUpdateFromSource
         ' reloads the controls.
-        MyBase.BxCancelEdit()
+        MyBase.CancelEdit()
     End Sub
 
-    Public Overrides Sub BxEndEdit()
-        MyBase.BxEndEdit()
+    Public Overrides Sub EndEdit()
+        MyBase.EndEdit()
         ' Settings are written only here, after the base class has ended the edit.
         GetDataFromFields()
 

@@ -66,23 +66,23 @@ Public Class OptCertGenerationView
         Talbedex.Session.AppSettings.CertGeneration.GenCert = chkCertGen.Checked
     End Sub
 
-    Public Overrides Sub BxBeginEdit()
-        MyBase.BxBeginEdit()
-        OptLabelView1.BxBeginEdit()
+    Public Overrides Sub BeginEdit()
+        MyBase.BeginEdit()
+        OptLabelView1.BeginEdit()
         ' Applied after the label view begins editing, so the checkbox decides its enabled state.
         OptLabelView1.Enabled = chkCertGen.Checked
 
         Me.Select()
     End Sub
 
-    Public Overrides Sub BxCancelEdit()
-        MyBase.BxCancelEdit()
-        OptLabelView1.BxCancelEdit()
+    Public Overrides Sub CancelEdit()
+        MyBase.CancelEdit()
+        OptLabelView1.CancelEdit()
     End Sub
 
-    Public Overrides Sub BxEndEdit()
-        MyBase.BxEndEdit()
-        OptLabelView1.BxEndEdit()
+    Public Overrides Sub EndEdit()
+        MyBase.EndEdit()
+        OptLabelView1.EndEdit()
         ' Settings are written only after both views end editing. Cancelling never writes them.
         GetDataFromFields()
     End Sub

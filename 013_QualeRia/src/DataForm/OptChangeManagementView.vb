@@ -216,22 +216,22 @@ Public Class OptChangeManagementView
     End Sub
 
 
-    Public Overrides Sub BxBeginEdit()
-        MyBase.BxBeginEdit()
+    Public Overrides Sub BeginEdit()
+        MyBase.BeginEdit()
         ControlSetting()
         Me.Select()
     End Sub
 
-    Public Overrides Sub BxCancelEdit()
-        MyBase.BxCancelEdit()
+    Public Overrides Sub CancelEdit()
+        MyBase.CancelEdit()
 
     End Sub
 
     ''' <summary>
     ''' The base end-edit runs first, then the session settings are updated from the fields.
     ''' </summary>
-    Public Overrides Sub BxEndEdit()
-        MyBase.BxEndEdit()
+    Public Overrides Sub EndEdit()
+        MyBase.EndEdit()
 
         'store data
         GetDataFromFields()

@@ -524,38 +524,38 @@ Public Class OptGeneralSettings
 
     End Sub
 
-    ' BxBeginEdit
+    ' BeginEdit
     '
     ' Prepare the edit view to be editable. The method should contain 
     ' all the initialzations necess'ary for edit operation.
     '
-    Public Overrides Sub BxBeginEdit()
+    Public Overrides Sub BeginEdit()
         ' The base class prepares the edit state first, and Select then moves input focus to this
         ' view.
-        MyBase.BxBeginEdit()
+        MyBase.BeginEdit()
 
         Me.Select() ' Enables control to receive input from user
 
 
     End Sub
 
-    ' BxCancelEdit
+    ' CancelEdit
     '
     ' Cancels the edit operation and puts the form back to view mode.
     '
-    Public Overrides Sub BxCancelEdit()
-        MyBase.BxCancelEdit()
+    Public Overrides Sub CancelEdit()
+        MyBase.CancelEdit()
     End Sub
 
-    ' BxEndEdit
+    ' EndEdit
     '
     ' Ends the edit operation and swaps the form back to view mode.
-    ' The BxEndEdit() may be called when the Edit state is ended. 
+    ' The EndEdit() may be called when the Edit state is ended. 
     '
-    Public Overrides Sub BxEndEdit()
+    Public Overrides Sub EndEdit()
         ' The fields are read only after the base class has ended the edit. Settings are written
-        ' here, not in BxCancelEdit.
-        MyBase.BxEndEdit()
+        ' here, not in CancelEdit.
+        MyBase.EndEdit()
         GetDataFromFields()
     End Sub
     

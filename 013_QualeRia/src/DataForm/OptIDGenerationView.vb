@@ -64,29 +64,29 @@ Public Class OptIDGenerationView
         Talbedex.Session.AppSettings.IDGeneration.GenDevID = chkDevIDGen.Checked
     End Sub
 
-    Public Overrides Sub BxBeginEdit()
-        MyBase.BxBeginEdit()
+    Public Overrides Sub BeginEdit()
+        MyBase.BeginEdit()
         ' Reloads the boxes from the settings, so values left by a cancelled edit are discarded.
         Me.BxUpdateFromSource()
-        Me.OptLabelPosID.BxBeginEdit()
-        Me.OptLabelDevID.BxBeginEdit()
-        ' Re-applied after the child views' BxBeginEdit, so a label view stays enabled only while
+        Me.OptLabelPosID.BeginEdit()
+        Me.OptLabelDevID.BeginEdit()
+        ' Re-applied after the child views' BeginEdit, so a label view stays enabled only while
         ' its box is checked.
         Me.OptLabelDevID.Enabled = chkDevIDGen.Checked
         Me.OptLabelPosID.Enabled = chkPosIDGen.Checked
         Me.Select()
     End Sub
 
-    Public Overrides Sub BxCancelEdit()
-        MyBase.BxCancelEdit()
-        Me.OptLabelPosID.BxCancelEdit()
-        Me.OptLabelDevID.BxCancelEdit()
+    Public Overrides Sub CancelEdit()
+        MyBase.CancelEdit()
+        Me.OptLabelPosID.CancelEdit()
+        Me.OptLabelDevID.CancelEdit()
     End Sub
 
-    Public Overrides Sub BxEndEdit()
-        MyBase.BxEndEdit()
-        Me.OptLabelPosID.BxEndEdit()
-        Me.OptLabelDevID.BxEndEdit()
+    Public Overrides Sub EndEdit()
+        MyBase.EndEdit()
+        Me.OptLabelPosID.EndEdit()
+        Me.OptLabelDevID.EndEdit()
         ' Settings are written only after the base and both label views have ended their edit.
         Me.GetDataFromFields()
     End Sub

@@ -8,7 +8,14 @@ Imports System.DirectoryServices.Protocols
 
 Namespace DataForm
 Partial Public Class OptLDAPSettings
-    Inherits DtViewBase
+    Inherits RenmeNia.DtViewBase
+
+    ' The session of the client (Talbedex.Session); BrideLia.Session, the class, is not meant here.
+    Private Shared ReadOnly Property Session() As BrideLia.DataAware.DataAwareSession
+        Get
+            Return Talbedex.Session
+        End Get
+    End Property
 
     ''' <summary>
     ''' While True, the change handlers below leave LDAPUserIsAuthenticated alone. Loading stored
@@ -352,18 +359,18 @@ Partial Public Class OptLDAPSettings
     End Sub
 
 
-    Public Overrides Sub BxBeginEdit()
-        MyBase.BxBeginEdit()
+    Public Overrides Sub BeginEdit()
+        MyBase.BeginEdit()
         ' Selecting the panel when editing begins puts the focus inside it.
         Me.Select()
     End Sub
 
-    Public Overrides Sub BxCancelEdit()
-        MyBase.BxCancelEdit()
+    Public Overrides Sub CancelEdit()
+        MyBase.CancelEdit()
     End Sub
 
-    Public Overrides Sub BxEndEdit()
-        MyBase.BxEndEdit()
+    Public Overrides Sub EndEdit()
+        MyBase.EndEdit()
         ' Field values reach AppSettings only when an edit ends. A cancelled edit leaves the
         ' settings untouched.
         GetDataFromFields()

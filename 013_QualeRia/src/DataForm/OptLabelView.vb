@@ -10,7 +10,7 @@ Namespace DataForm
 ''' of the combined text.
 ''' </summary>
 Public Class OptLabelView
-    Inherits DtViewBase
+    Inherits RenmeNia.DtViewBase
 
     Private tagData As ObjectTag
     Private _TagType As ObjectTag.Types
@@ -109,15 +109,15 @@ Public Class OptLabelView
         Talbedex.Session.AppSettings.SetObjectTag(tagData)
 
     End Sub
-    Public Overrides Sub BxBeginEdit()
-        MyBase.BxBeginEdit()
+    Public Overrides Sub BeginEdit()
+        MyBase.BeginEdit()
         Me.Select()
     End Sub
-    Public Overrides Sub BxCancelEdit()
-        MyBase.BxCancelEdit()
+    Public Overrides Sub CancelEdit()
+        MyBase.CancelEdit()
     End Sub
-    Public Overrides Sub BxEndEdit()
-        MyBase.BxEndEdit()
+    Public Overrides Sub EndEdit()
+        MyBase.EndEdit()
         ' The base end-edit runs first, then the fields are written back to the settings.
         GetDataFromFields()
     End Sub

@@ -15,7 +15,7 @@ Namespace DataForm
 ''' </summary>
 Public Class OptMobileSecurityView
 
-    Inherits DtViewBase
+    Inherits RenmeNia.DtViewBase
 
     ''' <summary>
     ''' When True, every input is disabled. ControlSetting reads this flag; changing the field alone
@@ -135,19 +135,19 @@ Public Class OptMobileSecurityView
         Talbedex.Session.AppSettings.MobileSecurity.RequiredCwsiApiVersions = txtRequiredCwsiApiVersions.Text
     End Sub
 
-    Public Overrides Sub BxBeginEdit()
-        MyBase.BxBeginEdit()
+    Public Overrides Sub BeginEdit()
+        MyBase.BeginEdit()
         ' Reapplies the enabled state for the current _readOnly and password checkbox.
         ControlSetting()
         Me.Select()
     End Sub
 
-    Public Overrides Sub BxCancelEdit()
-        MyBase.BxCancelEdit()
+    Public Overrides Sub CancelEdit()
+        MyBase.CancelEdit()
     End Sub
 
-    Public Overrides Sub BxEndEdit()
-        MyBase.BxEndEdit()
+    Public Overrides Sub EndEdit()
+        MyBase.EndEdit()
         ' Runs after the base end-edit. Because of the early exits in GetDataFromFields, an
         ' invalid entry can end the edit without saving.
         GetDataFromFields()
@@ -161,13 +161,13 @@ Public Class OptMobileSecurityView
         ' Switching to read-only cancels the edit and reloads the fields from the settings, which
         ' discards unsaved input. Switching to editable starts an edit.
         If Not _readOnly And bReadOnly Then
-            BxCancelEdit()
+            CancelEdit()
             BxUpdateFromSource()
         ElseIf _readOnly And Not bReadOnly Then
-            BxBeginEdit()
+            BeginEdit()
         End If
         _readOnly = bReadOnly
-        ' Needed because BxBeginEdit above runs ControlSetting while _readOnly still holds the old
+        ' Needed because BeginEdit above runs ControlSetting while _readOnly still holds the old
         ' value.
         ControlSetting()
     End Sub

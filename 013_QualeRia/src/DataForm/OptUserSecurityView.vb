@@ -124,16 +124,16 @@ Public Class OptUserSecurityView
 
     End Sub
 
-    Public Overrides Sub BxBeginEdit()
-        MyBase.BxBeginEdit()
+    Public Overrides Sub BeginEdit()
+        MyBase.BeginEdit()
         ' ControlSetting runs again here because UseLDAPAuthentication is public and may have been
         ' set after construction.
         ControlSetting()
         Me.Select()
     End Sub
 
-    Public Overrides Sub BxCancelEdit()
-        MyBase.BxCancelEdit()
+    Public Overrides Sub CancelEdit()
+        MyBase.CancelEdit()
 
     End Sub
 
@@ -142,8 +142,8 @@ Public Class OptUserSecurityView
     ''' The base class finishes its edit handling before the fields are read into the session
     ''' settings.
     ''' </summary>
-    Public Overrides Sub BxEndEdit()
-        MyBase.BxEndEdit()
+    Public Overrides Sub EndEdit()
+        MyBase.EndEdit()
         GetDataFromFields()
     End Sub
 

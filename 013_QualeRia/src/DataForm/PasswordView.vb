@@ -62,19 +62,19 @@ Public Class PasswordView
         End If
     End Sub
 
-    Public Overrides Sub BxBeginEdit()
-        MyBase.BxBeginEdit()
-        ' Set again after MyBase.BxBeginEdit so name and ID stay read-only while the password
+    Public Overrides Sub BeginEdit()
+        MyBase.BeginEdit()
+        ' Set again after MyBase.BeginEdit so name and ID stay read-only while the password
         ' boxes are edited.
         txtName.ReadOnly = True
         txtUserID.ReadOnly = True
 
         ' Editing someone else's record skips the old password: the old-password box is hidden, so
-        ' BxEndEdit does not check it.
+        ' EndEdit does not check it.
         Dim bIsDifferentUser As Boolean = PasswordViewData1.EditAllowed And Not (CType(PasswordViewData1.Session, BrideLia.Session).User.DbCode = PasswordViewData1.UserObj.DbCode)
         Dim bNoPasswordForMobilePasswordChange As Boolean = Me._changeMobilePassword And Not Talbedex.AppSettings.UserSecurity.Password
         ' Under LDAP the old password stays visible even for another user, because the mobile
-        ' branch of BxEndEdit always validates it through nValidUserData.
+        ' branch of EndEdit always validates it through nValidUserData.
         Dim bLDAPAuthentication As Boolean = Me._changeMobilePassword And Talbedex.Session.GetSAMModuleOptions.OptionLDAPAuthentication AndAlso (Not Talbedex.Session.AppSettings Is Nothing AndAlso Talbedex.Session.AppSettings.LDAP.UseLDAPAuthentication)
         If bLDAPAuthentication Then
             Me.txtOldPassword.Focus()
@@ -89,7 +89,7 @@ Public Class PasswordView
         End If
     End Sub
 
-    Public Overrides Sub BxEndEdit()
+    Public Overrides Sub EndEdit()
         Dim sCaption As String
         Dim sMsg As String
         sCaption = TalbedexLang.LangMan.GetuniversalText("password_error", "Password Error")
@@ -106,7 +106,7 @@ Public Class PasswordView
                     sMsg = TalbedexLang.LangMan.GetDialogText("Wrong_old_password", "Old Password is incorrect")
                     MessageBox.Show(sMsg, sCaption, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     txtOldPassword.Focus()
-                    ' Each failed check throws, so MyBase.BxEndEdit is never reached and nothing
+                    ' Each failed check throws, so MyBase.EndEdit is never reached and nothing
                     ' is written.
                     Throw New Exception()
                 End If
@@ -196,7 +196,7 @@ Public Class PasswordView
                 Talbedex.Session.RefreshMobilePasswordDate(Today)
             End If
             ' The base save runs only after all unbound PERSON values are set.
-            MyBase.BxEndEdit()
+            MyBase.EndEdit()
         Else
             If Not _changeMobilePassword Then
                 sMsg = TalbedexLang.LangMan.GetDialogText("Wrong_password_length", "Your password must be at least %1 characters and cannot repeat any of your previous %2 passwords. Please type a different password, which meets there requirements in both text boxes.", Talbedex.AppSettings.UserSecurity.PasswordLenght.ToString(), Talbedex.AppSettings.UserSecurity.PasswordLifeCycle.ToString())

@@ -54,9 +54,9 @@ Partial Public Class PlantView
         End If
     End Sub
 
-    Public Overrides Sub BxCreateNew()
+    Public Overrides Sub CreateNew()
         ' The current item becomes the parent of the new node. This must happen before
-        ' MyBase.BxCreateNew.
+        ' MyBase.CreateNew.
         If Not Me.PlantNodeViewData1.PlantItem Is Nothing Then
             Me.BxParentCode = Me.PlantNodeViewData1.PlantItem.DbCode
         End If
@@ -65,17 +65,17 @@ Partial Public Class PlantView
         Me.DocumentLinkView.parentCode = 0
         Me.DocumentLinkView.BxUpdateFromSource()
 
-        MyBase.BxCreateNew()
+        MyBase.CreateNew()
         Me.SetAccessibilityPermission()
 
-        ' Snapshot of the active flag that the CheckedChanged handler and BxEndEdit compare
+        ' Snapshot of the active flag that the CheckedChanged handler and EndEdit compare
         ' against.
         Me._origIsActive = Me.chkActiveNode.Checked
         Me.PlantNodeViewData1.UpdateActivation(False)
     End Sub
 
-    Public Overrides Sub BxBeginEdit()
-        MyBase.BxBeginEdit()
+    Public Overrides Sub BeginEdit()
+        MyBase.BeginEdit()
         Me._origIsActive = Me.chkActiveNode.Checked
         Me.PlantNodeViewData1.UpdateActivation(False)
 
@@ -83,7 +83,7 @@ Partial Public Class PlantView
     End Sub
 
     Private bEndingEdit As Boolean = False
-    Public Overrides Sub BxEndEdit()
+    Public Overrides Sub EndEdit()
 
         ' While set, BxNothingSelected is ignored, so the base save cannot clear the owner group.
         ' It is reset on both the success and the error path.
@@ -95,12 +95,12 @@ Partial Public Class PlantView
             Dim sOldAccessibility As String
             Dim sNewAccessibility As String
             ' UpdateActivation(True) runs only when the flag really differs from the snapshot
-            ' taken in BxCreateNew or BxBeginEdit, and before MyBase.BxEndEdit.
+            ' taken in CreateNew or BeginEdit, and before MyBase.EndEdit.
             If Not Me.chkActiveNode.Checked = Me._origIsActive Then
                 Me.PlantNodeViewData1.UpdateActivation(True)
             End If
-            'BxEndEdit
-            MyBase.BxEndEdit()
+            'EndEdit
+            MyBase.EndEdit()
 
             Dim colAccessibility As ArrayList
 
@@ -118,7 +118,7 @@ Partial Public Class PlantView
 
             'DocumentLinkView
             If Not Me.PlantNodeViewData1.PlantItem Is Nothing Then
-                ' Set after MyBase.BxEndEdit. When there is no item, the previous code is kept.
+                ' Set after MyBase.EndEdit. When there is no item, the previous code is kept.
                 Me.DocumentLinkView.parentCode = Me.PlantNodeViewData1.PlantItem.DbCode
             End If
             Me.DocumentLinkView.parentTypeCode = ValtaRa.Constants.ParentTypes.PLANTSTRUCTURE
@@ -205,7 +205,7 @@ Partial Public Class PlantView
 
     'Handles cboNodeOwnerGroup.BxNothingSelected
     Private Sub cboNodeOwnerGroup_BxNothingSelected(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboNodeOwnerGroup.BxNothingSelected
-        ' Suppressed during BxEndEdit so saving does not wipe the group.
+        ' Suppressed during EndEdit so saving does not wipe the group.
         If Me.bEndingEdit Then Exit Sub
         Me.PlantNodeViewData1.Group = Nothing
         Me.cboNodeOwnerPerson.BxUpdateFromSource()

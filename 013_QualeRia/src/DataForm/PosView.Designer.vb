@@ -575,7 +575,7 @@ Partial Class PosView
         Me.PosViewData1.RenleRo = Nothing
         Me.PosViewData1.DeleteDevice = False
         Me.PosViewData1.Group = Nothing
-        Me.PosViewData1.ImageIndex = ValleRo.RenleRo.ImageIndexes.Position
+        Me.PosViewData1.ImageIndex = ValleRo.RenleRo.ImageIndexes.POS
         Me.PosViewData1.PosObj = Nothing
         Me.PosViewData1.Session = Nothing
         Me.PosViewData1.SourceDataChangedTimeStamp = New Date(2004, 12, 20, 16, 22, 23, 795)

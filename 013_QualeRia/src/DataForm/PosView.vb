@@ -111,10 +111,10 @@ Partial Public Class PosView
 
     End Sub
 
-    Public Overrides Sub BxCreateNew()
+    Public Overrides Sub CreateNew()
         txtAccessibility.Text = ""
 
-        MyBase.BxCreateNew()
+        MyBase.CreateNew()
 
         Me.SetPlantEdition()
         Me.SetAccessibilityPermission()
@@ -129,13 +129,13 @@ Partial Public Class PosView
         If Talbedex.Session.AppSettings.AuditTrail.ElectronicSignature Then
             SignatureView1.dbCode = 0
             SignatureView1.BxUpdateFromSource()
-            SignatureView1.BxBeginEdit()
+            SignatureView1.BeginEdit()
         End If
     End Sub
 
-    Public Overrides Sub BxBeginEdit()
+    Public Overrides Sub BeginEdit()
 
-        MyBase.BxBeginEdit()
+        MyBase.BeginEdit()
 
         _origIsActive = chkActivePos.Checked
         PosViewData1.UpdateProcedureActivation(False)
@@ -144,21 +144,21 @@ Partial Public Class PosView
         Me.SetAccessibilityPermission()
 
         If Talbedex.Session.AppSettings.AuditTrail.ElectronicSignature Then
-            SignatureView1.BxBeginEdit()
+            SignatureView1.BeginEdit()
         End If
 
         _orgPosId = txtPosId.Text
     End Sub
 
-    Public Overrides Sub BxCancelEdit()
+    Public Overrides Sub CancelEdit()
         ' The model combos are re-read from source before the base cancel.
         cboRecMod1.BxUpdateFromSource()
         cboRecMod2.BxUpdateFromSource()
         cboRecMod3.BxUpdateFromSource()
-        MyBase.BxCancelEdit()
+        MyBase.CancelEdit()
 
         If Talbedex.Session.AppSettings.AuditTrail.ElectronicSignature Then
-            SignatureView1.BxCancelEdit()
+            SignatureView1.CancelEdit()
         End If
 
     End Sub
@@ -170,7 +170,7 @@ Partial Public Class PosView
     ''' a placeholder selection fired during the save does not clear the owner group. It is cleared
     ''' again both after success and in the Catch.
     ''' </summary>
-    Public Overrides Sub BxEndEdit()
+    Public Overrides Sub EndEdit()
         bEndingEdit = True
         Try
             Dim bIsNew As Boolean
@@ -178,7 +178,7 @@ Partial Public Class PosView
 
             Me.BxViewID = txtPosId.Text
             ' Procedure activation is flagged for update only when the active state differs from
-            ' the value captured in BxBeginEdit or BxCreateNew.
+            ' the value captured in BeginEdit or CreateNew.
             If Not chkActivePos.Checked = _origIsActive Then PosViewData1.UpdateProcedureActivation(True)
 
             '26.11 changes for fref 3330
@@ -211,7 +211,7 @@ Partial Public Class PosView
 
             ' The Finally restores the cursor on every path.
             Me.Cursor = Cursors.WaitCursor
-            MyBase.BxEndEdit()
+            MyBase.EndEdit()
 
             If alSignatures.Count > 0 Then
                 ' ctrlIndex pairs each signature with the device code at the same index in lstDev.
@@ -249,7 +249,7 @@ Partial Public Class PosView
             ' end edit, so ActivateViewInWizard must run again for the next step.
             If Not Me._bWizarded Then
                 If Talbedex.Session.AppSettings.AuditTrail.ElectronicSignature Then
-                    SignatureView1.BxEndEdit()
+                    SignatureView1.EndEdit()
                     SignatureView1.BxUpdateFromSource()
                 End If
             End If
@@ -570,7 +570,7 @@ Partial Public Class PosView
         End If
     End Sub
 
-    Public Overrides Sub ShowOnlyImportantFields()
+    Public Overrides Sub ShowOnlyImportantFields() Implements PriroVio.IWizardCtrl.ShowOnlyImportantFields
         MyBase.ShowOnlyImportantFields()
 
         Dim bAccessibilityHidden As Boolean
@@ -608,7 +608,7 @@ Partial Public Class PosView
     End Function
 
     Public Sub ActivateViewInWizard() Implements PriroVio.IWizardCtrl.ActivateViewInWizard
-        ' Makes the next BxEndEdit skip the signature view.
+        ' Makes the next EndEdit skip the signature view.
         _bWizarded = True
         SetPlantEdition()
         SetAccessibilityPermission()
@@ -667,7 +667,7 @@ Partial Public Class PosView
     End Sub
 
     Private Sub cboPositionOwnerGroup_BxNothingSelected(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboPositionOwnerGroup.BxNothingSelected
-        ' Skipped while BxEndEdit runs.
+        ' Skipped while EndEdit runs.
         If Not bEndingEdit Then
             Me.PosViewData1.Group = Nothing
             cboPositionOwnerPerson.BxUpdateFromSource()
@@ -804,7 +804,7 @@ Partial Public Class PosView
         Return CType(fltrArr.ToArray(GetType(FilterCriteria)), FilterCriteria())
     End Function
 
-    Dim _QueryToExecute As QueryBase
+    Dim _QueryToExecute As ValleRo.RenleRo.QueryBase
     Public Property QueryToExecute() As ValleRo.RenleRo.QueryBase
         Get
             Return _QueryToExecute
@@ -891,7 +891,7 @@ Partial Public Class PosView
 
 #End Region
 
-    Public Function ShouldContainerAutoscroll() As Boolean
+    Public Function ShouldContainerAutoscroll() As Boolean Implements PriroVio.IWizardCtrl.ShouldContainerAutoscroll
         Return True
     End Function
     

@@ -208,14 +208,5 @@ Partial Public Class ResultProperties
         End If
     End Sub
 
-    ''' <summary>
-    ''' This is the unit code the temperature boxes are currently expressed in, and 0 means none
-    ''' yet.
-    ''' </summary>
-    Public Property TempUnitCode As Integer
-    ''' <summary>
-    ''' This is the unit code the pressure box is currently expressed in, and 0 means none yet.
-    ''' </summary>
-    Public Property PressUnitCode As Integer
 End Class
 End Namespace

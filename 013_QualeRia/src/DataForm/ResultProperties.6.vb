@@ -259,7 +259,7 @@ Namespace DataForm
 
         'in average calibration mode, the values are specific
         ''' <summary>
-        ''' When True, BxBeginEdit, BxCancelEdit and BxEndEdit return at once, so no entered value
+        ''' When True, BeginEdit, CancelEdit and EndEdit return at once, so no entered value
         ''' is parsed or committed.
         ''' </summary>
         Public Property IsAverage() As Boolean
@@ -443,7 +443,7 @@ Namespace DataForm
                 Me.lblOutCalTemp.Text = LangMan.GetuniversalText("OutputCalibratorTemp", "Output Calibrator Temperature")
             End If
             ' The reference junction row is shown when there is no result or the result uses a
-            ' reference junction. Hiding it does not clear txtRJTemp, so BxEndEdit still parses
+            ' reference junction. Hiding it does not clear txtRJTemp, so EndEdit still parses
             ' any text left in it.
             If Me.RepeatResult Is Nothing Or (Me.RepeatResult IsNot Nothing AndAlso Me.RepeatResult.IsRjInUse()) Then
                 Me.lblRJTemp.Visible = True
@@ -607,18 +607,18 @@ Namespace DataForm
         ''' <summary>
         ''' Average mode skips the edit cycle, so the base is never told an edit began.
         ''' </summary>
-        Public Overrides Sub BxBeginEdit()
+        Public Overrides Sub BeginEdit()
             If Me.IsAverage Then
                 Return
             End If
-            MyBase.BxBeginEdit()
+            MyBase.BeginEdit()
         End Sub
 
-        Public Overrides Sub BxCancelEdit()
+        Public Overrides Sub CancelEdit()
             If Me.IsAverage Then
                 Return
             End If
-            MyBase.BxCancelEdit()
+            MyBase.CancelEdit()
         End Sub
 
         ''' <summary>
@@ -626,9 +626,9 @@ Namespace DataForm
         ''' fixed order: humidity, pressure, temperature before, temperature after, device, input
         ''' calibrator, output calibrator, reference junction. The first box that fails gets the
         ''' focus and its label is named in the error. The fields after it stay Nothing, and
-        ''' MyBase.BxEndEdit is not reached, so nothing is committed.
+        ''' MyBase.EndEdit is not reached, so nothing is committed.
         ''' </summary>
-        Public Overrides Sub BxEndEdit()
+        Public Overrides Sub EndEdit()
             If Me.IsAverage Then
                 Return
             End If
@@ -729,7 +729,7 @@ Namespace DataForm
             End Try
 
             ' Hidden uncertainty boxes are emptied before the base commit, so the commit sees them
-            ' blank and not a value the user could not see. Moving this after MyBase.BxEndEdit
+            ' blank and not a value the user could not see. Moving this after MyBase.EndEdit
             ' would commit the hidden text.
             If Not Me.txtInputUncert1.Visible Then
                 Me.txtInputUncert1.Text = ""
@@ -755,7 +755,7 @@ Namespace DataForm
             If Not Me.txtOutputUncert4.Visible Then
                 Me.txtOutputUncert4.Text = ""
             End If
-            MyBase.BxEndEdit()
+            MyBase.EndEdit()
         End Sub
 
 

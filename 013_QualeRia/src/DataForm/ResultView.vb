@@ -17,8 +17,15 @@ Imports TalbedexLang.LangMan
 
 Namespace DataForm
 Partial Public Class ResultView
-    Inherits DtViewBase
+    Inherits RenmeNia.DtViewBase
     Implements ValleRo.IDeletable
+
+    ' The session of the client (Talbedex.Session); BrideLia.Session, the class, is not meant here.
+    Private Shared ReadOnly Property Session() As BrideLia.DataAware.DataAwareSession
+        Get
+            Return Talbedex.Session
+        End Get
+    End Property
 
     Private graphView As ResultGraphUI
     ''' <summary>
@@ -44,14 +51,14 @@ Partial Public Class ResultView
         InitializeComponent()
         samOptions = CType(Talbedex.Session, BrideLia.Session).GetSAMModuleOptions
         ' While not editing, the editable certificate and work order boxes sit behind the summary
-        ' panel, so the summary's read-only values show. BxBeginEdit brings them to the front, and
-        ' BxEndEdit and BxCancelEdit send them back.
+        ' panel, so the summary's read-only values show. BeginEdit brings them to the front, and
+        ' EndEdit and CancelEdit send them back.
         txtCertNo.SendToBack()
         txtPosWONumber.SendToBack()
         txtProcWONumber.SendToBack()
 
         ' One document link view is created for the life of this view. It is not
-        ' parent-controlled, so BxBeginEdit starts its edit cycle explicitly.
+        ' parent-controlled, so BeginEdit starts its edit cycle explicitly.
         DocumentLinkView = New DocumentLinkView()
         DocumentLinkView.BxParentControlled = False
 
@@ -90,8 +97,8 @@ Partial Public Class ResultView
     End Function
 
     Public Overrides Sub BxUpdateFromSource()
-        ' While BxEndEdit is saving, mbEnding is True and this refresh does nothing. Rebuilding
-        ' here would clear panContainer while BxEndEdit is still walking its controls.
+        ' While EndEdit is saving, mbEnding is True and this refresh does nothing. Rebuilding
+        ' here would clear panContainer while EndEdit is still walking its controls.
         If mbEnding Then
             Exit Sub
         End If
@@ -424,7 +431,7 @@ Partial Public Class ResultView
 
             CType(resultPropertyView(repeatCounter),
                   ResultProperties).FieldReferenceFromNumericalControls(False)
-            ' IsAverage makes IsComplete skip validation of this view and lets BxEndEdit refresh
+            ' IsAverage makes IsComplete skip validation of this view and lets EndEdit refresh
             ' it from the recomputed averages.
             CType(resultPropertyView(repeatCounter), ResultProperties).IsAverage = True
             CType(resultPropertyView(repeatCounter), ResultProperties).IsRoundAwayFromZero = AverageResult.GetEventResult.RoundAwayFromZero
@@ -554,7 +561,7 @@ Partial Public Class ResultView
 
     End Sub
 
-    Public Overrides Sub BxBeginEdit()
+    Public Overrides Sub BeginEdit()
         Dim contControls As System.Windows.Forms.Control
 
         Try
@@ -566,14 +573,14 @@ Partial Public Class ResultView
             Catch
             End Try
 
-            MyBase.BxBeginEdit()
+            MyBase.BeginEdit()
 
             For Each contControls In panContainer.Controls
                 If TypeOf contControls Is DtViewBase Then
                     ' Only children that run their own edit cycle are started here; the base call
                     ' covers the rest.
                     If Not CType(contControls, DtViewBase).BxParentControlled Then
-                        CType(contControls, DtViewBase).BxBeginEdit()
+                        CType(contControls, DtViewBase).BeginEdit()
                     End If
                 End If
             Next
@@ -581,7 +588,7 @@ Partial Public Class ResultView
             ' The certificate number box becomes editable only when GenCert is off.
             If Not Session.AppSettings.CertGeneration.GenCert Then txtCertNo.BringToFront()
 
-            ' The edit boxes start from the summary's current work order numbers; BxEndEdit treats
+            ' The edit boxes start from the summary's current work order numbers; EndEdit treats
             ' any difference as a change.
             txtPosWONumber.Text = ResultSummaryUI1.PosWONumber
             txtProcWONumber.Text = ResultSummaryUI1.ProcWONumber
@@ -602,7 +609,7 @@ Partial Public Class ResultView
 
     Private uiText As ValleRo.IUIText
     Private _calibratorList As CalibratorList = Nothing
-    Public Overrides Sub BxEndEdit()
+    Public Overrides Sub EndEdit()
         Dim contControls As System.Windows.Forms.Control
         Dim signature As RenleRo.Signature
 
@@ -633,30 +640,30 @@ Partial Public Class ResultView
                                                                                     Session.SignatureTarget(BxConst.QSignatureTargets.eventresults, ResultViewData1.ResultObj.EventCode))
 
                 Catch ex As ValleRo.BxSignatureException
-                    BxCancelEdit()
+                    CancelEdit()
                     Throw ex
                 End Try
             End If
 
             Cursor = Cursors.WaitCursor
-            ' mbEnding is set only after the signature check, so the BxCancelEdit at 823 can still
+            ' mbEnding is set only after the signature check, so the CancelEdit at 823 can still
             ' rebuild the view through BxUpdateFromSource. From here until the Finally block
             ' clears it, any BxUpdateFromSource call returns at once, so the child views being
             ' saved below are not cleared and rebuilt halfway through the loop.
             mbEnding = True
 
-            ' Update ViewId of this view since BxEndEdit may change key of the RenleRo:
+            ' Update ViewId of this view since EndEdit may change key of the RenleRo:
             BxViewID = resultViewDat.Time.ToString
 
             For Each contControls In panContainer.Controls
                 If TypeOf contControls Is DtViewBase Then
                     ' Every child view is ended here, including parent-controlled ones.
-                    ' BxBeginEdit starts only the children that are not parent-controlled.
-                    CType(contControls, DtViewBase).BxEndEdit()
+                    ' BeginEdit starts only the children that are not parent-controlled.
+                    CType(contControls, DtViewBase).EndEdit()
                 End If
             Next
 
-            MyBase.BxEndEdit()
+            MyBase.EndEdit()
 
             ' This compares the edited box with the summary's previous value. The summary is
             ' updated only at 959, so the old number is still available here for the history
@@ -861,7 +868,7 @@ Partial Public Class ResultView
     ''' Child edits are cancelled, then the whole view is rebuilt from the source, which discards
     ''' anything typed.
     ''' </summary>
-    Public Overrides Sub BxCancelEdit()
+    Public Overrides Sub CancelEdit()
         Dim contControls As System.Windows.Forms.Control
 
         Try
@@ -871,11 +878,11 @@ Partial Public Class ResultView
             Catch
             End Try
 
-            MyBase.BxCancelEdit()
+            MyBase.CancelEdit()
 
             For Each contControls In panContainer.Controls
                 If TypeOf contControls Is DtViewBase Then
-                    CType(contControls, DtViewBase).BxCancelEdit()
+                    CType(contControls, DtViewBase).CancelEdit()
                 End If
             Next
             txtCertNo.SendToBack()

@@ -10,7 +10,7 @@ Partial Public Class SetView
 
 #Region " Variables Declaration "
 
-    Private _setType As SetTypes
+    Private _setType As ValleRo.RenleRo.SetTypes
   
 #End Region
 
@@ -52,11 +52,11 @@ Partial Public Class SetView
         End Get
     End Property
 
-    Public Property SetType() As SetTypes
+    Public Property SetType() As ValleRo.RenleRo.SetTypes
         Get
             Return _setType
         End Get
-        Set(ByVal Value As SetTypes)
+        Set(ByVal Value As ValleRo.RenleRo.SetTypes)
             _setType = Value
             Me.SetViewData1.SetType = _setType
         End Set

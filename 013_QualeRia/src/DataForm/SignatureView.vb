@@ -194,20 +194,20 @@ Public Class SignatureView : Inherits RenmeNia.DtViewBase
     ''' <summary>
     ''' Signing is blocked while the record is being edited.
     ''' </summary>
-    Public Overrides Sub BxBeginEdit()
-        MyBase.BxBeginEdit()
+    Public Overrides Sub BeginEdit()
+        MyBase.BeginEdit()
         Me.butSign.Enabled = False
     End Sub
 
-    Public Overrides Sub BxEndEdit()
+    Public Overrides Sub EndEdit()
         ' This restores the enabled state set through SignButtonEnabled rather than forcing True.
         Me.butSign.Enabled = _signButtonEnabled
-        MyBase.BxEndEdit()
+        MyBase.EndEdit()
     End Sub
 
-    Public Overrides Sub BxCancelEdit()
+    Public Overrides Sub CancelEdit()
         Me.butSign.Enabled = _signButtonEnabled
-        MyBase.BxCancelEdit()
+        MyBase.CancelEdit()
     End Sub
 
     Private Sub butSign_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butSign.Click

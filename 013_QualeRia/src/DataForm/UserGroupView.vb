@@ -38,9 +38,9 @@ Public Class UserGroupView
     ''' Listeners get BxUserGroupBeforeEndEdit before the group is saved and BxUserGroupEndEdit only
     ''' after the document links are saved too.
     ''' </summary>
-    Public Overrides Sub BxEndEdit()
+    Public Overrides Sub EndEdit()
         RaiseEvent BxUserGroupBeforeEndEdit()
-        MyBase.BxEndEdit()
+        MyBase.EndEdit()
         ' Read after the base end-edit, so the links use the group code as it stands after saving.
         ' If there is no group object, the previous parentCode is kept.
         If UserGroupViewData1.UserGroupObj IsNot Nothing Then
@@ -68,8 +68,8 @@ Public Class UserGroupView
         End If
     End Sub
 
-    Public Overrides Sub BxCreateNew()
-        MyBase.BxCreateNew()
+    Public Overrides Sub CreateNew()
+        MyBase.CreateNew()
         ' A new group has no code yet, so the document list loads with parent code 0.
         DocumentLinkView.parentCode = 0
         DocumentLinkView.BxUpdateFromSource()

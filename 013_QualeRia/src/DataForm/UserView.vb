@@ -57,7 +57,7 @@ Public Class UserView
 
         If Not DirectCast(UserViewData1.Session, Session).AppSettings.LDAP.UseLDAPAuthentication Then
             ' The password button applies only without LDAP. It appears when password security is
-            ' on and editing is allowed, or when the shown user is the logged-in one. BxCreateNew
+            ' on and editing is allowed, or when the shown user is the logged-in one. CreateNew
             ' repeats this condition for bPasswordRequired.
             If (DirectCast(UserViewData1.Session, Session).AppSettings.UserSecurity.Password AndAlso UserViewData1.EditAllowed) Or (UserViewData1.UserObj IsNot Nothing AndAlso UserViewData1.UserObj.DbCode = DirectCast(Talbedex.Session, Session).User.DbCode) Then
                 'Ha van jelszó varázsló az felhasználó csoportok és jogosultságok menüben nem azt a gombot használják
@@ -105,8 +105,8 @@ Public Class UserView
 
     End Sub
 
-    Public Overrides Sub BxCreateNew()
-        MyBase.BxCreateNew()
+    Public Overrides Sub CreateNew()
+        MyBase.CreateNew()
 
         ' A new user has no code yet, so no document links are loaded for it.
         Me.DocumentLinkView.parentCode = 0
@@ -121,17 +121,17 @@ Public Class UserView
 
     End Sub
 
-    Public Overrides Sub BxBeginEdit()
+    Public Overrides Sub BeginEdit()
 
-        MyBase.BxBeginEdit()
+        MyBase.BeginEdit()
         ' The supervisor flag is editable only when allowed. It is set back to True once the edit
         ' ends.
         Me.chkSupervisor.Enabled = UserViewData1.IsSupervisorEditAllowed
 
     End Sub
 
-    Public Overrides Sub BxCancelEdit()
-        MyBase.BxCancelEdit()
+    Public Overrides Sub CancelEdit()
+        MyBase.CancelEdit()
 
         ' A new user saved early by the password button is removed again, so cancelling an add
         ' leaves no record behind.
@@ -145,9 +145,9 @@ Public Class UserView
 
     End Sub
 
-    Public Overrides Sub BxEndEdit()
+    Public Overrides Sub EndEdit()
 
-        ' This is set in BxCreateNew when the password button applies. It is cleared only when the
+        ' This is set in CreateNew when the password button applies. It is cleared only when the
         ' password dialog returns OK, or when the edit ends or is cancelled. So a new user cannot
         ' be saved until a password has been set.
         If bPasswordRequired Then
@@ -164,13 +164,13 @@ Public Class UserView
         ' This is raised only after the password check passes. BxUserEndEdit is raised only if the
         ' base save does not throw.
         RaiseEvent BxBeforeUserEndEdit()
-        MyBase.BxEndEdit()
+        MyBase.EndEdit()
 
         RaiseEvent BxUserEndEdit()
 
         bNewUser = False
         ' A new user gets its DbCode only from the save, so the document links are re-parented
-        ' here rather than keeping the 0 set in BxCreateNew.
+        ' here rather than keeping the 0 set in CreateNew.
         If UserViewData1.UserObj IsNot Nothing Then Me.DocumentLinkView.parentCode = UserViewData1.UserObj.DbCode
         Me.DocumentLinkView.parentTypeCode = ValtaRa.Constants.ParentTypes.USER
 
@@ -201,19 +201,19 @@ Public Class UserView
         If BxEditActiveFlag Then
             Try
                 ' The record is saved below so that a new user has a DbCode for frmPassword. The
-                ' flag lets BxCancelEdit delete that saved record if the user later cancels the
+                ' flag lets CancelEdit delete that saved record if the user later cancels the
                 ' add.
                 If BxAddNewFlag Then bNewUser = True
                 ' This calls the base save directly, which skips the password check in this
-                ' class's BxEndEdit. Otherwise a new user could never reach the password dialog.
-                MyBase.BxEndEdit()
+                ' class's EndEdit. Otherwise a new user could never reach the password dialog.
+                MyBase.EndEdit()
                 ' The save is committed so the password dialog works on a stored record. A new
                 ' transaction is then opened so the edit that resumes below still has one.
                 If DirectCast(UserViewData1.Session, Session).IsTransactionPending Then
                     DirectCast(UserViewData1.Session, Session).CommitTransaction()
                     DirectCast(UserViewData1.Session, Session).BeginTransaction()
                 End If
-                MyBase.BxBeginEdit()
+                MyBase.BeginEdit()
                 Me.chkSupervisor.Enabled = UserViewData1.IsSupervisorEditAllowed
             Catch bEx As BxInvalidDataException
                 ' Validation failed and its message is already handled. Clearing the flag keeps

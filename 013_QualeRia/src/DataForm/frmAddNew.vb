@@ -25,7 +25,7 @@ Public Class frmAddNew
 
     ''' <summary>
     ''' With alreadyCreated True, the target already holds the new record and OnLoad skips
-    ''' BxCreateNew.
+    ''' CreateNew.
     ''' </summary>
     Public Sub New(ByVal targetObject As RenmeNia.DtViewBase, ByVal alreadyCreated As Boolean)
         Me.new()
@@ -70,7 +70,7 @@ Public Class frmAddNew
             Talbedex.Session.RollbackTransaction()
             transactFlag = False
         End If
-        _targetObject.BxCancelEdit()
+        _targetObject.CancelEdit()
         Me.Close()
 
     End Sub
@@ -86,7 +86,7 @@ Public Class frmAddNew
             Me.DialogResult = Windows.Forms.DialogResult.None
             ' The edit is ended before the commit. If it throws, the commit is skipped and the
             ' transaction stays pending.
-            _targetObject.BxEndEdit()
+            _targetObject.EndEdit()
             ' The commit happens only when this dialog began the transaction. A transaction that
             ' was already pending is left to whoever opened it.
             If transactFlag Then
@@ -166,10 +166,10 @@ Public Class frmAddNew
                 .BxElectronicSignatureClientEmbedder = Talbedex.ElectronicSignatureHandler
                 .AutoScroll = False
 
-                ' Hidden-field services must be in place before BxCreateNew creates the record.
+                ' Hidden-field services must be in place before CreateNew creates the record.
                 If Not _alreadyCreated Then
                     .HiddenFieldServices = Talbedex.Session.GetHiddenFieldServices()
-                    .BxCreateNew()
+                    .CreateNew()
                 End If
 
                 Me.panEditTarget.Controls.Add(_targetObject)

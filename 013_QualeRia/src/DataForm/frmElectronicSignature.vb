@@ -13,6 +13,13 @@ Namespace DataForm
 
 Public Class frmElectronicSignature
 
+    ' The session of the client (Talbedex.Session); BrideLia.Session, the class, is not meant here.
+    Private Shared ReadOnly Property Session() As BrideLia.DataAware.DataAwareSession
+        Get
+            Return Talbedex.Session
+        End Get
+    End Property
+
 #Region "  Windows Form Designer generated code  "
 
   Public Sub New(ByVal dbCode As Integer, ByVal ApproveType As ValleRo.BxConst.ApproveTypes, ByVal ApproveTarget As BrideLia.ActionCodes)

@@ -15,7 +15,7 @@ Partial Class frmFilter
     Private components As System.ComponentModel.IContainer
 
     Friend WithEvents EditButtonBar1 As QualeRia.EditButtonBar
-    Friend WithEvents FilterView1 As QualeRia.DataForm.FilterView
+    Friend WithEvents FilterView1 As QualeRia.FilterView
     Friend WithEvents txtSQLQuery As System.Windows.Forms.TextBox
     Friend WithEvents butCloseEditor As JalriZo.Button
     Friend WithEvents butSQLEditor As JalriZo.Button
@@ -40,7 +40,7 @@ Partial Class frmFilter
         Me.butApply = New JalriZo.Button
         Me.butCloseEditor = New JalriZo.Button
         Me.HelpProvider1 = New System.Windows.Forms.HelpProvider
-        Me.FilterView1 = New QualeRia.DataForm.FilterView
+        Me.FilterView1 = New QualeRia.FilterView
         Me.EditButtonBar1 = New QualeRia.EditButtonBar
         Me.Panel1.SuspendLayout()
         Me.SuspendLayout()

@@ -160,7 +160,7 @@ Partial Public Class frmFilter
 
 #Region " Implements ValleRo.ICreatable "
 
-    Public Overridable Function AddAllowed() As Boolean Implements ValleRo.ICreatable.AddAllowed
+    Public Overridable Function AddAllowed() As Boolean Implements ValleRo.IEditable.AddAllowed
         Return True
     End Function
 
@@ -168,7 +168,7 @@ Partial Public Class frmFilter
 
 #Region " Implements ValleRo.IDeletable "
 
-    Public Overridable Function DeleteAllowed() As Boolean Implements ValleRo.IDeletable.DeleteAllowed
+    Public Overridable Function DeleteAllowed() As Boolean Implements ValleRo.IEditable.DeleteAllowed
         Return True
     End Function
 
@@ -244,7 +244,7 @@ Partial Public Class frmFilter
 
 #Region " Implements ValleRo.IEditable "
 
-    Public Sub BeginEdit()
+    Public Sub BeginEdit() Implements ValleRo.IEditable.BeginEdit
         Talbedex.Session.TestLogin()
         _bEdit = True
         FilterView1.cboFilterName.DropDownStyle = ComboBoxStyle.DropDown
@@ -259,7 +259,7 @@ Partial Public Class frmFilter
         End If
     End Sub
 
-    Public Sub EndEdit()
+    Public Sub EndEdit() Implements ValleRo.IEditable.EndEdit
 
         Talbedex.Session.TestLogin()
         If FilterView1.cboFilterName.Text = "" Then
@@ -285,7 +285,7 @@ Partial Public Class frmFilter
         _bNew = False
     End Sub
 
-    Public Sub CancelEdit()
+    Public Sub CancelEdit() Implements ValleRo.IEditable.CancelEdit
         Talbedex.Session.TestLogin()
 
         _bEdit = False
@@ -306,7 +306,7 @@ Partial Public Class frmFilter
         FilterChanged()
     End Sub
 
-    Public Sub Delete()
+    Public Sub Delete() Implements ValleRo.IDeletable.Delete
         Try
             If Not FilterView1.cboFilterName.SelectedItem Is Nothing Then
 
@@ -336,7 +336,7 @@ Partial Public Class frmFilter
         End Try
     End Sub
 
-    Public Sub CreateNew()
+    Public Sub CreateNew() Implements ValleRo.ICreatable.CreateNew
         _bEdit = True
         _bNew = True
         FilterView1.cboFilterName.DropDownStyle = ComboBoxStyle.DropDown
@@ -375,7 +375,7 @@ Partial Public Class frmFilter
     Private Function GetSQLQuery() As String
 
         Dim tmpFilter As New ValleRo.RenleRo.Filter("", BxGetFilterCriterias())
-        Dim tmpQueryBase As QueryBase = QueryToExecute(_isPos)
+        Dim tmpQueryBase As ValleRo.RenleRo.QueryBase = QueryToExecute(_isPos)
         tmpQueryBase.getOnlyFilterSQLQuery(True)
         Dim sqlQuery As String = Nothing
         sqlQuery = tmpQueryBase.GetSQL(tmpFilter)
@@ -449,7 +449,7 @@ Partial Public Class frmFilter
 
 #Region " implements IFilterable "
 
-    Public Property QueryToExecute(Optional ByVal pos As Boolean = True) As QueryBase
+    Public Property QueryToExecute(Optional ByVal pos As Boolean = True) As ValleRo.RenleRo.QueryBase
         Get
             If pos = True Then
                 Return m_posView.QueryToExecute
@@ -457,7 +457,7 @@ Partial Public Class frmFilter
                 Return m_devView.QueryToExecute
             End If
         End Get
-        Set(ByVal Value As QueryBase)
+        Set(ByVal Value As ValleRo.RenleRo.QueryBase)
             m_posView.QueryToExecute = Value
             m_devView.QueryToExecute = Value
             m_resultFilterView.QueryToExecute = Value
@@ -869,7 +869,7 @@ Partial Public Class frmFilter
         Me.Close()
     End Sub
 
-    Public Overridable Sub AfterTransactionProcessing()
+    Public Overridable Sub AfterTransactionProcessing() Implements ValleRo.IEditable.AfterTransactionProcessing
 
     End Sub
 

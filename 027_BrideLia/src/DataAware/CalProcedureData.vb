@@ -478,14 +478,14 @@ Namespace DataAware
                 ' False.
                 Dim oEntRoleCode As Object = _session.DbhCalProcedure.GetOuputEntityCategory(CalProcedureObj)
                 If oEntRoleCode IsNot Nothing Then
-                    _isSwitch = CInt(oEntRoleCode) = Constants.Categories.OutSwitch
+                    _isSwitch = CInt(oEntRoleCode) = Constants.Categories.SwitchState
                 Else
                     _isSwitch = False
                 End If
 
                 Dim oEntQuantTypeCode As Object = _session.DbhCalProcedure.GetInputEntityQuantity(CalProcedureObj)
                 If oEntQuantTypeCode IsNot Nothing Then
-                    _isScale = CInt(oEntQuantTypeCode) = Constants.Quantities.Scale
+                    _isScale = CInt(oEntQuantTypeCode) = Constants.Quantities.MASS
                 Else
                     _isScale = False
                 End If
@@ -970,7 +970,7 @@ Namespace DataAware
                 ElseIf repeatType = Constants.RepeatTypes.Eccentricity Then
                     oldCalPointListEcc = _session.InstrumentServices.GetCalPointsListByProcCode(CalProcedureObj.DbCode, PointsFixed, repeatType)
 
-                ElseIf repeatType = Constants.RepeatTypes.Minimum_Forces Then
+                ElseIf repeatType = Constants.RepeatTypes.MinimumWeight Then
                     oldCalPointListMin = _session.InstrumentServices.GetCalPointsListByProcCode(CalProcedureObj.DbCode, PointsFixed, repeatType)
 
                 ElseIf repeatType = Constants.RepeatTypes.Repeatability Then
@@ -992,7 +992,7 @@ Namespace DataAware
                 oldCalPointList = Nothing
             ElseIf repeatType = Constants.RepeatTypes.Eccentricity Then
                 oldCalPointListEcc = Nothing
-            ElseIf repeatType = Constants.RepeatTypes.Minimum_Forces Then
+            ElseIf repeatType = Constants.RepeatTypes.MinimumWeight Then
                 oldCalPointListMin = Nothing
             ElseIf repeatType = Constants.RepeatTypes.Repeatability Then
                 oldCalPointListRep = Nothing
@@ -1009,7 +1009,7 @@ Namespace DataAware
                 Return CalPointListBeforeValue
             ElseIf repeatType = Constants.RepeatTypes.Eccentricity Then
                 Return CalPointListBeforeValueEcc
-            ElseIf repeatType = Constants.RepeatTypes.Minimum_Forces Then
+            ElseIf repeatType = Constants.RepeatTypes.MinimumWeight Then
                 Return CalPointListBeforeValueMin
             ElseIf repeatType = Constants.RepeatTypes.Repeatability Then
                 Return CalPointListBeforeValueRep
@@ -1023,7 +1023,7 @@ Namespace DataAware
                 Return CalPointListAfterValue
             ElseIf repeatType = Constants.RepeatTypes.Eccentricity Then
                 Return CalPointListAfterValueEcc
-            ElseIf repeatType = Constants.RepeatTypes.Minimum_Forces Then
+            ElseIf repeatType = Constants.RepeatTypes.MinimumWeight Then
                 Return CalPointListAfterValueMin
             ElseIf repeatType = Constants.RepeatTypes.Repeatability Then
                 Return CalPointListAfterValueRep
@@ -1037,7 +1037,7 @@ Namespace DataAware
                 Return CalPointListName
             ElseIf repeatType = Constants.RepeatTypes.Eccentricity Then
                 Return CalPointListNameEcc
-            ElseIf repeatType = Constants.RepeatTypes.Minimum_Forces Then
+            ElseIf repeatType = Constants.RepeatTypes.MinimumWeight Then
                 Return CalPointListNameMin
             ElseIf repeatType = Constants.RepeatTypes.Repeatability Then
                 Return CalPointListNameRep
@@ -1104,7 +1104,7 @@ Namespace DataAware
             Dim oldCalPointListtemp As CalnPointsList = Nothing
             If repeatType = Constants.RepeatTypes.Eccentricity Then
                 oldCalPointListtemp = oldCalPointListEcc
-            ElseIf repeatType = Constants.RepeatTypes.Minimum_Forces Then
+            ElseIf repeatType = Constants.RepeatTypes.MinimumWeight Then
                 oldCalPointListtemp = oldCalPointListMin
             ElseIf repeatType = Constants.RepeatTypes.Repeatability Then
                 oldCalPointListtemp = oldCalPointListRep

@@ -44,7 +44,7 @@ Public NotInheritable Class CalibModelViewData
             ' A new manufacturer may be added only by users allowed to add calibrator models. The
             ' flag is skipped while the session is Nothing.
             If Not MyBase.Session Is Nothing Then
-                _ManufacturerList.AddNewAllowed = _session.ActionAllowed(ValleRo.BxActionTypes.bxActAddCalibratorModel)
+                _ManufacturerList.AddNewAllowed = _session.ActionAllowed(ActionCodes.CALIBRATOR_MODULE_MODEL_EDIT)
             End If
         End Set
     End Property
@@ -84,13 +84,13 @@ Public NotInheritable Class CalibModelViewData
     ''' Edit, add and delete all check the same action, bxActAddCalibratorModel.
     ''' </summary>
     Public Overrides Function EditAllowed() As Boolean
-        Return _session.ActionAllowed(ValleRo.BxActionTypes.bxActAddCalibratorModel)
+        Return _session.ActionAllowed(ActionCodes.CALIBRATOR_MODULE_MODEL_EDIT)
     End Function
     Public Overrides Function AddAllowed() As Boolean
-        Return _session.ActionAllowed(ValleRo.BxActionTypes.bxActAddCalibratorModel)
+        Return _session.ActionAllowed(ActionCodes.CALIBRATOR_MODULE_MODEL_EDIT)
     End Function
     Public Overrides Function DeleteAllowed() As Boolean
-        Return _session.ActionAllowed(ValleRo.BxActionTypes.bxActAddCalibratorModel)
+        Return _session.ActionAllowed(ActionCodes.CALIBRATOR_MODULE_MODEL_EDIT)
     End Function
 #End Region
 
@@ -163,7 +163,7 @@ Public NotInheritable Class CalibModelViewData
             Try
                 dalCalibModel.daCalibModel.Update(dalCalibModel.DsCalibModel1)
                 If currentState = DataFormBase.States.ADD_NEW Then
-                    Dim code As Integer = GetCodeForLastAddedRecord("CALMODEL", "CODE", _
+                    Dim code As Integer = ValleRo.Helpers.GetCodeForLastAddedRecord("CALMODEL", "CODE", _
                         _session.DbConnection, _session.DbTransaction)
                     dalCalibModel.DsCalibModel1.Clear()
                     dalCalibModel.daCalibModel.SelectCommand.Parameters("CODE").Value = code

@@ -54,7 +54,7 @@ Namespace DataAware
                 Me._ManufacturerList.Session = MyBase.Session
                 Me._ModuleTypeList.Session = MyBase.Session
                 If MyBase.Session IsNot Nothing Then
-                    Me._ManufacturerList.AddNewAllowed = _session.ActionAllowed(ValleRo.Actions.ModifyConfig)
+                    Me._ManufacturerList.AddNewAllowed = _session.ActionAllowed(ActionCodes.CALIBRATOR_MODULE_MODEL_EDIT)
                 End If
             End Set
         End Property
@@ -96,16 +96,16 @@ Namespace DataAware
         ''' Edit, add and delete are all gated by the same ModifyConfig permission.
         ''' </summary>
         Public Overrides Function EditAllowed() As Boolean
-            Return _session.ActionAllowed(Actions.ModifyConfig)
+            Return _session.ActionAllowed(ActionCodes.CALIBRATOR_MODULE_MODEL_EDIT)
         End Function
 
 
         Public Overrides Function AddAllowed() As Boolean
-            Return _session.ActionAllowed(Actions.ModifyConfig)
+            Return _session.ActionAllowed(ActionCodes.CALIBRATOR_MODULE_MODEL_EDIT)
         End Function
 
         Public Overrides Function DeleteAllowed() As Boolean
-            Return _session.ActionAllowed(Actions.ModifyConfig)
+            Return _session.ActionAllowed(ActionCodes.CALIBRATOR_MODULE_MODEL_EDIT)
         End Function
 
         'Initialise la requête pour chercher un nouvel objet RenleRo.

@@ -27,7 +27,7 @@ Public NotInheritable Class CalibModuleRangeViewData
         _QuantityList = New GeneralListBuilder("QUANTITY", "VALUE", "CODE")
         _MethodList = New GeneralListBuilder("DIOMETHOD", "VALUE", "CODE")
         _UnitList = New UnitList()
-        _UnitList.Quantity = ValtaRa.Constants.Quantities.ANY
+        _UnitList.Quantity = ValtaRa.Constants.Quantities.UNDEFINED
         _SensorTypeList = New GeneralListBuilder("SENSORTYPE", "VALUE", "CODE")
         ' Only the analog temperature, frequency and pressure sensor families are offered.
         _SensorTypeList.Filter = "SENSORFAMILYCODE = " & ValtaRa.Constants.SensorFamilies.AnalogTemperature & _
@@ -139,15 +139,15 @@ Public NotInheritable Class CalibModuleRangeViewData
 	End Property
 
 	Public Overrides Function EditAllowed() As Boolean
-		Return _session.ActionAllowed(ValleRo.BxActionTypes.bxActUpdateModuleRange)
+		Return _session.ActionAllowed(ActionCodes.CALIBRATORS_MODULES_MODIFY)
 	End Function
 
 	Public Overrides Function AddAllowed() As Boolean
-		Return _session.ActionAllowed(ValleRo.BxActionTypes.bxActAddModuleRange)
+		Return _session.ActionAllowed(ActionCodes.CALIBRATORS_MODULES_ADD)
 	End Function
 
 	Public Overrides Function DeleteAllowed() As Boolean
-		Return _session.ActionAllowed(ValleRo.BxActionTypes.bxActDeleteModuleRange)
+		Return _session.ActionAllowed(ActionCodes.CALIBRATORS_MODULES_DELETE)
 	End Function
 #End Region
 
@@ -257,7 +257,7 @@ Public NotInheritable Class CalibModuleRangeViewData
                 ' The dataset is then cleared and refilled with only that row, so MODRANGE(0)
                 ' below is the stored record with its database key.
                 If currentState = DataFormBase.States.ADD_NEW Then
-                    Dim code As Integer = GetCodeForLastAddedRecord("MODRANGE", "CODE", _
+                    Dim code As Integer = ValleRo.Helpers.GetCodeForLastAddedRecord("MODRANGE", "CODE", _
                         _session.DbConnection, _session.DbTransaction)
                     dalCalibModuleRange.DsCalibModuleRange1.Clear()
                     dalCalibModuleRange.daCalibModuleRange.SelectCommand.Parameters("CODE").Value = code

@@ -44,8 +44,8 @@ Public NotInheritable Class CalibModuleViewData : Inherits DataFormBase : Implem
             If MyBase.Session Is Nothing Then Return
 
             ' Adding manufacturers and models from the lists is tied to the Repairer_Add right.
-            _ManufacturerList.AddNewAllowed = _session.ActionAllowed(Actions.Repairer_Add)
-            _CalModuleModelList.AddNewAllowed = _session.ActionAllowed(Actions.Repairer_Add)
+            _ManufacturerList.AddNewAllowed = _session.ActionAllowed(ActionCodes.CALIBRATOR_MODULE_MODEL_EDIT)
+            _CalModuleModelList.AddNewAllowed = _session.ActionAllowed(ActionCodes.CALIBRATOR_MODULE_MODEL_EDIT)
         End Set
     End Property
     Friend Shadows Property dalCalibModule As FensaVik.dalCalibModule
@@ -77,22 +77,22 @@ Public NotInheritable Class CalibModuleViewData : Inherits DataFormBase : Implem
         End Set
     End Property
     Public Overrides Function EditAllowed() As Boolean
-        Return _session.ActionAllowed(Actions.CalibratorModule_Edit)
+        Return _session.ActionAllowed(ActionCodes.CALIBRATORS_MODULES_MODIFY)
     End Function
     Public Overrides Function AddAllowed() As Boolean
-        Return _session.ActionAllowed(Actions.CalibratorModule_Add)
+        Return _session.ActionAllowed(ActionCodes.CALIBRATORS_MODULES_ADD)
     End Function
     Public Overrides Function DeleteAllowed() As Boolean
-        Return _session.ActionAllowed(Actions.CalibratorModule_Delete)
+        Return _session.ActionAllowed(ActionCodes.CALIBRATORS_MODULES_DELETE)
     End Function
 
     Public Function IsAccessibilityViewAllowed() As Boolean
         ' Hidden in the light version even when the user has the view right.
-        Return _session.ActionAllowed(Actions.Accessibility_View) AndAlso Not _session.GetSAMModuleOptions.OptionLightVersion
+        Return _session.ActionAllowed(ActionCodes.ACCESSIBILITY_VIEW) AndAlso Not _session.GetSAMModuleOptions.OptionLightVersion
     End Function
 
     Public Function IsAccessibilityEditAllowed() As Boolean
-        Return _session.ActionAllowed(Actions.Accessibility_Edit)
+        Return _session.ActionAllowed(ActionCodes.ACCESSIBILITY_EDIT)
     End Function
 
     Public Function IsModuleRangeAddingAllowed() As Boolean
@@ -281,7 +281,7 @@ Public NotInheritable Class CalibModuleViewData : Inherits DataFormBase : Implem
             ' Document history is created only when the saved version got a code different from
             ' the edited one.
             If oldCalibModuleBase.Code <> CalModuleObj.DbCode Then
-                DbhDocumentLink.CreateDocumentListHistory(oldCalibModuleBase.Code, CalModuleObj.DbCode, ValtaRa.Constants.ParentTypes.OBJPORT_CALIBRATORMODULE, Session)
+                DbhDocumentLink.CreateDocumentListHistory(oldCalibModuleBase.Code, CalModuleObj.DbCode, ValtaRa.Constants.ParentTypes.CALMODULE, Session)
             End If
         End If
 

@@ -55,8 +55,8 @@ Public NotInheritable Class CalibViewData
             If MyBase.Session IsNot Nothing Then
                 ' Add-new rights are only set when a session exists. With no session the lists
                 ' keep their previous setting.
-                _HierarchyList.AddNewAllowed = _session.ActionAllowed(ValleRo.Commands.HIERARCHY_NEW)
-                _CalModelManufList.AddNewAllowed = _session.ActionAllowed(ValleRo.Commands.MANUFACTURER_NEW)
+                _HierarchyList.AddNewAllowed = _session.ActionAllowed(ActionCodes.CALIBRATOR_HIEARCHY_EDIT)
+                _CalModelManufList.AddNewAllowed = _session.ActionAllowed(ActionCodes.CALIBRATOR_MODULE_MODEL_EDIT)
             End If
         End Set
     End Property
@@ -89,15 +89,15 @@ Public NotInheritable Class CalibViewData
 #Region " Properties and Methods of the state machine "
 
     Public Overrides Function EditAllowed() As Boolean
-        Return _session.ActionAllowed(ValleRo.Commands.CALIBRATOR_EDIT)
+        Return _session.ActionAllowed(ActionCodes.CALIBRATORS_MODULES_MODIFY)
     End Function
 
     Public Overrides Function AddAllowed() As Boolean
-        Return _session.ActionAllowed(ValleRo.Commands.CALIBRATOR_NEW)
+        Return _session.ActionAllowed(ActionCodes.CALIBRATORS_MODULES_ADD)
     End Function
 
     Public Overrides Function DeleteAllowed() As Boolean
-        Return _session.ActionAllowed(ValleRo.Commands.CALIBRATOR_DELETE)
+        Return _session.ActionAllowed(ActionCodes.CALIBRATORS_MODULES_DELETE)
     End Function
 
 #End Region
@@ -121,11 +121,11 @@ Public NotInheritable Class CalibViewData
 
     Public Function IsAccessibilityViewAllowed() As Boolean
         ' Hidden in the light version even when the user holds the view right.
-        Return _session.ActionAllowed(Commands.CALIBRATOR_ACCESSIBILITY_VIEW) AndAlso Not _session.GetSAMModuleOptions.OptionLightVersion
+        Return _session.ActionAllowed(ActionCodes.ACCESSIBILITY_VIEW) AndAlso Not _session.GetSAMModuleOptions.OptionLightVersion
     End Function
 
     Public Function IsAccessibilityEditAllowed() As Boolean
-        Return _session.ActionAllowed(Commands.CALIBRATOR_ACCESSIBILITY_EDIT)
+        Return _session.ActionAllowed(ActionCodes.ACCESSIBILITY_EDIT)
     End Function
 
 

@@ -40,18 +40,18 @@ Namespace DataAware
             _User = DbhUser.GetAndValidateUserAtLogin(loginData, Me, GetConnectionString())
             res = DbhUser.GetUserSecurityStatus(LoginLevel.STARTUP, _User, Me)
 
-            If res = TalbedexStatusCodes.TalbedexNoSuchUser Or res = TalbedexStatusCodes.TalbedexBadPassword Or res = TalbedexStatusCodes.TalbedexPasswordChangeRequired Or res = TalbedexStatusCodes.TalbedexNotAuthorized Then
+            If res = EN_LoginErrors.UnknownUser Or res = EN_LoginErrors.IllegalPassword Or res = EN_LoginErrors.PasswordExpired Or res = EN_LoginErrors.UserLocked Then
                 _SessionState = SessionStates.INITIAL_STATE
                 _User = Nothing
                 Console.WriteLine("User login failed.")
             End If
 
-            If res = TalbedexStatusCodes.TalbedexNoError Then
+            If res = EN_LoginErrors.None Then
                 ' A password shorter than the configured length still leaves the user logged in
                 ' and the connection string cached. Only the returned code changes to
                 ' TalbedexTooShortPassword.
                 If AppSettings.UserSecurity.Password AndAlso loginData.EnteredPasswordLength < AppSettings.UserSecurity.PasswordLenght Then
-                    res = TalbedexStatusCodes.TalbedexTooShortPassword
+                    res = EN_LoginErrors.PasswordTooShort
                 Else
                     Console.WriteLine("User " & User.UserID & " (" & _User.ToString & ") successfully logged in.")
                 End If
@@ -1073,9 +1073,8 @@ Namespace DataAware
             Dim rValue As Object = DbhCalProcedure.GetInputEntityQuantity(calProc)
 
             If rValue IsNot Nothing Then
-                ' A procedure counts as a scale when its input quantity equals the negated Qkt
-                ' code. With no stored quantity it is not a scale.
-                Return CInt(rValue) = -ValtaRa.Quantity.Qkt
+                ' A procedure counts as a scale when its input quantity is the mass quantity. With no stored quantity it is not a scale.
+                Return CInt(rValue) = ValtaRa.Constants.Quantities.MASS
             Else
                 Return False
             End If
@@ -1178,8 +1177,8 @@ Namespace DataAware
             userObj = DbhUser.GetAndValidateUserLogin(False, signData, Me, GetConnectionString())
             res = DbhUser.GetUserSecurityStatus(LoginLevel.CONFIRMATION, userObj, Me)
 
-            If res = TalbedexStatusCodes.TalbedexNoError Then
-                If AppSettings.UserSecurity.Password AndAlso signData.EnteredPasswordLength < AppSettings.UserSecurity.PasswordLenght Then res = TalbedexStatusCodes.TalbedexTooShortPassword
+            If res = EN_LoginErrors.None Then
+                If AppSettings.UserSecurity.Password AndAlso signData.EnteredPasswordLength < AppSettings.UserSecurity.PasswordLenght Then res = EN_LoginErrors.PasswordTooShort
             End If
 
             Return res
@@ -1479,13 +1478,13 @@ Namespace DataAware
         Public Sub WeightOptionSetting(ByVal bOption As Boolean)
             If bOption Then
                 'remove weight
-                DbhGeneral.SetFieldInTable(-Quantity.Qkt, 0, "QUANTITY", "REMOVED", "CODE", Me)
+                DbhGeneral.SetFieldInTable(ValtaRa.Constants.Quantities.MASS, 0, "QUANTITY", "REMOVED", "CODE", Me)
                 DbhGeneral.SetFieldInTable(4096, 0, "MODULETYPE", "REMOVED", "CODE", Me)
                 DbhGeneral.SetFieldInTable(-BxCalProcTypeCodes.Weighing_, 1, "FUNC", "TEMPLATE", "FUNCCODE", Me)
 
             Else
                 'set weight
-                DbhGeneral.SetFieldInTable(-Quantity.Qkt, 1, "QUANTITY", "REMOVED", "CODE", Me)
+                DbhGeneral.SetFieldInTable(ValtaRa.Constants.Quantities.MASS, 1, "QUANTITY", "REMOVED", "CODE", Me)
                 DbhGeneral.SetFieldInTable(4096, 1, "MODULETYPE", "REMOVED", "CODE", Me)
                 DbhGeneral.SetFieldInTable(-BxCalProcTypeCodes.Weighing_, 0, "FUNC", "TEMPLATE", "FUNCCODE", Me)
             End If
@@ -1494,13 +1493,13 @@ Namespace DataAware
         Public Sub MaintenanceInspectionOptionSetting(ByVal bOption As Boolean)
             If bOption Then
                 'remove MaintenanceOpports
-                DbhGeneral.SetFieldInTable(-Quantity.Qbt, 0, "QUANTITY", "REMOVED", "CODE", Me)
+                DbhGeneral.SetFieldInTable(ValtaRa.Constants.Quantities.CHECKLIST, 0, "QUANTITY", "REMOVED", "CODE", Me)
                 DbhGeneral.SetFieldInTable(-BxCalProcTypeCodes.MVRf__Opportunity_, 1, "FUNC", "TEMPLATE", "FUNCCODE", Me)
                 DbhGeneral.SetFieldInTable(-BxCalProcTypeCodes.Primary_Visual_Inspection_, 1, "FUNC", "TEMPLATE", "FUNCCODE", Me)
                 DbhGeneral.SetFieldInTable(-BxCalProcTypeCodes.Functional_Verifications_Checklist, 1, "FUNC", "TEMPLATE", "FUNCCODE", Me)
             Else
                 'set MaintenanceOpports
-                DbhGeneral.SetFieldInTable(-Quantity.Qbt, 1, "QUANTITY", "REMOVED", "CODE", Me)
+                DbhGeneral.SetFieldInTable(ValtaRa.Constants.Quantities.CHECKLIST, 1, "QUANTITY", "REMOVED", "CODE", Me)
                 DbhGeneral.SetFieldInTable(-BxCalProcTypeCodes.MVRf__Opportunity_, 0, "FUNC", "TEMPLATE", "FUNCCODE", Me)
                 DbhGeneral.SetFieldInTable(-BxCalProcTypeCodes.Primary_Visual_Inspection_, 0, "FUNC", "TEMPLATE", "FUNCCODE", Me)
                 DbhGeneral.SetFieldInTable(-BxCalProcTypeCodes.Functional_Verifications_Checklist, 0, "FUNC", "TEMPLATE", "FUNCCODE", Me)
@@ -1578,7 +1577,7 @@ Namespace DataAware
                 If IsTransactionPending() Then
                     RollbackTransaction()
                 End If
-                ConvertDatabase = TalbedexStatusCodes.TalbedexUnknownServerError
+                ConvertDatabase = EN_LoginErrors.Unknown
                 ' Throw rethrows the exception, so callers see it rather than the status code
                 ' assigned above.
                 Throw

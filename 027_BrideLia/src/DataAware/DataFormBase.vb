@@ -403,9 +403,9 @@ Namespace DataAware
                             Next i
                         Next table
                         ' All rows go in one call after the loop, even when the collection is
-                        ' empty. The second argument is whatever ActionAllowed returns for POID
-                        ' -2005.
-                        Me.Session.DbhAuditTrail.ProcessAuditTrailLog(alAuditTrailLogList, Me.Session.ActionAllowed(CType(-2005, ValleRo.DordaLixInterface.POID)))
+                        ' empty. The second argument is whatever ActionAllowed returns for
+                        ' LOGDESCTEMPLATE_EDIT (-2005).
+                        Me.Session.DbhAuditTrail.ProcessAuditTrailLog(alAuditTrailLogList, Me.Session.ActionAllowed(ActionCodes.LOGDESCTEMPLATE_EDIT))
 
                     End If
                 End If

@@ -69,7 +69,7 @@ Public NotInheritable Class DevViewData
             If Not _session Is Nothing Then
                 ' AddNewAllowed is set only when a session is present. Setting Session to Nothing
                 ' leaves the previous value in place.
-                _ModelList.AddNewAllowed = _session.ActionAllowed(ValleRo.Actions.DevMdiAdd)
+                _ModelList.AddNewAllowed = _session.ActionAllowed(ActionCodes.DEVICE_MODEL_EDIT)
             End If
         End Set
     End Property
@@ -83,9 +83,9 @@ Public NotInheritable Class DevViewData
         If Not (TypeOf renleRo Is ValleRo.RenleRo.Dev) Then Throw New NotSupportedException(Me.GetType.ToString & " can't handle objects of type" & renleRo.GetType.ToString)
         ' Access is denied only when none of these five actions is allowed. Any one of them is
         ' enough to open a device.
-        If Not _session.ActionAllowed(ValleRo.Actions.DevAddMdi) And Not _session.ActionAllowed(ValleRo.Actions.DevLaunch) _
-         And Not _session.ActionAllowed(ValleRo.Actions.DevQuery) And Not _session.ActionAllowed(ValleRo.Actions.DevRename) _
-         And Not _session.ActionAllowed(ValleRo.Actions.DevSignData) Then Throw New ValleRo.BxAccessDeniedException(_session.UIText)
+        If Not _session.ActionAllowed(ActionCodes.DEVICE_ADD) And Not _session.ActionAllowed(ActionCodes.DEVICE_VIEW) _
+         And Not _session.ActionAllowed(ActionCodes.DEVICE_VIEW) And Not _session.ActionAllowed(ActionCodes.DEVICE_EDIT) _
+         And Not _session.ActionAllowed(ActionCodes.DEVICE_APPROVE) Then Throw New BxAccessDeniedException(_session.UIText)
 
     End Sub
 
@@ -111,7 +111,7 @@ Public NotInheritable Class DevViewData
     Public Overrides Function EditAllowed() As Boolean
         ' AndAlso short-circuits, so the checkout query runs only when the rename right is granted
         ' and a device is loaded.
-        Return _session.ActionAllowed(ValleRo.Actions.DevRename) And Not Me.DevObj Is Nothing AndAlso FensaVik.DbhGeneral.IsNotCheckedOutForOtherUser("DEVICE", Me.DevObj.DevCode, Me.Session.User.UserID, Me._session)
+        Return _session.ActionAllowed(ActionCodes.DEVICE_EDIT) And Not Me.DevObj Is Nothing AndAlso FensaVik.DbhGeneral.IsNotCheckedOutForOtherUser("DEVICE", Me.DevObj.DevCode, Me.Session.User.UserID, Me._session)
     End Function
 
     Public Overrides Function AddAllowed() As Boolean
@@ -119,24 +119,24 @@ Public NotInheritable Class DevViewData
         ' from the rights check, turns into False instead of propagating.
         Try
             Session.TestItemCountLimits(TargetTypes.Device)
-            Return _session.ActionAllowed(ValleRo.Actions.DevAddMdi)
+            Return _session.ActionAllowed(ActionCodes.DEVICE_ADD)
         Catch ex As Exception
             Return False
         End Try
     End Function
 
     Public Overrides Function DeleteAllowed() As Boolean
-        Return _session.ActionAllowed(ValleRo.Actions.DevAutoDelete) AndAlso Me.DevObj IsNot Nothing AndAlso FensaVik.DbhGeneral.IsNotCheckedOutForOtherUser("DEVICE", Me.DevObj.DevCode, Me.Session.User.UserID, Me._session)
+        Return _session.ActionAllowed(ActionCodes.DEVICE_DELETE) AndAlso Me.DevObj IsNot Nothing AndAlso FensaVik.DbhGeneral.IsNotCheckedOutForOtherUser("DEVICE", Me.DevObj.DevCode, Me.Session.User.UserID, Me._session)
     End Function
 
     Public Function IsAccessibilityViewAllowed() As Boolean
         ' The accessibility tab also needs the full version; the light version hides it even when
         ' the right is granted.
-        Return _session.ActionAllowed(ValleRo.Actions.ShowTab_Access) AndAlso Not _session.GetSAMModuleOptions.OptionLightVersion
+        Return _session.ActionAllowed(ActionCodes.ACCESSIBILITY_VIEW) AndAlso Not _session.GetSAMModuleOptions.OptionLightVersion
     End Function
 
     Public Function IsAccessibilityEditAllowed() As Boolean
-        Return _session.ActionAllowed(ValleRo.Actions.AccessEdit)
+        Return _session.ActionAllowed(ActionCodes.ACCESSIBILITY_EDIT)
     End Function
 
     Protected Overrides Sub ExecuteQuery(ByVal currentState As States)

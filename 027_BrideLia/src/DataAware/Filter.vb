@@ -9,19 +9,19 @@ Public Class Filter
     Private _isPos As Boolean 'To indicate that this is an alternative layer specific for position filtering
 
     Public Function IsAccessibilityViewAllowed() As Boolean
-        Return _session.ActionAllowed(ValleRo.Actions.ShowTab_Access) AndAlso Not _session.GetSAMModuleOptions.OptionLightVersion
+        Return _session.ActionAllowed(ActionCodes.ACCESSIBILITY_VIEW) AndAlso Not _session.GetSAMModuleOptions.OptionLightVersion
     End Function
 
     Public Function IsAccessibilityEditAllowed() As Boolean
-        Return _session.ActionAllowed(ValleRo.Actions.AccessEdit)
+        Return _session.ActionAllowed(ActionCodes.ACCESSIBILITY_EDIT)
     End Function
 
     Public Function IsFilterMaintainAllowed() As Boolean
-        Return _session.ActionAllowed(ValleRo.Actions.FilterMaint)
+        Return _session.ActionAllowed(ActionCodes.FILTER_MAINTAIN)
     End Function
 
     Public Function IsFilterSQLEditorAllowed() As Boolean
-        Return _session.ActionAllowed(ValleRo.Actions.FilterSQLEdit)
+        Return _session.ActionAllowed(ActionCodes.FILTER_SQL_EDITOR)
     End Function
 
     Public Sub Delete() Implements ValleRo.IDeletable.Delete

@@ -49,7 +49,7 @@ Namespace DataAware
             _UnitList = New UnitList
             ' The general unit list starts with no quantity. The trigger amplitude list below is
             ' fixed to Volt.
-            _UnitList.Quantity = Constants.Quantities.UnDef
+            _UnitList.Quantity = Constants.Quantities.UNDEFINED
             _PressureTypeList = New GeneralListBuilder("PRESSTYPE", "VALUE", "CODE")
             _SensorTypeList = New SensorTypeList
             _EXTSensorTypeList = New EXTSensorTypeList
@@ -58,7 +58,7 @@ Namespace DataAware
             _WIREList = New GeneralListBuilder("WIRECOUNT", "VALUE", "CODE")
             _ContactTypeList = New GeneralListBuilder("CONTACTTYPE", "VALUE", "CODE")
             _TrigAmplUnitList = New UnitList
-            _TrigAmplUnitList.Quantity = Constants.Quantities.Volt
+            _TrigAmplUnitList.Quantity = Constants.Quantities.ELECTRICAL
             _WaveFormList = New GeneralListBuilder("WAVEFORM", "VALUE", "CODE")
             _MethodList = New MethodList
             _ChannelList = New ChannelList
@@ -245,13 +245,13 @@ Namespace DataAware
             End If
 
             ' An InFunc with empty ENTITY data from the UI has nothing to validate.
-            If EntityRole = Constants.EntityRoles.InFunc AndAlso dataFromUI("ENTITY").Count = 0 Then
+            If EntityRole = Constants.EntityRoles.Input AndAlso dataFromUI("ENTITY").Count = 0 Then
                 Return
             End If
 
             ' With the flag set, an InFunc record with both category and quantity empty skips the
             ' remaining checks.
-            If DoNotCheckForEmptyFields AndAlso EntityRole = Constants.EntityRoles.InFunc AndAlso dataFromUI("ENTITY")("CATEGORYCODE").ToString() = "" AndAlso dataFromUI("ENTITY")("QUANTITYCODE").ToString() = "" Then
+            If DoNotCheckForEmptyFields AndAlso EntityRole = Constants.EntityRoles.Input AndAlso dataFromUI("ENTITY")("CATEGORYCODE").ToString() = "" AndAlso dataFromUI("ENTITY")("QUANTITYCODE").ToString() = "" Then
                 Return
             End If
 
@@ -265,11 +265,11 @@ Namespace DataAware
             ' AndAlso binds tighter than OrElse. A null quantity raises the RANGE0 error whatever
             ' range0 holds; otherwise range0 must be numeric unless the quantity is None.
             ' IsNumeric of an empty string is False, so an empty field fails too.
-            If dataFromUI("ENTITY")("QUANTITYCODE") Is DBNull.Value OrElse CInt(dataFromUI("ENTITY")("QUANTITYCODE")) <> Constants.Quantities.None AndAlso Not IsNumeric(range0) Then
+            If dataFromUI("ENTITY")("QUANTITYCODE") Is DBNull.Value OrElse CInt(dataFromUI("ENTITY")("QUANTITYCODE")) <> Constants.Quantities.UNDEFINED AndAlso Not IsNumeric(range0) Then
                 Throw New ValleRo.BxInvalidDataException("ENTITY", "RANGE0", _session.UIText.GetMessageText("err_numeric_value_needed", "Field not allowed to be empty and it must have numeric value."))
             End If
 
-            If CInt(dataFromUI("ENTITY")("QUANTITYCODE")) <> Constants.Quantities.None AndAlso Not IsNumeric(range100) Then
+            If CInt(dataFromUI("ENTITY")("QUANTITYCODE")) <> Constants.Quantities.UNDEFINED AndAlso Not IsNumeric(range100) Then
                 Throw New ValleRo.BxInvalidDataException("ENTITY", "RANGE100", _session.UIText.GetMessageText("err_numeric_value_needed", "Field not allowed to be empty and it must have numeric value."))
             End If
 
@@ -290,10 +290,10 @@ Namespace DataAware
             ' Default for an empty unit: the Switch category is checked first and gets the Switch
             ' unit; quantity None gets the None unit; anything else is an error.
             If IsDBNull(dataFromUI("ENTITY")("RANGEUNITCODE")) Then
-                If Not IsDBNull(dataFromUI("ENTITY")("CATEGORYCODE")) AndAlso CInt(dataFromUI("ENTITY")("CATEGORYCODE")) = Constants.Categories.Switch Then
-                    dataFromUI("ENTITY")("RANGEUNITCODE") = Constants.Units.Switch
-                ElseIf Not IsDBNull(dataFromUI("ENTITY")("QUANTITYCODE")) AndAlso CInt(dataFromUI("ENTITY")("QUANTITYCODE")) = Constants.Quantities.None Then
-                    dataFromUI("ENTITY")("RANGEUNITCODE") = Constants.Units.None
+                If Not IsDBNull(dataFromUI("ENTITY")("CATEGORYCODE")) AndAlso CInt(dataFromUI("ENTITY")("CATEGORYCODE")) = Constants.Categories.SwitchState Then
+                    dataFromUI("ENTITY")("RANGEUNITCODE") = Constants.Units.STATUS
+                ElseIf Not IsDBNull(dataFromUI("ENTITY")("QUANTITYCODE")) AndAlso CInt(dataFromUI("ENTITY")("QUANTITYCODE")) = Constants.Quantities.UNDEFINED Then
+                    dataFromUI("ENTITY")("RANGEUNITCODE") = Constants.Units.UNDEFINED
                 Else
                     Throw New ValleRo.BxInvalidDataException("ENTITY", "RANGEUNITCODE", _session.UIText.GetMessageText("err_empty_unit_field", "Unit field not allowed to be empty."))
                 End If

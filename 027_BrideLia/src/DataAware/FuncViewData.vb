@@ -414,7 +414,7 @@ Namespace DataAware
                 _OutputEntityData.EntitityCode = GetEntityCode(FuncObj.FuncCode, EntityRoles.OUTPUT)
                 _OutputEntityData.FuncCode = FuncObj.FuncCode
 
-                _SupplyEntityData.EntitityCode = GetEntityCode(FuncObj.FuncCode, EntityRoles.SUPPLY_SIDE)
+                _SupplyEntityData.EntitityCode = GetEntityCode(FuncObj.FuncCode, EntityRoles.Supply)
                 _SupplyEntityData.FuncCode = FuncObj.FuncCode
 
                 ' A procedure without a scale row gets FuncScaleCode 0.
@@ -464,7 +464,7 @@ Namespace DataAware
             ''If the Output Category entity is an event, then set the EVENTCLASSCODE in the database to indicate an Event
             '' Set procedure type flags
 
-            If _OutputEntityData.OutputCategoryEntity = EntityCategories.Event Then
+            If _OutputEntityData.OutputCategoryEntity = ValtaRa.Constants.Categories.SwitchState Then
                 _dalFunction.DsFunction1.FUNC(0).EVENTCLASSCODE = 2
             ElseIf IsScale Then
                 _dalFunction.DsFunction1.FUNC(0).EVENTCLASSCODE = 3
@@ -569,7 +569,7 @@ Namespace DataAware
             If IsCheckList Then
                 DbhGeneral.SetFieldInTable(FuncObj.FuncCode, 0, "FUNC", "TRANSFCODE", "FUNCCODE", _session)
                 _dalFunction.DsFunction1.FUNC(0)("TRANSFCODE") = 0
-            ElseIf _OutputEntityData.OutputCategoryEntity = EntityCategories.Event Then
+            ElseIf _OutputEntityData.OutputCategoryEntity = ValtaRa.Constants.Categories.SwitchState Then
                 DbhGeneral.SetFieldInTable(FuncObj.FuncCode, 256, "FUNC", "TRANSFCODE", "FUNCCODE", _session)
                 _dalFunction.DsFunction1.FUNC(0)("TRANSFCODE") = 256
             End If
@@ -658,8 +658,8 @@ Namespace DataAware
                             'copy the reference docs from the original procedure
                             'first remove all documents which were stuck to the copy
                             'then copy reference documents
-                            FensaVik.DbhDocumentLink.DeleteAllDocumentsForParent(posdevfunccode, ParentTypes.PROCEDURE, Me.Session)
-                            FensaVik.DbhDocumentLink.CopyDocumentList(Me.FuncObj.FuncCode, posdevfunccode, ParentTypes.PROCEDURE, _
+                            FensaVik.DbhDocumentLink.DeleteAllDocumentsForParent(posdevfunccode, ParentTypes.CALPROCEDURE, Me.Session)
+                            FensaVik.DbhDocumentLink.CopyDocumentList(Me.FuncObj.FuncCode, posdevfunccode, ParentTypes.CALPROCEDURE, _
                                 _session.DbConnection, _session.DbTransaction)
 
                             'in edit mode also update function type settings

@@ -627,17 +627,17 @@ Public NotInheritable Class ManufacturViewData
   ''' </summary>
   Public Overrides Function EditAllowed() As Boolean
     Return (Me._session.ActionAllowed(-2190) Or _
-             Me._session.ActionAllowed(TalbedexMenuActionIDs.LINK_OBJECT))
+             Me._session.ActionAllowed(ActionCodes.DEVICE_MODEL_EDIT))
   End Function
 
   Public Overrides Function AddAllowed() As Boolean
     Return (Me._session.ActionAllowed(-2190) Or _
-             Me._session.ActionAllowed(TalbedexMenuActionIDs.LINK_OBJECT))
+             Me._session.ActionAllowed(ActionCodes.DEVICE_MODEL_EDIT))
   End Function
 
   Public Overrides Function DeleteAllowed() As Boolean
     Return (Me._session.ActionAllowed(-2190) Or _
-             Me._session.ActionAllowed(TalbedexMenuActionIDs.LINK_OBJECT))
+             Me._session.ActionAllowed(ActionCodes.DEVICE_MODEL_EDIT))
   End Function
 
   Protected Overrides Sub ExecuteQuery(ByVal currentState As States)
@@ -815,7 +815,7 @@ Public NotInheritable Class ModelViewData
       If Not MyBase.Session Is Nothing Then
         ' The manufacturer list allows new entries with LINK_OBJECT, and the process connection
         ' list with action -2060.
-        Me._ManufacturerList.AddNewAllowed = Me._session.ActionAllowed(TalbedexMenuActionIDs.LINK_OBJECT)
+        Me._ManufacturerList.AddNewAllowed = Me._session.ActionAllowed(ActionCodes.DEVICE_MODEL_EDIT)
         Me._ProcessConnectionList.AddNewAllowed = Me._session.ActionAllowed(-2060)
       End If
     End Set
@@ -859,15 +859,15 @@ Public NotInheritable Class ModelViewData
 #Region " Overrides"
 
   Public Overrides Function EditAllowed() As Boolean
-    Return Me._session.ActionAllowed(TalbedexMenuActionIDs.LINK_OBJECT)
+    Return Me._session.ActionAllowed(ActionCodes.DEVICE_MODEL_EDIT)
   End Function
 
   Public Overrides Function AddAllowed() As Boolean
-    Return Me._session.ActionAllowed(TalbedexMenuActionIDs.LINK_OBJECT)
+    Return Me._session.ActionAllowed(ActionCodes.DEVICE_MODEL_EDIT)
   End Function
 
   Public Overrides Function DeleteAllowed() As Boolean
-    Return Me._session.ActionAllowed(TalbedexMenuActionIDs.LINK_OBJECT)
+    Return Me._session.ActionAllowed(ActionCodes.DEVICE_MODEL_EDIT)
   End Function
 
   Protected Overrides Sub ExecuteQuery(ByVal currentState As States)

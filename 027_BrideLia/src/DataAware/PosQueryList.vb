@@ -27,7 +27,7 @@ Public Class PosQueryList
     End Function
 
     Public Function GetDefaultQuery() As RenleRo.QueryBase
-        Dim gs As GeneralSettings
+        Dim gs As AppSettings.GeneralSettingsClass
 
         ' When started with a position ID parameter, the all-positions query is used whatever the
         ' configured default is.

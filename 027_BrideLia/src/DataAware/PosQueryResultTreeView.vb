@@ -202,11 +202,11 @@ Public Class PosQueryResultTreeView
         End Set
     End Property
 
-    Public Property Filter() As Filter
+    Public Property Filter() As RenleRo.Filter
         Get
             Return _Filter
         End Get
-        Set(ByVal Value As Filter)
+        Set(ByVal Value As RenleRo.Filter)
             CheckSessionLoggedIn()
 
             If _Filter Is Nothing And Value Is Nothing Then Exit Property

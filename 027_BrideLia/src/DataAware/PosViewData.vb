@@ -75,9 +75,9 @@ Public NotInheritable Class PosViewData
             If Not MyBase.Session Is Nothing Then
                 ' Add-new in each lookup list follows the user's rights. The lists receive the
                 ' session even when it is Nothing, but rights are read only for a real session.
-                _ProcessMediumList.AddNewAllowed = _session.ActionAllowed(BxActionType.ProcessMediumAdd)
-                _ProcessConnectionList.AddNewAllowed = _session.ActionAllowed(BxActionType.ProcessConnectAdd)
-                _ModelManufList.AddNewAllowed = _session.ActionAllowed(BxActionType.ModelManufAdd)
+                _ProcessMediumList.AddNewAllowed = _session.ActionAllowed(ActionCodes.PROCESS_MEDIUM_EDIT)
+                _ProcessConnectionList.AddNewAllowed = _session.ActionAllowed(ActionCodes.PROCESS_CONNECTION_EDIT)
+                _ModelManufList.AddNewAllowed = _session.ActionAllowed(ActionCodes.DEVICE_MODEL_EDIT)
             End If
         End Set
     End Property
@@ -103,11 +103,11 @@ Public NotInheritable Class PosViewData
             Throw New System.NotSupportedException(Me.GetType.ToString & " can't handle objects of type" & renleRo.GetType.ToString)
         End If
         ' Access is refused only when the user has none of these five position rights.
-        If Not _session.ActionAllowed(BxActionType.DevAddAsPart) And _
-            Not _session.ActionAllowed(BxActionType.PosEdit) And _
-            Not _session.ActionAllowed(BxActionType.PosEditSetup) And _
-            Not _session.ActionAllowed(BxActionType.PosDelete) And _
-            Not _session.ActionAllowed(BxActionType.PosDataViewing) Then
+        If Not _session.ActionAllowed(ActionCodes.LINK) And _
+            Not _session.ActionAllowed(ActionCodes.POSITION_EDIT) And _
+            Not _session.ActionAllowed(ActionCodes.POSITION_ADD) And _
+            Not _session.ActionAllowed(ActionCodes.POSITION_DELETE) And _
+            Not _session.ActionAllowed(ActionCodes.POSITION_VIEW) Then
             Throw New BxAccessDeniedException(_session.UIText)
         End If
     End Sub
@@ -142,7 +142,7 @@ Public NotInheritable Class PosViewData
     Public Overrides Function EditAllowed() As Boolean
         ' AndAlso stops before the checkout lookup when there is no position. A position checked
         ' out by another user cannot be edited.
-        Return _session.ActionAllowed(BxActionType.PosEdit) AndAlso Not PosObj Is Nothing AndAlso DbhGeneral.IsNotCheckedOutForOtherUser("POSITION", PosObj.PosCode, Me.Session.User.UserID, Me.Session)
+        Return _session.ActionAllowed(ActionCodes.POSITION_EDIT) AndAlso Not PosObj Is Nothing AndAlso DbhGeneral.IsNotCheckedOutForOtherUser("POSITION", PosObj.PosCode, Me.Session.User.UserID, Me.Session)
     End Function
 
     Public Overrides Function AddAllowed() As Boolean
@@ -152,7 +152,7 @@ Public NotInheritable Class PosViewData
         ' instead of being raised.
         Try
             Me.Session.TestItemCountLimits(TargetTypes.Position)
-            tmp = _session.ActionAllowed(BxActionType.PosEditSetup)
+            tmp = _session.ActionAllowed(ActionCodes.POSITION_ADD)
         Catch ex As Exception
             tmp = False
         End Try
@@ -163,7 +163,7 @@ Public NotInheritable Class PosViewData
     Public Overrides Function DeleteAllowed() As Boolean
         ' The same rule as editing applies: the right, a loaded position, and no checkout by
         ' another user.
-        Return _session.ActionAllowed(BxActionType.PosDelete) AndAlso Not PosObj Is Nothing AndAlso DbhGeneral.IsNotCheckedOutForOtherUser("POSITION", PosObj.PosCode, Me.Session.User.UserID, Me.Session)
+        Return _session.ActionAllowed(ActionCodes.POSITION_DELETE) AndAlso Not PosObj Is Nothing AndAlso DbhGeneral.IsNotCheckedOutForOtherUser("POSITION", PosObj.PosCode, Me.Session.User.UserID, Me.Session)
     End Function
 
     Public Function GetPlantPath(ByVal plantCode As Integer) As String
@@ -171,16 +171,16 @@ Public NotInheritable Class PosViewData
     End Function
 
     Public Function IsPlantEditAllowed() As Boolean
-        Return _session.ActionAllowed(BxActionType.PlantEditInPlantSetup)
+        Return _session.ActionAllowed(ActionCodes.PLANT_STRUCTURE_EDIT)
     End Function
 
     Public Function IsAccessibilityViewAllowed() As Boolean
         ' Accessibility view is hidden in the light version even when the right is granted.
-        Return _session.ActionAllowed(BxActionType.AccessPosView) AndAlso Not _session.GetSAMModuleOptions.OptionLightVersion
+        Return _session.ActionAllowed(ActionCodes.ACCESSIBILITY_VIEW) AndAlso Not _session.GetSAMModuleOptions.OptionLightVersion
     End Function
 
     Public Function IsAccessibilityEditAllowed() As Boolean
-        Return _session.ActionAllowed(BxActionType.AccessPosEdit)
+        Return _session.ActionAllowed(ActionCodes.ACCESSIBILITY_EDIT)
     End Function
 
     Public Function CopyPosID() As Boolean

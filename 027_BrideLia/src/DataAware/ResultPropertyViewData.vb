@@ -53,10 +53,10 @@ Public NotInheritable Class ResultPropertyViewData
             Throw New NotSupportedException(Me.GetType.ToString & " can't handle objects of type" & renleRo.GetType.ToString)
         End If
 
-        If _session.ActionAllowed(BxConst.ActionIDsAutoAllowed.AA_ET_DATAVIEW_RESULT) = False And _
-        _session.ActionAllowed(BxConst.ActionIDsAutoAllowed.AA_EDITRECORDS_ONINPLACE_RESULT) = False And _
-        _session.ActionAllowed(BxConst.ActionIDsAutoAllowed.AA_DELETERECORDS_ONINPLACE_RESULT) = False And _
-        _session.ActionAllowed(BxConst.ActionIDsAutoAllowed.AA_ADDFUNCTION_RESULT) = False Then _
+        If _session.ActionAllowed(ActionCodes.CALIBRATION_VIEW) = False And _
+        _session.ActionAllowed(ActionCodes.CALIBRATION_EDIT) = False And _
+        _session.ActionAllowed(ActionCodes.CALIBRATION_DELETE) = False And _
+        _session.ActionAllowed(ActionCodes.MANUAL_CALIBRATION_DATA_ENTRY) = False Then _
          Throw New BxAccessDeniedException(_session.UIText)
 
     End Sub

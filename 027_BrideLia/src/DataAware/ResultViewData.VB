@@ -44,10 +44,10 @@ Public NotInheritable Class ResultViewData
             Throw New NotSupportedException(Me.GetType.ToString & " can't handle objects of type" & renleRo.GetType.ToString)
         End If
 
-        If _session.ActionAllowed(BxConst.ActionIDsAutoAllowed.AA_ET_DATAVIEW_RESULT) = False And _
-        _session.ActionAllowed(BxConst.ActionIDsAutoAllowed.AA_EDITRECORDS_ONINPLACE_RESULT) = False And _
-        _session.ActionAllowed(BxConst.ActionIDsAutoAllowed.AA_DELETERECORDS_ONINPLACE_RESULT) = False And _
-        _session.ActionAllowed(BxConst.ActionIDsAutoAllowed.AA_ADDFUNCTION_RESULT) = False Then _
+        If _session.ActionAllowed(ActionCodes.CALIBRATION_VIEW) = False And _
+        _session.ActionAllowed(ActionCodes.CALIBRATION_EDIT) = False And _
+        _session.ActionAllowed(ActionCodes.CALIBRATION_DELETE) = False And _
+        _session.ActionAllowed(ActionCodes.MANUAL_CALIBRATION_DATA_ENTRY) = False Then _
          Throw New BxAccessDeniedException(_session.UIText)
 
 
@@ -102,7 +102,7 @@ Public NotInheritable Class ResultViewData
 
     Public Overrides Function EditAllowed() As Boolean
 
-        Return _session.ActionAllowed(BxConst.ActionIDsAutoAllowed.AA_EDITRECORDS_ONINPLACE_RESULT) AndAlso
+        Return _session.ActionAllowed(ActionCodes.CALIBRATION_EDIT) AndAlso
         Not ResultObj Is Nothing AndAlso
         CType(_ownerFuncCode, Integer) <> CType(0, Integer) AndAlso
         CType(_ownerFuncCode, Integer) <> CType(Int32.MinValue, Integer) AndAlso
@@ -113,7 +113,7 @@ Public NotInheritable Class ResultViewData
 
     Public Overrides Function DeleteAllowed() As Boolean
 
-        Return _session.ActionAllowed(BxConst.ActionIDsAutoAllowed.AA_DELETERECORDS_ONINPLACE_RESULT) AndAlso
+        Return _session.ActionAllowed(ActionCodes.CALIBRATION_DELETE) AndAlso
                Not ResultObj Is Nothing AndAlso
                CType(_ownerFuncCode, Integer) <> CType(0, Integer) AndAlso
                CType(_ownerFuncCode, Integer) <> CType(Int32.MinValue, Integer) AndAlso
@@ -165,7 +165,7 @@ Public NotInheritable Class ResultViewData
 
             If currentState = DataFormBase.States.ADD_NEW Then
                 Dim iCode As Integer ' hold the code of the last added entry for new result ID
-                iCode = GetCodeForLastAddedRecord("EVENTHISTORY", "EVENTCODE", _session.DbConnection, _session.DbTransaction)
+                iCode = ValleRo.Helpers.GetCodeForLastAddedRecord("EVENTHISTORY", "EVENTCODE", _session.DbConnection, _session.DbTransaction)
                 dalEventHistory.DsEventHistory1.Clear()
                 dalEventHistory.daEventHistory.SelectCommand.Parameters("EVENTCODE").Value = iCode
                 dalEventHistory.daEventHistory.Fill(dalEventHistory.DsEventHistory1, "EVENTHISTORY")

@@ -75,7 +75,7 @@ Public NotInheritable Class SetViewData
     End Property
 
     Public Overrides Function EditAllowed() As Boolean
-        Return _session.ActionAllowed(BxConst.ActionIDsAutoAllowed.AA_ET_ADMIN_SETS)
+        Return _session.ActionAllowed(ActionCodes.SET_MAINTAIN)
     End Function
 
     Public Overrides Function AddAllowed() As Boolean
@@ -85,7 +85,7 @@ Public NotInheritable Class SetViewData
     End Function
 
     Public Overrides Function DeleteAllowed() As Boolean
-        Return _session.ActionAllowed(BxConst.ActionIDsAutoAllowed.AA_ET_ADMIN_SETS)
+        Return _session.ActionAllowed(ActionCodes.SET_MAINTAIN)
     End Function
 
 
@@ -152,7 +152,7 @@ Public NotInheritable Class SetViewData
                 ' The generated code is not known in the dataset after the insert. It is fetched
                 ' and the row is read again, and the line after the Try relies on row 0 holding
                 ' the stored set.
-                iCode = GetCodeForLastAddedRecord("SETDESCRIPTION", "CODE", _session.DbConnection, _session.DbTransaction)
+                iCode = ValleRo.Helpers.GetCodeForLastAddedRecord("SETDESCRIPTION", "CODE", _session.DbConnection, _session.DbTransaction)
                 dalSet.DsSet1.Clear()
                 dalSet.daSet.SelectCommand.Parameters("CODE").Value = iCode
                 dalSet.daSet.Fill(dalSet.DsSet1, "SETDESCRIPTION")

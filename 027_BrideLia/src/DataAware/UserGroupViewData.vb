@@ -62,7 +62,7 @@ Namespace DataAware
             If _session.AppSettings.UserSecurity.SiteGroupEnabled Then
                 Return _session.User.Supervisor
             Else
-                Return _session.ActionAllowed(aeMenuItem.mnPersons)
+                Return _session.ActionAllowed(ActionCodes.USER_AND_USER_GROUP_MAINTAIN)
             End If
         End Function
 
@@ -70,7 +70,7 @@ Namespace DataAware
             If _session.AppSettings.UserSecurity.SiteGroupEnabled Then
                 Return _session.User.Supervisor
             Else
-                Return _session.ActionAllowed(aeMenuItem.mnPersons)
+                Return _session.ActionAllowed(ActionCodes.USER_AND_USER_GROUP_MAINTAIN)
             End If
         End Function
 
@@ -78,7 +78,7 @@ Namespace DataAware
             If _session.AppSettings.UserSecurity.SiteGroupEnabled Then
                 Return _session.User.Supervisor
             Else
-                Return _session.ActionAllowed(aeMenuItem.mnPersons)
+                Return _session.ActionAllowed(ActionCodes.USER_AND_USER_GROUP_MAINTAIN)
             End If
         End Function
         ''' <summary>

@@ -286,7 +286,7 @@ Namespace DataAware
                 ' The document list also needs to be updated when directory changes
                 ' (this function also updates history list)
                 If origUserObj.DbCode <> UserObj.DbCode Then
-                    DbhDocumentLink.CreateDocumentListHistory(origUserObj.DbCode, UserObj.DbCode, ValtaRa.Constants.ParentTypes.User, _session)
+                    DbhDocumentLink.CreateDocumentListHistory(origUserObj.DbCode, UserObj.DbCode, ValtaRa.Constants.ParentTypes.PERSON, _session)
                 End If
             End If
 

@@ -1,0 +1,6 @@
+namespace CalteRix
+{
+	internal static class DisplayInstrumentToOperatorHelper
+	{
+	}
+}

@@ -1,0 +1,28 @@
+Imports System.Reflection
+Imports System.Text.RegularExpressions
+Imports FensaVik
+Imports ValleRo.RenleRo
+
+''' <summary>Commands and SQL the data handlers build from their callers' input, and the conversion steps.</summary>
+Public Class DbhCommandTests
+
+    <Fact>
+    Public Sub SiteAccessibilityQueryNamesTheCallersTableObjectAndUser()
+        Dim sql As String = DbhUser.BuildSiteAccessibilityQuery("DEVICEACCESSIBILITY", "DEVCODE", 315, New User("Tester", 42))
+
+        Assert.Equal("SELECT PERSONGROUP.CODE, PERSONGROUP.NAME FROM PERSONGROUP INNER JOIN DEVICEACCESSIBILITY " &
+                     "ON PERSONGROUP.CODE = DEVICEACCESSIBILITY.PGRPCODE WHERE (DEVICEACCESSIBILITY.DEVCODE = 315) " &
+                     "AND (PERSONGROUP.ISSITEGROUP = 1) AND (PERSONGROUP.CODE IN (SELECT PGRPCODE FROM PERSONLINK WHERE PERSONCODE = 42)) " &
+                     "ORDER BY PERSONGROUP.NAME", sql)
+    End Sub
+
+    <Fact>
+    Public Sub ConversionHasAStepForEveryVersionFromOneElevenToOneThirtyTwo()
+        Dim steps = GetType(DbhDBConversion).GetMethods(BindingFlags.Instance Or BindingFlags.NonPublic) _
+            .Select(Function(m) Regex.Match(m.Name, "^ConvertToVersion_1_(\d+)$")) _
+            .Where(Function(m) m.Success).Select(Function(m) Integer.Parse(m.Groups(1).Value)).OrderBy(Function(v) v).ToList()
+
+        Assert.Equal(Enumerable.Range(11, 22).ToList(), steps)
+    End Sub
+
+End Class
