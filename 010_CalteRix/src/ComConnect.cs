@@ -387,5 +387,14 @@ namespace CalteRix
             if (cboCalibratorIndexChanged != null)
                 cboCalibratorIndexChanged();
         }
+
+        /// <summary>
+        /// The calibrator, port and manufacturer lists change only by mouse selection: a typed
+        /// key would jump the selection and start a new connection attempt.
+        /// </summary>
+        private void TestKeyPress(object sender, KeyPressEventArgs e)
+        {
+            e.Handled = true;
+        }
     }
 }

@@ -10,11 +10,9 @@ using ValleRo;
 using ValtaRa;
 using ValleRo.RenleRo;
 using ValtaRa.Exceptions;
-//MOBILE
 using RalvaRa;
 using TalbedexLang;
 using Calibrator = ValtaRa.Calibrator;
-using static CalteRix.DisplayInstrumentToOperatorHelper;
 
 namespace CalteRix
 {

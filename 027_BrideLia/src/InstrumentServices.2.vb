@@ -110,7 +110,7 @@ Partial Public Class InstrumentServices
                                 ' reset-point module ID, and the reverse holds too.
                                 For Each result As ResultPointSwitch In repeatResults.ResultPoints
                                     Dim calID As CalibratorID = Nothing
-                                    Dim calibratorListSP As New List(Of Calibrator)
+                                    Dim calibratorListSP As New List(Of ValtaRa.Calibrator)
 
                                     If result.SetPoint.CalibratorID IsNot Nothing AndAlso result.SetPoint.CalibratorID.Count > 0 Then
                                         For Each calID In result.SetPoint.CalibratorID
@@ -134,7 +134,7 @@ Partial Public Class InstrumentServices
                                         For Each modID In result.SetPoint.ModuleID
                                             modID.Manufacturer = dbIOCalibrator.AdaptManufacturer(modID.Manufacturer, _session.DbConnection, _session.DbTransaction)
                                             Dim modCal As ValtaRa.MeasModule = Nothing
-                                            For Each cal As Calibrator In calibratorListSP
+                                            For Each cal As ValtaRa.Calibrator In calibratorListSP
                                                 modCal = cal.IOModules.GetModuleByModuleID(modID)
                                                 If modCal IsNot Nothing Then
                                                     Exit For
@@ -150,7 +150,7 @@ Partial Public Class InstrumentServices
                                         Next
                                     End If
                                     Dim calIDReset As CalibratorID = Nothing
-                                    Dim calibratorListRP As New List(Of Calibrator)
+                                    Dim calibratorListRP As New List(Of ValtaRa.Calibrator)
                                     If result.ResetPoint.CalibratorID IsNot Nothing AndAlso result.ResetPoint.CalibratorID.Count > 0 Then
                                         For Each calIDReset In result.ResetPoint.CalibratorID
                                             calIDReset.Manufacturer = dbIOCalibrator.AdaptManufacturer(calIDReset.Manufacturer, _session.DbConnection, _session.DbTransaction)
@@ -170,7 +170,7 @@ Partial Public Class InstrumentServices
                                         For Each modIDReset In result.ResetPoint.ModuleID
                                             modIDReset.Manufacturer = dbIOCalibrator.AdaptManufacturer(modIDReset.Manufacturer, _session.DbConnection, _session.DbTransaction)
                                             Dim modCal As ValtaRa.MeasModule = Nothing
-                                            For Each cal As Calibrator In calibratorListRP
+                                            For Each cal As ValtaRa.Calibrator In calibratorListRP
                                                 modCal = cal.IOModules.GetModuleByModuleID(modIDReset)
                                                 If modCal IsNot Nothing Then
                                                     Exit For
@@ -195,7 +195,7 @@ Partial Public Class InstrumentServices
                                 ' first match wins. The module check repeats once per calibrator
                                 ' ID.
                                 For Each result As ResultPointScale In repeatResults.ResultPoints
-                                    Dim calibrator As Calibrator = Nothing
+                                    Dim calibrator As ValtaRa.Calibrator = Nothing
                                     If result.InputVar.CalibratorID IsNot Nothing Then
                                         For Each calID As CalibratorID In result.InputVar.CalibratorID
                                             calID.Manufacturer = dbIOCalibrator.AdaptManufacturer(calID.Manufacturer, _session.DbConnection, _session.DbTransaction)
@@ -211,7 +211,7 @@ Partial Public Class InstrumentServices
                                                 If result.InputVar.ModuleID IsNot Nothing Then
                                                     For Each modID As ModuleID In result.InputVar.ModuleID
                                                         modID.Manufacturer = dbIOCalibrator.AdaptManufacturer(modID.Manufacturer, _session.DbConnection, _session.DbTransaction)
-                                                        Dim calibratorMod As Calibrator = Nothing
+                                                        Dim calibratorMod As ValtaRa.Calibrator = Nothing
                                                         ' Stops at the first calibrator of the point that
                                                         ' owns this module. If none owns it, modCal stays
                                                         ' Nothing and the point is rejected.
@@ -247,7 +247,7 @@ Partial Public Class InstrumentServices
                                 For Each result As ResultPointXmtr In repeatResults.ResultPoints
                                     'input/setpoint
                                     Dim calIDin As CalibratorID = Nothing
-                                    Dim calibratorListmaster As New List(Of Calibrator)
+                                    Dim calibratorListmaster As New List(Of ValtaRa.Calibrator)
                                     If result.InputVar.CalibratorID IsNot Nothing AndAlso result.InputVar.CalibratorID.Count > 0 Then
                                         For Each calIDin In result.InputVar.CalibratorID
                                             calIDin.Manufacturer = dbIOCalibrator.AdaptManufacturer(calIDin.Manufacturer, _session.DbConnection, _session.DbTransaction)
@@ -266,7 +266,7 @@ Partial Public Class InstrumentServices
                                         For Each modIDin In result.InputVar.ModuleID
                                             modIDin.Manufacturer = dbIOCalibrator.AdaptManufacturer(modIDin.Manufacturer, _session.DbConnection, _session.DbTransaction)
                                             Dim modCal As ValtaRa.MeasModule = Nothing
-                                            For Each cal As Calibrator In calibratorListmaster
+                                            For Each cal As ValtaRa.Calibrator In calibratorListmaster
                                                 modCal = cal.IOModules.GetModuleByModuleID(modIDin)
                                                 If modCal IsNot Nothing Then
                                                     Exit For
@@ -283,7 +283,7 @@ Partial Public Class InstrumentServices
                                     End If
                                     ' output/reset point
                                     Dim calIDout As CalibratorID = Nothing
-                                    Dim calibratorListSlave As New List(Of Calibrator)
+                                    Dim calibratorListSlave As New List(Of ValtaRa.Calibrator)
                                     If result.OutputVar.CalibratorID IsNot Nothing AndAlso result.OutputVar.CalibratorID.Count > 0 Then
                                         For Each calIDout In result.OutputVar.CalibratorID
                                             calIDout.Manufacturer = dbIOCalibrator.AdaptManufacturer(calIDout.Manufacturer, _session.DbConnection, _session.DbTransaction)
@@ -303,7 +303,7 @@ Partial Public Class InstrumentServices
                                         For Each modIDout In result.OutputVar.ModuleID
                                             modIDout.Manufacturer = dbIOCalibrator.AdaptManufacturer(modIDout.Manufacturer, _session.DbConnection, _session.DbTransaction)
                                             Dim modCal As ValtaRa.MeasModule = Nothing
-                                            For Each cal As Calibrator In calibratorListSlave
+                                            For Each cal As ValtaRa.Calibrator In calibratorListSlave
                                                 modCal = cal.IOModules.GetModuleByModuleID(modIDout)
                                                 If modCal IsNot Nothing Then
                                                     Exit For

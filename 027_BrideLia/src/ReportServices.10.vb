@@ -273,7 +273,7 @@ Partial Public Class ReportServices
                         ' whether the stored points are outputs. The points themselves are read by
                         ' a second query below.
                         DirectCast(cmdSelResHisNominalPoints.Parameters.Item("CODE"), IDataParameter).Value = resObj.RepeatCode
-                        DirectCast(cmdSelResHisNominalPoints.Parameters.Item("ENTITYROLECODE"), IDataParameter).Value = ValtaRa.Constants.EntityRoles.PROCESSTRANSFERFUNCTION
+                        DirectCast(cmdSelResHisNominalPoints.Parameters.Item("ENTITYROLECODE"), IDataParameter).Value = ValtaRa.Constants.EntityRoles.Output
                         dr = cmdSelResHisNominalPoints.ExecuteReader(CommandBehavior.SingleResult)
                         Dim bReadInputPoints As Boolean
                         Dim NominalPointsOfTF As ArrayList
@@ -304,7 +304,7 @@ Partial Public Class ReportServices
                         If Not bReadInputPoints Then
                             cmdSelResHisNominalPoints.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
                             DirectCast(cmdSelResHisNominalPoints.Parameters.Item("CODE"), IDataParameter).Value = resObj.RepeatCode
-                            DirectCast(cmdSelResHisNominalPoints.Parameters.Item("ENTITYROLECODE"), IDataParameter).Value = ValtaRa.Constants.EntityRoles.CALPOINT
+                            DirectCast(cmdSelResHisNominalPoints.Parameters.Item("ENTITYROLECODE"), IDataParameter).Value = ValtaRa.Constants.EntityRoles.Input
                             dr = cmdSelResHisNominalPoints.ExecuteReader(CommandBehavior.SingleResult)
                             ' No slope is passed on this path, unlike the path without user
                             ' defined points. tblnomremark goes in only with the cal point rows.
@@ -313,7 +313,7 @@ Partial Public Class ReportServices
                         Else
                             cmdSelResHisNominalPoints.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
                             DirectCast(cmdSelResHisNominalPoints.Parameters.Item("CODE"), IDataParameter).Value = resObj.RepeatCode
-                            DirectCast(cmdSelResHisNominalPoints.Parameters.Item("ENTITYROLECODE"), IDataParameter).Value = ValtaRa.Constants.EntityRoles.PROCESSTRANSFERFUNCTION
+                            DirectCast(cmdSelResHisNominalPoints.Parameters.Item("ENTITYROLECODE"), IDataParameter).Value = ValtaRa.Constants.EntityRoles.Output
                             dr = cmdSelResHisNominalPoints.ExecuteReader(CommandBehavior.SingleResult)
                             NominalPointsOfTF = GetNominalResultPoints(dr, False, Nothing, tblnomremark)
                             If Not dr.IsClosed Then dr.Close()
@@ -329,7 +329,7 @@ Partial Public Class ReportServices
                         ' no rows. The rounding default comes from Value.UseAwayFromZeroRounding
                         ' and the interpolation default is LINEAREX.
                         Dim roundAwayFromZero As Boolean = Value.UseAwayFromZeroRounding
-                        Dim intMode As InterpolationModes = InterpolationModes.LINEAREX
+                        Dim intMode As InterpolationModes = InterpolationModes.Undefined
 
                         'render the reading values into instance
                         Dim TfPoints As ArrayList
@@ -467,7 +467,7 @@ Partial Public Class ReportServices
                     DirectCast(cmdSelResHisNominalPoints.Parameters.Item("CODE"), IDataParameter).Value = resObj.RepeatCode
                     ' The CALPOINT rows give the input series and are the only call that gets
                     ' tblnomremark. The PROCESSTRANSFERFUNCTION rows below give the output series.
-                    DirectCast(cmdSelResHisNominalPoints.Parameters.Item("ENTITYROLECODE"), IDataParameter).Value = ValtaRa.Constants.EntityRoles.CALPOINT
+                    DirectCast(cmdSelResHisNominalPoints.Parameters.Item("ENTITYROLECODE"), IDataParameter).Value = ValtaRa.Constants.EntityRoles.Input
                     dr = cmdSelResHisNominalPoints.ExecuteReader(CommandBehavior.SingleResult)
 
                     'get the nominal points
@@ -477,7 +477,7 @@ Partial Public Class ReportServices
                     ' Only ENTITYROLECODE changes from the call above; dr now refers to the new
                     ' reader.
                     DirectCast(cmdSelResHisNominalPoints.Parameters.Item("CODE"), IDataParameter).Value = resObj.RepeatCode
-                    DirectCast(cmdSelResHisNominalPoints.Parameters.Item("ENTITYROLECODE"), IDataParameter).Value = ValtaRa.Constants.EntityRoles.PROCESSTRANSFERFUNCTION
+                    DirectCast(cmdSelResHisNominalPoints.Parameters.Item("ENTITYROLECODE"), IDataParameter).Value = ValtaRa.Constants.EntityRoles.Output
                     dr = cmdSelResHisNominalPoints.ExecuteReader(CommandBehavior.SingleResult)
                     'get the nominal points
                     SwOpSeries = GetNominalResultPoints(dr, False, slope, Nothing)

@@ -26,7 +26,7 @@ Partial Public Class ReportServices
     ''' on every path. Reading stops at the first row with another PROCCODE, so rows must be grouped
     ''' by step and only the first step is used.
     ''' </summary>
-    Private Function GetNominalPoints(TableName As String, getInputPoints As Boolean, dbReader As IDataReader, slope As Double) As ArrayList
+    Private Function GetNominalPoints(TableName As String, getInputPoints As Boolean, dbReader As IDataReader, Optional slope As Double = 0) As ArrayList
         Dim point As New Value
         Dim pts As New ArrayList
         Dim tmp1, tmp2 As String

@@ -53,7 +53,7 @@ Partial Public Class ReportServices
         Dim outputValues As String = ""
         Dim points As ArrayList = Nothing
         Dim roundAwayFromZero As Boolean = ValtaRa.Value.UseAwayFromZeroRounding
-        Dim interpolationMode As ValtaRa.Constants.InterpolationModes = ValtaRa.Constants.InterpolationModes.Linear
+        Dim interpolationMode As ValtaRa.Constants.InterpolationModes = ValtaRa.Constants.InterpolationModes.Undefined
         Dim val As ValtaRa.Value
         Dim pointStrings As String()
         Dim definedValues As ArrayList
@@ -198,7 +198,7 @@ Partial Public Class ReportServices
         Dim points As ArrayList = Nothing
         Dim reader As IDataReader = Nothing
         Dim roundAwayFromZero As Boolean = ValtaRa.Value.UseAwayFromZeroRounding
-        Dim interpolationMode As ValtaRa.Constants.InterpolationModes = ValtaRa.Constants.InterpolationModes.Linear
+        Dim interpolationMode As ValtaRa.Constants.InterpolationModes = ValtaRa.Constants.InterpolationModes.Undefined
         Try
             cmdSelResHisUserDefinedTrFuncPoints.Connection = dataConnection.DbConnection
             cmdSelResHisUserDefinedTrFuncPoints.Parameters("CODE").Value = resObj.RepeatCode

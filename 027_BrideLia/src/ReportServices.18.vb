@@ -13,7 +13,7 @@ Partial Public Class ReportServices
     ''' branches fill instructions, one remark per added point, so indexes match pointStrings there;
     ''' output branches leave it empty.
     ''' </summary>
-    Private Function GetNominalResultPoints(ByVal dbReader As IDataReader, ByVal getInputPoints As Boolean, ByVal slope As Double, ByRef instructions As ArrayList) As ArrayList
+    Private Function GetNominalResultPoints(ByVal dbReader As IDataReader, ByVal getInputPoints As Boolean, ByVal slope As Double, Optional ByRef instructions As ArrayList = Nothing) As ArrayList
         ' Default rounding comes from the shared setting; only a non-null ROUNDAWAYFROMZERO on the
         ' first row overrides it for every point.
         Dim round As Boolean = ValtaRa.Value.UseAwayFromZeroRounding

@@ -492,7 +492,7 @@ Partial Public Class ReportServices
 
                 nIdx = 0
                 For Each nIdx In arrCalMCode
-                    arrModDocumentLinks.AddRange(CType(Me.GetDocumentLinks(nIdx, ValtaRa.Constants.ParentTypes.[Module], _
+                    arrModDocumentLinks.AddRange(CType(Me.GetDocumentLinks(nIdx, ValtaRa.Constants.ParentTypes.CALMODULE, _
                         "Calibration.Calibration_Points_in_Colums.Process_Instruments", strInpOut + "MOD_DOCUMENTLINKXML", _
                         dataConnection), ICollection))
                 Next

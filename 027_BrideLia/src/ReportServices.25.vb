@@ -363,7 +363,7 @@ Partial Public Class ReportServices
 
                 .TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
                 .Parameters("CODE").Value = repeatObj.RepeatCode
-                .Parameters("ENTITYROLECODE").Value = EntityRoles.rl_main
+                .Parameters("ENTITYROLECODE").Value = EntityRoles.Input
 
                 Dim bUseTheSameNominalPointsForOutputPoints As Boolean
 
@@ -397,7 +397,7 @@ Partial Public Class ReportServices
 
                     .TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
                     .Parameters("CODE").Value = repeatObj.RepeatCode
-                    .Parameters("ENTITYROLECODE").Value = EntityRoles.rl_main
+                    .Parameters("ENTITYROLECODE").Value = EntityRoles.Input
 
                     ' When output points reuse the nominal points, the slope text comes from the
                     ' main role, read with the input flag False.
@@ -440,7 +440,7 @@ Partial Public Class ReportServices
                 allVariables.AddRange(GetNominalPoints("Calibration.Procedure", True, .ExecuteReader(CommandBehavior.SingleResult), functionSlope))
                 .TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
                 .Parameters("CODE").Value = repeatObj.RepeatCode
-                .Parameters("ENTITYROLECODE").Value = EntityRoles.rl_main
+                .Parameters("ENTITYROLECODE").Value = EntityRoles.Input
                 allVariables.AddRange(GetNominalPoints("Calibration.Procedure", False, .ExecuteReader(CommandBehavior.SingleResult), functionSlope))
             End With 'cmdSelResHisNominalPoints
 
@@ -549,7 +549,7 @@ Partial Public Class ReportServices
                 .TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
                 .Parameters("POSCODE").Value = Joints.PosCode
                 .Parameters("FUNCCODE").Value = Joints.PosFuncCode
-                .Parameters("ENTITYROLECODE").Value = EntityRoles.rl_main
+                .Parameters("ENTITYROLECODE").Value = EntityRoles.Input
 
                 Dim bUseTheSameNominalPointsForOutputPoints As Boolean
                 rdr = .ExecuteReader(CommandBehavior.SingleResult)
@@ -582,7 +582,7 @@ Partial Public Class ReportServices
                     .TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
                     .Parameters("POSCODE").Value = Joints.PosCode
                     .Parameters("FUNCCODE").Value = Joints.PosFuncCode
-                    .Parameters("ENTITYROLECODE").Value = EntityRoles.rl_main
+                    .Parameters("ENTITYROLECODE").Value = EntityRoles.Input
 
                     slopeText = CType(GetNominalPoints("Current.Procedure", False, .ExecuteReader(CommandBehavior.SingleResult), 0)(0), ValleRo.BxData.RecordObj).Value.ToString
 
@@ -653,7 +653,7 @@ Partial Public Class ReportServices
                 .TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
                 .Parameters("POSCODE").Value = Joints.PosCode
                 .Parameters("FUNCCODE").Value = Joints.PosFuncCode
-                .Parameters("ENTITYROLECODE").Value = EntityRoles.rl_main
+                .Parameters("ENTITYROLECODE").Value = EntityRoles.Input
                 allVariables.AddRange(GetNominalPoints("Current.Procedure", False, .ExecuteReader(CommandBehavior.SingleResult), functionSlope))
             End With
         End If

@@ -288,7 +288,7 @@ Partial Public Class ReportServices
       Dim OutputPoints As Boolean
       cmdSelResHisNominalPoints.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
       cmdSelResHisNominalPoints.Parameters("CODE").Value = repeatObj.RepeatCode
-      cmdSelResHisNominalPoints.Parameters("ENTITYROLECODE").Value = ValtaRa.Constants.EntityRoles.Instrument
+      cmdSelResHisNominalPoints.Parameters("ENTITYROLECODE").Value = ValtaRa.Constants.EntityRoles.Input
       Dim readerCmdSelResHisNominalPoints = cmdSelResHisNominalPoints.ExecuteReader(CommandBehavior.SingleResult)
       If readerCmdSelResHisNominalPoints.Read Then
         If IsDBNull(readerCmdSelResHisNominalPoints("OUTPUTPOINTS")) = False Then OutputPoints = readerCmdSelResHisNominalPoints("OUTPUTPOINTS")
@@ -306,12 +306,12 @@ Partial Public Class ReportServices
       If OutputPoints = False Then ' in currents units
         cmdSelResHisNominalPoints.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
         cmdSelResHisNominalPoints.Parameters("CODE").Value = repeatObj.RepeatCode
-        cmdSelResHisNominalPoints.Parameters("ENTITYROLECODE").Value = ValtaRa.Constants.EntityRoles.InstrumentCurrent
+        cmdSelResHisNominalPoints.Parameters("ENTITYROLECODE").Value = ValtaRa.Constants.EntityRoles.Output
         NominalInput = CType(GetNominalPoints("Calibration.Procedure", True, cmdSelResHisNominalPoints.ExecuteReader(CommandBehavior.SingleResult), 0)(0), ValleRo.BxData.RecordObj).Value.ToString
       Else 'OutputPoints = True   ' in measured units
         cmdSelResHisNominalPoints.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
         cmdSelResHisNominalPoints.Parameters("CODE").Value = repeatObj.RepeatCode
-        cmdSelResHisNominalPoints.Parameters("ENTITYROLECODE").Value = ValtaRa.Constants.EntityRoles.Instrument
+        cmdSelResHisNominalPoints.Parameters("ENTITYROLECODE").Value = ValtaRa.Constants.EntityRoles.Input
         NominalInput = CType(GetNominalPoints("Calibration.Procedure", False, cmdSelResHisNominalPoints.ExecuteReader(CommandBehavior.SingleResult), 0)(0), ValleRo.BxData.RecordObj).Value.ToString
       End If
 
@@ -330,13 +330,13 @@ Partial Public Class ReportServices
       ' nominal points input
       cmdSelResHisNominalPoints.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
       cmdSelResHisNominalPoints.Parameters("CODE").Value = repeatObj.RepeatCode
-      cmdSelResHisNominalPoints.Parameters("ENTITYROLECODE").Value = ValtaRa.Constants.EntityRoles.InstrumentCurrent
+      cmdSelResHisNominalPoints.Parameters("ENTITYROLECODE").Value = ValtaRa.Constants.EntityRoles.Output
       recobjs.AddRange(GetNominalPoints("Calibration.Procedure", True, cmdSelResHisNominalPoints.ExecuteReader(CommandBehavior.SingleResult), Slope))
 
       ' nominal points output
       cmdSelResHisNominalPoints.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
       cmdSelResHisNominalPoints.Parameters("CODE").Value = repeatObj.RepeatCode
-      cmdSelResHisNominalPoints.Parameters("ENTITYROLECODE").Value = ValtaRa.Constants.EntityRoles.Instrument
+      cmdSelResHisNominalPoints.Parameters("ENTITYROLECODE").Value = ValtaRa.Constants.EntityRoles.Input
       recobjs.AddRange(GetNominalPoints("Calibration.Procedure", False, cmdSelResHisNominalPoints.ExecuteReader(CommandBehavior.SingleResult), Slope))
     End If
     ' Device
@@ -414,7 +414,7 @@ Partial Public Class ReportServices
       cmdGetDevCurNominalPoints.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
       cmdGetDevCurNominalPoints.Parameters("DEVCODE").Value = Joints.DevCode
       cmdGetDevCurNominalPoints.Parameters("FUNCCODE").Value = Joints.DevFuncCode
-      cmdGetDevCurNominalPoints.Parameters("ENTITYROLECODE").Value = ValtaRa.Constants.EntityRoles.Instrument
+      cmdGetDevCurNominalPoints.Parameters("ENTITYROLECODE").Value = ValtaRa.Constants.EntityRoles.Input
       Dim readerCmdSelCurNominalPoints = cmdGetDevCurNominalPoints.ExecuteReader(CommandBehavior.SingleResult)
       If readerCmdSelCurNominalPoints.Read Then
         If IsDBNull(readerCmdSelCurNominalPoints("OUTPUTPOINTS")) = False Then OutputPoints = readerCmdSelCurNominalPoints("OUTPUTPOINTS")
@@ -428,13 +428,13 @@ Partial Public Class ReportServices
         cmdGetDevCurNominalPoints.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
         cmdGetDevCurNominalPoints.Parameters("DEVCODE").Value = Joints.DevCode
         cmdGetDevCurNominalPoints.Parameters("FUNCCODE").Value = Joints.DevFuncCode
-        cmdGetDevCurNominalPoints.Parameters("ENTITYROLECODE").Value = ValtaRa.Constants.EntityRoles.InstrumentCurrent
+        cmdGetDevCurNominalPoints.Parameters("ENTITYROLECODE").Value = ValtaRa.Constants.EntityRoles.Output
         NominalInput = CType(GetNominalPoints("Current.Procedure", True, cmdGetDevCurNominalPoints.ExecuteReader(CommandBehavior.SingleResult), 0)(0), ValleRo.BxData.RecordObj).Value.ToString
       Else 'OutputPoints = True   ' in measured units
         cmdGetDevCurNominalPoints.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
         cmdGetDevCurNominalPoints.Parameters("DEVCODE").Value = Joints.DevCode
         cmdGetDevCurNominalPoints.Parameters("FUNCCODE").Value = Joints.DevFuncCode
-        cmdGetDevCurNominalPoints.Parameters("ENTITYROLECODE").Value = ValtaRa.Constants.EntityRoles.Instrument
+        cmdGetDevCurNominalPoints.Parameters("ENTITYROLECODE").Value = ValtaRa.Constants.EntityRoles.Input
         NominalInput = CType(GetNominalPoints("Current.Procedure", False, cmdGetDevCurNominalPoints.ExecuteReader(CommandBehavior.SingleResult), 0)(0), ValleRo.BxData.RecordObj).Value.ToString
       End If
 
@@ -463,14 +463,14 @@ Partial Public Class ReportServices
       cmdGetDevCurNominalPoints.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
       cmdGetDevCurNominalPoints.Parameters("DEVCODE").Value = Joints.DevCode
       cmdGetDevCurNominalPoints.Parameters("FUNCCODE").Value = Joints.DevFuncCode
-      cmdGetDevCurNominalPoints.Parameters("ENTITYROLECODE").Value = ValtaRa.Constants.EntityRoles.InstrumentCurrent
+      cmdGetDevCurNominalPoints.Parameters("ENTITYROLECODE").Value = ValtaRa.Constants.EntityRoles.Output
       recobjs.AddRange(GetNominalPoints("Current.Procedure", True, cmdGetDevCurNominalPoints.ExecuteReader(CommandBehavior.SingleResult), Slope))
 
       ' nominal points output
       cmdGetDevCurNominalPoints.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
       cmdGetDevCurNominalPoints.Parameters("DEVCODE").Value = Joints.DevCode
       cmdGetDevCurNominalPoints.Parameters("FUNCCODE").Value = Joints.DevFuncCode
-      cmdGetDevCurNominalPoints.Parameters("ENTITYROLECODE").Value = ValtaRa.Constants.EntityRoles.Instrument
+      cmdGetDevCurNominalPoints.Parameters("ENTITYROLECODE").Value = ValtaRa.Constants.EntityRoles.Input
       recobjs.AddRange(GetNominalPoints("Current.Procedure", False, cmdGetDevCurNominalPoints.ExecuteReader(CommandBehavior.SingleResult), Slope))
     End If
 

@@ -111,7 +111,7 @@ Partial Public Class ReportServices
          DirectCast(.Parameters("CODE"), IDataParameter).Value = nominalPointCode
          ' The same command runs twice, changing only ENTITYROLECODE: input role first, then
          ' output role.
-         DirectCast(.Parameters("ENTITYROLECODE"), IDataParameter).Value = ValtaRa.Constants.EntityRoles.NominalTestPoint
+         DirectCast(.Parameters("ENTITYROLECODE"), IDataParameter).Value = ValtaRa.Constants.EntityRoles.Input
 
          dbReader = .ExecuteReader(CommandBehavior.SingleResult)
          'result array: first the input points
@@ -122,7 +122,7 @@ Partial Public Class ReportServices
          With Me.cmdGetNominalTestPointsByCode
           .TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
           DirectCast(.Parameters("CODE"), IDataParameter).Value = nominalPointCode
-          DirectCast(.Parameters("ENTITYROLECODE"), IDataParameter).Value = ValtaRa.Constants.EntityRoles.OutputNominalTestPoint
+          DirectCast(.Parameters("ENTITYROLECODE"), IDataParameter).Value = ValtaRa.Constants.EntityRoles.Output
 
           dbReader = .ExecuteReader(CommandBehavior.SingleResult)
 

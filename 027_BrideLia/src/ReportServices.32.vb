@@ -354,7 +354,7 @@ Partial Public Class ReportServices
             Dim objOS As OperatingSystem = Environment.OSVersion
             ' Application.ProductVersion is the version of the running Windows Forms
             ' application, reported as ELVILIXVersion.
-            Dim sELVILIXVersion As String = Application.ProductVersion
+            Dim sELVILIXVersion As String = System.Windows.Forms.Application.ProductVersion
             Dim sOSVersion As String = objOS.ToString
             Dim sUserID As String = uId
             Dim sComputerName As String = Environment.MachineName

@@ -226,7 +226,7 @@ Partial Public Class ReportServices
 
       cmdSelResHisNominalPoints.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
       CType(cmdSelResHisNominalPoints.Parameters("CODE"), IDataParameter).Value = repeatCode
-      CType(cmdSelResHisNominalPoints.Parameters("ENTITYROLECODE"), IDataParameter).Value = EntityRoles.BxbDevice
+      CType(cmdSelResHisNominalPoints.Parameters("ENTITYROLECODE"), IDataParameter).Value = EntityRoles.Input
       reader = cmdSelResHisNominalPoints.ExecuteReader(CommandBehavior.SingleResult)
       ' Only the first device-role row decides CalHisDeviceInputpoints, and it holds that row's
       ' OUTPUTPOINTS value. With no row or a null value it stays False, so the unit-role branch
@@ -244,7 +244,7 @@ Partial Public Class ReportServices
       If Not CalHisDeviceInputpoints Then
         cmdSelResHisNominalPoints.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
         CType(cmdSelResHisNominalPoints.Parameters("CODE"), IDataParameter).Value = repeatCode
-        CType(cmdSelResHisNominalPoints.Parameters("ENTITYROLECODE"), IDataParameter).Value = EntityRoles.BxbUnit
+        CType(cmdSelResHisNominalPoints.Parameters("ENTITYROLECODE"), IDataParameter).Value = EntityRoles.Output
         ' Only the first record from GetNominalPoints is kept, and its Value becomes
         ' SignedNumDecSep; the other records are discarded. The unit role always goes with True
         ' and the device role with False, here and in every other nominal point read.
@@ -253,7 +253,7 @@ Partial Public Class ReportServices
       Else
         cmdSelResHisNominalPoints.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
         CType(cmdSelResHisNominalPoints.Parameters("CODE"), IDataParameter).Value = repeatCode
-        CType(cmdSelResHisNominalPoints.Parameters("ENTITYROLECODE"), IDataParameter).Value = EntityRoles.BxbDevice
+        CType(cmdSelResHisNominalPoints.Parameters("ENTITYROLECODE"), IDataParameter).Value = EntityRoles.Input
         SignedNumDecSep = CType(GetNominalPoints("Calibration.Procedure", False, cmdSelResHisNominalPoints.ExecuteReader(CommandBehavior.SingleResult))(0), _
                                     RecordObj).Value.ToString()
       End If
@@ -274,13 +274,13 @@ Partial Public Class ReportServices
       ' Calibration unit points for HIS OasisSet procedure
       cmdSelResHisNominalPoints.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
       CType(cmdSelResHisNominalPoints.Parameters("CODE"), IDataParameter).Value = repeatCode
-      CType(cmdSelResHisNominalPoints.Parameters("ENTITYROLECODE"), IDataParameter).Value = EntityRoles.BxbUnit
+      CType(cmdSelResHisNominalPoints.Parameters("ENTITYROLECODE"), IDataParameter).Value = EntityRoles.Output
       arlObj.AddRange(GetNominalPoints("Calibration.Procedure", True, cmdSelResHisNominalPoints.ExecuteReader(CommandBehavior.SingleResult), ResHisTrFunSlope))
 
       ' Device points for HIS OasisSet procedure
       cmdSelResHisNominalPoints.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
       CType(cmdSelResHisNominalPoints.Parameters("CODE"), IDataParameter).Value = repeatCode
-      CType(cmdSelResHisNominalPoints.Parameters("ENTITYROLECODE"), IDataParameter).Value = EntityRoles.BxbDevice
+      CType(cmdSelResHisNominalPoints.Parameters("ENTITYROLECODE"), IDataParameter).Value = EntityRoles.Input
       arlObj.AddRange(GetNominalPoints("Calibration.Procedure", False, cmdSelResHisNominalPoints.ExecuteReader(CommandBehavior.SingleResult), ResHisTrFunSlope))
     End If
 
@@ -372,7 +372,7 @@ Partial Public Class ReportServices
       cmdGetDevCurNominalPoints.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
       CType(cmdGetDevCurNominalPoints.Parameters("DEVCODE"), IDataParameter).Value = Joints.DevCode
       CType(cmdGetDevCurNominalPoints.Parameters("FUNCCODE"), IDataParameter).Value = Joints.DevFuncCode
-      CType(cmdGetDevCurNominalPoints.Parameters("ENTITYROLECODE"), IDataParameter).Value = EntityRoles.BxbDevice
+      CType(cmdGetDevCurNominalPoints.Parameters("ENTITYROLECODE"), IDataParameter).Value = EntityRoles.Input
       reader = cmdGetDevCurNominalPoints.ExecuteReader(CommandBehavior.SingleResult)
       If reader.Read() Then
         If Not IsDBNull(reader("OUTPUTPOINTS")) Then
@@ -388,14 +388,14 @@ Partial Public Class ReportServices
         cmdGetDevCurNominalPoints.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
         CType(cmdGetDevCurNominalPoints.Parameters("DEVCODE"), IDataParameter).Value = Joints.DevCode
         CType(cmdGetDevCurNominalPoints.Parameters("FUNCCODE"), IDataParameter).Value = Joints.DevFuncCode
-        CType(cmdGetDevCurNominalPoints.Parameters("ENTITYROLECODE"), IDataParameter).Value = EntityRoles.BxbUnit
+        CType(cmdGetDevCurNominalPoints.Parameters("ENTITYROLECODE"), IDataParameter).Value = EntityRoles.Output
         CurSignedNumDecSep = CType(GetNominalPoints("Current.Procedure", True, cmdGetDevCurNominalPoints.ExecuteReader(CommandBehavior.SingleResult))(0), _
                                      RecordObj).Value.ToString()
       Else
         cmdGetDevCurNominalPoints.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
         CType(cmdGetDevCurNominalPoints.Parameters("DEVCODE"), IDataParameter).Value = Joints.DevCode
         CType(cmdGetDevCurNominalPoints.Parameters("FUNCCODE"), IDataParameter).Value = Joints.DevFuncCode
-        CType(cmdGetDevCurNominalPoints.Parameters("ENTITYROLECODE"), IDataParameter).Value = EntityRoles.BxbDevice
+        CType(cmdGetDevCurNominalPoints.Parameters("ENTITYROLECODE"), IDataParameter).Value = EntityRoles.Input
         CurSignedNumDecSep = CType(GetNominalPoints("Current.Procedure", False, cmdGetDevCurNominalPoints.ExecuteReader(CommandBehavior.SingleResult))(0), _
                                     RecordObj).Value.ToString()
       End If
@@ -430,14 +430,14 @@ Partial Public Class ReportServices
       cmdGetDevCurNominalPoints.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
       CType(cmdGetDevCurNominalPoints.Parameters("DEVCODE"), IDataParameter).Value = Joints.DevCode
       CType(cmdGetDevCurNominalPoints.Parameters("FUNCCODE"), IDataParameter).Value = Joints.DevFuncCode
-      CType(cmdGetDevCurNominalPoints.Parameters("ENTITYROLECODE"), IDataParameter).Value = EntityRoles.BxbUnit
+      CType(cmdGetDevCurNominalPoints.Parameters("ENTITYROLECODE"), IDataParameter).Value = EntityRoles.Output
       arlObj.AddRange(GetNominalPoints("Current.Procedure", True, cmdGetDevCurNominalPoints.ExecuteReader(CommandBehavior.SingleResult), CurrFunSlope))
 
       ' Device points  for Current Data procedure
       cmdGetDevCurNominalPoints.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
       CType(cmdGetDevCurNominalPoints.Parameters("DEVCODE"), IDataParameter).Value = Joints.DevCode
       CType(cmdGetDevCurNominalPoints.Parameters("FUNCCODE"), IDataParameter).Value = Joints.DevFuncCode
-      CType(cmdGetDevCurNominalPoints.Parameters("ENTITYROLECODE"), IDataParameter).Value = EntityRoles.BxbDevice
+      CType(cmdGetDevCurNominalPoints.Parameters("ENTITYROLECODE"), IDataParameter).Value = EntityRoles.Input
       arlObj.AddRange(GetNominalPoints("Current.Procedure", False, cmdGetDevCurNominalPoints.ExecuteReader(CommandBehavior.SingleResult), CurrFunSlope))
 
     End If

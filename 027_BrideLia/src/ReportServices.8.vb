@@ -198,7 +198,7 @@ Partial Public Class ReportServices
             Dim sInput As String
             cmdSelResHisNominalPoints.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
             cmdSelResHisNominalPoints.Parameters("CODE").Value = repeatCode
-            cmdSelResHisNominalPoints.Parameters("ENTITYROLECODE").Value = EntityRoles.CalibratorTransmitter
+            cmdSelResHisNominalPoints.Parameters("ENTITYROLECODE").Value = EntityRoles.Output
 
             ' Only OUTPUTPOINTS of the first row is read, through the CalibratorTransmitter role.
             ' No row or a null value leaves bOutputPoints False, which selects the Calibrator role
@@ -222,7 +222,7 @@ Partial Public Class ReportServices
             If bOutputPoints = False Then
                 cmdSelResHisNominalPoints.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
                 cmdSelResHisNominalPoints.Parameters("CODE").Value = repeatCode
-                cmdSelResHisNominalPoints.Parameters("ENTITYROLECODE").Value = EntityRoles.Calibrator
+                cmdSelResHisNominalPoints.Parameters("ENTITYROLECODE").Value = EntityRoles.Input
 
                 ' Only the Value of the first returned record is kept as sInput, so the call must
                 ' yield at least one record. None of these records go into res, and slope 0 is
@@ -232,7 +232,7 @@ Partial Public Class ReportServices
             Else
                 cmdSelResHisNominalPoints.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
                 cmdSelResHisNominalPoints.Parameters("CODE").Value = repeatCode
-                cmdSelResHisNominalPoints.Parameters("ENTITYROLECODE").Value = EntityRoles.CalibratorTransmitter
+                cmdSelResHisNominalPoints.Parameters("ENTITYROLECODE").Value = EntityRoles.Output
 
                 sInput = CType(GetNominalPoints("Calibration.Procedure", False, cmdSelResHisNominalPoints.ExecuteReader(CommandBehavior.SingleResult), 0)(0), ValleRo.BxData.RecordObj).Value.ToString
             End If
@@ -256,12 +256,12 @@ Partial Public Class ReportServices
 
             cmdSelResHisNominalPoints.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
             cmdSelResHisNominalPoints.Parameters("CODE").Value = repeatCode
-            cmdSelResHisNominalPoints.Parameters("ENTITYROLECODE").Value = EntityRoles.Calibrator
+            cmdSelResHisNominalPoints.Parameters("ENTITYROLECODE").Value = EntityRoles.Input
             res.AddRange(GetNominalPoints("Calibration.Procedure", True, cmdSelResHisNominalPoints.ExecuteReader(CommandBehavior.SingleResult), dSlope))
 
             cmdSelResHisNominalPoints.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
             cmdSelResHisNominalPoints.Parameters("CODE").Value = repeatCode
-            cmdSelResHisNominalPoints.Parameters("ENTITYROLECODE").Value = EntityRoles.CalibratorTransmitter
+            cmdSelResHisNominalPoints.Parameters("ENTITYROLECODE").Value = EntityRoles.Output
             res.AddRange(GetNominalPoints("Calibration.Procedure", False, cmdSelResHisNominalPoints.ExecuteReader(CommandBehavior.SingleResult), dSlope))
 
         End If
@@ -339,7 +339,7 @@ Partial Public Class ReportServices
             cmdGetPosCurNominalPoints.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
             cmdGetPosCurNominalPoints.Parameters("POSCODE").Value = Joints.PosCode
             cmdGetPosCurNominalPoints.Parameters("FUNCCODE").Value = Joints.PosFuncCode
-            cmdGetPosCurNominalPoints.Parameters("ENTITYROLECODE").Value = EntityRoles.CalibratorTransmitter
+            cmdGetPosCurNominalPoints.Parameters("ENTITYROLECODE").Value = EntityRoles.Output
 
             reader = cmdGetPosCurNominalPoints.ExecuteReader(CommandBehavior.SingleResult)
 
@@ -358,14 +358,14 @@ Partial Public Class ReportServices
                 cmdGetPosCurNominalPoints.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
                 cmdGetPosCurNominalPoints.Parameters("POSCODE").Value = Joints.PosCode
                 cmdGetPosCurNominalPoints.Parameters("FUNCCODE").Value = Joints.PosFuncCode
-                cmdGetPosCurNominalPoints.Parameters("ENTITYROLECODE").Value = EntityRoles.Calibrator
+                cmdGetPosCurNominalPoints.Parameters("ENTITYROLECODE").Value = EntityRoles.Input
 
                 sInput = CType(GetNominalPoints("Current.Procedure", True, cmdGetPosCurNominalPoints.ExecuteReader(CommandBehavior.SingleResult), 0)(0), ValleRo.BxData.RecordObj).Value.ToString
             Else
                 cmdGetPosCurNominalPoints.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
                 cmdGetPosCurNominalPoints.Parameters("POSCODE").Value = Joints.PosCode
                 cmdGetPosCurNominalPoints.Parameters("FUNCCODE").Value = Joints.PosFuncCode
-                cmdGetPosCurNominalPoints.Parameters("ENTITYROLECODE").Value = EntityRoles.CalibratorTransmitter
+                cmdGetPosCurNominalPoints.Parameters("ENTITYROLECODE").Value = EntityRoles.Output
 
                 sInput = CType(GetNominalPoints("Current.Procedure", False, cmdGetPosCurNominalPoints.ExecuteReader(CommandBehavior.SingleResult), 0)(0), ValleRo.BxData.RecordObj).Value.ToString
             End If
@@ -410,13 +410,13 @@ Partial Public Class ReportServices
             cmdGetPosCurNominalPoints.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
             cmdGetPosCurNominalPoints.Parameters("POSCODE").Value = Joints.PosCode
             cmdGetPosCurNominalPoints.Parameters("FUNCCODE").Value = Joints.PosFuncCode
-            cmdGetPosCurNominalPoints.Parameters("ENTITYROLECODE").Value = EntityRoles.Calibrator
+            cmdGetPosCurNominalPoints.Parameters("ENTITYROLECODE").Value = EntityRoles.Input
             res.AddRange(GetNominalPoints("Current.Procedure", True, cmdGetPosCurNominalPoints.ExecuteReader(CommandBehavior.SingleResult), dSlope))
 
             cmdGetPosCurNominalPoints.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
             cmdGetPosCurNominalPoints.Parameters("POSCODE").Value = Joints.PosCode
             cmdGetPosCurNominalPoints.Parameters("FUNCCODE").Value = Joints.PosFuncCode
-            cmdGetPosCurNominalPoints.Parameters("ENTITYROLECODE").Value = EntityRoles.CalibratorTransmitter
+            cmdGetPosCurNominalPoints.Parameters("ENTITYROLECODE").Value = EntityRoles.Output
             res.AddRange(GetNominalPoints("Current.Procedure", False, cmdGetPosCurNominalPoints.ExecuteReader(CommandBehavior.SingleResult), dSlope))
 
         End If

@@ -126,7 +126,7 @@ Partial Public Class ReportServices
             cmdSelectScaleGraphData.Connection = dataConnection.DbConnection
             cmdSelectScaleGraphData.Parameters("CODE").Value = resObj.RepeatCode
             ' Only the weighing query is narrowed by the ScaleCheck repeat type.
-            cmdSelectScaleGraphData.Parameters("REPEATTYPECODE").Value = Constants.RepeatTypes.ScaleCheck
+            cmdSelectScaleGraphData.Parameters("REPEATTYPECODE").Value = Constants.RepeatTypes.Linearity
 
             dr = cmdSelectScaleGraphData.ExecuteReader(CommandBehavior.SingleResult)
         Else

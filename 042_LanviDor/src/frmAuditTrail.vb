@@ -620,7 +620,7 @@ Partial Public Class frmAuditTrail
                 If _rowList.Count > 0 Then
                     gridTrail.Columns(16).ReadOnly = True
                 End If
-                displayState = ValtaRa.Constants.AuditTrailStates.ReviewedBy 'Reviewed
+                displayState = ValtaRa.Constants.AuditTrailStates.REVIEWED 'Reviewed
                 toolBarReviewAll.Enabled = False
             ElseIf Me.mnuDisplayAll.Checked = True Then
                 If _rowList.Count > 0 Then
@@ -974,7 +974,7 @@ Partial Public Class frmAuditTrail
         If Me.mnuDisplayNotReviewed.Checked = True Then
             displayState = ValtaRa.Constants.AuditTrailStates.NotReviewed 'Not Reviewed
         ElseIf Me.mnuDisplayReviewed.Checked = True Then
-            displayState = ValtaRa.Constants.AuditTrailStates.ReviewedBy 'Reviewed
+            displayState = ValtaRa.Constants.AuditTrailStates.REVIEWED 'Reviewed
         ElseIf Me.mnuDisplayAll.Checked = True Then
             displayState = ValtaRa.Constants.AuditTrailStates.All 'All
         End If
@@ -1050,7 +1050,7 @@ Partial Public Class frmAuditTrail
                                                      LangMan.GetuniversalText("AuditTrailReport", "AuditTrailReport") & ".lst")
 
         Else
-            _reportCode = CType(_reportLayoutServices.GetReportCode(arrATReports(0).Filename.ToString, ReportType.AuditTrail), Integer)
+            _reportCode = CType(_reportLayoutServices.GetReportCode(arrATReports(0).Filename.ToString, ReportTypes.AUDITTRAIL), Integer)
             _report = New ReportItem(arrATReports(0).Filename.ToString, _
                                                                 arrATReports(0).Description.ToString, _
                                                                 _reportCode, _
@@ -1233,7 +1233,7 @@ Partial Public Class frmAuditTrail
                 Dim _reportItem As New ReportItem(LayoutName, _
                                                 Layoutdescription, _
                                                 _reportCode, _
-                                                "CBO-" & ReportType.AuditTrail & "-" & Helpers.RemoveSpecialCharacters(LayoutName))
+                                                "CBO-" & ReportTypes.AUDITTRAIL & "-" & Helpers.RemoveSpecialCharacters(LayoutName))
 
 
                 ' For an existing layout oldWriteTime holds the write time right after writing, so
@@ -1251,7 +1251,7 @@ Partial Public Class frmAuditTrail
                     'Store Layout in database 
                     If bNew Then
                         Try
-                            _reportLayoutServices.InsertReport(False, _reportItem, ReportType.AuditTrail, bFileData)
+                            _reportLayoutServices.InsertReport(False, _reportItem, ReportTypes.AUDITTRAIL, bFileData)
                         Catch
                             Dim msg1 As String = TalbedexLang.LangMan.GetDialogText("print_error_saving", "Error saving new layout, ")
                             Dim msg2 As String = TalbedexLang.LangMan.GetDialogText("print_error_saving2", " saved in temp-directory")

@@ -6,6 +6,8 @@ namespace ValleRo.RenleRo {
   /// </summary>
   [Serializable]
   public enum SetTypes {
+    /// <summary>No set type given yet (the set view's designer default).</summary>
+    Unknown = -1,
     POS_SET = 0,
     DEV_SET = 1
   }

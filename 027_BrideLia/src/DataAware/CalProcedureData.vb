@@ -111,18 +111,18 @@ Namespace DataAware
             _StartDateModeList = New GeneralListBuilder("STARTDATEMODE", "VALUE", "CODE")
             _IntervalModeList = New GeneralListBuilder("INTERVALMODE", "VALUE", "CODE")
             _DelayUnitList = New UnitList
-            _DelayUnitList.Quantity = Constants.Quantities.IntervalUnit
+            _DelayUnitList.Quantity = Constants.Quantities.SHORT_TERM
             _IntervalUnitList = New UnitList
-            _IntervalUnitList.Quantity = Constants.Quantities.JobNotificationTimeSpan
+            _IntervalUnitList.Quantity = Constants.Quantities.LONG_TERM
 
             _AllErrTypeList = New FormulaList
-            _AllErrTypeList.FormulaType = Constants.FormulaTypes.CalP ' get unit from err formula related to unit
+            _AllErrTypeList.FormulaType = Constants.FormulaTypes.ALL_ERRORUNIT ' get unit from err formula related to unit
             _ErrTypeList = New FormulaList
-            _ErrTypeList.FormulaType = Constants.FormulaTypes.CalP_Error ' error only (not bumps or bounce) get unit from err formula related to unit
+            _ErrTypeList.FormulaType = Constants.FormulaTypes.ERRORUNIT ' error only (not bumps or bounce) get unit from err formula related to unit
             _SwErrTypeList = New FormulaList
-            _SwErrTypeList.FormulaType = Constants.FormulaTypes.CalP_SWErrTimeDir
+            _SwErrTypeList.FormulaType = Constants.FormulaTypes.SW_ERRORUNIT
             _ScaleErrTypeList = New FormulaList
-            _ScaleErrTypeList.FormulaType = Constants.FormulaTypes.CalP_ScaleEquationFormulas
+            _ScaleErrTypeList.FormulaType = Constants.FormulaTypes.SCALE_ERRORUNIT
 
             _AcceptanceList = New GeneralListBuilder("ACCEPTANCE", "VALUE", "CODE")
             _ErrorLimitsCalculatedFromList = New GeneralListBuilder("REFERENCESIDE", "VALUE", "CODE")
@@ -141,11 +141,11 @@ Namespace DataAware
 
             _PersonList.AllUsers = True
             _TravelTimeUnitList = New UnitList
-            _TravelTimeUnitList.Quantity = Constants.Quantities.IntervalUnit
+            _TravelTimeUnitList.Quantity = Constants.Quantities.SHORT_TERM
             _PreScanPointDelayUnitList = New UnitList
-            _PreScanPointDelayUnitList.Quantity = Constants.Quantities.IntervalUnit
+            _PreScanPointDelayUnitList.Quantity = Constants.Quantities.SHORT_TERM
             _FinalRampDelayUnitList = New UnitList
-            _FinalRampDelayUnitList.Quantity = Constants.Quantities.IntervalUnit
+            _FinalRampDelayUnitList.Quantity = Constants.Quantities.SHORT_TERM
         End Sub
 
         Protected Overrides Sub Dispose(disposing As Boolean)
@@ -256,10 +256,10 @@ Namespace DataAware
             ' The form opens if the user holds any one of these rights: add template procedure, or
             ' edit, add or delete procedure. Each action is then checked on its own by
             ' EditAllowed, AddAllowed and DeleteAllowed.
-            If Not _session.ActionAllowed(QSignatureTargets.TemplateCalProcedure Or Constants.SecureTasks.Add) _
-              And Not _session.ActionAllowed(QSignatureTargets.CalibrationProcedure Or Constants.SecureTasks.Edit) _
-              And Not _session.ActionAllowed(QSignatureTargets.CalibrationProcedure Or Constants.SecureTasks.Add) _
-            And Not _session.ActionAllowed(QSignatureTargets.CalibrationProcedure Or Constants.SecureTasks.Delete) Then
+            If Not _session.ActionAllowed(ActionCodes.FUNCTION_TEMPLATE_MAINTAIN) _
+              And Not _session.ActionAllowed(ActionCodes.CALIBRATION_PROCEDURE_EDIT) _
+              And Not _session.ActionAllowed(ActionCodes.CALIBRATION_PROCEDURE_ADD) _
+            And Not _session.ActionAllowed(ActionCodes.CALIBRATION_PROCEDURE_DELETE) Then
                 Throw New BxAccessDeniedException(_session.UIText)
             End If
         End Sub
@@ -297,7 +297,7 @@ Namespace DataAware
 
             ' CInt(Nothing) is 0, so editing is refused when there is no owner function. The
             ' owning FUNC record must also not be checked out by another user.
-            Return _session.ActionAllowed(QSignatureTargets.CalibrationProcedure Or Constants.SecureTasks.Edit) _
+            Return _session.ActionAllowed(ActionCodes.CALIBRATION_PROCEDURE_EDIT) _
             AndAlso CInt(_ownerFuncCode) <> 0 _
             AndAlso DbhGeneral.IsNotCheckedOutForOtherUser("FUNC", _ownerFuncCode, Me.Session.User.UserID, Me.Session)
         End Function
@@ -305,7 +305,7 @@ Namespace DataAware
         Public Overrides Function AddAllowed() As Boolean
             ' Adding is allowed without an owner function. With one, its code must be non-zero and
             ' the FUNC record must not be checked out by another user.
-            Return _session.ActionAllowed(QSignatureTargets.CalibrationProcedure Or Constants.SecureTasks.Add) _
+            Return _session.ActionAllowed(ActionCodes.CALIBRATION_PROCEDURE_ADD) _
             AndAlso (_ownerFuncCode Is Nothing Or (CInt(_ownerFuncCode) <> 0 _
              AndAlso DbhGeneral.IsNotCheckedOutForOtherUser("FUNC", _ownerFuncCode, Me.Session.User.UserID, Me.Session)))
         End Function
@@ -313,7 +313,7 @@ Namespace DataAware
         Public Overrides Function DeleteAllowed() As Boolean
 
             ' Deleting follows the same owner and check-out rule as editing.
-            Return _session.ActionAllowed(QSignatureTargets.CalibrationProcedure Or Constants.SecureTasks.Delete) _
+            Return _session.ActionAllowed(ActionCodes.CALIBRATION_PROCEDURE_DELETE) _
             AndAlso CInt(_ownerFuncCode) <> 0 _
             AndAlso DbhGeneral.IsNotCheckedOutForOtherUser("FUNC", _ownerFuncCode, Me.Session.User.UserID, Me.Session)
         End Function
@@ -405,7 +405,7 @@ Namespace DataAware
                 Dim NewCalProcedure As FensaVik.dsProcedure.CALPROCEDURERow = dalprocedure.DsProcedure1.CALPROCEDURE.NewCALPROCEDURERow()
                 NewCalProcedure.WORKORDERSTATUSCODE = Constants.WorkOrderStatusCodes.StatusNotChecked
                 NewCalProcedure.ISACTIVE = 1
-                NewCalProcedure.DUEDATEMODECODE = Constants.DueDateModes.Mode_None
+                NewCalProcedure.DUEDATEMODECODE = Constants.DueDateModes.Undefined
                 NewCalProcedure.INTERVALMODECODE = Constants.IntervalModes.Mode_None
                 NewCalProcedure.STARTDATEMODECODE = Constants.SemmsStartDateModes.CalPlanningDate
                 ' The default set depends on the kind of owning function, tested in the order
@@ -491,7 +491,7 @@ Namespace DataAware
                 End If
 
                 If oEntQuantTypeCode IsNot Nothing Then
-                    _isCheckList = CInt(oEntQuantTypeCode) = Constants.Quantities.Checklist
+                    _isCheckList = CInt(oEntQuantTypeCode) = Constants.Quantities.CHECKLIST
                 Else
                     _isCheckList = False
 
@@ -965,7 +965,7 @@ Namespace DataAware
             bfixed = PointsFixed
             If CalProcedureObj IsNot Nothing Then
 
-                If repeatType = Constants.RepeatTypes.Calibration Then
+                If repeatType = Constants.RepeatTypes.Linearity Then
                     oldCalPointList = _session.InstrumentServices.GetCalPointsListByProcCode(CalProcedureObj.DbCode, PointsFixed, repeatType)
                 ElseIf repeatType = Constants.RepeatTypes.Eccentricity Then
                     oldCalPointListEcc = _session.InstrumentServices.GetCalPointsListByProcCode(CalProcedureObj.DbCode, PointsFixed, repeatType)
@@ -988,7 +988,7 @@ Namespace DataAware
         ''' check.
         ''' </summary>
         Public Sub ResetOldCalPointsList(repeatType As Constants.RepeatTypes)
-            If repeatType = Constants.RepeatTypes.Calibration Then
+            If repeatType = Constants.RepeatTypes.Linearity Then
                 oldCalPointList = Nothing
             ElseIf repeatType = Constants.RepeatTypes.Eccentricity Then
                 oldCalPointListEcc = Nothing
@@ -1005,7 +1005,7 @@ Namespace DataAware
         ''' Calibration and any unlisted type share the same slot.
         ''' </summary>
         Public Function GetCalPointListBeforeValue(repeatType As Constants.RepeatTypes) As String
-            If repeatType = Constants.RepeatTypes.Calibration Then
+            If repeatType = Constants.RepeatTypes.Linearity Then
                 Return CalPointListBeforeValue
             ElseIf repeatType = Constants.RepeatTypes.Eccentricity Then
                 Return CalPointListBeforeValueEcc
@@ -1019,7 +1019,7 @@ Namespace DataAware
         End Function
 
         Public Function GetCalPointListAfterValue(repeatType As Constants.RepeatTypes) As String
-            If repeatType = Constants.RepeatTypes.Calibration Then
+            If repeatType = Constants.RepeatTypes.Linearity Then
                 Return CalPointListAfterValue
             ElseIf repeatType = Constants.RepeatTypes.Eccentricity Then
                 Return CalPointListAfterValueEcc
@@ -1033,7 +1033,7 @@ Namespace DataAware
         End Function
 
         Private Function GetCalPointListName(repeatType As Constants.RepeatTypes) As String
-            If repeatType = Constants.RepeatTypes.Calibration Then
+            If repeatType = Constants.RepeatTypes.Linearity Then
                 Return CalPointListName
             ElseIf repeatType = Constants.RepeatTypes.Eccentricity Then
                 Return CalPointListNameEcc

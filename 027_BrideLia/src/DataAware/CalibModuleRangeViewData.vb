@@ -47,7 +47,7 @@ Public NotInheritable Class CalibModuleRangeViewData
         _TempUnitList.Quantity = ValtaRa.Constants.Quantities.TEMPERATURE
         _SuperPosList = New GeneralListBuilder("SUPERPOSMETHOD", "VALUE", "CODE")
         _SpecFormulaList = New FormulaList
-        _SpecFormulaList.FormulaType = ValtaRa.Constants.FormulaTypes.CV_4_20
+        _SpecFormulaList.FormulaType = ValtaRa.Constants.FormulaTypes.SPECS_CALCULATION
     End Sub
     ''' <summary>
     ''' The DAL and the lists are created by this object and are disposed only when disposing is
@@ -162,7 +162,7 @@ Public NotInheritable Class CalibModuleRangeViewData
 				dalCalibModuleRange.DsCalibModuleRange1.MODRANGE.NewMODRANGERow
 			drTemp.RANGENAME = ""	' Set to empty for avoiding NULL in DB
             ' New ranges start with no spec formula.
-            drTemp.SPECFORMCODE = ValtaRa.Constants.FormulaTypes.NONE
+            drTemp.SPECFORMCODE = ValtaRa.Constants.FormulaTypes.UNDEFINED
             dalCalibModuleRange.DsCalibModuleRange1.MODRANGE.AddMODRANGERow(drTemp)
 
 		ElseIf currentState = DataFormBase.States.READ Or currentState = DataFormBase.States.EDIT Then

@@ -39,7 +39,7 @@ Public NotInheritable Class CalibViewData
         MyBase.new(session)
         dalCalibrator = New FensaVik.dalCalibrator()
         ' Limits the unit choices for the calibration interval to time units.
-        _CalibrationPeriodUnitList.Quantity = ValtaRa.Constants.Quantities.TIMEINTERVAL
+        _CalibrationPeriodUnitList.Quantity = ValtaRa.Constants.Quantities.LONG_TERM
     End Sub
 
     <System.ComponentModel.Browsable(False)> _
@@ -279,7 +279,7 @@ Public NotInheritable Class CalibViewData
             End If
             If oldCalib.DbCode <> CalibObj.DbCode Then ' History of Calibrator is created - by AccessRights.
                 DbhCalibrator.UpdateCalibratorAccessibility(oldCalib, CalibObj.DbCode, Session)
-                DbhDocumentLink.CreateDocumentListHistory(oldCalib.DbCode, CalibObj.DbCode, ParentTypes.CALIBRATOR, Session)
+                DbhDocumentLink.CreateDocumentListHistory(oldCalib.DbCode, CalibObj.DbCode, ValtaRa.Constants.ParentTypes.CALIBRATOR, Session)
             End If
             ' Only applied on edit. The flag is set from outside through UpdateModuleActivation.
             If _bActiveChanged Then

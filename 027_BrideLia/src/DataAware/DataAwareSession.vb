@@ -723,7 +723,7 @@ Namespace DataAware
 
             ' The last flag comes from the current user's ActionModTransFunc right, not from the
             ' caller.
-            DbhAuditTrail.ProcessAuditTrailLog(sObject, sObjectRef, iUserCode, sDesc, Iaction, sTable, sField, sFriendField, valueBefore, sValueAfter, bReviewed, 0, ActionAllowed(ActionCodes.ActionModTransFunc))
+            DbhAuditTrail.ProcessAuditTrailLog(sObject, sObjectRef, iUserCode, sDesc, Iaction, sTable, sField, sFriendField, valueBefore, sValueAfter, bReviewed, 0, ActionAllowed(BxConst.ActionCodes.ActionModTransFunc))
 
         End Sub
 

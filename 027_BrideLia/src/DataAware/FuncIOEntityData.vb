@@ -203,7 +203,7 @@ Namespace DataAware
                 entRow.ENTITYROLECODE = EntityRole
                 ' A new DiFunc row gets the same fixed category and DIOM codes as one created
                 ' during READ/EDIT below.
-                If EntityRole = Constants.EntityRoles.DiFunc Then
+                If EntityRole = Constants.EntityRoles.Input Then
                     entRow.CATEGORYCODE = -1
                     entRow.DIOMCODE = -2
                 End If
@@ -213,7 +213,7 @@ Namespace DataAware
                     ' EntitityCode must have been set first; its getter casts _bxBaseObj.
                     .SelectCommand.Parameters("CODE").Value = EntitityCode
                     .Fill(_dalEntityBlock.DsEntityBlock1, "ENTITY")
-                    If EntityRole = Constants.EntityRoles.DiFunc Then
+                    If EntityRole = Constants.EntityRoles.Input Then
                         ' IF first time the tehnology type is selected or
                         ' IF existing DI record is read and it was never modified
                         If _dalEntityBlock.DsEntityBlock1.ENTITY.DataSet.Tables(0).Rows.Count = 0 Then
@@ -239,7 +239,7 @@ Namespace DataAware
         Protected Overrides Sub ValidateChanges(ByVal dataFromUI As TableDataCollection, ByVal currentState As DataFormBase.States)
 
             'If it is in digital input case, does not check for empty fields
-            If EntityRole = Constants.EntityRoles.DiFunc Then
+            If EntityRole = Constants.EntityRoles.Input Then
                 ' Digital input records are never validated here.
                 Exit Sub
             End If
@@ -517,7 +517,7 @@ Namespace DataAware
                 ' The lookup always uses the Temperature quantity. Nothing or an empty string
                 ' returns Nothing without a query.
                 Return ioUnit.GetCodeForQuantityUnit(
-                   Constants.Quantities.Temperature,
+                   Constants.Quantities.TEMPERATURE,
                    Unit,
                    _session.DbConnection, _session.DbTransaction)
             Else

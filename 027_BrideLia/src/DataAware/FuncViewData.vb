@@ -51,7 +51,7 @@ Namespace DataAware
             _TransferFunctList = New GeneralListBuilder("TRANSFERFUNCTION", "VALUE", "CODE")
             _PolyDegreeList = New GeneralListBuilder("POLYDEGREE", "VALUE", "CODE")
             _RepeatabilityFormulaList = New FormulaList()
-            _RepeatabilityFormulaList.FormulaType = FormulaTypes.REPEATABILITY_SCALE
+            _RepeatabilityFormulaList.FormulaType = FormulaTypes.STD_DEVIATION
             _InputEntityData = New FuncIOEntityData(session)
             _OutputEntityData = New FuncIOEntityData(session)
             _SupplyEntityData = New FuncIOEntityData(session)

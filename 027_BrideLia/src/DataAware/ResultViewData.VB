@@ -107,7 +107,7 @@ Public NotInheritable Class ResultViewData
         CType(_ownerFuncCode, Integer) <> CType(0, Integer) AndAlso
         CType(_ownerFuncCode, Integer) <> CType(Int32.MinValue, Integer) AndAlso
         FensaVik.DbhGeneral.IsNotCheckedOutForOtherUser("FUNC", CType(_ownerFuncCode, Int32), Me.Session.User.UserID, Me.Session) AndAlso
-        Not ResultObj.ResultLockedStatus = RenleRo.ResultLockedStatus.LcReview
+        Not ResultObj.ResultLockedStatus = ValleRo.RenleRo.ResultLockedStatus.LOCKED
 
     End Function
 
@@ -118,7 +118,7 @@ Public NotInheritable Class ResultViewData
                CType(_ownerFuncCode, Integer) <> CType(0, Integer) AndAlso
                CType(_ownerFuncCode, Integer) <> CType(Int32.MinValue, Integer) AndAlso
                FensaVik.DbhGeneral.IsNotCheckedOutForOtherUser("FUNC", CType(_ownerFuncCode, Int32), Me.Session.User.UserID, Me.Session) AndAlso
-               Not ResultObj.ResultLockedStatus = RenleRo.ResultLockedStatus.LcReview
+               Not ResultObj.ResultLockedStatus = ValleRo.RenleRo.ResultLockedStatus.LOCKED
 
     End Function
 

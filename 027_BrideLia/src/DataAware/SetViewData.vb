@@ -100,7 +100,7 @@ Public NotInheritable Class SetViewData
             ' device sets.
             tmprow = dalSet.DsSet1.SETDESCRIPTION.NewSETDESCRIPTIONRow
             tmprow.NAME = ""
-            If _setType = RenleRo.SetTypes.POS_SET Then
+            If _setType = ValleRo.RenleRo.SetTypes.POS_SET Then
                 tmprow.POSITION = CByte(1)
             Else
                 tmprow.POSITION = CByte(0)

@@ -1,6 +1,0 @@
-namespace CalteRix
-{
-	internal static class DisplayInstrumentToOperatorHelper
-	{
-	}
-}
