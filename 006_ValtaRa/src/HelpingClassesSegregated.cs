@@ -255,6 +255,17 @@ namespace ValtaRa.Constants
 	}
 
 	/// <summary>
+	/// CALPROCEDURE.ACCEPTANCECODE: -1 accepts a result by its error, -2 has no acceptance test
+	/// (the codes the database conversion gives to calibratable and other procedures).
+	/// </summary>
+	[Serializable]
+	public enum Acceptance : int
+	{
+		AcceptanceAccToErr = -1,
+		AcceptanceNone = -2
+	}
+
+	/// <summary>
 	/// The values are not consecutive and Undefined is 9, not 0; Uninitalized holds the zero
 	/// default.
 	/// </summary>

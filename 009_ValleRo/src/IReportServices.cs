@@ -163,6 +163,15 @@ namespace ValleRo
         /// </summary>
         System.Data.OleDb.OleDbDataReader GetExportLayoutSettings(IDataConnection Session, int reportTypeCode);
 
+        BxData.RecordObj[] GetNominalPointsForReports(IDataConnection dataConnection, int nominalPointCode, bool dummy);
+        BxData.RecordObj[] GetScaleWeights(IDataConnection dataConnection, int testPointCode);
+        BxData.RecordObj[] GetRegularReferences(IDataConnection dataConnection, int testPointCode, bool isInputPoint);
+        System.Collections.ArrayList GetCheckListNominalItemVariables(System.Collections.ArrayList arrayList, string tableName, System.Data.IDataReader dbReader);
+        System.Collections.ArrayList GetCheckListTotalVariables(System.Collections.ArrayList arrayList, string tableName, IDataConnection dataConnection, int repeatCode, int varCount = 1);
+        System.Collections.ArrayList GetCheckListVariables(System.Collections.ArrayList arrayList, IDataConnection dataConnection, int funcCode, int repeatCode);
+        string GetFriendlyPathForPlant(int plantCode, string sSeparator, System.Data.IDbConnection connection);
+        string GetFriendlyDescriptionForPlant(int plantCode, string sSeparator, System.Data.IDbConnection connection);
+
         /// <summary>
         /// Drops cached report data so that the next calls read from the database again.
         /// </summary>

@@ -173,8 +173,16 @@ namespace ValleRo
 		/// </summary>
 		public void UpdateToDataset(DataSet dataSet)
 		{
+			UpdateToDataset(dataSet, 0);
+		}
+
+		/// <summary>
+		/// The same for the row at rowIndex of the table.
+		/// </summary>
+		public void UpdateToDataset(DataSet dataSet, int rowIndex)
+		{
 			DataTable table = dataSet.Tables[tableName];
-			DataRow row = table.Rows[0];
+			DataRow row = table.Rows[rowIndex];
 			for (int i = 0; i < names.Length; i++)
 			{
 				if (!table.Columns.Contains(names[i]) || table.Columns[names[i]].ReadOnly)

@@ -66,9 +66,6 @@ namespace CalteRix
 			comConnect1.RequiredCwsiDtoVersions = receiveSettings.RequiredCwsiDtoVersions;
 			comConnect1.RequiredCwsiApiVersions = receiveSettings.RequiredCwsiApiVersions;
 
-			// Results the settings keep on the device are never offered for removal.
-			chkRemove.Enabled = !receiveSettings.DoNotAllowResultsDeleted;
-
 			this.Text = LangMan.GetFormText("frmCalRecv", "frmCalRecvCaption", "Receive from Calibrator", LangMan.ReturnTextTypes.Neutral);
 			lstRecv.Columns[0].Text = LangMan.GetFormText("frmCalRecv", "frmCalRecvColumn0", "Position ID - Name", LangMan.ReturnTextTypes.Neutral);
 			lstRecv.Columns[1].Text = LangMan.GetFormText("frmCalRecv", "frmCalRecvColumn1", "Status", LangMan.ReturnTextTypes.Neutral);
@@ -344,7 +341,7 @@ namespace CalteRix
 				}
 				else
 				{
-					if (received.Count > 0 && chkRemove.Checked && chkRemove.Enabled)
+					if (received.Count > 0 && chkRemove.Checked)
 					{
 						await comConnect1.RemoveReceivedInstrumentsFromDevice(received.ToArray());
 					}
@@ -375,7 +372,7 @@ namespace CalteRix
 			if (comConnect1.IsWebService())
 			{
 				return await comConnect1.CwsiInterface.ReceiveResult(_calibratorData, (TeldaBex.CWSIResultListItem)rli, comConnect1.CwsiDestinationId,
-					chkRemove.Checked && chkRemove.Enabled, _receiveSettings.DoNotAllowResultsDeleted);
+					chkRemove.Checked, _receiveSettings.DoNotAllowResultsDeleted);
 			}
 			return comConnect1.CommonInterface.ReceiveResult(_calibratorData, rli);
 		}
@@ -396,7 +393,7 @@ namespace CalteRix
 					break;
 				}
 			}
-			if (SaveResult(item, result, Constants.SaveSources.Calibrator) && chkRemove.Checked && chkRemove.Enabled)
+			if (SaveResult(item, result, Constants.SaveSources.Calibrator) && chkRemove.Checked)
 			{
 				comConnect1.DeleteInstrument(ik);
 			}

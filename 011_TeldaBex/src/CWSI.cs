@@ -183,7 +183,7 @@ namespace TeldaBex
             {
                 _cwsiClientConnected = true;
                 ClientListRequest clientListRequest = new ClientListRequest();
-                clientListRequest.ClientType = ClientType.Device;
+                clientListRequest.ClientType = ClientType.Calibrator;
                 clientListRequest.UserId = _instrumentServices.GetCurrentUser().Supervisor ? null : _instrumentServices.GetCurrentUser().UserID;
 
                 ClientList clientList = await _consumerClient.GetServerClientListAsync(clientListRequest,GetCancellationToken());

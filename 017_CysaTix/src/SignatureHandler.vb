@@ -61,21 +61,21 @@ Public Class SignatureHandler
         Sign = Nothing
         ' When neither approval nor audit-trail signatures apply, no dialog is shown and Nothing
         ' is returned.
-        If ApproveType = ValleRo.BxConst.ApproveTypes.ElectronicApproval Or _
+        If ApproveType = ValleRo.BxConst.ApproveTypes.ElectronicSignature Or _
         (ApproveType = ValleRo.BxConst.ApproveTypes.ElectronicSignature And _
          m_Session.AppSettings.AuditTrail.ElectronicSignature) Then
             Select Case signatureParent
-                Case ValleRo.BxConst.QSignatureTargets.gkDbSignatureTargetParent_Position
-                    ActionCode = BrideLia.ActionCodes.gkSignaturePosition
+                Case ValleRo.BxConst.QSignatureTargets.POSCODE
+                    ActionCode = BrideLia.ActionCodes.POSITION_APPROVE
                     sObject = TalbedexLang.LangMan.GetuniversalText("signature_position", "Position")
-                Case ValleRo.BxConst.QSignatureTargets.gkDbSignatureTargetParent_Device
-                    ActionCode = BrideLia.ActionCodes.gkSignatureDevice
+                Case ValleRo.BxConst.QSignatureTargets.DEVCODE
+                    ActionCode = BrideLia.ActionCodes.DEVICE_APPROVE
                     sObject = TalbedexLang.LangMan.GetuniversalText("signature_device", "Device")
-                Case ValleRo.BxConst.QSignatureTargets.gkDbSignatureTargetParent_CalProcedure
-                    ActionCode = BrideLia.ActionCodes.gkSignatureCalibration
+                Case ValleRo.BxConst.QSignatureTargets.EVENTCODE
+                    ActionCode = BrideLia.ActionCodes.CALIBRATION_APPROVE
                     sObject = TalbedexLang.LangMan.GetuniversalText("signature_calibration", "Calibration")
-                Case ValleRo.BxConst.QSignatureTargets.gkDbSignatureTargetParent_EventPosition
-                    ActionCode = BrideLia.ActionCodes.gkSignaturePosition
+                Case ValleRo.BxConst.QSignatureTargets.POSDEVCODE
+                    ActionCode = BrideLia.ActionCodes.POSITION_APPROVE
                     sObject = TalbedexLang.LangMan.GetuniversalText("signature_position_device", "Position + Device")
             End Select
 
@@ -118,7 +118,7 @@ Public Class SignatureHandler
                         Dim sCaption As String = Nothing
                         If ApproveType = ValleRo.BxConst.ApproveTypes.ElectronicSignature Then
                             sCaption = TalbedexLang.LangMan.GetuniversalText("Signmsg_header", "Electronic Signature")
-                        ElseIf ApproveType = ValleRo.BxConst.ApproveTypes.ElectronicApproval Then
+                        ElseIf ApproveType = ValleRo.BxConst.ApproveTypes.ElectronicSignature Then
                             sCaption = TalbedexLang.LangMan.GetuniversalText("Approvemsg_header", "Approval")
                         End If
                         ' The signature is built here only when the handler returns False and has
@@ -179,13 +179,13 @@ Public Class SignatureHandler
             ' Position plus device is stored as two records. The position save must come first,
             ' because the same sign object then has SignTargetCode overwritten with the device
             ' code. The device record is only written when targetObject2 is a Dev.
-            If sign.SignatureParent = ValleRo.BxConst.QSignatureTargets.gkDbSignatureTargetParent_EventPosition Then
+            If sign.SignatureParent = ValleRo.BxConst.QSignatureTargets.POSDEVCODE Then
                 sign.SignTargetCode = nID
-                m_Session.SaveSignature(sign.ApproveType, ValleRo.BxConst.QSignatureTargets.gkDbSignatureTargetParent_Position, sign)
+                m_Session.SaveSignature(sign.ApproveType, ValleRo.BxConst.QSignatureTargets.POSCODE, sign)
                 If TypeOf targetObject2 Is Dev Then
                     nID = CType(targetObject2, Dev).DevCode
                     sign.SignTargetCode = nID
-                    m_Session.SaveSignature(sign.ApproveType, ValleRo.BxConst.QSignatureTargets.gkDbSignatureTargetParent_Device, sign)
+                    m_Session.SaveSignature(sign.ApproveType, ValleRo.BxConst.QSignatureTargets.DEVCODE, sign)
                 End If
             Else
                 'we have already set the parent in this function so no need to give a value

@@ -212,9 +212,9 @@ Partial Public Class InstrumentServices
             ' it. It is converted back to a plain InstrumentFunction before it is returned.
             GetInstrumentFunction = New PelbeRia(funcCode)
 
-            dbioInstrumentExt.GetFunctionData(GetInstrumentFunction, separateDbConnection)
+            dbioInstrumentExt.GetFunctionData(GetInstrumentFunction, separateDbConnection, Nothing)
             dbIOPositionExt.GetPositionData(GetInstrumentFunction, CChar(pathSep), separateDbConnection, Nothing, bIncludePlantPath)
-            dbioDeviceExt.GetDeviceData(GetInstrumentFunction, separateDbConnection)
+            dbioDeviceExt.GetDeviceData(GetInstrumentFunction, separateDbConnection, Nothing)
 
             If GetInstrumentFunction IsNot Nothing Then
                 GetInstrumentFunction.AppSettings = GetAppSettings()
@@ -256,9 +256,9 @@ Partial Public Class InstrumentServices
 
             GetInstrumentFunction = New PelbeRia(funcCode)
 
-            dbioInstrumentExt.GetFunctionData(GetInstrumentFunction, False, notActive, separateDbConnection)
+            dbioInstrumentExt.GetFunctionData(GetInstrumentFunction, False, notActive, separateDbConnection, Nothing)
             dbIOPositionExt.GetPositionData(GetInstrumentFunction, CChar(pathSep), separateDbConnection, Nothing, bIncludePlantPath)
-            dbioDeviceExt.GetDeviceData(GetInstrumentFunction, separateDbConnection)
+            dbioDeviceExt.GetDeviceData(GetInstrumentFunction, separateDbConnection, Nothing)
 
             If GetInstrumentFunction IsNot Nothing Then
                 GetInstrumentFunction.AppSettings = GetAppSettings()
@@ -356,7 +356,7 @@ Partial Public Class InstrumentServices
             ' The connection is already open here, so GetInstrumentFunction reuses it and does
             ' not close it. The function data and the procedure data are therefore read over
             ' the same open connection.
-            GetProcedure = dbioCalProcedureExt.GetProcedureData(GetInstrumentFunction(funcCode, bIncludePlantPath), False, separateDbConnection)
+            GetProcedure = dbioCalProcedureExt.GetProcedureData(GetInstrumentFunction(funcCode, bIncludePlantPath), False, separateDbConnection, Nothing)
 
             ' Each Aldero procedure type is converted to its plain counterpart using its
             ' InstruFunction, DbCode and Name. Xmtr and Scale also carry Scalability across.
@@ -404,7 +404,7 @@ Partial Public Class InstrumentServices
                 separateDbConnection.Open()
             End If
 
-            GetProcedure = dbioCalProcedureExt.GetProcedureData(GetInstrumentFunction(funcCode, bIncludePlantPath, notActive), notActive, separateDbConnection)
+            GetProcedure = dbioCalProcedureExt.GetProcedureData(GetInstrumentFunction(funcCode, bIncludePlantPath, notActive), notActive, separateDbConnection, Nothing)
 
             ' Same conversion as in the two-argument overload. A type not listed here is
             ' returned as loaded.
@@ -480,7 +480,7 @@ Partial Public Class InstrumentServices
             Dim notActive As Boolean = dbioCalProcedure.IsPosDevNotActive(funcCode, _session.DbConnection)
             GetProcedure = dbioCalProcedureExt.GetProcedureData(GetInstrumentFunction(funcCode, bIncludePlantPath, _
                             notActive), _
-                            notActive, separateDbConnection)
+                            notActive, separateDbConnection, Nothing)
 
             ' Same conversion as in the other overloads. Only the four listed Aldero types
             ' are replaced.

@@ -522,7 +522,7 @@ Partial Public Class ReportServices
                         myRecordObj = New BxData.RecordObj( _
                             "Calibration.Calibration_Points_in_Rows.Weighing_Instruments", _
                             "ERROR" + Point.ToString, Point.ToString.GetType, _
-                            GetReadingStatus(ValtaRa.Constants.ReadingStatuses.CalculatedValueProblem), _
+                            GetReadingStatus(ValtaRa.Constants.ReadingStatuses.ValueNotAvailable), _
                             1 _
                         )
 
@@ -644,7 +644,7 @@ Partial Public Class ReportServices
                         myRecordObj = New BxData.RecordObj( _
                             "Calibration.Calibration_Points_in_Rows.Weighing_Instruments", _
                             "ABSOLUTEERROR" + Point.ToString, Point.ToString.GetType, _
-                            GetReadingStatus(ValtaRa.Constants.ReadingStatuses.CalculatedValueProblem), _
+                            GetReadingStatus(ValtaRa.Constants.ReadingStatuses.ValueNotAvailable), _
                             1 _
                         )
 

@@ -89,7 +89,7 @@ Partial Public Class ReportServices
                     If dbReader.Item("SETREADINGSTATUSCODE") IsNot DBNull.Value Then
                         recObj = New RecordObj( _
                             "Calibration.Calibration_Points_in_Rows.Switches", "SETERROR" & i, i.ToString.GetType, _
-                            GetReadingStatus(Constants.ReadingStatuses.MissingError), 1)
+                            GetReadingStatus(Constants.ReadingStatuses.ValueNotAvailable), 1)
                     Else
                         recObj = New RecordObj("Calibration.Calibration_Points_in_Rows.Switches", "SETERROR" & i, i.ToString.GetType, "", 1)
                     End If
@@ -103,7 +103,7 @@ Partial Public Class ReportServices
                     If dbReader.Item("RESETREADINGSTATUSCODE") IsNot DBNull.Value Then
                         recObj = New RecordObj( _
                             "Calibration.Calibration_Points_in_Rows.Switches", "RESETERROR" & i, i.ToString.GetType, _
-                            GetReadingStatus(Constants.ReadingStatuses.MissingError), 1)
+                            GetReadingStatus(Constants.ReadingStatuses.ValueNotAvailable), 1)
                     Else
                         recObj = New RecordObj("Calibration.Calibration_Points_in_Rows.Switches", "RESETERROR" & i, i.ToString.GetType, "", 1)
                     End If
@@ -168,7 +168,7 @@ Partial Public Class ReportServices
                     If dbReader.Item("SETREADINGSTATUSCODE") IsNot DBNull.Value Then
                         recObj = New RecordObj( _
                             "Calibration.Calibration_Points_in_Rows.Switches", "ABSOLUTESETERROR" & i, i.ToString.GetType, _
-                            GetReadingStatus(Constants.ReadingStatuses.MissingError), 1)
+                            GetReadingStatus(Constants.ReadingStatuses.ValueNotAvailable), 1)
                     Else
                         recObj = New RecordObj("Calibration.Calibration_Points_in_Rows.Switches", "ABSOLUTESETERROR" & i, i.ToString.GetType, "", 1)
                     End If
@@ -186,7 +186,7 @@ Partial Public Class ReportServices
                     If dbReader.Item("RESETREADINGSTATUSCODE") IsNot DBNull.Value Then
                         recObj = New RecordObj( _
                             "Calibration.Calibration_Points_in_Rows.Switches", "ABSOLUTERESETERROR" & i, i.ToString.GetType, _
-                            GetReadingStatus(Constants.ReadingStatuses.MissingError), 1)
+                            GetReadingStatus(Constants.ReadingStatuses.ValueNotAvailable), 1)
                     Else
                         recObj = New RecordObj("Calibration.Calibration_Points_in_Rows.Switches", "ABSOLUTERESETERROR" & i, i.ToString.GetType, "", 1)
                     End If

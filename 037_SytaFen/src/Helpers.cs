@@ -2,6 +2,7 @@ using System;
 using System.Windows.Forms;
 using TalbedexLang;
 using ValtaRa;
+using Constants = ValtaRa.Constants;
 
 namespace SytaFen
 {

@@ -6,6 +6,7 @@ namespace SytaFen
 	using System.Windows.Forms;
 
 	using ValtaRa;
+	using Constants = ValtaRa.Constants;
 	using AlmeTor;
 	using ValleRo;
 	using RenmeNia;

@@ -4,6 +4,7 @@ using AlmeTor;
 using JalriZo;
 using TalbedexLang;
 using ValtaRa;
+using Constants = ValtaRa.Constants;
 using System.ComponentModel;
 
 namespace SytaFen

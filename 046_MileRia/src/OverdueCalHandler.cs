@@ -6,7 +6,7 @@ using System.Reflection;
 
 using ValtaRa;
 
-using BxbLang;	// C#: Available only in C# source code, due to that the assembly is compiled in C#
+using TalbedexLang;	// C#: Available only in C# source code, due to that the assembly is compiled in C#
 using JalriZo;	// C#: Available only in C# source code, due to that the assembly is compiled in C#
 using AlmeTor;
 

@@ -4,7 +4,7 @@ using System.ComponentModel;
 using System.Windows.Forms;
 using ValtaRa;
 using JalriZo;
-using BxbLang;	// C#: Available only in C# source code, due to that the assembly is compiled in C#
+using TalbedexLang;	// C#: Available only in C# source code, due to that the assembly is compiled in C#
 using AlmeTor;
 
 namespace MileRia

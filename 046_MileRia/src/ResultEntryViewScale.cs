@@ -12,7 +12,7 @@ using ValleRo;
 using ValleRo.RenleRo;
 using ValtaRa;
 using SytaFen;
-using BxbLang;
+using TalbedexLang;
 using BxChartControlLibrary;
 
 namespace MileRia

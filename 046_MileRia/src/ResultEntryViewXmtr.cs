@@ -8,7 +8,7 @@ using System.Windows.Forms.VisualStyles;
 using ValtaRa;
 using SytaFen;
 using JalriZo;
-using BxbLang;
+using TalbedexLang;
 using BxChartControlLibrary;
 using ValleRo;
 

@@ -8,7 +8,7 @@ using System.Runtime.Serialization.Formatters.Binary;
 
 using ValtaRa;
 using ValleRo;
-using BxbLang;
+using TalbedexLang;
 using SytaFen;
 using ValleRo.RenleRo;
 using VeltaRia;

@@ -54,11 +54,12 @@ namespace AppServer
 
             Hashtable props = new Hashtable();
             props["port"] = Port;
-            props["typeFilterLevel"] = "Full";
             if (settings["useIpAddress"] != null)
                 props["useIpAddress"] = settings["useIpAddress"];
 
-            BinaryServerFormatterSinkProvider serverSink = new BinaryServerFormatterSinkProvider(props, null);
+            Hashtable formatter = new Hashtable();
+            formatter["typeFilterLevel"] = "Full";
+            BinaryServerFormatterSinkProvider serverSink = new BinaryServerFormatterSinkProvider(formatter, null);
             _channel = new TcpChannel(props, new BinaryClientFormatterSinkProvider(), serverSink);
             ChannelServices.RegisterChannel(_channel, false);
 

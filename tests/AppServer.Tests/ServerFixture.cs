@@ -57,10 +57,11 @@ namespace AppServer.Tests
             WaitForPort();
 
             Hashtable props = new Hashtable();
-            props["typeFilterLevel"] = "Full";
             props["port"] = 0;
             props["name"] = "client-" + Port;
-            _channel = new TcpChannel(props, null, new BinaryServerFormatterSinkProvider(props, null));
+            Hashtable formatter = new Hashtable();
+            formatter["typeFilterLevel"] = "Full";
+            _channel = new TcpChannel(props, new BinaryClientFormatterSinkProvider(), new BinaryServerFormatterSinkProvider(formatter, null));
             ChannelServices.RegisterChannel(_channel, false);
         }
 

@@ -66,6 +66,16 @@ namespace ValleRo.RenleRo
 			set { bMayHaveChildren = value; }
 		}
 
+		/// <summary>
+		/// The PATH of this item under a parent whose PATH is parentPath: the parent's path, then this
+		/// item's code and a dot (a top item, with no parent path, gets its code and a dot), so that
+		/// PATH LIKE 'path%' finds the item and everything under it.
+		/// </summary>
+		public string MakePathFromParentPath(string parentPath)
+		{
+			return (parentPath ?? "") + DbCode.ToString() + ".";
+		}
+
 		public override bool Equals(object obj)
 		{
 			if (!(obj is PlantItem))

@@ -27,6 +27,13 @@ namespace ValleRo.RenleRo
 			: this(sText, repeatCode, eventCode, 0, 0, 0, false)
 		{ }
 
+		/// <summary>
+		/// A result of an event that has no repeat yet.
+		/// </summary>
+		public Result(string sText, int eventCode)
+			: this(sText, 0, eventCode)
+		{ }
+
 		/// <param name="asFound">1 for an as-found repeat, 0 for as-left</param>
 		/// <param name="repeatNr">number of the repeat</param>
 		/// <param name="pointCount">number of test points of the repeat</param>

@@ -37,7 +37,7 @@ Partial Public Class frmElectronicSignature
             cboSignStatus.BxUpdateFromSource()
             ' Without add rights the combo only accepts list items, so no new status can be typed
             ' and added on OK.
-            If Not SignatureHandler.Session.ActionAllowed(ActionCodes.ListEditorAddAllowed) Then cboSignStatus.DropDownStyle = ComboBoxStyle.DropDownList
+            If Not SignatureHandler.Session.ActionAllowed(ActionCodes.SIGNATURE_STATUS_EDIT) Then cboSignStatus.DropDownStyle = ComboBoxStyle.DropDownList
 
             Me.Text = LangMan.GetFormText("frmElectronicSignature", "el_sign_title", "Electronic Signature", LangMan.ReturnTextTypes.Normal)
 

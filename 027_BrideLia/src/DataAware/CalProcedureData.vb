@@ -403,35 +403,35 @@ Namespace DataAware
             ' Fill or create the Procedure table
             If currentState = States.ADD_NEW Then
                 Dim NewCalProcedure As FensaVik.dsProcedure.CALPROCEDURERow = dalprocedure.DsProcedure1.CALPROCEDURE.NewCALPROCEDURERow()
-                NewCalProcedure.WORKORDERSTATUSCODE = Constants.WorkOrderStatusCodes.StatusNotChecked
+                NewCalProcedure.WORKORDERSTATUSCODE = Constants.WorkOrderStatuses.Open
                 NewCalProcedure.ISACTIVE = 1
                 NewCalProcedure.DUEDATEMODECODE = Constants.DueDateModes.Undefined
-                NewCalProcedure.INTERVALMODECODE = Constants.IntervalModes.Mode_None
+                NewCalProcedure.INTERVALMODECODE = Constants.CalnIntervalModes.None
                 NewCalProcedure.STARTDATEMODECODE = Constants.SemmsStartDateModes.CalPlanningDate
                 ' The default set depends on the kind of owning function, tested in the order
                 ' switch, scale, checklist. A function reported as both switch and scale gets the
                 ' switch defaults.
                 If _session.DbhFunction.IsFunctionSwitch(_ownerFuncCode) Then
                     NewCalProcedure.ACCEPTANCECODE = Constants.Acceptance.AcceptanceNone
-                    NewCalProcedure.SUPERPOSMETHODCODE = Constants.SuperposMethods.SimpleAverage
+                    NewCalProcedure.SUPERPOSMETHODCODE = Constants.SuperPosnMethods.Sum
                     NewCalProcedure.POINTSCALECODE = Constants.PointScales.SemmsAllDefinedCalPoints
                     NewCalProcedure.ASFOUNDCNT = 1
                     NewCalProcedure.ASLEFTCNT = 1
-                    NewCalProcedure.ADVANCEMENTCODE = Constants.Advancements.AdvancementNone
-                    NewCalProcedure.SWSETERRDIRCODE = Constants.ErrorDirections.Plus
-                    NewCalProcedure.SWRESETERRDIRCODE = Constants.ErrorDirections.Plus
+                    NewCalProcedure.ADVANCEMENTCODE = Constants.PntAdvModes.None
+                    NewCalProcedure.SWSETERRDIRCODE = ValtaRa.CalnProcedureSwitch.ErrorDirections.POSITIVE
+                    NewCalProcedure.SWRESETERRDIRCODE = ValtaRa.CalnProcedureSwitch.ErrorDirections.POSITIVE
                     NewCalProcedure.ERRORTYPECODE = Constants.ErrorTypes.High
                     NewCalProcedure.ERRORRESOLUTION = Constants.ErrorResolutionMethod.SameAsDevice
                     ' Switch procedures default to the temperature reference side, and
                     ' StoreChanges forces it again on every save.
-                    NewCalProcedure.REFERENCESIDECODE = Constants.SystemConfig.ReferenceSideTemp
+                    NewCalProcedure.REFERENCESIDECODE = ValtaRa.ErrCalculation.ReferenceSides.INPUT
                 ElseIf _session.DbhFunction.IsFunctionScale(_ownerFuncCode) Then
                     NewCalProcedure.ACCEPTANCECODE = Constants.Acceptance.AcceptanceNone  ' ändrade datatype i databasen från int till bit.
-                    NewCalProcedure.SUPERPOSMETHODCODE = Constants.SuperposMethods.SimpleAverage
+                    NewCalProcedure.SUPERPOSMETHODCODE = Constants.SuperPosnMethods.Sum
                     NewCalProcedure.POINTSCALECODE = Constants.PointScales.SemmsAllDefinedCalPoints
                     NewCalProcedure.ASFOUNDCNT = 1
                     NewCalProcedure.ASLEFTCNT = 1
-                    NewCalProcedure.ADVANCEMENTCODE = Constants.Advancements.AdvancementNone
+                    NewCalProcedure.ADVANCEMENTCODE = Constants.PntAdvModes.None
                     NewCalProcedure.ERRORTYPECODE = Constants.ErrorTypes.High ' Department dependent
                     ' Scale minimum weight defaults: k value 3, uncertainty limit 0.001.
                     NewCalProcedure.SCAMINIMUMWEIGHTKVALUE = 3
@@ -441,11 +441,11 @@ Namespace DataAware
                     ' nothing !!!!!
                 Else
                     NewCalProcedure.ACCEPTANCECODE = Constants.Acceptance.AcceptanceNone  ' ändrade datatype i databasen från int till bit.
-                    NewCalProcedure.SUPERPOSMETHODCODE = Constants.SuperposMethods.SimpleAverage
+                    NewCalProcedure.SUPERPOSMETHODCODE = Constants.SuperPosnMethods.Sum
                     NewCalProcedure.POINTSCALECODE = Constants.PointScales.SemmsAllDefinedCalPoints
                     NewCalProcedure.ASFOUNDCNT = 1
                     NewCalProcedure.ASLEFTCNT = 1
-                    NewCalProcedure.ADVANCEMENTCODE = Constants.Advancements.AdvancementNone
+                    NewCalProcedure.ADVANCEMENTCODE = Constants.PntAdvModes.None
                     NewCalProcedure.ERRORTYPECODE = Constants.ErrorTypes.Standard ' Department dependent
                     NewCalProcedure.ERRORRESOLUTION = Constants.ErrorResolutionMethod.SameAsDevice
                     NewCalProcedure.REFERENCESIDECODE = Constants.SystemConfig.ReferenceSide
@@ -527,7 +527,7 @@ Namespace DataAware
 
             ' Make sure that it is set to reftemp (Temperature reference according to instrument)
             If _isSwitch Then
-                dalprocedure.DsProcedure1.CALPROCEDURE(0).REFERENCESIDECODE = Constants.SystemConfig.ReferenceSideTemp
+                dalprocedure.DsProcedure1.CALPROCEDURE(0).REFERENCESIDECODE = ValtaRa.ErrCalculation.ReferenceSides.INPUT
 
                 ' For switch procedures, acceptance follows SWAUTOTESTING and overrides the value
                 ' from the UI. A value of 1 gives acceptance according to error; anything else

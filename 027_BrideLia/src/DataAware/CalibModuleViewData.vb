@@ -15,7 +15,7 @@ Public NotInheritable Class CalibModuleViewData : Inherits DataFormBase : Implem
         _ManufacturerList = New ManufacturerList
         _CalModuleModelList = New CalModuleModelList
         _CalibrationPeriodUnitList = New UnitList
-        _CalibrationPeriodUnitList.Quantity = Quantities.QTY_DIMENSIONLESS
+        _CalibrationPeriodUnitList.Quantity = Quantities.LONG_TERM
         _CommProtocolList = New GeneralListBuilder("COMMPROTOCOL", "PROTOCOL", "CODE")
     End Sub
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)

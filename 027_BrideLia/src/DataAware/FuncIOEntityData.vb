@@ -274,7 +274,7 @@ Namespace DataAware
             End If
 
             'Set frequency trigger for sensors with wet contact
-            If contactTypeCode <> "" AndAlso CInt(contactTypeCode) = Constants.ContactType.WetContact Then
+            If contactTypeCode <> "" AndAlso CInt(contactTypeCode) = Constants.ContactTypes.WetContact Then
                 If freqTrig <> "" Then
                     ' Both bounds are inclusive, and the check runs on the value before rounding.
                     ' 15 passes, but 15.04 is rejected even though it would round to 15.0.
