@@ -28,6 +28,9 @@ namespace ValtaRa
             Relative = -214,
             Independent = -215,
             ConformityMaxValue = -216,
+            // Read by SytaFen (037): automatic types that show only the relative reject limit
+            Automatic_RelativeALSCorrectionFactor = -217,
+            Automatic_UROL = -218,
         }
 
         [Serializable]

@@ -129,6 +129,17 @@ namespace ValleRo
 		}
 
 		/// <summary>
+		/// Stability codes of a reading (Variable.Stability): Green and Blue are stable (-1 and 0,
+		/// as the entry views test), Yellow (-2) marks a value the user entered with "~".
+		/// </summary>
+		public enum StabilityColors
+		{
+			Yellow = -2,
+			Green = -1,
+			Blue = 0
+		}
+
+		/// <summary>
 		/// Name of the list of disabled (blacklisted) serial numbers in the program folder: one
 		/// "type;model;serial" a line, where a model of * stands for any model.
 		/// </summary>

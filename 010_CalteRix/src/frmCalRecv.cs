@@ -38,6 +38,7 @@ namespace CalteRix
 		private readonly bool _showUtcOffset;
 		private ValtaRa.Calibrator _calibratorData;
 		private readonly List<EventInfo> _savedEvents = new List<EventInfo>();
+		private WoDialogResults _woAnswer = WoDialogResults.No;
 
 		public frmCalRecv(
 			IInstrumentServices instrumentServices,
@@ -309,6 +310,7 @@ namespace CalteRix
 			}
 
 			_savedEvents.Clear();
+			_woAnswer = WoDialogResults.No;
 			butReceive.Enabled = false;
 			this.Cursor = Cursors.WaitCursor;
 			Helpers.IsReceiving = true;
@@ -408,25 +410,24 @@ namespace CalteRix
 		}
 
 		/// <summary>
-		/// Saves one calibration; one already in the database is not saved again. The item's status
-		/// column tells the outcome.
+		/// Saves one calibration, split into one event per calibration day interval; an event
+		/// already in the database is not saved again. The item's status column tells the outcome.
 		/// </summary>
 		private bool SaveResult(RecvItem item, EventResult result, Constants.SaveSources saveSource)
 		{
-			string status;
+			string status = LangMan.GetuniversalText("AlreadyReceived", "Already received");
 			bool saved = false;
 			try
 			{
-				if (_instrumentServices.DoesEventResultExists(result))
+				foreach (EventResult part in SplitByCalibrationDayInterval(result))
 				{
-					status = LangMan.GetuniversalText("AlreadyReceived", "Already received");
-				}
-				else
-				{
-					EventInfo info = _instrumentServices.SaveEventResult(result, false, false, _instrumentServices.IncludePlantPath(), false, saveSource, 0, false);
+					if (_instrumentServices.DoesEventResultExists(part)) continue;
+					WarnIfCalibratorsOverdue(part);
+					EventInfo info = _instrumentServices.SaveEventResult(part, false, false, _instrumentServices.IncludePlantPath(), false, saveSource, 0, false);
 					if (info != null) _savedEvents.Add(info);
 					status = LangMan.GetuniversalText("OK", "OK");
 					saved = true;
+					UpdateWorkorderStatus(part);
 				}
 			}
 			catch (Exception ex)
@@ -436,6 +437,72 @@ namespace CalteRix
 			}
 			SetStatus(item, status);
 			return saved;
+		}
+
+		/// <summary>
+		/// The device hands over all repeats of an instrument as one result: a repeat made more than
+		/// CalibrationDayInterval days after the latest repeat before it starts a new event.
+		/// </summary>
+		private List<EventResult> SplitByCalibrationDayInterval(EventResult result)
+		{
+			List<EventResult> events = new List<EventResult>();
+			EventResult current = null;
+			foreach (CalnRepeatResult repeat in result.Repeats)
+			{
+				if (current == null || repeat.CalnTime > Helpers.GetMostRecentCalibrationTime(current).AddDays(_receiveSettings.CalibrationDayInterval))
+				{
+					current = new EventResult(result.CalnProcedure) { CertNo = result.CertNo };
+					events.Add(current);
+				}
+				current.Repeats.Add(repeat);
+			}
+			return events.Count > 0 ? events : new List<EventResult> { result };
+		}
+
+		/// <summary>
+		/// Warns of each calibrator used in the event whose calibration was overdue at the time of
+		/// the event's latest repeat.
+		/// </summary>
+		private void WarnIfCalibratorsOverdue(EventResult result)
+		{
+			if (!_receiveSettings.WarnIfCalibratorOverDue) return;
+			DateTime time = Helpers.GetMostRecentCalibrationTime(result);
+			foreach (CalibratorID cid in Helpers.ListCalibrators(result))
+			{
+				if (_calibratorServices.IsCalibratorOverdue(time, cid.Manufacturer, cid.ModelID, cid.SerialNumber))
+				{
+					string caption = LangMan.GetDialogText("CalibratorOverdueWarningCaption", "Warning, calibrator overdue");
+					string message = LangMan.GetDialogText("CalibratorOverdueWarningMessage", "Warning, the calibration for the selected calibrator is overdue.");
+					MessageBox.Show(this, message, cid.ToString() + " - " + caption, MessageBoxButtons.OK, MessageBoxIcon.Warning);
+				}
+			}
+		}
+
+		/// <summary>
+		/// An open work order whose calibration has now been saved (or, by the approve rule, also
+		/// approved) is set to Done: automatically, or when the user answers Yes; Yes To All answers
+		/// for the rest of this receive.
+		/// </summary>
+		private void UpdateWorkorderStatus(EventResult result)
+		{
+			int procCode = result.CalnProcedure.DbCode;
+			if (!(_receiveSettings.WorkOrderStatusUpdateAllowedAtSave || _receiveSettings.WorkOrderStatusUpdateAllowedAtApprove)
+				|| _instrumentServices.GetWorkorderStatus(procCode) != Constants.WorkOrderStatuses.Open
+				|| (!_receiveSettings.WorkOrderStatusUpdateAllowedAtSave && !_instrumentServices.HasWorkOrderApprovedCalibrations(procCode)))
+			{
+				return;
+			}
+			if (!_receiveSettings.AutomaticWorkOrderStatusUpdate && _woAnswer != WoDialogResults.YesToAll)
+			{
+				string text = LangMan.GetDialogText("update_wo_status_text", "Do you want to update the Work Order State to Done?");
+				string caption = LangMan.GetuniversalText("update_wo_status_heading", "Update Work Order State");
+				DialogResult dr = new BxMessageBox(caption + " - " + result.GetFriendlyID(), text).ShowDialog(this);
+				_woAnswer = dr == DialogResult.OK ? WoDialogResults.YesToAll : dr == DialogResult.Yes ? WoDialogResults.Yes : WoDialogResults.No;
+			}
+			if (_receiveSettings.AutomaticWorkOrderStatusUpdate || _woAnswer != WoDialogResults.No)
+			{
+				_instrumentServices.SetWorkorderStatus(procCode, Constants.WorkOrderStatuses.Done);
+			}
 		}
 
 		private void SetStatus(RecvItem item, string status)

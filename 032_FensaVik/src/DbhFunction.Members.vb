@@ -276,4 +276,66 @@ Partial Public Class DbhFunction
         Next
     End Sub
 
+    ''' <summary>
+    ''' Adds a procedure named procName with no settings to the function; switch and checklist
+    ''' functions then get their defaults as SaveProcedureDefaultsForNewFunction gives them.
+    ''' </summary>
+    Public Sub InsertEmptyProcedure(ByVal bTemplate As Boolean, ByVal funcCode As Integer, ByVal isSwitch As Boolean, ByVal isScale As Boolean,
+                                    ByVal isCheckList As Boolean, ByVal procName As String, ByVal connection As IDbConnection, ByVal transaction As IDbTransaction)
+        cmdInsertEmptyProcedure.Connection = CType(connection, OleDbConnection)
+        cmdInsertEmptyProcedure.Transaction = CType(transaction, OleDbTransaction)
+        For Each parameter As OleDbParameter In cmdInsertEmptyProcedure.Parameters
+            parameter.Value = DBNull.Value
+        Next
+        cmdInsertEmptyProcedure.Parameters("NAME").Value = procName
+        cmdInsertEmptyProcedure.ExecuteNonQuery()
+        Dim procCode As Integer = Helpers.GetCodeForLastAddedRecord("CALPROCEDURE", "CODE", connection, transaction)
+        ExecuteNonQuery("UPDATE CALPROCEDURE SET FUNCCODE = ? WHERE (CODE = ?)", connection, transaction, funcCode, procCode)
+        SaveProcedureDefaultsForNewFunction(funcCode, isSwitch, isCheckList, connection, transaction)
+    End Sub
+
+    ''' <summary>
+    ''' Switch procedures get the simple-average superposition and reference side 1; checklist
+    ''' procedures have no error type, resolution, superposition or reference side.
+    ''' </summary>
+    Public Sub SaveProcedureDefaultsForNewFunction(ByVal funcCode As Integer, ByVal isSwitch As Boolean, ByVal isCheckList As Boolean,
+                                                   ByVal connection As IDbConnection, ByVal transaction As IDbTransaction)
+        If isSwitch Then
+            cmdSaveSwitchProcedureDefaults.Connection = CType(connection, OleDbConnection)
+            cmdSaveSwitchProcedureDefaults.Transaction = CType(transaction, OleDbTransaction)
+            cmdSaveSwitchProcedureDefaults.Parameters("FUNCCODE").Value = funcCode
+            cmdSaveSwitchProcedureDefaults.ExecuteNonQuery()
+        ElseIf isCheckList Then
+            cmdUpdateProcedureDefaults.Connection = CType(connection, OleDbConnection)
+            cmdUpdateProcedureDefaults.Transaction = CType(transaction, OleDbTransaction)
+            For Each parameter As OleDbParameter In cmdUpdateProcedureDefaults.Parameters
+                parameter.Value = DBNull.Value
+            Next
+            cmdUpdateProcedureDefaults.Parameters("FUNCCODE").Value = funcCode
+            cmdUpdateProcedureDefaults.ExecuteNonQuery()
+        End If
+    End Sub
+
+    ''' <summary>Gives the function's procedures the defaults of its changed function type.</summary>
+    Public Sub UpdateProcedureDefaults(ByVal funcCode As Integer, ByVal isSwitch As Boolean, ByVal isScale As Boolean, ByVal isCheckList As Boolean,
+                                       ByVal connection As IDbConnection, ByVal transaction As IDbTransaction)
+        SaveProcedureDefaultsForNewFunction(funcCode, isSwitch, isCheckList, connection, transaction)
+    End Sub
+
+    ''' <summary>
+    ''' Stores changed Callendar-Van Dusen coefficients as a new version of the sensor type, so
+    ''' results made with the old version keep it, and returns the new code; 0 when another
+    ''' current sensor type has the name.
+    ''' </summary>
+    Public Shared Function UpdateSensorCallendarVanDusen(ByVal sensorCode As Integer, ByVal Sensor As ValtaRa.SensorCallendarVanDusen, ByVal dataConnection As IDataConnection) As Integer
+        If CVDSensorNameExists(Sensor.Name, sensorCode, dataConnection) Then Return 0
+        Dim connection As IDbConnection = dataConnection.DbConnection
+        Dim transaction As IDbTransaction = dataConnection.DbTransaction
+        ExecuteNonQuery("UPDATE SENSORTYPE SET ISNEWEST = 0 WHERE (CODE = ?)", connection, transaction, sensorCode)
+        ExecuteNonQuery("INSERT INTO SENSORTYPE (VALUE, R0, A, B, C, LOWLIMIT, HIGHLIMIT, DESCRIPTION, DISPLAYRESOLUTION, SENSORFAMILYCODE, SYSTEMCODE, ISNEWEST, REMOVED) " &
+                        "SELECT ?, ?, ?, ?, ?, ?, ?, ?, ?, SENSORFAMILYCODE, SYSTEMCODE, 1, 0 FROM SENSORTYPE WHERE (CODE = ?)", connection, transaction,
+                        Sensor.Name, Sensor.R0, Sensor.A, Sensor.B, Sensor.C, Sensor.LowLimit, Sensor.HighLimit, Sensor.Name, Sensor.resolution, sensorCode)
+        Return Helpers.GetCodeForLastAddedRecord("SENSORTYPE", "CODE", connection, transaction)
+    End Function
+
 End Class

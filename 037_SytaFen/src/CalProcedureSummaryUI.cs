@@ -3,6 +3,7 @@ using System.ComponentModel;
 using System.Drawing;
 using System.Windows.Forms;
 using ValtaRa;
+using Constants = ValtaRa.Constants;
 using TalbedexLang;
 
 namespace SytaFen
@@ -302,8 +303,8 @@ namespace SytaFen
                 // For these two automatic error types only the relative reject limit applies. The
                 // constant field is cleared, and the relative value is shown with the function's
                 // unit instead of "% of reading".
-                if (pTransmitter.ErrLimits.ErrorCalculation.DisplayErrorType == ErrorType.Automatic_RelativeALSCorrectionFactor || 
-                    pTransmitter.ErrLimits.ErrorCalculation.DisplayErrorType == ErrorType.Automatic_UROL)
+                if (pTransmitter.ErrLimits.ErrorCalculation.DisplayErrorType == Constants.MeasErrorTypes.Automatic_RelativeALSCorrectionFactor || 
+                    pTransmitter.ErrLimits.ErrorCalculation.DisplayErrorType == Constants.MeasErrorTypes.Automatic_UROL)
                 {
                     txtRejectIfError.Text = "";
                     // ToAbsolute(0) is evaluated again for every property read. The limits are

@@ -22,15 +22,15 @@ namespace SytaFen
             // An error type not listed here makes the method return an empty string.
             switch (InstruFunc.ErrCalculation.DisplayErrorType)
             {
-                case Constants.MeasErrorTypes.ACxl:
+                case Constants.MeasErrorTypes.PercentOfAccuracyClassLimit:
                     return LangMan.GetuniversalText("percent_of_accuracy_class_limit", "% of accuracy class limit");
-                case Constants.MeasErrorTypes.ALoad:
+                case Constants.MeasErrorTypes.PercentOfLoad:
                     return LangMan.GetuniversalText("percent_of_load", "% of load");
-                case Constants.MeasErrorTypes.ARate:
+                case Constants.MeasErrorTypes.PercentOfRate:
                     return LangMan.GetuniversalText("percent_of_rate", "% of rate");
-                case Constants.MeasErrorTypes.ARead:
+                case Constants.MeasErrorTypes.PercentOfReading:
                     return LangMan.GetuniversalText("percent_of_reading", "% of reading");
-                case Constants.MeasErrorTypes.ASpan:
+                case Constants.MeasErrorTypes.PercentOfSpan:
                     return LangMan.GetuniversalText("percent_of_span", "% of span");
                 case Constants.MeasErrorTypes.Absolute:
                     MeasUnit unit;
@@ -40,7 +40,7 @@ namespace SytaFen
                     if (InstruFunc.IsSwitch())
                         unit = InstruFunc.Input.Unit;
                     else
-                        if (InstruFunc.ErrCalculation.ReferenceSide == ErrCalculation.ReferenceSides.Output)
+                        if (InstruFunc.ErrCalculation.ReferenceSide == ErrCalculation.ReferenceSides.OUTPUT)
                             unit = InstruFunc.Output.Unit;
                         else
                             unit = InstruFunc.Input.Unit;
@@ -61,23 +61,23 @@ namespace SytaFen
         {
             switch (transFunc.TrFunType)
             {
-                case (Constants.TrFunTypes.USERDEFINED):
+                case (Constants.TrFunTypes.UserDefined):
                     return LangMan.GetuniversalText("transfunc_userdefined", "User Defined Transfer Function");
-                case (Constants.TrFunTypes.TABLE):
+                case (Constants.TrFunTypes.ArrayInterpol):
                     return LangMan.GetuniversalText("transfunc_table_with_interpolation", "Table with interpolation");
-                case (Constants.TrFunTypes.LINEAR):
+                case (Constants.TrFunTypes.Linear):
                     return LangMan.GetuniversalText("transfunc_linear", "Linear");
-                case (Constants.TrFunTypes.SQUARE):
+                case (Constants.TrFunTypes.Square):
                     return LangMan.GetuniversalText("transfunc_square", "Square");
-                case (Constants.TrFunTypes.SQUAREROOT):
+                case (Constants.TrFunTypes.SquarRoot):
                     return LangMan.GetuniversalText("transfunc_square_root", "Square root");
-                case (Constants.TrFunTypes.SWITCH):
+                case (Constants.TrFunTypes.Switch):
                     return LangMan.GetuniversalText("transfunc_switch", "Switch");
-                case (Constants.TrFunTypes.SENSOR):
+                case (Constants.TrFunTypes.Sensor):
                     return LangMan.GetuniversalText("transfunc_sensor", "Sensor");
-                case (Constants.TrFunTypes.POW15):
+                case (Constants.TrFunTypes.Pow3SqRoot):
                     return LangMan.GetuniversalText("transfunc_pow15", "Power 1.5");
-                case (Constants.TrFunTypes.POW25):
+                case (Constants.TrFunTypes.Pow5SqRoot):
                     return LangMan.GetuniversalText("transfunc_pow25", "Power 2.5");
                     
 
@@ -97,11 +97,11 @@ namespace SytaFen
 
             switch (Direction)
             {
-                case CalnProcedureSwitch.ErrorDirections.BothDir:
+                case CalnProcedureSwitch.ErrorDirections.POSITIVE_AND_NEGATIVE:
                     return "(+/-)";
-                case CalnProcedureSwitch.ErrorDirections.Increasing:
+                case CalnProcedureSwitch.ErrorDirections.POSITIVE:
                     return "(+)";
-                case CalnProcedureSwitch.ErrorDirections.Decreasing:
+                case CalnProcedureSwitch.ErrorDirections.NEGATIVE:
                     return "(-)";
             }
 

@@ -3,6 +3,7 @@ using System.ComponentModel;
 using System.Drawing;
 using System.Windows.Forms;
 using ValtaRa;
+using Constants = ValtaRa.Constants;
 using BxChartControlLibrary;
 
 namespace SytaFen
@@ -55,7 +56,7 @@ namespace SytaFen
                     // a switch function whose Output is of another type throws
                     // InvalidCastException. Reset decides which end of the left axis reads Close
                     // and which reads Open.
-                    if (((IOBlockState)result.InstruFunction.Output).SetState == Constants.States.Reset)
+                    if (((IOBlockState)result.InstruFunction.Output).SetState == Constants.States.OPEN)
                     {
                         string resetCose = TalbedexLang.LangMan.GetuniversalText("graph_switch_reset_close", "Reset/Close");
                         string setOpen = TalbedexLang.LangMan.GetuniversalText("graph_switch_set_open", "Set/Open");
@@ -76,7 +77,7 @@ namespace SytaFen
                         BxChartControl1.LeftAxisLabel = resetOpen + " [" + result.InstruFunction.Input.Unit.Symbol + "] " + setClose;
                     }
                 }
-                else if (result.InstruFunction.ErrCalculation.ReferenceSide == ErrCalculation.ReferenceSides.Output)
+                else if (result.InstruFunction.ErrCalculation.ReferenceSide == ErrCalculation.ReferenceSides.OUTPUT)
                 {
                     string errorCaption = TalbedexLang.LangMan.GetuniversalText("graph_output_caption", "Output Error");
                     string inputCaption = TalbedexLang.LangMan.GetuniversalText("graph_input_caption", "Input");
@@ -86,7 +87,7 @@ namespace SytaFen
                     BxChartControl1.LeftAxisLabel = errorCaption + " [" + Helpfuncs.GetErrTypeUnit(result.InstruFunction) + "]";
                     BxChartControl1.BottomAxisLabel = inputCaption + " [" + result.InstruFunction.Input.Unit.Symbol + "]";
                 }
-                else if (result.InstruFunction.ErrCalculation.ReferenceSide == ErrCalculation.ReferenceSides.Input)
+                else if (result.InstruFunction.ErrCalculation.ReferenceSide == ErrCalculation.ReferenceSides.INPUT)
                 {
                     string errorCaption = TalbedexLang.LangMan.GetuniversalText("graph_output2_caption", "Input Error");
                     string inputCaption = TalbedexLang.LangMan.GetuniversalText("graph_input_caption", "Input");
@@ -96,7 +97,7 @@ namespace SytaFen
                     BxChartControl1.LeftAxisLabel = errorCaption + " [" + Helpfuncs.GetErrTypeUnit(result.InstruFunction) + "]";
                     BxChartControl1.BottomAxisLabel = inputCaption + " [" + result.InstruFunction.Input.Unit.Symbol + "]";
                 }
-                else if (result.InstruFunction.ErrCalculation.ReferenceSide == ErrCalculation.ReferenceSides.ProjectedInput)
+                else if (result.InstruFunction.ErrCalculation.ReferenceSide == ErrCalculation.ReferenceSides.PROJECTEDINPUT)
                 {
                     string errorCaption = TalbedexLang.LangMan.GetuniversalText("graph_output3_caption", "Projected Input Error");
                     string inputCaption = TalbedexLang.LangMan.GetuniversalText("graph_input_caption", "Input");
@@ -153,7 +154,7 @@ namespace SytaFen
                         // counts toward the phase totals. getRepeatCount counts only Regular ones
                         // there, so the average check can differ from the colour count when other
                         // scale repeat types exist.
-                        if (calnRepeatResult.RepeatType == Constants.RepeatTypes.Regular)
+                        if (calnRepeatResult.RepeatType == Constants.RepeatTypes.Linearity)
                         {
                             AddScaleResultToGraph(calnRepeatResult, result.InstruFunction.ErrCalculation, false);
                         }
@@ -252,7 +253,7 @@ namespace SytaFen
             {
                 foreach (CalnRepeatResult calnRepeatResult in eventresult.Repeats)
                 {
-                    if (calnRepeatResult.RepeatType == Constants.RepeatTypes.Regular)
+                    if (calnRepeatResult.RepeatType == Constants.RepeatTypes.Linearity)
                     {
                         repeatModel++;
                     }
@@ -280,7 +281,7 @@ namespace SytaFen
                 }
                 else if (eventresult.InstruFunction.IsScale())
                 {
-                    if (calnRepeatResult.RepeatType == Constants.RepeatTypes.Regular)
+                    if (calnRepeatResult.RepeatType == Constants.RepeatTypes.Linearity)
                     {
                         if (calnRepeatResult.CalnPhase == Constants.CalnPhases.AsFound)
                         {
@@ -412,7 +413,7 @@ namespace SytaFen
                 {
                     dataSeries.SeriesName = asFoundStr + " (" + calnRepeatResult.RepeatNr + ")";
                 }
-                dataSeries.SeriesType = Series_Type.dotline;
+                dataSeries.SeriesType = Series_Type.AsFound;
             }
             else
             {
@@ -426,7 +427,7 @@ namespace SytaFen
                 {
                     dataSeries.SeriesName = asLeftStr + " (" + calnRepeatResult.RepeatNr + ")";
                 }
-                dataSeries.SeriesType = Series_Type.squaredot;
+                dataSeries.SeriesType = Series_Type.AsLeft;
             }
 
             BxChartControl1.SeriesCollection.AddSeries(dataSeries);
@@ -501,7 +502,7 @@ namespace SytaFen
                 {
                     dataSeries.SeriesName = asFoundStr + " (" + calnRepeatResult.RepeatNr + ")";
                 }
-                dataSeries.SeriesType = Series_Type.dotline;
+                dataSeries.SeriesType = Series_Type.AsFound;
             }
             else
             {
@@ -515,7 +516,7 @@ namespace SytaFen
                 {
                     dataSeries.SeriesName = asLeftStr + " (" + calnRepeatResult.RepeatNr + ")";
                 }
-                dataSeries.SeriesType = Series_Type.squaredot;
+                dataSeries.SeriesType = Series_Type.AsLeft;
             }
 
             BxChartControl1.SeriesCollection.AddSeries(dataSeries);
@@ -535,7 +536,7 @@ namespace SytaFen
             {
                 if (resultPoint.IsValid)
                 {
-                    if (((IOBlockState)InsFunc.Output).SetState == Constants.States.Reset)
+                    if (((IOBlockState)InsFunc.Output).SetState == Constants.States.OPEN)
                     {
                         if(bShowExpandedUncertaintyInGraph && !resultPoint.SetExpandedUncertainty.IsIllegalValue)
                         {
@@ -603,7 +604,7 @@ namespace SytaFen
                     dataSeries.SeriesName = asFoundStr + " (" + calnRepeatResult.RepeatNr + ")";
                 }
 
-                dataSeries.SeriesType = Series_Type.switchdotline;
+                dataSeries.SeriesType = Series_Type.SwitchAsFound;
             }
             else
             {
@@ -616,7 +617,7 @@ namespace SytaFen
                 {
                     dataSeries.SeriesName = asLeftStr + " (" + calnRepeatResult.RepeatNr + ")";
                 }
-                dataSeries.SeriesType = Series_Type.switchsquaredot;
+                dataSeries.SeriesType = Series_Type.SwitchAsLeft;
             }
 
             BxChartControl1.SeriesCollection.AddSeries(dataSeries);
@@ -1166,7 +1167,7 @@ namespace SytaFen
             this.BxChartControl1.LegendBackColor = System.Drawing.SystemColors.Info;
             this.BxChartControl1.LegendFont = new System.Drawing.Font("Microsoft Sans Serif", 8.25F, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, ((byte)(0)));
             this.BxChartControl1.LegendFontColor = System.Drawing.SystemColors.ControlText;
-            this.BxChartControl1.LegendType = BxChartControlLibrary.Legend_Type.Vertical;
+            this.BxChartControl1.LegendType = BxChartControlLibrary.Legend_Type.Right;
             this.BxChartControl1.LegendVisible = true;
             this.BxChartControl1.Location = new System.Drawing.Point(10, 16);
             this.BxChartControl1.Name = "BxChartControl1";

@@ -101,7 +101,7 @@ namespace SytaFen
 			InstrumentFunction instrFunction = calnProc.InstruFunction;
 			this.IsAverage = average;
 			// IsAsFound is true only for the Before phase; every other phase counts as As Left.
-			this.IsAsFound = result.CalnPhase == Constants.CalnPhases.Before;
+			this.IsAsFound = result.CalnPhase == Constants.CalnPhases.AsFound;
 
 			Helpers helper = new Helpers();
 
@@ -134,7 +134,7 @@ namespace SytaFen
 					_sScaleErrorUnit = helper.GetErrTypeUnit(instrFunction);
 				}
 
-				if (instrFunction.ErrCalculation.ReferenceSide == ErrCalculation.ReferenceSides.Output)
+				if (instrFunction.ErrCalculation.ReferenceSide == ErrCalculation.ReferenceSides.OUTPUT)
 				{
 					String s;
 					// With USP41 the error column is captioned as accuracy for every repeat type,
@@ -149,7 +149,7 @@ namespace SytaFen
 					}
 					_sErrorText = s;
 				}
-				else if (instrFunction.ErrCalculation.ReferenceSide == ErrCalculation.ReferenceSides.Input)
+				else if (instrFunction.ErrCalculation.ReferenceSide == ErrCalculation.ReferenceSides.INPUT)
 				{
 					String s;
 					if (((CalnProcedureScale) calnProc).USP41RepeatabilityTest)
@@ -162,7 +162,7 @@ namespace SytaFen
 					}
 					_sErrorText = s;
 				}
-				else if (instrFunction.ErrCalculation.ReferenceSide == ErrCalculation.ReferenceSides.ProjectedInput)
+				else if (instrFunction.ErrCalculation.ReferenceSide == ErrCalculation.ReferenceSides.PROJECTEDINPUT)
 				{
 					string s = LangMan.GetuniversalText("grid_projectedinput_err_caption", "Projected Input Error");
 					_sErrorText = s;
@@ -180,17 +180,17 @@ namespace SytaFen
 				_sInputUnit  = instrFunction.Input.Unit.Symbol;
 				_sOutputUnit = instrFunction.Output.Unit.Symbol;
 				_sErrorUnit  = helper.GetErrTypeUnit(instrFunction);
-				if (instrFunction.ErrCalculation.ReferenceSide == ErrCalculation.ReferenceSides.Output)
+				if (instrFunction.ErrCalculation.ReferenceSide == ErrCalculation.ReferenceSides.OUTPUT)
 				{
 					string s = LangMan.GetuniversalText("grid_output_err_caption", "Output Error");
 					_sErrorText = s;
 				}
-				else if (instrFunction.ErrCalculation.ReferenceSide == ErrCalculation.ReferenceSides.Input)
+				else if (instrFunction.ErrCalculation.ReferenceSide == ErrCalculation.ReferenceSides.INPUT)
 				{
 					string s = LangMan.GetuniversalText("grid_input_err_caption", "Input Error");
 					_sErrorText = s;
 				}
-				else if (instrFunction.ErrCalculation.ReferenceSide == ErrCalculation.ReferenceSides.ProjectedInput)
+				else if (instrFunction.ErrCalculation.ReferenceSide == ErrCalculation.ReferenceSides.PROJECTEDINPUT)
 				{
 					string s = LangMan.GetuniversalText("grid_projectedinput_err_caption", "Projected Input Error");
 					_sErrorText = s;
@@ -393,7 +393,7 @@ namespace SytaFen
 				s = LangMan.GetuniversalText("RepeatMinimumWeightTest", " Minimum Weight Test");
 			}
 
-			if (resultData.CalnPhase == Constants.CalnPhases.Before)
+			if (resultData.CalnPhase == Constants.CalnPhases.AsFound)
 			{
 				string asfCaption = LangMan.GetuniversalText("grid_regular_asf_caption", "As Found");
 				string averageCaption = LangMan.GetuniversalText("grid_regular_average_caption", "Average");
@@ -440,9 +440,9 @@ namespace SytaFen
 					lblPassed.ForeColor = System.Drawing.Color.Green;
 					// ADJUST takes precedence over DO NOT ADJUST. Each is appended only when its
 					// translation is non-empty.
-					if (resultData.ResultPoints.AdditionalErrorStatus(Constants.AdditionalErrorStatuses.Adjust) == Constants.AdditionalErrorStatuses.Adjust && LangMan.GetuniversalText("adjust_text", "ADJUST").Length > 0)
+					if (resultData.ResultPoints.AdditionalErrorStatus(Constants.AdditionalErrorStatuses.PassedAdjust) == Constants.AdditionalErrorStatuses.PassedAdjust && LangMan.GetuniversalText("adjust_text", "ADJUST").Length > 0)
 						this.lblPassed.Text += ", " + LangMan.GetuniversalText("adjust_text", "ADJUST");
-					else if (resultData.ResultPoints.AdditionalErrorStatus(Constants.AdditionalErrorStatuses.DoNotAdjust) == Constants.AdditionalErrorStatuses.DoNotAdjust && LangMan.GetuniversalText("do_not_adjust_text", "DO NOT ADJUST").Length > 0)
+					else if (resultData.ResultPoints.AdditionalErrorStatus(Constants.AdditionalErrorStatuses.PassedDoNotAdjust) == Constants.AdditionalErrorStatuses.PassedDoNotAdjust && LangMan.GetuniversalText("do_not_adjust_text", "DO NOT ADJUST").Length > 0)
 						this.lblPassed.Text += ", " + LangMan.GetuniversalText("do_not_adjust_text", "DO NOT ADJUST");
 				}
 				else
@@ -486,7 +486,7 @@ namespace SytaFen
 				ColSubstitutionLoad.Rows[i].Value = point.SubstitutionLoad.ToString();
 				ColTareWeight.Rows[i].Value = point.TareWeight.ToString();
 				ColAdditionalWeight.Rows[i].Value = point.AdditionalWeight.ToString();
-				if (point.InputVar.ReadingStatus == Constants.ReadingStatuses.READINGSTATUS_NORMAL)
+				if (point.InputVar.ReadingStatus == Constants.ReadingStatuses.NoError)
 				{
 					ColInput.Rows[i].Value = point.InputVar.Value.ToString();
 					if (point.OutputVar.AbnormalStatus)
@@ -499,12 +499,12 @@ namespace SytaFen
 					ColInput.Rows[i].Value = GetReadingStatusText(point.InputVar.ReadingStatus);
 					// Of the non-normal statuses only NotAvailable stays black; every other status
 					// is shown in red.
-					if (point.InputVar.ReadingStatus == Constants.ReadingStatuses.NotAvailable)
+					if (point.InputVar.ReadingStatus == Constants.ReadingStatuses.ValueNotAvailable)
 						ColInput.Rows[i].Color = System.Drawing.Color.Black;
 					else
 						ColInput.Rows[i].Color = System.Drawing.Color.Red;
 				}
-				if (point.OutputVar.ReadingStatus == Constants.ReadingStatuses.READINGSTATUS_NORMAL)
+				if (point.OutputVar.ReadingStatus == Constants.ReadingStatuses.NoError)
 				{
 					ColOutput.Rows[i].Value = point.OutputVar.Value.ToString() + s1;
 					if (point.InputVar.AbnormalStatus)
@@ -515,7 +515,7 @@ namespace SytaFen
 				else
 				{
 					ColOutput.Rows[i].Value = GetReadingStatusText(point.OutputVar.ReadingStatus);
-					if (point.OutputVar.ReadingStatus == Constants.ReadingStatuses.NotAvailable)
+					if (point.OutputVar.ReadingStatus == Constants.ReadingStatuses.ValueNotAvailable)
 						ColOutput.Rows[i].Color = System.Drawing.Color.Black;
 					else
 						ColOutput.Rows[i].Color = System.Drawing.Color.Red;
@@ -524,7 +524,7 @@ namespace SytaFen
 				if (point.IsValid)
 					ColOutputError.Rows[i].Value = point.DispError.ToString() + s1;
 				else
-					ColOutputError.Rows[i].Value = GetReadingStatusText(Constants.ReadingStatuses.NotValid);
+					ColOutputError.Rows[i].Value = GetReadingStatusText(Constants.ReadingStatuses.INVALID);
 
 				// For a USP41 repeatability result the error colour follows USP41PassedAccuracy
 				// instead of Passed.
@@ -764,7 +764,7 @@ namespace SytaFen
 			if (this.gridControl1.Width + this.picEccentricity.Width + 10 < this.Size.Width)
 				this.gridControl1.Width = this.gridControl1.Width + this.picEccentricity.Width + 10;
 
-			if (resultData.CalnPhase == Constants.CalnPhases.Before)
+			if (resultData.CalnPhase == Constants.CalnPhases.AsFound)
 			{
 				string asfCaption = LangMan.GetuniversalText("grid_regular_asf_caption", "As Found");
 				string repeatCaption = LangMan.GetuniversalText("grid_regular_repeat_caption", "Repeat");
@@ -804,9 +804,9 @@ namespace SytaFen
 				{
 					this.lblPassed.Text = LangMan.GetuniversalText("grid_passed_text", "PASSED");
 					lblPassed.ForeColor = System.Drawing.Color.Green;
-					if (resultData.ResultPoints.AdditionalErrorStatus(Constants.AdditionalErrorStatuses.Adjust) == Constants.AdditionalErrorStatuses.Adjust && LangMan.GetuniversalText("adjust_text", "ADJUST").Length > 0)
+					if (resultData.ResultPoints.AdditionalErrorStatus(Constants.AdditionalErrorStatuses.PassedAdjust) == Constants.AdditionalErrorStatuses.PassedAdjust && LangMan.GetuniversalText("adjust_text", "ADJUST").Length > 0)
 						this.lblPassed.Text += ", " + LangMan.GetuniversalText("adjust_text", "ADJUST");
-					else if (resultData.ResultPoints.AdditionalErrorStatus(Constants.AdditionalErrorStatuses.DoNotAdjust) == Constants.AdditionalErrorStatuses.DoNotAdjust && LangMan.GetuniversalText("do_not_adjust_text", "DO NOT ADJUST").Length > 0)
+					else if (resultData.ResultPoints.AdditionalErrorStatus(Constants.AdditionalErrorStatuses.PassedDoNotAdjust) == Constants.AdditionalErrorStatuses.PassedDoNotAdjust && LangMan.GetuniversalText("do_not_adjust_text", "DO NOT ADJUST").Length > 0)
 						this.lblPassed.Text += ", " + LangMan.GetuniversalText("do_not_adjust_text", "DO NOT ADJUST");
 				}
 				else
@@ -841,7 +841,7 @@ namespace SytaFen
 				if (s1.Length > 0 || s2.Length > 0 )
 					s3 = "~";
 
-				if (point.InputVar.ReadingStatus == Constants.ReadingStatuses.READINGSTATUS_NORMAL)
+				if (point.InputVar.ReadingStatus == Constants.ReadingStatuses.NoError)
 				{
 					ColInput.Rows[i].Value = point.InputVar.Value.ToString() + s1;
 					if (point.OutputVar.AbnormalStatus)
@@ -852,12 +852,12 @@ namespace SytaFen
 				else
 				{
 					ColInput.Rows[i].Value = GetReadingStatusText(point.InputVar.ReadingStatus);
-					if (point.InputVar.ReadingStatus == Constants.ReadingStatuses.NotAvailable)
+					if (point.InputVar.ReadingStatus == Constants.ReadingStatuses.ValueNotAvailable)
 						ColInput.Rows[i].Color = System.Drawing.Color.Black;
 					else
 						ColInput.Rows[i].Color = System.Drawing.Color.Red;
 				}
-				if (point.OutputVar.ReadingStatus == Constants.ReadingStatuses.READINGSTATUS_NORMAL)
+				if (point.OutputVar.ReadingStatus == Constants.ReadingStatuses.NoError)
 				{
 					ColOutput.Rows[i].Value = point.OutputVar.Value.ToString() + s2;
 					if (point.InputVar.AbnormalStatus)
@@ -868,7 +868,7 @@ namespace SytaFen
 				else
 				{
 					ColOutput.Rows[i].Value = GetReadingStatusText(point.OutputVar.ReadingStatus);
-					if (point.OutputVar.ReadingStatus == Constants.ReadingStatuses.NotAvailable)
+					if (point.OutputVar.ReadingStatus == Constants.ReadingStatuses.ValueNotAvailable)
 						ColOutput.Rows[i].Color = System.Drawing.Color.Black;
 					else
 						ColOutput.Rows[i].Color = System.Drawing.Color.Red;
@@ -877,7 +877,7 @@ namespace SytaFen
 				if (point.IsValid)
 					ColOutputError.Rows[i].Value = point.DispError.ToString() + s3;
 				else
-					ColOutputError.Rows[i].Value = GetReadingStatusText(Constants.ReadingStatuses.NotValid);
+					ColOutputError.Rows[i].Value = GetReadingStatusText(Constants.ReadingStatuses.INVALID);
 
 				if (point.Passed)
 					ColOutputError.Rows[i].Color = System.Drawing.Color.Black;
@@ -891,7 +891,7 @@ namespace SytaFen
 					if ((i < ((CalnProcedureXmtr) calnProc).CalnPoints.Count) && (((CalnProcedureXmtr) calnProc).CalnPoints[i].MaxDeviation > 0))
 					{
 						point.MaxDeviation = ((CalnProcedureXmtr) calnProc).CalnPoints[i].MaxDeviation;
-						if (point.OutsideMaxDeviation(((CalnProcedureXmtr) calnProc).CalnPoints[i] as Value))
+						if (point.OutsideMaxDeviation((Value)((CalnProcedureXmtr) calnProc).CalnPoints[i]))
 						{
 							this.ColInput.Rows[i].Color = System.Drawing.Color.Red;
 						}
@@ -916,7 +916,7 @@ namespace SytaFen
 					if ((i < ((CalnProcedureXmtr) calnProc).CalnPoints.Count) && (((CalnProcedureXmtr) calnProc).CalnPoints[i].MaxDeviation > 0))
 					{
 						point.MaxDeviation = ((CalnProcedureXmtr) calnProc).CalnPoints[i].MaxDeviation;
-						if (point.OutsideMaxDeviation(((CalnProcedureXmtr) calnProc).CalnPoints[i] as Value))
+						if (point.OutsideMaxDeviation((Value)((CalnProcedureXmtr) calnProc).CalnPoints[i]))
 						{
 							this.ColOutput.Rows[i].Color = System.Drawing.Color.Red;
 						}
@@ -966,8 +966,8 @@ namespace SytaFen
 					}
 					else
 					{
-						ColRejectIfError.Rows[i].Value = GetReadingStatusText(Constants.ReadingStatuses.NotValid);
-						ColErrorSignificance.Rows[i].Value = GetReadingStatusText(Constants.ReadingStatuses.NotValid);
+						ColRejectIfError.Rows[i].Value = GetReadingStatusText(Constants.ReadingStatuses.INVALID);
+						ColErrorSignificance.Rows[i].Value = GetReadingStatusText(Constants.ReadingStatuses.INVALID);
 						if (point.InputVar.AbnormalStatus || point.OutputVar.AbnormalStatus || !point.Passed)
 							ColErrorSignificance.Rows[i].Color = System.Drawing.Color.Red;
 						else
@@ -1127,7 +1127,7 @@ namespace SytaFen
 			if (this.gridControl1.Width + this.picEccentricity.Width + 10 < this.Size.Width)
 				this.gridControl1.Width = this.gridControl1.Width + this.picEccentricity.Width + 10;
 
-			if (resultData.CalnPhase == Constants.CalnPhases.Before)
+			if (resultData.CalnPhase == Constants.CalnPhases.AsFound)
 			{
 				// The switch grid reads its As Found and As Left captions from the grid_switch_
 				// keys, not the grid_regular_ ones.
@@ -1168,9 +1168,9 @@ namespace SytaFen
 				{
 					this.lblPassed.Text = LangMan.GetuniversalText("grid_passed_text", "PASSED");
 					lblPassed.ForeColor = System.Drawing.Color.Green;
-					if (resultData.ResultPoints.AdditionalErrorStatus(Constants.AdditionalErrorStatuses.Adjust) == Constants.AdditionalErrorStatuses.Adjust && LangMan.GetuniversalText("adjust_text", "ADJUST").Length > 0)
+					if (resultData.ResultPoints.AdditionalErrorStatus(Constants.AdditionalErrorStatuses.PassedAdjust) == Constants.AdditionalErrorStatuses.PassedAdjust && LangMan.GetuniversalText("adjust_text", "ADJUST").Length > 0)
 						this.lblPassed.Text += ", " + LangMan.GetuniversalText("adjust_text", "ADJUST");
-					else if (resultData.ResultPoints.AdditionalErrorStatus(Constants.AdditionalErrorStatuses.DoNotAdjust) == Constants.AdditionalErrorStatuses.DoNotAdjust && LangMan.GetuniversalText("do_not_adjust_text", "DO NOT ADJUST").Length > 0)
+					else if (resultData.ResultPoints.AdditionalErrorStatus(Constants.AdditionalErrorStatuses.PassedDoNotAdjust) == Constants.AdditionalErrorStatuses.PassedDoNotAdjust && LangMan.GetuniversalText("do_not_adjust_text", "DO NOT ADJUST").Length > 0)
 						this.lblPassed.Text += ", " + LangMan.GetuniversalText("do_not_adjust_text", "DO NOT ADJUST");
 				}
 				else
@@ -1201,7 +1201,7 @@ namespace SytaFen
 				if (point.ResetPoint.Stability != -1 && point.ResetPoint.Stability != 0 )
 					s2 = "~";
 
-				if (point.SetPoint.ReadingStatus == Constants.ReadingStatuses.READINGSTATUS_NORMAL)
+				if (point.SetPoint.ReadingStatus == Constants.ReadingStatuses.NoError)
 				{
 					ColSetPoint.Rows[i].Value = point.SetPoint.Value.ToString() + s1;
 					if (point.ResetPoint.AbnormalStatus)
@@ -1212,12 +1212,12 @@ namespace SytaFen
 				else
 				{
 					ColSetPoint.Rows[i].Value = GetReadingStatusText(point.SetPoint.ReadingStatus);
-					if (point.SetPoint.ReadingStatus == Constants.ReadingStatuses.NotAvailable)
+					if (point.SetPoint.ReadingStatus == Constants.ReadingStatuses.ValueNotAvailable)
 						ColSetPoint.Rows[i].Color = System.Drawing.Color.Black;
 					else
 						ColSetPoint.Rows[i].Color = System.Drawing.Color.Red;
 				}
-				if (point.ResetPoint.ReadingStatus == Constants.ReadingStatuses.READINGSTATUS_NORMAL)
+				if (point.ResetPoint.ReadingStatus == Constants.ReadingStatuses.NoError)
 				{
 					ColResetPoint.Rows[i].Value = point.ResetPoint.Value.ToString() + s2;
 					if (point.SetPoint.AbnormalStatus)
@@ -1228,7 +1228,7 @@ namespace SytaFen
 				else
 				{
 					ColResetPoint.Rows[i].Value = GetReadingStatusText(point.ResetPoint.ReadingStatus);
-					if (point.ResetPoint.ReadingStatus == Constants.ReadingStatuses.NotAvailable)
+					if (point.ResetPoint.ReadingStatus == Constants.ReadingStatuses.ValueNotAvailable)
 						ColResetPoint.Rows[i].Color = System.Drawing.Color.Black;
 					else
 						ColResetPoint.Rows[i].Color = System.Drawing.Color.Red;
@@ -1237,7 +1237,7 @@ namespace SytaFen
 				if (point.IsValid)
 					ColSPDev.Rows[i].Value = point.SetPointDeviation.ToString() + s1;
 				else
-					ColSPDev.Rows[i].Value = GetReadingStatusText(Constants.ReadingStatuses.NotValid);
+					ColSPDev.Rows[i].Value = GetReadingStatusText(Constants.ReadingStatuses.INVALID);
 				// The colour follows SetPointPassed even when the point is invalid and shows the
 				// NotValid text.
 				if (point.SetPointPassed)
@@ -1248,7 +1248,7 @@ namespace SytaFen
 				if (point.IsValid)
 					ColRPDev.Rows[i].Value = point.ResetPointDeviation.ToString() + s2;
 				else
-					ColRPDev.Rows[i].Value = GetReadingStatusText(Constants.ReadingStatuses.NotValid);
+					ColRPDev.Rows[i].Value = GetReadingStatusText(Constants.ReadingStatuses.INVALID);
 				if (point.ResetPointPassed)
 					ColRPDev.Rows[i].Color = System.Drawing.Color.Black;
 				else
@@ -1463,7 +1463,7 @@ namespace SytaFen
 			// The lookup key comes from the status's numeric value; a status with value 3 looks up
 			// "READINGSTATUS_3". The default is empty, so an untranslated status gives a blank
 			// cell. The normal status always returns "".
-			if (readingStatus != Constants.ReadingStatuses.READINGSTATUS_NORMAL)
+			if (readingStatus != Constants.ReadingStatuses.NoError)
 				return LangMan.GetuniversalText("READINGSTATUS_" + ((int)readingStatus).ToString(), "");
 			else
 				return "";

@@ -81,7 +81,7 @@ namespace SytaFen
                 if (result.IsScale())
                 {
                     // show only one type unit
-                    if (result.RepeatType == Constants.RepeatTypes.TAREED_TARE_DEPENDENCE)
+                    if (result.RepeatType == Constants.RepeatTypes.MinimumWeight)
                     {
                         // Make tare dependence repeatability look like usp 41 tare result
                         // We are REUSING some controls here, but proper IDs are not changing, so
@@ -123,7 +123,7 @@ namespace SytaFen
                         lblUnit1.Visible = false;
                         lblUnit4.Visible = false;
                     }
-                    else if (result.RepeatType == Constants.RepeatTypes.REPEATABILITY)
+                    else if (result.RepeatType == Constants.RepeatTypes.Repeatability)
                     {
                         if (((CalnProcedureScale)CalnProcedure).USP41RepeatabilityTest)
                         {
@@ -237,7 +237,7 @@ namespace SytaFen
 
             // In FMW display, all error rows share the error-type unit. Otherwise the rows take
             // the unit of the side the error is referenced to, either output or input.
-            if (CalnProcedure.InstruFunction.ErrCalculation.DisplayErrorType == ErrCalculation.ErrorDisplayTypes.FMW)
+            if (CalnProcedure.InstruFunction.ErrCalculation.DisplayErrorType == Constants.MeasErrorTypes.FiguresOfMerit_Percentage || CalnProcedure.InstruFunction.ErrCalculation.DisplayErrorType == Constants.MeasErrorTypes.FiguresOfMerit_Ratio)
             {
                 string UnitText = helpers.GetErrTypeUnit(CalnProcedure.InstruFunction);
 
@@ -693,11 +693,11 @@ namespace SytaFen
         /// </summary>
         private void lblMaxErr_TextChanged(object sender, EventArgs e)
         {
-            if (repeatType == Constants.RepeatTypes.REPEATABILITY)
+            if (repeatType == Constants.RepeatTypes.Repeatability)
             {
                 lblMaxErr.Text = LangMan.GetuniversalText("scale_stdeverrorlimit", "Stdev. Error Limit");
             }
-            else if (repeatType == Constants.RepeatTypes.TAREED_TARE_DEPENDENCE)
+            else if (repeatType == Constants.RepeatTypes.MinimumWeight)
             {
                 lblMaxErr.Text = LangMan.GetuniversalText("scale_errorlimit", "Error Limit");
             }
@@ -709,11 +709,11 @@ namespace SytaFen
         /// </summary>
         private void lblAvgSpanErr_TextChanged(object sender, EventArgs e)
         {
-            if (repeatType == Constants.RepeatTypes.REPEATABILITY)
+            if (repeatType == Constants.RepeatTypes.Repeatability)
             {
                 lblAvgSpanErr.Text = LangMan.GetuniversalText("scale_standarddeviation", "Standard Deviation");
             }
-            else if (repeatType == Constants.RepeatTypes.TAREED_TARE_DEPENDENCE)
+            else if (repeatType == Constants.RepeatTypes.MinimumWeight)
             {
                 lblAvgSpanErr.Text = LangMan.GetuniversalText("scale_measurementuncertainty", "Measurement Uncertainty");
             }

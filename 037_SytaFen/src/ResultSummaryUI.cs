@@ -4,6 +4,7 @@ using System.ComponentModel;
 using System.Windows.Forms;
 
 using ValtaRa;
+using Constants = ValtaRa.Constants;
 using JalriZo;
 using RenmeNia;
 using TalbedexLang;
@@ -659,7 +660,7 @@ namespace SytaFen
                 
                 // For percent-of-range-reading and percent-of-span display types, only the
                 // relative reject limit is shown. Any constant part is not displayed in this case.
-                if (_result.CalnProcedure.ErrLimits.ErrorCalculation.DisplayErrorType == ResolutionMode.PercentRangeReading || _result.CalnProcedure.ErrLimits.ErrorCalculation.DisplayErrorType == ResolutionMode.PercentSpan)
+                if (_result.CalnProcedure.ErrLimits.ErrorCalculation.DisplayErrorType == Constants.MeasErrorTypes.PercentOfReading || _result.CalnProcedure.ErrLimits.ErrorCalculation.DisplayErrorType == Constants.MeasErrorTypes.PercentOfSpan)
                 {
                     if (!_result.CalnProcedure.ErrLimits.ToAbsolute(0.0).RejectIfRelative.IsIllegalValue && (double)_result.CalnProcedure.ErrLimits.ToAbsolute(0.0).RejectIfRelative != 0.0 )
                     {

@@ -2,6 +2,7 @@ using System;
 using System.Drawing;
 using System.Windows.Forms;
 using ValtaRa;
+using Constants = ValtaRa.Constants;
 using JalriZo;
 
 namespace SytaFen
@@ -72,7 +73,7 @@ namespace SytaFen
             // Only these follow the chosen error type. Labels 11 to 20 sit in the right column
             // beside the set and reset points and the dead band figures. Those are always shown in
             // the input unit, so both branches give them the input symbol.
-            if (InstruFunc.ErrCalculation.DisplayErrorType == ErrorType.InputUnit)
+            if (InstruFunc.ErrCalculation.DisplayErrorType == Constants.MeasErrorTypes.Absolute)
             {
                 lblUnit1.Text = InstruFunc.Input.Unit.Symbol.ToString();
                 lblUnit2.Text = InstruFunc.Input.Unit.Symbol.ToString();

@@ -1,5 +1,6 @@
 namespace MileRia {
     using ValtaRa;
+    using Constants = ValtaRa.Constants;
     using ValleRo;
     using SytaFen;
     using System;

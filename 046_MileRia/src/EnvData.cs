@@ -6,7 +6,9 @@ using System.Windows.Forms;
 using System.Resources;
 
 using ValleRo;
+using RenleRo = ValleRo.RenleRo;
 using ValtaRa;
+using Constants = ValtaRa.Constants;
 using TalbedexLang;
 
 

@@ -9,6 +9,8 @@ using ValtaRa;
 using TalbedexLang;	// C#: Available only in C# source code, due to that the assembly is compiled in C#
 using JalriZo;	// C#: Available only in C# source code, due to that the assembly is compiled in C#
 using AlmeTor;
+using Form = System.Windows.Forms.Form;
+using Module = ValtaRa.Module;
 
 namespace MileRia
 {

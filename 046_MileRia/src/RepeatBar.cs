@@ -6,6 +6,9 @@ using ValtaRa;
 using JalriZo;
 using TalbedexLang;	// C#: Available only in C# source code, due to that the assembly is compiled in C#
 using AlmeTor;
+using Constants = ValtaRa.Constants;
+using RadioButton = System.Windows.Forms.RadioButton;
+using ComboBox = System.Windows.Forms.ComboBox;
 
 namespace MileRia
 {

@@ -10,8 +10,12 @@ using RenmeNia;
 using NorroRio;
 using ValleRo;
 using ValleRo.RenleRo;
+using User = ValleRo.RenleRo.User;
+using Calibrator = ValtaRa.Calibrator;
 using ValtaRa;
+using Constants = ValtaRa.Constants;
 using SytaFen;
+using Helpers = SytaFen.Helpers;
 using TalbedexLang;
 using BxChartControlLibrary;
 

@@ -11,6 +11,8 @@ using NorroRio;
 using ValleRo;
 using Helpers = ValleRo.Helpers;
 using ValleRo.RenleRo;
+using User = ValleRo.RenleRo.User;
+using Calibrator = ValtaRa.Calibrator;
 using ValtaRa;
 using ValtaRa.Constants;
 using SytaFen;
@@ -495,7 +497,7 @@ namespace MileRia
 				// would be dropped.
 				if (!getAllCalibratorSpecs && _handler.RepeatBar.CalProcedure.UsePreviousCalibrationValuesInManualEntry)
 				{
-					foreach (Calibrator cal in this.setCalColumn.Rows[idx].Values)
+					foreach (Calibrator cal in (ArrayList)this.setCalColumn.Rows[idx].Values)
 					{
 						if (cal != null) LoadModuleList(cal);
 					}
@@ -512,7 +514,7 @@ namespace MileRia
 				foreach (ModuleID modID in point.SetPoint.ModuleID)
 				{
 					bool found = false;
-					foreach (Calibrator cal in this.setCalColumn.Rows[idx].Values)
+					foreach (Calibrator cal in (ArrayList)this.setCalColumn.Rows[idx].Values)
 					{
 						if (cal !=null && cal.IOModules != null)
 						{
@@ -632,9 +634,9 @@ namespace MileRia
 						List<Value> mods = new List<Value> ();
 						if (setModuleColumn.Rows[idx].Values != null)
 						{
-							foreach(MeasModule mod in setModuleColumn.Rows[idx].Values)
+							foreach(MeasModule mod in (ArrayList)setModuleColumn.Rows[idx].Values)
 							{
-								bool excludeUncertainty = setModuleColumn.Rows[idx].Values.Count > 1 && mod.Model.ExcludeUncertainty;
+								bool excludeUncertainty = ((ArrayList)setModuleColumn.Rows[idx].Values).Count > 1 && mod.Model.ExcludeUncertainty;
 
 								Value tempEu = mod.GetUncertaintyValue(repeatBar1.EventResult.InstruFunction.Input, new QuantityValue(repeatBar1.EventResult.InstruFunction.Input.Unit, point.SetPoint.Value), _handler.EnvConditionsView.InCalibratorTemperature, null, DateTime.Now, DateTime.Now).GetNewUnit(repeatBar1.EventResult.InstruFunction.Input.Unit).Value;
 								if (tempEu.IsIllegalValue)
@@ -743,7 +745,7 @@ namespace MileRia
 			{
 				if (!getAllCalibratorSpecs && _handler.RepeatBar.CalProcedure.UsePreviousCalibrationValuesInManualEntry)
 				{
-					foreach (Calibrator cal in this.resetCalColumn.Rows[idx].Values)
+					foreach (Calibrator cal in (ArrayList)this.resetCalColumn.Rows[idx].Values)
 					{
 						if (cal != null) LoadModuleList(cal);
 					}
@@ -756,7 +758,7 @@ namespace MileRia
 				foreach (ModuleID modID in point.ResetPoint.ModuleID)
 				{
 					bool found = false;
-					foreach (Calibrator cal in this.resetCalColumn.Rows[idx].Values)
+					foreach (Calibrator cal in (ArrayList)this.resetCalColumn.Rows[idx].Values)
 					{
 						if (cal !=null && cal.IOModules != null)
 						{
@@ -865,9 +867,9 @@ namespace MileRia
 						List<Value> mods = new List<Value> ();
 						if (resetModuleColumn.Rows[idx].Values != null)
 						{
-							foreach(MeasModule mod in resetModuleColumn.Rows[idx].Values)
+							foreach(MeasModule mod in (ArrayList)resetModuleColumn.Rows[idx].Values)
 							{
-								bool excludeUncertainty = resetModuleColumn.Rows[idx].Values.Count > 1 && mod.Model.ExcludeUncertainty;
+								bool excludeUncertainty = ((ArrayList)resetModuleColumn.Rows[idx].Values).Count > 1 && mod.Model.ExcludeUncertainty;
 
 								Value tempEu = mod.GetUncertaintyValue(repeatBar1.EventResult.InstruFunction.Input, new QuantityValue(repeatBar1.EventResult.InstruFunction.Input.Unit, point.ResetPoint.Value), _handler.EnvConditionsView.InCalibratorTemperature, null, DateTime.Now, DateTime.Now).GetNewUnit(repeatBar1.EventResult.InstruFunction.Input.Unit).Value;
 								if (tempEu.IsIllegalValue)
@@ -1200,7 +1202,7 @@ namespace MileRia
 						points[e.Row.Index].SetPoint.CalibratorID = new List<CalibratorID>();
 						if (e.Row.Values != null)
 						{
-							foreach (Calibrator cal in e.Row.Values)
+							foreach (Calibrator cal in (ArrayList)e.Row.Values)
 							{
 								points[e.Row.Index].SetPoint.CalibratorID.Add(cal.GetCalibratorID());
 							}
@@ -1225,7 +1227,7 @@ namespace MileRia
 						points[e.Row.Index].ResetPoint.CalibratorID = new List<CalibratorID>();
 						if (e.Row.Values != null)
 						{
-							foreach (Calibrator cal in e.Row.Values)
+							foreach (Calibrator cal in (ArrayList)e.Row.Values)
 							{
 								points[e.Row.Index].ResetPoint.CalibratorID.Add(cal.GetCalibratorID());
 							}
@@ -1250,7 +1252,7 @@ namespace MileRia
 						points[e.Row.Index].SetPoint.ModuleID = new List<ModuleID>();
 						if (e.Row.Values != null)
 						{
-							foreach (Module mod in e.Row.Values)
+							foreach (Module mod in (ArrayList)e.Row.Values)
 							{
 								points[e.Row.Index].SetPoint.ModuleID.Add(mod.GetModuleID());
 							}
@@ -1273,7 +1275,7 @@ namespace MileRia
 						points[e.Row.Index].ResetPoint.ModuleID = new List<ModuleID>();
 						if (e.Row.Values != null)
 						{
-							foreach (Module mod in e.Row.Values)
+							foreach (Module mod in (ArrayList)e.Row.Values)
 							{
 								points[e.Row.Index].ResetPoint.ModuleID.Add(mod.GetModuleID());
 							}
@@ -1297,7 +1299,7 @@ namespace MileRia
 						points[e.Row.Index].ResetPoint.CalibratorID = new List<CalibratorID>();
 						if (e.Row.Values != null)
 						{
-							foreach (Calibrator cal in e.Row.Values)
+							foreach (Calibrator cal in (ArrayList)e.Row.Values)
 							{
 								points[e.Row.Index].ResetPoint.CalibratorID.Add(cal.GetCalibratorID());
 							}
@@ -1322,7 +1324,7 @@ namespace MileRia
 						points[e.Row.Index].ResetPoint.ModuleID = new List<ModuleID>();
 						if (e.Row.Values != null)
 						{
-							foreach (Module mod in e.Row.Values)
+							foreach (Module mod in (ArrayList)e.Row.Values)
 							{
 								points[e.Row.Index].ResetPoint.ModuleID.Add(mod.GetModuleID());
 							}
@@ -1433,7 +1435,7 @@ namespace MileRia
 
 				if (this._entrySettings.WarnIfCalibratorOverDue && e.Row.Values != null)
 				{
-					foreach (Module mod in e.Row.Values)
+					foreach (Module mod in (ArrayList)e.Row.Values)
 					{
 						// only external ones
 						if (mod.External)
@@ -1467,7 +1469,7 @@ namespace MileRia
 
 				if (this._entrySettings.WarnIfCalibratorOverDue && e.Row.Values != null)
 				{
-					foreach (Calibrator cal in e.Row.Values)
+					foreach (Calibrator cal in (ArrayList)e.Row.Values)
 					{
 						if (_calibratorServices.IsCalibratorOverdue(this.envData1.Date, cal.Manufacturer, cal.Model, cal.SerialNbr))
 						{
@@ -1506,7 +1508,7 @@ namespace MileRia
 
 				if (this._entrySettings.WarnIfCalibratorOverDue && e.Row.Values != null)
 				{
-					foreach (Module mod in e.Row.Values)
+					foreach (Module mod in (ArrayList)e.Row.Values)
 					{
 						// only external ones
 						if (mod.External)
@@ -1533,7 +1535,7 @@ namespace MileRia
 
 				if (this._entrySettings.WarnIfCalibratorOverDue && e.Row.Values != null)
 				{
-					foreach (Calibrator cal in e.Row.Values)
+					foreach (Calibrator cal in (ArrayList)e.Row.Values)
 					{
 						if (_calibratorServices.IsCalibratorOverdue(this.envData1.Date, cal.Manufacturer, cal.Model, cal.SerialNbr))
 						{
@@ -1575,7 +1577,7 @@ namespace MileRia
 						}
 					}
 					ArrayList ExtModules = new ArrayList();
-					foreach (Calibrator cal in this.setCalColumn.Rows[e.Row.Index].Values)
+					foreach (Calibrator cal in (ArrayList)this.setCalColumn.Rows[e.Row.Index].Values)
 					{
 						foreach (Module mod in cal.IOModules)
 						{
@@ -1625,7 +1627,7 @@ namespace MileRia
 					this.resetCalColumn.SelectionList = this.setCalColumn.SelectionList;
 					if (calibrators != null)
 					{
-						foreach (Calibrator cal in this.setCalColumn.Rows[e.Row.Index].Values)
+						foreach (Calibrator cal in (ArrayList)this.setCalColumn.Rows[e.Row.Index].Values)
 						{
 							modules.AddRange(cal.IOModules);
 						}
@@ -1659,7 +1661,7 @@ namespace MileRia
 					}
 					{
 						ArrayList ExtModules = new ArrayList();
-						foreach (Calibrator cal in this.resetCalColumn.Rows[e.Row.Index].Values)
+						foreach (Calibrator cal in (ArrayList)this.resetCalColumn.Rows[e.Row.Index].Values)
 						{
 							foreach (Module mod in cal.IOModules)
 							{

@@ -6,6 +6,7 @@ using System.Windows.Forms;
 using System.Windows.Forms.VisualStyles;
 
 using ValtaRa;
+using Constants = ValtaRa.Constants;
 using SytaFen;
 using JalriZo;
 using TalbedexLang;

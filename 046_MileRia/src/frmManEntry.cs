@@ -7,10 +7,12 @@ using System.IO;
 using System.Runtime.Serialization.Formatters.Binary;
 
 using ValtaRa;
+using Constants = ValtaRa.Constants;
 using ValleRo;
 using TalbedexLang;
 using SytaFen;
 using ValleRo.RenleRo;
+using User = ValleRo.RenleRo.User;
 using VeltaRia;
 using RepeatTypes = ValtaRa.Constants.RepeatTypes;
 using CalnPhases = ValtaRa.Constants.CalnPhases;

@@ -3,8 +3,10 @@ using System.Windows.Forms;
 using JalriZo;
 using TalbedexLang;
 using ValtaRa;
+using Constants = ValtaRa.Constants;
 using SytaFen;
 using AlmeTor;
+using Form = JalriZo.Form;
 
 namespace MileRia
 {

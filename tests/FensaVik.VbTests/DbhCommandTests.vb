@@ -17,6 +17,21 @@ Public Class DbhCommandTests
     End Sub
 
     <Fact>
+    Public Sub PositionAndDeviceCommandsSelectTheColumnsTheirReadersTake()
+        Dim positionText As String = New System.ComponentModel.ComponentResourceManager(GetType(DbhPosition)).GetString("cmdGetPosition.CommandText")
+        Dim deviceText As String = New System.ComponentModel.ComponentResourceManager(GetType(DbhDevice)).GetString("cmdGetDeviceById.CommandText")
+
+        For Each column In {"POSID", "POSCODE", "STATUS", "NDEV", "ISACTIVE", "NAME", "EARLIESTDUEDATE"}
+            Assert.Contains(column, positionText)
+        Next
+        For Each column In {"DEVID", "DEVCODE", "STATUS", "NPOS", "NSPARE", "ISACTIVE", "SERNO", "EARLIESTDUEDATE"}
+            Assert.Contains(column, deviceText)
+        Next
+        Assert.EndsWith("WHERE (POSITION.POSCODE = ?)", positionText)
+        Assert.EndsWith("WHERE (DEVICE.DEVID = ?)", deviceText)
+    End Sub
+
+    <Fact>
     Public Sub ConversionHasAStepForEveryVersionFromOneElevenToOneThirtyTwo()
         Dim steps = GetType(DbhDBConversion).GetMethods(BindingFlags.Instance Or BindingFlags.NonPublic) _
             .Select(Function(m) Regex.Match(m.Name, "^ConvertToVersion_1_(\d+)$")) _
