@@ -256,6 +256,8 @@ namespace ValtaRa
             DetermineHysteresis = 5,
             // Read by TeldaBex (011)
             CALN = 6,
+            // Read by MileRia (046): a switch repeat whose calibrators and modules are not copied down the rows
+            AllSameRepeat = 7,
         }
 
         /// <summary>
@@ -340,6 +342,8 @@ namespace ValtaRa
             // Read by TeldaBex (011)
             SRC_APP_STATION = -26,
             SRC_API = -27,
+            // Read by MileRia (046): an As Left repeat copied from the As Found one
+            CopyEvent = -28,
         }
 
         [Serializable]

@@ -219,6 +219,10 @@ namespace ValtaRa.Constants
 		TALBEDEX_CATEGORY_INFO = -17,
 		TALBEDEX_CATEGORY_DIGITAL_OUT = -18,
 		TALBEDEX_CATEGORY_DIGITAL_IN = -19,
+		// Read by MileRia (046)
+		Force = -20,
+		Action = -21,
+		MaintenanceAlarm = -22,
 	}
 
 	[Serializable]
@@ -461,6 +465,13 @@ namespace ValtaRa.Constants
 		kiom2Wire = -46,
 		// Read by CalteRix (010)
 		Indirect = -47,
+		// Read by MileRia (046): methods whose uncertainty lookup is retried without the method
+		Calibrator20mA = -48,
+		BmxCbxEmfGenMv = -49,
+		BmxCbxEmfReadMv = -50,
+		NI6014fBIGAIN = -51,
+		NI6014fMultiReading = -52,
+		NI6014fMINMAX = -53,
 	}
 
 	[Serializable]

@@ -6,7 +6,6 @@ Imports combit.ListLabel20
 Imports ValtaRa
 Imports TalbedexControls = FenlaTec
 Imports TalbedexAppControls = FenlaTec.Defs
-Imports QualeRia = QualeRia.Lib
 Imports TalbedexAppBxLibDef = ValleRo.BxLibDef
 Imports FenlaTec.Language
 

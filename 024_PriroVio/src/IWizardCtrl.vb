@@ -11,14 +11,4 @@ Public Interface IWizardCtrl
 
     Function ShouldContainerAutoscroll() As Boolean
 
-    ''' <summary>
-    ''' When True the page does not check for empty fields.
-    ''' </summary>
-    Property DoNotCheckForEmptyFields() As Boolean
-
-    ''' <summary>
-    ''' The calibration procedure the page edits.
-    ''' </summary>
-    Function BxGetCalProcedure() As ValleRo.RenleRo.CalProcedure
-
 End Interface

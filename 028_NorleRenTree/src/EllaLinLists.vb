@@ -10,7 +10,7 @@ Namespace Global.NorleRen.List
         Public Property BxListSource As IListDataSource
 
         ''' <summary>Replaces the rows with the objects the source holds now.</summary>
-        Public Sub BxUpdateFromSource()
+        Public Overridable Sub BxUpdateFromSource()
             If BxListSource IsNot Nothing Then BxAddObjectRange(BxListSource.GetObjects())
         End Sub
     End Class

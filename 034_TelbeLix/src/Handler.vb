@@ -215,8 +215,11 @@ Public Class Handler
         ' Port 0 lets the system pick a free local port, so this channel never competes with
         ' the service's port.
         provider.Item("port") = 0
+        ' The formatter takes only its own properties; Mono rejects the channel's "port" there.
+        Dim formatterProperties As New Hashtable
+        formatterProperties.Item("typeFilterLevel") = provider.Item("typeFilterLevel")
         Dim sinkProvider As BinaryServerFormatterSinkProvider = _
-            New BinaryServerFormatterSinkProvider(provider, Nothing)
+            New BinaryServerFormatterSinkProvider(formatterProperties, Nothing)
 
         ' A second TcpChannel with the default name cannot be registered, so the previous one
         ' is removed first.

@@ -12,7 +12,7 @@ namespace MileRia
         /// Explicit initializer so a new instance sorts calibrators alphabetically ascending rather
         /// than by the enum's zero value.
         /// </summary>
-        private CalibratorSortOrder _calibratorSortOrder = CalibratorSortOrder.AlphabeticalAscending;
+        private CalibratorSortOrder _calibratorSortOrder = CalibratorSortOrder.MODEL;
 
         public bool DateTimeEnabled { get; set; }
         public bool WarnIfCalibratorOverDue { get; set; }

@@ -21,7 +21,7 @@ namespace MileRia {
                 // current value and items in the combo boxes.
                 if (instrumentServices != null) {
                     // Fill the Temperature Unit Combobox and set the selected index to 0
-                    foreach(MeasUnit inuUnit in instrumentServices.GetMeasUnitsList(Constants.Quantities.Qt_Temperature)) {
+                    foreach(MeasUnit inuUnit in instrumentServices.GetMeasUnitsList(Constants.Quantities.TEMPERATURE)) {
                         cboTemperatureUnit.Items.Add(inuUnit);
                     }
 
@@ -32,8 +32,8 @@ namespace MileRia {
                     }
 
                     // Fill the Pressure Unit Combobox and set the selected index to 0
-                    MeasUnit kPAunit = null;
-                    foreach(MeasUnit inuUnit in instrumentServices.GetMeasUnitsList(Constants.Quantities.Qt_AirPressure)) {
+                    MeasUnit? kPAunit = null;
+                    foreach(MeasUnit inuUnit in instrumentServices.GetMeasUnitsList(Constants.Quantities.PRESSURE)) {
                         cboPresUnit.Items.Add(inuUnit);
                         // The unit with code -21 is remembered as kPAunit so it can become the
                         // default once the list is filled.

@@ -296,7 +296,7 @@ namespace MileRia
             {
                 // All centric flags are cleared first so at most one point carries it; a blank,
                 // illegal or out-of-range number leaves none marked.
-                if (repeatResult.RepeatType == Constants.RepeatTypes.Angular && repeatResult.ResultPoints != null)
+                if (repeatResult.RepeatType == Constants.RepeatTypes.Eccentricity && repeatResult.ResultPoints != null)
                 {
                     foreach (ResultPointScale rps in repeatResult.ResultPoints)
                     {
@@ -314,7 +314,7 @@ namespace MileRia
                             // the flags cleared.
                             if(centricPointNumber <= repeatResult.ResultPoints.Count && centricPointNumber > 0)
                             {
-                                repeatResult.ResultPoints[centricPointNumber - 1].IsCentricPoint = true;
+                                ((ResultPointScale)repeatResult.ResultPoints[centricPointNumber - 1]).IsCentricPoint = true;
                             }
                         }
                     }
@@ -336,7 +336,7 @@ namespace MileRia
 				return;
 			}
 
-            if (repeatResult.RepeatType == Constants.RepeatTypes.Angular)
+            if (repeatResult.RepeatType == Constants.RepeatTypes.Eccentricity)
             {
                 this.lblCentricPoint.Visible = true;
                 this.txtCentricPoint.Visible = true;

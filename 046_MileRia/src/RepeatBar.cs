@@ -106,22 +106,22 @@ namespace MileRia
 			if (calnProcedure is CalnProcedureScale )
 			{
 				// Eccentricity Test
-				if (crr.RepeatType == Constants.RepeatTypes.EccentricityTest)
+				if (crr.RepeatType == Constants.RepeatTypes.Eccentricity)
 				{
 					tn.Text = tn.Text + LangMan.GetuniversalText("RepeatEccentricityTest", " Eccentricity Test");
 				}
 					// Weighing Test
-				else if (crr.RepeatType == Constants.RepeatTypes.WeighingTest)
+				else if (crr.RepeatType == Constants.RepeatTypes.Linearity)
 				{
 					tn.Text = tn.Text + LangMan.GetuniversalText("RepeatWeighingTest", " Weighing Test");
 				}
 					// Repeatability
-				else if (crr.RepeatType == Constants.RepeatTypes.RepeatabilityTest)
+				else if (crr.RepeatType == Constants.RepeatTypes.Repeatability)
 				{
 					tn.Text = tn.Text + LangMan.GetuniversalText("RepeatRepeatabilityTest", " Repeatability Test");
 				}
 					// Minimum weight
-				else if (crr.RepeatType == Constants.RepeatTypes.MinimumWeightTest)
+				else if (crr.RepeatType == Constants.RepeatTypes.MinimumWeight)
 				{
 					tn.Text = tn.Text + LangMan.GetuniversalText("RepeatMinimumWeightTest", " Minimum Weight Test");
 				}
@@ -142,14 +142,14 @@ namespace MileRia
 				{
 					tn.Text = tn.Text + LangMan.GetuniversalText("ManualEntryPassed", " - PASSED");
 
-					if (crr.AdditionalErrorStatus == Constants.AdditionalErrorStatuses.Adjust)
+					if (crr.AdditionalErrorStatus == Constants.AdditionalErrorStatuses.PassedAdjust)
 					{
 						if (LangMan.GetuniversalText("adjust_text", "ADJUST").Length > 0)
 						{
 							tn.Text = tn.Text + ", " + LangMan.GetuniversalText("adjust_text", "ADJUST");
 						}
 					}
-					else if (crr.AdditionalErrorStatus == Constants.AdditionalErrorStatuses.DoNotAdjust)
+					else if (crr.AdditionalErrorStatus == Constants.AdditionalErrorStatuses.PassedDoNotAdjust)
 					{
 						if (LangMan.GetuniversalText("do_not_adjust_text", "DO NOT ADJUST").Length > 0)
 						{
@@ -323,7 +323,7 @@ namespace MileRia
 			// New repeats made this way are always weighing tests, whatever the procedure.
 			if (frmNewRepeat.ShowDialog(this) == DialogResult.OK)
 			{
-				BxAddRepeat(frmNewRepeat.AsLeftSelected, Constants.RepeatTypes.WeighingTest, tree, bInputAndOutput, entrySettings);
+				BxAddRepeat(frmNewRepeat.AsLeftSelected, Constants.RepeatTypes.Linearity, tree, bInputAndOutput, entrySettings);
                 // Checking As Left unchecks As Found, which sets the new repeat's phase through
                 // rbutAsFound_CheckedChanged.
                 rbutAsLeft.Checked = frmNewRepeat.AsLeftSelected;

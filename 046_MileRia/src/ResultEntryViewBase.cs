@@ -156,12 +156,12 @@ namespace MileRia
 		{
 			// Runs only on the second tree node of a Post phase whose points are all invalid. The
 			// conditions are then filled in from the first calibration repeat.
-			if(calResult.CalnPhase.Equals(ValtaRa.Constants.CalnPhases.Post) && treeResults.SelectedNode.Index == 1
+			if(calResult.CalnPhase.Equals(ValtaRa.Constants.CalnPhases.AsLeft) && treeResults.SelectedNode.Index == 1
 																				&& calResult.ResultPoints.IsAnyOfPointsValid() == false)
 			{
 				repeatBar1.EventResult.CopyRepeatDataProbablySameInNewResult(repeatBar1.EventResult.Repeats.FirstCaln, calResult); 
 				// This keeps the result in the Post phase after the copy.
-				calResult.CalnPhase	= ValtaRa.Constants.CalnPhases.Post;
+				calResult.CalnPhase	= ValtaRa.Constants.CalnPhases.AsLeft;
 			}
 		}
 

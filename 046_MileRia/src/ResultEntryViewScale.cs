@@ -460,7 +460,7 @@ namespace MileRia
                     this.bxChartControl1.HeaderText = LangMan.GetuniversalText("ManEntryAsLeft", "As Left");
                 }
 
-                bxChartControl1.SeriesCollection[0].SeriesType = Series_Type.Line;
+                bxChartControl1.SeriesCollection[0].SeriesType = Series_Type.Undefined;
                 // CalProcedure is cast to CalnProcedureScale here and in several other places.
                 // This view assumes a scale procedure throughout.
                 System.Collections.ArrayList points = this.CreatePoints((CalnProcedureScale)CalProcedure, calResult);
@@ -1322,7 +1322,7 @@ namespace MileRia
                         }
                         // Resolution uncertainties are computed only for mass or force outputs.
                         // Other output categories contribute zero.
-                        if (repeatBar1.EventResult.InstruFunction.Output.Category == Constants.UnitCategories.Mass || repeatBar1.EventResult.InstruFunction.Output.Category == Constants.UnitCategories.Force)
+                        if (repeatBar1.EventResult.InstruFunction.Output.Category == Constants.Categories.Weight || repeatBar1.EventResult.InstruFunction.Output.Category == Constants.Categories.Force)
                         {
                             point.NoLoadResolutionUncertainty = repeatBar1.EventResult.InstruFunction.ErrCalculation.ScaleNoLoadResolutionUncertainty((CalnProcedureScale)this.CalProcedure, point, Value.UseAwayFromZeroRounding);
                             point.LoadResolutionUncertainty = repeatBar1.EventResult.InstruFunction.ErrCalculation.ScaleLoadResolutionUncertainty((CalnProcedureScale)this.CalProcedure, point, Value.UseAwayFromZeroRounding);
@@ -1473,14 +1473,14 @@ namespace MileRia
             {
                 this.bxChartControl1.HeaderText += LangMan.GetuniversalText("ManualEntryPassed", " - PASSED");
                 // The adjust notes apply only to a passed repeat.
-                if (this._handler.CurrentCalnResult.AdditionalErrorStatus == Constants.AdditionalErrorStatuses.MustAdjust)
+                if (this._handler.CurrentCalnResult.AdditionalErrorStatus == Constants.AdditionalErrorStatuses.PassedAdjust)
                 {
                     if (LangMan.GetuniversalText("adjust_text", "ADJUST").Length > 0)
                     {
                         this.bxChartControl1.HeaderText += ", " + LangMan.GetuniversalText("adjust_text", "ADJUST");
                     }
                 }
-                else if (this._handler.CurrentCalnResult.AdditionalErrorStatus == Constants.AdditionalErrorStatuses.DoNotAdjust)
+                else if (this._handler.CurrentCalnResult.AdditionalErrorStatus == Constants.AdditionalErrorStatuses.PassedDoNotAdjust)
                 {
                     if (LangMan.GetuniversalText("do_not_adjust_text", "DO NOT ADJUST").Length > 0)
                     {
@@ -1548,19 +1548,19 @@ namespace MileRia
             substitutionLoadUncertaintyColumn.Caption = (substitutionLoadUncertainty + "\r\n[" + instruFunc.Input.Unit.Symbol.ToString() + "]");
             additionalWeightColumn.Caption = (additionalWeight + "\r\n[" + instruFunc.Input.Unit.Symbol.ToString() + "]");
 
-            if (instruFunc.ErrCalculation.ReferenceSide == ErrCalculation.ReferenceSides.Output)
+            if (instruFunc.ErrCalculation.ReferenceSide == ErrCalculation.ReferenceSides.OUTPUT)
             {
                 string outputErrorCaption = LangMan.GetuniversalText("grid_output_err_caption", "Output Error");
                 errorColumn.Caption = (outputErrorCaption + "\r\n[" + helper.GetErrTypeUnit(instruFunc) + "]");
                 bxChartControl1.LeftAxisLabel = outputErrorCaption + " [" + helper.GetErrTypeUnit(instruFunc) + "]";
             }
-            else if (instruFunc.ErrCalculation.ReferenceSide == ErrCalculation.ReferenceSides.Input)
+            else if (instruFunc.ErrCalculation.ReferenceSide == ErrCalculation.ReferenceSides.INPUT)
             {
                 string inputErrorCaption = LangMan.GetuniversalText("grid_input_err_caption", "Input Error");
                 errorColumn.Caption = (inputErrorCaption + "\r\n[" + helper.GetErrTypeUnit(instruFunc) + "]");
                 bxChartControl1.LeftAxisLabel = inputErrorCaption + " [" + helper.GetErrTypeUnit(instruFunc) + "]";
             }
-            else if (instruFunc.ErrCalculation.ReferenceSide == ErrCalculation.ReferenceSides.ProjectedInput)
+            else if (instruFunc.ErrCalculation.ReferenceSide == ErrCalculation.ReferenceSides.PROJECTEDINPUT)
             {
                 string projectedInputErrorCaption = LangMan.GetuniversalText("grid_projectedinput_err_caption", "Projected Input Error");
                 errorColumn.Caption = (projectedInputErrorCaption + "\r\n[" + helper.GetErrTypeUnit(instruFunc) + "]");
@@ -1669,7 +1669,7 @@ namespace MileRia
                         if (e.Row.Value.ToString().Length < 1)
                         {
                             resultPointsList[e.Row.Index].InputVar.Value = new Value(Double.NaN, Value.UseAwayFromZeroRounding);
-                            resultPointsList[e.Row.Index].InputVar.ReadingStatus = Constants.ReadingStatuses.CalnImpossible;
+                            resultPointsList[e.Row.Index].InputVar.ReadingStatus = Constants.ReadingStatuses.SkippedValue;
                         }
                         else
                         {
@@ -1760,7 +1760,7 @@ namespace MileRia
                         if (e.Row.Value.ToString().Length < 1)
                         {
                             resultPointsList[e.Row.Index].OutputVar.Value = new Value(Double.NaN, Value.UseAwayFromZeroRounding);
-                            resultPointsList[e.Row.Index].OutputVar.ReadingStatus = Constants.ReadingStatuses.CalnImpossible;
+                            resultPointsList[e.Row.Index].OutputVar.ReadingStatus = Constants.ReadingStatuses.SkippedValue;
                         }
                         else if (((string)e.Row.Value).StartsWith("~") || ((string)e.Row.Value).TrimEnd().EndsWith("~"))
                         {
@@ -2138,14 +2138,14 @@ namespace MileRia
             // unit.
             if ((this._handler.CurrentCalnResult != null) && (this._handler.CurrentCalnResult.RepeatType == Constants.RepeatTypes.Repeatability) && (((CalnProcedureScale)this._handler.RepeatBar.CalProcedure).USP41RepeatabilityTest == true))
             {
-                if (this._handler.RepeatBar.CalProcedure.InstruFunction.ErrCalculation.ReferenceSide == ErrCalculation.ReferenceSides.Output)
+                if (this._handler.RepeatBar.CalProcedure.InstruFunction.ErrCalculation.ReferenceSide == ErrCalculation.ReferenceSides.OUTPUT)
                 {
                     string outputErrorCaption = LangMan.GetuniversalText("grid_output_accuracy_caption", "Accuracy");
                     errorColumn.Caption = (outputErrorCaption + "\r\n[" + LangMan.GetuniversalText("percent_of_load", "% of load") + "]");
                     bxChartControl1.LeftAxisLabel = outputErrorCaption + " [" + LangMan.GetuniversalText("percent_of_load", "% of load") + "]";
                 }
             }
-            else if (this._handler.RepeatBar.CalProcedure.InstruFunction.ErrCalculation.ReferenceSide == ErrCalculation.ReferenceSides.Output)
+            else if (this._handler.RepeatBar.CalProcedure.InstruFunction.ErrCalculation.ReferenceSide == ErrCalculation.ReferenceSides.OUTPUT)
             {
                 string outputErrorCaption = LangMan.GetuniversalText("grid_output_err_caption", "Output Error");
                 errorColumn.Caption = (outputErrorCaption + "\r\n[" + helper.GetErrTypeUnit(this._handler.RepeatBar.CalProcedure.InstruFunction) + "]");
@@ -2295,7 +2295,7 @@ namespace MileRia
             this.bxChartControl1.LegendBackColor = System.Drawing.SystemColors.Window;
             this.bxChartControl1.LegendFont = new System.Drawing.Font("Microsoft Sans Serif", 8.25F, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, ((byte)(0)));
             this.bxChartControl1.LegendFontColor = System.Drawing.SystemColors.ControlText;
-            this.bxChartControl1.LegendType = BxChartControlLibrary.Legend_Type.LeftTop;
+            this.bxChartControl1.LegendType = BxChartControlLibrary.Legend_Type.Left;
             this.bxChartControl1.LegendVisible = false;
             this.bxChartControl1.Location = new System.Drawing.Point(0, 0);
             this.bxChartControl1.Name = "bxChartControl1";

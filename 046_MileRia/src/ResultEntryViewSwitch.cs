@@ -263,7 +263,7 @@ namespace MileRia
 				bxChartControl1.HeaderText = LangMan.GetuniversalText("ManEntryAsLeft", "As Left");
 
 			bxChartControl1.BottomAxisVisible = false;
-			bxChartControl1.SeriesCollection [0].SeriesType = Series_Type.Square;
+			bxChartControl1.SeriesCollection [0].SeriesType = Series_Type.SwitchAsLeft;
 	
 			foreach(ResultPointSwitch point in calResult.ResultPoints)
 			{
@@ -569,8 +569,8 @@ namespace MileRia
 												// method cleared, and the original method is put
 												// back on the next lines. If the second call throws,
 												// the catch below runs before the method is
-												// restored, so the input keeps IOMethods.NULL.
-												repeatBar1.EventResult.InstruFunction.Input.DataIOMethod = IOMethods.NULL;
+												// restored, so the input keeps IOMethods.UNDEFINED.
+												repeatBar1.EventResult.InstruFunction.Input.DataIOMethod = IOMethods.UNDEFINED;
 												tempEu = mod.GetUncertaintyValue(repeatBar1.EventResult.InstruFunction.Input, new QuantityValue(repeatBar1.EventResult.InstruFunction.Input.Unit, point.SetPoint.Value), _handler.EnvConditionsView.InCalibratorTemperature, _handler.EnvConditionsView.RjTemperature, DateTime.Now, DateTime.Now).GetNewUnit(repeatBar1.EventResult.InstruFunction.Input.Unit).Value;
 												repeatBar1.EventResult.InstruFunction.Input.DataIOMethod = iom;
 											}
@@ -647,7 +647,7 @@ namespace MileRia
 										// The same temporary clearing of the I/O method is done
 										// here. If the second call throws, the outer catch leaves
 										// the method cleared.
-										repeatBar1.EventResult.InstruFunction.Input.DataIOMethod = IOMethods.NULL;
+										repeatBar1.EventResult.InstruFunction.Input.DataIOMethod = IOMethods.UNDEFINED;
 										tempEu = mod.GetUncertaintyValue(repeatBar1.EventResult.InstruFunction.Input, new QuantityValue(repeatBar1.EventResult.InstruFunction.Input.Unit, point.SetPoint.Value), _handler.EnvConditionsView.InCalibratorTemperature, null, DateTime.Now, DateTime.Now).GetNewUnit(repeatBar1.EventResult.InstruFunction.Input.Unit).Value;
 										repeatBar1.EventResult.InstruFunction.Input.DataIOMethod = iom;
 									}
@@ -805,8 +805,8 @@ namespace MileRia
 												IOMethods iom = repeatBar1.EventResult.InstruFunction.Input.DataIOMethod;
 												// This is the reset point version of the temporary
 												// I/O method switch. A throw before restore leaves
-												// the input with IOMethods.NULL.
-												repeatBar1.EventResult.InstruFunction.Input.DataIOMethod = IOMethods.NULL;
+												// the input with IOMethods.UNDEFINED.
+												repeatBar1.EventResult.InstruFunction.Input.DataIOMethod = IOMethods.UNDEFINED;
 												tempEu = mod.GetUncertaintyValue(repeatBar1.EventResult.InstruFunction.Input, new QuantityValue(repeatBar1.EventResult.InstruFunction.Input.Unit, point.ResetPoint.Value), _handler.EnvConditionsView.InCalibratorTemperature, _handler.EnvConditionsView.RjTemperature, DateTime.Now, DateTime.Now).GetNewUnit(repeatBar1.EventResult.InstruFunction.Input.Unit).Value;
 												repeatBar1.EventResult.InstruFunction.Input.DataIOMethod = iom;
 											}
@@ -880,7 +880,7 @@ namespace MileRia
 										// The I/O method is switched temporarily for the reset
 										// uncertainty retry. It is restored only when the second
 										// call returns.
-										repeatBar1.EventResult.InstruFunction.Input.DataIOMethod = IOMethods.NULL;
+										repeatBar1.EventResult.InstruFunction.Input.DataIOMethod = IOMethods.UNDEFINED;
 										tempEu = mod.GetUncertaintyValue(repeatBar1.EventResult.InstruFunction.Input, new QuantityValue(repeatBar1.EventResult.InstruFunction.Input.Unit, point.ResetPoint.Value), _handler.EnvConditionsView.InCalibratorTemperature, null, DateTime.Now, DateTime.Now).GetNewUnit(repeatBar1.EventResult.InstruFunction.Input.Unit).Value;
 										repeatBar1.EventResult.InstruFunction.Input.DataIOMethod = iom;
 									}
@@ -958,7 +958,7 @@ namespace MileRia
 					// Point order and open/closed flags depend on the output's set state. When the
 					// set state is ON, the set point comes first and is drawn open; otherwise the
 					// set point is drawn closed. The reset point gets the opposite flag.
-					if(((IOBlockState)instruFunc.Output).SetState == States.ON)
+					if(((IOBlockState)instruFunc.Output).SetState == States.OPEN)
 					{
 						p1.Y = (double)point.SetPoint.Value;
 						p1.SwitchOpen = true;
@@ -1019,7 +1019,7 @@ namespace MileRia
 			resetErrorColumn.Caption = resetErrorString + "\r\n[" + helper.GetErrTypeUnit(instruFunc) + "]";
 
 			//localisation for texts
-			if(((IOBlockState)instruFunc.Output).SetState == States.ON)
+			if(((IOBlockState)instruFunc.Output).SetState == States.OPEN)
 			{
 				txtHeader = LangMan.GetuniversalText("graph_switch_reset_close", "Reset/Close");
 				txtLegend = LangMan.GetuniversalText("graph_switch_set_open", "Set/Open");
@@ -1144,7 +1144,7 @@ namespace MileRia
 						if (e.Row.Value.ToString().Length < 1)
 						{
 							points[e.Row.Index].SetPoint.Value = new Value(double.NaN, Value.UseAwayFromZeroRounding);
-							points[e.Row.Index].SetPoint.ReadingStatus = ReadingStatuses.UNKNOWN;
+							points[e.Row.Index].SetPoint.ReadingStatus = ReadingStatuses.SkippedValue;
 						}
 						else if (((string)e.Row.Value).StartsWith("~") || ((string)e.Row.Value).TrimEnd().EndsWith("~"))
 						{
@@ -1171,7 +1171,7 @@ namespace MileRia
 						if (e.Row.Value.ToString().Length < 1)
 						{
 							points[e.Row.Index].ResetPoint.Value = new Value(double.NaN, Value.UseAwayFromZeroRounding);
-							points[e.Row.Index].ResetPoint.ReadingStatus = ReadingStatuses.UNKNOWN;
+							points[e.Row.Index].ResetPoint.ReadingStatus = ReadingStatuses.SkippedValue;
 						}
 						else if (((string)e.Row.Value).StartsWith("~") || ((string)e.Row.Value).TrimEnd().EndsWith("~"))
 						{
@@ -1831,9 +1831,9 @@ namespace MileRia
 			if (_handler.CurrentCalnResult.Passed)
 			{
 				bxChartControl1.HeaderText += LangMan.GetuniversalText("ManualEntryPassed", " - PASSED");
-				if (_handler.CurrentCalnResult.AdditionalErrorStatus == AdditionalErrorStatuses.ADJUST && (LangMan.GetuniversalText("adjust_text", "ADJUST").Length > 0))
+				if (_handler.CurrentCalnResult.AdditionalErrorStatus == AdditionalErrorStatuses.PassedAdjust && (LangMan.GetuniversalText("adjust_text", "ADJUST").Length > 0))
 					bxChartControl1.HeaderText += ", " + LangMan.GetuniversalText("adjust_text", "ADJUST");
-				else if (_handler.CurrentCalnResult.AdditionalErrorStatus == AdditionalErrorStatuses.DO_NOT_ADJUST && (LangMan.GetuniversalText("do_not_adjust_text", "DO NOT ADJUST").Length > 0))
+				else if (_handler.CurrentCalnResult.AdditionalErrorStatus == AdditionalErrorStatuses.PassedDoNotAdjust && (LangMan.GetuniversalText("do_not_adjust_text", "DO NOT ADJUST").Length > 0))
 					bxChartControl1.HeaderText += ", " + LangMan.GetuniversalText("do_not_adjust_text", "DO NOT ADJUST");
 			}
 			else
@@ -2040,7 +2040,7 @@ namespace MileRia
 			this.bxChartControl1.LegendBackColor = System.Drawing.SystemColors.Window;
 			this.bxChartControl1.LegendFont = new System.Drawing.Font("Microsoft Sans Serif", 8.25F, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, ((System.Byte)(0)));
 			this.bxChartControl1.LegendFontColor = System.Drawing.SystemColors.ControlText;
-			this.bxChartControl1.LegendType = BxChartControlLibrary.Legend_Type.SideBySide;
+			this.bxChartControl1.LegendType = BxChartControlLibrary.Legend_Type.Right;
 			this.bxChartControl1.LegendVisible = false;
 			this.bxChartControl1.Location = new System.Drawing.Point(0, 0);
 			this.bxChartControl1.Name = "bxChartControl1";

@@ -294,7 +294,7 @@ namespace MileRia
                     bxChartControl1.HeaderText = LangMan.GetuniversalText("ManEntryAsLeft", "As Left");    
                 // Series 0 is always the measured-error series. The limit series added later start
                 // at index 1, and all row-based indexing uses index 0.
-                bxChartControl1.SeriesCollection[0].SeriesType = Series_Type.Scatter;
+                bxChartControl1.SeriesCollection[0].SeriesType = Series_Type.AsFound;
                 if (showGraphLine)
                     bxChartControl1.SeriesCollection[0].LineWidth = 1;                
                 else
@@ -492,7 +492,7 @@ namespace MileRia
                 // Only the side named by CalnPointsRef is checked against the defined point. A
                 // reading outside MaxDeviation of the original set point turns red. A MaxDeviation
                 // of 0 or less disables the check.
-                if (repeatBar1.EventResult.CalnProcedure.CalnPointsRef == ValtaRa.Constants.EntityRoles.Calibrator && idx < definedPointList.Count && point.MaxDeviation > 0)
+                if (repeatBar1.EventResult.CalnProcedure.CalnPointsRef == ValtaRa.Constants.EntityRoles.Input && idx < definedPointList.Count && point.MaxDeviation > 0)
                 {
                     // definedPointList is indexed by row, so this check assumes rows keep the
                     // order they had when the list was copied.
@@ -505,7 +505,7 @@ namespace MileRia
                         inputColumn.Rows[idx].Color = Color.Black;
                     }
                 }
-                else if (repeatBar1.EventResult.CalnProcedure.CalnPointsRef == ValtaRa.Constants.EntityRoles.Calibrator && idx >= definedPointList.Count)
+                else if (repeatBar1.EventResult.CalnProcedure.CalnPointsRef == ValtaRa.Constants.EntityRoles.Input && idx >= definedPointList.Count)
                 {
                     inputColumn.Rows[idx].Color = Color.Red;
                 }
@@ -530,7 +530,7 @@ namespace MileRia
 				{
 					outputColumn.Rows[idx].Value = point.OutputVar.ToString();
                 }
-                if (repeatBar1.EventResult.CalnProcedure.CalnPointsRef == ValtaRa.Constants.EntityRoles.SensorModule && idx < definedPointList.Count && point.MaxDeviation > 0)
+                if (repeatBar1.EventResult.CalnProcedure.CalnPointsRef == ValtaRa.Constants.EntityRoles.Output && idx < definedPointList.Count && point.MaxDeviation > 0)
                 {
                     if (point.OutsideMaxDeviation(definedPointList[idx].OutputVar.Value))
                     {
@@ -541,7 +541,7 @@ namespace MileRia
                         outputColumn.Rows[idx].Color = Color.Black;
                     }
                 }
-                else if (repeatBar1.EventResult.CalnProcedure.CalnPointsRef == ValtaRa.Constants.EntityRoles.SensorModule && idx >= definedPointList.Count)
+                else if (repeatBar1.EventResult.CalnProcedure.CalnPointsRef == ValtaRa.Constants.EntityRoles.Output && idx >= definedPointList.Count)
                 {
                     outputColumn.Rows[idx].Color = Color.Red;
                 }
@@ -712,7 +712,7 @@ namespace MileRia
                                                     // restored straight after. If the retry throws, the
                                                     // catch below runs before the restore, so the
                                                     // function keeps Undefined.
-                                                    repeatBar1.EventResult.InstruFunction.Input.DataIOMethod = Constants.IOMethods.Undefined;
+                                                    repeatBar1.EventResult.InstruFunction.Input.DataIOMethod = Constants.IOMethods.UNDEFINED;
                                                     uncertValue = module.GetUncertaintyValue(repeatBar1.EventResult.InstruFunction.Input, new QuantityValue(repeatBar1.EventResult.InstruFunction.Input.Unit, point.InputVar.Value), _handler.EnvConditionsView.InCalibratorTemperature, _handler.EnvConditionsView.RjTemperature, DateTime.Now, DateTime.Now ).GetNewUnit( repeatBar1.EventResult.InstruFunction.Input.Unit ).Value;
                                                     repeatBar1.EventResult.InstruFunction.Input.DataIOMethod = defIOMethod;
                                                 }
@@ -932,7 +932,7 @@ namespace MileRia
                                                 // is Calibrator20mA, so restoring that constant puts
                                                 // back the original value. If the retry throws, the
                                                 // restore is skipped.
-                                                repeatBar1.EventResult.InstruFunction.Output.DataIOMethod = Constants.IOMethods.Undefined;
+                                                repeatBar1.EventResult.InstruFunction.Output.DataIOMethod = Constants.IOMethods.UNDEFINED;
                                                 uncertValue = module.GetUncertaintyValue(repeatBar1.EventResult.InstruFunction.Output, new QuantityValue(repeatBar1.EventResult.InstruFunction.Output.Unit, point.OutputVar.Value), _handler.EnvConditionsView.OutCalibratorTemperature, _handler.EnvConditionsView.RjTemperature, DateTime.Now, DateTime.Now ).GetNewUnit( repeatBar1.EventResult.InstruFunction.Output.Unit ).Value;
                                                 repeatBar1.EventResult.InstruFunction.Output.DataIOMethod = Constants.IOMethods.Calibrator20mA;
                                             }
@@ -992,8 +992,8 @@ namespace MileRia
                 {
                     try
                     {
-                        if (repeatBar1.EventResult.InstruFunction.Output.Category == Constants.IOCategories.Action || repeatBar1.EventResult.InstruFunction.Output.Category == Constants.IOCategories.Digital 
-                            || repeatBar1.EventResult.InstruFunction.Output.Category == Constants.IOCategories.MaintenanceAlarm)
+                        if (repeatBar1.EventResult.InstruFunction.Output.Category == Constants.Categories.Action || repeatBar1.EventResult.InstruFunction.Output.Category == Constants.Categories.DigitalReadOut 
+                            || repeatBar1.EventResult.InstruFunction.Output.Category == Constants.Categories.MaintenanceAlarm)
                         {
                             Value requiredResolutionValue;
                             if (repeatBar1.EventResult.InstruFunction.Output.RequiredResolutionDefined)
@@ -1139,12 +1139,12 @@ namespace MileRia
 			{
 				//Pass                                
 				bxChartControl1.HeaderText += LangMan.GetuniversalText("ManualEntryPassed",  " - PASSED");
-				if( this._handler.CurrentCalnResult.AdditionalErrorStatus == Constants.AdditionalErrorStatuses.Adjust )
+				if( this._handler.CurrentCalnResult.AdditionalErrorStatus == Constants.AdditionalErrorStatuses.PassedAdjust )
 				{
 					if( LangMan.GetuniversalText( "adjust_text", "ADJUST" ).Length > 0 )
 						bxChartControl1.HeaderText += ", " + LangMan.GetuniversalText( "adjust_text", "ADJUST" );
 				}
-				else if( this._handler.CurrentCalnResult.AdditionalErrorStatus == Constants.AdditionalErrorStatuses.DoNotAdjust )
+				else if( this._handler.CurrentCalnResult.AdditionalErrorStatus == Constants.AdditionalErrorStatuses.PassedDoNotAdjust )
 				{
 					if( LangMan.GetuniversalText( "do_not_adjust_text", "DO NOT ADJUST" ).Length > 0 )
 						bxChartControl1.HeaderText += ", " + LangMan.GetuniversalText( "do_not_adjust_text", "DO NOT ADJUST" );
@@ -1192,19 +1192,19 @@ namespace MileRia
 
 			// The error caption and the left axis label follow the reference side. No other
 			// reference side changes the text.
-			if(instruFunc.ErrCalculation.ReferenceSide == ErrCalculation.ReferenceSides.Output)
+			if(instruFunc.ErrCalculation.ReferenceSide == ErrCalculation.ReferenceSides.OUTPUT)
 			{				
 				string outputErrLangcaption = LangMan.GetuniversalText("grid_output_err_caption",  "Output Error");
 				errorColumn.Caption = outputErrLangcaption + "\r\n[" + tmpUI.GetErrTypeUnit(instruFunc) + "]";
 				bxChartControl1.LeftAxisLabel = outputErrLangcaption + " [" + tmpUI.GetErrTypeUnit(instruFunc) + "]";				
 			}
-			else if(instruFunc.ErrCalculation.ReferenceSide == ErrCalculation.ReferenceSides.Input)
+			else if(instruFunc.ErrCalculation.ReferenceSide == ErrCalculation.ReferenceSides.INPUT)
 			{			
                 string inputErrLangcaption = LangMan.GetuniversalText( "grid_input_err_caption", "Input Error" );
 				errorColumn.Caption = inputErrLangcaption + "\r\n[" + tmpUI.GetErrTypeUnit(instruFunc) + "]";
 				bxChartControl1.LeftAxisLabel = inputErrLangcaption + " [" + tmpUI.GetErrTypeUnit(instruFunc) + "]";				
 			}
-            else if( instruFunc.ErrCalculation.ReferenceSide == ErrCalculation.ReferenceSides.ProjectedInput )
+            else if( instruFunc.ErrCalculation.ReferenceSide == ErrCalculation.ReferenceSides.PROJECTEDINPUT )
             {               
                 string pInputErrLangcaption = LangMan.GetuniversalText( "grid_projectedinput_err_caption", "Projected Input Error" );
                 errorColumn.Caption = pInputErrLangcaption + "\r\n[" + tmpUI.GetErrTypeUnit( instruFunc ) + "]";
@@ -1293,7 +1293,7 @@ namespace MileRia
 							// An empty cell clears the reading to NaN and sets ReadingStatus to
 							// AllStatuses instead of leaving the old value in place.
 							rpList[e.Row.Index].InputVar.Value			= new Value( double.NaN, Value.UseAwayFromZeroRounding );
-							rpList[e.Row.Index].InputVar.ReadingStatus	= Constants.ReadingStatuses.AllStatuses;
+							rpList[e.Row.Index].InputVar.ReadingStatus	= Constants.ReadingStatuses.SkippedValue;
 						}
 						else if(((string)((Object)e.Row.Value)).StartsWith("~") || ((string)((Object)e.Row.Value)).TrimEnd().EndsWith("~"))
 						{                            
@@ -1324,7 +1324,7 @@ namespace MileRia
 						if(((Object)e.Row.Value).ToString().Length < 1)
 						{
 							rpList[e.Row.Index].OutputVar.Value			= new Value( double.NaN, Value.UseAwayFromZeroRounding );
-							rpList[e.Row.Index].OutputVar.ReadingStatus	= Constants.ReadingStatuses.AllStatuses;
+							rpList[e.Row.Index].OutputVar.ReadingStatus	= Constants.ReadingStatuses.SkippedValue;
 						}
 						else if(((string)((Object)e.Row.Value)).StartsWith("~") || ((string)((Object)e.Row.Value)).TrimEnd().EndsWith("~"))
 						{                            
@@ -2075,7 +2075,7 @@ namespace MileRia
 			this.bxChartControl1.LegendBackColor = System.Drawing.SystemColors.Window;
 			this.bxChartControl1.LegendFont = new System.Drawing.Font("Microsoft Sans Serif", 8.25F, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, ( (System.Byte)( 0 ) ));
 			this.bxChartControl1.LegendFontColor = System.Drawing.SystemColors.ControlText;
-			this.bxChartControl1.LegendType = BxChartControlLibrary.Legend_Type.TopRight;
+			this.bxChartControl1.LegendType = BxChartControlLibrary.Legend_Type.Right;
 			this.bxChartControl1.LegendVisible = false;
 			this.bxChartControl1.Location = new System.Drawing.Point(0, 0);
 			this.bxChartControl1.Name = "bxChartControl1";

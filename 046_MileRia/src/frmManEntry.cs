@@ -135,7 +135,7 @@ namespace MileRia
 			MainInitialize(instrumentServices, calibratorServices);
 			_keepUserLoggedInServices = keepUserLoggedInServices;
 
-			helpProvider1.HelpNamespace = Helpers.GenerateHelpFilePath (Application.StartupPath);
+			helpProvider1.HelpNamespace = ValleRo.Helpers.GenerateHelpFilePath (Application.StartupPath);
       handler.EnvConditionsView = this.envConditionsView1;
 			handler.RepeatBar = handler.RepeatBar;
       _options = options;
@@ -231,7 +231,7 @@ namespace MileRia
         }
         if (!handler.RepeatBar.CalProcedure.InstruFunction.IsSwitch())
         {
-          if (handler.RepeatBar.CalProcedure.InstruFunction.Relationship.TrFunType == Constants.TrFunTypes.UserDefinedCalPoints && !((TrUserDefinedCalPoints)handler.RepeatBar.CalProcedure.InstruFunction.Relationship).PointsCompletelyDefined())
+          if (handler.RepeatBar.CalProcedure.InstruFunction.Relationship.TrFunType == Constants.TrFunTypes.UserDefined && !((TrUserDefinedCalPoints)handler.RepeatBar.CalProcedure.InstruFunction.Relationship).PointsCompletelyDefined())
           {
             string textToUser = LangMan.GetuniversalText("CANTBECAL", "Function can't be calibrated.");
             MessageBox.Show(
@@ -1717,7 +1717,7 @@ namespace MileRia
 				// The work order status is touched only when it is Approved. The "at save" setting
 				// takes priority; the "at approve" setting also needs approved calibrations to
 				// exist on the work order.
-				if (_instrumentServices.GetWorkorderStatus(resultToSave.CalnProcedure.DbCode) == Constants.WorkOrderStatuses.Approved)
+				if (_instrumentServices.GetWorkorderStatus(resultToSave.CalnProcedure.DbCode) == Constants.WorkOrderStatuses.Open)
 				{
 					if (_entrySettings.WorkOrderStatusUpdateAllowedAtSave)
 					{
@@ -1807,11 +1807,11 @@ namespace MileRia
       string textTocaption = LangMan.GetuniversalText("update_wo_status_heading", "Update Work Order State");
       if (_entrySettings.AutomaticWorkOrderStatusUpdate)
       {
-        _instrumentServices.SetWorkorderStatus(newEvent.CalnProcedure.DbCode, Constants.WorkOrderStatuses.Ready);
+        _instrumentServices.SetWorkorderStatus(newEvent.CalnProcedure.DbCode, Constants.WorkOrderStatuses.Done);
       }
       else if (MessageBox.Show(this, textToUser, textTocaption, MessageBoxButtons.YesNo, MessageBoxIcon.Question) == DialogResult.Yes)
       {
-        _instrumentServices.SetWorkorderStatus(newEvent.CalnProcedure.DbCode, Constants.WorkOrderStatuses.Ready);
+        _instrumentServices.SetWorkorderStatus(newEvent.CalnProcedure.DbCode, Constants.WorkOrderStatuses.Done);
       }
     }
 
@@ -1911,7 +1911,7 @@ namespace MileRia
 				}
         else if (e.Button == toolBarHelp)
         {
-          Help.ShowHelp(new Control(), Helpers.GenerateHelpFilePath(Application.StartupPath), helpProvider1.GetHelpKeyword(this));
+          Help.ShowHelp(new Control(), ValleRo.Helpers.GenerateHelpFilePath(Application.StartupPath), helpProvider1.GetHelpKeyword(this));
         }
       }
 			catch (Exception exc)

@@ -88,11 +88,11 @@ namespace MileRia
             if (_repeat.Passed)
             {
                 lblResult.Text += " - " + LangMan.GetuniversalText("grid_passed_text", "PASSED");
-                if (_repeat.AdditionalErrorStatus == Constants.AdditionalErrorStatuses.Adjust && LangMan.GetuniversalText("adjust_text", "ADJUST").Length > 0)
+                if (_repeat.AdditionalErrorStatus == Constants.AdditionalErrorStatuses.PassedAdjust && LangMan.GetuniversalText("adjust_text", "ADJUST").Length > 0)
                 {
                     lblResult.Text += ", " + LangMan.GetuniversalText("adjust_text", "ADJUST");
                 }
-                else if (_repeat.AdditionalErrorStatus == Constants.AdditionalErrorStatuses.DoNotAdjust && LangMan.GetuniversalText("do_not_adjust_text", "DO NOT ADJUST").Length > 0)
+                else if (_repeat.AdditionalErrorStatus == Constants.AdditionalErrorStatuses.PassedDoNotAdjust && LangMan.GetuniversalText("do_not_adjust_text", "DO NOT ADJUST").Length > 0)
                 {
                     lblResult.Text += ", " + LangMan.GetuniversalText("do_not_adjust_text", "DO NOT ADJUST");
                 }
@@ -113,7 +113,7 @@ namespace MileRia
                 lblMaxFoundError.Text = maxFoundErrorText + ":";
                 // The USP41 repeatability result is shown in percent of load, not in the error
                 // type unit.
-                if (_repeat.RepeatType == Constants.RepeatTypes.ScaleUSP41 && ((CalnProcedureScale)_procedure).USP41RepeatabilityTest)
+                if (_repeat.RepeatType == Constants.RepeatTypes.Repeatability && ((CalnProcedureScale)_procedure).USP41RepeatabilityTest)
                 {
                     lblMaxFoundErrorValue.Text = ((ResultPointsListScale)_repeat.ResultPoints).ScaleUSP41RepeatabilityMaxAccuracyError.ToString() + " " + LangMan.GetuniversalText("percent_of_load", "% of load");
                 }

@@ -19,10 +19,6 @@ Public Class WizardTests
         Public Function ShouldContainerAutoscroll() As Boolean Implements PriroVio.IWizardCtrl.ShouldContainerAutoscroll
             Return False
         End Function
-        Public Property DoNotCheckForEmptyFields As Boolean Implements PriroVio.IWizardCtrl.DoNotCheckForEmptyFields
-        Public Function BxGetCalProcedure() As ValleRo.RenleRo.CalProcedure Implements PriroVio.IWizardCtrl.BxGetCalProcedure
-            Return Nothing
-        End Function
     End Class
 
     <Fact>

@@ -27,7 +27,12 @@ Public Class PrintFormTests
         _layouts.Setup(Function(l) l.IsLayoutDesignAllowed()).Returns(True)
         _layouts.Setup(Function(l) l.IsCertificatePrintingAllowed()).Returns(True)
         _layouts.Setup(Function(l) l.GetInvalidLayoutNames()).Returns("")
+        _services.Setup(Function(s) s.GetPosEvents(It.IsAny(Of IDataConnection)(), 70)).Returns(New ArrayList From {5})
+        _services.Setup(Function(s) s.GetPosLabelData(It.IsAny(Of String)(), It.IsAny(Of IDataConnection)(), joint, 5, It.IsAny(Of Boolean)())) _
+            .Returns(Function(userId As String, session As IDataConnection, j As JointObj, repeatCode As Integer, dummy As Boolean) _
+                         New RecordObj() {New RecordObj("Position", "POSNAME", GetType(String), If(dummy, "-Text-", "PT-101"), 0)})
         _layouts.Setup(Function(l) l.GetReportList()).Returns(New ReportItem() {New ReportItem("Report.lst", "", 1, "Report")})
+        _layouts.Setup(Function(l) l.GetLabelList()).Returns(New ReportItem() {New ReportItem("Label.lbl", "", 2, "Label")})
         _layouts.Setup(Function(l) l.GetFileData(False, It.IsAny(Of ReportItem)())).Returns("[Object]" & vbCrLf)
     End Sub
 
@@ -43,6 +48,55 @@ Public Class PrintFormTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub PrintLabelsDefinesTheVariablesOfTheOnePositionInTheList()
+        Using form As New EvdeVo.frmPrintLabels("user", _session.Object, _services.Object, _layouts.Object, Nothing, False, False)
+            form.BxAddObjects(New CarrierNode(New Pos("PT-101", 7)))
+            Dim messages As List(Of String) = WhileClosingOtherForms(form, Sub() form.PrintObjects(True))
+
+            Assert.Empty(messages)
+            Dim variables As VariableCollection = Engine(form).Variables
+            Assert.Equal("PT-101", variables("Position.POSNAME").Value)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub NewLayoutIsStoredAsACopyOfTheChosenLayout()
+        Using form As New EvdeVo.frmPrintReport("user", _session.Object, _services.Object, _layouts.Object, Nothing, True, False, False, False),
+              dialogs As Timer = WhenDialogOpens("frmNewLayout",
+                                                 Sub(dlg)
+                                                     Find(dlg, "txtNewLayout").Text = "Weekly"
+                                                     Find(dlg, "txtNewDesc").Text = "Weekly report"
+                                                     DirectCast(Find(dlg, "CboLayout"), ComboBox).SelectedIndex = 1
+                                                     DirectCast(Find(dlg, "butOK"), Button).PerformClick()
+                                                 End Sub)
+            form.NewLayout()
+        End Using
+
+        _layouts.Verify(Function(l) l.InsertReport(False, It.Is(Of ReportItem)(Function(r) r.Filename = "Weekly.lst" AndAlso r.Description = "Weekly report"),
+                                                   CInt(ReportTypes.REPORT), "[Object]" & vbCrLf), Times.Once())
+    End Sub
+
+    <Fact>
+    Public Sub RenamedLayoutKeepsItsCodeAndAnInvalidNameIsAskedAgain()
+        Dim entered As New Queue(Of String)({"Week/ly", "Weekly"})
+        Dim shown As Integer = 0
+        _layouts.Setup(Function(l) l.RenameReport(It.IsAny(Of ReportItem)())).Returns(True)
+        Using form As New EvdeVo.frmPrintReport("user", _session.Object, _services.Object, _layouts.Object, Nothing, True, False, False, False),
+              dialogs As Timer = WhenDialogOpens("frmRenameLayout",
+                                                 Sub(dlg)
+                                                     shown += 1
+                                                     Find(dlg, "txtRenameLayout").Text = entered.Dequeue()
+                                                     DirectCast(Find(dlg, "butOK"), Button).PerformClick()
+                                                 End Sub)
+            form.RenameLayout()
+        End Using
+
+        Assert.Equal(2, shown)
+        _layouts.Verify(Function(l) l.RenameReport(It.Is(Of ReportItem)(Function(r) r.Filename = "Weekly.lst" AndAlso r.Code = 1)), Times.Once())
+        _layouts.Verify(Function(l) l.RenameReport(It.Is(Of ReportItem)(Function(r) r.Filename.Contains("/"))), Times.Never())
+    End Sub
+
     ''' <summary>The report engine of a print form (frmBase.LL).</summary>
     Private Shared Function Engine(ByVal form As EvdeVo.frmBase) As ListLabel
         Return DirectCast(GetType(EvdeVo.frmBase).GetProperty("LL", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(form), ListLabel)
@@ -52,7 +106,7 @@ Public Class PrintFormTests
     ''' Runs the action; a message box or any other form that opens meanwhile is closed and its text
     ''' returned, so a failing print shows up as a message rather than as a modal box that waits.
     ''' </summary>
-    Private Shared Function WhileClosingOtherForms(ByVal owner As Form, ByVal action As Action) As List(Of String)
+    Private Shared Function WhileClosingOtherForms(ByVal owner As Form, ByVal action As System.Action) As List(Of String)
         Dim messages As New List(Of String)
         Using timer As New Timer With {.Interval = 50}
             AddHandler timer.Tick,
@@ -66,6 +120,33 @@ Public Class PrintFormTests
             action()
         End Using
         Return messages
+    End Function
+
+    ''' <summary>
+    ''' Runs the action on the named dialog each time it is shown modally; any other form that
+    ''' appears meanwhile (a message box) is closed. Disposing the timer ends it.
+    ''' </summary>
+    Private Shared Function WhenDialogOpens(ByVal name As String, ByVal action As Action(Of Form)) As Timer
+        Dim handled As New List(Of Form)
+        Dim timer As New Timer With {.Interval = 50}
+        AddHandler timer.Tick,
+            Sub()
+                For Each f As Form In Application.OpenForms.Cast(Of Form).Where(Function(o) o.Visible).ToList()
+                    If f.Name = name AndAlso Not handled.Contains(f) Then
+                        handled.Add(f)
+                        action(f)
+                    ElseIf f.Name <> name AndAlso f.Modal Then
+                        f.Close()
+                    End If
+                Next
+                handled.RemoveAll(Function(f) Not f.Visible)
+            End Sub
+        timer.Start()
+        Return timer
+    End Function
+
+    Private Shared Function Find(ByVal dlg As Form, ByVal name As String) As Control
+        Return dlg.Controls.Find(name, True).Single()
     End Function
 
 End Class

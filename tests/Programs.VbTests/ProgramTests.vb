@@ -20,7 +20,7 @@ Public Class ProgramTests
 
         Assert.Equal("tcp://localhost:" & _server.Port, client.Connect(_server.Port))
         Assert.True(client.IsServerObject())
-        Assert.Equal({"ELVILIX"}, client.DatabaseNames())
+        Assert.Equal("ELVILIX", client.DatabaseNames())
     End Sub
 
     <Fact>
@@ -39,7 +39,7 @@ Public Class ProgramTests
         Assert.False(Find(Of Button)(frm, "butStart").Enabled)
 
         ' Nothing answers on the port: the service counts as stopped, with no sessions.
-        Assert.Equal(New Object() {"Stopped", 0, True, False}, _server.StartManagerOnClosedPort().StateCountAndButtons())
+        Assert.Equal("Stopped/0/True/False", _server.StartManagerOnClosedPort().StateCountAndButtons())
     End Sub
 
     <Fact>

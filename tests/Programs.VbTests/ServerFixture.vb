@@ -4,8 +4,8 @@ Imports System.Net.Sockets
 
 ''' <summary>
 ''' Starts the application server "ELVILIX Server.exe" (built beside the tests) as its own process
-''' on a free loopback port, with a fresh DatabaseConnections.xml, and points the service
-''' manager's AppServer settings at it. The server is ended after the tests.
+''' on the loopback port of the tests' AppServer setting, with a fresh DatabaseConnections.xml.
+''' The server is ended after the tests.
 ''' </summary>
 Public Class ServerFixture
     Implements IDisposable
@@ -15,7 +15,8 @@ Public Class ServerFixture
 
     Public Sub New()
         Dim dir As String = AppDomain.CurrentDomain.BaseDirectory
-        Port = FreePort()
+        ' The manager's own setting names the port; the server is configured to match.
+        Port = CInt(CType(System.Configuration.ConfigurationManager.GetSection("AppServer"), IDictionary)("TCPChannel"))
 
         File.WriteAllText(Path.Combine(dir, "ELVILIX Server.exe.config"),
             "<?xml version=""1.0"" encoding=""utf-8""?><configuration><configSections>" &
@@ -28,10 +29,6 @@ Public Class ServerFixture
             "<?xml version=""1.0""?><ConnectionList><Connections><Connection><VisibleName>ELVILIX</VisibleName>" &
             "<Host>dbserver1</Host><Provider>SQLOLEDB.1</Provider><User /><P /><PCrypt>false</PCrypt><DbName>ELVILIX</DbName>" &
             "<WinAuth>true</WinAuth></Connection></Connections></ConnectionList>")
-        ' Written before anything reads the configuration: Mono reads the file once.
-        Dim configFile As String = AppDomain.CurrentDomain.SetupInformation.ConfigurationFile
-        File.WriteAllText(configFile, WithPort(File.ReadAllText(configFile), Port))
-
         Dim start As New ProcessStartInfo("mono", """ELVILIX Server.exe""") With {.WorkingDirectory = dir, .UseShellExecute = False}
         If Type.GetType("Mono.Runtime") Is Nothing Then
             start = New ProcessStartInfo(Path.Combine(dir, "ELVILIX Server.exe")) With {.WorkingDirectory = dir, .UseShellExecute = False}
@@ -114,8 +111,10 @@ Public Class ClientSide
         Return Runtime.Remoting.RemotingServices.IsTransparentProxy(New BrideLia.ClientServices())
     End Function
 
-    Public Function DatabaseNames() As String()
-        Return New BrideLia.ClientServices().GetAvailableDatabases().Connections.Select(Function(c) c.VisibleName).ToArray()
+    Public Function DatabaseNames() As String
+        ' Called through a variable: Mono runs a call made straight on "New" locally, past the proxy.
+        Dim services As New BrideLia.ClientServices()
+        Return String.Join(",", services.GetAvailableDatabases().Connections.Select(Function(c) c.VisibleName))
     End Function
 
     Public Sub OpenSession()
@@ -141,9 +140,12 @@ End Class
 Public Class ManagerSide
     Inherits MarshalByRefObject
 
-    Public Function StateCountAndButtons() As Object()
+    ''' <summary>
+    ''' The state, the session count, and whether Start and Database Connections are enabled.
+    ''' </summary>
+    Public Function StateCountAndButtons() As String
         Dim frm As New TelbeLix.frmControl
-        Return {frm.Controls("txtState").Text, TelbeLix.frmControl.UserCount, frm.Controls("butStart").Enabled, frm.Controls("butDatabases").Enabled}
+        Return String.Join("/", frm.Controls("txtState").Text, TelbeLix.frmControl.UserCount, frm.Controls("butStart").Enabled, frm.Controls("butDatabases").Enabled)
     End Function
 
 End Class

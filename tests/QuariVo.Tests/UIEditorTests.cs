@@ -35,6 +35,7 @@ namespace QuariVo.Tests
             public string Saved;
             public string xmlGetUITexts() { return "<CLIENT_SIDE><FORMS><NameScreen><lblName text=\"Name\"/></NameScreen></FORMS></CLIENT_SIDE>"; }
             public void SaveUITexts(string xmlText, bool manuallySaved) { Saved = xmlText; }
+            public void ConvertUITexts() { }
         }
 
         private readonly TextSource _source = new TextSource();

@@ -28,5 +28,10 @@ namespace ValleRo.BxConst
         /// - Message
         /// </summary>
 		RegularApprove = 2,
+
+		/// <summary>
+		/// Saving changed data that needs a signature.
+		/// </summary>
+		Write = 3,
     }
 }

@@ -50,6 +50,14 @@ namespace ValleRo.RenleRo
 			visibleType = imageIndex;
 		}
 
+		/// <summary>
+		/// False when the data layer marked the object inactive by giving it one of the INACTIVE_ images.
+		/// </summary>
+		public bool IsActive
+		{
+			get { return !visibleType.ToString().StartsWith("INACTIVE_", StringComparison.Ordinal); }
+		}
+
 		public override string ToString()
 		{
 			return sText;

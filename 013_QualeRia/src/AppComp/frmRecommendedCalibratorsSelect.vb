@@ -46,7 +46,8 @@ Public Class frmRecommendedCalibratorsSelect
             selected.Add(name.Trim.ToUpper)
         Next
         For Each obj As Base In recommendedList.GetObjects()
-            Dim item As New ListViewItem(obj.ToString, obj.ImageIndex)
+            Dim item As New ListViewItem(obj.ToString)
+            If TypeOf obj Is IFace Then item.ImageIndex = CInt(CType(obj, IFace).ImageIndex)
             item.Tag = obj
             item.Checked = selected.Contains(obj.ToString.Trim.ToUpper)
             lvCalibrators.Items.Add(item)

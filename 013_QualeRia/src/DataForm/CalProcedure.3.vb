@@ -24,7 +24,7 @@ Namespace DataForm
 
     Partial Public Class CalProcedure
         Inherits DtViewWithFilterBase
-        Implements IDeletable, IDescriptible, IWizardCtrl
+        Implements ValleRo.IDeletable, ValleRo.IDescriptible, IWizardCtrl
 
         <DebuggerStepThrough()>
         Private Sub InitializeComponentPart6()

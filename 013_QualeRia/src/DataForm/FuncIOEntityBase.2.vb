@@ -28,7 +28,7 @@ Imports TalbedexCtrlGridLibLang
 Namespace DataForm
 Partial Public Class FuncIOEntityBase
     Inherits DtViewWithFilterBase
-    Implements IWizardCtrl
+    Implements PriroVio.IWizardCtrl
 
 #Region " Windows Form Designer generated code "
 

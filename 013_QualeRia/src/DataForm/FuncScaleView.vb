@@ -497,7 +497,7 @@ Public Class FuncScaleView
         Return TalbedexLang.LangMan.GetFormText("FuncScaleView", "Partial Weighing Ranges", TalbedexLang.LangMan.ReturnTextTypes.Text)
     End Function
 
-    Public Function ShouldContainerAutoscroll() As Boolean Implements FenlaTec.ISupportsContainerAutoscroll.ShouldContainerAutoscroll, PriroVio.IWizardCtrl.ShouldContainerAutoscroll
+    Public Function ShouldContainerAutoscroll() As Boolean Implements PriroVio.IWizardCtrl.ShouldContainerAutoscroll
         Return True
     End Function
 

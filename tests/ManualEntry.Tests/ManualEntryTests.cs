@@ -1,0 +1,157 @@
+using System;
+using System.Drawing;
+using System.Reflection;
+using System.Runtime.Remoting.Messaging;
+using System.Runtime.Remoting.Proxies;
+using System.Windows.Forms;
+using MileRia;
+using NorroRio;
+using SytaFen;
+using ValleRo;
+using ValtaRa;
+using Xunit;
+using Constants = ValtaRa.Constants;
+using Range = ValtaRa.Range;
+
+namespace ManualEntry.Tests
+{
+    public class ManualEntryTests
+    {
+        /// <summary>
+        /// The services the client hands the manual entry screen: one transmitter function with its
+        /// procedure, an empty calibrator list and no users. Any other call answers null.
+        /// </summary>
+        private sealed class Services : RealProxy
+        {
+            private readonly ValleRo.RenleRo.FuncBase _func;
+            private readonly CalnProcedure _procedure;
+
+            public Services(Type type, ValleRo.RenleRo.FuncBase func, CalnProcedure procedure) : base(type)
+            {
+                _func = func;
+                _procedure = procedure;
+            }
+
+            public override IMessage Invoke(IMessage msg)
+            {
+                var call = (IMethodCallMessage)msg;
+                object answer = null;
+                switch (call.MethodName)
+                {
+                    case "RefreshFunctionObject": answer = _func; break;
+                    case "IsTransferFunctionValid": answer = true; break;
+                    case "GetProcedure": answer = _procedure; break;
+                    case "GetUserList": answer = new ValleRo.RenleRo.User[0]; break;
+                    case "GetCalibratorsList": answer = new CalibratorList(); break;
+                    case "GetMeasUnitsList": answer = new MeasUnitsList(); break;
+                }
+                return new ReturnMessage(answer, null, 0, call.LogicalCallContext, call);
+            }
+        }
+
+        static Value V(double reading, int resolution)
+        {
+            return new Value(reading, resolution, true);
+        }
+
+        // A 0..100 C temperature transmitter with a linear 4..20 mA output, points at 0, 50 and
+        // 100 %, errors in mA with a 0.1 mA reject limit.
+        static CalnProcedureXmtr Transmitter()
+        {
+            var function = new InstrumentFunction(1);
+            function.Input = new IOBlockTemperature(1, new Range(Unit.C, V(0, 2), V(100, 2)));
+            function.Output = new IOBlockElectrical(2, new Range(Unit.mA, V(4, 3), V(20, 3)));
+            function.Relationship = new StandardTransferFunction(Constants.TrFunTypes.Linear);
+            function.ErrCalculation.DisplayErrorType = Constants.MeasErrorTypes.Absolute;
+            var procedure = new CalnProcedureXmtr(function, 1, "xmtr", Constants.ScalabilityModes.Fixed);
+            procedure.SetDbCode(7);
+            procedure.ErrLimits = new MaximumErrorLimits(null, function.ErrCalculation, function.Input, function.Output);
+            procedure.ErrLimits.RejectIfConstant = V(0.1, 2);
+            procedure.ErrLimits.RejectIfRelative = V(0, 2);
+            procedure.CalnPointsRef = Constants.EntityRoles.Input;
+            procedure.CalnPoints = new CalnPointsList(new[] { 0.0, 50.0, 100.0 }, Constants.CalPointsStd.SPANVALUES);
+            return procedure;
+        }
+
+        static T Field<T>(object owner, string name)
+        {
+            return (T)owner.GetType().GetField(name, BindingFlags.Instance | BindingFlags.NonPublic | BindingFlags.Public).GetValue(owner);
+        }
+
+        static T Find<T>(Control parent) where T : Control
+        {
+            foreach (Control c in parent.Controls)
+            {
+                if (c is T) return (T)c;
+                T inner = Find<T>(c);
+                if (inner != null) return inner;
+            }
+            return null;
+        }
+
+        // Types a value into a cell and lets the grid validate it, as leaving the cell does.
+        static void Enter(GridControl grid, Column column, int row, string text)
+        {
+            column.Rows[row].Value = text;
+            typeof(GridControl).GetMethod("OnValidateEdit", BindingFlags.Instance | BindingFlags.NonPublic)
+                .Invoke(grid, new object[] { new ValidateEditEventArgs(column.Rows[row]) });
+        }
+
+        [Fact]
+        public void ManualEntryTakesTransmitterReadingsAndShowsTheirError()
+        {
+            CalnProcedureXmtr procedure = Transmitter();
+            var func = new ValleRo.RenleRo.PosFunc("TT-101", 5, true) { CanBeCalibrated = true, NamePrefix = "TT-101" };
+            var instruments = (IInstrumentServices)new Services(typeof(IInstrumentServices), func, procedure).GetTransparentProxy();
+            var calibrators = (ICalibratorServices)new Services(typeof(ICalibratorServices), func, procedure).GetTransparentProxy();
+            var login = (IKeepUserLoggedInServices)new Services(typeof(IKeepUserLoggedInServices), func, procedure).GetTransparentProxy();
+            var options = new VeltaRia.TOptions((EvdatixProtnInt.License)null);
+
+            using (var form = new frmManEntry(new EntrySettings(), instruments, calibrators, login, func, false, options))
+            {
+                var view = Find<ResultEntryViewXmtr>(form);
+                Assert.NotNull(view);
+                var grid = Field<GridControl>(view, "gridControl1");
+                var input = Field<Column>(view, "inputColumn");
+                var output = Field<Column>(view, "outputColumn");
+                var error = Field<Column>(view, "errorColumn");
+                Assert.Equal(3, input.Rows.Count);
+
+                Enter(grid, input, 1, "50.00");
+                Enter(grid, output, 1, "12.050");
+                Enter(grid, input, 2, "100.00");
+                Enter(grid, output, 2, "20.200");
+
+                Assert.Equal("0.05", error.Rows[1].Value);
+                Assert.Equal(Color.Green, error.Rows[1].Color);
+                Assert.Equal("0.20", error.Rows[2].Value);
+                Assert.Equal(Color.Red, error.Rows[2].Color);
+            }
+        }
+
+        [Fact]
+        public void ResultGridShowsEachReadingWithItsErrorAndMarksTheFailedPoint()
+        {
+            CalnProcedureXmtr procedure = Transmitter();
+            CalnRepeatResult repeat = new EventResult(procedure).CreateRepeatResult();
+            foreach (double[] reading in new[] { new[] { 50.0, 12.05 }, new[] { 100.0, 20.2 } })
+            {
+                var point = (ResultPointXmtr)repeat.ResultPoints.Add();
+                point.InputVar.Value = V(reading[0], 2);
+                point.OutputVar.Value = V(reading[1], 3);
+            }
+
+            using (var grid = new ResultRegularGridUI())
+            {
+                grid.SetData(repeat, procedure, false);
+                var input = Field<Column>(grid, "ColInput");
+                var error = Field<Column>(grid, "ColOutputError");
+                Assert.Equal("50.00", input.Rows[0].Value);
+                Assert.Equal("0.05", error.Rows[0].Value);
+                Assert.Equal(Color.Black, error.Rows[0].Color);
+                Assert.Equal("0.20", error.Rows[1].Value);
+                Assert.Equal(Color.Red, error.Rows[1].Color);
+            }
+        }
+    }
+}
