@@ -97,17 +97,20 @@ namespace ManualEntry.Tests
                 .Invoke(grid, new object[] { new ValidateEditEventArgs(column.Rows[row]) });
         }
 
-        [Fact]
-        public void ManualEntryTakesTransmitterReadingsAndShowsTheirError()
+        static frmManEntry Open(ValleRo.RenleRo.FuncBase func, CalnProcedure procedure)
         {
-            CalnProcedureXmtr procedure = Transmitter();
-            var func = new ValleRo.RenleRo.PosFunc("TT-101", 5, true) { CanBeCalibrated = true, NamePrefix = "TT-101" };
             var instruments = (IInstrumentServices)new Services(typeof(IInstrumentServices), func, procedure).GetTransparentProxy();
             var calibrators = (ICalibratorServices)new Services(typeof(ICalibratorServices), func, procedure).GetTransparentProxy();
             var login = (IKeepUserLoggedInServices)new Services(typeof(IKeepUserLoggedInServices), func, procedure).GetTransparentProxy();
             var options = new VeltaRia.TOptions((EvdatixProtnInt.License)null);
+            return new frmManEntry(new EntrySettings(), instruments, calibrators, login, func, false, options);
+        }
 
-            using (var form = new frmManEntry(new EntrySettings(), instruments, calibrators, login, func, false, options))
+        [Fact]
+        public void ManualEntryTakesTransmitterReadingsAndShowsTheirError()
+        {
+            var func = new ValleRo.RenleRo.PosFunc("TT-101", 5, true) { CanBeCalibrated = true, NamePrefix = "TT-101" };
+            using (var form = Open(func, Transmitter()))
             {
                 var view = Find<ResultEntryViewXmtr>(form);
                 Assert.NotNull(view);
@@ -127,6 +130,14 @@ namespace ManualEntry.Tests
                 Assert.Equal("0.20", error.Rows[2].Value);
                 Assert.Equal(Color.Red, error.Rows[2].Color);
             }
+        }
+
+        [Fact]
+        public void ManualEntryRefusesAPositionFunctionWithNoDevice()
+        {
+            var func = new ValleRo.RenleRo.PosFunc("TT-101", 5, false) { CanBeCalibrated = false, NamePrefix = "TT-101" };
+            var refusal = Assert.Throws<BxErrorMessageException>(() => Open(func, Transmitter()));
+            Assert.Contains("not linked to any Device", refusal.Message);
         }
 
         [Fact]
