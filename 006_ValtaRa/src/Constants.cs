@@ -344,6 +344,12 @@ namespace ValtaRa
             SRC_API = -27,
             // Read by MileRia (046): an As Left repeat copied from the As Found one
             CopyEvent = -28,
+            // Read by BrideLia (027) SaveEventResult: saves of every repeat, of every repeat read
+            // from a file, and of a new result following a saved one. The files give no code for
+            // them, so they take the next free single-source codes.
+            saveAll = -29,
+            saveAllFromFile = -30,
+            saveNewSubsequentResult = -31,
         }
 
         [Serializable]
@@ -368,7 +374,12 @@ namespace ValtaRa
             TC					= -2,
             RTD					= -1,
             PH					= -3,
-            CALLENDAR_VAN_DUSEN = -4
+            CALLENDAR_VAN_DUSEN = -4,
+            // Read by BrideLia (027): the sensor families a calibrator module range offers. The
+            // files seed no SENSORFAMILY row for them, so they take the next free codes.
+            AnalogTemperature   = -5,
+            Frequency           = -6,
+            Pressure            = -7
 		}
 
         /// <summary>

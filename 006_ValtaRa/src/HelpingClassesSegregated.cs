@@ -406,7 +406,28 @@ namespace ValtaRa.Constants
 		SCALE_ERRORUNIT = 3,
 		ERRORUNIT = 5,
 		SPECS_CALCULATION = 6,
-		STD_DEVIATION = 20
+		STD_DEVIATION = 20,
+		/// <summary>
+		/// Read by BrideLia (027) FormulaCalls: Cal is the usage code of the calibration formulas (4,
+		/// the code between SCALE_ERRORUNIT and ERRORUNIT that no other member holds); Scale, OnCopy,
+		/// Sampling and Trend ask for the Cal formulas with the matching ISSWITCHFORMULA bit and are
+		/// never stored.
+		/// </summary>
+		Cal = 4,
+		Scale = 101,
+		OnCopy = 102,
+		Sampling = 103,
+		Trend = 104
+	}
+
+	/// <summary>
+	/// CALPROCEDURE.ERRORRESOLUTION of a new procedure: SameAsDevice (int.MaxValue, the value the
+	/// database uses for a resolution taken from elsewhere) uses the device's resolution.
+	/// </summary>
+	[Serializable]
+	public enum ErrorResolutionMethod : int
+	{
+		SameAsDevice = int.MaxValue
 	}
 
 	[Serializable]

@@ -196,7 +196,7 @@ Public Class CalPointsView
             ScalMode = ValtaRa.Constants.ScalabilityModes.Scalable
         End If
 
-        ScalType = ValtaRa.Constants.CalnPlanScales.Span
+        ScalType = ValtaRa.Constants.CalnPlanScales.RangeUnits
         Dim Role As ValtaRa.Constants.EntityRoles
         If chkOutput.Checked = True Then
             Role = ValtaRa.Constants.EntityRoles.Output
@@ -217,7 +217,7 @@ Public Class CalPointsView
 
         End If
 
-        If ScalType = ValtaRa.Constants.CalnPlanScales.Span Then
+        If ScalType = ValtaRa.Constants.CalnPlanScales.RangeUnits Then
 
             If Role = ValtaRa.Constants.EntityRoles.Input Then
                 calpo.ToSpan(entmin, entmax)
@@ -227,7 +227,7 @@ Public Class CalPointsView
 
             End If
 
-        ElseIf ScalType = ValtaRa.Constants.CalnPlanScales.PerCent Then
+        ElseIf ScalType = ValtaRa.Constants.CalnPlanScales.PercentOfSpan Then
 
             If Role = ValtaRa.Constants.EntityRoles.Input Then
                 calpo.ToPerCent(entmin, entmax)
@@ -358,7 +358,7 @@ Public Class CalPointsView
 
         End If
 
-        ScalType = ValtaRa.Constants.CalnPlanScales.Span
+        ScalType = ValtaRa.Constants.CalnPlanScales.RangeUnits
 
         If chkOutput.Checked = True Then
             Role = ValtaRa.Constants.EntityRoles.Output
@@ -375,7 +375,7 @@ Public Class CalPointsView
         outmin = Me.FunctionCore.Output.Min
         outmax = Me.FunctionCore.Output.Max
 
-        If ScalType = ValtaRa.Constants.CalnPlanScales.Span Then
+        If ScalType = ValtaRa.Constants.CalnPlanScales.RangeUnits Then
 
             ' CheckedChanged fires after the box has already flipped, so the grid still holds
             ' values in the other role's range; AsOutputPressed swaps the role so those values are
@@ -406,7 +406,7 @@ Public Class CalPointsView
 
             End If
 
-        ElseIf ScalType = ValtaRa.Constants.CalnPlanScales.PerCent Then
+        ElseIf ScalType = ValtaRa.Constants.CalnPlanScales.PercentOfSpan Then
 
 
             If Role = ValtaRa.Constants.EntityRoles.Input Then

@@ -131,7 +131,7 @@ Partial Public Class CheckListView
     ''' <remarks></remarks>
     Private Sub CheckListView_SizeChanged(sender As Object, e As EventArgs) Handles MyBase.SizeChanged
         If Not _initializing Then
-            BxInternalSignalReCreateLayout()
+            BxSignalReCreateLayout()
         End If
     End Sub
 

@@ -373,7 +373,7 @@ Public Class frmLogin
         If Not DatabaseConnection Is Nothing Then
 
             'BXB RunWithParameters
-            If RunWithParametersClass.ParametersUsed And RunWithParametersClass.DatabaseName() <> "" Then
+            If RunWithParametersClass.ParametersUsed And RunWithParametersClass.DatabaseName <> "" Then
                 ' Me.conn is Nothing when no item matched the parameter database name.
                 DatabaseConnection = conn
             End If

@@ -35,15 +35,15 @@ Public Class ResultCheckListItemView
         Set(value As ValtaRa.Constants.CheckStatus)
             _resultStatus = value
             Select Case _resultStatus
-                Case ValtaRa.Constants.CheckStatus.CheckStatusPassed
+                Case ValtaRa.Constants.CheckStatus.Passed
                     lblResultStatus.Text = LangMan.GetuniversalText("CheckStatus_Passed", "Passed")
                     ' Indices 0–2 follow the designer's ImageList1 key order (passed, failed,
                     ' skipped).
                     picResultStatus.Image = ImageList1.Images(0)
-                Case ValtaRa.Constants.CheckStatus.CheckStatusFailed
+                Case ValtaRa.Constants.CheckStatus.Failed
                     lblResultStatus.Text = LangMan.GetuniversalText("CheckStatus_Failed", "Failed")
                     picResultStatus.Image = ImageList1.Images(1)
-                Case ValtaRa.Constants.CheckStatus.CheckStatusSkipped
+                Case ValtaRa.Constants.CheckStatus.Skipped
                     lblResultStatus.Text = LangMan.GetuniversalText("CheckStatus_Skipped", "Skipped")
                     picResultStatus.Image = ImageList1.Images(2)
                 ' Any other status shows "Not set" and no icon.

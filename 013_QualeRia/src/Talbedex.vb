@@ -325,8 +325,8 @@ Public Class Talbedex
                 Try
                     _session.TestItemCountLimits(True, TargetTypes.Position)
                     _session.TestItemCountLimits(True, TargetTypes.Device)
-                    _session.TestItemCountLimits(True, TargetTypes.Function)
-                    _session.TestItemCountLimits(True, TargetTypes.CalibrationSession)
+                    _session.TestItemCountLimits(True, TargetTypes.PositionFunction)
+                    _session.TestItemCountLimits(True, TargetTypes.DeviceFunction)
                 Catch ex As BxNoErrorMessageException
                     Dim Caption As String = LangMan.GetuniversalText("error_heading", "Error")
                     MessageBox.Show(ex.Message, Caption, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -495,7 +495,7 @@ Public Class Talbedex
     Public Sub DatabaseConversionThread()
         Try
             _conversionReturnValue = _session.ConvertDatabase(_session.GetSAMModuleOptions().OptionLightVersion, _convertDespiteOfWarnings)
-        Catch exp As EllaLinConversionException
+        Catch exp As FensaVik.EllaLinConversionException
             If MessageBox.Show(frmUniversalMessage, exp.Message, exp.Caption, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Error) = DialogResult.Yes Then
                 _convertDespiteOfWarnings = True
                 DatabaseConversionThread()
@@ -714,32 +714,32 @@ Public Class Talbedex
     End Sub
 
     Public Shared Function SaveElectronicSignature(ByVal signatureParent As ValleRo.BxConst.QSignatureTargets, ByVal dbCode As Integer, Optional ByVal dbCode2 As Integer = 0) As Boolean
-        Return SaveElectronicSignature(ValleRo.BxConst.ApproveTypes.ELECTRONIC_SIGNATURE, signatureParent, dbCode, dbCode2)
+        Return SaveElectronicSignature(ValleRo.BxConst.ApproveTypes.ElectronicSignature, signatureParent, dbCode, dbCode2)
     End Function
 
     Public Shared Function SaveElectronicSignature(ByVal approveType As ValleRo.BxConst.ApproveTypes, ByVal signatureParent As ValleRo.BxConst.QSignatureTargets, ByVal dbCode As Integer, Optional ByVal dbCode2 As Integer = 0, Optional ByRef signatureOut As Signature = Nothing) As Boolean
         Dim nLogin As Integer = 0
         Dim loginAttempts As Integer = 0
 
-        If approveType = ValleRo.BxConst.ApproveTypes.APPROVE Or (approveType = ValleRo.BxConst.ApproveTypes.ELECTRONIC_SIGNATURE And Session.AppSettings.AuditTrail.ElectronicSignature()) Then
+        If approveType = ValleRo.BxConst.ApproveTypes.RegularApprove Or (approveType = ValleRo.BxConst.ApproveTypes.ElectronicSignature And Session.AppSettings.AuditTrail.ElectronicSignature()) Then
             Dim targetName As String = Nothing
-            Dim actionCode As ActionCodes
+            Dim actionCode As BrideLia.ActionCodes
             Dim userObj As RenleRo.User = Nothing
 
             Select Case signatureParent
-                Case QSignatureTargets.Pos
-                    actionCode = ActionCodes.SaveSignPosition
+                Case QSignatureTargets.POSCODE
+                    actionCode = BrideLia.ActionCodes.POSITION_APPROVE
                     targetName = LangMan.GetuniversalText("signature_position", "Position")
-                Case QSignatureTargets.Dev
-                    actionCode = ActionCodes.SaveSignDevice
+                Case QSignatureTargets.DEVCODE
+                    actionCode = BrideLia.ActionCodes.DEVICE_APPROVE
                     targetName = LangMan.GetuniversalText("signature_device", "Device")
-                Case QSignatureTargets.Calibration
-                    actionCode = ActionCodes.SaveSignCalibration
+                Case QSignatureTargets.EVENTCODE
+                    actionCode = BrideLia.ActionCodes.CALIBRATION_APPROVE
                     targetName = LangMan.GetuniversalText("signature_calibration", "Calibration")
-                Case QSignatureTargets.PositionDevice
-                    actionCode = ActionCodes.SaveSignPosition
+                Case QSignatureTargets.POSDEVCODE
+                    actionCode = BrideLia.ActionCodes.POSITION_APPROVE
                     targetName = LangMan.GetuniversalText("signature_position_device", "Position + Device")
-                Case QSignatureTargets.Undefined
+                Case QSignatureTargets.NONE
                     Return True
             End Select
             Dim target As String = Session.SignatureTarget(signatureParent, dbCode, dbCode2)
@@ -747,7 +747,7 @@ Public Class Talbedex
 
             Do
                 Dim sig As New DataForm.frmElectronicSignature(dbCode, approveType, actionCode)
-                If approveType = ValleRo.BxConst.ApproveTypes.ELECTRONIC_SIGNATURE Then
+                If approveType = ValleRo.BxConst.ApproveTypes.ElectronicSignature Then
                     sig.lblSignTarget.Text = LangMan.GetDialogText("signature_target", "Electronic signature for %1 : %2", targetName, target)
                 Else
                     sig.lblSignTarget.Text = LangMan.GetDialogText("approve_target", "Approve %1 : %2", targetName, target)
@@ -764,14 +764,14 @@ Public Class Talbedex
 
                     If nLogin = 0 Then
                         If Not sig.Signature.Approved Or (sig.Signature.Approved AndAlso _session.IsApproveRights(actionCode, loginUserData.UserID)) Then
-                            If signatureParent = ValleRo.BxConst.QSignatureTargets.PositionDevice Then
+                            If signatureParent = ValleRo.BxConst.QSignatureTargets.POSDEVCODE Then
                                 Dim dev As New Signature("", dbCode2)
                                 dev.Approved = sig.Signature.Approved
                                 dev.SignStatusCode = sig.Signature.SignStatusCode
                                 dev.SignStatus = sig.Signature.SignStatus
                                 dev.SignedByID = sig.Signature.SignedByID
-                                _session.SaveSignature(approveType, QSignatureTargets.Pos, sig.Signature)
-                                _session.SaveSignature(approveType, QSignatureTargets.Dev, dev)
+                                _session.SaveSignature(approveType, QSignatureTargets.POSCODE, sig.Signature)
+                                _session.SaveSignature(approveType, QSignatureTargets.DEVCODE, dev)
                             Else
                                 _session.SaveSignature(approveType, signatureParent, sig.Signature)
                             End If
@@ -783,9 +783,9 @@ Public Class Talbedex
                                                    loginUserData.UserID, targetName & ": " & target, LangMan.GetuniversalText("CREATED", "Created"))
                         End If
                         Dim sHeader As String = Nothing
-                        If approveType = ValleRo.BxConst.ApproveTypes.ELECTRONIC_SIGNATURE Then
+                        If approveType = ValleRo.BxConst.ApproveTypes.ElectronicSignature Then
                             sHeader = LangMan.GetuniversalText("Signmsg_header", "Electronic Signature")
-                        ElseIf approveType = ValleRo.BxConst.ApproveTypes.APPROVE Then
+                        ElseIf approveType = ValleRo.BxConst.ApproveTypes.RegularApprove Then
                             sHeader = LangMan.GetuniversalText("Approvemsg_header", "Approval")
                         End If
                         If bUserSecurityMessage(nLogin, userObj, CType(sHeader, String)) Then
@@ -793,14 +793,14 @@ Public Class Talbedex
                             If nLogin = 0 Then
                                 If Not sig.Signature.Approved Or (sig.Signature.Approved AndAlso _session.IsApproveRights(actionCode, loginUserData.UserID)) Then
 
-                                    If signatureParent = ValleRo.BxConst.QSignatureTargets.PositionDevice Then
+                                    If signatureParent = ValleRo.BxConst.QSignatureTargets.POSDEVCODE Then
                                         Dim dev As New Signature("", dbCode2)
                                         dev.Approved = sig.Signature.Approved
                                         dev.SignStatusCode = sig.Signature.SignStatusCode
                                         dev.SignStatus = sig.Signature.SignStatus
                                         dev.SignedByID = sig.Signature.SignedByID
-                                        _session.SaveSignature(approveType, QSignatureTargets.Pos, sig.Signature)
-                                        _session.SaveSignature(approveType, QSignatureTargets.Dev, dev)
+                                        _session.SaveSignature(approveType, QSignatureTargets.POSCODE, sig.Signature)
+                                        _session.SaveSignature(approveType, QSignatureTargets.DEVCODE, dev)
                                     Else
                                         _session.SaveSignature(approveType, signatureParent, sig.Signature)
                                     End If
@@ -921,9 +921,9 @@ Public Class Talbedex
         If dlgOK = DialogResult.Yes Then
             For Each QueryItem In QueryObj.Nodes
                 Dim bOk As Boolean = False
-                If TypeOf QueryItem.RenleRo Is ValleRo.RenleRo.Pos AndAlso (ObjectAllowedForCurrentUser(QueryItem.RenleRo, True) Or Session.ActionAllowed(ActionCodes.CheckInOthers)) Then
+                If TypeOf QueryItem.RenleRo Is ValleRo.RenleRo.Pos AndAlso (ObjectAllowedForCurrentUser(QueryItem.RenleRo, True) Or Session.ActionAllowed(BrideLia.ActionCodes.MANUAL_CHECK_IN_CHECK_OUT)) Then
                     bOk = True
-                ElseIf TypeOf QueryItem.RenleRo Is ValleRo.RenleRo.Dev AndAlso (ObjectAllowedForCurrentUser(QueryItem.RenleRo, True) Or Session.ActionAllowed(ActionCodes.CheckInOthers)) Then
+                ElseIf TypeOf QueryItem.RenleRo Is ValleRo.RenleRo.Dev AndAlso (ObjectAllowedForCurrentUser(QueryItem.RenleRo, True) Or Session.ActionAllowed(BrideLia.ActionCodes.MANUAL_CHECK_IN_CHECK_OUT)) Then
                     bOk = True
                 End If
                 If bOk Then
@@ -991,11 +991,11 @@ Public Class Talbedex
                 If Session.AppSettings.AuditTrail.ElectronicSignature Then   'Save user with Sign in audit trail
 
                     If TypeOf baseObj Is ValleRo.RenleRo.Pos Then
-                        signatureParent = ValleRo.BxConst.QSignatureTargets.Pos
+                        signatureParent = ValleRo.BxConst.QSignatureTargets.POSCODE
                         objCode = CType(baseObj, ValleRo.RenleRo.Pos).PosCode
                         saveSignature = True
                     ElseIf TypeOf baseObj Is ValleRo.RenleRo.Dev Then
-                        signatureParent = ValleRo.BxConst.QSignatureTargets.Dev
+                        signatureParent = ValleRo.BxConst.QSignatureTargets.DEVCODE
                         objCode = CType(baseObj, ValleRo.RenleRo.Dev).DevCode
                         saveSignature = True
                     ElseIf TypeOf baseObj Is ValleRo.RenleRo.FuncBase Then
@@ -1005,7 +1005,7 @@ Public Class Talbedex
                         objCode = _session.GetProcedureOwnerCode(CType(baseObj, ValleRo.RenleRo.CalProcedure).DbCode, signatureParent)
                         saveSignature = True
                     ElseIf TypeOf baseObj Is ValleRo.RenleRo.Result Then
-                        signatureParent = ValleRo.BxConst.QSignatureTargets.Calibration
+                        signatureParent = ValleRo.BxConst.QSignatureTargets.EVENTCODE
                         objCode = CType(baseObj, ValleRo.RenleRo.Result).EventCode
                         saveSignature = True
                     ElseIf TypeOf baseObj Is ValleRo.RenleRo.PlantItem Then
@@ -1015,7 +1015,7 @@ Public Class Talbedex
                     End If
 
                     If saveSignature Then
-                        If TypeOf baseObj Is ValleRo.RenleRo.Pos AndAlso devObjToDelete AndAlso Not Session.ActionAllowed(ActionCodes.DeleteDevices) Then
+                        If TypeOf baseObj Is ValleRo.RenleRo.Pos AndAlso devObjToDelete AndAlso Not Session.ActionAllowed(BrideLia.ActionCodes.DEVICE_DELETE) Then
 
                             Session.RollbackTransaction()
 
@@ -1035,7 +1035,7 @@ Public Class Talbedex
                             If TypeOf baseObj Is ValleRo.RenleRo.Pos Then
                                 If devObjToDelete Then
                                     For Each devCode As Integer In posDevCodes
-                                        If Not SaveElectronicSignature(ValleRo.BxConst.QSignatureTargets.Dev, devCode) Then
+                                        If Not SaveElectronicSignature(ValleRo.BxConst.QSignatureTargets.DEVCODE, devCode) Then
                                             Throw New BxSignatureException(LangMan.GetuniversalText("signature_notcompleted", "Electronic Signature not completed!"))
                                         End If
                                     Next
@@ -1043,7 +1043,7 @@ Public Class Talbedex
                             ElseIf TypeOf baseObj Is ValleRo.RenleRo.PosFunc Then
                                 Dim devFuncCode As Integer = Session.GetLinkedDevCodeFromPosFuncCode(CType(baseObj, ValleRo.RenleRo.PosFunc).FuncCode)
                                 If devFuncCode Then
-                                    If Not SaveElectronicSignature(ValleRo.BxConst.QSignatureTargets.Dev, devFuncCode) Then
+                                    If Not SaveElectronicSignature(ValleRo.BxConst.QSignatureTargets.DEVCODE, devFuncCode) Then
                                         Throw New BxSignatureException(LangMan.GetuniversalText("signature_notcompleted", "Electronic Signature not completed!"))
                                     End If
                                 End If
@@ -1052,7 +1052,7 @@ Public Class Talbedex
                     End If
                 Else
                     If TypeOf baseObj Is ValleRo.RenleRo.Pos And devObjToDelete Then
-                        If devObjToDelete AndAlso Not Session.ActionAllowed(ActionCodes.DeleteDevices) Then
+                        If devObjToDelete AndAlso Not Session.ActionAllowed(BrideLia.ActionCodes.DEVICE_DELETE) Then
 
                             Session.RollbackTransaction()
 
@@ -1161,8 +1161,8 @@ Public Class Talbedex
         If Not _session.AppSettings.GeneralSettings.EnhancedWorkOrderHandling Then
             Return False
         End If
-        Return _session.ActionAllowed(ActionCodes.ChangeWorkOrderStatus) Or _
-               _session.ActionAllowed(ActionCodes.ChangeWorkOrderPosDevLink)
+        Return _session.ActionAllowed(BrideLia.ActionCodes.WORKORDER_COMPLETE) Or _
+               _session.ActionAllowed(BrideLia.ActionCodes.WORKORDER_CANCEL)
     End Function
 
     Public Shared Sub SetWorkorderStatus(ByVal posProcCode As Nullable(Of Integer), _
@@ -1206,7 +1206,7 @@ Public Class Talbedex
 
 
     Public Shared Sub UpdateWorkOrderStatusForResultIfNeeded(ByVal eventCode As Integer)
-        If Not (_session.GetSAMModuleOptions().OptionWorkOrderHandling AndAlso _session.ActionAllowed(ActionCodes.ChangeWorkOrderStatus) AndAlso _session.AppSettings.GeneralSettings.EnhancedWorkOrderHandling) Then
+        If Not (_session.GetSAMModuleOptions().OptionWorkOrderHandling AndAlso _session.ActionAllowed(BrideLia.ActionCodes.WORKORDER_COMPLETE) AndAlso _session.AppSettings.GeneralSettings.EnhancedWorkOrderHandling) Then
             Return
         End If
         If _session.AppSettings.GeneralSettings.WoTriggerRule <> "APPROVED" Then
@@ -1220,15 +1220,15 @@ Public Class Talbedex
             procCode = procs.DevProcCode.Value
         End If
         Dim reason As String = Nothing
-        If (_session.InstrumentServices.GetWorkorderStatus(procCode) = ValtaRa.Constants.WorkOrderStatuses.WO_PROCEDURE_ISSUED) AndAlso Talbedex.CanWorkOrderBeCompleted(procCode, reason) Then
+        If (_session.InstrumentServices.GetWorkorderStatus(procCode) = ValtaRa.Constants.WorkOrderStatuses.Open) AndAlso Talbedex.CanWorkOrderBeCompleted(procCode, reason) Then
             If Session.AppSettings.GeneralSettings.AutomaticWorkOrderStatusUpdate Then
-                _session.InstrumentServices.SetWorkorderStatus(procs, ValtaRa.Constants.WorkOrderStatuses.WO_PROCEDURE_DONE)
+                _session.InstrumentServices.SetWorkorderStatus(procs, ValtaRa.Constants.WorkOrderStatuses.Done)
             Else
                 Dim msg As String = LangMan.GetDialogText("update_wo_status_text", "Do you want to update the Work Order State to Done?")
                 Dim cap As String = LangMan.GetuniversalText("update_wo_status_heading", "Update Work Order State")
                 Dim dialogRes As DialogResult = MessageBox.Show(msg, cap, MessageBoxButtons.YesNo, MessageBoxIcon.Question)
                 If dialogRes = DialogResult.Yes Then
-                    _session.InstrumentServices.SetWorkorderStatus(procs, ValtaRa.Constants.WorkOrderStatuses.WO_PROCEDURE_DONE)
+                    _session.InstrumentServices.SetWorkorderStatus(procs, ValtaRa.Constants.WorkOrderStatuses.Done)
                 End If
             End If
         End If
@@ -1251,7 +1251,7 @@ Public Class Talbedex
     Public Shared Function ResultLock(ByVal eventCode As Integer) As Boolean
         Dim lockStatus As Boolean = False
         Dim resObj As New RenleRo.Result("", 0, eventCode)
-        If _session.GetSAMModuleOptions().OptionMobileSecurityPlus AndAlso _session.ActionAllowed(ActionCodes.LockResults) AndAlso _session.AppSettings.GeneralSettings.MobileSecurityPlus Then
+        If _session.GetSAMModuleOptions().OptionMobileSecurityPlus AndAlso _session.ActionAllowed(BrideLia.ActionCodes.CALIBRATION_LOCK) AndAlso _session.AppSettings.GeneralSettings.MobileSecurityPlus Then
             Dim msg As String = LangMan.GetDialogText("result_lock_text", "Do you want to lock the approved calibration result?")
             Dim cap As String = LangMan.GetuniversalText("result_lock_heading", "Result Lock")
             Dim dialogRes As DialogResult = MessageBox.Show(msg, cap, MessageBoxButtons.YesNo, MessageBoxIcon.Question)
@@ -1367,7 +1367,7 @@ Public Class Talbedex
 
     Public Shared Function AddFunction(ByVal devObj As Dev) As DevFunc
 
-        Session.TestItemCountLimits(BrideLia.TargetTypes.CalibrationSession)
+        Session.TestItemCountLimits(BrideLia.TargetTypes.DeviceFunction)
 
         AddFunction = CType(DoAddFunction(devObj), DevFunc)
 
@@ -1376,7 +1376,7 @@ Public Class Talbedex
 
     Public Shared Function AddFunction(ByVal posObj As Pos) As PosFunc
 
-        Session.TestItemCountLimits(BrideLia.TargetTypes.Function)
+        Session.TestItemCountLimits(BrideLia.TargetTypes.PositionFunction)
 
         AddFunction = CType(DoAddFunction(posObj), PosFunc)
 
@@ -1459,7 +1459,7 @@ Public Class Talbedex
     Public Shared Function AddCalProcedure(ByVal func As FuncBase, ByVal imList As ImageList) As CalProcedure
 
         Dim calProcView As New DataForm.CalProcedure(imList)
-        calProcView.Item(True) = func.FuncCode
+        calProcView.OwnerFuncCode(True) = func.FuncCode
 
         Dim frmAdd As DataForm.frmAddNew = Nothing
 
@@ -1493,8 +1493,8 @@ Public Class Talbedex
 
         Session.TestItemCountLimits(BrideLia.TargetTypes.Position)
         Session.TestItemCountLimits(BrideLia.TargetTypes.Device)
-        Session.TestItemCountLimits(BrideLia.TargetTypes.Function)
-        Session.TestItemCountLimits(BrideLia.TargetTypes.CalibrationSession)
+        Session.TestItemCountLimits(BrideLia.TargetTypes.PositionFunction)
+        Session.TestItemCountLimits(BrideLia.TargetTypes.DeviceFunction)
 
         Dim PositionView As New DataForm.PosView
         Dim deviceView As New DataForm.DevView
@@ -1530,7 +1530,7 @@ Public Class Talbedex
 
             For Each dataform As RenmeNia.DtViewBase In dataformList
                 dataform.HiddenFieldServices = Session.GetHiddenFieldServices
-                dataform.BxElectronicSignatureTarget = ValleRo.BxConst.QSignatureTargets.Undefined
+                dataform.BxElectronicSignatureTarget = ValleRo.BxConst.QSignatureTargets.NONE
             Next
 
             For Each dataform As ICreatable In dataformList
@@ -1567,9 +1567,9 @@ Public Class Talbedex
                 Dim sign As Signature = Nothing
                 If Session.AppSettings.AuditTrail.ElectronicSignature Then
                     If hasFunctions Then
-                        sign = ElectronicSignatureHandler.VerifySignature(ValleRo.BxConst.ApproveTypes.ELECTRONIC_SIGNATURE, ValleRo.BxConst.QSignatureTargets.PositionDevice, PositionView.BxViewID & " + " & deviceView.BxViewID)
+                        sign = ElectronicSignatureHandler.VerifySignature(ValleRo.BxConst.ApproveTypes.ElectronicSignature, ValleRo.BxConst.QSignatureTargets.POSDEVCODE, PositionView.BxViewID & " + " & deviceView.BxViewID)
                     Else
-                        sign = ElectronicSignatureHandler.VerifySignature(ValleRo.BxConst.ApproveTypes.ELECTRONIC_SIGNATURE, ValleRo.BxConst.QSignatureTargets.Pos, PositionView.BxViewID)
+                        sign = ElectronicSignatureHandler.VerifySignature(ValleRo.BxConst.ApproveTypes.ElectronicSignature, ValleRo.BxConst.QSignatureTargets.POSCODE, PositionView.BxViewID)
                     End If
                 End If
 
@@ -1647,7 +1647,7 @@ Public Class Talbedex
         CopyDevice = Nothing
 
         Session.TestItemCountLimits(BrideLia.TargetTypes.Device)
-        Session.TestItemCountLimits(BrideLia.TargetTypes.CalibrationSession)
+        Session.TestItemCountLimits(BrideLia.TargetTypes.DeviceFunction)
 
         Dim PositionView As New DataForm.PosView
         Dim deviceView As New DataForm.DevView
@@ -1677,7 +1677,7 @@ Public Class Talbedex
 
             For Each dataform As RenmeNia.DtViewBase In dataformList
                 dataform.HiddenFieldServices = Session.GetHiddenFieldServices
-                dataform.BxElectronicSignatureTarget = ValleRo.BxConst.QSignatureTargets.Undefined
+                dataform.BxElectronicSignatureTarget = ValleRo.BxConst.QSignatureTargets.NONE
             Next
 
             For Each dataform As ICreatable In dataformList
@@ -1718,9 +1718,9 @@ Public Class Talbedex
                 Dim sign As Signature = Nothing
                 If Session.AppSettings.AuditTrail.ElectronicSignature Then
                     If hasFunctions Then
-                        sign = ElectronicSignatureHandler.VerifySignature(ValleRo.BxConst.ApproveTypes.ELECTRONIC_SIGNATURE, ValleRo.BxConst.QSignatureTargets.PositionDevice, PositionView.BxViewID & " + " & deviceView.BxViewID)
+                        sign = ElectronicSignatureHandler.VerifySignature(ValleRo.BxConst.ApproveTypes.ElectronicSignature, ValleRo.BxConst.QSignatureTargets.POSDEVCODE, PositionView.BxViewID & " + " & deviceView.BxViewID)
                     Else
-                        sign = ElectronicSignatureHandler.VerifySignature(ValleRo.BxConst.ApproveTypes.ELECTRONIC_SIGNATURE, ValleRo.BxConst.QSignatureTargets.Dev, deviceView.BxViewID)
+                        sign = ElectronicSignatureHandler.VerifySignature(ValleRo.BxConst.ApproveTypes.ElectronicSignature, ValleRo.BxConst.QSignatureTargets.DEVCODE, deviceView.BxViewID)
                     End If
                 End If
 
@@ -1795,7 +1795,7 @@ Public Class Talbedex
 
         Try
 
-            If Session.ActionAllowed(BrideLia.ActionCodes.LinkDevices) Then
+            If Session.ActionAllowed(BrideLia.ActionCodes.LINK) Then
 
                 Dim frmLink As New AppComp.frmLink(pos, dev, _session.IsLinkingPossible(pos, dev))
 
@@ -1818,9 +1818,9 @@ Public Class Talbedex
                 End If
 
                 ' Electronic signature
-                Dim sig As Signature = ElectronicSignatureHandler.VerifySignature(ValleRo.BxConst.ApproveTypes.ELECTRONIC_SIGNATURE, _
-                                                                              ValleRo.BxConst.QSignatureTargets.PositionDevice, _
-                                                                             Session.SignatureTarget(ValleRo.BxConst.QSignatureTargets.PositionDevice, pos.PosCode, dev.DevCode))
+                Dim sig As Signature = ElectronicSignatureHandler.VerifySignature(ValleRo.BxConst.ApproveTypes.ElectronicSignature, _
+                                                                              ValleRo.BxConst.QSignatureTargets.POSDEVCODE, _
+                                                                             Session.SignatureTarget(ValleRo.BxConst.QSignatureTargets.POSDEVCODE, pos.PosCode, dev.DevCode))
 
                 frmMainMDIBase.Instance.Cursor = Cursors.WaitCursor
                 Application.DoEvents()
@@ -1867,7 +1867,7 @@ Public Class Talbedex
 
         Try
 
-            If Session.ActionAllowed(BrideLia.ActionCodes.LinkDevices) Then
+            If Session.ActionAllowed(BrideLia.ActionCodes.LINK) Then
                 Session.BeginTransaction()
                 Dim dlgOK As DialogResult = Nothing
                 If _session.IsUninstalledDeviceCalibration(devFunc) Then
@@ -1882,9 +1882,9 @@ Public Class Talbedex
                 Dim sig As Signature
                 Dim pos As ValleRo.RenleRo.Pos = _session.GetFuncOwner(posFunc.FuncCode)
                 Dim dev As ValleRo.RenleRo.Dev = _session.GetFuncOwner(devFunc.FuncCode)
-                sig = ElectronicSignatureHandler.VerifySignature(ValleRo.BxConst.ApproveTypes.ELECTRONIC_SIGNATURE, _
-                                                                 ValleRo.BxConst.QSignatureTargets.PositionDevice, _
-                                                                 Session.SignatureTarget(ValleRo.BxConst.QSignatureTargets.PositionDevice, pos.PosCode, dev.DevCode))
+                sig = ElectronicSignatureHandler.VerifySignature(ValleRo.BxConst.ApproveTypes.ElectronicSignature, _
+                                                                 ValleRo.BxConst.QSignatureTargets.POSDEVCODE, _
+                                                                 Session.SignatureTarget(ValleRo.BxConst.QSignatureTargets.POSDEVCODE, pos.PosCode, dev.DevCode))
 
                 frmMainMDIBase.Instance.Cursor = Cursors.WaitCursor
                 Application.DoEvents()
@@ -1932,7 +1932,7 @@ Public Class Talbedex
 
         Try
 
-            If Session.ActionAllowed(BrideLia.ActionCodes.LinkDevices) Then
+            If Session.ActionAllowed(BrideLia.ActionCodes.LINK) Then
 
                 Session.BeginTransaction()
 
@@ -1962,14 +1962,14 @@ Public Class Talbedex
                 Dim sig As Signature = Nothing
                 Dim sigArray As New ArrayList
                 If bElectronicSignature Then
-                    sig = ElectronicSignatureHandler.VerifySignature(ValleRo.BxConst.ApproveTypes.ELECTRONIC_SIGNATURE, _
-                                                                     ValleRo.BxConst.QSignatureTargets.PositionDevice, _
-                                                                    Session.SignatureTarget(ValleRo.BxConst.QSignatureTargets.PositionDevice, pos.PosCode, dev.DevCode))
+                    sig = ElectronicSignatureHandler.VerifySignature(ValleRo.BxConst.ApproveTypes.ElectronicSignature, _
+                                                                     ValleRo.BxConst.QSignatureTargets.POSDEVCODE, _
+                                                                    Session.SignatureTarget(ValleRo.BxConst.QSignatureTargets.POSDEVCODE, pos.PosCode, dev.DevCode))
                     If arrPos.Count > 0 Then
                         For i = 0 To arrPos.Count - 1
-                            sigArray.Add(ElectronicSignatureHandler.VerifySignature(ValleRo.BxConst.ApproveTypes.ELECTRONIC_SIGNATURE, _
-                                                                     ValleRo.BxConst.QSignatureTargets.PositionDevice, _
-                                                                    Session.SignatureTarget(ValleRo.BxConst.QSignatureTargets.PositionDevice, CType(arrPos(i), Int32), dev.DevCode)))
+                            sigArray.Add(ElectronicSignatureHandler.VerifySignature(ValleRo.BxConst.ApproveTypes.ElectronicSignature, _
+                                                                     ValleRo.BxConst.QSignatureTargets.POSDEVCODE, _
+                                                                    Session.SignatureTarget(ValleRo.BxConst.QSignatureTargets.POSDEVCODE, CType(arrPos(i), Int32), dev.DevCode)))
                         Next
                     End If
                 End If
@@ -2044,7 +2044,7 @@ Public Class Talbedex
 
         Try
 
-            If Session.ActionAllowed(BrideLia.ActionCodes.LinkDevices) Then
+            If Session.ActionAllowed(BrideLia.ActionCodes.LINK) Then
                 If useOwnTransaction Then
                     Session.BeginTransaction()
                 End If
@@ -2060,9 +2060,9 @@ Public Class Talbedex
 
                 Dim sig As Signature = Nothing
                 If bElectronicSignature Then
-                    sig = ElectronicSignatureHandler.VerifySignature(ValleRo.BxConst.ApproveTypes.ELECTRONIC_SIGNATURE, _
-                                                                     ValleRo.BxConst.QSignatureTargets.PositionDevice, _
-                                                                    Session.SignatureTarget(ValleRo.BxConst.QSignatureTargets.PositionDevice, pos.PosCode, dev.DevCode))
+                    sig = ElectronicSignatureHandler.VerifySignature(ValleRo.BxConst.ApproveTypes.ElectronicSignature, _
+                                                                     ValleRo.BxConst.QSignatureTargets.POSDEVCODE, _
+                                                                    Session.SignatureTarget(ValleRo.BxConst.QSignatureTargets.POSDEVCODE, pos.PosCode, dev.DevCode))
                 End If
 
                 frmMainMDIBase.Instance.Cursor = Cursors.WaitCursor
@@ -2107,7 +2107,7 @@ Public Class Talbedex
 
         Try
 
-            If Session.ActionAllowed(BrideLia.ActionCodes.LinkDevices) Then
+            If Session.ActionAllowed(BrideLia.ActionCodes.LINK) Then
                 Dim nDevFuncCode As Integer
 
                 nDevFuncCode = _session.GetInstalledDevFuncCode(posFunc)
@@ -2117,9 +2117,9 @@ Public Class Talbedex
                     Dim sig As Signature
                     Dim pos As ValleRo.RenleRo.Pos = _session.GetFuncOwner(posFunc.FuncCode)
                     Dim dev As ValleRo.RenleRo.Dev = _session.GetFuncOwner(nDevFuncCode)
-                    sig = ElectronicSignatureHandler.VerifySignature(ValleRo.BxConst.ApproveTypes.ELECTRONIC_SIGNATURE, _
-                                                                     ValleRo.BxConst.QSignatureTargets.PositionDevice, _
-                                                                     Session.SignatureTarget(ValleRo.BxConst.QSignatureTargets.PositionDevice, pos.PosCode, dev.DevCode))
+                    sig = ElectronicSignatureHandler.VerifySignature(ValleRo.BxConst.ApproveTypes.ElectronicSignature, _
+                                                                     ValleRo.BxConst.QSignatureTargets.POSDEVCODE, _
+                                                                     Session.SignatureTarget(ValleRo.BxConst.QSignatureTargets.POSDEVCODE, pos.PosCode, dev.DevCode))
 
                     frmMainMDIBase.Instance.Cursor = Cursors.WaitCursor
                     Application.DoEvents()

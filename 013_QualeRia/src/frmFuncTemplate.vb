@@ -508,7 +508,7 @@ Public Class frmFuncTemplate
     Private Sub AddCalProcedure(ByVal func As RenleRo.FuncBase)
         Dim dv As DataForm.CalProcedure
         dv = New DataForm.CalProcedure(treeFuncTemplate.ImageList)
-        dv(True) = func.FuncCode
+        dv.OwnerFuncCode(True) = func.FuncCode
         dv.IsFunctionTemplate = True
         Dim a As DataForm.frmAddNew = Nothing
         Try

@@ -35,7 +35,7 @@ Public Class frmManufModels
         ' Only these two states adjust the menus. Any other state keeps the designer's visibility
         ' and texts.
         Select Case state
-            Case States.DEVICE_MODELS
+            Case States.DEV
                 mnuNewDeviceModel.Visible = True
                 mnuNewCalibratorModuleModel.Visible = False
                 mnuNewCalibratorModel.Visible = False
@@ -51,7 +51,7 @@ Public Class frmManufModels
                 ' calibrator page is set explicitly below.
                 Me.EditButtonBar1.HelpURL = Me.BxHelpURL
 
-            Case States.CALIBRATOR_MODELS
+            Case States.CAL_MOD
                 mnuNewCalibratorModuleModel.Visible = True
                 mnuNewCalibratorModel.Visible = True
                 mnuNewDeviceModel.Visible = False
@@ -347,7 +347,7 @@ Public Class frmManufModels
         For Each oItem As MenuItem In mnuPopTree.MenuItems
             oItem.Visible = Not _bEdit
         Next
-        If _windowMode = States.CALIBRATOR_MODELS Then
+        If _windowMode = States.CAL_MOD Then
             ' This is the same permission gate as the main-menu Delete in SetMenuState.
             MenuItemDelete.Enabled = (Not _bEdit AndAlso Talbedex.Session.ActionAllowed(-2190))
         End If
@@ -522,14 +522,14 @@ Public Class frmManufModels
 
     Private Sub SetMenuState(ByVal bEdit As Boolean)
         mnuNew.Enabled = Not bEdit
-        If _windowMode = States.CALIBRATOR_MODELS Then
+        If _windowMode = States.CAL_MOD Then
             ' In calibrator mode, Delete and Edit also need ActionAllowed(-2190). Device mode
             ' gates them on edit state alone.
             mnuDelete.Enabled = (Not bEdit AndAlso Talbedex.Session.ActionAllowed(-2190))
         Else
             mnuDelete.Enabled = Not bEdit
         End If
-        If _windowMode = States.CALIBRATOR_MODELS Then
+        If _windowMode = States.CAL_MOD Then
             mnuEdit.Enabled = (Not bEdit AndAlso Talbedex.Session.ActionAllowed(-2190))
         Else
             mnuEdit.Enabled = Not bEdit

@@ -199,11 +199,11 @@ Public Class frmPickLists
                         Case 1
                             showfrmMessage(iBxObject)
                         Case 3
-                            PicListsList1.DeletePicklistItem(CType(ObjectListView1.BxGetSelectedItems.Item(iBxObject), ValleRo.RenleRo.PickListObj), bCancel, BrideLia.PickListCalls.Actions.None, Nothing)
+                            PicListsList1.DeletePicklistItem(CType(ObjectListView1.BxGetSelectedItems()(iBxObject), ValleRo.RenleRo.PickListObj), bCancel, BrideLia.PickListCalls.Actions.None, Nothing)
                         Case 4
-                            PicListsList1.DeletePicklistItem(CType(ObjectListView1.BxGetSelectedItems.Item(iBxObject), ValleRo.RenleRo.PickListObj), bCancel, BrideLia.PickListCalls.Actions.None, Nothing)
+                            PicListsList1.DeletePicklistItem(CType(ObjectListView1.BxGetSelectedItems()(iBxObject), ValleRo.RenleRo.PickListObj), bCancel, BrideLia.PickListCalls.Actions.None, Nothing)
                         Case 5
-                            PicListsList1.DeletePicklistItem(CType(ObjectListView1.BxGetSelectedItems.Item(iBxObject), ValleRo.RenleRo.PickListObj), bCancel, BrideLia.PickListCalls.Actions.None, Nothing)
+                            PicListsList1.DeletePicklistItem(CType(ObjectListView1.BxGetSelectedItems()(iBxObject), ValleRo.RenleRo.PickListObj), bCancel, BrideLia.PickListCalls.Actions.None, Nothing)
                     End Select
 
                     iBxObject = iBxObject + 1
@@ -221,17 +221,17 @@ Public Class frmPickLists
 
     Private Sub showfrmMessage(ByVal itemIndex As Integer)
         Try
-            PicListsList1.DeletePicklistItem(CType(ObjectListView1.BxGetSelectedItems.Item(itemIndex), ValleRo.RenleRo.PickListObj), bCancel, BrideLia.PickListCalls.Actions.None, Nothing)
+            PicListsList1.DeletePicklistItem(CType(ObjectListView1.BxGetSelectedItems()(itemIndex), ValleRo.RenleRo.PickListObj), bCancel, BrideLia.PickListCalls.Actions.None, Nothing)
         Catch ex As BrideLia.PickListCalls.DeletePickListException
             ' The dialog result picks the action. OK replaces the entry everywhere, Yes replaces
             ' it with the item chosen in the dialog, and Cancel leaves the entry in place.
-            Dim msgCombo As New frmMSGCombo(DirectCast(cboPickList.SelectedItem, ValleRo.RenleRo.ListObj), CType(ObjectListView1.BxGetSelectedItems.Item(itemIndex), ValleRo.RenleRo.PickListObj))
+            Dim msgCombo As New frmMSGCombo(DirectCast(cboPickList.SelectedItem, ValleRo.RenleRo.ListObj), CType(ObjectListView1.BxGetSelectedItems()(itemIndex), ValleRo.RenleRo.PickListObj))
             Dim result As DialogResult = msgCombo.ShowDialog(Me)
 
             If result = System.Windows.Forms.DialogResult.OK Then
-                PicListsList1.DeletePicklistItem(CType(ObjectListView1.BxGetSelectedItems.Item(itemIndex), ValleRo.RenleRo.PickListObj), bCancel, BrideLia.PickListCalls.Actions.ReplaceEverywhere, Nothing)
+                PicListsList1.DeletePicklistItem(CType(ObjectListView1.BxGetSelectedItems()(itemIndex), ValleRo.RenleRo.PickListObj), bCancel, BrideLia.PickListCalls.Actions.ReplaceEverywhere, Nothing)
             ElseIf result = System.Windows.Forms.DialogResult.Yes Then
-                PicListsList1.DeletePicklistItem(CType(ObjectListView1.BxGetSelectedItems.Item(itemIndex), ValleRo.RenleRo.PickListObj), bCancel, BrideLia.PickListCalls.Actions.ReplaceWith, msgCombo.BxSelectedPickListItem)
+                PicListsList1.DeletePicklistItem(CType(ObjectListView1.BxGetSelectedItems()(itemIndex), ValleRo.RenleRo.PickListObj), bCancel, BrideLia.PickListCalls.Actions.ReplaceWith, msgCombo.BxSelectedPickListItem)
             ElseIf result = System.Windows.Forms.DialogResult.Cancel Then
             End If
             ' The dialog is disposed on every path, because a ShowDialog form is not disposed when
@@ -243,11 +243,11 @@ Public Class frmPickLists
 
     Private Sub showMessageBox(ByVal itemIndex As Integer)
         Try
-            PicListsList1.DeletePicklistItem(CType(ObjectListView1.BxGetSelectedItems.Item(itemIndex), ValleRo.RenleRo.PickListObj), bCancel, BrideLia.PickListCalls.Actions.None, Nothing)
+            PicListsList1.DeletePicklistItem(CType(ObjectListView1.BxGetSelectedItems()(itemIndex), ValleRo.RenleRo.PickListObj), bCancel, BrideLia.PickListCalls.Actions.None, Nothing)
         Catch ex As BrideLia.PickListCalls.DeletePickListException
             Dim sTitle, sMsg As String
             sTitle = CType(CType(cboPickList.SelectedItem, ValleRo.RenleRo.ListObj), ValleRo.RenleRo.Base).ToString
-            sMsg = TalbedexLang.LangMan.GetDialogText("MSG_PICKLIST_IN_USE", "The selected %1 (%2) is in use! If you still want to delete this Item you first have to unselect it where it is used!", DirectCast(cboPickList.SelectedItem, ValleRo.RenleRo.ListObj).ToString, DirectCast(ObjectListView1.BxGetSelectedItems.Item(itemIndex), ValleRo.RenleRo.PickListObj).ToString)
+            sMsg = TalbedexLang.LangMan.GetDialogText("MSG_PICKLIST_IN_USE", "The selected %1 (%2) is in use! If you still want to delete this Item you first have to unselect it where it is used!", DirectCast(cboPickList.SelectedItem, ValleRo.RenleRo.ListObj).ToString, DirectCast(ObjectListView1.BxGetSelectedItems()(itemIndex), ValleRo.RenleRo.PickListObj).ToString)
             MessageBox.Show(sMsg, sTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End Try
     End Sub

@@ -6,22 +6,16 @@ Partial Public Class frmPrintHistoryTrend
 
 #Region "Callbacks"
     ''' <summary>
-    ''' Defines the variables of the current list item: the report variables of its first joint,
-    ''' then the history trend graphs over the repeats that the history trend selects for that joint.
-    ''' Without a current item (design mode, empty list) an empty position stands in.
+    ''' Defines the variables of the current list item (a position or device function): the report
+    ''' variables of the last repeat of its history trend, then the history trend graphs over all
+    ''' those repeats. Without a current item (design mode, empty list) no joint and no repeat is
+    ''' given.
     ''' </summary>
     Sub LL_DefineVariables(ByVal sender As Object, ByVal e As DefineElementsEventArgs)
-        Dim carrierItem As FenlaTec.List.CarrierItem = CurrentCarrierItem()
-        Dim pos As Boolean = Not TypeOf carrierItem.RenleRo Is RenleRo.Dev
-        Dim joints As ArrayList = GetJoints(carrierItem)
-        Dim joint As BxData.JointObj = Nothing
-        Dim repeatCodes As New ArrayList
+        Dim pos As Boolean
+        Dim joint As BxData.JointObj = CurrentJoint(pos)
+        Dim repeatCodes As ArrayList = GetHistoryRepeatCodes(joint, pos)
 
-        If joints IsNot Nothing AndAlso joints.Count > 0 Then
-            joint = CType(joints(0), BxData.JointObj)
-            repeatCodes = GetHistoryRepeatCodes(joint, pos)
-        End If
-        ' The variables describe the last repeat of the history, or no repeat when there is none.
         If repeatCodes.Count > 0 Then
             GetHistoryTrendVariables(joint, New RenleRo.Result("", CInt(repeatCodes(repeatCodes.Count - 1)), -1), -1, e.IsDesignMode, pos)
         Else
@@ -32,57 +26,54 @@ Partial Public Class frmPrintHistoryTrend
     End Sub
 
     ''' <summary>
-    ''' Defines one row of fields for each repeat of the history of each joint of the current list
-    ''' item; DefineFields prints each row outside design mode. In design mode one row of the first
-    ''' joint is defined.
+    ''' Defines one row of fields for each repeat of the history trend of the current list item;
+    ''' DefineFields prints each row outside design mode. In design mode, or without repeats, one
+    ''' row is defined.
     ''' </summary>
     Sub LL_DefineFields(ByVal sender As Object, ByVal e As DefineElementsEventArgs)
-        Dim carrierItem As FenlaTec.List.CarrierItem = CurrentCarrierItem()
-        Dim pos As Boolean = Not TypeOf carrierItem.RenleRo Is RenleRo.Dev
-        Dim joints As ArrayList = GetJoints(carrierItem)
+        Dim pos As Boolean
+        Dim joint As BxData.JointObj = CurrentJoint(pos)
+        Dim repeatCodes As ArrayList = GetHistoryRepeatCodes(joint, pos)
         Dim layoutDescription As String = LblLayoutDesc.Text
 
-        If e.IsDesignMode OrElse joints Is Nothing OrElse joints.Count = 0 Then
-            Dim joint As BxData.JointObj = Nothing
-            If joints IsNot Nothing AndAlso joints.Count > 0 Then joint = CType(joints(0), BxData.JointObj)
+        If e.IsDesignMode OrElse repeatCodes.Count = 0 Then
             GetHistoryTrendVariables(joint, New RenleRo.Result("", -1, -1), -1, e.IsDesignMode, pos)
             DefineFields(e, layoutDescription)
             Return
         End If
-        For Each joint As BxData.JointObj In joints
-            For Each repeatCode As Integer In GetHistoryRepeatCodes(joint, pos)
-                GetHistoryTrendVariables(joint, New RenleRo.Result("", repeatCode, -1), -1, False, pos)
-                DefineFields(e, layoutDescription)
-            Next
+        For Each repeatCode As Integer In repeatCodes
+            GetHistoryTrendVariables(joint, New RenleRo.Result("", repeatCode, -1), -1, False, pos)
+            DefineFields(e, layoutDescription)
         Next
     End Sub
 #End Region
 
 #Region "Helpers of the callbacks"
     ''' <summary>
-    ''' The list item under the enumerator, or an empty position when there is none.
+    ''' The joint of the function under the enumerator (pos tells a position function from a device
+    ''' function), or Nothing when there is none.
     ''' </summary>
-    Private Function CurrentCarrierItem() As FenlaTec.List.CarrierItem
+    Private Function CurrentJoint(ByRef pos As Boolean) As BxData.JointObj
+        Dim func As Object = Nothing
+        pos = True
         Try
-            Return CType(_en.Current, FenlaTec.List.CarrierItem)
+            func = CType(_en.Current, FenlaTec.List.CarrierItem).RenleRo
         Catch
-            Return New FenlaTec.List.CarrierItem(New RenleRo.Pos("", 0))
         End Try
-    End Function
-
-    Private Function GetJoints(ByVal carrierItem As FenlaTec.List.CarrierItem) As ArrayList
-        If TypeOf carrierItem.RenleRo Is RenleRo.Pos Then
-            Return reportServices.GetPosJoints(_session, CType(carrierItem.RenleRo, RenleRo.Pos))
-        ElseIf TypeOf carrierItem.RenleRo Is RenleRo.Dev Then
-            Return reportServices.GetDevJoints(_session, CType(carrierItem.RenleRo, RenleRo.Dev))
+        If TypeOf func Is RenleRo.PosFunc Then
+            Return reportServices.GetPosJointByFuncCode(_session, CType(func, RenleRo.PosFunc).FuncCode)
+        ElseIf TypeOf func Is RenleRo.DevFunc Then
+            pos = False
+            Return reportServices.GetDevJointByFuncCode(_session, CType(func, RenleRo.DevFunc).FuncCode)
         End If
         Return Nothing
     End Function
 
     ''' <summary>
-    ''' The repeat codes of the history trend of one joint.
+    ''' The repeat codes of the history trend of one joint; none without a joint.
     ''' </summary>
     Private Function GetHistoryRepeatCodes(ByVal joint As BxData.JointObj, ByVal pos As Boolean) As ArrayList
+        If joint Is Nothing Then Return New ArrayList
         If pos Then
             Return reportServices.GetPosEventsForHistoryTrend(_session, joint.PosFuncCode)
         End If

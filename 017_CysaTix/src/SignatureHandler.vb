@@ -50,7 +50,7 @@ Public Class SignatureHandler
         Return VerifySignature(ApproveType, signatureParent, sTargetObj, "")
     End Function
 
-    Public Function VerifySignature(ByVal ApproveType As ValleRo.BxConst.ApproveTypes, ByVal signatureParent As ValleRo.BxConst.QSignatureTargets, ByVal sTargetObj As String, ByVal sTargetObj2 As String) As Signature Implements ValleRo.ElectronicSignature.IElectronicSignatureClient.VerifySignature, ValleRo.ElectronicSignature.IElectronicSignatureClientEmbedder.VerifySignature
+    Public Function VerifySignature(ByVal ApproveType As ValleRo.BxConst.ApproveTypes, ByVal signatureParent As ValleRo.BxConst.QSignatureTargets, ByVal sTargetObj As String, ByVal sTargetObj2 As String) As Signature Implements ValleRo.ElectronicSignature.IElectronicSignatureClientEmbedder.VerifySignature
         Dim data As ValleRo.BxData.LoginData
         Dim Sign As ValleRo.RenleRo.Signature
         Dim nRet As Integer
@@ -156,7 +156,7 @@ Public Class SignatureHandler
         Return Sign
     End Function
 
-    Public Sub SaveSignatureData(ByVal sign As Signature, ByVal targetObject As ValleRo.RenleRo.Base, ByVal targetObject2 As ValleRo.RenleRo.Base) Implements ValleRo.ElectronicSignature.IElectronicSignatureClient.SaveSignature
+    Public Sub SaveSignatureData(ByVal sign As Signature, ByVal targetObject As ValleRo.RenleRo.Base, ByVal targetObject2 As ValleRo.RenleRo.Base) Implements ValleRo.ElectronicSignature.IElectronicSignatureClientEmbedder.SaveSignatureData
         If sign IsNot Nothing Then
             Dim nID As Integer
             ' Positions, devices and results give their own code. Functions and procedures are
@@ -248,7 +248,7 @@ Public Class SignatureHandler
 
 #End Region
 
-    Public Function RequestSaveSignature(ByVal sign As Signature, ByVal targetObject As ValleRo.RenleRo.Base, ByVal targetObject2 As ValleRo.RenleRo.Base) As Boolean Implements ValleRo.ElectronicSignature.IElectronicSignatureClientEmbedder.RequestSaveSignature
+    Public Function RequestSaveSignature(ByVal sign As Signature, ByVal targetObject As ValleRo.RenleRo.Base, ByVal targetObject2 As ValleRo.RenleRo.Base) As Boolean Implements ValleRo.ElectronicSignature.IElectronicSignatureClient.RequestSaveSignature
         ' With no signature nothing is saved and False is returned.
         If Not sign Is Nothing Then
             SaveSignatureData(sign, targetObject, targetObject2)

@@ -25,9 +25,36 @@ Public Class Label
         End Set
     End Property
 
+    ''' <summary>
+    ''' In LangMan's edit mode (the UI text editor) the new text also goes into the UI texts, at
+    ''' /CLIENT_SIDE/FORMS/&lt;screen&gt;/&lt;label&gt; (screen: the view or form that holds the label), so
+    ''' that LangMan.EndEdit saves it.
+    ''' </summary>
     Public Sub BxChangeText(ByVal sNewText As String) Implements ITranslatableControl.BxChangeText
         Text = sNewText
+        If LangMan.IsEditMode Then PutIntoUITexts(sNewText)
     End Sub
+
+    Private Sub PutIntoUITexts(ByVal sNewText As String)
+        Dim screen As Control = Parent
+        While screen IsNot Nothing AndAlso Not TypeOf screen Is DtViewBase AndAlso Not TypeOf screen Is System.Windows.Forms.Form
+            screen = screen.Parent
+        End While
+        If screen Is Nothing Then Return
+        Dim screenId As String = screen.Name
+        If TypeOf screen Is Form AndAlso DirectCast(screen, Form).sTextId <> "" Then screenId = DirectCast(screen, Form).sTextId
+        If screenId = "" OrElse Name = "" Then Return
+        Dim doc As Xml.XmlDocument = LangMan.xmlDoc
+        Dim node As Xml.XmlNode = doc.DocumentElement
+        If node Is Nothing Then node = doc.AppendChild(doc.CreateElement("CLIENT_SIDE"))
+        For Each part As String In New String() {"FORMS", screenId, Name}
+            Dim child As Xml.XmlNode = node.ChildNodes.Cast(Of Xml.XmlNode)().FirstOrDefault(Function(n) n.NodeType = Xml.XmlNodeType.Element AndAlso n.Name = part)
+            If child Is Nothing Then child = node.AppendChild(doc.CreateElement(part))
+            node = child
+        Next
+        DirectCast(node, Xml.XmlElement).SetAttribute("text", sNewText)
+    End Sub
+
     Public Function BxGetOriginalText() As String Implements ITranslatableControl.BxGetOriginalText
         Return If(_originalText, Text)
     End Function
@@ -72,4 +99,10 @@ End Class
 Public Class CheckBox : Inherits AlmeTor.CheckBox : End Class
 Public Class ComboBox : Inherits AlmeTor.ComboBox : End Class
 Public Class TabPage : Inherits System.Windows.Forms.TabPage : End Class
-Public Class Form : Inherits System.Windows.Forms.Form : End Class
+''' <summary>
+''' Form whose texts are held in the UI texts under sTextId (/CLIENT_SIDE/FORMS/&lt;sTextId&gt;).
+''' </summary>
+Public Class Form
+    Inherits System.Windows.Forms.Form
+    Public Property sTextId As String = ""
+End Class

@@ -940,6 +940,8 @@ Partial Public MustInherit Class Session
     Public Enum Islationlevel
         ReadCommitted
         ReadUncommitted
+        ''' <summary>The level BeginTransaction uses when none is given.</summary>
+        DEFAULT_LEVEL = ReadCommitted
     End Enum
 
     Public Sub BeginTransaction(Optional ByVal TransIsolLevel As Islationlevel = Islationlevel.ReadCommitted)

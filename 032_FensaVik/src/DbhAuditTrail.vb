@@ -217,7 +217,7 @@ Public Class DbhAuditTrail
                                     ByVal iUserCode As Integer, ByVal sDesc As String,
                                     ByVal Iaction As String, ByVal sTable As String,
                                     ByVal sField As String, ByVal sFriendField As String,
-                                    ByVal valueBefore As Object, ByVal sValueAfter As String, ByVal bReviewed As Boolean,
+                                    ByVal valueBefore As Object, ByVal sValueAfter As String, Optional ByVal bReviewed As Boolean = False,
                                     Optional ByVal nElSignCode As Integer = 0,
                                     Optional ByVal bURights As Boolean = False) Implements IAuditTrailServices.ProcessAuditTrailLog
 

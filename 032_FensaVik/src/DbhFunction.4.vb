@@ -8,6 +8,11 @@ Imports System.Data.OleDb
 Partial Public Class DbhFunction
     Inherits DbhBase
 #Region "Query Lists"
+    ''' <summary>The list below, on the session's connection and pending transaction.</summary>
+    Public Shared Function GetFuncTemplatesList(ByVal bUdIncluded As Boolean, ByVal dataConnection As ValleRo.IDataConnection) As RenleRo.TemplFunc()
+        Return GetFuncTemplatesList(bUdIncluded, dataConnection.DbConnection, dataConnection.DbTransaction)
+    End Function
+
     ''' <summary>
     ''' When bUdIncluded is False, the template with FUNCCODE -20 is left out. Otherwise every
     ''' template is listed.

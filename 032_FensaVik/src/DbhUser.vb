@@ -542,6 +542,40 @@ Public Class DbhUser
         Return result
     End Function
 
+    ''' <summary>The current users that are not in the group (all current users for Nothing).</summary>
+    Public Shared Function GetUsersNotInGroup(ByVal group As UserGroup, ByVal siteGroupEnabled As Boolean, ByVal currentUser As User, ByVal dataConnection As ValleRo.IDataConnection) As Base()
+        Dim values As New List(Of Object)
+        Dim sql As String = "SELECT " & UserColumns & " FROM PERSON WHERE " & CurrentUsers
+        If group IsNot Nothing Then
+            sql &= " AND (CODE NOT IN (SELECT PERSONCODE FROM PERSONLINK WHERE PGRPCODE = ?))"
+            values.Add(group.DbCode)
+        End If
+        Return ReadUsers(sql & " ORDER BY NAME", dataConnection, values.ToArray())
+    End Function
+
+    ''' <summary>Whether the user is a supervisor.</summary>
+    Public Shared Function GetIfSupervisor(ByVal user As User, ByVal dataConnection As ValleRo.IDataConnection) As Boolean
+        Return Count("SELECT COUNT(*) FROM PERSON WHERE (CODE = ?) AND (ISSUPERVISOR = 1)", dataConnection, user.DbCode) > 0
+    End Function
+
+    ''' <summary>
+    ''' Removes the user: its group links go, and the user row is marked REMOVED, since history
+    ''' keeps referring to its versions.
+    ''' </summary>
+    Public Shared Sub DeleteUser(ByVal user As User, ByVal dataConnection As ValleRo.IDataConnection)
+        ExecuteNonQuery("DELETE FROM PERSONLINK WHERE PERSONCODE = ?", dataConnection, user.DbCode)
+        ExecuteNonQuery("UPDATE PERSON SET REMOVED = 1 WHERE CODE = ?", dataConnection, user.DbCode)
+    End Sub
+
+    ''' <summary>Stores a password (or a mobile password with its salt) of the user in the history.</summary>
+    Public Shared Sub UpdatePasswordHistory(ByVal personCode As Integer, ByVal password As String, ByVal salt As String, ByVal isMobilePassword As Boolean, ByVal dataConnection As ValleRo.IDataConnection)
+        If isMobilePassword Then
+            ExecuteNonQuery("INSERT INTO PASSWORDHISTORY (PERSONCODE, MOBILEPASSWORD, MOBILEPASSWORDSALT) VALUES (?, ?, ?)", dataConnection, personCode, password, salt)
+        Else
+            ExecuteNonQuery("INSERT INTO PASSWORDHISTORY (PERSONCODE, PASSWORD) VALUES (?, ?)", dataConnection, personCode, password)
+        End If
+    End Sub
+
 #End Region
 
 #Region " Groups and actions "

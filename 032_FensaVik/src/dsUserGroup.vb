@@ -45,6 +45,7 @@
             Me.TableName = "PERSONGROUP"
             Me.Columns.Add("CODE", GetType(Integer))
             Me.Columns.Add("NAME", GetType(String))
+            Me.Columns.Add("ISSITEGROUP", GetType(Byte))
             With Me.Columns("CODE")
                 .AutoIncrement = True
                 .AutoIncrementSeed = -1
@@ -128,6 +129,15 @@
             End Get
             Set(ByVal value As String)
                 Me("NAME") = value
+            End Set
+        End Property
+
+        Public Property ISSITEGROUP() As Byte
+            Get
+                Return CType(Me("ISSITEGROUP"), Byte)
+            End Get
+            Set(ByVal value As Byte)
+                Me("ISSITEGROUP") = value
             End Set
         End Property
 

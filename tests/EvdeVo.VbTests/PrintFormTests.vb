@@ -7,8 +7,9 @@ Imports ValleRo.BxData
 Imports ValleRo.RenleRo
 
 ''' <summary>
-''' A print form with one position in its list hands the report fields of that position to the
-''' report engine (the combit.ListLabel20 stand-in) when it prints.
+''' The print forms with one object in their list hand its report variables and fields to the
+''' report engine (the combit.ListLabel20 stand-in) when they print; new and renamed layouts reach
+''' the layout services. The services are mocks that answer for one position (code 7, function 70).
 ''' </summary>
 Public Class PrintFormTests
 
@@ -33,6 +34,7 @@ Public Class PrintFormTests
                          New RecordObj() {New RecordObj("Position", "POSNAME", GetType(String), If(dummy, "-Text-", "PT-101"), 0)})
         _layouts.Setup(Function(l) l.GetReportList()).Returns(New ReportItem() {New ReportItem("Report.lst", "", 1, "Report")})
         _layouts.Setup(Function(l) l.GetLabelList()).Returns(New ReportItem() {New ReportItem("Label.lbl", "", 2, "Label")})
+        _layouts.Setup(Function(l) l.GetHistoryTrendList()).Returns(New ReportItem() {New ReportItem("Trend.lst", "", 8, "Trend")})
         _layouts.Setup(Function(l) l.GetFileData(False, It.IsAny(Of ReportItem)())).Returns("[Object]" & vbCrLf)
     End Sub
 
@@ -57,6 +59,47 @@ Public Class PrintFormTests
             Assert.Empty(messages)
             Dim variables As VariableCollection = Engine(form).Variables
             Assert.Equal("PT-101", variables("Position.POSNAME").Value)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PrintCertificateDefinesTheVariablesAndResultsOfTheOneRepeatInTheList()
+        _services.Setup(Function(s) s.GetRepeatsByEvent(It.IsAny(Of IDataConnection)(), It.IsAny(Of Result)(), It.IsAny(Of Boolean)())).Returns(New Result() {New Result("PT-101 / 1", 11, 5)})
+        _services.Setup(Function(s) s.GetEventClass(It.IsAny(Of IDataConnection)(), It.IsAny(Of Integer)())).Returns(1)
+        _services.Setup(Function(s) s.GetCertificateVariables(It.IsAny(Of String)(), It.IsAny(Of IDataConnection)(), It.IsAny(Of Result)(), It.IsAny(Of Boolean)())) _
+            .Returns(Function(userId As String, session As IDataConnection, repeat As Result, dummy As Boolean) _
+                         New RecordObj() {New RecordObj("Position", "POSNAME", GetType(String), If(dummy, "-Text-", "PT-101"), 0)})
+        _services.Setup(Function(s) s.GetCertificateResults(It.IsAny(Of IDataConnection)(), It.IsAny(Of Result)())).Returns(New RecordObj() {New RecordObj("Calibration.Results", "MAXERROR", GetType(String), "0.5", 0)})
+        _services.Setup(Function(s) s.GetDummyCertificateResults(It.IsAny(Of IDataConnection)(), It.IsAny(Of Result)())).Returns(New RecordObj() {New RecordObj("Calibration.Results", "MAXERROR", GetType(String), "-Text-", 0)})
+        _layouts.Setup(Function(l) l.GetCertificateList()).Returns(New ReportItem() {New ReportItem("Certificate.lst", "", 1, "Certificate")})
+        Using form As New EvdeVo.frmPrintCert("user", _session.Object, _services.Object, _layouts.Object, Nothing, False, False)
+            form.BxAddObjects(New CarrierNode(New Result("PT-101", 5) With {.IsValid = True}))
+            Dim messages As List(Of String) = WhileClosingOtherForms(form, Sub() form.PrintObjects(True))
+
+            Assert.Empty(messages)
+            Assert.Equal("PT-101", Engine(form).Variables("Position.POSNAME").Value)
+            Assert.Equal("0.5", Engine(form).Fields("Calibration.Results.MAXERROR").Value)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PrintHistoryTrendDefinesOneRowForEachRepeatOfTheHistory()
+        Dim rows As New List(Of Integer)
+        _services.Setup(Function(s) s.GetPosEventsForHistoryTrend(It.IsAny(Of IDataConnection)(), 70)).Returns(New ArrayList From {11, 12})
+        _services.Setup(Function(s) s.GetHistoryTrendVariables(It.IsAny(Of IDataConnection)(), It.IsAny(Of Integer)(), It.IsAny(Of Boolean)())).Returns(New ArrayList())
+        _services.Setup(Function(s) s.GetPosReportVariables(It.IsAny(Of String)(), It.IsAny(Of IDataConnection)(), It.IsAny(Of JointObj)(), It.IsAny(Of Result)(), -1, -1, It.IsAny(Of Boolean)(), False)) _
+            .Returns(Function(userId As String, session As IDataConnection, j As JointObj, repeat As Result, tp As Integer, ntp As Integer, dummy As Boolean, points As Boolean)
+                         If Not dummy Then rows.Add(repeat.RepeatCode)
+                         Return New RecordObj() {New RecordObj("Position", "POSNAME", GetType(String), If(dummy, "-Text-", "PT-101/" & repeat.RepeatCode), 0)}
+                     End Function)
+        _services.Setup(Function(s) s.GetPosJointByFuncCode(It.IsAny(Of IDataConnection)(), 70)).Returns(New JointObj(7, 70, 0, 0))
+        Using form As New EvdeVo.frmPrintHistoryTrend("user", _session.Object, _services.Object, _layouts.Object, Nothing, False, False)
+            form.BxAddObjects(New CarrierNode(New PosFunc("PT-101 / 1", 70, False)))
+            Dim messages As List(Of String) = WhileClosingOtherForms(form, Sub() form.PrintObjects(True))
+
+            Assert.Empty(messages)
+            Assert.Equal(New Integer() {12, 11, 12}, rows)
+            Assert.Equal("PT-101/12", Engine(form).Fields("Position.POSNAME").Value)
         End Using
     End Sub
 

@@ -5,6 +5,7 @@ using System.Linq;
 using System.Reflection;
 using System.Runtime.Serialization;
 using System.Windows.Forms;
+using System.Xml;
 using TalbedexLang;
 using ValleRo;
 using Xunit;
@@ -26,6 +27,7 @@ namespace QuariVo.Tests
                 var box = new RenmeNia.DtImprovedTextBox { Name = "txtName", Location = new Point(120, 8), Size = new Size(120, 20), BxTableId = "POSITION", BxFieldId = "POSNAME", BxLabelField = caption };
                 Controls.Add(caption);
                 Controls.Add(box);
+                Name = "NameScreen";
                 Size = new Size(300, 60);
             }
         }
@@ -57,31 +59,62 @@ namespace QuariVo.Tests
         [Fact]
         public void ChangedCaptionIsSavedThroughTheEditMode()
         {
-            Type editorType = typeof(QuariVo.Editor).Assembly.GetType("QuariVo.UIEditorForm");
-            using (var editor = (Form)Activator.CreateInstance(editorType, new object[] { new ArrayList { new NameScreen() } }))
+            using (Form editor = OpenEditor())
             {
-                editor.Show();
                 Click(editor, "toolBarEdit");
                 Assert.True(LangMan.IsEditMode);
-
-                var panel = (Panel)Field(editor, "panContainer");
-                Control caption = panel.Controls.Find("lblName", true).Single();
-                WhenDialogOpens("frmNewText", dlg =>
-                {
-                    dlg.Controls.Find("txtNewText", true).Single().Text = "Position name";
-                    ((Button)dlg.Controls.Find("butOk", true).Single()).PerformClick();
-                });
-                var message = new Message();
-                object[] args = { caption.Left + 5, caption.Top + 5, message };
-                Assert.True((bool)editorType.GetMethod("LeftMouseClick", BindingFlags.Instance | BindingFlags.NonPublic).Invoke(editor, args));
+                Control caption = ChangeCaption(editor, "Position name");
                 Assert.Equal("Position name", caption.Text);
 
                 Click(editor, "toolBarSave");
                 Assert.False(LangMan.IsEditMode);
                 Assert.NotNull(_source.Saved);
-                Assert.Contains("Position name", _source.Saved);
+                var saved = new XmlDocument();
+                saved.LoadXml(_source.Saved);
+                Assert.Equal("Position name", saved.SelectSingleNode("/CLIENT_SIDE/FORMS/NameScreen/lblName/@text").Value);
                 Assert.True(QuariVo.Editor.Edited);
             }
+        }
+
+        [Fact]
+        public void CancelPutsTheTextsBackAndSavesNothing()
+        {
+            using (Form editor = OpenEditor())
+            {
+                Click(editor, "toolBarEdit");
+                ChangeCaption(editor, "Position name");
+
+                Click(editor, "toolBarCancel");
+                Assert.False(LangMan.IsEditMode);
+                Assert.Null(_source.Saved);
+                Assert.Equal("Name", LangMan.GetFormText("NameScreen", "lblName", ""));
+                Assert.Equal("Name", ((Panel)Field(editor, "panContainer")).Controls.Find("lblName", true).Single().Text);
+            }
+        }
+
+        private static Form OpenEditor()
+        {
+            Type editorType = typeof(QuariVo.Editor).Assembly.GetType("QuariVo.UIEditorForm");
+            var editor = (Form)Activator.CreateInstance(editorType, new object[] { new ArrayList { new NameScreen() } });
+            editor.Show();
+            return editor;
+        }
+
+        /// <summary>
+        /// A left click on the caption in the editor's panel, and a new text in the Edit Text
+        /// dialog that it opens.
+        /// </summary>
+        private static Control ChangeCaption(Form editor, string text)
+        {
+            Control caption = ((Panel)Field(editor, "panContainer")).Controls.Find("lblName", true).Single();
+            WhenDialogOpens("frmNewText", dlg =>
+            {
+                dlg.Controls.Find("txtNewText", true).Single().Text = text;
+                ((Button)dlg.Controls.Find("butOk", true).Single()).PerformClick();
+            });
+            object[] args = { caption.Left + 5, caption.Top + 5, new Message() };
+            Assert.True((bool)editor.GetType().GetMethod("LeftMouseClick", BindingFlags.Instance | BindingFlags.NonPublic).Invoke(editor, args));
+            return caption;
         }
 
         private static object Field(object owner, string name)

@@ -33,7 +33,7 @@ namespace ValleRo.AuditTrail
         AuditLogRowCollection GetAuditTrail(Constants.AuditTrailStates state, int selectedID, DateTime fromDate, DateTime toDate);
         void AddToTrail(AuditLogRowCollection logRows);
         void ProcessAuditTrailLog(AuditLogRowCollection logRows, bool bURights);
-        void ProcessAuditTrailLog(string sObject, string sObjectRef, int iUserCode, string sDesc, string Iaction, string sTable, string sField, string sFriendField, object valueBefore, string sValueAfter, bool bReviewed, int nElSignCode = 0, bool bURights = false);
+        void ProcessAuditTrailLog(string sObject, string sObjectRef, int iUserCode, string sDesc, string Iaction, string sTable, string sField, string sFriendField, object valueBefore, string sValueAfter, bool bReviewed = false, int nElSignCode = 0, bool bURights = false);
         void ProcessAuditTrailLog(AuditLogRow logRow);
         /// <summary>
         /// Stores the row through its own connection, outside the session's transaction.

@@ -31,13 +31,21 @@ namespace ValleRo.RenleRo
 		/// Code of the signed position, device or event (the column GetList names).
 		/// </summary>
 		public int SignTargetCode { get; set; }
+		/// <summary>
+		/// Whether the signature is an electronic signature or a regular approval.
+		/// </summary>
+		public ValleRo.BxConst.ApproveTypes ApproveType { get; set; }
+		/// <summary>
+		/// What the signature is for: a position, a device, both, or a calibration event.
+		/// </summary>
+		public ValleRo.BxConst.QSignatureTargets SignatureParent { get; set; }
 		public DateTime SignTime { get; set; }
 		public DateTime SignUtcTime { get; set; }
 		/// <summary>
 		/// Code of the audit trail row written with the signature.
 		/// </summary>
 		public int AuditTrailRef { get; set; }
-		public string SignVersion { get; set; }
+		public int SignVersion { get; set; }
 		/// <summary>
 		/// Code of the chosen signature status (pick list SIGNSTATUS), 0 for none.
 		/// </summary>

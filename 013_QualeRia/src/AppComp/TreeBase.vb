@@ -172,7 +172,7 @@ Public Class TreeBase
                 ' Results also use the grandparent for permission, and a result whose lock is
                 ' enforced can never be deleted from here.
                 mnuDelete.Enabled = (Session.ActionAllowed(-9200) AndAlso
-                                    ObjectAllowedForCurrentUser(CType(treeResults.SelectedNode.Parent.Parent, CarrierNode).RenleRo)) AndAlso (CType(treeResults.BxSelectedObject, Result).ResultLockedStatus <> ResultLockedStatus.BxLockEnforced)
+                                    ObjectAllowedForCurrentUser(CType(treeResults.SelectedNode.Parent.Parent, CarrierNode).RenleRo)) AndAlso (CType(treeResults.BxSelectedObject, Result).ResultLockedStatus <> ResultLockedStatus.LOCKED)
             ElseIf TypeOf treeResults.BxSelectedObject Is SetObj Then
                 mnuDelete.Enabled = (Session.ActionAllowed(-8000))
             Else
@@ -224,13 +224,13 @@ Public Class TreeBase
                 With CType(treeResults.BxSelectedObject, Result)
                     ' An enabled lock can be locked and an enforced lock can be unlocked. A result
                     ' without a lock offers neither.
-                    If .ResultLockedStatus = ResultLockedStatus.BxLockEnabled Then
+                    If .ResultLockedStatus = ResultLockedStatus.APPROVED Then
                         mnuUnlock.Visible = False
                         mnuLock.Visible = (Session.GetSAMModuleOptions.OptionMobileSecurityPlus AndAlso Session.AppSettings.GeneralSettings.MobileSecurityPlus AndAlso Session.ActionAllowed(-9110))
-                    ElseIf .ResultLockedStatus = ResultLockedStatus.BxLockEnforced Then
+                    ElseIf .ResultLockedStatus = ResultLockedStatus.LOCKED Then
                         mnuLock.Visible = False
                         mnuUnlock.Visible = (Session.GetSAMModuleOptions.OptionMobileSecurityPlus AndAlso Session.AppSettings.GeneralSettings.MobileSecurityPlus AndAlso Session.ActionAllowed(-9111))
-                    ElseIf .ResultLockedStatus = ResultLockedStatus.BxWithoutLock Then
+                    ElseIf .ResultLockedStatus = ResultLockedStatus.DRAFT Then
                         mnuUnlock.Visible = False
                         mnuLock.Visible = False
                     End If
@@ -243,7 +243,7 @@ Public Class TreeBase
             MenuItem4.Visible = (mnuLock.Visible Or mnuUnlock.Visible)
 
             If TypeOf treeResults.BxSelectedObject Is CalProcedure Then
-                If Not IsWorkOrderHandlingEnabled() Then
+                If Not Talbedex.IsWorkOrderHandlingEnabled() Then
                     mnuChangeWOStatus.Visible = False
                 Else
                     With CType(treeResults.BxSelectedObject, CalProcedure)
@@ -251,11 +251,11 @@ Public Class TreeBase
                         ' both of them. InProgress offers complete and cancel, Tested offers
                         ' cancel only, and any other status hides the whole entry.
                         Select Case .WorkOrderStatus
-                            Case WorkOrderStatuses.InProgress
+                            Case WorkOrderStatuses.Open
                                 mnuChangeWOStatus.Visible = True
                                 mnuCompleteWorkOrder.Visible = True
                                 mnuCancelWorkOrder.Visible = True
-                            Case WorkOrderStatuses.Tested
+                            Case WorkOrderStatuses.Done
                                 mnuChangeWOStatus.Visible = True
                                 mnuCompleteWorkOrder.Visible = False
                                 mnuCancelWorkOrder.Visible = True
@@ -561,11 +561,11 @@ Public Class TreeBase
                     ' written, but the trees are still refreshed.
                     Talbedex.SetWorkorderStatus(New Integer?(CType(treeResults.BxSelectedObject, CalProcedure).DbCode),
                                            Nothing,
-                                           WorkOrderStatuses.Tested)
+                                           WorkOrderStatuses.Done)
                 ElseIf TypeOf parentObj Is DevFunc Then
                     Talbedex.SetWorkorderStatus(Nothing,
                                            New Integer?(CType(treeResults.BxSelectedObject, CalProcedure).DbCode),
-                                           WorkOrderStatuses.Tested)
+                                           WorkOrderStatuses.Done)
                 End If
                 UpdateTrees()
             Else

@@ -384,7 +384,7 @@ Partial Class CalModuleModelView
         Me.DocumentLinkView.BxCaptionStyle = JalriZo.DtViewBase.CaptionStyles.NORMAL
         Me.DocumentLinkView.BxDataSource = Nothing
         Me.DocumentLinkView.BxElectronicSignatureClientEmbedder = Nothing
-        Me.DocumentLinkView.BxElectronicSignatureTarget = ValleRo.BxConst.QSignatureTargets.None
+        Me.DocumentLinkView.BxElectronicSignatureTarget = ValleRo.BxConst.QSignatureTargets.NONE
         Me.DocumentLinkView.BxExternalDataValidator = Nothing
         Me.DocumentLinkView.BxHelpURL = Nothing
         Me.DocumentLinkView.BxParallelField = Nothing

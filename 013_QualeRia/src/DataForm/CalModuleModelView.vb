@@ -62,7 +62,7 @@ Public Class CalModuleModelView
         Me.cboModuleType.BxListSource = CalibModuleModelViewData1.ModuleTypeList
 
         ' Document Link
-        Me.DocumentLinkView.Visible = CType(Talbedex.Session, Session).ActionAllowed(ValleRo.BxConst.QActions.DOCUMENT_LINK)
+        Me.DocumentLinkView.Visible = CType(Talbedex.Session, Session).ActionAllowed(BrideLia.ActionCodes.DOCUMENT_LINK_VIEW)
 
     End Sub
 
@@ -84,7 +84,7 @@ Public Class CalModuleModelView
         'Document Link
         If (CalibModuleModelViewData1.CalibModuleModelObj IsNot Nothing) Then
             DocumentLinkView.parentCode = CalibModuleModelViewData1.CalibModuleModelObj.DbCode
-            DocumentLinkView.parentTypeCode = ValtaRa.Constants.ParentTypes.PARENT_MODMODELS
+            DocumentLinkView.parentTypeCode = ValtaRa.Constants.ParentTypes.MODULEMODEL
             DocumentLinkView.BxUpdateFromSource()
         End If
 
@@ -135,7 +135,7 @@ Public Class CalModuleModelView
             ' base end-edit leaves it. The type code is set even when there is no record.
             DocumentLinkView.parentCode = CalibModuleModelViewData1.CalibModuleModelObj.DbCode
         End If
-        DocumentLinkView.parentTypeCode = ValtaRa.Constants.ParentTypes.PARENT_MODMODELS
+        DocumentLinkView.parentTypeCode = ValtaRa.Constants.ParentTypes.MODULEMODEL
 
         ' Document links are saved only when they changed, and the view is then reloaded.
         If (DocumentLinkView.DocumentDataChanged() = True) Then

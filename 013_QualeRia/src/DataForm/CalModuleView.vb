@@ -46,7 +46,7 @@ Public Class CalModuleView
         butAccessibility.Visible = txtAccessibility.Visible()
 
         ' Document links are shown only when the session allows the DOCUMENTS action.
-        Me.DocumentLinkView.Visible = CType(Talbedex.Session, BrideLia.Session).ActionAllowed(ValleRo.BxConst.QActions.DOCUMENTS)
+        Me.DocumentLinkView.Visible = CType(Talbedex.Session, BrideLia.Session).ActionAllowed(BrideLia.ActionCodes.DOCUMENT_LINK_VIEW)
 
         BxReCreateLayout()
 

@@ -142,7 +142,7 @@ Partial Public Class CalProcedure
             CalPoints1.Visible = False
             ' The output flag is cleared together with the hidden points, so no output points
             ' remain set.
-            CType(CalPoints1.chkOutput, CheckBox).Checked = False
+            CType(CalPoints1.chkOutput, AlmeTor.CheckBox).Checked = False
             txtSetpointDelay.Visible = False
             cboErrorLimitsCalculatedFrom.Visible = False
             cboErrorType.Visible = False
@@ -246,7 +246,7 @@ Partial Public Class CalProcedure
             cboAcceptance.Visible = False
             cboAdvancement.Visible = False
             CalPoints1.Visible = False
-            CType(CalPoints1.chkOutput, CheckBox).Checked = False
+            CType(CalPoints1.chkOutput, AlmeTor.CheckBox).Checked = False
             txtSetpointDelay.Visible = False
             cboErrorLimitsCalculatedFrom.Visible = False
             lblRejectIfErrorUnit.Visible = False
@@ -397,7 +397,7 @@ Partial Public Class CalProcedure
                             cboLoopSupplyOut.Items.Add(lsObj)
                         End If
                     ElseIf _methodCodeOut = -14 Or _methodCodeOut = -13 Then
-                        If CType(lsObj, ListObj).DbCode <> LoopSupplys.Internal And CType(lsObj, ListObj).DbCode <> LoopSupplys.None Then
+                        If CType(lsObj, ListObj).DbCode <> LoopSupplys.Internal And CType(lsObj, ListObj).DbCode <> LoopSupplys.OFF Then
                             cboLoopSupplyOut.Items.Add(lsObj)
                         End If
                     Else
@@ -443,7 +443,7 @@ Partial Public Class CalProcedure
 
         If CalProcedureData1.CalProcedureObj IsNot Nothing Then
             DocumentLinkView.parentCode = CalProcedureData1.CalProcedureObj.DbCode
-            DocumentLinkView.parentTypeCode = ParentTypes.CalibrationProcedure
+            DocumentLinkView.parentTypeCode = ParentTypes.CALPROCEDURE
         End If
 
         ' NaN marks the cached error values as not yet computed for the loaded record.
@@ -538,18 +538,18 @@ Partial Public Class CalProcedure
 
             ' All four point lists use the fixed flag from CalPoints1, each with its own repeat
             ' type.
-            CalPoints1.Points = CalProcedureData1.GetCalnPointsList(CType(CalPoints1.chkFixed, CheckBox).Checked, RepeatTypes.StandardizedPoints)
+            CalPoints1.Points = CalProcedureData1.GetCalnPointsList(CType(CalPoints1.chkFixed, AlmeTor.CheckBox).Checked, RepeatTypes.Linearity)
             CalPointsEccentricity.spanUnitOutput() = spuOut
             CalPointsEccentricity.spanUnitInput() = spuIn
-            CalPointsEccentricity.Points = CalProcedureData1.GetCalnPointsList(CType(CalPoints1.chkFixed, CheckBox).Checked, RepeatTypes.Eccentricity)
+            CalPointsEccentricity.Points = CalProcedureData1.GetCalnPointsList(CType(CalPoints1.chkFixed, AlmeTor.CheckBox).Checked, RepeatTypes.Eccentricity)
 
             CalPointsMinimumWeight.spanUnitOutput() = spuOut
             CalPointsMinimumWeight.spanUnitInput() = spuIn
-            CalPointsMinimumWeight.Points = CalProcedureData1.GetCalnPointsList(CType(CalPoints1.chkFixed, CheckBox).Checked, RepeatTypes.LowestWeight)
+            CalPointsMinimumWeight.Points = CalProcedureData1.GetCalnPointsList(CType(CalPoints1.chkFixed, AlmeTor.CheckBox).Checked, RepeatTypes.LowestWeight)
 
             CalPointsRepeatability.spanUnitOutput() = spuOut
             CalPointsRepeatability.spanUnitInput() = spuIn
-            CalPointsRepeatability.Points = CalProcedureData1.GetCalnPointsList(CType(CalPoints1.chkFixed, CheckBox).Checked, RepeatTypes.Repeatability)
+            CalPointsRepeatability.Points = CalProcedureData1.GetCalnPointsList(CType(CalPoints1.chkFixed, AlmeTor.CheckBox).Checked, RepeatTypes.Repeatability)
 
             'List object with units to be used in other ctrls than CalPoints1 is got the same way in CalProcedure_Resize and in RenmeNia.CalPoints.
             _spanUnitCodeIn = CalProcedureData1.SpanUnitDbCode(CalProcedureData1.CalProcedureObj.DbCode, 1)

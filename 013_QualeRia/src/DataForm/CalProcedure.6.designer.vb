@@ -176,7 +176,7 @@ Partial Public Class CalProcedure
         Me.CalProcWOView.BxCaptionStyle = JalriZo.DtViewBase.CaptionStyles.TopMid
         Me.CalProcWOView.BxDataSource = Nothing
         Me.CalProcWOView.BxElectronicSignatureClientEmbedder = Nothing
-        Me.CalProcWOView.BxElectronicSignatureTarget = ValleRo.BxConst.QSignatureTargets.QUndefined
+        Me.CalProcWOView.BxElectronicSignatureTarget = ValleRo.BxConst.QSignatureTargets.NONE
         Me.CalProcWOView.BxExternalDataValidator = Nothing
         Me.CalProcWOView.BxHelpURL = Nothing
         Me.CalProcWOView.BxParallelField = Nothing
@@ -515,7 +515,7 @@ Partial Public Class CalProcedure
         Me.DocumentLinkView.BxCaptionStyle = JalriZo.DtViewBase.CaptionStyles.TopMid
         Me.DocumentLinkView.BxDataSource = Nothing
         Me.DocumentLinkView.BxElectronicSignatureClientEmbedder = Nothing
-        Me.DocumentLinkView.BxElectronicSignatureTarget = ValleRo.BxConst.QSignatureTargets.QUndefined
+        Me.DocumentLinkView.BxElectronicSignatureTarget = ValleRo.BxConst.QSignatureTargets.NONE
         Me.DocumentLinkView.BxExternalDataValidator = Nothing
         Me.DocumentLinkView.BxHelpURL = Nothing
         Me.DocumentLinkView.BxParallelField = Nothing
@@ -530,7 +530,7 @@ Partial Public Class CalProcedure
         Me.DocumentLinkView.Location = New System.Drawing.Point(0, 3381)
         Me.DocumentLinkView.Name = "DocumentLinkView"
         Me.DocumentLinkView.parentCode = 0
-        Me.DocumentLinkView.parentTypeCode = ValtaRa.Constants.ParentTypes.none
+        Me.DocumentLinkView.parentTypeCode = ValtaRa.Constants.ParentTypes.UNDEFINED
         Me.DocumentLinkView.Size = New System.Drawing.Size(909, 134)
         Me.DocumentLinkView.TabIndex = 247
         '

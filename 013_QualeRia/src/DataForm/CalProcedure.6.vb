@@ -38,14 +38,14 @@ Partial Public Class CalProcedure
             ' Each list type is snapshotted with its own fixed flag and point-count text.
             ' EndEdit compares these snapshots with the grids and logs before and after values,
             ' and CancelEdit discards them.
-            CalProcedureData1.GetOldCalPointList(CType(Me.CalPoints1.chkFixed, CheckBox).Checked, ValtaRa.Constants.RepeatTypes.CALIBRATION_POINTS)
-            CalProcedureData1.SetCalPointListBeforeValue(CType(CalPoints1.cboPoints, ComboBox).Text)
-            CalProcedureData1.GetOldCalPointList(CType(Me.CalPointsEccentricity.chkFixed, CheckBox).Checked, ValtaRa.Constants.RepeatTypes.ECCENTRICITY)
-            CalProcedureData1.SetCalPointListBeforeValueEcc(CType(CalPointsEccentricity.cboPoints, ComboBox).Text)
-            CalProcedureData1.GetOldCalPointList(CType(Me.CalPointsMinimumWeight.chkFixed, CheckBox).Checked, ValtaRa.Constants.RepeatTypes.MINIMUM_WEIGHT)
-            CalProcedureData1.SetCalPointListBeforeValueMin(CType(CalPointsMinimumWeight.cboPoints, ComboBox).Text)
-            CalProcedureData1.GetOldCalPointList(CType(Me.CalPointsRepeatability.chkFixed, CheckBox).Checked, ValtaRa.Constants.RepeatTypes.REPEATABILITY)
-            CalProcedureData1.SetCalPointListBeforeValueRep(CType(CalPointsRepeatability.cboPoints, ComboBox).Text)
+            CalProcedureData1.GetOldCalPointList(CType(Me.CalPoints1.chkFixed, System.Windows.Forms.CheckBox).Checked, ValtaRa.Constants.RepeatTypes.Linearity)
+            CalProcedureData1.SetCalPointListBeforeValue(CType(CalPoints1.cboPoints, System.Windows.Forms.ComboBox).Text)
+            CalProcedureData1.GetOldCalPointList(CType(Me.CalPointsEccentricity.chkFixed, System.Windows.Forms.CheckBox).Checked, ValtaRa.Constants.RepeatTypes.ECCENTRICITY)
+            CalProcedureData1.SetCalPointListBeforeValueEcc(CType(CalPointsEccentricity.cboPoints, System.Windows.Forms.ComboBox).Text)
+            CalProcedureData1.GetOldCalPointList(CType(Me.CalPointsMinimumWeight.chkFixed, System.Windows.Forms.CheckBox).Checked, ValtaRa.Constants.RepeatTypes.MinimumWeight)
+            CalProcedureData1.SetCalPointListBeforeValueMin(CType(CalPointsMinimumWeight.cboPoints, System.Windows.Forms.ComboBox).Text)
+            CalProcedureData1.GetOldCalPointList(CType(Me.CalPointsRepeatability.chkFixed, System.Windows.Forms.CheckBox).Checked, ValtaRa.Constants.RepeatTypes.REPEATABILITY)
+            CalProcedureData1.SetCalPointListBeforeValueRep(CType(CalPointsRepeatability.cboPoints, System.Windows.Forms.ComboBox).Text)
             CalProcedureData1.SetCalPointListName(CalPoints1.Text)
             CalProcedureData1.SetCalPointListNameEcc(CalPointsEccentricity.Text)
             CalProcedureData1.SetCalPointListNameMin(CalPointsMinimumWeight.Text)
@@ -96,8 +96,8 @@ Partial Public Class CalProcedure
             ' Discards the snapshots taken in BeginEdit, so the next edit starts from fresh
             ' copies.
             CalProcedureData1.ResetOldCalPointsList(ValtaRa.Constants.RepeatTypes.ECCENTRICITY)
-            CalProcedureData1.ResetOldCalPointsList(ValtaRa.Constants.RepeatTypes.CALIBRATION_POINTS)
-            CalProcedureData1.ResetOldCalPointsList(ValtaRa.Constants.RepeatTypes.MINIMUM_WEIGHT)
+            CalProcedureData1.ResetOldCalPointsList(ValtaRa.Constants.RepeatTypes.Linearity)
+            CalProcedureData1.ResetOldCalPointsList(ValtaRa.Constants.RepeatTypes.MinimumWeight)
             CalProcedureData1.ResetOldCalPointsList(ValtaRa.Constants.RepeatTypes.REPEATABILITY)
             If CalProcedureData1.IsCheckList Then CheckListView.CancelEdit()
         Finally
@@ -187,10 +187,10 @@ Partial Public Class CalProcedure
 
         ' After-values pair with the before-values stored in BeginEdit for the point-list change
         ' log.
-        CalProcedureData1.SetCalPointListAfterValue(CType(CalPoints1.cboPoints, ComboBox).Text)
-        CalProcedureData1.SetCalPointListAfterValueMin(CType(CalPointsMinimumWeight.cboPoints, ComboBox).Text)
-        CalProcedureData1.SetCalPointListAfterValueEcc(CType(CalPointsEccentricity.cboPoints, ComboBox).Text)
-        CalProcedureData1.SetCalPointListAfterValueRep(CType(CalPointsRepeatability.cboPoints, ComboBox).Text)
+        CalProcedureData1.SetCalPointListAfterValue(CType(CalPoints1.cboPoints, System.Windows.Forms.ComboBox).Text)
+        CalProcedureData1.SetCalPointListAfterValueMin(CType(CalPointsMinimumWeight.cboPoints, System.Windows.Forms.ComboBox).Text)
+        CalProcedureData1.SetCalPointListAfterValueEcc(CType(CalPointsEccentricity.cboPoints, System.Windows.Forms.ComboBox).Text)
+        CalProcedureData1.SetCalPointListAfterValueRep(CType(CalPointsRepeatability.cboPoints, System.Windows.Forms.ComboBox).Text)
 
         '#### Begin signature extension ####
         Dim sigTarget As BxConst.QSignatureTargets = CType(-1, BxConst.QSignatureTargets)
@@ -200,13 +200,13 @@ Partial Public Class CalProcedure
         Dim codePOS As Integer
         If Not _wizarded AndAlso Not CalProcedureData1.CalProcedureObj Is Nothing Then
             codePOS = CalProcedureData1.OwnerTypeAndCode(CalProcedureData1.CalProcedureObj.DbCode, sigTarget)
-        ElseIf Not _wizarded AndAlso Not Me(True) Is Nothing Then
-            codePOS = Talbedex.Session.FunctionOwnerTypeAndCode(CType(Me(True), Integer), sigTarget)
+        ElseIf Not _wizarded AndAlso Not Me.OwnerFuncCode(True) Is Nothing Then
+            codePOS = Talbedex.Session.FunctionOwnerTypeAndCode(CType(Me.OwnerFuncCode(True), Integer), sigTarget)
         End If
-        If sigTarget = BxConst.QSignatureTargets.pos Then
-            sigTarget2 = BxConst.QSignatureTargets.dev
-        ElseIf sigTarget = BxConst.QSignatureTargets.dev Then
-            sigTarget2 = BxConst.QSignatureTargets.pos
+        If sigTarget = BxConst.QSignatureTargets.POSCODE Then
+            sigTarget2 = BxConst.QSignatureTargets.DEVCODE
+        ElseIf sigTarget = BxConst.QSignatureTargets.DEVCODE Then
+            sigTarget2 = BxConst.QSignatureTargets.POSCODE
         End If
 
         'This is done to make sure the correct fields are displayed or not
@@ -228,18 +228,18 @@ Partial Public Class CalProcedure
         If Not BxElectronicSignatureClientEmbedder Is Nothing AndAlso sigTarget <> -1 Then
             'A valid sigtarget exists
             Try
-                Sig = BxElectronicSignatureClientEmbedder.VerifySignature(ValleRo.BxConst.ApproveTypes.NEWDATA, sigTarget, ValleRo.Talbedex.Session.SignatureTarget(sigTarget, codePOS, 0))
+                Sig = BxElectronicSignatureClientEmbedder.VerifySignature(ValleRo.BxConst.ApproveTypes.Write, sigTarget, Talbedex.Session.SignatureTarget(sigTarget, codePOS, 0))
 
                 '##############################################################
                 'Get second signature
-                If Not Me(True) Is Nothing Then
+                If Not Me.OwnerFuncCode(True) Is Nothing Then
                     If sigTarget = 0 Then
-                        codeDEV = Talbedex.Session.GetLinkedDevCodeFromPosFuncCode(CType(Me(True), Integer))
+                        codeDEV = Talbedex.Session.GetLinkedDevCodeFromPosFuncCode(CType(Me.OwnerFuncCode(True), Integer))
                     ElseIf sigTarget = 1 Then
-                        codeDEV = Talbedex.Session.GetLinkedPosCodeFromDevFuncCode(CType(Me(True), Integer))
+                        codeDEV = Talbedex.Session.GetLinkedPosCodeFromDevFuncCode(CType(Me.OwnerFuncCode(True), Integer))
                     End If
                     ' Any nonzero linked code counts as present; 0 skips the second signature.
-                    If codeDEV Then Sig2 = BxElectronicSignatureClientEmbedder.VerifySignature(ValleRo.BxConst.ApproveTypes.NEWDATA, sigTarget2, ValleRo.Talbedex.Session.SignatureTarget(sigTarget2, codeDEV, 0))
+                    If codeDEV Then Sig2 = BxElectronicSignatureClientEmbedder.VerifySignature(ValleRo.BxConst.ApproveTypes.Write, sigTarget2, Talbedex.Session.SignatureTarget(sigTarget2, codeDEV, 0))
                 End If
             Catch ex As BxSignatureException
                 CancelEdit()
@@ -279,13 +279,13 @@ Partial Public Class CalProcedure
                     ' Fixed lists are stored as read from the grid. Other lists are converted
                     ' first, and the raw grid and the converted stored list are passed along. A
                     ' save happens only when the stored list differs.
-                    If CType(CalPoints1.chkFixed, CheckBox).Checked Then
-                        If CalProcedureData1.GetCalnPointsList(True, ValtaRa.Constants.RepeatTypes.CALIBRATION_POINTS).Equals(Me.CalPoints1.ReadCalPointGrid) = False Then
-                            CalProcedureData1.SaveCalPointData(CalPoints1.ReadCalPointGrid(), addNewFlag, ValtaRa.Constants.RepeatTypes.CALIBRATION_POINTS, Nothing, Nothing)
+                    If CType(CalPoints1.chkFixed, System.Windows.Forms.CheckBox).Checked Then
+                        If CalProcedureData1.GetCalnPointsList(True, ValtaRa.Constants.RepeatTypes.Linearity).Equals(Me.CalPoints1.ReadCalPointGrid) = False Then
+                            CalProcedureData1.SaveCalPointData(CalPoints1.ReadCalPointGrid(), addNewFlag, ValtaRa.Constants.RepeatTypes.Linearity, Nothing, Nothing)
                         End If
                     Else
-                        If CalProcedureData1.GetCalnPointsList(False, ValtaRa.Constants.RepeatTypes.CALIBRATION_POINTS).Equals(CalPoints1.ConvertPointGrid(CalPoints1.ReadCalPointGrid(), True, False)) = False Then
-                            CalProcedureData1.SaveCalPointData(CalPoints1.ConvertPointGrid(CalPoints1.ReadCalPointGrid, True, False), addNewFlag, ValtaRa.Constants.RepeatTypes.CALIBRATION_POINTS, CalPoints1.ReadCalPointGrid(), CalPoints1.ConvertPointGrid(CalProcedureData1.GetCalnPointsList(False, ValtaRa.Constants.RepeatTypes.CALIBRATION_POINTS), False, False))
+                        If CalProcedureData1.GetCalnPointsList(False, ValtaRa.Constants.RepeatTypes.Linearity).Equals(CalPoints1.ConvertPointGrid(CalPoints1.ReadCalPointGrid(), True, False)) = False Then
+                            CalProcedureData1.SaveCalPointData(CalPoints1.ConvertPointGrid(CalPoints1.ReadCalPointGrid, True, False), addNewFlag, ValtaRa.Constants.RepeatTypes.Linearity, CalPoints1.ReadCalPointGrid(), CalPoints1.ConvertPointGrid(CalProcedureData1.GetCalnPointsList(False, ValtaRa.Constants.RepeatTypes.Linearity), False, False))
                         End If
                     End If
                 Catch exc As BxConcurrencyException
@@ -297,7 +297,7 @@ Partial Public Class CalProcedure
                     Throw New BxInvalidDataException("CALPROCEDURE", "", TalbedexLang.LangMan.GetDialogText("Illegal_calibration_points", "Illegal calibration points."))
                 Finally
                     ' The snapshot is discarded whether the save succeeded or not.
-                    CalProcedureData1.ResetOldCalPointsList(ValtaRa.Constants.RepeatTypes.CALIBRATION_POINTS)
+                    CalProcedureData1.ResetOldCalPointsList(ValtaRa.Constants.RepeatTypes.Linearity)
                 End Try
             End If
 
@@ -310,7 +310,7 @@ Partial Public Class CalProcedure
                     Me.CalPointsRepeatability.GridControl1.ToString()
                     ' The fixed setting of the main calibration points view also governs this
                     ' list.
-                    If CType(CalPoints1.chkFixed, CheckBox).Checked Then
+                    If CType(CalPoints1.chkFixed, System.Windows.Forms.CheckBox).Checked Then
                         If CalProcedureData1.GetCalnPointsList(True, ValtaRa.Constants.RepeatTypes.REPEATABILITY).Equals(Me.CalPointsRepeatability.ReadCalPointGrid) = False Then
                             CalProcedureData1.SaveCalPointData(CalPointsRepeatability.ReadCalPointGrid(), addNewFlag, ValtaRa.Constants.RepeatTypes.REPEATABILITY, Nothing, Nothing)
                         End If
@@ -333,14 +333,14 @@ Partial Public Class CalProcedure
                 'Save MinimumWeightPoints
                 Try
                     Me.CalPointsMinimumWeight.GridControl1.ToString()
-                    If CType(CalPoints1.chkFixed, CheckBox).Checked Then
+                    If CType(CalPoints1.chkFixed, System.Windows.Forms.CheckBox).Checked Then
 
-                        If CalProcedureData1.GetCalnPointsList(True, ValtaRa.Constants.RepeatTypes.MINIMUM_WEIGHT).Equals(Me.CalPointsMinimumWeight.ReadCalPointGrid) = False Then
-                            CalProcedureData1.SaveCalPointData(CalPointsMinimumWeight.ReadCalPointGrid(), addNewFlag, ValtaRa.Constants.RepeatTypes.MINIMUM_WEIGHT, Nothing, Nothing)
+                        If CalProcedureData1.GetCalnPointsList(True, ValtaRa.Constants.RepeatTypes.MinimumWeight).Equals(Me.CalPointsMinimumWeight.ReadCalPointGrid) = False Then
+                            CalProcedureData1.SaveCalPointData(CalPointsMinimumWeight.ReadCalPointGrid(), addNewFlag, ValtaRa.Constants.RepeatTypes.MinimumWeight, Nothing, Nothing)
                         End If
                     Else
-                        If CalProcedureData1.GetCalnPointsList(False, ValtaRa.Constants.RepeatTypes.MINIMUM_WEIGHT).Equals(CalPointsMinimumWeight.ConvertPointGrid(CalPointsMinimumWeight.ReadCalPointGrid(), True, False)) = False Then
-                            CalProcedureData1.SaveCalPointData(CalPointsMinimumWeight.ConvertPointGrid(CalPointsMinimumWeight.ReadCalPointGrid(), True, False), addNewFlag, ValtaRa.Constants.RepeatTypes.MINIMUM_WEIGHT, CalPointsMinimumWeight.ReadCalPointGrid(), CalPointsMinimumWeight.ConvertPointGrid(CalProcedureData1.GetCalnPointsList(False, ValtaRa.Constants.RepeatTypes.MINIMUM_WEIGHT), False, False))
+                        If CalProcedureData1.GetCalnPointsList(False, ValtaRa.Constants.RepeatTypes.MinimumWeight).Equals(CalPointsMinimumWeight.ConvertPointGrid(CalPointsMinimumWeight.ReadCalPointGrid(), True, False)) = False Then
+                            CalProcedureData1.SaveCalPointData(CalPointsMinimumWeight.ConvertPointGrid(CalPointsMinimumWeight.ReadCalPointGrid(), True, False), addNewFlag, ValtaRa.Constants.RepeatTypes.MinimumWeight, CalPointsMinimumWeight.ReadCalPointGrid(), CalPointsMinimumWeight.ConvertPointGrid(CalProcedureData1.GetCalnPointsList(False, ValtaRa.Constants.RepeatTypes.MinimumWeight), False, False))
                         End If
                     End If
 
@@ -351,13 +351,13 @@ Partial Public Class CalProcedure
                     Me.CalPointsMinimumWeight.cboPoints.Focus()
                     Throw New BxInvalidDataException("CALPROCEDURE", "", TalbedexLang.LangMan.GetDialogText("Illegal_calibration_points", "Illegal calibration points."))
                 Finally
-                    CalProcedureData1.ResetOldCalPointsList(ValtaRa.Constants.RepeatTypes.MINIMUM_WEIGHT)
+                    CalProcedureData1.ResetOldCalPointsList(ValtaRa.Constants.RepeatTypes.MinimumWeight)
                 End Try
 
                 'Save Eccentricity CalibrationPoints
                 Try
                     Me.CalPointsEccentricity.GridControl1.ToString()
-                    If CType(CalPoints1.chkFixed, CheckBox).Checked Then
+                    If CType(CalPoints1.chkFixed, System.Windows.Forms.CheckBox).Checked Then
 
                         If CalProcedureData1.GetCalnPointsList(True, ValtaRa.Constants.RepeatTypes.ECCENTRICITY).Equals(Me.CalPointsEccentricity.ReadCalPointGrid) = False Then
                             CalProcedureData1.SaveCalPointData(CalPointsEccentricity.ReadCalPointGrid(), addNewFlag, ValtaRa.Constants.RepeatTypes.ECCENTRICITY, Nothing, Nothing)
@@ -416,7 +416,7 @@ Partial Public Class CalProcedure
             End If
 
             'We need to set the parentTypeCode
-            Me.DocumentLinkView.parentTypeCode = ValtaRa.Constants.ParentTypes.CALIBRATION_PROCEDURE
+            Me.DocumentLinkView.parentTypeCode = ValtaRa.Constants.ParentTypes.CALPROCEDURE
 
             'This code is there to make sure that documents are added to the list if add new
             If Me._wizarded Then
@@ -431,7 +431,7 @@ Partial Public Class CalProcedure
                     ''When the CalibrationProcedure has been deleted in the CalibrationPlan we need to remove the document link to the procedure
                     Dim linkedProcCode As Object = Me.CalProcedureData1.GetLinkedProcCode()
                     If Not linkedProcCode Is Nothing Then
-                        Me.DocumentLinkView.DocumentLinkList.DeleteAllDocumentsForParent(CInt(linkedProcCode), ValtaRa.Constants.ParentTypes.CALIBRATION_PROCEDURE)
+                        Me.DocumentLinkView.DocumentLinkList.DeleteAllDocumentsForParent(CInt(linkedProcCode), ValtaRa.Constants.ParentTypes.CALPROCEDURE)
                         Me.DocumentLinkView.DocumentLinkList.CopyAllDocumentLinks(CInt(linkedProcCode))
                     End If
 

@@ -366,7 +366,7 @@ Namespace DataForm
                 If Session.AppSettings.AuditTrail.ElectronicSignature Then
                     Dim signatureTarget As QSignatureTargets
                     Dim anOwnerCode As Integer = CalProcedureData1.OwnerTypeAndCode(CalProcedureData1.CalProcedureObj.DbCode, signatureTarget)
-                    bSucceeded = SaveElectronicSignature(signatureTarget, anOwnerCode, 0)
+                    bSucceeded = Talbedex.SaveElectronicSignature(signatureTarget, anOwnerCode, 0)
                 Else
                     bSucceeded = True
                 End If

@@ -125,10 +125,10 @@ Namespace DataForm
                     CurrentFuncUnit = BxWizardFuncView.InputEntity.cboUnit.Text
                 ElseIf CalProcedureData1.IsScale Then
                     cboErrorLowSpan = Me.cboScaleErrorType
-                    If CType(cboErrorLimitsCalculatedFrom.SelectedItem, ValleRo.RenleRo.ListObj) IsNot Nothing AndAlso CType(cboErrorLimitsCalculatedFrom.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = CalProcedureData.enumErrorLimitsCalculatedFrom.OutputFunction Then
+                    If CType(cboErrorLimitsCalculatedFrom.SelectedItem, ValleRo.RenleRo.ListObj) IsNot Nothing AndAlso CType(cboErrorLimitsCalculatedFrom.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = ValtaRa.ErrCalculation.ReferenceSides.OUTPUT Then
                         CurrentFuncUnit = BxWizardFuncView.OutputEntity.cboUnit.Text
-                    ElseIf CType(cboErrorLimitsCalculatedFrom.SelectedItem, ValleRo.RenleRo.ListObj) IsNot Nothing AndAlso CType(cboErrorLimitsCalculatedFrom.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = CalProcedureData.enumErrorLimitsCalculatedFrom.InputFunction _
-                                Or CType(cboErrorLimitsCalculatedFrom.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = CalProcedureData.enumErrorLimitsCalculatedFrom.Equivalency Then
+                    ElseIf CType(cboErrorLimitsCalculatedFrom.SelectedItem, ValleRo.RenleRo.ListObj) IsNot Nothing AndAlso CType(cboErrorLimitsCalculatedFrom.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = ValtaRa.ErrCalculation.ReferenceSides.INPUT _
+                                Or CType(cboErrorLimitsCalculatedFrom.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = ValtaRa.ErrCalculation.ReferenceSides.PROJECTEDINPUT Then
                         CurrentFuncUnit = BxWizardFuncView.InputEntity.cboUnit.Text
                     Else
                         CurrentFuncUnit = BxWizardFuncView.OutputEntity.cboUnit.Text
@@ -149,10 +149,10 @@ Namespace DataForm
                     txtMinimumWeightKValue.Visible = False
                 Else
                     cboErrorLowSpan = Me.cboErrorType
-                    If CType(cboErrorLimitsCalculatedFrom.SelectedItem, ValleRo.RenleRo.ListObj) IsNot Nothing AndAlso CType(cboErrorLimitsCalculatedFrom.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = CalProcedureData.enumErrorLimitsCalculatedFrom.OutputFunction Then
+                    If CType(cboErrorLimitsCalculatedFrom.SelectedItem, ValleRo.RenleRo.ListObj) IsNot Nothing AndAlso CType(cboErrorLimitsCalculatedFrom.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = ValtaRa.ErrCalculation.ReferenceSides.OUTPUT Then
                         CurrentFuncUnit = BxWizardFuncView.OutputEntity.cboUnit.Text
-                    ElseIf CType(cboErrorLimitsCalculatedFrom.SelectedItem, ValleRo.RenleRo.ListObj) IsNot Nothing AndAlso CType(cboErrorLimitsCalculatedFrom.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = CalProcedureData.enumErrorLimitsCalculatedFrom.InputFunction _
-                                Or CType(cboErrorLimitsCalculatedFrom.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = CalProcedureData.enumErrorLimitsCalculatedFrom.Equivalency Then
+                    ElseIf CType(cboErrorLimitsCalculatedFrom.SelectedItem, ValleRo.RenleRo.ListObj) IsNot Nothing AndAlso CType(cboErrorLimitsCalculatedFrom.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = ValtaRa.ErrCalculation.ReferenceSides.INPUT _
+                                Or CType(cboErrorLimitsCalculatedFrom.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = ValtaRa.ErrCalculation.ReferenceSides.PROJECTEDINPUT Then
                         CurrentFuncUnit = BxWizardFuncView.InputEntity.cboUnit.Text
                     Else
                         CurrentFuncUnit = BxWizardFuncView.OutputEntity.cboUnit.Text
@@ -181,7 +181,7 @@ Namespace DataForm
                 ' reloaded on every activation.
                 If Not CalProcedureData1 Is Nothing Then
                     Me.DocumentLinkView.parentCode = CalProcedureData1.GetCalProcCode(_TemplateFuncCode)
-                    Me.DocumentLinkView.parentTypeCode = ValtaRa.Constants.ParentTypes.CalibrationProcedure
+                    Me.DocumentLinkView.parentTypeCode = ValtaRa.Constants.ParentTypes.CALPROCEDURE
                     Me.DocumentLinkView.BxUpdateFromSource()
                 End If
 

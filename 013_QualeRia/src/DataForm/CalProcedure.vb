@@ -224,7 +224,7 @@ Namespace DataForm
         Private WithEvents lblAcceptance As JalriZo.Label
         Private WithEvents chkFieldCal As DtCheckBox
         Private WithEvents lblFieldCal As JalriZo.Label
-        Private WithEvents CalProcedureData1 As BrideLia.DataAware.CalProcedureData
+        Friend WithEvents CalProcedureData1 As BrideLia.DataAware.CalProcedureData
         Private WithEvents txtAfterCalNote As DtByteLimitedTextBox
         Private WithEvents lblAfterCalNote As JalriZo.Label
         Private WithEvents txtAdjustNote As DtByteLimitedTextBox

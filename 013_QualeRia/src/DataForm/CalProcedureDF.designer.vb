@@ -463,7 +463,7 @@ Partial Public Class CalProcedure
         CType(Me.CalPointsMinimumWeight, AlmeTor.AutoPosControlBase).BxParallelParentField = Nothing
         Me.CalPointsMinimumWeight.BxParentControlled = False
         CType(Me.CalPointsMinimumWeight, AlmeTor.AutoPosControlBase).BxPreviousField = Me.txtSetpointDelay
-        Me.CalPointsMinimumWeight.BxRepeatType = ValtaRa.Constants.RepeatTypes.MinimumWeightCalPoints
+        Me.CalPointsMinimumWeight.BxRepeatType = ValtaRa.Constants.RepeatTypes.MinimumWeight
         CType(Me.CalPointsMinimumWeight, JalriZo.DtViewBase).BxSeparatorLine = False
         CType(Me.CalPointsMinimumWeight, JalriZo.DtViewBase).BxShowCaption = True
         Me.CalPointsMinimumWeight.BxViewID = Nothing
@@ -563,7 +563,7 @@ Partial Public Class CalProcedure
         CType(Me.CalPointsRepeatability, AlmeTor.AutoPosControlBase).BxParallelParentField = Nothing
         Me.CalPointsRepeatability.BxParentControlled = False
         CType(Me.CalPointsRepeatability, AlmeTor.AutoPosControlBase).BxPreviousField = Me.CalPointsEccentricity
-        Me.CalPointsRepeatability.BxRepeatType = ValtaRa.Constants.RepeatTypes.RepeatabilityCalPoints
+        Me.CalPointsRepeatability.BxRepeatType = ValtaRa.Constants.RepeatTypes.Repeatability
         CType(Me.CalPointsRepeatability, JalriZo.DtViewBase).BxSeparatorLine = False
         CType(Me.CalPointsRepeatability, JalriZo.DtViewBase).BxShowCaption = True
         Me.CalPointsRepeatability.BxViewID = Nothing

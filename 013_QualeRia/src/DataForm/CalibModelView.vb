@@ -52,7 +52,7 @@ Partial Public Class CalibModelView
 		' on.
 		chkWeightSet.Visible = CType(Talbedex.Session, BrideLia.Session).GetSAMModuleOptions().OptionScaleCalibration
 		lblWeightSet.Visible = CType(Talbedex.Session, BrideLia.Session).GetSAMModuleOptions().OptionScaleCalibration
-        DocumentLinkView.Visible = CType(Talbedex.Session, BrideLia.Session).ActionAllowed(GallaVik.QSessionActions.SEE_DOCUMENTLINK)
+        DocumentLinkView.Visible = CType(Talbedex.Session, BrideLia.Session).ActionAllowed(BrideLia.ActionCodes.DOCUMENT_LINK_VIEW)
 
     End Sub
 
@@ -71,7 +71,7 @@ Partial Public Class CalibModelView
 		' Document links are bound only for an existing model, keyed by its DbCode.
 		If Not CalibModelViewData1.CalibModelObj Is Nothing Then
 			DocumentLinkView.parentCode = CalibModelViewData1.CalibModelObj.DbCode
-			DocumentLinkView.parentTypeCode = ParentTypes.CALIBRATORMODEL
+			DocumentLinkView.parentTypeCode = ParentTypes.CALMODEL
 			DocumentLinkView.BxUpdateFromSource()
 		End If
 
@@ -110,7 +110,7 @@ Partial Public Class CalibModelView
 			DocumentLinkView.parentCode = CalibModelViewData1.CalibModelObj.DbCode
 		End If
 
-		DocumentLinkView.parentTypeCode = ParentTypes.CALIBRATORMODEL
+		DocumentLinkView.parentTypeCode = ParentTypes.CALMODEL
 
 		' Document links are written only when the link view reports a change, then reloaded.
 		If DocumentLinkView.DocumentDataChanged Then

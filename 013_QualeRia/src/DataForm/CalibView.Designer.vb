@@ -537,7 +537,7 @@ Namespace DataForm
             Me.DocumentLinkView.Location = New System.Drawing.Point(0, 364)
             Me.DocumentLinkView.Name = "DocumentLinkView"
             Me.DocumentLinkView.parentCode = 0
-            Me.DocumentLinkView.parentTypeCode = ValtaRa.Constants.ParentTypes.None
+            Me.DocumentLinkView.parentTypeCode = ValtaRa.Constants.ParentTypes.UNDEFINED
             Me.DocumentLinkView.Size = New System.Drawing.Size(677, 134)
             Me.DocumentLinkView.TabIndex = 28
             '

@@ -912,7 +912,7 @@ Partial Class DevView
         Me.SignatureView1.HiddenFieldServices = Nothing
         Me.SignatureView1.Location = New System.Drawing.Point(0, 720)
         Me.SignatureView1.Name = "SignatureView1"
-        Me.SignatureView1.SignatureParent = ValleRo.BxConst.QSignatureTargets.DEVICE
+        Me.SignatureView1.SignatureParent = ValleRo.BxConst.QSignatureTargets.DEVCODE
         Me.SignatureView1.Size = New System.Drawing.Size(604, 120)
         Me.SignatureView1.TabIndex = 48
         '

@@ -39,7 +39,7 @@ Partial Public Class DevView
         Me.cboDeviceOwnerGroup.BxListSource = Me.DevViewData1.PersonGroupList
         Me.cboDeviceOwnerPerson.BxListSource = Me.DevViewData1.PersonList
 
-        Me.BxElectronicSignatureTarget = ValleRo.BxConst.QSignatureTargets.DEVICE
+        Me.BxElectronicSignatureTarget = ValleRo.BxConst.QSignatureTargets.DEVCODE
 
         Me.SignStatusList.Session = Talbedex.Session
 
@@ -229,7 +229,7 @@ Partial Public Class DevView
                 If result.Count > 0 Then
                     For Each i As Integer In result
                         If Not Me.BxElectronicSignatureClientEmbedder Is Nothing Then
-                            signatureList.Add(Me.BxElectronicSignatureClientEmbedder.VerifySignature(ValleRo.BxConst.ApproveTypes.ApproveByDev, QSignatureTargets.POSITION,
+                            signatureList.Add(Me.BxElectronicSignatureClientEmbedder.VerifySignature(ValleRo.BxConst.ApproveTypes.ApproveByDev, QSignatureTargets.POSCODE,
                              Me.DevViewData1.GetPositionID(i)))
                         End If
                     Next
@@ -427,7 +427,7 @@ Partial Public Class DevView
         If Talbedex.Session.AppSettings.AuditTrail.ElectronicSignature Then
             ' DevObj must be set here. With electronic signatures on, the device is only deleted
             ' after the signature is saved.
-            bElectronicSignOK = Talbedex.SaveElectronicSignature(ValleRo.BxConst.QSignatureTargets.DEVICE, Me.DevViewData1.DevObj.DevCode, 0)
+            bElectronicSignOK = Talbedex.SaveElectronicSignature(ValleRo.BxConst.QSignatureTargets.DEVCODE, Me.DevViewData1.DevObj.DevCode, 0)
         Else
             bElectronicSignOK = True
         End If

@@ -201,7 +201,7 @@ Partial Class DocumentLinkView
         'DocumentLinkList
         '
         Me.DocumentLinkList.parentCode = 0
-        Me.DocumentLinkList.ParentTypeCode = ValtaRa.Constants.ParentTypes.plInstrument
+        Me.DocumentLinkList.ParentTypeCode = ValtaRa.Constants.ParentTypes.DEVICE
         Me.DocumentLinkList.Session = Nothing
         Me.DocumentLinkList.SourceDataChangedTimeStamp = New Date(2009, 3, 16, 17, 12, 32, 449)
         '

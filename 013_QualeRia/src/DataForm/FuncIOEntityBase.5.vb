@@ -334,26 +334,26 @@ Partial Public Class FuncIOEntityBase
 
     Private Sub cboCategory_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboCategory.SelectedValueChanged
         If cboCategory.SelectedItem Is Nothing Then 'set back to none by nothingItem
-            funcIOEntityData.OutputCategoryEntity = CType(Categories.Nothing, Categories)
-            OutputCategoryEntity = CType(Categories.Nothing, Categories)
+            funcIOEntityData.OutputCategoryEntity = CType(Constants.Categories.Undefined, Constants.Categories)
+            OutputCategoryEntity = CType(Constants.Categories.Undefined, Constants.Categories)
         Else
-            funcIOEntityData.OutputCategoryEntity = CType(CType(cboCategory.SelectedItem, ListObj).DbCode, Categories)
-            OutputCategoryEntity = CType(CType(cboCategory.SelectedItem, ListObj).DbCode, Categories)
+            funcIOEntityData.OutputCategoryEntity = CType(CType(cboCategory.SelectedItem, ListObj).DbCode, Constants.Categories)
+            OutputCategoryEntity = CType(CType(cboCategory.SelectedItem, ListObj).DbCode, Constants.Categories)
             ' Any change to a non-null category drops the quantity selection, so a quantity must
             ' be picked again.
             cboQuantity.SelectedItem = Nothing
             'always update DIO method list so that when switching to input categories the DIO methods shows all input methods
-            If (CType(CType(cboCategory.SelectedItem, ListObj).DbCode, Categories)) = Categories.DigitalInputOutput Then
-                funcIOEntityData.MethodList.InputOutput = Talbedex.InOutCodes.Both
+            If (CType(CType(cboCategory.SelectedItem, ListObj).DbCode, Constants.Categories)) = Constants.Categories.DigitalVariable Then
+                funcIOEntityData.MethodList.InputOutput = ValleRo.InOutCodes.Digital
             Else
                 ' For a role other than these three, the method list keeps its previous
                 ' InputOutput filter.
                 If EntityRole = Constants.EntityRoles.Input Then
-                    funcIOEntityData.MethodList.InputOutput = CType(0, Talbedex.InOutCodes)
+                    funcIOEntityData.MethodList.InputOutput = CType(0, ValleRo.InOutCodes)
                 ElseIf EntityRole = Constants.EntityRoles.OutputMeasurement Then
-                    funcIOEntityData.MethodList.InputOutput = Talbedex.InOutCodes.Output
+                    funcIOEntityData.MethodList.InputOutput = ValleRo.InOutCodes.Output
                 ElseIf EntityRole = Constants.EntityRoles.OutputSource Then
-                    funcIOEntityData.MethodList.InputOutput = CType(1, Talbedex.InOutCodes)
+                    funcIOEntityData.MethodList.InputOutput = CType(1, ValleRo.InOutCodes)
                 End If
             End If
             ' The DIO method box is reloaded so it reflects the InputOutput filter just set.
@@ -369,13 +369,13 @@ Partial Public Class FuncIOEntityBase
     Private Sub cboQuantity_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboQuantity.SelectedValueChanged
         If cboQuantity.SelectedItem Is Nothing Then 'set back to none by nothingItem
             funcIOEntityData.UnitList.QuantityCode = 0
-            Quantity = CType(Quantities.Nothing, Quantities)
+            Quantity = CType(Constants.Quantities.UNDEFINED, Constants.Quantities)
         Else
             ' QuantityCode must be set before cboUnit.BxUpdateFromSource so the reloaded unit list
             ' is filtered by the new quantity. A null quantity sets the code to 0 but reloads
             ' nothing and does not change the layout.
             funcIOEntityData.UnitList.QuantityCode = CType(cboQuantity.SelectedItem, ListObj).DbCode
-            Quantity = CType(CType(cboQuantity.SelectedItem, ListObj).DbCode, Talbedex.Quantities)
+            Quantity = CType(CType(cboQuantity.SelectedItem, ListObj).DbCode, Constants.Quantities)
             BxChangeLayout()
             cboUnit.BxUpdateFromSource()
             cboSensorType.BxUpdateFromSource()
@@ -547,7 +547,7 @@ Partial Public Class FuncIOEntityBase
     Private Sub cboUnit_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles cboUnit.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Right Then
             If BxEditActiveFlag Then
-                If Quantity = Quantities.Pressure Then
+                If Quantity = Constants.Quantities.PRESSURE Then
                     If Not (Talbedex.Session.GetSAMModuleOptions.OptionLightVersion) Then
                         If Me.cboUnit.SelectedItem IsNot Nothing Then
                             If CType(cboUnit.SelectedItem, ListObj).DbCode > 0 Then

@@ -30,7 +30,7 @@ Namespace DataForm
             '
             Me.BxCaption = "Output"
             Me.BxCaptionStyle = JalriZo.DtViewBase.CaptionStyles.csCaption
-            Me.EntityRole = ValtaRa.Constants.EntityRoles.eroOutput
+            Me.EntityRole = ValtaRa.Constants.EntityRoles.Output
             Me.Name = "FuncOutputEntity"
             Me.ResumeLayout(False)
             Me.PerformLayout()

@@ -113,7 +113,7 @@ Public Class FuncView
         If Not _createNew Then
             If Not FuncViewData1.FuncObj Is Nothing Then
                 DocumentLinkView.parentCode = FuncViewData1.FuncObj.FuncCode
-                DocumentLinkView.parentTypeCode = ValtaRa.Constants.ParentTypes.pctFunc
+                DocumentLinkView.parentTypeCode = ValtaRa.Constants.ParentTypes.FUNC
             End If
             MyBase.BxUpdateFromSource()
             InputEntity.BxUpdateFromSource()
@@ -271,18 +271,18 @@ Public Class FuncView
         ElseIf Not _wizarded AndAlso Not OwnerObj Is Nothing Then
             If TypeOf (OwnerObj) Is ValleRo.RenleRo.Pos Then
                 iOwnerCode = CType(OwnerObj, ValleRo.RenleRo.Pos).PosCode
-                owner = ValleRo.BxConst.QSignatureTargets.ToPos
+                owner = ValleRo.BxConst.QSignatureTargets.POSCODE
             ElseIf TypeOf (OwnerObj) Is ValleRo.RenleRo.Dev Then
                 iOwnerCode = CType(OwnerObj, ValleRo.RenleRo.Dev).DevCode
-                owner = ValleRo.BxConst.QSignatureTargets.ToDev
+                owner = ValleRo.BxConst.QSignatureTargets.DEVCODE
             End If
         End If
         ' The linked owner is always the opposite kind: a position pairs with a device and a
         ' device with a position.
-        If owner = ValleRo.BxConst.QSignatureTargets.ToPos Then
-            OtherOwner = ValleRo.BxConst.QSignatureTargets.ToDev
-        ElseIf owner = ValleRo.BxConst.QSignatureTargets.ToDev Then
-            OtherOwner = ValleRo.BxConst.QSignatureTargets.ToPos
+        If owner = ValleRo.BxConst.QSignatureTargets.POSCODE Then
+            OtherOwner = ValleRo.BxConst.QSignatureTargets.DEVCODE
+        ElseIf owner = ValleRo.BxConst.QSignatureTargets.DEVCODE Then
+            OtherOwner = ValleRo.BxConst.QSignatureTargets.POSCODE
         End If
 
         ' MessageHandled is set on this exception because IsComplete has already shown its own
@@ -352,7 +352,7 @@ Public Class FuncView
                 If OutputEntity.BxEditActiveFlag Then
                     ' A checklist output entity may still be in edit mode without a unit. The
                     ' first unit is picked so that its EndEdit has one.
-                    If InputEntity.Quantity = ValleRo.BxConst.Quantities.quChecklist Then
+                    If InputEntity.Quantity = ValtaRa.Constants.Quantities.CHECKLIST Then
                         If OutputEntity.cboUnit.SelectedItem Is Nothing AndAlso OutputEntity.cboUnit.Items.Count > 0 Then
                             OutputEntity.cboUnit.SelectedIndex = 0
                         End If
@@ -417,7 +417,7 @@ Public Class FuncView
                     End If
 
                     DocumentLinkView.parentCode = FuncViewData1.FuncObj.FuncCode
-                    DocumentLinkView.parentTypeCode = ValtaRa.Constants.ParentTypes.pctFunc
+                    DocumentLinkView.parentTypeCode = ValtaRa.Constants.ParentTypes.FUNC
                     If DocumentLinkView.DocumentDataChanged Then
                         DocumentLinkView.DocumentLinkList.SaveDocumentList(DocumentLinkView.GetDeleteDocumentLinkList, _
                                                                            DocumentLinkView.GetUpdateDocumentLinkList, _
@@ -437,7 +437,7 @@ Public Class FuncView
                     End If
 
                     DocumentLinkView.parentCode = FuncViewData1.FuncObj.FuncCode
-                    DocumentLinkView.parentTypeCode = ValtaRa.Constants.ParentTypes.pctFunc
+                    DocumentLinkView.parentTypeCode = ValtaRa.Constants.ParentTypes.FUNC
                     If DocumentLinkView.DocumentDataChanged Then
                         DocumentLinkView.DocumentLinkList.SaveDocumentList(DocumentLinkView.GetDeleteDocumentLinkList, _
                                                                            DocumentLinkView.GetUpdateDocumentLinkList, _
@@ -460,12 +460,12 @@ Public Class FuncView
                     Dim OwnerObj As ValleRo.RenleRo.Base = Nothing
                     Dim OtherOwnerObj As ValleRo.RenleRo.Base = Nothing
 
-                    If owner = ValleRo.BxConst.QSignatureTargets.ToPos Then
+                    If owner = ValleRo.BxConst.QSignatureTargets.POSCODE Then
                         OwnerObj = New ValleRo.RenleRo.Pos("", iOwnerCode)
                         If iOtherOwnerCode <> 0 Then
                             OtherOwnerObj = New ValleRo.RenleRo.Dev("", iOtherOwnerCode)
                         End If
-                    ElseIf owner = ValleRo.BxConst.QSignatureTargets.ToDev Then
+                    ElseIf owner = ValleRo.BxConst.QSignatureTargets.DEVCODE Then
                         OwnerObj = New ValleRo.RenleRo.Dev("", iOwnerCode)
                         If iOtherOwnerCode <> 0 Then
                             OtherOwnerObj = New ValleRo.RenleRo.Pos("", iOtherOwnerCode)
@@ -603,8 +603,8 @@ Public Class FuncView
             SupplyEntity.Visible = False
         End If
         'Transfer function, set point and reset point
-        If InputEntity.Quantity = ValleRo.BxConst.Quantities.quscale _
-          Or OutputEntity.Quantity = ValleRo.BxConst.Quantities.quscale Then
+        If InputEntity.Quantity = ValtaRa.Constants.Quantities.MASS _
+          Or OutputEntity.Quantity = ValtaRa.Constants.Quantities.MASS Then
             FuncScaleView.Visible = True
             FuncScaleView.ViewVisible = True
             cboTransFunc.BxFieldId = "TRANSFCODE"
@@ -624,7 +624,7 @@ Public Class FuncView
             ' The switch fields (set point, reset point, dead band, set action) stay visible only
             ' when the output category is cuno and neither side is a scale. In every other case
             ' they are hidden.
-            If OutputEntity.OutputCategoryEntity = ValleRo.BxConst.Categories.cuno Then
+            If OutputEntity.OutputCategoryEntity = ValtaRa.Constants.Categories.SwitchState Then
                 cboPolyDegree.Visible = False
                 cboTransFunc.Visible = False
                 cboTransFunc.BxFieldId = ""
@@ -639,7 +639,7 @@ Public Class FuncView
         End If
 
         'No Output Entity for a checklist
-        If InputEntity.Quantity = ValleRo.BxConst.Quantities.quChecklist Then
+        If InputEntity.Quantity = ValtaRa.Constants.Quantities.CHECKLIST Then
             If _wizarded Then
                 InputEntity.Visible = False
             End If
@@ -659,7 +659,7 @@ Public Class FuncView
         End If
 
         'Changes the Layout for user-defined transfer function
-        If OutputEntity.OutputCategoryEntity <> ValleRo.BxConst.Categories.cuno AndAlso _
+        If OutputEntity.OutputCategoryEntity <> ValtaRa.Constants.Categories.SwitchState AndAlso _
             Not cboTransFunc.SelectedItem Is Nothing AndAlso _
             DirectCast(cboTransFunc.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = 64 Then
             UdTransferFunctionView1.Visible = True
@@ -721,26 +721,26 @@ Public Class FuncView
     Private Sub OutputEntity_QuantityChangedEvent(ByVal sender As Object, ByVal e As System.EventArgs) Handles OutputEntity.QuantityChangedEvent
         If Not _initializing Then
             'Changes the Layout for the selected entity
-            Dim lA As New ValleRo.RenleRo.ListObj("", ValleRo.BxConst.Quantities.quscale)
+            Dim lA As New ValleRo.RenleRo.ListObj("", ValtaRa.Constants.Quantities.MASS)
             ' When only the output becomes a scale, the input is forced to a scale too. A cuno
             ' output category is cleared, and the input gets the category cna if it has none.
-            If OutputEntity.Quantity = ValleRo.BxConst.Quantities.quscale And InputEntity.Quantity <> ValleRo.BxConst.Quantities.quscale Then
-                If DirectCast(OutputEntity.cboCategory.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = ValleRo.BxConst.Categories.cuno Then
+            If OutputEntity.Quantity = ValtaRa.Constants.Quantities.MASS And InputEntity.Quantity <> ValtaRa.Constants.Quantities.MASS Then
+                If DirectCast(OutputEntity.cboCategory.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = ValtaRa.Constants.Categories.SwitchState Then
                     OutputEntity.cboCategory.SelectedItem = Nothing
                 End If
                 If InputEntity.cboCategory.SelectedItem Is Nothing Then
-                    InputEntity.cboCategory.SelectedItem = New ValleRo.RenleRo.ListObj("", ValleRo.BxConst.Categories.cna)
+                    InputEntity.cboCategory.SelectedItem = New ValleRo.RenleRo.ListObj("", ValtaRa.Constants.Categories.AnalogVariable)
                 End If
                 InputEntity.cboQuantity.SelectedItem = lA
             End If
             ' IsScale holds only when both sides are scales. IsComplete checks FuncScaleView only
             ' in that case.
-            If InputEntity.Quantity = ValleRo.BxConst.Quantities.quscale And OutputEntity.Quantity = ValleRo.BxConst.Quantities.quscale Then
+            If InputEntity.Quantity = ValtaRa.Constants.Quantities.MASS And OutputEntity.Quantity = ValtaRa.Constants.Quantities.MASS Then
                 FuncViewData1.IsScale = True
             Else
                 FuncViewData1.IsScale = False
             End If
-            If OutputEntity.Quantity = ValleRo.BxConst.Quantities.quswitch Then
+            If OutputEntity.Quantity = ValtaRa.Constants.Quantities.STATE Then
                 FuncViewData1.IsSwitch = True
             Else
                 FuncViewData1.IsSwitch = False
@@ -751,26 +751,26 @@ Public Class FuncView
     Private Sub InputEntity_QuantityChangedEvent(ByVal sender As Object, ByVal e As System.EventArgs) Handles InputEntity.QuantityChangedEvent
         If Not _initializing Then
             'Changes the Layout for the selected entity
-            Dim lA As New ValleRo.RenleRo.ListObj("", ValleRo.BxConst.Quantities.quscale)
-            If InputEntity.Quantity = ValleRo.BxConst.Quantities.quscale And OutputEntity.Quantity <> ValleRo.BxConst.Quantities.quscale Then
+            Dim lA As New ValleRo.RenleRo.ListObj("", ValtaRa.Constants.Quantities.MASS)
+            If InputEntity.Quantity = ValtaRa.Constants.Quantities.MASS And OutputEntity.Quantity <> ValtaRa.Constants.Quantities.MASS Then
                 If OutputEntity.cboCategory.SelectedItem Is Nothing Then
-                    OutputEntity.cboCategory.SelectedItem = New ValleRo.RenleRo.ListObj("", ValleRo.BxConst.Categories.cuna)
+                    OutputEntity.cboCategory.SelectedItem = New ValleRo.RenleRo.ListObj("", ValtaRa.Constants.Categories.AnalogVariable)
                 End If
                 OutputEntity.cboQuantity.SelectedItem = lA
             End If
 
-            If InputEntity.Quantity = ValleRo.BxConst.Quantities.quscale And OutputEntity.Quantity = ValleRo.BxConst.Quantities.quscale Then
+            If InputEntity.Quantity = ValtaRa.Constants.Quantities.MASS And OutputEntity.Quantity = ValtaRa.Constants.Quantities.MASS Then
                 FuncViewData1.IsScale = True
             Else
                 FuncViewData1.IsScale = False
             End If
             ' Switching to a checklist blanks the output while editing. Switching away restarts
             ' output editing, because BeginEdit skipped the output for a checklist.
-            If InputEntity.Quantity = ValleRo.BxConst.Quantities.quChecklist Then
+            If InputEntity.Quantity = ValtaRa.Constants.Quantities.CHECKLIST Then
                 FuncViewData1.IsCheckList = True
                 If BxEditActiveFlag AndAlso OutputEntity.BxEditActiveFlag Then
                     OutputEntity.OutputCategoryEntity = CType(0, ValtaRa.Constants.Categories)
-                    OutputEntity.Quantity = ValleRo.BxConst.Quantities.qu_blank
+                    OutputEntity.Quantity = ValtaRa.Constants.Quantities.UNDEFINED
                 End If
             Else
                 FuncViewData1.IsCheckList = False
@@ -877,7 +877,7 @@ Public Class FuncView
                 If TypeOf (FuncViewData1.FuncObj) Is ValleRo.RenleRo.PosFunc Then
                     Dim iOtherOwnerCode As Integer = Talbedex.Session.GetLinkedDevCodeFromPosFuncCode(FuncViewData1.FuncObj.FuncCode)
                     If iOtherOwnerCode <> 0 Then
-                        If Not Talbedex.SaveElectronicSignature(ValleRo.BxConst.QSignatureTargets.ToDev, iOtherOwnerCode, 0) Then
+                        If Not Talbedex.SaveElectronicSignature(ValleRo.BxConst.QSignatureTargets.DEVCODE, iOtherOwnerCode, 0) Then
                             Throw New ValleRo.BxSignatureException(TalbedexLang.LangMan.GetuniversalText("signature_notcompleted", "Electronic Signature not completed!"))
                         End If
                     End If
@@ -896,7 +896,7 @@ Public Class FuncView
         ' The input is always shown in important-only mode. The output is shown unless its
         ' category is cuno, or the template code is -20.
         InputEntity.Visible = True
-        If OutputEntity.OutputCategoryEntity <> ValleRo.BxConst.Categories.cuno Or _TemplateFuncCode = -20 Then
+        If OutputEntity.OutputCategoryEntity <> ValtaRa.Constants.Categories.SwitchState Or _TemplateFuncCode = -20 Then
             OutputEntity.Visible = True
         End If
     End Sub
@@ -952,9 +952,9 @@ Public Class FuncView
             _TemplateFuncCode = Value
             FuncViewData1.FuncTemplateCode = _TemplateFuncCode
             Me.BxRefreshWithData(FuncViewData1.GetFunctionTemplateData(_TemplateFuncCode))
-            InputEntity.TemplateEntityCode = FuncViewData1.GetEntityCode(_TemplateFuncCode, ValtaRa.Constants.EntityRoles.erInput)
-            OutputEntity.TemplateEntityCode = FuncViewData1.GetEntityCode(_TemplateFuncCode, ValtaRa.Constants.EntityRoles.erOutput)
-            SupplyEntity.TemplateEntityCode = FuncViewData1.GetEntityCode(_TemplateFuncCode, ValtaRa.Constants.EntityRoles.erSupply)
+            InputEntity.TemplateEntityCode = FuncViewData1.GetEntityCode(_TemplateFuncCode, ValtaRa.Constants.EntityRoles.Input)
+            OutputEntity.TemplateEntityCode = FuncViewData1.GetEntityCode(_TemplateFuncCode, ValtaRa.Constants.EntityRoles.Output)
+            SupplyEntity.TemplateEntityCode = FuncViewData1.GetEntityCode(_TemplateFuncCode, ValtaRa.Constants.EntityRoles.Supply)
             FuncScaleView.TemplateFuncScaleCode = FuncViewData1.GetFuncScaleCode(_TemplateFuncCode)
 
             ' Updates the user-defined transfer function function list 
@@ -973,7 +973,7 @@ Public Class FuncView
             UdTransferFunctionView1.UpdateUIWithPointsList()
 
             DocumentLinkView.parentCode = _TemplateFuncCode
-            DocumentLinkView.parentTypeCode = ValtaRa.Constants.ParentTypes.pctFunc
+            DocumentLinkView.parentTypeCode = ValtaRa.Constants.ParentTypes.FUNC
             ' The flag is set only around this one refresh and then cleared again.
             DocumentLinkView.forceUpdateFromSource = True
             DocumentLinkView.BxUpdateFromSource()

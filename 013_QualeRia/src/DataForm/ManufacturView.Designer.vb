@@ -302,7 +302,7 @@ Inherits RenmeNia.DtViewBase
         Me.DocumentLinkView.BxCaptionStyle = JalriZo.DtViewBase.CaptionStyles.GroupLine
         Me.DocumentLinkView.BxDataSource = Nothing
         Me.DocumentLinkView.BxElectronicSignatureClientEmbedder = Nothing
-        Me.DocumentLinkView.BxElectronicSignatureTarget = ValleRo.BxConst.QSignatureTargets.qstNone
+        Me.DocumentLinkView.BxElectronicSignatureTarget = ValleRo.BxConst.QSignatureTargets.NONE
         Me.DocumentLinkView.BxExternalDataValidator = Nothing
         Me.DocumentLinkView.BxHelpURL = Nothing
         Me.DocumentLinkView.BxParallelField = Nothing
@@ -316,7 +316,7 @@ Inherits RenmeNia.DtViewBase
         Me.DocumentLinkView.Location = New System.Drawing.Point(0, 258)
         Me.DocumentLinkView.Name = "DocumentLinkView"
         Me.DocumentLinkView.parentCode = 0
-        Me.DocumentLinkView.parentTypeCode = ValtaRa.Constants.ParentTypes.NONE
+        Me.DocumentLinkView.parentTypeCode = ValtaRa.Constants.ParentTypes.UNDEFINED
         Me.DocumentLinkView.Size = New System.Drawing.Size(604, 134)
         Me.DocumentLinkView.TabIndex = 16
         '

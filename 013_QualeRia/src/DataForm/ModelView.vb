@@ -63,7 +63,7 @@ Partial Public Class ModelView
         ' With no model loaded, the document view keeps its previous parent and is not refreshed.
         If Me.ModelViewData1.ModelObj IsNot Nothing Then
             DocumentLinkView.parentCode = Me.ModelViewData1.ModelObj.DbCode
-            DocumentLinkView.parentTypeCode = ValtaRa.Constants.ParentTypes.MODEL_LIB
+            DocumentLinkView.parentTypeCode = ValtaRa.Constants.ParentTypes.MODEL
             DocumentLinkView.BxUpdateFromSource()
         End If
 
@@ -77,7 +77,7 @@ Partial Public Class ModelView
         ' This runs after the base save, so parentCode takes the model's code as it stands after
         ' saving. Links are only written when the document view reports changes.
         If ModelViewData1.ModelObj IsNot Nothing Then DocumentLinkView.parentCode = Me.ModelViewData1.ModelObj.DbCode
-        DocumentLinkView.parentTypeCode = ValtaRa.Constants.ParentTypes.MODEL_LIB
+        DocumentLinkView.parentTypeCode = ValtaRa.Constants.ParentTypes.MODEL
         If DocumentLinkView.DocumentDataChanged Then
             DocumentLinkView.DocumentLinkList.SaveDocumentList( _
                     DocumentLinkView.GetDeleteDocumentLinkList(), DocumentLinkView.GetUpdateDocumentLinkList(), DocumentLinkView.GetAddDocumentLinkList(), _
@@ -163,7 +163,7 @@ Partial Public Class ModelView
         ' add new manufacturer from within the model view
 
         Dim mv As DataForm.ManufacturView = New DataForm.ManufacturView
-        Dim frm As RenmeNia.frmAddNew = Nothing
+        Dim frm As DataForm.frmAddNew = Nothing
         Try
 
             ' The flag is only set in client/server mode. It stops the combo refreshing itself
@@ -176,7 +176,7 @@ Partial Public Class ModelView
 
             End If
 
-            frm = New RenmeNia.frmAddNew(mv)
+            frm = New DataForm.frmAddNew(mv)
 
             If frm.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 ' new manufactur was created

@@ -118,7 +118,7 @@ Partial Public Class OptCalibration
         cboIdLenghtHandling.SelectedIndex = talbedex.session.AppSettings.Calibration.IdLenghtHandling - 1
         ' Only Active checks the box. Any other stored value shows unchecked and is saved back as
         ' Default by GetOverdueWarningEnum.
-        chkCalibratorOverdue.Checked = talbedex.Session.AppSettings.Calibration.CalibratorOverdue = Constants.CalibratorOverdueWarning.Active
+        chkCalibratorOverdue.Checked = talbedex.Session.AppSettings.Calibration.CalibratorOverdue = Constants.CalibratorOverdueWarning.YES
         cboCalibratorSortOrder.SelectedIndex = talbedex.session.AppSettings.Calibration.CalibratorSortOrder - 1
         chkSwapPosAndFunc.Checked = talbedex.session.AppSettings.Calibration.SwitchPosAndFunc
         chkDbNameFirstLevelInPlantPath.Checked = talbedex.session.AppSettings.Calibration.DbNameFirstLevelInPlantPath
@@ -139,86 +139,86 @@ Partial Public Class OptCalibration
         ' assignments below, or no setting would ever differ and nothing would be logged.
         If Talbedex.Session.AppSettings.AuditTrail.Enabled Then
             If Not Talbedex.Session.AppSettings.Calibration.CalibratorReferenceRequired = chkReferenceRequired.Checked Then
-                Talbedex.Session.ProcessAuditTrailLog(TalbedexLang.LangMan.GetuniversalText("Options", "Options"), TalbedexLang.LangMan.GetuniversalText("Calibration", "Calibration"), Talbedex.Session.User.DbCode, String.Empty, TalbedexLang.LangMan.GetuniversalText("MODIFIED", "Modified"), String.Empty, String.Empty, lblReferenceRequired.Text, Talbedex.Session.AppSettings.Calibration.CalibratorReferenceRequired, chkReferenceRequired.Checked.ToString, ModuleEnum.Calibration)
+                Talbedex.Session.ProcessAuditTrailLog(TalbedexLang.LangMan.GetuniversalText("Options", "Options"), TalbedexLang.LangMan.GetuniversalText("Calibration", "Calibration"), Talbedex.Session.User.DbCode, String.Empty, TalbedexLang.LangMan.GetuniversalText("MODIFIED", "Modified"), String.Empty, String.Empty, lblReferenceRequired.Text, Talbedex.Session.AppSettings.Calibration.CalibratorReferenceRequired, chkReferenceRequired.Checked.ToString, False)
             End If
             If Not Talbedex.Session.AppSettings.Calibration.AllowSaveAsBoth = chkAllowSaveAsBoth.Checked Then
-                Talbedex.Session.ProcessAuditTrailLog(TalbedexLang.LangMan.GetuniversalText("Options", "Options"), TalbedexLang.LangMan.GetuniversalText("Calibration", "Calibration"), Talbedex.Session.User.DbCode, String.Empty, TalbedexLang.LangMan.GetuniversalText("MODIFIED", "Modified"), String.Empty, String.Empty, lblAllowSaveAsBoth.Text, Talbedex.Session.AppSettings.Calibration.AllowSaveAsBoth, chkAllowSaveAsBoth.Checked.ToString, ModuleEnum.Calibration)
+                Talbedex.Session.ProcessAuditTrailLog(TalbedexLang.LangMan.GetuniversalText("Options", "Options"), TalbedexLang.LangMan.GetuniversalText("Calibration", "Calibration"), Talbedex.Session.User.DbCode, String.Empty, TalbedexLang.LangMan.GetuniversalText("MODIFIED", "Modified"), String.Empty, String.Empty, lblAllowSaveAsBoth.Text, Talbedex.Session.AppSettings.Calibration.AllowSaveAsBoth, chkAllowSaveAsBoth.Checked.ToString, False)
             End If
             If Not Talbedex.Session.AppSettings.Calibration.AutomaticGraphScaling = chkAutoScale.Checked Then
-                Talbedex.Session.ProcessAuditTrailLog(TalbedexLang.LangMan.GetuniversalText("Options", "Options"), TalbedexLang.LangMan.GetuniversalText("Calibration", "Calibration"), Talbedex.Session.User.DbCode, String.Empty, TalbedexLang.LangMan.GetuniversalText("MODIFIED", "Modified"), String.Empty, String.Empty, lblAutoScale.Text, Talbedex.Session.AppSettings.Calibration.AutomaticGraphScaling, chkAutoScale.Checked.ToString, ModuleEnum.Calibration)
+                Talbedex.Session.ProcessAuditTrailLog(TalbedexLang.LangMan.GetuniversalText("Options", "Options"), TalbedexLang.LangMan.GetuniversalText("Calibration", "Calibration"), Talbedex.Session.User.DbCode, String.Empty, TalbedexLang.LangMan.GetuniversalText("MODIFIED", "Modified"), String.Empty, String.Empty, lblAutoScale.Text, Talbedex.Session.AppSettings.Calibration.AutomaticGraphScaling, chkAutoScale.Checked.ToString, False)
             End If
             If Not Talbedex.Session.AppSettings.Calibration.ShowAverageResults = chkShowAverageResults.Checked Then
-                Talbedex.Session.ProcessAuditTrailLog(TalbedexLang.LangMan.GetuniversalText("Options", "Options"), TalbedexLang.LangMan.GetuniversalText("Calibration", "Calibration"), Talbedex.Session.User.DbCode, String.Empty, TalbedexLang.LangMan.GetuniversalText("MODIFIED", "Modified"), String.Empty, String.Empty, lblShowAverageResults.Text, Talbedex.Session.AppSettings.Calibration.ShowAverageResults, chkShowAverageResults.Checked.ToString, ModuleEnum.Calibration)
+                Talbedex.Session.ProcessAuditTrailLog(TalbedexLang.LangMan.GetuniversalText("Options", "Options"), TalbedexLang.LangMan.GetuniversalText("Calibration", "Calibration"), Talbedex.Session.User.DbCode, String.Empty, TalbedexLang.LangMan.GetuniversalText("MODIFIED", "Modified"), String.Empty, String.Empty, lblShowAverageResults.Text, Talbedex.Session.AppSettings.Calibration.ShowAverageResults, chkShowAverageResults.Checked.ToString, False)
             End If
             If Not Talbedex.Session.AppSettings.Calibration.ShowExpandedUncertainty = chkShowExpandedUncertainty.Checked Then
-                Talbedex.Session.ProcessAuditTrailLog(TalbedexLang.LangMan.GetuniversalText("Options", "Options"), TalbedexLang.LangMan.GetuniversalText("Calibration", "Calibration"), Talbedex.Session.User.DbCode, String.Empty, TalbedexLang.LangMan.GetuniversalText("MODIFIED", "Modified"), String.Empty, String.Empty, lblShowExpandedUncertainty.Text, Talbedex.Session.AppSettings.Calibration.ShowExpandedUncertainty, chkShowExpandedUncertainty.Checked.ToString, ModuleEnum.Calibration)
+                Talbedex.Session.ProcessAuditTrailLog(TalbedexLang.LangMan.GetuniversalText("Options", "Options"), TalbedexLang.LangMan.GetuniversalText("Calibration", "Calibration"), Talbedex.Session.User.DbCode, String.Empty, TalbedexLang.LangMan.GetuniversalText("MODIFIED", "Modified"), String.Empty, String.Empty, lblShowExpandedUncertainty.Text, Talbedex.Session.AppSettings.Calibration.ShowExpandedUncertainty, chkShowExpandedUncertainty.Checked.ToString, False)
             End If
             If Not Talbedex.Session.AppSettings.Calibration.IncludePlantPath = chkIncludePlantPath.Checked Then
-                Talbedex.Session.ProcessAuditTrailLog(TalbedexLang.LangMan.GetuniversalText("Options", "Options"), TalbedexLang.LangMan.GetuniversalText("Calibration", "Calibration"), Talbedex.Session.User.DbCode, String.Empty, TalbedexLang.LangMan.GetuniversalText("MODIFIED", "Modified"), String.Empty, String.Empty, lblIncludePlantPath.Text, Talbedex.Session.AppSettings.Calibration.IncludePlantPath, chkIncludePlantPath.Checked.ToString, ModuleEnum.Calibration)
+                Talbedex.Session.ProcessAuditTrailLog(TalbedexLang.LangMan.GetuniversalText("Options", "Options"), TalbedexLang.LangMan.GetuniversalText("Calibration", "Calibration"), Talbedex.Session.User.DbCode, String.Empty, TalbedexLang.LangMan.GetuniversalText("MODIFIED", "Modified"), String.Empty, String.Empty, lblIncludePlantPath.Text, Talbedex.Session.AppSettings.Calibration.IncludePlantPath, chkIncludePlantPath.Checked.ToString, False)
             End If
             ' The check compares text, not numbers. Entering "07" against a stored 7 is logged as
             ' a modification even though the value is the same.
             If Not Talbedex.Session.AppSettings.Calibration.CalibrationDayInterval.ToString = txtCalibrationDayInterval.Text Then
-                Talbedex.Session.ProcessAuditTrailLog(TalbedexLang.LangMan.GetuniversalText("Options", "Options"), TalbedexLang.LangMan.GetuniversalText("Calibration", "Calibration"), Talbedex.Session.User.DbCode, String.Empty, TalbedexLang.LangMan.GetuniversalText("MODIFIED", "Modified"), String.Empty, String.Empty, lblCalibrationDayInterval.Text, Talbedex.Session.AppSettings.Calibration.CalibrationDayInterval, txtCalibrationDayInterval.Text, ModuleEnum.Calibration)
+                Talbedex.Session.ProcessAuditTrailLog(TalbedexLang.LangMan.GetuniversalText("Options", "Options"), TalbedexLang.LangMan.GetuniversalText("Calibration", "Calibration"), Talbedex.Session.User.DbCode, String.Empty, TalbedexLang.LangMan.GetuniversalText("MODIFIED", "Modified"), String.Empty, String.Empty, lblCalibrationDayInterval.Text, Talbedex.Session.AppSettings.Calibration.CalibrationDayInterval, txtCalibrationDayInterval.Text, False)
             End If
 
             If Not Talbedex.Session.AppSettings.Calibration.AllowReceiveOnlyResults = chkAllowReceiveOnlyResults.Checked Then
-                Talbedex.Session.ProcessAuditTrailLog(TalbedexLang.LangMan.GetuniversalText("Options", "Options"), TalbedexLang.LangMan.GetuniversalText("Calibration", "Calibration"), Talbedex.Session.User.DbCode, String.Empty, TalbedexLang.LangMan.GetuniversalText("MODIFIED", "Modified"), String.Empty, String.Empty, lblAllowReceiveOnlyResults.Text, Talbedex.Session.AppSettings.Calibration.AllowReceiveOnlyResults, chkAllowReceiveOnlyResults.Checked.ToString, ModuleEnum.Calibration)
+                Talbedex.Session.ProcessAuditTrailLog(TalbedexLang.LangMan.GetuniversalText("Options", "Options"), TalbedexLang.LangMan.GetuniversalText("Calibration", "Calibration"), Talbedex.Session.User.DbCode, String.Empty, TalbedexLang.LangMan.GetuniversalText("MODIFIED", "Modified"), String.Empty, String.Empty, lblAllowReceiveOnlyResults.Text, Talbedex.Session.AppSettings.Calibration.AllowReceiveOnlyResults, chkAllowReceiveOnlyResults.Checked.ToString, False)
             End If
 
             If Not Talbedex.Session.AppSettings.Calibration.UpdateCalibratorDataFromPDA = chkUpdCalibratorFromPDA.Checked Then
-                Talbedex.Session.ProcessAuditTrailLog(TalbedexLang.LangMan.GetuniversalText("Options", "Options"), TalbedexLang.LangMan.GetuniversalText("Calibration", "Calibration"), Talbedex.Session.User.DbCode, String.Empty, TalbedexLang.LangMan.GetuniversalText("MODIFIED", "Modified"), String.Empty, String.Empty, lblUpdCalibratorFromPDA.Text, Talbedex.Session.AppSettings.Calibration.UpdateCalibratorDataFromPDA, chkUpdCalibratorFromPDA.Checked.ToString, ModuleEnum.Calibration)
+                Talbedex.Session.ProcessAuditTrailLog(TalbedexLang.LangMan.GetuniversalText("Options", "Options"), TalbedexLang.LangMan.GetuniversalText("Calibration", "Calibration"), Talbedex.Session.User.DbCode, String.Empty, TalbedexLang.LangMan.GetuniversalText("MODIFIED", "Modified"), String.Empty, String.Empty, lblUpdCalibratorFromPDA.Text, Talbedex.Session.AppSettings.Calibration.UpdateCalibratorDataFromPDA, chkUpdCalibratorFromPDA.Checked.ToString, False)
 
             End If
             If Not talbedex.Session.AppSettings.Calibration.DisplayOutputValuesByDefault = chkDefaultOuputInManualEntry.Checked Then
-                Talbedex.Session.ProcessAuditTrailLog(TalbedexLang.LangMan.GetuniversalText("Options", "Options"), TalbedexLang.LangMan.GetuniversalText("Calibration", "Calibration"), Talbedex.Session.User.DbCode, String.Empty, TalbedexLang.LangMan.GetuniversalText("MODIFIED", "Modified"), String.Empty, String.Empty, lblDefaultOuputInManualEntry.Text, Talbedex.Session.AppSettings.Calibration.DisplayOutputValuesByDefault, chkDefaultOuputInManualEntry.Checked.ToString, ModuleEnum.Calibration)
+                Talbedex.Session.ProcessAuditTrailLog(TalbedexLang.LangMan.GetuniversalText("Options", "Options"), TalbedexLang.LangMan.GetuniversalText("Calibration", "Calibration"), Talbedex.Session.User.DbCode, String.Empty, TalbedexLang.LangMan.GetuniversalText("MODIFIED", "Modified"), String.Empty, String.Empty, lblDefaultOuputInManualEntry.Text, Talbedex.Session.AppSettings.Calibration.DisplayOutputValuesByDefault, chkDefaultOuputInManualEntry.Checked.ToString, False)
 
             End If
             If Not Talbedex.Session.AppSettings.Calibration.AdditionalUncertaintyDecimals.ToString = txtUncertaintyDecimals.Text Then
-                Talbedex.Session.ProcessAuditTrailLog(TalbedexLang.LangMan.GetuniversalText("Options", "Options"), TalbedexLang.LangMan.GetuniversalText("Calibration", "Calibration"), Talbedex.Session.User.DbCode, String.Empty, TalbedexLang.LangMan.GetuniversalText("MODIFIED", "Modified"), String.Empty, String.Empty, lblUncertaintyDecimals.Text, Talbedex.Session.AppSettings.Calibration.AdditionalUncertaintyDecimals, txtUncertaintyDecimals.Text, ModuleEnum.Calibration)
+                Talbedex.Session.ProcessAuditTrailLog(TalbedexLang.LangMan.GetuniversalText("Options", "Options"), TalbedexLang.LangMan.GetuniversalText("Calibration", "Calibration"), Talbedex.Session.User.DbCode, String.Empty, TalbedexLang.LangMan.GetuniversalText("MODIFIED", "Modified"), String.Empty, String.Empty, lblUncertaintyDecimals.Text, Talbedex.Session.AppSettings.Calibration.AdditionalUncertaintyDecimals, txtUncertaintyDecimals.Text, False)
 
             End If
             If Not Talbedex.Session.AppSettings.Calibration.FormatAccordingTodValues = chkFormatAccordingTodValue.Checked Then
-                Talbedex.Session.ProcessAuditTrailLog(TalbedexLang.LangMan.GetuniversalText("Options", "Options"), TalbedexLang.LangMan.GetuniversalText("Calibration", "Calibration"), Talbedex.Session.User.DbCode, String.Empty, TalbedexLang.LangMan.GetuniversalText("MODIFIED", "Modified"), String.Empty, String.Empty, lblFormatAccordingTodValue.Text, Talbedex.Session.AppSettings.Calibration.FormatAccordingTodValues, chkFormatAccordingTodValue.Checked.ToString, ModuleEnum.Calibration)
+                Talbedex.Session.ProcessAuditTrailLog(TalbedexLang.LangMan.GetuniversalText("Options", "Options"), TalbedexLang.LangMan.GetuniversalText("Calibration", "Calibration"), Talbedex.Session.User.DbCode, String.Empty, TalbedexLang.LangMan.GetuniversalText("MODIFIED", "Modified"), String.Empty, String.Empty, lblFormatAccordingTodValue.Text, Talbedex.Session.AppSettings.Calibration.FormatAccordingTodValues, chkFormatAccordingTodValue.Checked.ToString, False)
             End If
             If Not Talbedex.Session.AppSettings.Calibration.ErrorGraphScaling = cboErrorGraphScaling.SelectedIndex Then
                 ' Old and new values are logged as item captions, e.g. stored 2 becomes "1x". The
                 ' stored index has to lie inside the item list for Items() to succeed.
-                Talbedex.Session.ProcessAuditTrailLog(TalbedexLang.LangMan.GetuniversalText("Options", "Options"), TalbedexLang.LangMan.GetuniversalText("Calibration", "Calibration"), Talbedex.Session.User.DbCode, String.Empty, TalbedexLang.LangMan.GetuniversalText("MODIFIED", "Modified"), String.Empty, String.Empty, lblErrorGraphScaling.Text, cboErrorGraphScaling.Items(Talbedex.Session.AppSettings.Calibration.ErrorGraphScaling).ToString, cboErrorGraphScaling.SelectedItem.ToString, ModuleEnum.Calibration)
+                Talbedex.Session.ProcessAuditTrailLog(TalbedexLang.LangMan.GetuniversalText("Options", "Options"), TalbedexLang.LangMan.GetuniversalText("Calibration", "Calibration"), Talbedex.Session.User.DbCode, String.Empty, TalbedexLang.LangMan.GetuniversalText("MODIFIED", "Modified"), String.Empty, String.Empty, lblErrorGraphScaling.Text, cboErrorGraphScaling.Items(Talbedex.Session.AppSettings.Calibration.ErrorGraphScaling).ToString, cboErrorGraphScaling.SelectedItem.ToString, False)
             End If
             If Not Talbedex.Session.AppSettings.Calibration.IdLenghtHandling = cboIdLenghtHandling.SelectedIndex + 1 Then
                 ' The stored value minus one turns the old 1-based setting back into an item
                 ' index, so it can be logged by caption.
-                Talbedex.Session.ProcessAuditTrailLog(TalbedexLang.LangMan.GetuniversalText("Options", "Options"), TalbedexLang.LangMan.GetuniversalText("Calibration", "Calibration"), Talbedex.Session.User.DbCode, String.Empty, TalbedexLang.LangMan.GetuniversalText("MODIFIED", "Modified"), String.Empty, String.Empty, lblIdLenghtHandling.Text, cboIdLenghtHandling.Items(Talbedex.Session.AppSettings.Calibration.IdLenghtHandling - 1).ToString, cboIdLenghtHandling.SelectedItem.ToString, ModuleEnum.Calibration)
+                Talbedex.Session.ProcessAuditTrailLog(TalbedexLang.LangMan.GetuniversalText("Options", "Options"), TalbedexLang.LangMan.GetuniversalText("Calibration", "Calibration"), Talbedex.Session.User.DbCode, String.Empty, TalbedexLang.LangMan.GetuniversalText("MODIFIED", "Modified"), String.Empty, String.Empty, lblIdLenghtHandling.Text, cboIdLenghtHandling.Items(Talbedex.Session.AppSettings.Calibration.IdLenghtHandling - 1).ToString, cboIdLenghtHandling.SelectedItem.ToString, False)
             End If
 
             If Not Talbedex.Session.AppSettings.Calibration.CalibratorSortOrder = cboCalibratorSortOrder.SelectedIndex + 1 Then
-                Talbedex.Session.ProcessAuditTrailLog(TalbedexLang.LangMan.GetuniversalText("Options", "Options"), TalbedexLang.LangMan.GetuniversalText("Calibration", "Calibration"), Talbedex.Session.User.DbCode, String.Empty, TalbedexLang.LangMan.GetuniversalText("MODIFIED", "Modified"), String.Empty, String.Empty, lblCalibratorSortOrder.Text, cboCalibratorSortOrder.Items(Talbedex.Session.AppSettings.Calibration.CalibratorSortOrder - 1).ToString, cboCalibratorSortOrder.SelectedItem.ToString, ModuleEnum.Calibration)
+                Talbedex.Session.ProcessAuditTrailLog(TalbedexLang.LangMan.GetuniversalText("Options", "Options"), TalbedexLang.LangMan.GetuniversalText("Calibration", "Calibration"), Talbedex.Session.User.DbCode, String.Empty, TalbedexLang.LangMan.GetuniversalText("MODIFIED", "Modified"), String.Empty, String.Empty, lblCalibratorSortOrder.Text, cboCalibratorSortOrder.Items(Talbedex.Session.AppSettings.Calibration.CalibratorSortOrder - 1).ToString, cboCalibratorSortOrder.SelectedItem.ToString, False)
             End If
 
             If Not Talbedex.Session.AppSettings.Calibration.SwitchPosAndFunc = chkSwapPosAndFunc.Checked Then
-                Talbedex.Session.ProcessAuditTrailLog(TalbedexLang.LangMan.GetuniversalText("Options", "Options"), TalbedexLang.LangMan.GetuniversalText("Calibration", "Calibration"), Talbedex.Session.User.DbCode, String.Empty, TalbedexLang.LangMan.GetuniversalText("MODIFIED", "Modified"), String.Empty, String.Empty, lblSwapPosAndFunc.Text, Talbedex.Session.AppSettings.Calibration.SwitchPosAndFunc, chkSwapPosAndFunc.Checked.ToString, ModuleEnum.Calibration)
+                Talbedex.Session.ProcessAuditTrailLog(TalbedexLang.LangMan.GetuniversalText("Options", "Options"), TalbedexLang.LangMan.GetuniversalText("Calibration", "Calibration"), Talbedex.Session.User.DbCode, String.Empty, TalbedexLang.LangMan.GetuniversalText("MODIFIED", "Modified"), String.Empty, String.Empty, lblSwapPosAndFunc.Text, Talbedex.Session.AppSettings.Calibration.SwitchPosAndFunc, chkSwapPosAndFunc.Checked.ToString, False)
             End If
 
             ' Uses the same mapping as the save below, so an unchanged checkbox is never logged.
             If Not Talbedex.Session.AppSettings.Calibration.CalibratorOverdue = GetOverdueWarningEnum(chkCalibratorOverdue.Checked) Then
-                Talbedex.Session.ProcessAuditTrailLog(TalbedexLang.LangMan.GetuniversalText("Options", "Options"), TalbedexLang.LangMan.GetuniversalText("Calibration", "Calibration"), Talbedex.Session.User.DbCode, String.Empty, TalbedexLang.LangMan.GetuniversalText("MODIFIED", "Modified"), String.Empty, String.Empty, lblCalibratorOverdue.Text, Talbedex.Session.AppSettings.Calibration.CalibratorOverdue, GetOverdueWarningEnum(chkCalibratorOverdue.Checked).ToString, ModuleEnum.Calibration)
+                Talbedex.Session.ProcessAuditTrailLog(TalbedexLang.LangMan.GetuniversalText("Options", "Options"), TalbedexLang.LangMan.GetuniversalText("Calibration", "Calibration"), Talbedex.Session.User.DbCode, String.Empty, TalbedexLang.LangMan.GetuniversalText("MODIFIED", "Modified"), String.Empty, String.Empty, lblCalibratorOverdue.Text, Talbedex.Session.AppSettings.Calibration.CalibratorOverdue, GetOverdueWarningEnum(chkCalibratorOverdue.Checked).ToString, False)
             End If
 
             If Not Talbedex.Session.AppSettings.Calibration.DbNameFirstLevelInPlantPath = chkDbNameFirstLevelInPlantPath.Checked Then
-                Talbedex.Session.ProcessAuditTrailLog(TalbedexLang.LangMan.GetuniversalText("Options", "Options"), TalbedexLang.LangMan.GetuniversalText("Calibration", "Calibration"), Talbedex.Session.User.DbCode, String.Empty, TalbedexLang.LangMan.GetuniversalText("MODIFIED", "Modified"), String.Empty, String.Empty, lblDbNameFirstLevelInPlantPath.Text, Talbedex.Session.AppSettings.Calibration.DbNameFirstLevelInPlantPath, chkDbNameFirstLevelInPlantPath.Checked.ToString, ModuleEnum.Calibration)
+                Talbedex.Session.ProcessAuditTrailLog(TalbedexLang.LangMan.GetuniversalText("Options", "Options"), TalbedexLang.LangMan.GetuniversalText("Calibration", "Calibration"), Talbedex.Session.User.DbCode, String.Empty, TalbedexLang.LangMan.GetuniversalText("MODIFIED", "Modified"), String.Empty, String.Empty, lblDbNameFirstLevelInPlantPath.Text, Talbedex.Session.AppSettings.Calibration.DbNameFirstLevelInPlantPath, chkDbNameFirstLevelInPlantPath.Checked.ToString, False)
             End If
 
             If Not Talbedex.Session.AppSettings.Calibration.DenyPointSkipping = chkDenyPointSkip.Checked Then
-                Talbedex.Session.ProcessAuditTrailLog(TalbedexLang.LangMan.GetuniversalText("Options", "Options"), TalbedexLang.LangMan.GetuniversalText("Calibration", "Calibration"), Talbedex.Session.User.DbCode, String.Empty, TalbedexLang.LangMan.GetuniversalText("MODIFIED", "Modified"), String.Empty, String.Empty, lblDenyPointSkip.Text, Talbedex.Session.AppSettings.Calibration.DenyPointSkipping, chkDenyPointSkip.Checked.ToString, ModuleEnum.Calibration)
+                Talbedex.Session.ProcessAuditTrailLog(TalbedexLang.LangMan.GetuniversalText("Options", "Options"), TalbedexLang.LangMan.GetuniversalText("Calibration", "Calibration"), Talbedex.Session.User.DbCode, String.Empty, TalbedexLang.LangMan.GetuniversalText("MODIFIED", "Modified"), String.Empty, String.Empty, lblDenyPointSkip.Text, Talbedex.Session.AppSettings.Calibration.DenyPointSkipping, chkDenyPointSkip.Checked.ToString, False)
             End If
 
             If Not Talbedex.Session.AppSettings.Calibration.RequireAbnormalPointNote = chkRequirePointNote.Checked Then
-                Talbedex.Session.ProcessAuditTrailLog(TalbedexLang.LangMan.GetuniversalText("Options", "Options"), TalbedexLang.LangMan.GetuniversalText("Calibration", "Calibration"), Talbedex.Session.User.DbCode, String.Empty, TalbedexLang.LangMan.GetuniversalText("MODIFIED", "Modified"), String.Empty, String.Empty, lblRequirePointNote.Text, Talbedex.Session.AppSettings.Calibration.RequireAbnormalPointNote, chkRequirePointNote.Checked.ToString, ModuleEnum.Calibration)
+                Talbedex.Session.ProcessAuditTrailLog(TalbedexLang.LangMan.GetuniversalText("Options", "Options"), TalbedexLang.LangMan.GetuniversalText("Calibration", "Calibration"), Talbedex.Session.User.DbCode, String.Empty, TalbedexLang.LangMan.GetuniversalText("MODIFIED", "Modified"), String.Empty, String.Empty, lblRequirePointNote.Text, Talbedex.Session.AppSettings.Calibration.RequireAbnormalPointNote, chkRequirePointNote.Checked.ToString, False)
             End If
 
             If Not Talbedex.Session.AppSettings.Calibration.ChronologicalValidation = chkChronologicalValidation.Checked Then
-                Talbedex.Session.ProcessAuditTrailLog(TalbedexLang.LangMan.GetuniversalText("Options", "Options"), TalbedexLang.LangMan.GetuniversalText("Calibration", "Calibration"), Talbedex.Session.User.DbCode, String.Empty, TalbedexLang.LangMan.GetuniversalText("MODIFIED", "Modified"), String.Empty, String.Empty, lblChronologicalValidation.Text, Talbedex.Session.AppSettings.Calibration.ChronologicalValidation, chkChronologicalValidation.Checked.ToString, ModuleEnum.Calibration)
+                Talbedex.Session.ProcessAuditTrailLog(TalbedexLang.LangMan.GetuniversalText("Options", "Options"), TalbedexLang.LangMan.GetuniversalText("Calibration", "Calibration"), Talbedex.Session.User.DbCode, String.Empty, TalbedexLang.LangMan.GetuniversalText("MODIFIED", "Modified"), String.Empty, String.Empty, lblChronologicalValidation.Text, Talbedex.Session.AppSettings.Calibration.ChronologicalValidation, chkChronologicalValidation.Checked.ToString, False)
             End If
         End If
 
@@ -325,7 +325,7 @@ Partial Public Class OptCalibration
     ''' </summary>
     Private Function GetOverdueWarningEnum(ByVal checked As Boolean) As Constants.CalibratorOverdueWarning
         If checked Then
-            Return Constants.CalibratorOverdueWarning.Active
+            Return Constants.CalibratorOverdueWarning.YES
         Else
             Return Constants.CalibratorOverdueWarning.Default
         End If

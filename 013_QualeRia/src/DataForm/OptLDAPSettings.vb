@@ -254,7 +254,7 @@ Partial Public Class OptLDAPSettings
                                              LangMan.GetuniversalText("LDAP", "LDAP"),
                                              Session.User.DbCode, "", LangMan.GetuniversalText("MODIFIED", "Modified"),
                                              "", "", chkLDAP.Text, Session.AppSettings.LDAP.UseLDAPAuthentication,
-                                             chkLDAP.Checked.ToString())
+                                             chkLDAP.Checked.ToString(), False)
             End If
 
             If Not Session.AppSettings.LDAP.UseLDAPServerSettings = chkLDAPServerSettings.Checked Then
@@ -263,7 +263,7 @@ Partial Public Class OptLDAPSettings
                                              Session.User.DbCode, "", LangMan.GetuniversalText("MODIFIED", "Modified"),
                                              "", "", chkLDAPServerSettings.Text,
                                              Session.AppSettings.LDAP.UseLDAPServerSettings,
-                                             chkLDAPServerSettings.Checked.ToString())
+                                             chkLDAPServerSettings.Checked.ToString(), False)
             End If
 
             If Not Session.AppSettings.LDAP.LDAPServer = txtServerName.Text Then
@@ -271,7 +271,7 @@ Partial Public Class OptLDAPSettings
                                              LangMan.GetuniversalText("LDAPServerSettings", "LDAP Server Settings"),
                                              Session.User.DbCode, "", LangMan.GetuniversalText("MODIFIED", "Modified"),
                                              "", "", lblServerName.Text,
-                                             Session.AppSettings.LDAP.LDAPServer, txtServerName.Text.ToString())
+                                             Session.AppSettings.LDAP.LDAPServer, txtServerName.Text.ToString(), False)
             End If
 
             If Not Session.AppSettings.LDAP.LDAPDomainComponent = txtDC.Text Then
@@ -279,7 +279,7 @@ Partial Public Class OptLDAPSettings
                                              LangMan.GetuniversalText("LDAPServerSettings", "LDAP Server Settings"),
                                              Session.User.DbCode, "", LangMan.GetuniversalText("MODIFIED", "Modified"),
                                              "", "", lblDomainComponent.Text,
-                                             Session.AppSettings.LDAP.LDAPDomainComponent, txtDC.Text.ToString())
+                                             Session.AppSettings.LDAP.LDAPDomainComponent, txtDC.Text.ToString(), False)
             End If
 
             If Not Session.AppSettings.LDAP.LDAPPasswordPort = txtPort.Text Then
@@ -287,7 +287,7 @@ Partial Public Class OptLDAPSettings
                                              LangMan.GetuniversalText("LDAP", "LDAP"),
                                              Session.User.DbCode, "", LangMan.GetuniversalText("MODIFIED", "Modified"),
                                              "", "", lblPort.Text,
-                                             Session.AppSettings.LDAP.LDAPPasswordPort, txtPort.Text.ToString())
+                                             Session.AppSettings.LDAP.LDAPPasswordPort, txtPort.Text.ToString(), False)
             End If
 
             If Not Session.AppSettings.LDAP.LDAPSearchFilter = txtSearchFilter.Text Then
@@ -296,7 +296,7 @@ Partial Public Class OptLDAPSettings
                                              Session.User.DbCode, "", LangMan.GetuniversalText("MODIFIED", "Modified"),
                                              "", "", lblSearchFilter.Text,
                                              Session.AppSettings.LDAP.LDAPSearchFilter,
-                                             txtSearchFilter.Text.ToString())
+                                             txtSearchFilter.Text.ToString(), False)
             End If
 
             If Not Session.AppSettings.LDAP.LDAPSSL = chkSSL.Checked Then
@@ -304,7 +304,7 @@ Partial Public Class OptLDAPSettings
                                              LangMan.GetuniversalText("LDAP", "LDAP"),
                                              Session.User.DbCode, "", LangMan.GetuniversalText("MODIFIED", "Modified"),
                                              "", "", chkSSL.Text,
-                                             Session.AppSettings.LDAP.LDAPSSL, chkSSL.Checked.ToString())
+                                             Session.AppSettings.LDAP.LDAPSSL, chkSSL.Checked.ToString(), False)
             End If
 
             If Not Session.AppSettings.LDAP.LDAPConAuthType = cboAuthType.Text Then
@@ -312,7 +312,7 @@ Partial Public Class OptLDAPSettings
                                              LangMan.GetuniversalText("LDAP", "LDAP"),
                                              Session.User.DbCode, "", LangMan.GetuniversalText("MODIFIED", "Modified"),
                                              "", "", lblAuthenticationType.Text,
-                                             Session.AppSettings.LDAP.LDAPConAuthType, cboAuthType.Text.ToString())
+                                             Session.AppSettings.LDAP.LDAPConAuthType, cboAuthType.Text.ToString(), False)
             End If
 
             If Not Session.AppSettings.LDAP.LDAPServerUserID = txtServerUserName.Text Then
@@ -321,7 +321,7 @@ Partial Public Class OptLDAPSettings
                                              Session.User.DbCode, "", LangMan.GetuniversalText("MODIFIED", "Modified"),
                                              "", "", lbServerUserName.Text,
                                              Session.AppSettings.LDAP.LDAPServerUserID,
-                                             txtServerUserName.Text.ToString())
+                                             txtServerUserName.Text.ToString(), False)
             End If
 
             ' Nothing is logged when both the stored and the entered password are empty. The
@@ -332,7 +332,7 @@ Partial Public Class OptLDAPSettings
                                                  LangMan.GetuniversalText("LDAPServerSettings", "LDAP Server Settings"),
                                                  Session.User.DbCode, "", LangMan.GetuniversalText("MODIFIED", "Modified"),
                                                  "", "", lblServerPassword.Text,
-                                                 "***", "***")
+                                                 "***", "***", False)
                 End If
 
             End If

@@ -604,7 +604,7 @@ Partial Class PosView
         Me.DocumentLinkView.Location = New System.Drawing.Point(0, 703)
         Me.DocumentLinkView.Name = "DocumentLinkView"
         Me.DocumentLinkView.parentCode = CType(0, Short)
-        Me.DocumentLinkView.parentTypeCode = ValtaRa.Constants.ParentTypes.NONE
+        Me.DocumentLinkView.parentTypeCode = ValtaRa.Constants.ParentTypes.UNDEFINED
         Me.DocumentLinkView.Size = New System.Drawing.Size(604, 134)
         Me.DocumentLinkView.TabIndex = 56
         '
@@ -1170,7 +1170,7 @@ Partial Class PosView
         Me.SignatureView1.HiddenFieldServices = Nothing
         Me.SignatureView1.Location = New System.Drawing.Point(0, 841)
         Me.SignatureView1.Name = "SignatureView1"
-        Me.SignatureView1.SignatureParent = ValleRo.BxConst.QSignatureTargets.POSITION
+        Me.SignatureView1.SignatureParent = ValleRo.BxConst.QSignatureTargets.POSCODE
         Me.SignatureView1.Size = New System.Drawing.Size(604, 120)
         Me.SignatureView1.TabIndex = 57
         '

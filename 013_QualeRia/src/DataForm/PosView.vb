@@ -47,7 +47,7 @@ Partial Public Class PosView
         cboPositionOwnerGroup.BxListSource = PosViewData1.PersonGroupList
         cboPositionOwnerPerson.BxListSource = PosViewData1.PersonList
 
-        Me.BxElectronicSignatureTarget = QSignatureTargets.POSITION
+        Me.BxElectronicSignatureTarget = QSignatureTargets.POSCODE
 
         SignStatusList.Session = Talbedex.Session
         If Talbedex.Session.AppSettings.AuditTrail.ElectronicSignature Then
@@ -59,7 +59,7 @@ Partial Public Class PosView
         ' Either right enables the sign button.
         SignatureView1.SignButtonEnabled = (Talbedex.Session.ActionAllowed(ValleRo.ActionLimitTypes.QMSPOSSIGN) _
                                             Or Talbedex.Session.ActionAllowed(ValleRo.ActionLimitTypes.QMSVIEWSIGNATURE))
-        Me.DocumentLinkView.Visible = Talbedex.Session.ActionAllowed(ActionLimitTypes.QMSDOCLINK)
+        Me.DocumentLinkView.Visible = Talbedex.Session.ActionAllowed(BrideLia.ActionCodes.DOCUMENT_LINK_VIEW)
         '26.11 changes for fref 3330
         txtAccessibility.Visible = PosViewData1.IsAccessibilityViewAllowed()
         butAccessibility.Visible = txtAccessibility.Visible
@@ -203,7 +203,7 @@ Partial Public Class PosView
                         ' signature or none does. That keeps alSignatures in the same order as
                         ' lstDev.
                         If Not Me.BxElectronicSignatureClientEmbedder Is Nothing Then
-                            alSignatures.Add(Me.BxElectronicSignatureClientEmbedder.VerifySignature(ApproveTypes.ACTIVATION, QSignatureTargets.DEVICE, PosViewData1.GetDeviceID(dev)))
+                            alSignatures.Add(Me.BxElectronicSignatureClientEmbedder.VerifySignature(ApproveTypes.ACTIVATION, QSignatureTargets.DEVCODE, PosViewData1.GetDeviceID(dev)))
                         End If
                     Next
                 End If
@@ -534,7 +534,7 @@ Partial Public Class PosView
             End If
             ' Lacking device-delete rights cancels the whole delete, including the position, not
             ' just the devices.
-            If delDevices AndAlso Not Talbedex.Session.ActionAllowed(ValleRo.ActionLimitTypes.QMSDELDEV) Then
+            If delDevices AndAlso Not Talbedex.Session.ActionAllowed(BrideLia.ActionCodes.DEVICE_DELETE) Then
                 sChk = LangMan.GetuniversalText("delete_item", "Delete item")
                 sMsg = LangMan.GetDialogText("device_deletion_denied", "You are not allowed to delete devices. Operation Canceled.")
                 MessageBox.Show(sMsg, sChk, MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -545,7 +545,7 @@ Partial Public Class PosView
             If Talbedex.Session.AppSettings.AuditTrail.ElectronicSignature Then
                 ' The position signature comes first. The device signatures are asked for only if
                 ' it succeeds.
-                bSave = Talbedex.SaveElectronicSignature(QSignatureTargets.POSITION, PosViewData1.PosObj.PosCode, 0)
+                bSave = Talbedex.SaveElectronicSignature(QSignatureTargets.POSCODE, PosViewData1.PosObj.PosCode, 0)
             Else
                 bSave = True
             End If
@@ -556,7 +556,7 @@ Partial Public Class PosView
                     For Each dev As Integer In lstDev
                         ' bSave is overwritten on each pass, so only the last device's result
                         ' decides whether the delete runs.
-                        bSave = Talbedex.SaveElectronicSignature(QSignatureTargets.DEVICE, dev, 0)
+                        bSave = Talbedex.SaveElectronicSignature(QSignatureTargets.DEVCODE, dev, 0)
                     Next
                 End If
 

@@ -30,7 +30,6 @@ Public Class QueryCalibratorDueForCalView
         cboIntervalUnit.Enabled = False
         Controls.AddRange(New System.Windows.Forms.Control() {lblInterval, txtInterval, cboIntervalUnit})
 
-        unitList.Quantity = ValtaRa.Constants.Quantities.TimeInterval
         unitList.QuantityCode = -5
         unitList.Session = Talbedex.Session
         cboIntervalUnit.Items.AddRange(unitList.GetObjects())

@@ -55,6 +55,21 @@ Partial Public Class ResultProperties
         CalnProcedure = calProc
     End Sub
 
+    ''' <summary>
+    ''' The input and the output of the stored procedure's function, which RecalculateUncertainties reads.
+    ''' </summary>
+    Private ReadOnly Property Input() As ValtaRa.IOBlock
+        Get
+            Return CalnProcedure.InstruFunction.Input
+        End Get
+    End Property
+
+    Private ReadOnly Property Output() As ValtaRa.IOBlock
+        Get
+            Return CalnProcedure.InstruFunction.Output
+        End Get
+    End Property
+
 #Region "Constructor & Destructor"
 
     Public Sub New()

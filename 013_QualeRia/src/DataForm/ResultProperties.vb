@@ -122,7 +122,7 @@ Partial Public Class ResultProperties
     Protected WithEvents UnitList2 As BrideLia.DataAware.UnitList
     Protected WithEvents cboPressUnit As RenmeNia.DtComboBox
     Protected WithEvents txtEnvPress As RenmeNia.DtTextBox
-    Protected WithEvents ResultPropertyViewData1 As BrideLia.DataAware.ResultPropertyViewData
+    Friend WithEvents ResultPropertyViewData1 As BrideLia.DataAware.ResultPropertyViewData
     Protected WithEvents lblFree1 As JalriZo.Label
     Protected WithEvents lblFree2 As JalriZo.Label
     Protected WithEvents lblFree3 As JalriZo.Label

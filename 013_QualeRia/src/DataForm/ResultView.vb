@@ -106,7 +106,7 @@ Partial Public Class ResultView
 
         Dim samOptions As VeltaRia.TOptions
 
-        samOptions = BrideLia.Session.GetSAMModuleOptions
+        samOptions = Session.GetSAMModuleOptions
 
         Dim nCalibrateRepeats As Integer = 0
         Dim nConfirmationRepeats As Integer = 0
@@ -157,7 +157,7 @@ Partial Public Class ResultView
 
         resultViewIndex = 0
 
-        If Not ResultView.InstruFunction.EventClass = Constants.EventClasses.CheckList Then
+        If Not ResultView.InstruFunction.EventClass = Constants.EventClasses.EVT_CHKL Then
             If graphView Is Nothing Then
                 graphView = New ResultGraphUI
             End If
@@ -259,7 +259,7 @@ Partial Public Class ResultView
                       ResultRegularProperty).SetData(repeatResult, ResultView.CalnProcedure)
                 Me.ShowView(regularPropertyView(resultViewIndex))
 
-            ElseIf ResultView.InstruFunction.EventClass = Constants.EventClasses.CheckList Then
+            ElseIf ResultView.InstruFunction.EventClass = Constants.EventClasses.EVT_CHKL Then
                 CType(checkListPropertyView(resultViewIndex), CheckListView).AutoSize = True
                 CType(checkListPropertyView(resultViewIndex), CheckListView).AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink
                 CType(checkListPropertyView(resultViewIndex), CheckListView).CheckListPassed = repeatResult.Passed
@@ -363,7 +363,7 @@ Partial Public Class ResultView
         RemoveHandler signatureView.BxElectronicSignatureAddedEvent, AddressOf BxElectronicSignatureAddedEventHandler
         AddHandler signatureView.BxElectronicSignatureAddedEvent, AddressOf BxElectronicSignatureAddedEventHandler
         signatureView.BxParentControlled = False
-        signatureView.SignatureParent = BxConst.QSignatureTargets.eventresults
+        signatureView.SignatureParent = BxConst.QSignatureTargets.EVENTCODE
         signatureView.dbCode = ResultViewData1.ResultObj.EventCode
         signatureView.BxUpdateFromSource()
         ' The sign button needs either of the two permission codes, and is enabled only while the
@@ -375,13 +375,13 @@ Partial Public Class ResultView
 
         If Not ResultViewData1.ResultObj Is Nothing Then
             DocumentLinkView.parentCode = ResultViewData1.ResultObj.EventCode
-            DocumentLinkView.parentTypeCode = Constants.ParentTypes.ParentIsEventHistory
+            DocumentLinkView.parentTypeCode = Constants.ParentTypes.EVENTHISTORY
             DocumentLinkView.BxUpdateFromSource()
         End If
         Me.panContainer.Visible = True
         ' A checklist view scrolls to its last control and returns early, skipping the
         ' panContainer.Select at the end.
-        If ResultView.InstruFunction.EventClass = Constants.EventClasses.CheckList Then
+        If ResultView.InstruFunction.EventClass = Constants.EventClasses.EVT_CHKL Then
             If panContainer.Controls.Count > 0 Then
                 panContainer.AutoScroll = True
                 panContainer.Controls(panContainer.Controls.Count - 1).Select()
@@ -413,7 +413,7 @@ Partial Public Class ResultView
             End If
             CType(resultGridView(repeatCounter),
                       ResultRegularGridUI).SetShowExpandedUncertainty(
-                          Not BrideLia.Session.GetSAMModuleOptions.OptionLightVersion And
+                          Not Session.GetSAMModuleOptions.OptionLightVersion And
                           Session.AppSettings.Calibration.ShowExpandedUncertainty
             )
             CType(resultGridView(repeatCounter),
@@ -576,11 +576,11 @@ Partial Public Class ResultView
             MyBase.BeginEdit()
 
             For Each contControls In panContainer.Controls
-                If TypeOf contControls Is DtViewBase Then
+                If TypeOf contControls Is RenmeNia.DtViewBase Then
                     ' Only children that run their own edit cycle are started here; the base call
                     ' covers the rest.
-                    If Not CType(contControls, DtViewBase).BxParentControlled Then
-                        CType(contControls, DtViewBase).BeginEdit()
+                    If Not CType(contControls, RenmeNia.DtViewBase).BxParentControlled Then
+                        CType(contControls, RenmeNia.DtViewBase).BeginEdit()
                     End If
                 End If
             Next
@@ -636,8 +636,8 @@ Partial Public Class ResultView
 
                 Try
                     signature = BxElectronicSignatureClientEmbedder.VerifySignature(BxConst.ApproveTypes.QC_Approve,
-                                                                                    BxConst.QSignatureTargets.eventresults,
-                                                                                    Session.SignatureTarget(BxConst.QSignatureTargets.eventresults, ResultViewData1.ResultObj.EventCode))
+                                                                                    BxConst.QSignatureTargets.EVENTCODE,
+                                                                                    Session.SignatureTarget(BxConst.QSignatureTargets.EVENTCODE, ResultViewData1.ResultObj.EventCode))
 
                 Catch ex As ValleRo.BxSignatureException
                     CancelEdit()
@@ -656,10 +656,10 @@ Partial Public Class ResultView
             BxViewID = resultViewDat.Time.ToString
 
             For Each contControls In panContainer.Controls
-                If TypeOf contControls Is DtViewBase Then
+                If TypeOf contControls Is RenmeNia.DtViewBase Then
                     ' Every child view is ended here, including parent-controlled ones.
                     ' BeginEdit starts only the children that are not parent-controlled.
-                    CType(contControls, DtViewBase).EndEdit()
+                    CType(contControls, RenmeNia.DtViewBase).EndEdit()
                 End If
             Next
 
@@ -679,7 +679,7 @@ Partial Public Class ResultView
                     LangMan.GetuniversalText("MODIFIED", "Modified"), txtPosWONumber.Text,
                     ResultSummaryUI1.PosWONumber,
                     LangMan.GetFormText("ResultSummaryUI1", "lblPosWoNumber", "Position Work Order Number", TalbedexLang.LangMan.ReturnTextTypes.TextOnly),
-                    ResultSummaryUI1.PosWONumber, txtPosWONumber.Text
+                    ResultSummaryUI1.PosWONumber, txtPosWONumber.Text, False
                 )
             End If
 
@@ -694,7 +694,7 @@ Partial Public Class ResultView
                     LangMan.GetuniversalText("MODIFIED", "Modified"), txtProcWONumber.Text,
                     ResultSummaryUI1.ProcWONumber,
                     LangMan.GetFormText("ResultSummaryUI1", "lblProcWONumber", "Procedure Work Order Number", TalbedexLang.LangMan.ReturnTextTypes.TextOnly),
-                    ResultSummaryUI1.ProcWONumber, txtProcWONumber.Text
+                    ResultSummaryUI1.ProcWONumber, txtProcWONumber.Text, False
                 )
             End If
 
@@ -726,7 +726,7 @@ Partial Public Class ResultView
                 Dim inUseCalibratorList As CalibratorList = Talbedex.Session.GetCalibratorServices _
                     .GetCalibratorsList(False, True, True, Constants.CalibratorSortOrder.sortBySymbol)
 
-                For Each calibrator As Calibrator In inUseCalibratorList
+                For Each calibrator As ValtaRa.Calibrator In inUseCalibratorList
                     _calibratorList.Add(calibrator)
                 Next
 
@@ -814,12 +814,12 @@ Partial Public Class ResultView
                     Dim s As New RenleRo.Signature("", ResultViewData1.ResultObj.EventCode)
                     s.Approved = False
                     s.SignedByID = Session.User.UserID
-                    Session.SaveSignature(BxConst.ApproveTypes.Peer_Approve, BxConst.QSignatureTargets.eventresults, s)
+                    Session.SaveSignature(BxConst.ApproveTypes.Peer_Approve, BxConst.QSignatureTargets.EVENTCODE, s)
                 End If
             End If
 
             If Not ResultViewData1.ResultObj Is Nothing Then DocumentLinkView.parentCode = ResultViewData1.ResultObj.EventCode
-            DocumentLinkView.parentTypeCode = Constants.ParentTypes.ParentIsEventHistory
+            DocumentLinkView.parentTypeCode = Constants.ParentTypes.EVENTHISTORY
 
             ' Documents are saved only if the link view reports changes, and the list is reloaded
             ' after saving.
@@ -844,8 +844,8 @@ Partial Public Class ResultView
             ' and refresh data in the calling code. Returning to edit state 
             ' is better as user can try again.
             For Each contControls In panContainer.Controls
-                If TypeOf contControls Is DtViewBase AndAlso Not CType(contControls, DtViewBase).BxParentControlled Then
-                    CType(contControls, DtViewBase).setEditActiveFlag(True)
+                If TypeOf contControls Is RenmeNia.DtViewBase AndAlso Not CType(contControls, RenmeNia.DtViewBase).BxParentControlled Then
+                    CType(contControls, RenmeNia.DtViewBase).setEditActiveFlag(True)
                 End If
             Next
             Throw ex
@@ -881,8 +881,8 @@ Partial Public Class ResultView
             MyBase.CancelEdit()
 
             For Each contControls In panContainer.Controls
-                If TypeOf contControls Is DtViewBase Then
-                    CType(contControls, DtViewBase).CancelEdit()
+                If TypeOf contControls Is RenmeNia.DtViewBase Then
+                    CType(contControls, RenmeNia.DtViewBase).CancelEdit()
                 End If
             Next
             txtCertNo.SendToBack()
@@ -955,9 +955,9 @@ Partial Public Class ResultView
         Dim contControl As System.Windows.Forms.Control
 
         For Each contControl In panContainer.Controls
-            If TypeOf contControl Is DtViewBase Then
+            If TypeOf contControl Is RenmeNia.DtViewBase Then
 
-                If Not CType(contControl, DtViewBase).BxParentControlled Then
+                If Not CType(contControl, RenmeNia.DtViewBase).BxParentControlled Then
                     ' First we check for condition if result is an average.
                     Dim checkControl As Boolean = True
 
@@ -972,7 +972,7 @@ Partial Public Class ResultView
 
                     ' We expect control to contain valid data.
                     If (checkControl) Then
-                        If Not CType(contControl, DtViewBase).BxIsDataValid Then
+                        If Not CType(contControl, RenmeNia.DtViewBase).BxIsDataValid Then
                             ' Size limit exceeded or a value is missing, we cannot continue.
                             Return False
                         End If
@@ -1058,7 +1058,7 @@ Partial Public Class ResultView
         If MyBase.ConfirmDelete Then
             Dim bSignatured = False
             If Session.AppSettings.AuditTrail.ElectronicSignature Then
-                bSignatured = Talbedex.SaveElectronicSignature(BxConst.QSignatureTargets.eventresults, ResultViewData1.ResultObj.EventCode)
+                bSignatured = Talbedex.SaveElectronicSignature(BxConst.QSignatureTargets.EVENTCODE, ResultViewData1.ResultObj.EventCode)
             Else
                 bSignatured = True
             End If
@@ -1074,7 +1074,7 @@ Partial Public Class ResultView
     ''' the result is locked; the trees are refreshed only when ResultLock reports that it locked.
     ''' </summary>
     Public Sub BxElectronicSignatureAddedEventHandler(target As BxConst.QSignatureTargets, databaseCode As Integer, approved As Boolean)
-        If target = BxConst.QSignatureTargets.eventresults And approved = True Then
+        If target = BxConst.QSignatureTargets.EVENTCODE And approved = True Then
             'Result is created so work order state must be moved ahead of created state.
             Talbedex.UpdateWorkOrderStatusForResultIfNeeded(databaseCode)
             If Talbedex.ResultLock(databaseCode) Then

@@ -72,7 +72,7 @@ Public Class SignatureView : Inherits RenmeNia.DtViewBase
         InitApproveMode()
     End Sub
 
-    Private _approveType As ApproveTypes = ApproveTypes.Approve
+    Private _approveType As ApproveTypes = ApproveTypes.RegularApprove
     Public Property ApproveType() As ApproveTypes
         Get
             Return _approveType
@@ -92,11 +92,11 @@ Public Class SignatureView : Inherits RenmeNia.DtViewBase
         'always reset
         SignatureEllaLinListView.Clear()
         Select Case _approveType
-            Case ApproveTypes.Approve
+            Case ApproveTypes.RegularApprove
                 SignatureEllaLinListView.Columns.AddRange(New System.Windows.Forms.ColumnHeader() {Me.ColumnHeader5, Me.ColumnHeader6, Me.ColumnHeader7, Me.ColumnHeader8})
                 Me.BxCaption = TalbedexLang.LangMan.GetFormText("SignatureView1", "TitleApprovals", "Approvals", TalbedexLang.LangMan.ReturnTextTypes.ufmButtonCaption_or_ufmSystemCaption)
                 butSign.Text = TalbedexLang.LangMan.GetFormText("SignatureView1", "ButtonApprove", "Approve...", TalbedexLang.LangMan.ReturnTextTypes.ufmButtonCaption_or_ufmSystemCaption)
-            Case ApproveTypes.Sign
+            Case ApproveTypes.ElectronicSignature
                 SignatureEllaLinListView.Columns.AddRange(New System.Windows.Forms.ColumnHeader() {Me.ColumnHeader1, Me.ColumnHeader2, Me.ColumnHeader3, Me.ColumnHeader4, Me.ColumnHeader5, Me.ColumnHeader6, Me.ColumnHeader7, Me.ColumnHeader8})
                 Me.BxCaption = TalbedexLang.LangMan.GetFormText("SignatureView1", "TitleSignatures", "Signatures", TalbedexLang.LangMan.ReturnTextTypes.ufmButtonCaption_or_ufmSystemCaption)
                 butSign.Text = TalbedexLang.LangMan.GetFormText("SignatureView1", "ButtonSign", "Sign...", TalbedexLang.LangMan.ReturnTextTypes.ufmButtonCaption_or_ufmSystemCaption)
@@ -138,7 +138,7 @@ Public Class SignatureView : Inherits RenmeNia.DtViewBase
         If Not bxObjects Is Nothing Then
             For Each signature In bxObjects
                 'first column with dummy text will only be filled with signatureversion
-                If _approveType = ApproveTypes.Sign Then
+                If _approveType = ApproveTypes.ElectronicSignature Then
                     SignatureEllaLinListView.Items.Add(New FenlaTec.List.CarrierItem(signature))
                     ' Without this, the list uses the item's style for every cell and ignores the
                     ' colour and font set on single subitems.
@@ -167,7 +167,7 @@ Public Class SignatureView : Inherits RenmeNia.DtViewBase
                     ' In Sign mode this bolds subitem 0 and subitems 1 to 5: version, status,
                     ' approved, time and ID. In Approve mode the cells are time, ID, name and
                     ' title, so only time and ID are bolded.
-                    If _approveType = ApproveTypes.Sign Then
+                    If _approveType = ApproveTypes.ElectronicSignature Then
                         'showing that this is approved
                         SignatureEllaLinListView.Items(i).SubItems.Item(0).Font = New System.Drawing.Font(SignatureEllaLinListView.Items(i).SubItems.Item(0).Font, FontStyle.Bold Or FontStyle.Underline)
                         'showing that this is approved

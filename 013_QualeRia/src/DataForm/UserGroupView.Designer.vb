@@ -78,7 +78,7 @@ Partial Class UserGroupView
         Me.DocumentLinkView.BxCaptionStyle = JalriZo.DtViewBase.CaptionStyles.Normal
         Me.DocumentLinkView.BxDataSource = Nothing
         Me.DocumentLinkView.BxElectronicSignatureClientEmbedder = Nothing
-        Me.DocumentLinkView.BxElectronicSignatureTarget = ValleRo.BxConst.QSignatureTargets.BxENone
+        Me.DocumentLinkView.BxElectronicSignatureTarget = ValleRo.BxConst.QSignatureTargets.NONE
         Me.DocumentLinkView.BxExternalDataValidator = Nothing
         Me.DocumentLinkView.BxHelpURL = Nothing
         Me.DocumentLinkView.BxParallelField = Nothing

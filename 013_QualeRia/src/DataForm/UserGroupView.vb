@@ -46,7 +46,7 @@ Public Class UserGroupView
         If UserGroupViewData1.UserGroupObj IsNot Nothing Then
             DocumentLinkView.parentCode = UserGroupViewData1.UserGroupObj.DbCode
         End If
-        DocumentLinkView.parentTypeCode = Constants.ParentTypes.BxEUserGroup
+        DocumentLinkView.parentTypeCode = Constants.ParentTypes.PERSONGROUP
         ' Document links are written only when they changed, then reloaded from the stored state.
         If DocumentLinkView.DocumentDataChanged Then
             DocumentLinkView.DocumentLinkList.SaveDocumentList(DocumentLinkView.GetDeleteDocumentLinkList, DocumentLinkView.GetUpdateDocumentLinkList _
@@ -63,7 +63,7 @@ Public Class UserGroupView
         ' Without a group object the document list is left as it was.
         If UserGroupViewData1.UserGroupObj IsNot Nothing Then
             DocumentLinkView.parentCode = UserGroupViewData1.UserGroupObj.DbCode
-            DocumentLinkView.parentTypeCode = Constants.ParentTypes.BxEUserGroup
+            DocumentLinkView.parentTypeCode = Constants.ParentTypes.PERSONGROUP
             DocumentLinkView.BxUpdateFromSource()
         End If
     End Sub

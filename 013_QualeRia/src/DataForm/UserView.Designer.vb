@@ -484,7 +484,7 @@ Partial Class UserView
         Me.DocumentLinkView.Location = New System.Drawing.Point(0, 384)
         Me.DocumentLinkView.Name = "DocumentLinkView"
         Me.DocumentLinkView.parentCode = 0
-        Me.DocumentLinkView.parentTypeCode = ValtaRa.Constants.ParentTypes.NO_PARENT
+        Me.DocumentLinkView.parentTypeCode = ValtaRa.Constants.ParentTypes.UNDEFINED
         Me.DocumentLinkView.Size = New System.Drawing.Size(604, 134)
         Me.DocumentLinkView.TabIndex = 23
         '

@@ -33,7 +33,7 @@ Public Class UserView
 
 
         'Formitum láthatóságának beállítása üzemeltetési jog alapján
-        Me.DocumentLinkView.Visible = DirectCast(Talbedex.Session, Session).ActionAllowed(EnumActions.DocumentLink)
+        Me.DocumentLinkView.Visible = DirectCast(Talbedex.Session, Session).ActionAllowed(BrideLia.ActionCodes.DOCUMENT_LINK_VIEW)
 
     End Sub
 
@@ -45,7 +45,7 @@ Public Class UserView
 
         If UserViewData1.UserObj IsNot Nothing Then
             Me.DocumentLinkView.parentCode = UserViewData1.UserObj.DbCode
-            Me.DocumentLinkView.parentTypeCode = ValtaRa.Constants.ParentTypes.USER
+            Me.DocumentLinkView.parentTypeCode = ValtaRa.Constants.ParentTypes.PERSON
             Me.DocumentLinkView.BxUpdateFromSource()
         End If
 
@@ -172,7 +172,7 @@ Public Class UserView
         ' A new user gets its DbCode only from the save, so the document links are re-parented
         ' here rather than keeping the 0 set in CreateNew.
         If UserViewData1.UserObj IsNot Nothing Then Me.DocumentLinkView.parentCode = UserViewData1.UserObj.DbCode
-        Me.DocumentLinkView.parentTypeCode = ValtaRa.Constants.ParentTypes.USER
+        Me.DocumentLinkView.parentTypeCode = ValtaRa.Constants.ParentTypes.PERSON
 
         'Ha változtak dokumentum linkek, mentés az adatbázisba
         If DocumentLinkView.DocumentDataChanged Then

@@ -36,10 +36,10 @@ Public Class frmElectronicSignature
 
     SignStatusList.Session = Session
 
-    If _ApproveType = BxConst.ApproveTypes.SignApproval Then
+    If _ApproveType = BxConst.ApproveTypes.ElectronicSignature Then
       cboSignStatus.BxUpdateFromSource()
       ' Without this right the status can only be picked, so no new status can be added on OK.
-      If Not Session.ActionAllowed(ActionCodes.lp_el_sign_entry) Then
+      If Not Session.ActionAllowed(ActionCodes.SIGNATURE_STATUS_EDIT) Then
         cboSignStatus.DropDownStyle = ComboBoxStyle.DropDownList
       End If
       Me.Text = LangMan.GetFormText("frmElectronicSignature", "el_sign_title", "Electronic Signature", LangMan.ReturnTextTypes.titles)
@@ -126,7 +126,7 @@ Public Class frmElectronicSignature
       Next
     End If
 
-    If _ApproveType = BxConst.ApproveTypes.SignApproval AndAlso cboSignStatus.SelectedItem Is Nothing Then
+    If _ApproveType = BxConst.ApproveTypes.ElectronicSignature AndAlso cboSignStatus.SelectedItem Is Nothing Then
       cboSignStatus.Focus()
       Exit Sub
     End If
@@ -194,7 +194,7 @@ Public Class frmElectronicSignature
   ''' In sign mode OK needs a non-blank status and user ID. The password may be empty.
   ''' </summary>
   Public Sub SetOKButtonState()
-    If _ApproveType = BxConst.ApproveTypes.SignApproval Then
+    If _ApproveType = BxConst.ApproveTypes.ElectronicSignature Then
       butOk.Enabled = Len(Trim(cboSignStatus.Text)) > 0 And Len(Trim(txtUserID.Text)) > 0
     Else
       butOk.Enabled = True

@@ -25,7 +25,7 @@ Partial Class frmSimpleContainer
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmSimpleContainer))
         Me.panDataView = New System.Windows.Forms.Panel()
-        Me.EditButtonBar1 = New QualeRia.DataForm.EditButtonBar()
+        Me.EditButtonBar1 = New QualeRia.EditButtonBar()
         Me.lblErrorMessage = New JalriZo.Label()
         Me.SuspendLayout()
         '

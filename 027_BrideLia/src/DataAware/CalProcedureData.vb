@@ -407,20 +407,20 @@ Namespace DataAware
                 NewCalProcedure.ISACTIVE = 1
                 NewCalProcedure.DUEDATEMODECODE = Constants.DueDateModes.Undefined
                 NewCalProcedure.INTERVALMODECODE = Constants.CalnIntervalModes.None
-                NewCalProcedure.STARTDATEMODECODE = Constants.SemmsStartDateModes.CalPlanningDate
+                NewCalProcedure.STARTDATEMODECODE = Constants.StartDateModes.LastCaln
                 ' The default set depends on the kind of owning function, tested in the order
                 ' switch, scale, checklist. A function reported as both switch and scale gets the
                 ' switch defaults.
                 If _session.DbhFunction.IsFunctionSwitch(_ownerFuncCode) Then
                     NewCalProcedure.ACCEPTANCECODE = Constants.Acceptance.AcceptanceNone
                     NewCalProcedure.SUPERPOSMETHODCODE = Constants.SuperPosnMethods.Sum
-                    NewCalProcedure.POINTSCALECODE = Constants.PointScales.SemmsAllDefinedCalPoints
+                    NewCalProcedure.POINTSCALECODE = Constants.CalPointsStd.kcpUserDefined
                     NewCalProcedure.ASFOUNDCNT = 1
                     NewCalProcedure.ASLEFTCNT = 1
                     NewCalProcedure.ADVANCEMENTCODE = Constants.PntAdvModes.None
                     NewCalProcedure.SWSETERRDIRCODE = ValtaRa.CalnProcedureSwitch.ErrorDirections.POSITIVE
                     NewCalProcedure.SWRESETERRDIRCODE = ValtaRa.CalnProcedureSwitch.ErrorDirections.POSITIVE
-                    NewCalProcedure.ERRORTYPECODE = Constants.ErrorTypes.High
+                    NewCalProcedure.ERRORTYPECODE = Constants.MeasErrorTypes.Absolute
                     NewCalProcedure.ERRORRESOLUTION = Constants.ErrorResolutionMethod.SameAsDevice
                     ' Switch procedures default to the temperature reference side, and
                     ' StoreChanges forces it again on every save.
@@ -428,27 +428,27 @@ Namespace DataAware
                 ElseIf _session.DbhFunction.IsFunctionScale(_ownerFuncCode) Then
                     NewCalProcedure.ACCEPTANCECODE = Constants.Acceptance.AcceptanceNone  ' ändrade datatype i databasen från int till bit.
                     NewCalProcedure.SUPERPOSMETHODCODE = Constants.SuperPosnMethods.Sum
-                    NewCalProcedure.POINTSCALECODE = Constants.PointScales.SemmsAllDefinedCalPoints
+                    NewCalProcedure.POINTSCALECODE = Constants.CalPointsStd.kcpUserDefined
                     NewCalProcedure.ASFOUNDCNT = 1
                     NewCalProcedure.ASLEFTCNT = 1
                     NewCalProcedure.ADVANCEMENTCODE = Constants.PntAdvModes.None
-                    NewCalProcedure.ERRORTYPECODE = Constants.ErrorTypes.High ' Department dependent
+                    NewCalProcedure.ERRORTYPECODE = Constants.MeasErrorTypes.Absolute ' Department dependent
                     ' Scale minimum weight defaults: k value 3, uncertainty limit 0.001.
                     NewCalProcedure.SCAMINIMUMWEIGHTKVALUE = 3
                     NewCalProcedure.SCAMINIMUMWEIGHTUNCERTLIMIT = 0.001
-                    NewCalProcedure.REFERENCESIDECODE = Constants.SystemConfig.ReferenceSide
+                    NewCalProcedure.REFERENCESIDECODE = ValtaRa.ErrCalculation.ReferenceSides.OUTPUT
                 ElseIf _session.DbhFunction.IsFunctionCheckList(_ownerFuncCode) Then
                     ' nothing !!!!!
                 Else
                     NewCalProcedure.ACCEPTANCECODE = Constants.Acceptance.AcceptanceNone  ' ändrade datatype i databasen från int till bit.
                     NewCalProcedure.SUPERPOSMETHODCODE = Constants.SuperPosnMethods.Sum
-                    NewCalProcedure.POINTSCALECODE = Constants.PointScales.SemmsAllDefinedCalPoints
+                    NewCalProcedure.POINTSCALECODE = Constants.CalPointsStd.kcpUserDefined
                     NewCalProcedure.ASFOUNDCNT = 1
                     NewCalProcedure.ASLEFTCNT = 1
                     NewCalProcedure.ADVANCEMENTCODE = Constants.PntAdvModes.None
-                    NewCalProcedure.ERRORTYPECODE = Constants.ErrorTypes.Standard ' Department dependent
+                    NewCalProcedure.ERRORTYPECODE = Constants.MeasErrorTypes.Absolute ' Department dependent
                     NewCalProcedure.ERRORRESOLUTION = Constants.ErrorResolutionMethod.SameAsDevice
-                    NewCalProcedure.REFERENCESIDECODE = Constants.SystemConfig.ReferenceSide
+                    NewCalProcedure.REFERENCESIDECODE = ValtaRa.ErrCalculation.ReferenceSides.OUTPUT
                 End If
                 ' This default is set for every kind, checklists included.
                 NewCalProcedure.REJECTIFRELATIVEERROR = 0

@@ -417,7 +417,7 @@ Public NotInheritable Class CalibModuleRangeViewData
                 Me.Session.UIText.GetuniversalText("DELETED", "Deleted"), "", "", "", "", "", False, 0, False)
         End If
 
-        dalCalibModuleRange.DeleteModRange(Me.RangeObj, Me._session)
+        FensaVik.DbhCalibrator.DeleteModRange(Me.RangeObj, Me._session)
         ' Calibrator and module tree views that are open still list the deleted range until they
         ' are told to refresh.
         For Each listobj As CalibratorsTreeView In _session.GetObjList(GetType(CalibratorsTreeView))

@@ -278,7 +278,7 @@ Public NotInheritable Class PlantNodeViewData : Inherits DataFormBase : Implemen
                 dalPlant.daPlantStructure.Update(dalPlant.DsPlantStructure1)
 
                 If Session.AppSettings.AuditTrail.Enabled Then
-                    _session.DbhAuditTrail.ProcessAuditTrailLog(Session.DbhAuditTrail.GetFriendlyObjectName(PlantItem), PlantItem.ToString(), CType(Session.User, ListObj).DbCode, "", Session.UIText.GetuniversalText("CREATED", "Created"), "", "", "", "")
+                    _session.DbhAuditTrail.ProcessAuditTrailLog(Session.DbhAuditTrail.GetFriendlyObjectName(PlantItem), PlantItem.ToString(), CType(Session.User, ListObj).DbCode, "", Session.UIText.GetuniversalText("CREATED", "Created"), "", "", "", "", "")
                 End If
 
             Else
