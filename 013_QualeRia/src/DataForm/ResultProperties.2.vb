@@ -56,8 +56,21 @@ Partial Public Class ResultProperties
     End Sub
 
     ''' <summary>
-    ''' The input and the output of the stored procedure's function, which RecalculateUncertainties reads.
+    ''' The stored procedure's function, its error calculation, and its input and output, which
+    ''' RecalculateUncertainties reads.
     ''' </summary>
+    Private ReadOnly Property InstruFunction() As ValtaRa.InstrumentFunction
+        Get
+            Return CalnProcedure.InstruFunction
+        End Get
+    End Property
+
+    Private ReadOnly Property ErrCalculation() As ValtaRa.ErrCalculation
+        Get
+            Return CalnProcedure.InstruFunction.ErrCalculation
+        End Get
+    End Property
+
     Private ReadOnly Property Input() As ValtaRa.IOBlock
         Get
             Return CalnProcedure.InstruFunction.Input

@@ -60,24 +60,24 @@ Namespace DataForm
             If Not TypeOf cboTempUnit.SelectedItem Is RenmeNia.DtComboBox.NothingItem AndAlso CType(cboTempUnit.SelectedItem, ValleRo.RenleRo.ListObj).Code <> 0 Then
               Select Case CType(cboTempUnit.SelectedItem, ValleRo.RenleRo.ListObj).Code
 
-                Case CInt(TalbedexCodes.MeasUnits.Celsius)
+                Case CInt(ValtaRa.Constants.Units.DEG_C)
                   UnitToUse = New MeasUnit(ValtaRa.Unit.C)
-                Case CInt(TalbedexCodes.MeasUnits.Fahrenheit)
+                Case CInt(ValtaRa.Constants.Units.DEG_F)
                   UnitToUse = New MeasUnit(ValtaRa.Unit.F)
-                Case CInt(TalbedexCodes.MeasUnits.Kelvin)
+                Case CInt(ValtaRa.Constants.Units.K)
                   UnitToUse = New MeasUnit(ValtaRa.Unit.K)
-                Case CInt(TalbedexCodes.MeasUnits.DegreeRankin)
+                Case CInt(ValtaRa.Constants.Units.DEG_RA)
                   ' Factor and offset follow °R = °C × 1.8 + 491.67, so 20 °C gives 527.67 °R.
-                  UnitToUse = New MeasUnit(TalbedexAppCodes.DataType.Temperature, _
-                                           TalbedexCodes.MeasUnits.DegreeRankin, _
+                  UnitToUse = New MeasUnit(ValtaRa.Constants.Quantities.TEMPERATURE, _
+                                           ValtaRa.Constants.Units.DEG_RA, _
                                            cboTempUnit.SelectedItem.ToString, _
-                                           1.8, 491.67, TalbedexAppCodes.ConversionLib.Direct)
-                Case CInt(TalbedexCodes.MeasUnits.DegreeReaumur)
+                                           1.8, 491.67, ValtaRa.Constants.Units.DEG_C)
+                Case CInt(ValtaRa.Constants.Units.DEG_RE)
                   ' Factor and offset follow °Ré = °C × 0.8, so 25 °C gives 20 °Ré.
-                  UnitToUse = New MeasUnit(TalbedexAppCodes.DataType.Temperature, _
-                                           TalbedexCodes.MeasUnits.DegreeReaumur, _
+                  UnitToUse = New MeasUnit(ValtaRa.Constants.Quantities.TEMPERATURE, _
+                                           ValtaRa.Constants.Units.DEG_RE, _
                                            cboTempUnit.SelectedItem.ToString, _
-                                           0.8, 0, TalbedexAppCodes.ConversionLib.Direct)
+                                           0.8, 0, ValtaRa.Constants.Units.DEG_C)
                 ' An unknown unit code is flagged through Assert and then treated as Celsius, so
                 ' the recalculation still runs.
                 Case Else
@@ -99,10 +99,10 @@ Namespace DataForm
             Else
               ' This Celsius unit is built explicitly with factor 1 and offset 0, i.e. no
               ' conversion.
-              UnitToUse = New MeasUnit(TalbedexAppCodes.DataType.Temperature, _
-                                       TalbedexCodes.MeasUnits.Celsius, _
-                                       TalbedexCodes.Measures.DegCel.UnitSymbol, _
-                                       1, 0, TalbedexAppCodes.ConversionLib.Direct)
+              UnitToUse = New MeasUnit(ValtaRa.Constants.Quantities.TEMPERATURE, _
+                                       ValtaRa.Constants.Units.DEG_C, _
+                                       ValtaRa.Unit.C.Symbol, _
+                                       1, 0, ValtaRa.Constants.Units.DEG_C)
             End If
 
           End If
