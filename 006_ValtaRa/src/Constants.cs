@@ -157,6 +157,10 @@ namespace ValtaRa
             // Read by TeldaBex (011)
             Invalid = -19,
             TALBEDEX_QNTY_UNSPECIFIED = -20,
+            // Read by QualeRia (013)
+            eqFREQUENCY = -21,
+            eqDIGITALCHANNEL = -22,
+            TimeInterval = -23,
         }
 
         /// <summary>
@@ -183,6 +187,8 @@ namespace ValtaRa
             EXTERNAL_R2		= -5,
             // Read by TeldaBex (011)
             TALBEDEX_RJ_AUTOMATIC = -6,
+            // Read by QualeRia (013)
+            SimplyExternal = -7,
         }
 
         [Serializable]
@@ -258,6 +264,8 @@ namespace ValtaRa
             CALN = 6,
             // Read by MileRia (046): a switch repeat whose calibrators and modules are not copied down the rows
             AllSameRepeat = 7,
+            // Read by QualeRia (013): a repeat that ResultView shows with the grid only
+            SecondZero = 8,
         }
 
         /// <summary>
@@ -379,7 +387,9 @@ namespace ValtaRa
             // files seed no SENSORFAMILY row for them, so they take the next free codes.
             AnalogTemperature   = -5,
             Frequency           = -6,
-            Pressure            = -7
+            Pressure            = -7,
+            // Read by QualeRia (013)
+            DISC                = -8
 		}
 
         /// <summary>
@@ -760,6 +770,13 @@ namespace ValtaRa
 			GigaHertz = -163,
 			CymPerSecond = -164,
 			Rpm = -165,
+			// Read by QualeRia (013): units of the electrical quantity's trigger and counter ranges
+			MOhm = -166,
+			dBm2 = -167,
+			dBm4 = -168,
+			NONE = -169,
+			No = -170,
+			No2 = -171,
 		}
 
         [Serializable]

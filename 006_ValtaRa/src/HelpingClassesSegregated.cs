@@ -39,7 +39,17 @@ namespace ValtaRa.Constants
 		HB44_CLASS_III = 7,
 		HB44_CLASS_IIIL = 8,
 		HB44_CLASS_IV = 9,
-		CUSTOM = 10
+		CUSTOM = 10,
+		// Read by QualeRia (013): the fixed-table classes of the scale reject limits (CalProcedure)
+		PI_5Ds = 11,
+		PI_6Cs = 12,
+		PI_7F1s = 13,
+		PI_8F2s = 14,
+		PI_9M = 15,
+		Class_0_5 = 16,
+		Class_1 = 17,
+		Class_2 = 18,
+		Class_3 = 19,
 	}
 
 	[Serializable]
@@ -97,7 +107,9 @@ namespace ValtaRa.Constants
 	{
 		UNDEFINED = 0,
 		MODEL = 1,
-		SERIALNUMBER = 2
+		SERIALNUMBER = 2,
+		// Read by QualeRia (013)
+		sortBySymbol = 3
 	}
 
 	/// <summary>
@@ -223,6 +235,9 @@ namespace ValtaRa.Constants
 		Force = -20,
 		Action = -21,
 		MaintenanceAlarm = -22,
+		// Read by QualeRia (013)
+		CalnModelType = -23,
+		Physical = -24,
 	}
 
 	[Serializable]
@@ -247,6 +262,8 @@ namespace ValtaRa.Constants
 		// Read by TeldaBex (011)
 		PhotoElectric = 5,
 		RELAY = 6,
+		// Read by QualeRia (013): a switch whose activation is a frequency
+		Frequency = 7,
 	}
 
 	[Serializable]
@@ -395,6 +412,10 @@ namespace ValtaRa.Constants
 		EVT_SWCH = 10,
 		EVT_SCAL = 11,
 		EVT_TRFR = 12,
+		// Read by QualeRia (013)
+		Confirmation = 13,
+		Humidityonly = 14,
+		ResultEventHisList = 15,
 	}
 
 	[Serializable]
@@ -493,6 +514,9 @@ namespace ValtaRa.Constants
 		NI6014fBIGAIN = -51,
 		NI6014fMultiReading = -52,
 		NI6014fMINMAX = -53,
+		// Read by QualeRia (013)
+		WsBridge = -54,
+		Open_Collector = -55,
 	}
 
 	[Serializable]
@@ -542,6 +566,9 @@ namespace ValtaRa.Constants
 		Loop_Not_Powered_Equipm_Pow = 11,
 		Loop_Powered = 12,
 		Loop_Powered_Equipm_Pow = 13,
+		// Read by QualeRia (013)
+		Fluke = 14,
+		Isolator = 15,
 	}
 
 	[Serializable]

@@ -187,7 +187,7 @@ Public Class CalPointsView
         Dim entmin As Double
         Dim outmax As Double
         Dim outmin As Double
-        Dim calpo As ValtaRa.CalnPointsList = New ValtaRa.CalnPointsList(points, ValtaRa.Constants.CalPointsStd.Normal)
+        Dim calpo As ValtaRa.CalnPointsList = New ValtaRa.CalnPointsList(points, ValtaRa.Constants.CalPointsStd.STANDARDIZED)
         Dim ScalMode As ValtaRa.Constants.ScalabilityModes
         Dim ScalType As ValtaRa.Constants.CalnPlanScales
         If chkFixed.Checked = True Then
@@ -476,10 +476,10 @@ Public Class CalPointsView
             If frmCP.ShowDialog(Me) = DialogResult.OK Then
                 GridControl1.ClearData()
                 ' The value passed to GetPoints depends on the repeat type: 0.5 for eccentricity
-                ' and decrement, 0.001 for accuracy, and the default otherwise.
-                If BxRepeatType = ValtaRa.Constants.RepeatTypes.Eccentricity Or BxRepeatType = ValtaRa.Constants.RepeatTypes.Decrement Then
+                ' and repeatability, 0.001 for minimum weight, and the default otherwise.
+                If BxRepeatType = ValtaRa.Constants.RepeatTypes.Eccentricity Or BxRepeatType = ValtaRa.Constants.RepeatTypes.Repeatability Then
                     CreatePointsFromCombo(fCP.GetPoints(0.5))
-                ElseIf BxRepeatType = ValtaRa.Constants.RepeatTypes.Accuracy Then
+                ElseIf BxRepeatType = ValtaRa.Constants.RepeatTypes.MinimumWeight Then
                     CreatePointsFromCombo(fCP.GetPoints(0.001))
                 Else
                     CreatePointsFromCombo(fCP.GetPoints)
@@ -505,7 +505,7 @@ Public Class CalPointsView
         Dim i As Integer
 
         Dim calnpOrg As ValtaRa.CalnPointsList = ReadCalPointGrid()
-        Dim calnpSpan As ValtaRa.CalnPointsList = New ValtaRa.CalnPointsList(Nothing, ValtaRa.Constants.CalPointsStd.Step)
+        Dim calnpSpan As ValtaRa.CalnPointsList = New ValtaRa.CalnPointsList(Nothing, ValtaRa.Constants.CalPointsStd.SPANVALUES)
         Dim calnp As ValtaRa.CalnPointsList
         For i = 0 To calnpOrg.Count - 1
             calnpSpan.Add(calnpOrg.Item(i)) 'save in Span current value
@@ -518,7 +518,7 @@ Public Class CalPointsView
         ' becomes 0.5 and then 12.
         ConvertPointGrid(calnpOrg, False, False) ' Update Grid 
 
-        calnp = New ValtaRa.CalnPointsList(Nothing, ValtaRa.Constants.CalPointsStd.Step)
+        calnp = New ValtaRa.CalnPointsList(Nothing, ValtaRa.Constants.CalPointsStd.SPANVALUES)
         Dim resolution As Integer = 0
         Dim principalpoint As ValtaRa.Value = New ValtaRa.Value(0, 0, ValtaRa.Value.UseAwayFromZeroRounding)
         For i = 0 To calnpOrg.Count - 1
@@ -575,7 +575,7 @@ Public Class CalPointsView
     End Sub
 
     Public Function ReadCalPointGrid() As ValtaRa.CalnPointsList
-        Dim calnp As ValtaRa.CalnPointsList = New ValtaRa.CalnPointsList(Nothing, ValtaRa.Constants.CalPointsStd.Step)
+        Dim calnp As ValtaRa.CalnPointsList = New ValtaRa.CalnPointsList(Nothing, ValtaRa.Constants.CalPointsStd.SPANVALUES)
         Dim o As Object
         Dim p As ValtaRa.CalnPoint
 
@@ -728,7 +728,7 @@ Public Class CalPointsView
     ''' The initializer bypasses the setter, so the combo stays empty until BxRepeatType is
     ''' assigned.
     ''' </summary>
-    Private _RepeatType As ValtaRa.Constants.RepeatTypes = ValtaRa.Constants.RepeatTypes.Step
+    Private _RepeatType As ValtaRa.Constants.RepeatTypes = ValtaRa.Constants.RepeatTypes.Linearity
     <System.ComponentModel.Description("The repeattype for the calpointsview."), System.ComponentModel.Browsable(True)>
     Public Property BxRepeatType() As ValtaRa.Constants.RepeatTypes
         Get
@@ -747,9 +747,9 @@ Public Class CalPointsView
         picEccentricity.Visible = False
         picEccentricity.Height = 1
         cboPoints.Items.Clear()
-        ' The input/output and fixed switches apply only to Step tests and are hidden for the
+        ' The input/output and fixed switches apply only to Linearity tests and are hidden for the
         ' repeatability types.
-        If Me.BxRepeatType = ValtaRa.Constants.RepeatTypes.Step Then
+        If Me.BxRepeatType = ValtaRa.Constants.RepeatTypes.Linearity Then
             chkOutput.Visible = True
             chkFixed.Visible = True
         Else
@@ -757,7 +757,7 @@ Public Class CalPointsView
             chkFixed.Visible = False
 
         End If
-        If Me.BxRepeatType = ValtaRa.Constants.RepeatTypes.Step Then
+        If Me.BxRepeatType = ValtaRa.Constants.RepeatTypes.Linearity Then
             cboPoints.Items.Add(New CalPointSet("3 " & Me.langUp, New Double() {0.0, 0.5, 1.0}))
             cboPoints.Items.Add(New CalPointSet("5 " & Me.langUp, New Double() {0.0, 0.25, 0.5, 0.75, 1.0}))
             cboPoints.Items.Add(New CalPointSet("6 " & Me.langUp, New Double() {0.0, 0.2, 0.4, 0.6, 0.8, 1.0}))
@@ -801,7 +801,7 @@ Public Class CalPointsView
             strCustomized = LangMan.GetuniversalText("Customized", "Customized")
             cboPoints.Items.Add(strCustomized)
 
-        ElseIf Me.BxRepeatType = ValtaRa.Constants.RepeatTypes.Accuracy Then
+        ElseIf Me.BxRepeatType = ValtaRa.Constants.RepeatTypes.MinimumWeight Then
             ' Accuracy presets are ten identical points at 0.1%, 1% or 5% of span.
             cboPoints.Items.Add(New CalPointSet("10 - 0.1%", New Double() {0.001, 0.001, 0.001, 0.001, 0.001, 0.001, 0.001, 0.001, 0.001, 0.001}))
             cboPoints.Items.Add(New CalPointSet("10 - 1%", New Double() {0.01, 0.01, 0.01, 0.01, 0.01, 0.01, 0.01, 0.01, 0.01, 0.01}))
@@ -810,7 +810,7 @@ Public Class CalPointsView
             strCustomized = LangMan.GetuniversalText("Customized", "Customized")
             cboPoints.Items.Add(strCustomized)
 
-        ElseIf Me.BxRepeatType = ValtaRa.Constants.RepeatTypes.Decrement Then
+        ElseIf Me.BxRepeatType = ValtaRa.Constants.RepeatTypes.Repeatability Then
             cboPoints.Items.Add(New CalPointSet("3", New Double() {0.5, 0.5, 0.5}))
             cboPoints.Items.Add(New CalPointSet("5", New Double() {0.5, 0.5, 0.5, 0.5, 0.5}))
             ' "3 + 3" means three points at 20% of span followed by three at 80%.
@@ -900,14 +900,14 @@ Public Class CalPointsView
     End Sub
 
     ''' <summary>
-    ''' Only Decrement (repeatability) is supported. It needs at least 10 points, all with the same
+    ''' Only Repeatability is supported. It needs at least 10 points, all with the same
     ''' reading as the first, and each inside [Min + 5% of span, Max]. Example: input 0..200 allows
     ''' 10..200. Blank rows still count toward the ten.
     ''' </summary>
     Public Function ValidateUSP41TestPoints() As Boolean
         Dim retVal As Boolean = True
 
-        If Me.BxRepeatType = ValtaRa.Constants.RepeatTypes.Decrement Then
+        If Me.BxRepeatType = ValtaRa.Constants.RepeatTypes.Repeatability Then
 
             Dim calnpList As ValtaRa.CalnPointsList = ReadCalPointGrid()
 

@@ -16,7 +16,9 @@ Public Class NTierConfiguration
         props("useIpAddress") = useIpAddress
         props("port") = clientPort
 
-        Dim sinkProvider As New BinaryServerFormatterSinkProvider(props, Nothing)
+        Dim sinkProps As New Hashtable()
+        sinkProps("typeFilterLevel") = "Full"
+        Dim sinkProvider As New BinaryServerFormatterSinkProvider(sinkProps, Nothing)
         Dim channel__1 As New TcpChannel(props, Nothing, sinkProvider)
 
         ChannelServices.RegisterChannel(channel__1, False)

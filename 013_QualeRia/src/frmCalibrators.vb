@@ -1172,7 +1172,7 @@ Public Class frmCalibrators
     Private Sub mnuDBCalibratorManufacturers_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuDBCalibratorManufacturers.Click
         If Talbedex.Session.ActionAllowed(-2190) Then
 
-            Dim dbMan As New frmManufModels(BrideLia.DataAware.ManufModelTreeView.States.EDIT_MODE, Me.treeCalibrator.ImageList)
+            Dim dbMan As New frmManufModels(BrideLia.DataAware.ManufModelTreeView.States.CAL_MOD, Me.treeCalibrator.ImageList)
             dbMan.ShowDialog(Me)
             dbMan.Dispose()
 
@@ -1273,7 +1273,7 @@ Public Class frmCalibrators
     Private Sub mnuHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHelp.Click
         Dim helpOwner As New Control
 
-        Help.ShowHelp(helpOwner, ValleRo.Helpers.GenerateHelpFilePath(Application.StartupPath), Me.BxHelpURL)
+        System.Windows.Forms.Help.ShowHelp(helpOwner, ValleRo.Helpers.GenerateHelpFilePath(Application.StartupPath), Me.BxHelpURL)
     End Sub
 
     Private Sub mnuToolsRefresh_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuToolsRefresh.Click

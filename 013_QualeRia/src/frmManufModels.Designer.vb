@@ -89,7 +89,7 @@ Partial Class frmManufModels
         '
         Me.ManufModelTreeView1.Session = Nothing
         Me.ManufModelTreeView1.SourceDataChangedTimeStamp = New Date(2009, 9, 4, 15, 5, 57, 43)
-        Me.ManufModelTreeView1.State = BrideLia.DataAware.ManufModelTreeView.States.ALL
+        Me.ManufModelTreeView1.State = BrideLia.DataAware.ManufModelTreeView.States.DEV_CAL_MOD
         '
         'Splitter1
         '

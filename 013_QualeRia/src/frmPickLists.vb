@@ -229,9 +229,9 @@ Public Class frmPickLists
             Dim result As DialogResult = msgCombo.ShowDialog(Me)
 
             If result = System.Windows.Forms.DialogResult.OK Then
-                PicListsList1.DeletePicklistItem(CType(ObjectListView1.BxGetSelectedItems()(itemIndex), ValleRo.RenleRo.PickListObj), bCancel, BrideLia.PickListCalls.Actions.ReplaceEverywhere, Nothing)
+                PicListsList1.DeletePicklistItem(CType(ObjectListView1.BxGetSelectedItems()(itemIndex), ValleRo.RenleRo.PickListObj), bCancel, BrideLia.PickListCalls.Actions.DELETE, Nothing)
             ElseIf result = System.Windows.Forms.DialogResult.Yes Then
-                PicListsList1.DeletePicklistItem(CType(ObjectListView1.BxGetSelectedItems()(itemIndex), ValleRo.RenleRo.PickListObj), bCancel, BrideLia.PickListCalls.Actions.ReplaceWith, msgCombo.BxSelectedPickListItem)
+                PicListsList1.DeletePicklistItem(CType(ObjectListView1.BxGetSelectedItems()(itemIndex), ValleRo.RenleRo.PickListObj), bCancel, BrideLia.PickListCalls.Actions.REPLACE, msgCombo.BxSelectedPickListItem)
             ElseIf result = System.Windows.Forms.DialogResult.Cancel Then
             End If
             ' The dialog is disposed on every path, because a ShowDialog form is not disposed when

@@ -105,4 +105,7 @@ Public Class TabPage : Inherits System.Windows.Forms.TabPage : End Class
 Public Class Form
     Inherits System.Windows.Forms.Form
     Public Property sTextId As String = ""
+    ' Read by QualeRia (013): the help topic its forms hand to Help.ShowHelp and their edit bars.
+    <System.ComponentModel.Description("The URL for some page in the helpfile")>
+    Public Property BxHelpURL As String
 End Class

@@ -20,7 +20,7 @@ namespace BxChartControlLibrary
 
     public delegate void LabelTextChanged(object sender, string newText);
 
-    public enum Legend_Type { Left, Right, Top, Bottom, Float };
+    public enum Legend_Type { Left, Right, Top, Bottom, Float, /* Read by QualeRia (013) */ LegendBoth };
 
     /// <summary>
     /// Min and Max cover all visible series on one axis; both are 0 when none apply.

@@ -89,4 +89,9 @@ Public Enum ActionCodes
     DOCUMENT_LINK_REMOVE = -553
     WORKORDER_COMPLETE = -440
     WORKORDER_CANCEL = -430
+    ' Read by QualeRia (013): approve targets of frmElectronicSignature with no ACTION row in this
+    ' revision of the database; codes that no ACTION row uses, after ValleRo.ActionLimitTypes'.
+    annual_hinumber = 9
+    stockings_mana = 10
+    warehouses_mana = 11
 End Enum

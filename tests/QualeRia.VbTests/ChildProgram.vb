@@ -30,6 +30,9 @@ Public Module ChildProgram
                 ListDatabasesInLoginForm()
         End Select
         closer.Dispose()
+        ' The session's keep-alive thread runs until a logout stops it: end the process here.
+        Console.Out.Flush()
+        Environment.Exit(0)
         Return 0
     End Function
 

@@ -9,8 +9,13 @@ Imports ValleRo
 ''' </summary>
 Public Class TalbedexTests
 
+    ''' <summary>The test assembly in its build folder (the runner may load a shadow copy of it).</summary>
+    Private Shared Function ProgramPath() As String
+        Return New Uri(GetType(TalbedexTests).Assembly.CodeBase).LocalPath
+    End Function
+
     Private Shared Function RunChild(ByVal args As String) As String()
-        Dim exe As String = GetType(TalbedexTests).Assembly.Location
+        Dim exe As String = ProgramPath()
         Dim start As New ProcessStartInfo("mono", """" & exe & """ " & args)
         start.UseShellExecute = False
         start.RedirectStandardOutput = True
@@ -35,7 +40,7 @@ Public Class TalbedexTests
 
     <Fact>
     Public Sub LoginForm_ListsTheDatabasesOfTheClientServices()
-        Dim folder As String = Path.GetDirectoryName(GetType(TalbedexTests).Assembly.Location)
+        Dim folder As String = Path.GetDirectoryName(ProgramPath())
         Dim list As New ConnectionList()
         list.AddConnection(New Connection("First", "dbserver", Connection.SqlServerProvider, "", "", "FIRSTDB", True))
         list.AddConnection(New Connection("Second", "(local)\SQL01", Connection.SqlServerProvider, "", "", "SECONDDB", True))

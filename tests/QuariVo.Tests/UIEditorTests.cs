@@ -45,9 +45,12 @@ namespace QuariVo.Tests
         public UIEditorTests()
         {
             LangMan.SetUITextSource(_source);
-            // The editor reads the hidden fields through the logged-in session; a session that
-            // never connected stands in.
+            // The editor reads and writes the hidden fields through the logged-in session; a session
+            // that never connected stands in, with a hidden-field service that has no database
+            // (Mono has no OleDb, so a real one can't even be made here).
             var session = FormatterServices.GetUninitializedObject(typeof(BrideLia.DataAware.DataAwareSession));
+            typeof(BrideLia.Session).GetField("DbhHiddenFields", BindingFlags.Instance | BindingFlags.NonPublic)
+                .SetValue(session, FormatterServices.GetUninitializedObject(typeof(FensaVik.DbhHiddenFields)));
             typeof(QualeRia.Talbedex).GetField("_session", BindingFlags.Static | BindingFlags.NonPublic).SetValue(null, session);
         }
 

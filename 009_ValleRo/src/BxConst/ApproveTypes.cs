@@ -33,5 +33,14 @@ namespace ValleRo.BxConst
 		/// Saving changed data that needs a signature.
 		/// </summary>
 		Write = 3,
+
+		// Read by QualeRia (013)
+		ACTIVATION = 4,
+		VERIFICATION = 5,
+		ApproveByDev = 6,
+		AccessType_model = 7,
+		QC_Approve = 8,
+		Peer_Approve = 9,
+		NOTIHING = 0,
     }
 }

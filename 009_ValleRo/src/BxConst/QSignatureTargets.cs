@@ -17,6 +17,11 @@ namespace ValleRo.BxConst
 		/// POSDEVCODE is 4, not 3, so the values behave like bit positions; keep the stored
 		/// numbers.
 		/// </summary>
-		POSDEVCODE   = 4
+		POSDEVCODE   = 4,
+		// Read by QualeRia (013)
+		SignOther = 5,
+		annual_hinumber = 6,
+		stockings_mana = 7,
+		warehouses_mana = 8
 	}
 }

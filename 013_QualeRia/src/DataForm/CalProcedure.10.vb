@@ -261,11 +261,11 @@ Partial Public Class CalProcedure
                     txtScaleErrorRange1.Text = GetScaleErrorRange(0, alE, alR0, intScaleDivs)
                     txtScaleErrorRange2.Text = GetScaleErrorRange(50, alE, alR0, intScaleDivs)
                     txtScaleErrorRange3.Text = GetScaleErrorRange(200, alE, alR0, intScaleDivs)
-                ElseIf CType(cboAccuracyClass.SelectedItem, ListObj).Code = AccuracyClasses.SpecifyLimits Or intScaleDivs > 1 Then
-                    ' For SpecifyLimits nothing is computed here and the fields are left as they
+                ElseIf CType(cboAccuracyClass.SelectedItem, ListObj).Code = AccuracyClasses.CUSTOM Or intScaleDivs > 1 Then
+                    ' For CUSTOM nothing is computed here and the fields are left as they
                     ' are. A class that matches no branch above, with one interval or none, also
                     ' gets no values.
-                    If CType(cboAccuracyClass.SelectedItem, ListObj).Code <> AccuracyClasses.SpecifyLimits Then
+                    If CType(cboAccuracyClass.SelectedItem, ListObj).Code <> AccuracyClasses.CUSTOM Then
                         ' An instrument and a procedure are assembled from the screen's current
                         ' choices only to obtain the limit coordinates. Both are local to this
                         ' block.
@@ -277,12 +277,12 @@ Partial Public Class CalProcedure
                             ' set.
                             scaleInstrument.ErrCalculation.DisplayErrorType = CType(CType(cboScaleErrorType.SelectedItem, ListObj).Code, MeasErrorTypes)
                         End If
-                        scaleInstrument.EventClass = EventClasses.Weighting
+                        scaleInstrument.EventClass = EventClasses.SCALE_CALIBRATION
 
                         Dim rng As Range
                         ' Requires _funcCoreData to be set. The range runs from Input.Min to
                         ' Input.Max with a dimensionless unit.
-                        rng = New Range(New MeasUnit(0, MeasUnits.nd, "", 0, 0, 0), New Value(_funcCoreData.Input.Min, Value.UseAwayFromZeroRounding), New Value(_funcCoreData.Input.Max, Value.UseAwayFromZeroRounding))
+                        rng = New Range(New MeasUnit(0, Units.UNDEFINED, "", 0, 0, 0), New Value(_funcCoreData.Input.Min, Value.UseAwayFromZeroRounding), New Value(_funcCoreData.Input.Max, Value.UseAwayFromZeroRounding))
                         Dim unCap As New IOBlockMass(0, rng)
                         scaleInstrument.Input = unCap
 
@@ -335,13 +335,12 @@ Partial Public Class CalProcedure
                             scaleInstrument.ScaleInstrument.VerificationScaleDivision4 = Double.NaN
                         End If
 
-                        ' Only Upper maps to AtUpperSide. Every other reference side gives
-                        ' AtLowerOrBothSides.
+                        ' Only Fixed stays Fixed. Every other reference side gives Scalable.
                         Dim scalability As Constants.ScalabilityModes
-                        If CalPoints1.RefSide = Constants.BalanceReferenceSides.Upper Then
-                            scalability = Constants.ScalabilityModes.AtUpperSide
+                        If CalPoints1.RefSide = Constants.ScalabilityModes.Fixed Then
+                            scalability = Constants.ScalabilityModes.Fixed
                         Else
-                            scalability = Constants.ScalabilityModes.AtLowerOrBothSides
+                            scalability = Constants.ScalabilityModes.Scalable
                         End If
 
                         ' Unlike the other slots, the first Range0 value is taken only with more
@@ -678,10 +677,10 @@ Partial Public Class CalProcedure
             End If
         End If
 
-        ' Runs after the row pass above, so for SpecifyLimits its changes are applied after the
+        ' Runs after the row pass above, so for CUSTOM its changes are applied after the
         ' row visibility set there.
         If BxEditActiveFlag = True AndAlso _wizarded = False Then
-            If cboAccuracyClass.SelectedItem IsNot Nothing AndAlso CType(cboAccuracyClass.SelectedItem, ListObj).Code = AccuracyClasses.SpecifyLimits Then
+            If cboAccuracyClass.SelectedItem IsNot Nothing AndAlso CType(cboAccuracyClass.SelectedItem, ListObj).Code = AccuracyClasses.CUSTOM Then
                 ScaleFieldVisibility(True, False)
             End If
         End If

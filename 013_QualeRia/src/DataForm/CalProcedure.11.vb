@@ -407,7 +407,7 @@ Namespace DataForm
               CalProcedureData1.IsSwitch Then
                 Dim strAbsoluteErrorUnit As String = ""
                 If CalProcedureData1.IsSwitch Then
-                  strAbsoluteErrorUnit = CalProcedureData1.AbsoluteErrorUnit(ValleRo.CalProcErrType.Switch)
+                  strAbsoluteErrorUnit = CalProcedureData1.AbsoluteErrorUnit(ValtaRa.ErrCalculation.ReferenceSides.INPUT)
                 Else
                   strAbsoluteErrorUnit = CalProcedureData1.AbsoluteErrorUnit(CType(cboErrorLimitsCalculatedFrom.SelectedItem, ValleRo.RenleRo.ListObj).DbCode)
                 End If

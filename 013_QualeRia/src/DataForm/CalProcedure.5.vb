@@ -509,7 +509,7 @@ Partial Public Class CalProcedure
                     If cboErrorLimitsCalculatedFrom.SelectedItem IsNot Nothing Or CalProcedureData1.IsSwitch Then
                         Dim selText As String = ""
                         If CalProcedureData1.IsSwitch Then
-                            selText = CalProcedureData1.AbsoluteErrorUnit(RelationErrorTypes.FullScale)
+                            selText = CalProcedureData1.AbsoluteErrorUnit(ErrCalculation.ReferenceSides.INPUT)
                         Else
                             selText = CalProcedureData1.AbsoluteErrorUnit(CType(cboErrorLimitsCalculatedFrom.SelectedItem, ListObj).DbCode)
                         End If
@@ -545,7 +545,7 @@ Partial Public Class CalProcedure
 
             CalPointsMinimumWeight.spanUnitOutput() = spuOut
             CalPointsMinimumWeight.spanUnitInput() = spuIn
-            CalPointsMinimumWeight.Points = CalProcedureData1.GetCalnPointsList(CType(CalPoints1.chkFixed, AlmeTor.CheckBox).Checked, RepeatTypes.LowestWeight)
+            CalPointsMinimumWeight.Points = CalProcedureData1.GetCalnPointsList(CType(CalPoints1.chkFixed, AlmeTor.CheckBox).Checked, RepeatTypes.MinimumWeight)
 
             CalPointsRepeatability.spanUnitOutput() = spuOut
             CalPointsRepeatability.spanUnitInput() = spuIn

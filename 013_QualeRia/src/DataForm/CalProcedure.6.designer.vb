@@ -194,7 +194,7 @@ Partial Public Class CalProcedure
         Me.CalProcWOView.WOEndDate = ""
         Me.CalProcWOView.WONumber = ""
         Me.CalProcWOView.WOStartDate = ""
-        Me.CalProcWOView.WOStatus = LNQ.Status.Sorted
+        Me.CalProcWOView.WOStatus = ValtaRa.Constants.WorkOrderStatuses.Undefined
         '
         'txtCalProcName
         '

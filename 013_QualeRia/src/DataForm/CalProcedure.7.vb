@@ -62,9 +62,9 @@ Namespace DataForm
                     chkResultNoteSkipped.Checked = False
                 End If
             ElseIf sTable = "CALPROCEDURE" And sField = "SCALABILITYCODE" Then
-                ' CInt turns a null code into 0. A ScaleCredit code checks Fixed on all four point
+                ' CInt turns a null code into 0. A Fixed code checks Fixed on all four point
                 ' views, and any other code clears it.
-                If CInt(value) = Constants.ScalabilityModes.ScaleCredit Then
+                If CInt(value) = Constants.ScalabilityModes.Fixed Then
                     CalPoints1.chkFixed.Checked = True
                     CalPointsEccentricity.chkFixed.Checked = True
                     CalPointsMinimumWeight.chkFixed.Checked = True
@@ -159,11 +159,11 @@ Namespace DataForm
                 Return CalPoints1.chkOutput.Checked
             ElseIf sTable = "CALPROCEDURE" And sField = "SCALABILITYCODE" Then
                 ' The save side reads RefSide, while the load side sets chkFixed. A RefSide of -1
-                ' maps to ScaleCredit and any other value maps to ScaleService.
+                ' maps to Fixed and any other value maps to Scalable.
                 If CalPoints1.RefSide = -1 Then
-                    Return Constants.ScalabilityModes.ScaleCredit
+                    Return Constants.ScalabilityModes.Fixed
                 Else
-                    Return Constants.ScalabilityModes.ScaleService
+                    Return Constants.ScalabilityModes.Scalable
                 End If
             ElseIf sTable = "CALPROCEDURE" And sField = "REJECTIFRELATIVEERROR" Then
                 ' The BxFieldId of txtRejectIfErrConstant says which of the two columns holds the
@@ -249,11 +249,11 @@ Namespace DataForm
                 ' An old output-points flag is shown as "True" or "False".
                 Return CBool(val).ToString
             ElseIf sTable = "CALPROCEDURE" And sField = "SCALABILITYCODE" And Not val Is Nothing Then
-                ' Any code other than ScaleCredit is shown with the ScaleService name.
-                If CInt(val) = Constants.ScalabilityModes.ScaleCredit Then
-                    Return Constants.ScalabilityModes.ScaleCredit.ToString
+                ' Any code other than Fixed is shown with the Scalable name.
+                If CInt(val) = Constants.ScalabilityModes.Fixed Then
+                    Return Constants.ScalabilityModes.Fixed.ToString
                 Else
-                    Return Constants.ScalabilityModes.ScaleService.ToString
+                    Return Constants.ScalabilityModes.Scalable.ToString
                 End If
             ElseIf sTable = "CALPROCEDURE" And sField = "REQUIRERESULTNOTE" Then
                 Dim X As String = ""
@@ -321,7 +321,7 @@ Namespace DataForm
             ' Without the scale option every scale field is hidden. With it, only the error-type
             ' combo is hidden.
             If Not Session.GetSAMModuleOptions.OptionScaleCalibration Then
-                ScaleFieldVisibility(False)
+                ScaleFieldVisibility(False, True)
             Else
                 cboScaleErrorType.Visible = False
             End If

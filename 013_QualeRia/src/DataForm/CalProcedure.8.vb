@@ -191,7 +191,7 @@ Namespace DataForm
                 ' visits to this step.
                 If (Not (Me._previousTemplateCodeForCalPoints = _TemplateFuncCode)) Or Me._previousFuncCore Is Nothing OrElse Not fc.Equals(Me._previousFuncCore) Then
 
-                    CalPoints1.Points = CalProcedureData1.GetCalnPointsList(CalProcedureData1.GetCalProcCode(_TemplateFuncCode), CalPoints1.chkFixed.Checked, ValtaRa.Constants.RepeatTypes.Normal)
+                    CalPoints1.Points = CalProcedureData1.GetCalnPointsList(CalProcedureData1.GetCalProcCode(_TemplateFuncCode), CalPoints1.chkFixed.Checked, ValtaRa.Constants.RepeatTypes.Linearity)
                     Me._previousTemplateCodeForCalPoints = _TemplateFuncCode
                     Me._previousFuncCore = fc
 

@@ -537,7 +537,7 @@ Partial Public Class CalProcedure
         CType(Me.CalPoints1, AlmeTor.AutoPosControlBase).BxParallelParentField = Nothing
         Me.CalPoints1.BxParentControlled = False
         CType(Me.CalPoints1, AlmeTor.AutoPosControlBase).BxPreviousField = Me.CalPointsRepeatability
-        Me.CalPoints1.BxRepeatType = ValtaRa.Constants.RepeatTypes.GeneralCalPoints
+        Me.CalPoints1.BxRepeatType = ValtaRa.Constants.RepeatTypes.Linearity
         CType(Me.CalPoints1, JalriZo.DtViewBase).BxSeparatorLine = False
         CType(Me.CalPoints1, JalriZo.DtViewBase).BxShowCaption = True
         Me.CalPoints1.BxViewID = Nothing
@@ -589,7 +589,7 @@ Partial Public Class CalProcedure
         CType(Me.CalPointsEccentricity, AlmeTor.AutoPosControlBase).BxParallelParentField = Nothing
         Me.CalPointsEccentricity.BxParentControlled = False
         CType(Me.CalPointsEccentricity, AlmeTor.AutoPosControlBase).BxPreviousField = Me.cboAdvancement
-        Me.CalPointsEccentricity.BxRepeatType = ValtaRa.Constants.RepeatTypes.EccentricityCalPoints
+        Me.CalPointsEccentricity.BxRepeatType = ValtaRa.Constants.RepeatTypes.Eccentricity
         CType(Me.CalPointsEccentricity, JalriZo.DtViewBase).BxSeparatorLine = False
         CType(Me.CalPointsEccentricity, JalriZo.DtViewBase).BxShowCaption = True
         Me.CalPointsEccentricity.BxViewID = Nothing

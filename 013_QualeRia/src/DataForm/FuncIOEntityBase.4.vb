@@ -75,7 +75,7 @@ Partial Public Class FuncIOEntityBase
 
             ' One branch per quantity. Each branch hides the fields that do not apply to that
             ' quantity on top of the reset done above.
-            If Not cboQuantity.SelectedItem Is Nothing AndAlso CType(cboQuantity.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = SAMEntityTypes.DiscreteInputOutputControl Then 'Ho solamente impostato tutto a falso
+            If Not cboQuantity.SelectedItem Is Nothing AndAlso CType(cboQuantity.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = ValtaRa.Constants.Quantities.PRESSURE Then 'Ho solamente impostato tutto a falso
                 cboTempScale.Visible = False
                 cboSensorType.Visible = False
                 cboRJMode.Visible = False
@@ -98,7 +98,7 @@ Partial Public Class FuncIOEntityBase
                     cboUnit.BxItemAddNew = True
                 End If
 
-            ElseIf Not cboQuantity.SelectedItem Is Nothing AndAlso CType(cboQuantity.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = SAMEntityTypes.TemperatureInputOutputControl Then
+            ElseIf Not cboQuantity.SelectedItem Is Nothing AndAlso CType(cboQuantity.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = ValtaRa.Constants.Quantities.TEMPERATURE Then
 
                 cboPressureType.Visible = False
                 cboContactType.Visible = False
@@ -137,11 +137,11 @@ Partial Public Class FuncIOEntityBase
                         cboWire.Visible = False
 
                         If Not cboRJMode.SelectedItem Is Nothing AndAlso Not TypeOf cboRJMode.SelectedItem Is RenmeNia.DtComboBox.NothingItem Then 'external Customized
-                            If CType(cboRJMode.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = ReferenceJunctionModes.External Then
+                            If CType(cboRJMode.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = ValtaRa.Constants.RJModes.EXTERNAL Then
 
                                 cboEXTSensorType.Visible = False
                                 cboEXTWire.Visible = False
-                            ElseIf CType(cboRJMode.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = ReferenceJunctionModes.Internal Or CType(cboRJMode.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = ReferenceJunctionModes.SimplyExternal Then
+                            ElseIf CType(cboRJMode.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = ValtaRa.Constants.RJModes.INTERNAL Or CType(cboRJMode.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = ValtaRa.Constants.RJModes.SimplyExternal Then
                                 ' Overrides the setting a few lines above. With an internal or
                                 ' simply-external junction, the external sensor may be RTD or
                                 ' Callendar-Van Dusen but not TC.
@@ -161,7 +161,7 @@ Partial Public Class FuncIOEntityBase
 
 
                         If Not cboDIOMethod.SelectedItem Is Nothing Then
-                            If CType(cboDIOMethod.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = LevelInputMethods.Open_Collector OrElse CType(cboDIOMethod.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = LevelInputMethods.Pulse_Output_Device Then
+                            If CType(cboDIOMethod.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = ValtaRa.Constants.IOMethods.Open_Collector OrElse CType(cboDIOMethod.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = ValtaRa.Constants.IOMethods.Pulse Then
                                 ' Restores the full port list from tempcboPort whenever port "1"
                                 ' or port "2" is missing. The Contains test matches only as far as
                                 ' ListObj equality treats a freshly created item as equal to the
@@ -220,7 +220,7 @@ Partial Public Class FuncIOEntityBase
                         cboEXTWire.Visible = False
 
                         If Not cboDIOMethod.SelectedItem Is Nothing Then
-                            If CType(cboDIOMethod.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = LevelInputMethods.Open_Collector OrElse CType(cboDIOMethod.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = LevelInputMethods.Pulse_Output_Device Then
+                            If CType(cboDIOMethod.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = ValtaRa.Constants.IOMethods.Open_Collector OrElse CType(cboDIOMethod.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = ValtaRa.Constants.IOMethods.Pulse Then
                                 If Not cboPort.Items.Contains(New ValleRo.RenleRo.ListObj("1", 1)) Or Not cboPort.Items.Contains(New ValleRo.RenleRo.ListObj("2", 2)) Then
                                     cboPort.Items.Clear()
                                     For Each t As Object In tempcboPort.Items
@@ -261,7 +261,7 @@ Partial Public Class FuncIOEntityBase
                 End If
 
 
-            ElseIf Not cboQuantity.SelectedItem Is Nothing AndAlso CType(cboQuantity.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = SAMEntityTypes.AnalogInput Then
+            ElseIf Not cboQuantity.SelectedItem Is Nothing AndAlso CType(cboQuantity.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = ValtaRa.Constants.Quantities.ELECTRICAL Then
 
                 cboTempScale.Visible = False
                 cboSensorType.Visible = False
@@ -279,16 +279,16 @@ Partial Public Class FuncIOEntityBase
                 ' Units fall into three groups with different field sets. Any unit outside the
                 ' listed codes hides all trigger, contact and port fields.
                 If Not cboUnit.SelectedItem Is Nothing Then 'Etupasia pressioni,voltage,density
-                    If CType(cboUnit.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = BxEconomyUnits.mV OrElse CType(cboUnit.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = BxEconomyUnits.V OrElse CType(cboUnit.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = BxEconomyUnits.mA OrElse CType(cboUnit.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = BxEconomyUnits.Ohm OrElse CType(cboUnit.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = BxEconomyUnits.KOhm OrElse CType(cboUnit.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = BxEconomyUnits.MOhm OrElse CType(cboUnit.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = BxEconomyUnits.Frequency OrElse CType(cboUnit.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = BxEconomyUnits.Period Then
+                    If CType(cboUnit.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = ValtaRa.Constants.Units.MV OrElse CType(cboUnit.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = ValtaRa.Constants.Units.V OrElse CType(cboUnit.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = ValtaRa.Constants.Units.MA OrElse CType(cboUnit.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = ValtaRa.Constants.Units.OHM OrElse CType(cboUnit.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = ValtaRa.Constants.Units.KOHM OrElse CType(cboUnit.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = ValtaRa.Constants.Units.MOhm OrElse CType(cboUnit.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = ValtaRa.Constants.Units.HZ OrElse CType(cboUnit.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = ValtaRa.Constants.Units.ONE_PER_HZ Then
 
                         cboWire.Visible = False
                         If Not cboDIOMethod.SelectedItem Is Nothing Then
                             ' For these methods the trigger unit is fixed to Period and locked.
                             ' Every item in cboTrigAmplUnit must be a ListObj, or the loop throws
                             ' InvalidCastException.
-                            If CType(cboDIOMethod.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = LevelInputMethods.Open_Collector OrElse CType(cboDIOMethod.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = LevelInputMethods.Contact Then 'isws contact energopoihse
+                            If CType(cboDIOMethod.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = ValtaRa.Constants.IOMethods.Open_Collector OrElse CType(cboDIOMethod.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = ValtaRa.Constants.IOMethods.ContactDetection Then 'isws contact energopoihse
                                 For Each u As ValleRo.RenleRo.ListObj In cboTrigAmplUnit.Items
-                                    If u.DbCode = BxEconomyUnits.Period Then
+                                    If u.DbCode = ValtaRa.Constants.Units.ONE_PER_HZ Then
                                         cboTrigAmplUnit.SelectedItem = u
                                         cboTrigAmplUnit.BxEditable = False
                                         Exit For
@@ -297,10 +297,10 @@ Partial Public Class FuncIOEntityBase
                             End If
                             ' The trigger level and its unit are shown only when the contact
                             ' type's code is Frequency.
-                            If CType(cboDIOMethod.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = LevelInputMethods.Open_Collector Then
+                            If CType(cboDIOMethod.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = ValtaRa.Constants.IOMethods.Open_Collector Then
                                 cboContactType.Visible = True
                                 ' Entries with empty text are skipped before the CType cast.
-                                If Not cboContactType.SelectedItem Is Nothing AndAlso Not cboContactType.SelectedItem.ToString.Length = 0 AndAlso CType(cboContactType.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = LevelInputSwitchActivation.Frequency Then
+                                If Not cboContactType.SelectedItem Is Nothing AndAlso Not cboContactType.SelectedItem.ToString.Length = 0 AndAlso CType(cboContactType.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = ValtaRa.Constants.ContactTypes.Frequency Then
                                     txtFreqTrigLevel.Visible = True
                                     cboTrigAmplUnit.Visible = True
                                 Else
@@ -313,7 +313,7 @@ Partial Public Class FuncIOEntityBase
                                 txtDutyCycle.Visible = False
                                 lblDutyCycleUnit.Visible = False
                                 chkInvertOpenClose.Visible = False
-                            ElseIf CType(cboDIOMethod.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = LevelInputMethods.Contact Then
+                            ElseIf CType(cboDIOMethod.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = ValtaRa.Constants.IOMethods.ContactDetection Then
 
                                 ' Only the trigger level is hidden here. The other frequency
                                 ' fields keep the visibility they had from the reset.
@@ -330,7 +330,7 @@ Partial Public Class FuncIOEntityBase
                             End If
                         End If
 
-                    ElseIf CType(cboUnit.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = BxEconomyUnits.dBm2 OrElse CType(cboUnit.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = BxEconomyUnits.dBm4 Then
+                    ElseIf CType(cboUnit.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = ValtaRa.Constants.Units.dBm2 OrElse CType(cboUnit.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = ValtaRa.Constants.Units.dBm4 Then
                         cboContactType.Visible = False
                         txtFreqTrigLevel.Visible = False
                         txtFreqAmplitude.Visible = False
@@ -343,7 +343,7 @@ Partial Public Class FuncIOEntityBase
 
                         If Not cboDIOMethod.SelectedItem Is Nothing Then
 
-                            If CType(cboDIOMethod.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = LevelInputMethods.Open_Collector Then
+                            If CType(cboDIOMethod.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = ValtaRa.Constants.IOMethods.Open_Collector Then
 
                                 ' The full list is restored only when cboPort holds 1 or 2 items.
                                 ' An empty cboPort stays empty.
@@ -360,7 +360,7 @@ Partial Public Class FuncIOEntityBase
 
                         End If
 
-                    ElseIf CType(cboUnit.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = BxEconomyUnits.NONE OrElse CType(cboUnit.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = BxEconomyUnits.No OrElse CType(cboUnit.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = BxEconomyUnits.No2 Then
+                    ElseIf CType(cboUnit.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = ValtaRa.Constants.Units.NONE OrElse CType(cboUnit.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = ValtaRa.Constants.Units.No OrElse CType(cboUnit.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = ValtaRa.Constants.Units.No2 Then
                         cboWire.Visible = False
                         cboContactType.Visible = False
                         txtFreqTrigLevel.Visible = False
@@ -373,7 +373,7 @@ Partial Public Class FuncIOEntityBase
                         lblSwTrigLevel.Visible = False
 
                         If Not cboDIOMethod.SelectedItem Is Nothing Then
-                            If CType(cboDIOMethod.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = LevelInputMethods.Open_Collector Then
+                            If CType(cboDIOMethod.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = ValtaRa.Constants.IOMethods.Open_Collector Then
                                 If cboPort.Items.Count < 3 And cboPort.Items.Count > 0 Then
                                     cboPort.Items.Clear()
                                     For Each t As Object In tempcboPort.Items
@@ -382,7 +382,7 @@ Partial Public Class FuncIOEntityBase
                                 End If
                                 cboPort.Visible = True
 
-                            ElseIf CType(cboDIOMethod.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = LevelInputMethods.Contact Then
+                            ElseIf CType(cboDIOMethod.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = ValtaRa.Constants.IOMethods.ContactDetection Then
                                 ' The full list is backed up before port "2" is removed. The count
                                 ' guard stops an already reduced list from being saved over the
                                 ' backup.
@@ -421,7 +421,7 @@ Partial Public Class FuncIOEntityBase
 
                 End If
 
-            ElseIf Not cboQuantity.SelectedItem Is Nothing AndAlso CType(cboQuantity.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = SAMEntityTypes.AnalogPIDControl Then
+            ElseIf Not cboQuantity.SelectedItem Is Nothing AndAlso CType(cboQuantity.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = ValtaRa.Constants.Quantities.PH Then
                 'PID
 
                 cboPressureType.Visible = False
@@ -448,11 +448,11 @@ Partial Public Class FuncIOEntityBase
                 Me.funcIOEntityData.SensorTypeList.CallendarVanDusen = False
 
                 cboPort.Visible = False
-            ElseIf Not cboQuantity.SelectedItem Is Nothing AndAlso CType(cboQuantity.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = SAMEntityTypes.OpenClose Then
+            ElseIf Not cboQuantity.SelectedItem Is Nothing AndAlso CType(cboQuantity.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = ValtaRa.Constants.Quantities.STATE Then
                 ' Pid switch
 
                 For Each c As ValleRo.RenleRo.ListObj In cboCategory.Items
-                    If c.DbCode = SAMEntityCategories.Contact_Indication Then
+                    If c.DbCode = ValtaRa.Constants.Categories.SwitchState Then
                         cboCategory.SelectedItem = c
                         Exit For
                     End If
@@ -460,7 +460,7 @@ Partial Public Class FuncIOEntityBase
                 Next
                 cboPort.Visible = False
 
-            ElseIf Not cboQuantity.SelectedItem Is Nothing AndAlso CType(cboQuantity.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = SAMEntityTypes.FunctionIO Then
+            ElseIf Not cboQuantity.SelectedItem Is Nothing AndAlso CType(cboQuantity.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = ValtaRa.Constants.Quantities.VALUE Then
                 ' Pid math funct
 
                 If Talbedex.Session.ActionAllowed(BxEntityActions.Configure_Editable_Digit_Statistics) Then
@@ -493,7 +493,7 @@ Partial Public Class FuncIOEntityBase
                     cboUnit.Text = _unit
 
                 End If
-            ElseIf Not cboQuantity.SelectedItem Is Nothing AndAlso CType(cboQuantity.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = SAMEntityTypes.Counters Then
+            ElseIf Not cboQuantity.SelectedItem Is Nothing AndAlso CType(cboQuantity.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = ValtaRa.Constants.Quantities.CHECKLIST Then
 
                 ' Counters hide the method, span and unit fields as well, unlike the other
                 ' quantities.
@@ -560,7 +560,7 @@ Partial Public Class FuncIOEntityBase
                 ' Contact_Indication overrides whatever the quantity branch set. Resolution is
                 ' cleared and the span is fixed to 0 to 1. Quantity, method and trigger unit are
                 ' then selected and locked.
-                If CType(cboCategory.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = SAMEntityCategories.Contact_Indication Then
+                If CType(cboCategory.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = ValtaRa.Constants.Categories.SwitchState Then
 
 
                     txtRequiredResolution.Visible = False
@@ -581,7 +581,7 @@ Partial Public Class FuncIOEntityBase
                     cboEXTSensorType.Visible = False
                     cboEXTWire.Visible = False
                     cboContactType.Visible = True
-                    If Not cboContactType.SelectedItem Is Nothing AndAlso Not cboContactType.SelectedItem.ToString.Length = 0 AndAlso CType(cboContactType.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = LevelInputSwitchActivation.Frequency Then
+                    If Not cboContactType.SelectedItem Is Nothing AndAlso Not cboContactType.SelectedItem.ToString.Length = 0 AndAlso CType(cboContactType.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = ValtaRa.Constants.ContactTypes.Frequency Then
                         txtFreqTrigLevel.Visible = True
                         cboTrigAmplUnit.Visible = True
                     Else
@@ -601,7 +601,7 @@ Partial Public Class FuncIOEntityBase
                     lblSwTrigLevel.Bounds = lblFreqTrigLevel.Bounds
 
                     For Each u As ValleRo.RenleRo.ListObj In cboQuantity.Items
-                        If u.DbCode = SAMEntityTypes.OpenClose Then
+                        If u.DbCode = ValtaRa.Constants.Quantities.STATE Then
                             cboQuantity.SelectedItem = u
                             cboQuantity.BxEditable = False
                             Exit For
@@ -611,7 +611,7 @@ Partial Public Class FuncIOEntityBase
                     ' Open_Collector is locked as the method, matching the OpenClose quantity
                     ' selected above.
                     For Each u As ValleRo.RenleRo.ListObj In cboDIOMethod.Items
-                        If u.DbCode = LevelInputMethods.Open_Collector Then
+                        If u.DbCode = ValtaRa.Constants.IOMethods.Open_Collector Then
                             cboDIOMethod.SelectedItem = u
                             cboDIOMethod.BxEditable = False
                             Exit For
@@ -619,23 +619,23 @@ Partial Public Class FuncIOEntityBase
                     Next
 
                     For Each u As ValleRo.RenleRo.ListObj In cboTrigAmplUnit.Items
-                        If u.DbCode = BxEconomyUnits.Period Then
+                        If u.DbCode = ValtaRa.Constants.Units.ONE_PER_HZ Then
                             cboTrigAmplUnit.SelectedItem = u
                             cboTrigAmplUnit.BxEditable = False
                             Exit For
                         End If
                     Next
 
-                ElseIf CType(cboCategory.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = SAMEntityCategories.Readout Then
+                ElseIf CType(cboCategory.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = ValtaRa.Constants.Categories.AnalogReadOut Then
 
                     HideFieldsWhenReadout()
                     txtRequiredResolution.Visible = False
                     txtRequiredResolution.Text = ""
-                ElseIf CType(cboCategory.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = SAMEntityCategories.Input_Measurement_Signal Then
+                ElseIf CType(cboCategory.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = ValtaRa.Constants.Categories.AnalogVariable Then
                     ' The required-resolution field is shown for input and output categories
                     ' except FunctionIO. Input uses the "Readability" caption and output uses the
                     ' "Resolution" caption.
-                    If Not cboQuantity.SelectedItem Is Nothing AndAlso CType(cboQuantity.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = SAMEntityTypes.FunctionIO Then
+                    If Not cboQuantity.SelectedItem Is Nothing AndAlso CType(cboQuantity.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = ValtaRa.Constants.Quantities.VALUE Then
                         txtRequiredResolution.Visible = False
                         txtRequiredResolution.Text = ""
                     Else
@@ -644,9 +644,9 @@ Partial Public Class FuncIOEntityBase
                     End If
                     HideFieldsWhenReadout()
 
-                ElseIf CType(cboCategory.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = SAMEntityCategories.Output_Signal Then
+                ElseIf CType(cboCategory.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = ValtaRa.Constants.Categories.DigitalVariable Then
 
-                    If Not cboQuantity.SelectedItem Is Nothing AndAlso CType(cboQuantity.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = SAMEntityTypes.FunctionIO Then
+                    If Not cboQuantity.SelectedItem Is Nothing AndAlso CType(cboQuantity.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = ValtaRa.Constants.Quantities.VALUE Then
                         txtRequiredResolution.Visible = False
                         txtRequiredResolution.Text = ""
                     Else
@@ -656,7 +656,7 @@ Partial Public Class FuncIOEntityBase
                     HideFieldsWhenReadout()
 
 
-                ElseIf CType(cboCategory.SelectedItem, ValleRo.RenleRo.ListObj).DbCode <> SAMEntityCategories.Input_Measurement_Signal AndAlso Not CType(cboCategory.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = SAMEntityCategories.Output_Signal Then
+                ElseIf CType(cboCategory.SelectedItem, ValleRo.RenleRo.ListObj).DbCode <> ValtaRa.Constants.Categories.AnalogVariable AndAlso Not CType(cboCategory.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = ValtaRa.Constants.Categories.DigitalVariable Then
 
                     ' Reached for every category other than the four above, since input and output
                     ' are already handled. It restores the translated text of lblFreqTrigLevel.

@@ -146,7 +146,7 @@ Partial Public Class FuncIOEntityBase
         End If
     End Function
     ''' <summary>
-    ''' Runs in every mode. The RJ unit copy below happens only in edit mode, for the RawJunction
+    ''' Runs in every mode. The RJ unit copy below happens only in edit mode, for the temperature
     ''' quantity with the user-defined RJ mode.
     ''' </summary>
     Private Sub cboUnit_SelectedValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboUnit.SelectedValueChanged
@@ -156,11 +156,11 @@ Partial Public Class FuncIOEntityBase
         _unit = ""  'check for unit dirty
         If BxEditActiveFlag Then
             If cboQuantity.SelectedItem IsNot Nothing Then
-                If CType(cboQuantity.SelectedItem, ListObj).DbCode = CInt(Quantities.RawJunction) Then
+                If CType(cboQuantity.SelectedItem, ListObj).DbCode = CInt(Constants.Quantities.TEMPERATURE) Then
                     If cboRJMode.SelectedItem IsNot Nothing Then
                         If Not TypeOf (cboRJMode.SelectedItem) Is DtComboBox.NothingItem Then
                             If Not TypeOf (cboRJMode.SelectedItem) Is DtComboBox.NothingItem Then
-                                If CType(cboRJMode.SelectedItem, ListObj).DbCode = CInt(RJModeCodes.UserDefine) Then
+                                If CType(cboRJMode.SelectedItem, ListObj).DbCode = CInt(Constants.RJModes.MANUAL) Then
                                     If cboUnit.SelectedItem IsNot Nothing Then
                                         ' This runs before UnitChangedEvent is raised, so any
                                         ' handler that reads the RJ unit label already sees the
@@ -346,14 +346,12 @@ Partial Public Class FuncIOEntityBase
             If (CType(CType(cboCategory.SelectedItem, ListObj).DbCode, Constants.Categories)) = Constants.Categories.DigitalVariable Then
                 funcIOEntityData.MethodList.InputOutput = ValleRo.InOutCodes.Digital
             Else
-                ' For a role other than these three, the method list keeps its previous
+                ' For a role other than these two, the method list keeps its previous
                 ' InputOutput filter.
                 If EntityRole = Constants.EntityRoles.Input Then
                     funcIOEntityData.MethodList.InputOutput = CType(0, ValleRo.InOutCodes)
-                ElseIf EntityRole = Constants.EntityRoles.OutputMeasurement Then
+                ElseIf EntityRole = Constants.EntityRoles.Output Then
                     funcIOEntityData.MethodList.InputOutput = ValleRo.InOutCodes.Output
-                ElseIf EntityRole = Constants.EntityRoles.OutputSource Then
-                    funcIOEntityData.MethodList.InputOutput = CType(1, ValleRo.InOutCodes)
                 End If
             End If
             ' The DIO method box is reloaded so it reflects the InputOutput filter just set.
@@ -383,12 +381,12 @@ Partial Public Class FuncIOEntityBase
 
             'there is no choice of unit for time, in input when time quantity is selected unit should be set to msec automatically
             'the change evnent of unit will call updatelayout() to set the label.
-            If Quantity = Quantities.Time Then
+            If Quantity = Constants.Quantities.SHORT_TERM Then
                 ' If Milliseconds is not in the filtered unit list, the unit selection is left
                 ' unchanged.
                 For Each obj As Object In cboUnit.Items
                     If TypeOf obj Is ListObj Then
-                        If DirectCast(obj, ListObj).DbCode = CInt(Units.Milliseconds) Then
+                        If DirectCast(obj, ListObj).DbCode = CInt(Constants.Units.MS) Then
                             cboUnit.SelectedItem = obj
                             Exit For
                         End If
@@ -398,7 +396,7 @@ Partial Public Class FuncIOEntityBase
                 'dio method should be set to reading when time
                 For Each obj As Object In cboDIOMethod.Items
                     If TypeOf obj Is ListObj Then
-                        If DirectCast(obj, ListObj).DbCode = CInt(ValtaRa.Constants.DIOMethodCodes.Reading) Then
+                        If DirectCast(obj, ListObj).DbCode = CInt(ValtaRa.Constants.IOMethods.READ) Then
                             cboDIOMethod.SelectedItem = obj
                             Exit For
                         End If
@@ -415,15 +413,15 @@ Partial Public Class FuncIOEntityBase
             ' Setting cboRJMode here raises cboRJMode_SelectedValueChanged, which may clear the RJ
             ' value and unit label. Sensor families other than TC, RTD and DISC leave the RJ mode
             ' as it is.
-            If funcIOEntityData.GetSensorFamily(CType(cboSensorType.SelectedItem, ListObj).DbCode) = SensorTypeFamilies.TC Then
+            If funcIOEntityData.GetSensorFamily(CType(cboSensorType.SelectedItem, ListObj).DbCode) = Constants.SensorFamilies.TC Then
                 For Each obj As ListObj In cboRJMode.Items
-                    If obj.DbCode = CInt(RJModeCodes.NoRJ) Then
+                    If obj.DbCode = CInt(Constants.RJModes.MANUAL_0C) Then
                         cboRJMode.SelectedItem = obj
                         Exit For
                     End If
                 Next
-            ElseIf funcIOEntityData.GetSensorFamily(CType(cboSensorType.SelectedItem, ListObj).DbCode) = SensorTypeFamilies.RTD _
-                Or funcIOEntityData.GetSensorFamily(CType(cboSensorType.SelectedItem, ListObj).DbCode) = SensorTypeFamilies.DISC Then
+            ElseIf funcIOEntityData.GetSensorFamily(CType(cboSensorType.SelectedItem, ListObj).DbCode) = Constants.SensorFamilies.RTD _
+                Or funcIOEntityData.GetSensorFamily(CType(cboSensorType.SelectedItem, ListObj).DbCode) = Constants.SensorFamilies.DISC Then
                 For Each obj As ListObj In cboRJMode.Items
                     If obj.DbCode = -4 Then
                         cboRJMode.SelectedItem = obj
@@ -444,7 +442,7 @@ Partial Public Class FuncIOEntityBase
         ' The range unit is copied only when the RJ unit label is empty. Otherwise, including a
         ' user-defined mode whose label already holds a unit, the RJ value and unit label are
         ' cleared.
-        If cboRJMode.SelectedItem IsNot Nothing AndAlso CType(cboRJMode.SelectedItem, ListObj).DbCode = CInt(RJModeCodes.UserDefine) _
+        If cboRJMode.SelectedItem IsNot Nothing AndAlso CType(cboRJMode.SelectedItem, ListObj).DbCode = CInt(Constants.RJModes.MANUAL) _
             AndAlso lblDtRJUnit.Text.Trim.Length = 0 AndAlso cboUnit.SelectedItem IsNot Nothing Then
             'if change to User defined option auto fill the value box with published range unit, but users are able to change the
             lblDtRJUnit.Text = cboUnit.SelectedItem.ToString
@@ -480,7 +478,7 @@ Partial Public Class FuncIOEntityBase
             MyBase.BxUpdateFromSource()
 
         Catch ex As Exception
-            If _EntityRole = Constants.EntityRoles.OutputMeasurement Or _EntityRole = Constants.EntityRoles.OutputSource Then
+            If _EntityRole = Constants.EntityRoles.Output Then
                 'for output from the implcit connection, nice if EntitySettings form will show up
             Else
                 Throw ex
@@ -488,8 +486,8 @@ Partial Public Class FuncIOEntityBase
         End Try
 
         ' The layout is recomputed here only when no category is selected and the role is not
-        ' OutputMeasurement.
-        If _EntityRole <> Constants.EntityRoles.OutputMeasurement Then      'entitysettings form show first time on not visible component change layout raises error, this insures that changelayout is only run when cboCategory has an item
+        ' Output.
+        If _EntityRole <> Constants.EntityRoles.Output Then      'entitysettings form show first time on not visible component change layout raises error, this insures that changelayout is only run when cboCategory has an item
             If cboCategory.SelectedItem Is Nothing Then BxChangeLayout()
         End If
 
@@ -566,12 +564,12 @@ Partial Public Class FuncIOEntityBase
     End Sub
 
     ''' <summary>
-    ''' Same rules as the unit menu, but for sensors under the RawJunction quantity.
+    ''' Same rules as the unit menu, but for sensors under the temperature quantity.
     ''' </summary>
     Private Sub cboSensorType_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles cboSensorType.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Right Then
             If BxEditActiveFlag Then
-                If Quantity = Quantities.RawJunction Then
+                If Quantity = Constants.Quantities.TEMPERATURE Then
                     If Not (Talbedex.Session.GetSAMModuleOptions.OptionLightVersion) Then
                         If Me.cboSensorType.SelectedItem IsNot Nothing Then
                             If CType(cboSensorType.SelectedItem, ListObj).DbCode > 0 Then

@@ -62,6 +62,90 @@ Public Class HistoryView
     End Sub
 
     ''' <summary>
+    ''' Shows the history trend: one grid row and one point per chart series for each event, in
+    ''' the order given, from the event's last repeat. Figures are shown and charted only for
+    ''' events whose error unit is that of the last event. Switches chart the set errors, the
+    ''' reset errors and the dead bands; other functions the max. error, hysteresis and
+    ''' nonlinearity, and zero and span errors.
+    ''' </summary>
+    Private Sub AddHistoryToGraph(ByVal historyData As ArrayList)
+        Dim charts() As BxChartControlLibrary.BxChartControl = {BxChartControl1, BxChartControl2, BxChartControl3}
+        For Each chart As BxChartControlLibrary.BxChartControl In charts
+            chart.SeriesCollection.DeleteAll()
+            chart.BottomAxisLabel = LangMan.GetuniversalText("HistoryTrend_CalDate_caption", "Calibration Date")
+        Next
+        If historyData Is Nothing OrElse historyData.Count = 0 Then Exit Sub
+
+        Dim lastEvent As EventResult = CType(historyData(historyData.Count - 1), EventResult)
+        Dim isSwitch As Boolean = lastEvent.InstruFunction.IsSwitch
+        Dim currentUnit As String = GetErrTypeUnit(lastEvent.CalnProcedure.InstruFunction)
+        ' Per chart the caption ids and default texts of its series.
+        Dim captions()() As String
+        If isSwitch Then
+            CreateSwitchGrid()
+            captions = {New String() {"HistoryTrend_MaxPosSetError_caption", "Max Pos. Set Error", "HistoryTrend_MaxNegSetError_caption", "Max Neg. Set Error"},
+                        New String() {"HistoryTrend_MaxPosResetError_caption", "Max Pos. Reset Error", "HistoryTrend_MaxNegResetError_caption", "Max Neg. Reset Error"},
+                        New String() {"HistoryTrend_MinDeadband_caption", "Min Dead Band", "HistoryTrend_MaxDeadband_caption", "Max Dead Band", "HistoryTrend_AvgDeadband_caption", "Avg. Dead Band"}}
+        Else
+            CreateGrid(lastEvent.InstruFunction.IsScale)
+            captions = {New String() {"HistoryTrend_MaxError_caption", "Max. Error"},
+                        New String() {"HistoryTrend_Hysteresis_caption", "Max. Hysteresis", "HistoryTrend_Nonlinearity_caption", "Max. Nonlinearity"},
+                        New String() {"HistoryTrend_ZeroError_caption", "Avg. Zero Error", "HistoryTrend_SpanError_caption", "Avg. Span Error"}}
+        End If
+        Dim colors() As Color = {Color.Green, Color.Blue, Color.DeepPink}
+        Dim series As New List(Of BxChartControlLibrary.BxSeries())
+        For c As Integer = 0 To 2
+            Dim chartSeries(captions(c).Length \ 2 - 1) As BxChartControlLibrary.BxSeries
+            For k As Integer = 0 To chartSeries.Length - 1
+                chartSeries(k) = New BxChartControlLibrary.BxSeries
+                chartSeries(k).SeriesName = LangMan.GetuniversalText(captions(c)(2 * k), captions(c)(2 * k + 1))
+                chartSeries(k).LineColor = colors(k)
+                chartSeries(k).LineWidth = 1
+                chartSeries(k).SeriesType = BxChartControlLibrary.Series_Type.Undefined
+            Next
+            series.Add(chartSeries)
+        Next
+
+        For i As Integer = 0 To historyData.Count - 1
+            Dim eventResult As EventResult = CType(historyData(i), EventResult)
+            Dim repeat As CalnRepeatResult = eventResult.Repeats(eventResult.Repeats.Count - 1)
+            Dim correctUnit As Boolean = GetErrTypeUnit(eventResult.CalnProcedure.InstruFunction) = currentUnit
+            If isSwitch Then
+                AddSwitchHistoryToGrid(eventResult, repeat, i, correctUnit)
+            Else
+                AddHistoryToGrid(eventResult, repeat, i, correctUnit)
+            End If
+            If Not correctUnit Then Continue For
+
+            Dim figures()() As Value
+            If isSwitch Then
+                Dim sw As ResultPointsListSwitch = CType(repeat.ResultPoints, ResultPointsListSwitch)
+                figures = {New Value() {sw.MaxPositiveSetDeviation, sw.MaxNegativeSetDeviation},
+                           New Value() {sw.MaxPositiveResetDeviation, sw.MaxNegativeResetDeviation},
+                           New Value() {sw.MinDeadBand, sw.MaxDeadBand, sw.AvgDeadBand}}
+            ElseIf eventResult.InstruFunction.IsScale Then
+                Dim sc As ResultPointsListScale = CType(repeat.ResultPoints, ResultPointsListScale)
+                figures = {New Value() {sc.MaxDispError}, New Value() {sc.MaxHysteresis, sc.MaxNonConformity}, New Value() {sc.ZeroError, sc.SpanError}}
+            Else
+                Dim xm As ResultPointsListXmtr = CType(repeat.ResultPoints, ResultPointsListXmtr)
+                figures = {New Value() {xm.MaxDispError}, New Value() {xm.MaxHysteresis, xm.MaxNonConformity}, New Value() {xm.ZeroError, xm.SpanError}}
+            End If
+            For c As Integer = 0 To 2
+                For k As Integer = 0 To series(c).Length - 1
+                    If Not figures(c)(k).IsIllegalValue Then series(c)(k).AddPoint(eventResult.Time, CDbl(figures(c)(k)))
+                Next
+            Next
+        Next
+
+        For c As Integer = 0 To 2
+            For Each s As BxChartControlLibrary.BxSeries In series(c)
+                charts(c).SeriesCollection.AddSeries(s)
+            Next
+            charts(c).Refresh()
+        Next
+    End Sub
+
+    ''' <summary>
     ''' Resolution is clamped to 2..5 decimals. For example, 3 gives "0.000", 0 gives "0.00" and 7
     ''' gives "0.00000".
     ''' </summary>
@@ -294,13 +378,13 @@ Public Class HistoryView
         ' The display error type is compared with the named codes below as well as with Absolute.
         ' Any other type gives an empty string, which leaves the unit cell blank.
         Select Case InstruFunc.ErrCalculation.DisplayErrorType
-            Case ErrCalculation.ErrorTypes.Absolute 'Absoluter Fehler, also in MPa
+            Case ValtaRa.Constants.MeasErrorTypes.Absolute 'Absoluter Fehler, also in MPa
                 ' For absolute errors a switch always uses the input unit. Other functions use the
                 ' output unit only when the reference side is the output side.
                 If InstruFunc.IsSwitch Then
                     Return InstruFunc.Input.Unit.Symbol.ToString
                 End If
-                If InstruFunc.ErrCalculation.ReferenceSide = Talbedex.CalibrationSide.OutputSide Then
+                If InstruFunc.ErrCalculation.ReferenceSide = ErrCalculation.ReferenceSides.OUTPUT Then
                     Return InstruFunc.Output.Unit.Symbol.ToString
                 End If
                 Return InstruFunc.Input.Unit.Symbol.ToString

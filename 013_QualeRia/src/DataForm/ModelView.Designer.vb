@@ -484,7 +484,7 @@ Partial Public Class ModelView
         Me.DocumentLinkView.Location = New System.Drawing.Point(0, 326)
         Me.DocumentLinkView.Name = "DocumentLinkView"
         Me.DocumentLinkView.parentCode = 0
-        Me.DocumentLinkView.parentTypeCode = ValtaRa.Constants.ParentTypes.dummy
+        Me.DocumentLinkView.parentTypeCode = ValtaRa.Constants.ParentTypes.UNDEFINED
         Me.DocumentLinkView.Size = New System.Drawing.Size(604, 134)
         Me.DocumentLinkView.TabIndex = 24
         '

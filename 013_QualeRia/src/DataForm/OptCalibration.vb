@@ -327,7 +327,7 @@ Partial Public Class OptCalibration
         If checked Then
             Return Constants.CalibratorOverdueWarning.YES
         Else
-            Return Constants.CalibratorOverdueWarning.Default
+            Return Constants.CalibratorOverdueWarning.NO
         End If
     End Function
 End Class

@@ -191,7 +191,7 @@ Partial Class OptLDAPSettings
         Me.butConAndAuth.BxParallelField = Nothing
         Me.butConAndAuth.BxParallelParentField = Me.txtLogin
         Me.butConAndAuth.BxPreviousField = Nothing
-        Me.butConAndAuth.BxTextSel = JalriZo.GeneralTexts.[Nothing]
+        Me.butConAndAuth.BxTextSel = JalriZo.GeneralTexts.None
         Me.butConAndAuth.Location = New System.Drawing.Point(409, 101)
         Me.butConAndAuth.Name = "butConAndAuth"
         Me.butConAndAuth.Size = New System.Drawing.Size(100, 46)
@@ -398,7 +398,7 @@ Partial Class OptLDAPSettings
         Me.butGetRootDSE.BxParallelField = Nothing
         Me.butGetRootDSE.BxParallelParentField = Nothing
         Me.butGetRootDSE.BxPreviousField = Me.txtDC
-        Me.butGetRootDSE.BxTextSel = JalriZo.GeneralTexts.[Nothing]
+        Me.butGetRootDSE.BxTextSel = JalriZo.GeneralTexts.None
         Me.butGetRootDSE.Location = New System.Drawing.Point(409, 265)
         Me.butGetRootDSE.Name = "butGetRootDSE"
         Me.butGetRootDSE.Size = New System.Drawing.Size(100, 46)

@@ -296,5 +296,14 @@ Public Class PasswordView
         End If
     End Function
 
+    ''' <summary>
+    ''' Whether the password holds an upper case letter, a lower case letter, a number and a special
+    ''' character, as the password_not_complex message asks.
+    ''' </summary>
+    Private Function IsPasswordComplex(ByVal password As String) As Boolean
+        Return password.Any(AddressOf Char.IsUpper) AndAlso password.Any(AddressOf Char.IsLower) AndAlso
+               password.Any(AddressOf Char.IsDigit) AndAlso password.Any(Function(c) Not Char.IsLetterOrDigit(c))
+    End Function
+
 End Class
 End Namespace

@@ -57,7 +57,7 @@ Partial Public Class PosView
             SignatureView1.Visible = False
         End If
         ' Either right enables the sign button.
-        SignatureView1.SignButtonEnabled = (Talbedex.Session.ActionAllowed(ValleRo.ActionLimitTypes.QMSPOSSIGN) _
+        SignatureView1.SignButtonEnabled = (Talbedex.Session.ActionAllowed(BrideLia.ActionCodes.POSITION_APPROVE) _
                                             Or Talbedex.Session.ActionAllowed(ValleRo.ActionLimitTypes.QMSVIEWSIGNATURE))
         Me.DocumentLinkView.Visible = Talbedex.Session.ActionAllowed(BrideLia.ActionCodes.DOCUMENT_LINK_VIEW)
         '26.11 changes for fref 3330
@@ -684,7 +684,7 @@ Partial Public Class PosView
             Dim sChk As String = LangMan.GetuniversalText("Activation_change", "Activation change")
             Dim sMsg As String
             If Talbedex.Session.PositionHasProcedures(PosViewData1.PosObj) Then
-                If Not Talbedex.Session.ActionAllowed(ActionLimitTypes.QMSPROCSAVEACTIVATION) Then
+                If Not Talbedex.Session.ActionAllowed(BrideLia.ActionCodes.CALIBRATION_PROCEDURE_EDIT) Then
                     sMsg = LangMan.GetDialogText("PosDev_Activation_change_rights", "Changing this activation will also correspondingly change the activation for all underlying procedures. You do not have edit rights for procedure!")
                     MessageBox.Show(sMsg, sChk, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                     chkActivePos.Checked = _origIsActive

@@ -11,7 +11,7 @@ Partial Public Class ResultProperties
     ''' Binds the eight reading boxes to their record fields when bClear is False and unbinds them
     ''' when it is True. The ids must match the sField names tested in the unbound handlers below.
     ''' </summary>
-    Public Sub FieldReferenceFromNumericalControls(ByVal bClear As Boolean)
+    Public Sub FieldReferenceFromNumericalControls(Optional ByVal bClear As Boolean = False)
 
         If bClear Then
             txtEnvTemp.BxFieldId = ""

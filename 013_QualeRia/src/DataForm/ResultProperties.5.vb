@@ -494,7 +494,7 @@ Namespace DataForm
                 RepeatResult.InputUncertainty, Me.IsRoundAwayFromZero)
 
             ' The next lines dereference the result, so Nothing here is unexpected.
-            Assert(CurrentResultPoint.InputVar.Uncertainty IsNot Nothing, cnAssertUnexpectedCondition)
+            Assert(Not IsNothing(CurrentResultPoint.InputVar.Uncertainty), cnAssertUnexpectedCondition)
 
             If CurrentResultPoint.InputVar.Uncertainty.IsIllegalValue OrElse _
                 CurrentResultPoint.InputVar.Uncertainty.RawReading = 0D _
@@ -711,7 +711,7 @@ Namespace DataForm
             '100+-0.5. We fix it here by trying to saving the real resolution (when it is defined).
             'NOTE: Insufficient resolution is a special case. The resolution should be affected by the uncertainties
             '      and billed to customer.
-            If (Output.Category = Categories.CalnModelType AndAlso CType(Output, CalnProcedureXmtr).FindDataElement(ReadingId).DataIOMethod = IOMethods.WsBridge) OrElse _
+            If (Output.Category = Categories.CalnModelType AndAlso Output.DataIOMethod = IOMethods.WsBridge) OrElse _
                Output.Category = Categories.Physical Then
 
               Dim OutputResolution As Value

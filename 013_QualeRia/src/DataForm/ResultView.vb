@@ -126,15 +126,15 @@ Partial Public Class ResultView
             Me.Panel1.Height = Me.ResultSummaryUI1.ViewHeight(False)
             txtProcWONumber.Visible = False
         Else
-            Me.Panel1.Height = Me.ResultSummaryUI1.ViewHeight
+            Me.Panel1.Height = Me.ResultSummaryUI1.ViewHeight(True)
             txtProcWONumber.Visible = True
         End If
 
-        ' For Calibration_Confirmation the counts are of result points, not of repeats. Example:
+        ' For SWITCH_CALIBRATION the counts are of result points, not of repeats. Example:
         ' two as-found repeats with 5 points each give nCalibrateRepeats = 10 here, but 2 for
         ' other event classes. Averages below are shown only when the matching count exceeds 1.
         For Each repeatResult In ResultView.Repeats
-            If ResultView.InstruFunction.EventClass = Constants.EventClasses.Calibration_Confirmation Then
+            If ResultView.InstruFunction.EventClass = Constants.EventClasses.SWITCH_CALIBRATION Then
                 If repeatResult.CalnPhase = Constants.CalnPhases.AsFound Then
                     nCalibrateRepeats = nCalibrateRepeats + repeatResult.ResultPoints.Count
                 End If
@@ -209,7 +209,7 @@ Partial Public Class ResultView
                 resultPropertyView.Add(New ResultProperties)
             End If
 
-            If ResultView.InstruFunction.EventClass = Constants.EventClasses.Calibration_Confirmation Then
+            If ResultView.InstruFunction.EventClass = Constants.EventClasses.SWITCH_CALIBRATION Then
                 CType(resultGridView(resultViewIndex), ResultRegularGridUI).SetShowUncertainty(Not samOptions.OptionLightVersion)
                 CType(resultGridView(resultViewIndex),
                       ResultRegularGridUI).SetShowExpandedUncertainty(
@@ -224,7 +224,7 @@ Partial Public Class ResultView
                 CType(switchPropertyView(resultViewIndex),
                       ResultSwitchProperty).SetData(repeatResult, ResultView.CalnProcedure.InstruFunction)
                 Me.ShowView(switchPropertyView(resultViewIndex))
-            ElseIf ResultView.InstruFunction.EventClass = Constants.EventClasses.Calibration Then
+            ElseIf ResultView.InstruFunction.EventClass = Constants.EventClasses.STANDARD_CALIBRATION Then
                 CType(resultGridView(resultViewIndex), ResultRegularGridUI).SetShowUncertainty(Not samOptions.OptionLightVersion)
                 CType(resultGridView(resultViewIndex),
                       ResultRegularGridUI).SetShowExpandedUncertainty(
@@ -236,7 +236,7 @@ Partial Public Class ResultView
                 CType(resultGridView(resultViewIndex),
                       ResultRegularGridUI).SetData(repeatResult, ResultView.CalnProcedure, False)
                 Me.ShowView(resultGridView(resultViewIndex))
-                ' SecondZero repeats in a Calibration show only the grid, with no regular property
+                ' SecondZero repeats in a STANDARD_CALIBRATION show only the grid, with no regular property
                 ' view.
                 If Not repeatResult.RepeatType = Constants.RepeatTypes.SecondZero Then
                     CType(regularPropertyView(resultViewIndex),
@@ -370,7 +370,7 @@ Partial Public Class ResultView
         ' result is not locked.
         signatureView.SignButtonEnabled = (Session.ActionAllowed(-9100) _
         Or Session.ActionAllowed(-9300)) _
-        AndAlso _ResultViewData1.ResultObj.ResultLockedStatus <> ValleRo.RenleRo.ResultLockedStatus.eResultIsLocked
+        AndAlso _ResultViewData1.ResultObj.ResultLockedStatus <> ValleRo.RenleRo.ResultLockedStatus.LOCKED
         ShowView(signatureView)
 
         If Not ResultViewData1.ResultObj Is Nothing Then
@@ -701,7 +701,7 @@ Partial Public Class ResultView
             If Not Me.BxElectronicSignatureClientEmbedder Is Nothing Then
                 If Not signature Is Nothing Then
                     If Not ResultViewData1.ResultObj Is Nothing Then
-                        Me.BxElectronicSignatureClientEmbedder.SaveSignatureData(signature, ResultViewData1.ResultObj)
+                        Me.BxElectronicSignatureClientEmbedder.SaveSignatureData(signature, ResultViewData1.ResultObj, Nothing)
                         Talbedex.UpdateWorkOrderStatusForResultIfNeeded(ResultViewData1.ResultObj.EventCode)
                     End If
                 End If

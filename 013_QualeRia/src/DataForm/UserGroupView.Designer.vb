@@ -92,7 +92,7 @@ Partial Class UserGroupView
         Me.DocumentLinkView.Location = New System.Drawing.Point(0, 76)
         Me.DocumentLinkView.Name = "DocumentLinkView"
         Me.DocumentLinkView.parentCode = 0
-        Me.DocumentLinkView.parentTypeCode = ValtaRa.Constants.ParentTypes.BxEUndefined
+        Me.DocumentLinkView.parentTypeCode = ValtaRa.Constants.ParentTypes.UNDEFINED
         Me.DocumentLinkView.Size = New System.Drawing.Size(587, 134)
         Me.DocumentLinkView.TabIndex = 4
         '

@@ -17,6 +17,13 @@ Namespace DataAware
     ''' </summary>
     Public NotInheritable Class CalProcedureData : Inherits DataFormBase : Implements IDeletable
 
+        ' Read by QualeRia (013): the error type codes its CalProcedure screen treats as relative;
+        ' relative_and_constant takes the code after the last MeasErrorTypes one.
+        Public Enum enumErrorType
+            relative = ValtaRa.Constants.MeasErrorTypes.Relative
+            relative_and_constant = -219
+        End Enum
+
 #Region "Private Variables"
 
         Private _isSwitch As Boolean
