@@ -413,9 +413,8 @@ namespace ValtaRa.Constants
 		EVT_SCAL = 11,
 		EVT_TRFR = 12,
 		// Read by QualeRia (013)
-		Confirmation = 13,
-		Humidityonly = 14,
-		ResultEventHisList = 15,
+		Humidityonly = 13,
+		ResultEventHisList = 14,
 	}
 
 	[Serializable]

@@ -224,7 +224,7 @@ Partial Public Class ResultView
                 CType(switchPropertyView(resultViewIndex),
                       ResultSwitchProperty).SetData(repeatResult, ResultView.CalnProcedure.InstruFunction)
                 Me.ShowView(switchPropertyView(resultViewIndex))
-            ElseIf ResultView.InstruFunction.EventClass = Constants.EventClasses.STANDARD_CALIBRATION Then
+            ElseIf ResultView.InstruFunction.EventClass = Constants.EventClasses.SCALE_CALIBRATION Then
                 CType(resultGridView(resultViewIndex), ResultRegularGridUI).SetShowUncertainty(Not samOptions.OptionLightVersion)
                 CType(resultGridView(resultViewIndex),
                       ResultRegularGridUI).SetShowExpandedUncertainty(
@@ -236,14 +236,14 @@ Partial Public Class ResultView
                 CType(resultGridView(resultViewIndex),
                       ResultRegularGridUI).SetData(repeatResult, ResultView.CalnProcedure, False)
                 Me.ShowView(resultGridView(resultViewIndex))
-                ' SecondZero repeats in a STANDARD_CALIBRATION show only the grid, with no regular property
+                ' SecondZero repeats in a SCALE_CALIBRATION show only the grid, with no regular property
                 ' view.
                 If Not repeatResult.RepeatType = Constants.RepeatTypes.SecondZero Then
                     CType(regularPropertyView(resultViewIndex),
                       ResultRegularProperty).SetData(repeatResult, ResultView.CalnProcedure)
                     Me.ShowView(regularPropertyView(resultViewIndex))
                 End If
-            ElseIf ResultView.InstruFunction.EventClass = Constants.EventClasses.Confirmation Then
+            ElseIf ResultView.InstruFunction.EventClass = Constants.EventClasses.STANDARD_CALIBRATION Then
                 CType(resultGridView(resultViewIndex), ResultRegularGridUI).SetShowUncertainty(Not samOptions.OptionLightVersion)
                 CType(resultGridView(resultViewIndex),
                       ResultRegularGridUI).SetShowExpandedUncertainty(
