@@ -192,14 +192,14 @@ Public Class AppHandler
         frmMainMDI.mnuViewProperties.Checked = False
     End Sub
 
-    Public Sub ObjectOpenDataView(ByVal carrierNode As CarrierNode)
+    Public Sub ObjectOpenDataView(ByVal carrierNode As CarrierNode) Implements QualeRia.AppComp.IActionHandler.ObjectOpenDataView
         ' The node's data is expanded before its type is examined or it is shown.
         carrierNode.BxExpandDataForNode()
         ' Due-for-calibration query nodes open the due-date options dialog instead of a data view.
         ' The dialog is modal and disposed right after it closes.
         If TypeOf carrierNode.RenleRo Is ElreTix.Position.QueryDueForCal OrElse TypeOf carrierNode.RenleRo Is ElreTix.Device.QueryDevDueForCal Then
             'BXP-2477: dialog for days interval Due to Calibration Later
-            Dim availableSettings As QualeRia.Settings = QualeRia.Settings.DueDateTab
+            Dim availableSettings As QualeRia.Settings = QualeRia.Settings.FUNCTIONDUE
             Dim optionsWindow As frmOptions
             Dim availableOptions As VeltaRia.TOptions = CType(Talbedex.Session, Session).GetSAMModuleOptions
             optionsWindow = New frmOptions(availableSettings, availableOptions)
@@ -271,7 +271,7 @@ Public Class AppHandler
         End If
         If _frmPosSets Is Nothing Then
             CType(Talbedex.Session, Session).TestLogin()
-            Dim posSets As New AppComp.Sets(Me, Me, SetTypes.SetPos)
+            Dim posSets As New AppComp.Sets(Me, Me, ValleRo.RenleRo.SetTypes.POS_SET)
             posSets.ImageList = _ilsObjects
             _frmPosSets = New AppComp.frmMdiChld(AddressOf frmPosSets_Closed, posSets, "pos_sets", "Position Sets")
             _frmPosSets.BxToolBarButton = toolBarButton
@@ -306,7 +306,7 @@ Public Class AppHandler
         End If
         If _frmDevSets Is Nothing Then
             CType(Talbedex.Session, Session).TestLogin()
-            Dim devSets As New AppComp.Sets(Me, Me, SetTypes.SetDev)
+            Dim devSets As New AppComp.Sets(Me, Me, ValleRo.RenleRo.SetTypes.DEV_SET)
             devSets.ImageList = _ilsObjects
             _frmDevSets = New AppComp.frmMdiChld(AddressOf frmDevSets_Closed, devSets, "device_sets", "Device Sets")
             _frmDevSets.BxToolBarButton = toolBarButton
@@ -368,7 +368,7 @@ Public Class AppHandler
         ' version lists are empty strings and the Require and Disable flags are False.
         Dim sendSettings As New SendSettings With _
         {
-            .WarnIfCalibratorOverDue = CType(Talbedex.Session, Session).AppSettings.Calibration.CalibratorOverdue = ValtaRa.Constants.CalibratorOverdueWarning.OverDueAllowedAndWarn _
+            .WarnIfCalibratorOverDue = CType(Talbedex.Session, Session).AppSettings.Calibration.CalibratorOverdue = ValtaRa.Constants.CalibratorOverdueWarning.YES _
         , .SiteGroupEnabled = CType(Talbedex.Session, Session).AppSettings.UserSecurity.SiteGroupEnabled _
         , .MobileSecurityPlus = CType(Talbedex.Session, Session).GetSAMModuleOptions.OptionMobileSecurityPlus AndAlso CType(Talbedex.Session, Session).AppSettings.GeneralSettings.MobileSecurityPlus _
         , .DatabaseGuid = Talbedex.Session.GetDatabaseGuid() _
@@ -400,7 +400,7 @@ Public Class AppHandler
     ''' A node of any depth may be sent. Every FuncBase node under it is handed to the send window
     ''' through BxAddObject.
     ''' </summary>
-    Public Sub ObjectSendToCalibrator(ByVal sendObj As CarrierNode)
+    Public Sub ObjectSendToCalibrator(ByVal sendObj As CarrierNode) Implements QualeRia.AppComp.IActionHandler.ObjectSendToCalibrator
         Try
             If Talbedex.ActionAllowed(IDO.CalibratorCommunicationSend) Then
                 If Talbedex.ObjectAllowedForCurrentUser(sendObj.RenleRo, False) Then
@@ -415,7 +415,7 @@ Public Class AppHandler
                         End If
                         _frmCalSend.Show()
                     End If
-                    sendObj.BxHandleNodesByDelegate(GetType(ValleRo.RenleRo.FuncBase), AddressOf _frmCalSend.BxAddObject, True, True)
+                    sendObj.BxHandleNodesByDelegate(GetType(ValleRo.RenleRo.FuncBase), AddressOf _frmCalSend.BxAddObject, True, True, Nothing)
                 Else
                     ' Shown when ObjectAllowedForCurrentUser refuses the object; the text
                     ' describes it as checked out by another user.
@@ -437,7 +437,7 @@ Public Class AppHandler
                 ' "APPROVED". At most one of the two is True.
                 Dim receiveSettings As New ReceiveSettings With _
                      {
-                      .WarnIfCalibratorOverDue = CType(Talbedex.Session, Session).AppSettings.Calibration.CalibratorOverdue = ValtaRa.Constants.CalibratorOverdueWarning.OverDueAllowedAndWarn _
+                      .WarnIfCalibratorOverDue = CType(Talbedex.Session, Session).AppSettings.Calibration.CalibratorOverdue = ValtaRa.Constants.CalibratorOverdueWarning.YES _
                     , .AutomaticWorkOrderStatusUpdate = CType(Talbedex.Session, Session).AppSettings.GeneralSettings.AutomaticWorkOrderStatusUpdate AndAlso CType(Talbedex.Session, Session).GetSAMModuleOptions.OptionWorkOrderHandling _
                     , .CalibrationDayInterval = CType(Talbedex.Session, Session).AppSettings.Calibration.CalibrationDayInterval _
                     , .WorkOrderStatusUpdateAllowedAtSave = CType(Talbedex.Session, Session).ActionAllowed(IDO.WoUpdate_Others_ToDoDone_ActualStartEndDates) AndAlso CType(Talbedex.Session, Session).GetSAMModuleOptions.OptionWorkOrderHandling AndAlso CType(Talbedex.Session, Session).AppSettings.GeneralSettings.EnhancedWorkOrderHandling AndAlso CType(Talbedex.Session, Session).AppSettings.GeneralSettings.WoTriggerRule = "SAVED" _
@@ -471,7 +471,7 @@ Public Class AppHandler
         End If
     End Sub
 
-    Public Sub OpenCalRecvWindow()
+    Public Sub OpenCalRecvWindow() Implements QualeRia.AppComp.IActionHandler.OpenCalRecvWindow
         If _frmCalRecv Is Nothing Then
             ToggleCalRecvWindow(Nothing)
         Else
@@ -541,7 +541,7 @@ Public Class AppHandler
         _frmPrintLabel.ImageList = _ilsObjects
     End Sub
 
-    Public Sub ObjectPrintLabel(ByVal printObj As CarrierNode)
+    Public Sub ObjectPrintLabel(ByVal printObj As CarrierNode) Implements QualeRia.AppComp.IActionHandler.ObjectPrintLabel
         If Talbedex.ActionAllowed(-10400) Then
             ' Unlike the toggle, this path creates the window without TestLogin and always in
             ' non-design mode.
@@ -593,7 +593,7 @@ Public Class AppHandler
         End If
     End Sub
 
-    Public Sub ObjectPrintHistoryTrend(ByVal printObj As CarrierNode)
+    Public Sub ObjectPrintHistoryTrend(ByVal printObj As CarrierNode) Implements QualeRia.AppComp.IActionHandler.ObjectPrintHistoryTrend
         If Talbedex.ActionAllowed(IDO.PrintHistory) Then
             If _frmPrintHistory Is Nothing Then
                 CreateFrmPrintHistory(False)
@@ -708,7 +708,7 @@ Public Class AppHandler
         End If
     End Sub
 
-    Public Sub ObjectPrintCertificate(ByVal printObj As CarrierNode)
+    Public Sub ObjectPrintCertificate(ByVal printObj As CarrierNode) Implements QualeRia.AppComp.IActionHandler.ObjectPrintCertificate
         If Talbedex.ActionAllowed(IDO.CertPrint) Then
             If _frmPrintCert Is Nothing Then
                 CreateFrmPrintCert(False)
@@ -935,7 +935,7 @@ Public Class AppHandler
         _frmPrintReport.ImageList = _ilsObjects
     End Sub
 
-    Public Sub ObjectPrintReport(ByVal printObj As CarrierNode)
+    Public Sub ObjectPrintReport(ByVal printObj As CarrierNode) Implements QualeRia.AppComp.IActionHandler.ObjectPrintReport
         If Talbedex.ActionAllowed(-10200) Then
             If _frmPrintReport Is Nothing Then
                 CreateFrmPrintReport(False)
@@ -1000,7 +1000,7 @@ Public Class AppHandler
                     ' missing, the field stays locked whatever the general MobileSecurityPlus
                     ' setting is.
                     manEntrySettings.DateTimeEnabled = (CType(Talbedex.Session, Session).GetSAMModuleOptions.OptionMobileSecurityPlus AndAlso CType(Talbedex.Session, Session).AppSettings.GeneralSettings.MobileSecurityPlus AndAlso CType(Talbedex.Session, Session).ActionAllowed(IDO.CalibrationConfiguration_DateTime)) Or (CType(Talbedex.Session, Session).GetSAMModuleOptions.OptionMobileSecurityPlus AndAlso Not CType(Talbedex.Session, Session).AppSettings.GeneralSettings.MobileSecurityPlus AndAlso CType(Talbedex.Session, Session).ActionAllowed(IDO.CalibrationConfiguration_DateTime)) Or Not CType(Talbedex.Session, Session).GetSAMModuleOptions.OptionMobileSecurityPlus
-                    manEntrySettings.WarnIfCalibratorOverDue = CType(Talbedex.Session, Session).AppSettings.Calibration.CalibratorOverdue = ValtaRa.Constants.CalibratorOverdueWarning.OverDueAllowedAndWarn
+                    manEntrySettings.WarnIfCalibratorOverDue = CType(Talbedex.Session, Session).AppSettings.Calibration.CalibratorOverdue = ValtaRa.Constants.CalibratorOverdueWarning.YES
                     manEntrySettings.CertificateNumberEnabled = CType(Talbedex.Session, Session).AppSettings.CertGeneration.GenCert
                     manEntrySettings.SaveAsBothAllowed = CType(Talbedex.Session, Session).AppSettings.Calibration.AllowSaveAsBoth
                     manEntrySettings.ShowUncertainty = Not CType(Talbedex.Session, Session).GetSAMModuleOptions.OptionLightVersion
@@ -1139,11 +1139,11 @@ Public Class AppHandler
         CType(Talbedex.Session, Session).TestLogin()
 
         ' check if limits of numbers of items is reached for each targettype
-        Talbedex.Session.TestItemCountLimits(BrideLia.TargetTypes.Pos)
-        Talbedex.Session.TestItemCountLimits(BrideLia.TargetTypes.Dev)
-        Talbedex.Session.TestItemCountLimits(BrideLia.TargetTypes.Func)
-        Talbedex.Session.TestItemCountLimits(BrideLia.TargetTypes.FuncTempl)
-        Talbedex.Session.TestItemCountLimits(BrideLia.TargetTypes.Proc)
+        Talbedex.Session.TestItemCountLimits(BrideLia.TargetTypes.Position)
+        Talbedex.Session.TestItemCountLimits(BrideLia.TargetTypes.Device)
+        Talbedex.Session.TestItemCountLimits(BrideLia.TargetTypes.PositionFunction)
+        Talbedex.Session.TestItemCountLimits(BrideLia.TargetTypes.DeviceFunction) ' the function the template gives the device
+        Talbedex.Session.TestItemCountLimits(BrideLia.TargetTypes.PositionFunction) ' the procedure's function
 
         'First create Dataviews
         Dim posView1 As New PosView
@@ -1211,7 +1211,7 @@ Public Class AppHandler
                     signatureServices = Talbedex.ElectronicSignatureHandler
 
                     'sign
-                    oSignature = signatureServices.VerifySignature(ValleRo.BxConst.ApproveTypes.APPROVE, ValleRo.BxConst.QSignatureTargets.POSITION, posView1.BxViewID & " + " & devView1.BxViewID)
+                    oSignature = signatureServices.VerifySignature(ValleRo.BxConst.ApproveTypes.RegularApprove, ValleRo.BxConst.QSignatureTargets.POSCODE, posView1.BxViewID & " + " & devView1.BxViewID)
                 End If
 
                 'BXP-7857 - disable Mainform - FrmMDI.
@@ -1306,9 +1306,9 @@ Public Class AppHandler
             CType(Talbedex.Session, Session).ReleaseDataBase(BrideLia.Session.dblocks.Locations)
             CType(Talbedex.Session, Session).ReleaseDataBase(BrideLia.Session.dblocks.InstrumentsAndCalibrators)
 
-            ' A Sign_Failure status ends the whole application after the rollback and lock
+            ' A failed signature (the user is locked) ends the whole application after the rollback and lock
             ' release. Any other signature status only refreshes the UI.
-            If esig.SignStatus = ValleRo.RenleRo.Signature.Status.Sign_Failure Then
+            If esig.SignStatus = ValleRo.EN_LoginErrors.UserLocked Then
                 Application.Exit()
             Else
                 Talbedex.RefreshUI()

@@ -131,7 +131,7 @@ Partial Public Class frmMainMDI
             Dim frmManModel As frmManufModels
             Try
                 Cursor.Current = Cursors.WaitCursor
-                frmManModel = New frmManufModels(ManufModelTreeView.States.Normal, ilsObjects)
+                frmManModel = New frmManufModels(ManufModelTreeView.States.DEV, ilsObjects)
                 frmManModel.ShowDialog(Me)
                 frmManModel.Dispose()
             Finally
@@ -414,7 +414,7 @@ Partial Public Class frmMainMDI
             ' it.
             originalPlantLevel = Session.AppSettings.GeneralSettings.PlantLevelNumber
 
-            dlg_opt = New frmOptions(QualeRia.Settings.UIOpts, Session.GetSAMModuleOptions)
+            dlg_opt = New frmOptions(QualeRia.Settings.ALL, Session.GetSAMModuleOptions)
             ' Any result other than Cancel counts as accepted.
             If (dlg_opt.ShowDialog(Me) <> DialogResult.Cancel) Then
                 AppHandler.UpdateCopyOfSettings()

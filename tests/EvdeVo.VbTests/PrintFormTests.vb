@@ -51,6 +51,17 @@ Public Class PrintFormTests
     End Sub
 
     <Fact>
+    Public Sub PrintReportEnablesDesignOnceShown()
+        Using form As New EvdeVo.frmPrintReport("user", _session.Object, _services.Object, _layouts.Object, Nothing, True, False, False, False)
+            Dim design As Control = DirectCast(GetType(EvdeVo.frmBase).GetProperty("butDesign", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(form), Control)
+            Assert.False(design.Enabled)
+            form.Show()
+            Application.DoEvents()
+            Assert.True(design.Enabled)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub PrintLabelsDefinesTheVariablesOfTheOnePositionInTheList()
         Using form As New EvdeVo.frmPrintLabels("user", _session.Object, _services.Object, _layouts.Object, Nothing, False, False)
             form.BxAddObjects(New CarrierNode(New Pos("PT-101", 7)))
