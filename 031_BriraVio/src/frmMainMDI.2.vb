@@ -226,6 +226,7 @@ Partial Public Class frmMainMDI
         ' The database item is hidden and log off is shown for every edition.
         mnuFileDb.Visible = False
         mnuFileLogoff.Visible = True
+        If _samOptions.OptionLightVersion Then ELVILIXLightMenus()
 
 
         Dim iH As Integer

@@ -464,6 +464,30 @@ Public Class TreeBase
         End Try
     End Sub
 
+    Private Sub mnuNewPosition_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuNewPosition.Click
+        ' A new position is added under the selected plant node.
+        If TypeOf treeResults.BxSelectedObject Is PlantItem Then
+            Talbedex.AddPosition(CType(treeResults.BxSelectedObject, PlantItem))
+            TestUpdateMode()
+        End If
+    End Sub
+
+    Private Sub mnuNewDevice_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuNewDevice.Click
+        ' Under a position the new device is installed to it; beside a device it stands alone.
+        If TypeOf treeResults.BxSelectedObject Is Pos Then
+            Talbedex.AddDevice(CType(treeResults.BxSelectedObject, Pos))
+            TestUpdateMode()
+        ElseIf TypeOf treeResults.BxSelectedObject Is Dev Then
+            Talbedex.AddDevice()
+            TestUpdateMode()
+        End If
+    End Sub
+
+    Private Sub mnuDelete_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuDelete.Click
+        Talbedex.DeleteObject(treeResults.BxSelectedObject)
+        TestUpdateMode()
+    End Sub
+
     Private Sub mnuCopy_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuCopy.Click
         If TypeOf treeResults.BxSelectedObject Is Pos Then
             Talbedex.CopyPosition(CType(treeResults.BxSelectedObject, Pos))
