@@ -8,8 +8,8 @@ Partial Public Class frmPrintHistoryTrend
     ''' <summary>
     ''' Defines the variables of the current list item (a position or device function): the report
     ''' variables of the last repeat of its history trend, then the history trend graphs over all
-    ''' those repeats. Without a current item (design mode, empty list) no joint and no repeat is
-    ''' given.
+    ''' those repeats. Without a current item (design mode, empty list) an empty joint stands in,
+    ''' and the services give it no repeat.
     ''' </summary>
     Sub LL_DefineVariables(ByVal sender As Object, ByVal e As DefineElementsEventArgs)
         Dim pos As Boolean
@@ -51,7 +51,8 @@ Partial Public Class frmPrintHistoryTrend
 #Region "Helpers of the callbacks"
     ''' <summary>
     ''' The joint of the function under the enumerator (pos tells a position function from a device
-    ''' function), or Nothing when there is none.
+    ''' function), or an empty joint (codes 0) when there is none, as frmPrintReport uses an empty
+    ''' position.
     ''' </summary>
     Private Function CurrentJoint(ByRef pos As Boolean) As BxData.JointObj
         Dim func As Object = Nothing
@@ -66,14 +67,13 @@ Partial Public Class frmPrintHistoryTrend
             pos = False
             Return reportServices.GetDevJointByFuncCode(_session, CType(func, RenleRo.DevFunc).FuncCode)
         End If
-        Return Nothing
+        Return New BxData.JointObj(0, 0, 0, 0)
     End Function
 
     ''' <summary>
-    ''' The repeat codes of the history trend of one joint; none without a joint.
+    ''' The repeat codes of the history trend of one joint.
     ''' </summary>
     Private Function GetHistoryRepeatCodes(ByVal joint As BxData.JointObj, ByVal pos As Boolean) As ArrayList
-        If joint Is Nothing Then Return New ArrayList
         If pos Then
             Return reportServices.GetPosEventsForHistoryTrend(_session, joint.PosFuncCode)
         End If

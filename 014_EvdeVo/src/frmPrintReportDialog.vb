@@ -95,6 +95,9 @@ Partial Public Class frmPrintReport
         LL.Core.LlSetOption(CType(65, LlOption), Globalization.CultureInfo.CurrentCulture.LCID)
         LL.Core.LlSetOption(CType(47, LlOption), 1)
         LL_DefineFields(LL, _defineDummyElements)
+        ' With nothing selected the pass may find no joint; the dummy set is then read for an empty
+        ' joint, as frmPrintCert reads it for an empty result.
+        If recordArray Is Nothing Then GetReportVariables(New BxData.JointObj(0, 0, 0, 0), New RenleRo.Result("", -1, -1, 1, 0, 0, False), -1, -1, True, True)
         ' Kept for Design, which uses it when the list view is empty.
         defaultFieldsArray = CType(ValtaRa.ObjCloner.DeepCopy(recordArray), BxData.RecordObj())
 

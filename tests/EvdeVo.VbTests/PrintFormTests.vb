@@ -29,6 +29,8 @@ Public Class PrintFormTests
         _layouts.Setup(Function(l) l.IsCertificatePrintingAllowed()).Returns(True)
         _layouts.Setup(Function(l) l.GetInvalidLayoutNames()).Returns("")
         _services.Setup(Function(s) s.GetPosEvents(It.IsAny(Of IDataConnection)(), 70)).Returns(New ArrayList From {5})
+        _services.Setup(Function(s) s.GetPosEventsForHistoryTrend(It.IsAny(Of IDataConnection)(), It.IsAny(Of Integer)())).Returns(New ArrayList())
+        _services.Setup(Function(s) s.GetHistoryTrendVariables(It.IsAny(Of IDataConnection)(), It.IsAny(Of Integer)(), It.IsAny(Of Boolean)())).Returns(New ArrayList())
         _services.Setup(Function(s) s.GetPosLabelData(It.IsAny(Of String)(), It.IsAny(Of IDataConnection)(), joint, 5, It.IsAny(Of Boolean)())) _
             .Returns(Function(userId As String, session As IDataConnection, j As JointObj, repeatCode As Integer, dummy As Boolean) _
                          New RecordObj() {New RecordObj("Position", "POSNAME", GetType(String), If(dummy, "-Text-", "PT-101"), 0)})
@@ -51,14 +53,23 @@ Public Class PrintFormTests
     End Sub
 
     <Fact>
-    Public Sub PrintReportEnablesDesignOnceShown()
-        Using form As New EvdeVo.frmPrintReport("user", _session.Object, _services.Object, _layouts.Object, Nothing, True, False, False, False)
-            Dim design As Control = DirectCast(GetType(EvdeVo.frmBase).GetProperty("butDesign", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(form), Control)
-            Assert.False(design.Enabled)
-            form.Show()
-            Application.DoEvents()
-            Assert.True(design.Enabled)
-        End Using
+    Public Sub PrintWindowsOpenedWithNothingSelectedEnableDesignOnceShown()
+        ' Nothing selected: no joint for the empty position, and report variables that need a joint,
+        ' as the server's services answer.
+        _services.Setup(Function(s) s.GetPosJoints(It.IsAny(Of IDataConnection)(), It.IsAny(Of Pos)())).Returns(New ArrayList())
+        _services.Setup(Function(s) s.GetPosReportVariables(It.IsAny(Of String)(), It.IsAny(Of IDataConnection)(), It.IsAny(Of JointObj)(), It.IsAny(Of Result)(), It.IsAny(Of Integer)(), It.IsAny(Of Integer)(), True, It.IsAny(Of Boolean)())) _
+            .Returns(Function(userId As String, session As IDataConnection, j As JointObj, repeat As Result, tp As Integer, ntp As Integer, dummy As Boolean, points As Boolean) _
+                         New RecordObj() {New RecordObj("Position", "POSFUNCCODE", GetType(Integer), j.PosFuncCode, 0)})
+        For Each form As EvdeVo.frmBase In {New EvdeVo.frmPrintReport("user", _session.Object, _services.Object, _layouts.Object, Nothing, True, False, False, False),
+                                            New EvdeVo.frmPrintHistoryTrend("user", _session.Object, _services.Object, _layouts.Object, Nothing, True, False)}
+            Using form
+                Dim design As Control = DirectCast(GetType(EvdeVo.frmBase).GetProperty("butDesign", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(form), Control)
+                Assert.False(design.Enabled)
+                form.Show()
+                Application.DoEvents()
+                Assert.True(design.Enabled, form.Name)
+            End Using
+        Next
     End Sub
 
     <Fact>
@@ -97,7 +108,6 @@ Public Class PrintFormTests
     Public Sub PrintHistoryTrendDefinesOneRowForEachRepeatOfTheHistory()
         Dim rows As New List(Of Integer)
         _services.Setup(Function(s) s.GetPosEventsForHistoryTrend(It.IsAny(Of IDataConnection)(), 70)).Returns(New ArrayList From {11, 12})
-        _services.Setup(Function(s) s.GetHistoryTrendVariables(It.IsAny(Of IDataConnection)(), It.IsAny(Of Integer)(), It.IsAny(Of Boolean)())).Returns(New ArrayList())
         _services.Setup(Function(s) s.GetPosReportVariables(It.IsAny(Of String)(), It.IsAny(Of IDataConnection)(), It.IsAny(Of JointObj)(), It.IsAny(Of Result)(), -1, -1, It.IsAny(Of Boolean)(), False)) _
             .Returns(Function(userId As String, session As IDataConnection, j As JointObj, repeat As Result, tp As Integer, ntp As Integer, dummy As Boolean, points As Boolean)
                          If Not dummy Then rows.Add(repeat.RepeatCode)
