@@ -37,7 +37,7 @@ Public Class frmImport
                 Return
             End If
             Dim data As String = System.IO.File.ReadAllText(OpenFileDialog1.FileName, System.Text.Encoding.Default)
-            Dim layoutName As String = System.IO.Path.GetFileNameWithoutExtension(OpenFileDialog1.FileName)
+            Dim layoutName As String = System.IO.Path.GetFileName(OpenFileDialog1.FileName)
             Dim code As Integer = ReportLayoutServices.GetReportCode(layoutName, reportType)
             If code = 0 Then
                 ReportLayoutServices.InsertReport(True, New ValleRo.BxData.ReportItem(layoutName, "", 0, layoutName), reportType, data)
