@@ -61,7 +61,7 @@ Public Class SignatureHandler
         Sign = Nothing
         ' When neither approval nor audit-trail signatures apply, no dialog is shown and Nothing
         ' is returned.
-        If ApproveType = ValleRo.BxConst.ApproveTypes.ElectronicSignature Or _
+        If ApproveType = ValleRo.BxConst.ApproveTypes.RegularApprove Or _
         (ApproveType = ValleRo.BxConst.ApproveTypes.ElectronicSignature And _
          m_Session.AppSettings.AuditTrail.ElectronicSignature) Then
             Select Case signatureParent
@@ -118,7 +118,7 @@ Public Class SignatureHandler
                         Dim sCaption As String = Nothing
                         If ApproveType = ValleRo.BxConst.ApproveTypes.ElectronicSignature Then
                             sCaption = TalbedexLang.LangMan.GetuniversalText("Signmsg_header", "Electronic Signature")
-                        ElseIf ApproveType = ValleRo.BxConst.ApproveTypes.ElectronicSignature Then
+                        ElseIf ApproveType = ValleRo.BxConst.ApproveTypes.RegularApprove Then
                             sCaption = TalbedexLang.LangMan.GetuniversalText("Approvemsg_header", "Approval")
                         End If
                         ' The signature is built here only when the handler returns False and has

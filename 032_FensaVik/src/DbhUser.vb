@@ -236,9 +236,10 @@ Public Class DbhUser
     ''' <summary>
     ''' The current version of the user with the given ID, with ValidPassword telling whether the
     ''' password matched: the stored hash digest, or the LDAP directory when LDAP is in use. With
-    ''' user locking on, a failed login counts one attempt and a good one clears the count; the
-    ''' count is written on its own connection from connectionString, so a rollback of the
-    ''' session's work keeps it. Nothing when there is no such user.
+    ''' user locking on, a failed login counts one attempt (GetUserSecurityStatus clears the count
+    ''' once it lets the user in); the count is written on its own connection from
+    ''' connectionString, so a rollback of the session's work keeps it. Nothing when there is no
+    ''' such user.
     ''' </summary>
     Public Function GetAndValidateUserLogin(ByVal bStartup As Boolean, ByVal loginData As LoginData, ByVal dataConnection As ValleRo.IDataConnection, ByVal connectionString As String) As User
         Dim user As User = Nothing
@@ -263,11 +264,10 @@ Public Class DbhUser
             user.ValidPassword = Not IsDBNull(storedPassword) AndAlso String.Equals(CStr(storedPassword), loginData.Password)
         End If
 
-        If p.UserLock AndAlso Not String.IsNullOrEmpty(connectionString) Then
+        If p.UserLock AndAlso Not user.ValidPassword AndAlso Not String.IsNullOrEmpty(connectionString) Then
             Using cn As New OleDbConnection(connectionString)
                 cn.Open()
-                Dim sql As String = If(user.ValidPassword, "UPDATE PERSON SET ATTEMPTCOUNT = 0 WHERE CODE = ?",
-                                       "UPDATE PERSON SET ATTEMPTCOUNT = COALESCE(ATTEMPTCOUNT, 0) + 1 WHERE CODE = ?")
+                Dim sql As String = "UPDATE PERSON SET ATTEMPTCOUNT = COALESCE(ATTEMPTCOUNT, 0) + 1 WHERE CODE = ?"
                 Using cmd As OleDbCommand = DbhFunction.NewCommand(sql, cn, Nothing, user.DbCode)
                     cmd.ExecuteNonQuery()
                 End Using
@@ -338,7 +338,8 @@ Public Class DbhUser
     ''' <summary>
     ''' The login state of a user read by GetAndValidateUserLogin, as EN_LoginErrors: unknown,
     ''' locked after too many failed attempts, wrong password, expired user, expired password,
-    ''' not in any site group; at STARTUP also a user or password about to expire.
+    ''' not in any site group; at STARTUP also a user or password about to expire. An unlocked
+    ''' user with the right password has the failed-attempt count cleared.
     ''' </summary>
     Public Function GetUserSecurityStatus(ByVal level As ValleRo.LoginLevel, ByVal user As User, ByVal dataConnection As ValleRo.IDataConnection) As Integer
         If user Is Nothing Then Return ValleRo.EN_LoginErrors.UnknownUser
@@ -348,6 +349,7 @@ Public Class DbhUser
             If attempts >= p.IllegalLoginAttemps Then Return ValleRo.EN_LoginErrors.UserLocked
         End If
         If Not user.ValidPassword Then Return ValleRo.EN_LoginErrors.IllegalPassword
+        If p.UserLock Then ReleaseUserLock(user, dataConnection)
         If p.UserExpiration AndAlso user.ExpirationDate <> Date.MinValue Then
             If user.ExpirationDate < Today Then Return ValleRo.EN_LoginErrors.ExpiredUser
         End If
