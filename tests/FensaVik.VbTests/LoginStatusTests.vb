@@ -1,6 +1,7 @@
 Imports FensaVik
 Imports ValleRo
 Imports ValleRo.RenleRo
+Imports HarmonyLib
 
 ''' <summary>The login and signature checks DbhUser makes on a user it has read.</summary>
 Public Class LoginStatusTests
@@ -37,6 +38,51 @@ Public Class LoginStatusTests
             expired.ExpirationDate = Today.AddDays(-1)
             Assert.Equal(CInt(EN_LoginErrors.ExpiredUser), dbh.GetUserSecurityStatus(LoginLevel.STARTUP, expired, Nothing))
         End Using
+    End Sub
+
+    ''' <summary>PERSON.ATTEMPTCOUNT of the tested user, read and cleared by DbhUser's commands.</summary>
+    Private Shared _attemptCount As Integer
+
+    Private Shared Function CountInPerson(ByVal sql As String, ByRef __result As Integer) As Boolean
+        Assert.Equal("SELECT ATTEMPTCOUNT FROM PERSON WHERE CODE = ?", sql)
+        __result = _attemptCount
+        Return False
+    End Function
+
+    Private Shared Function ClearInPerson(ByVal sql As String, ByRef __result As Integer) As Boolean
+        Assert.Equal("UPDATE PERSON SET ATTEMPTCOUNT = 0 WHERE CODE = ?", sql)
+        _attemptCount = 0
+        __result = 1
+        Return False
+    End Function
+
+    <Fact>
+    Public Sub LockedUserStaysLockedAndOnlyALoginLetInClearsTheCount()
+        ' No database answers here (Mono has no OleDb): DbhUser's commands on PERSON run on
+        ' _attemptCount instead.
+        Dim harmony As New Harmony("LoginStatusTests")
+        harmony.Patch(AccessTools.Method(GetType(DbhUser), "Count"), New HarmonyMethod(GetType(LoginStatusTests), "CountInPerson"))
+        harmony.Patch(AccessTools.Method(GetType(DbhUser), "ExecuteNonQuery"), New HarmonyMethod(GetType(LoginStatusTests), "ClearInPerson"))
+        Try
+            ' Locking on, three attempts allowed.
+            Using dbh As New DbhUser(Nothing, Nothing, Nothing,
+                                     Function() New DbhUser.Parameters(True, True, False, 14, 3, 90, 14, 3, False, False, False, 6, 90, 14, 3, 3), Nothing)
+                _attemptCount = 3
+                Assert.Equal(CInt(EN_LoginErrors.UserLocked), dbh.GetUserSecurityStatus(LoginLevel.STARTUP, UserChangedPasswordDaysAgo(1), Nothing))
+                Assert.Equal(3, _attemptCount)
+
+                _attemptCount = 2
+                Dim wrongPassword As User = UserChangedPasswordDaysAgo(1)
+                wrongPassword.ValidPassword = False
+                Assert.Equal(CInt(EN_LoginErrors.IllegalPassword), dbh.GetUserSecurityStatus(LoginLevel.STARTUP, wrongPassword, Nothing))
+                Assert.Equal(2, _attemptCount)
+
+                Assert.Equal(CInt(EN_LoginErrors.None), dbh.GetUserSecurityStatus(LoginLevel.STARTUP, UserChangedPasswordDaysAgo(1), Nothing))
+                Assert.Equal(0, _attemptCount)
+            End Using
+        Finally
+            harmony.UnpatchAll("LoginStatusTests")
+        End Try
     End Sub
 
 End Class
