@@ -55,5 +55,16 @@ Public Class DevQuery
     Private Sub cboQuery_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboQuery.SelectedIndexChanged
         resultSource.Query = TryCast(cboQuery.SelectedItem, QueryBase)
     End Sub
+
+    ''' <summary>A device dragged here from under its position is taken out of that position.</summary>
+    Protected Overrides Sub treeResults_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs)
+        Dim dragged As CarrierNode = DirectCast(e.Data.GetData(GetType(CarrierNode)), CarrierNode)
+        If TypeOf dragged.RenleRo Is Dev AndAlso TypeOf dragged.Parent Is CarrierNode AndAlso TypeOf CType(dragged.Parent, CarrierNode).RenleRo Is Pos Then
+            Talbedex.UnLink(CType(CType(dragged.Parent, CarrierNode).RenleRo, Pos), CType(dragged.RenleRo, Dev))
+            TestUpdateMode()
+        Else
+            MyBase.treeResults_DragDrop(sender, e)
+        End If
+    End Sub
 End Class
 End Namespace

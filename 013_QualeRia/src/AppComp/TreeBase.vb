@@ -483,9 +483,70 @@ Public Class TreeBase
         End If
     End Sub
 
-    Private Sub mnuDelete_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuDelete.Click
+    Private Sub mnuNewNode_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuNewNode.Click
+        ' A new plant node is added under the selected plant node, or at the top under the root.
+        If TypeOf treeResults.BxSelectedObject Is PlantItem Or TypeOf treeResults.BxSelectedObject Is RootFolder Then
+            Dim view As New DataForm.PlantView
+            view.ImageList = ImageList
+            If TypeOf treeResults.BxSelectedObject Is PlantItem Then view.BxParentCode = treeResults.BxSelectedObject.DbCode
+            Dim frmAdd As New DataForm.frmAddNew(view)
+            frmAdd.ShowDialog()
+            frmAdd.Dispose()
+            view.Dispose()
+            TestUpdateMode()
+        End If
+    End Sub
+
+    Protected Overridable Sub mnuDelete_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuDelete.Click
+        If TypeOf treeResults.BxSelectedObject Is PlantItem Then
+            ' OkToDelete leaves a plant node's prompt to its caller. Yes deletes the sub-nodes and
+            ' positions; Yes To All (OK) also deletes the devices installed in those positions.
+            Dim caption As String = GetuniversalText("delete_plant_nodes", "Delete plant nodes")
+            Dim answer As DialogResult = New CalteRix.BxMessageBox(caption, GetDialogText("delete_subnodes_under_plant_nodes", "There are positions defined for plant node %1. " &
+                "Do you want to delete all underlying sub-nodes and positions? " &
+                "If you automatically want to delete also devices installed to positions, select Yes To All.", treeResults.BxSelectedObject.ToString)).ShowDialog()
+            If answer <> DialogResult.Yes AndAlso answer <> DialogResult.OK Then Exit Sub
+            If answer = DialogResult.OK AndAlso Not Session.ActionAllowed(-6300) Then
+                MessageBox.Show(GetDialogText("device_deletion_denied", "You are not allowed to delete devices. Operation Canceled."), caption, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                Exit Sub
+            End If
+            Talbedex.DeleteDevicesUnderPlant = (answer = DialogResult.OK)
+        End If
         Talbedex.DeleteObject(treeResults.BxSelectedObject)
         TestUpdateMode()
+    End Sub
+
+    ''' <summary>
+    ''' A node is dragged as itself, the CarrierNode that the trees and the print and send windows
+    ''' take. Drags started with the right button are ignored.
+    ''' </summary>
+    Protected Overridable Sub treeResults_ItemDrag(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemDragEventArgs) Handles treeResults.ItemDrag
+        If e.Button <> MouseButtons.Right Then treeResults.DoDragDrop(e.Item, DragDropEffects.Copy)
+    End Sub
+
+    Private Sub treeResults_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles treeResults.DragEnter
+        If e.Data.GetDataPresent(GetType(CarrierNode)) Then
+            e.Effect = DragDropEffects.Copy
+        Else
+            e.Effect = DragDropEffects.None
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' A device dropped on a position is installed in it, and a device function dropped on a
+    ''' position function is linked to it.
+    ''' </summary>
+    Protected Overridable Sub treeResults_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles treeResults.DragDrop
+        Dim dragged As Base = DirectCast(e.Data.GetData(GetType(CarrierNode)), CarrierNode).RenleRo
+        Dim target As CarrierNode = TryCast(treeResults.GetNodeAt(treeResults.PointToClient(New Point(e.X, e.Y))), CarrierNode)
+        If target Is Nothing Then Exit Sub
+        If TypeOf target.RenleRo Is Pos AndAlso TypeOf dragged Is Dev Then
+            Talbedex.Link(CType(target.RenleRo, Pos), CType(dragged, Dev))
+            TestUpdateMode()
+        ElseIf TypeOf target.RenleRo Is PosFunc AndAlso TypeOf dragged Is DevFunc Then
+            Talbedex.Link(CType(target.RenleRo, PosFunc), CType(dragged, DevFunc))
+            TestUpdateMode()
+        End If
     End Sub
 
     Private Sub mnuCopy_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuCopy.Click

@@ -235,7 +235,7 @@ Public Class WorkOrders
         End Try
     End Sub
 
-    Private Sub treeResults_ItemDrag(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemDragEventArgs) Handles treeResults.ItemDrag
+    Protected Overrides Sub treeResults_ItemDrag(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemDragEventArgs)
 
         ' Only these object types can be dragged, and only as a copy. e.Item is cast to
         ' CarrierNode, so every node must be one.
