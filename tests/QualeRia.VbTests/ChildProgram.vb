@@ -1,6 +1,10 @@
 Imports System.IO
+Imports System.Reflection
+Imports NorleRen.Tree
 Imports QualeRia
+Imports QualeRia.AppComp
 Imports ValleRo
+Imports ValleRo.RenleRo
 
 ''' <summary>
 ''' The tests' child process (this assembly run as a program): it runs one job of Talbedex with the
@@ -28,6 +32,14 @@ Public Module ChildProgram
                 Console.WriteLine("DeviceID=" & RunWithParametersClass.DeviceID)
             Case "login"
                 ListDatabasesInLoginForm()
+            Case "drops"
+                DropInTrees()
+            Case "sets"
+                KeepSets()
+            Case "newnode"
+                NewPlantNode()
+            Case "deletenode"
+                DeletePlantNode()
         End Select
         closer.Dispose()
         ' The session's keep-alive thread runs until a logout stops it: end the process here.
@@ -59,9 +71,135 @@ Public Module ChildProgram
         login.Dispose()
     End Sub
 
+    ''' <summary>
+    ''' The button that a dialog raised by a job is answered with (Mono's message box gives its
+    ''' buttons no DialogResult, so the text is matched too); without one, dialogs are closed.
+    ''' </summary>
+    Private answer As DialogResult = DialogResult.None
+
     Private Sub CloseOpenForms(ByVal sender As Object, ByVal e As EventArgs)
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
-            If f.Visible Then f.Close()
+            If Not f.Visible OrElse "host".Equals(f.Tag) Then Continue For
+            Dim button As Button = AllControls(f).OfType(Of Button)().FirstOrDefault(Function(b) answer <> DialogResult.None AndAlso (b.DialogResult = answer OrElse b.Text = answer.ToString()))
+            If button IsNot Nothing Then button.PerformClick() Else f.Close()
+        Next
+    End Sub
+
+    Private Function AllControls(ByVal parent As Control) As IEnumerable(Of Control)
+        Return parent.Controls.Cast(Of Control).SelectMany(Function(c) New Control() {c}.Concat(AllControls(c)))
+    End Function
+
+    ''' <summary>
+    ''' A supervisor's session: a stand-alone login whose form is closed unanswered, then a
+    ''' supervisor as the session's user. The session's data handlers, made only by a database
+    ''' login, are not to be had here, so a job's database call ends there. Panels made before the
+    ''' login stay empty, and the jobs put their nodes in by hand.
+    ''' </summary>
+    Private Sub LogIn()
+        Talbedex.AppMode = Talbedex.AppModes.STAND_ALONE
+        Try
+            Talbedex.Login()
+        Catch ex As Exception
+        End Try
+        Talbedex.Session.RefreshUserData(New User("Supervisor", 1) With {.UserID = "1", .Supervisor = True})
+    End Sub
+
+    ''' <summary>Shows the panel with the given nodes, all expanded, and returns its tree.</summary>
+    Private Function Shown(ByVal panel As TreeBase, ByVal ParamArray nodes As TreeNode()) As EllaLinTreeView
+        Dim host As New Form With {.Tag = "host"}
+        panel.Dock = DockStyle.Fill
+        host.Controls.Add(panel)
+        host.Show()
+        Dim tree As EllaLinTreeView = CType(panel.Controls.Find("treeResults", True).Single(), EllaLinTreeView)
+        tree.Nodes.AddRange(nodes)
+        tree.ExpandAll()
+        Application.DoEvents()
+        Return tree
+    End Function
+
+    Private Function Node(ByVal obj As Base, ByVal ParamArray children As TreeNode()) As CarrierNode
+        Dim carrier As New CarrierNode(obj)
+        carrier.Nodes.AddRange(children)
+        Return carrier
+    End Function
+
+    ''' <summary>Writes the job's name, runs it, and writes the error that ends it, if any.</summary>
+    Private Sub Run(ByVal job As String, ByVal action As System.Action)
+        Console.WriteLine("Job=" & job)
+        Try
+            action()
+        Catch ex As Exception
+            Console.WriteLine("Error=" & ex.GetBaseException().GetType().Name)
+        End Try
+    End Sub
+
+    ''' <summary>Drops the dragged node on the target node (or on the tree's empty foot) as the mouse would.</summary>
+    Private Sub Drop(ByVal job As String, ByVal tree As EllaLinTreeView, ByVal dragged As CarrierNode, ByVal target As TreeNode)
+        Dim at As Drawing.Point = tree.PointToScreen(If(target Is Nothing, New Drawing.Point(2, tree.Height - 2), New Drawing.Point(target.Bounds.X + 2, target.Bounds.Y + target.Bounds.Height \ 2)))
+        Dim e As New DragEventArgs(New DataObject(dragged), 0, at.X, at.Y, DragDropEffects.Copy, DragDropEffects.Copy)
+        Run(job, Sub() GetType(Control).GetMethod("OnDragDrop", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(tree, New Object() {e}))
+    End Sub
+
+    Private Sub Click(ByVal job As String, ByVal tree As EllaLinTreeView, ByVal selected As TreeNode, ByVal ParamArray menuPath As String())
+        tree.SelectedNode = selected
+        Dim items As Menu = tree.ContextMenu
+        For Each text As String In menuPath
+            items = items.MenuItems.Cast(Of MenuItem).Single(Function(m) m.Text = text)
+        Next
+        Run(job, Sub() CType(items, MenuItem).PerformClick())
+    End Sub
+
+    Private Sub DropInTrees()
+        Dim plant As New PlantStruct, posQuery As New PosQuery, devQuery As New DevQuery
+        ' The main window, whose cursor the link paths set back when they end.
+        Dim main As New frmMainMDIBase
+        LogIn()
+        Dim pos As CarrierNode = Node(New Pos("PT-101", 7), Node(New Dev("TT-5", 5)))
+        Dim tree As EllaLinTreeView = Shown(plant, Node(New PlantItem("Area", "Area", 3), pos))
+        Drop("device on position", tree, Node(New Dev("TT-9", 9)), pos)
+        Dim posFunc As CarrierNode = Node(New PosFunc("PT-101 / 1", 70, False))
+        tree = Shown(posQuery, Node(New Pos("PT-101", 7), posFunc))
+        Drop("device function on position function", tree, Node(New DevFunc("TT-9 / 1", 90, False)), posFunc)
+        tree = Shown(devQuery)
+        Drop("device from its position on devices", tree, CType(pos.Nodes(0), CarrierNode), Nothing)
+    End Sub
+
+    Private Sub KeepSets()
+        Dim sets As New Sets(Nothing, Nothing, RenleRo.SetTypes.POS_SET)
+        LogIn()
+        Dim setObj As New SetObj("Loop checks", 4, RenleRo.SetTypes.POS_SET)
+        Dim pos As CarrierNode = Node(New Pos("PT-101", 7))
+        Dim setNode As CarrierNode = Node(setObj, pos)
+        Dim tree As EllaLinTreeView = Shown(sets, setNode)
+        Dim contents As BrideLia.DataAware.SetContentsTreeView = CType(tree.BxTreeSource, BrideLia.DataAware.SetContentsTreeView)
+        ' The set is chosen before the session is given, so that the tree is not read again.
+        contents.SetObj = setObj
+        contents.Session = Talbedex.Session
+        answer = DialogResult.Yes
+        Click("delete position in set", tree, pos, "Delete")
+        Click("delete set", tree, setNode, "Delete")
+        Drop("function on sets window", tree, Node(New PosFunc("PT-102 / 1", 71, False)), Nothing)
+        Run("new set", Sub() sets.Controls.OfType(Of Button).Single().PerformClick())
+    End Sub
+
+    Private Sub NewPlantNode()
+        Dim plant As New PlantStruct
+        LogIn()
+        Dim area As CarrierNode = Node(New PlantItem("Area", "Area", 3))
+        Click("new node", Shown(plant, area), area, "New", "Node...")
+    End Sub
+
+    ''' <summary>Deletes a plant node three times, answering No, Yes To All (OK) and Yes.</summary>
+    Private Sub DeletePlantNode()
+        Dim plant As New PlantStruct
+        LogIn()
+        Dim area As CarrierNode = Node(New PlantItem("Area", "Area", 3))
+        Dim tree As EllaLinTreeView = Shown(plant, area)
+        Dim deleteDevices As FieldInfo = GetType(Talbedex).GetField("_DeleteDevicesUnderPlant", BindingFlags.NonPublic Or BindingFlags.Static)
+        ' The loop sets the module's answer.
+        For Each answer In New DialogResult() {DialogResult.No, DialogResult.OK, DialogResult.Yes}
+            Click("delete node, " & answer.ToString(), tree, area, "Delete")
+            Console.WriteLine("DeleteDevicesUnderPlant=" & deleteDevices.GetValue(Nothing).ToString())
         Next
     End Sub
 

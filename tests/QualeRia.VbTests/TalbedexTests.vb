@@ -14,9 +14,15 @@ Public Class TalbedexTests
         Return New Uri(GetType(TalbedexTests).Assembly.CodeBase).LocalPath
     End Function
 
-    Private Shared Function RunChild(ByVal args As String) As String()
+    ''' <summary>
+    ''' Runs the child with the given job. Mono writes the stack of each NotImplementedException
+    ''' (Mono's missing OleDb) and NullReferenceException (the session's missing data handlers)
+    ''' where it is thrown, so a job shows its path to the database call even where the program
+    ''' catches the error.
+    ''' </summary>
+    Friend Shared Function RunChild(ByVal args As String) As String()
         Dim exe As String = ProgramPath()
-        Dim start As New ProcessStartInfo("mono", """" & exe & """ " & args)
+        Dim start As New ProcessStartInfo("mono", "--debug -O=-inline --trace=E:System.NotImplementedException,E:System.NullReferenceException """ & exe & """ " & args)
         start.UseShellExecute = False
         start.RedirectStandardOutput = True
         start.WorkingDirectory = Path.GetDirectoryName(exe)
