@@ -1,4 +1,5 @@
 using System;
+using System.Diagnostics;
 using System.IO;
 using System.Text;
 using ValleRo;
@@ -47,6 +48,14 @@ namespace AppServer.Tests
             BxErrorMessageException refused = Assert.Throws<BxErrorMessageException>(() => services.VerifyClientVersionNumberCompability("2.11.2"));
             Assert.Equal("Client version too old for the application server. Please update your client to version 2.11.3 or newer.", refused.Message);
             Assert.Throws<BxErrorMessageException>(() => services.VerifyClientVersionNumberCompability("2.10.9"));
+        }
+
+        [Fact]
+        public void BuiltClientsVersionPassesTheVersionCheck()
+        {
+            // The version the client gives at login (Application.ProductVersion).
+            string client = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "031_BriraVio", "src", "bin", "Debug", "BriraVio.exe");
+            _server.ClientServices().VerifyClientVersionNumberCompability(FileVersionInfo.GetVersionInfo(client).ProductVersion);
         }
 
         [Fact]

@@ -1,0 +1,5 @@
+' The version of the program: 2.11.3, the version of this release (BrideLia.UITextSource.FILE_VERSION).
+' The application server checks it against its CompatibleClient section when the client logs in.
+
+<Assembly: System.Reflection.AssemblyVersion("2.11.3.0")>
+<Assembly: System.Reflection.AssemblyFileVersion("2.11.3.0")>
