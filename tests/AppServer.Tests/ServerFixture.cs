@@ -15,9 +15,10 @@ namespace AppServer.Tests
     /// <summary>
     /// Starts the application server from a copy of its build output, with AppServer/TCPChannel
     /// set to a free loopback port, and opens the client's channel (typeFilterLevel Full, as the
-    /// client has) so the tests reach the server's objects over TCP.
+    /// client has) so the tests reach the server's objects over TCP. Mono writes the server's
+    /// event log to files under EventLogDir.
     /// </summary>
-    public sealed class ServerFixture : IDisposable
+    public class ServerFixture : IDisposable
     {
         private readonly Process _server;
         private readonly TcpChannel _channel;
@@ -25,8 +26,14 @@ namespace AppServer.Tests
         public string ServerDir { get; }
         public int Port { get; }
         public string Url { get { return "tcp://localhost:" + Port; } }
+        public string EventLogDir { get { return Path.Combine(ServerDir, "eventlog"); } }
 
-        public ServerFixture()
+        public ServerFixture() : this(new string[0])
+        {
+        }
+
+        /// <param name="settings">AppServer keys and values set in the server's config.</param>
+        protected ServerFixture(params string[] settings)
         {
             string root = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", ".."));
             string built = Path.Combine(root, "050_AppServer", "src", "bin", "Debug");
@@ -38,6 +45,8 @@ namespace AppServer.Tests
             XmlDocument doc = new XmlDocument();
             doc.Load(config);
             ((XmlElement)doc.SelectSingleNode("/configuration/AppServer/add[@key='TCPChannel']")).SetAttribute("value", Port.ToString());
+            for (int i = 0; i < settings.Length; i += 2)
+                ((XmlElement)doc.SelectSingleNode("/configuration/AppServer/add[@key='" + settings[i] + "']")).SetAttribute("value", settings[i + 1]);
             doc.Save(config);
 
             string exe = Path.Combine(ServerDir, "ELVILIX Server.exe");
@@ -49,6 +58,7 @@ namespace AppServer.Tests
             start.RedirectStandardOutput = true;
             start.RedirectStandardError = true;
             start.EnvironmentVariables["MONO_IOMAP"] = "all";
+            start.EnvironmentVariables["MONO_EVENTLOG_TYPE"] = "local:" + EventLogDir;
             _server = Process.Start(start);
             _server.OutputDataReceived += (s, e) => { };
             _server.ErrorDataReceived += (s, e) => { };
@@ -74,6 +84,16 @@ namespace AppServer.Tests
         {
             return (BrideLia.LicenseSession)Activator.CreateInstance(typeof(BrideLia.LicenseSession), null,
                 new object[] { new System.Runtime.Remoting.Activation.UrlAttribute(Url) });
+        }
+
+        /// <summary>A new license session of the server, logged in as the user with this ID.</summary>
+        public BrideLia.LicenseSession LoggedInSession(string userId)
+        {
+            BrideLia.LicenseSession session = NewLicenseSession();
+            ValleRo.RenleRo.User user = new ValleRo.RenleRo.User("Test User", 7);
+            user.UserID = userId;
+            session.Login(user, "ELVILIX", "tcp://client");
+            return session;
         }
 
         private void WaitForPort()
