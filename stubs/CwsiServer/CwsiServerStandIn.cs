@@ -1,7 +1,8 @@
 // Stand-in for the CWSI web socket server (the calibrator synchronization service), which is not
 // to be had here. It is no rebuilt server: it accepts the web socket handshake on loopback, pushes
 // the first ConnectCb, answers the client list, relays client-to-client messages, and plays one
-// device client whose calibrators come from Devices.xml. Messages use the framing of
+// device client whose calibrators, instruments and results come from Devices.xml (Devices.cs); it
+// answers the calls a consumer makes of a device and keeps what is sent. Messages use the framing of
 // ProtobufNetSerializer and the contracts of Vellelia.CWSI.Domain.CommonApi.
 using System;
 using System.Collections.Generic;
@@ -13,6 +14,7 @@ using System.Security.Cryptography;
 using System.Text;
 using System.Threading;
 using System.Xml.Serialization;
+using Vellelia.CWSI.Domain.ClientApi.Assembly;
 using Vellelia.CWSI.Domain.ClientApi.Entities;
 using Vellelia.CWSI.Domain.CommonApi;
 using Vellelia.CWSI.Domain.CommonApi.Entities;
@@ -37,7 +39,7 @@ namespace CwsiServer
 
         private readonly TcpListener _listener;
         private readonly string[] _subprotocols;
-        private readonly CalibratorInfoCollection _devices;
+        private readonly Devices _devices;
         private readonly List<Connection> _connections = new List<Connection>();
         private Thread _acceptThread;
         private volatile bool _stopping;
@@ -49,7 +51,7 @@ namespace CwsiServer
 
         public int Port => ((IPEndPoint)_listener.LocalEndpoint).Port;
 
-        public CwsiServerStandIn(string address, int port, IEnumerable<string> subprotocols, CalibratorInfoCollection devices)
+        public CwsiServerStandIn(string address, int port, IEnumerable<string> subprotocols, Devices devices)
         {
             _listener = new TcpListener(IPAddress.Parse(address), port);
             _subprotocols = subprotocols.ToArray();
@@ -69,11 +71,11 @@ namespace CwsiServer
                 LoadDevices(devicesFile));
         }
 
-        public static CalibratorInfoCollection LoadDevices(string fileName)
+        public static Devices LoadDevices(string fileName)
         {
             using (var stream = File.OpenRead(fileName))
             {
-                return (CalibratorInfoCollection)new XmlSerializer(typeof(CalibratorInfoCollection)).Deserialize(stream);
+                return (Devices)new XmlSerializer(typeof(Devices)).Deserialize(stream);
             }
         }
 
@@ -241,7 +243,7 @@ namespace CwsiServer
             metadata.SetCallbackForClientErrorReturn();
             if (destination == Device.ClientId)
             {
-                AnswerAsDevice(sender, metadata);
+                AnswerAsDevice(sender, metadata, message);
                 return;
             }
             metadata.Status = new Status { Code = HttpStatusCode.NotFound, Message = "The destination client is not connected." };
@@ -249,32 +251,154 @@ namespace CwsiServer
         }
 
         /// <summary>
-        /// The device lists its calibrators and describes one of them; any other call is answered
-        /// as not implemented, so that no caller waits for ever.
+        /// Repeat phases as the client API numbers them.
         /// </summary>
-        private void AnswerAsDevice(Connection sender, MessageMetadata reply)
+        private const int AsFound = 1, AsLeft = 2, AsBoth = 3;
+
+        /// <summary>
+        /// The device answers for the calibrators of Devices.xml: it describes itself and them,
+        /// lets one consumer at a time reserve a calibrator, keeps what is sent to it and lists
+        /// the instruments back with their results. Any other call is answered as not
+        /// implemented, so that no caller waits for ever.
+        /// </summary>
+        private void AnswerAsDevice(Connection sender, MessageMetadata reply, byte[] request)
         {
             reply.Status = new Status { Code = HttpStatusCode.Ok };
+            object payload = null;
+            var calibrator = _devices.Calibrators.FirstOrDefault(c => c.Info.CalibratorId == reply.CalibratorId);
+            if (reply.ClientMethod == ClientMethod.GetClientInfoCb)
+            {
+                var info = new ClientInfo { Name = Device.Description };
+                info.Api.Add(ServerApiVersion.ToString());
+                info.Dto.Add(AssemblyAttributeResolver<ClientApiVersionAttribute>.GetAttributeFromAssembly(typeof(ClientApiVersionAttribute).Assembly).Version);
+                payload = info;
+            }
+            else if (reply.ClientMethod == ClientMethod.GetCalibratorInfoListCb)
+            {
+                payload = _devices.InfoList();
+            }
+            else if (calibrator == null)
+            {
+                reply.Status = new Status { Code = HttpStatusCode.NotFound, Message = "No such calibrator." };
+            }
+            else
+            {
+                lock (calibrator) payload = AnswerForCalibrator(calibrator, sender.Serializer, reply, request);
+            }
+            sender.Send(payload == null ? sender.Serializer.PackNoPayloadMessage(reply) : sender.Serializer.PackMessage(reply, payload));
+        }
+
+        private static object AnswerForCalibrator(DeviceCalibrator calibrator, ProtobufNetSerializer serializer, MessageMetadata reply, byte[] request)
+        {
+            var consumer = reply.DestinationGuid;
+            Instrument instrument;
             switch (reply.ClientMethod)
             {
-                case ClientMethod.GetCalibratorInfoListCb:
-                    sender.Send(sender.Serializer.PackMessage(reply, _devices));
-                    return;
                 case ClientMethod.GetCalibratorInfoCb:
-                    var item = _devices.Items.FirstOrDefault(i => i.CalibratorId == reply.CalibratorId);
-                    if (item != null)
-                    {
-                        var info = new CalibratorInfo { CalibratorId = item.CalibratorId, Manufacturer = item.Manufacturer, Model = item.Model, SerialNumber = item.SerialNumber, Reserved = item.Reserved };
-                        sender.Send(sender.Serializer.PackMessage(reply, info));
-                        return;
-                    }
-                    reply.Status = new Status { Code = HttpStatusCode.NotFound, Message = "No such calibrator." };
-                    break;
+                    var item = calibrator.Info;
+                    return new CalibratorInfo { CalibratorId = item.CalibratorId, Manufacturer = item.Manufacturer, Model = item.Model, SerialNumber = item.SerialNumber, Reserved = calibrator.ReservedBy != null };
+                case ClientMethod.ReserveCalibratorCb:
+                    if (calibrator.ReservedBy != null && calibrator.ReservedBy != consumer)
+                        return Fail(reply, HttpStatusCode.Conflict, "The calibrator is reserved by another client.");
+                    calibrator.ReservedBy = consumer;
+                    return null;
+                case ClientMethod.ReleaseCalibratorCb:
+                    if (calibrator.ReservedBy != null && calibrator.ReservedBy != consumer)
+                        return Fail(reply, HttpStatusCode.Conflict, "The calibrator is reserved by another client.");
+                    calibrator.ReservedBy = null;
+                    return null;
+                case ClientMethod.SetCalibratorCommunicationCb:
+                    calibrator.Communication = serializer.GetPayload<Communication>(request);
+                    return null;
+                case ClientMethod.SetCalibratorDatabaseInfoCb:
+                    calibrator.DatabaseInfo = serializer.GetPayload<DatabaseInfo>(request);
+                    return null;
+                case ClientMethod.UpdateCalibratorUserListCb:
+                    calibrator.Users = serializer.GetPayload<UserCollection>(request) ?? new UserCollection();
+                    return null;
+                case ClientMethod.UpdateCalibratorReferenceListCb:
+                    calibrator.References = serializer.GetPayload<ReferenceCollection>(request) ?? new ReferenceCollection();
+                    return null;
+                case ClientMethod.RefreshCalibratorInstrumentListCb:
+                    // The list is always read from what the calibrator holds: nothing to refresh.
+                    return null;
+                case ClientMethod.GetCalibratorInstrumentListCb:
+                    var list = new InstrumentCollection();
+                    list.Items.AddRange(calibrator.Instruments.Select(i => ListItem(calibrator, i)));
+                    return list;
+                case ClientMethod.AddCalibratorInstrumentCb:
+                    instrument = serializer.GetPayload<Instrument>(request);
+                    if (instrument == null) return Fail(reply, HttpStatusCode.BadRequest, "No instrument sent.");
+                    instrument.InstrumentId = Guid.NewGuid().ToString();
+                    calibrator.Instruments.Add(instrument);
+                    return ListItem(calibrator, instrument);
+                case ClientMethod.UpdateCalibratorInstrumentCb:
+                    var index = calibrator.Instruments.FindIndex(i => i.InstrumentId == reply.InstrumentId);
+                    instrument = serializer.GetPayload<Instrument>(request);
+                    if (index < 0 || instrument == null) return Fail(reply, HttpStatusCode.NotFound, "No such instrument.");
+                    instrument.InstrumentId = reply.InstrumentId;
+                    calibrator.Instruments[index] = instrument;
+                    return null;
+                case ClientMethod.DeleteCalibratorInstrumentCb:
+                    if (calibrator.Instruments.RemoveAll(i => i.InstrumentId == reply.InstrumentId) == 0)
+                        return Fail(reply, HttpStatusCode.NotFound, "No such instrument.");
+                    calibrator.Results.RemoveAll(r => r.Instrument?.InstrumentId == reply.InstrumentId);
+                    return null;
+                case ClientMethod.DoesCalibratorInstrumentExistCb:
+                    return Matching(calibrator, serializer.GetPayload<Instrument>(request)) ?? Fail(reply, HttpStatusCode.NotFound, "No such instrument.");
+                case ClientMethod.DoesCalibratorInstrumentWithResultExistCb:
+                    instrument = Matching(calibrator, serializer.GetPayload<Instrument>(request));
+                    return instrument != null && calibrator.Results.Any(r => r.Instrument?.InstrumentId == instrument.InstrumentId)
+                        ? null : Fail(reply, HttpStatusCode.NotFound, "No such instrument with results.");
+                case ClientMethod.GetCalibratorResultCb:
+                    var held = calibrator.Results.FirstOrDefault(r => r.ResultId == reply.ResultId);
+                    if (held == null) return Fail(reply, HttpStatusCode.NotFound, "No such result.");
+                    var result = new Result { ResultId = held.ResultId, Instrument = calibrator.Instruments.FirstOrDefault(i => i.InstrumentId == held.Instrument?.InstrumentId) };
+                    result.Repeats.AddRange(held.Repeats);
+                    return result;
                 default:
-                    reply.Status = new Status { Code = HttpStatusCode.NotImplemented, Message = "The CWSI stand-in device does not serve this call." };
-                    break;
+                    return Fail(reply, HttpStatusCode.NotImplemented, "The CWSI stand-in device does not serve this call.");
             }
-            sender.Send(sender.Serializer.PackNoPayloadMessage(reply));
+        }
+
+        private static object Fail(MessageMetadata reply, HttpStatusCode code, string message)
+        {
+            reply.Status = new Status { Code = code, Message = message };
+            return null;
+        }
+
+        /// <summary>
+        /// The instrument held for the same position, device and function, or null.
+        /// </summary>
+        private static Instrument Matching(DeviceCalibrator calibrator, Instrument wanted)
+        {
+            var key = wanted?.InstrumentBase;
+            if (key == null) return null;
+            return calibrator.Instruments.FirstOrDefault(i => i.InstrumentBase != null && i.InstrumentBase.PositionId == key.PositionId
+                && i.InstrumentBase.DeviceId == key.DeviceId && i.InstrumentBase.FunctionNumber == key.FunctionNumber);
+        }
+
+        /// <summary>
+        /// The list entry of an instrument, with a summary of each of its results. The instrument
+        /// id serves as its key.
+        /// </summary>
+        private static InstrumentCollectionItem ListItem(DeviceCalibrator calibrator, Instrument instrument)
+        {
+            var b = instrument.InstrumentBase ?? new InstrumentBase();
+            var item = new InstrumentCollectionItem { InstrumentId = instrument.InstrumentId, InstrumentKey = instrument.InstrumentId, PositionId = b.PositionId, DeviceId = b.DeviceId, FunctionName = b.FunctionName, PositionPath = b.PositionPath };
+            foreach (var result in calibrator.Results.Where(r => r.Instrument?.InstrumentId == instrument.InstrumentId))
+            {
+                item.Results.Add(new ResultCollectionItem
+                {
+                    ResultId = result.ResultId, PositionId = b.PositionId, DeviceId = b.DeviceId, FunctionName = b.FunctionName, PositionPath = b.PositionPath,
+                    AsFound = result.Repeats.Count(r => r.Phase == AsFound || r.Phase == AsBoth),
+                    AsLeft = result.Repeats.Count(r => r.Phase == AsLeft || r.Phase == AsBoth),
+                    CalibrationDate = result.Repeats.Select(r => r.CalibrationDate).FirstOrDefault(),
+                    // The stand-in keeps no instrument versions: each result is of the instrument as held.
+                    InstrumentVersion = new InstrumentVersion { Version = 1, IsOriginal = true }
+                });
+            }
+            return item;
         }
 
         private IEnumerable<Client> KnownClients()

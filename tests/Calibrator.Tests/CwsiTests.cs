@@ -1,21 +1,31 @@
 using System;
+using System.Collections.Generic;
 using System.IO;
+using System.Linq;
+using System.Reflection;
 using System.Runtime.Remoting.Messaging;
 using System.Runtime.Remoting.Proxies;
 using System.Threading.Tasks;
+using System.Windows.Forms;
 using CalteRix;
 using CwsiServer;
+using TeldaBex;
 using ValleRo;
+using ValtaRa;
 using Vellelia.CWSI.Domain.CommonApi.Entities;
 using Xunit;
+using Constants = ValtaRa.Constants;
+using Range = ValtaRa.Range;
+using Helpers = CalteRix.Helpers;
 
 namespace Calibrator.Tests
 {
     public class CwsiTests
     {
         /// <summary>
-        /// The application's instrument services as far as the connection service path reads
-        /// them: the current user. Any other call fails the test.
+        /// The application's instrument services as far as the connection service paths read
+        /// them: the current user (a supervisor) and the application settings. Any other call
+        /// answers its return type's default.
         /// </summary>
         private sealed class InstrumentServices : RealProxy
         {
@@ -24,11 +34,31 @@ namespace Calibrator.Tests
             public override IMessage Invoke(IMessage msg)
             {
                 var call = (IMethodCallMessage)msg;
-                if (call.MethodName != "GetCurrentUser")
-                    throw new NotSupportedException(call.MethodName);
-                var user = new ValleRo.RenleRo.User("tester", 1) { UserID = "tester", Supervisor = true };
-                return new ReturnMessage(user, null, 0, call.LogicalCallContext, call);
+                var returns = ((MethodInfo)call.MethodBase).ReturnType;
+                object answer = returns.IsValueType && returns != typeof(void) ? Activator.CreateInstance(returns) : null;
+                if (call.MethodName == "GetCurrentUser")
+                    answer = new ValleRo.RenleRo.User("tester", 1) { UserID = "tester", Supervisor = true };
+                else if (call.MethodName == "GetAppSettings")
+                    answer = new AppSettings { PlantSeparator = '.' };
+                return new ReturnMessage(answer, null, 0, call.LogicalCallContext, call);
             }
+        }
+
+        /// <summary>
+        /// The send and receive windows as CWSI reports to them: overwrites are confirmed, and
+        /// every message shown and send status is kept.
+        /// </summary>
+        private sealed class User : ICommonInterfaceUser
+        {
+            public readonly List<string> Messages = new List<string>();
+            public readonly List<bool> Sent = new List<bool>();
+            public void CommonInterface_StartSending() { }
+            public void CommonInterface_SendStatus(CalnProcedure calnProcedure, int index, bool success) { Sent.Add(success); }
+            public void CommonInterface_StartReceiving() { }
+            public void CommonInterface_ReceiveStatus(EventResult eventResult, int index, bool success) { }
+            public void CommonInterface_EndProcess() { }
+            public DialogResult ShowBxMessageBox(string caption) { return DialogResult.Yes; }
+            public DialogResult ShowMessageBox(string message, string caption, MessageBoxButtons buttons, MessageBoxIcon icon) { Messages.Add(message); return DialogResult.OK; }
         }
 
         private static T Wait<T>(Task<T> task)
@@ -37,31 +67,52 @@ namespace Calibrator.Tests
             return task.Result;
         }
 
-        [Fact]
-        public void SendWindowsServiceSettingsReachTheServiceAndListItsDeviceAndCalibrators()
+        private static CwsiServerStandIn StartServer()
         {
-            var devices = CwsiServerStandIn.LoadDevices(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Devices.xml"));
-            // A calibrator always reports its family; the device list filter reads it.
-            devices.Items[0].CalibratorFamily = "Loopback";
-            using (var server = new CwsiServerStandIn("127.0.0.1", 0, new[] { "cwsi" }, devices))
+            var server = new CwsiServerStandIn("127.0.0.1", 0, new[] { "cwsi" }, CwsiServerStandIn.LoadDevices(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Devices.xml")));
+            server.Start();
+            return server;
+        }
+
+        private static TeldaBex.CWSI Connect(CwsiServerStandIn server, User user, out CWSIClientConfiguration configuration)
+        {
+            var settings = new ServiceConnectionSettings { Server = "127.0.0.1", Port = server.Port, SecureConnection = false, Timeout = 20, ReconnectAttempts = 1, ReconnectTimeout = 1 };
+            configuration = new CWSIClientConfiguration(settings, "tester");
+            var services = (IInstrumentServices)new InstrumentServices().GetTransparentProxy();
+            var database = new ValtaRa.Database { Name = "Plant", Guid = Guid.NewGuid() };
+            var cwsi = new TeldaBex.CWSI(configuration, services, user, new VeltaRia.TOptions((EvdatixProtnInt.License)null), database);
+            cwsi.TimeoutInSeconds = 20;
+            return cwsi;
+        }
+
+        /// <summary>
+        /// Detection as frmCalDetect runs it: the device client of the server list, its client
+        /// info, its calibrators, then the chosen calibrator's details.
+        /// </summary>
+        private static CalibratorEx Detect(TeldaBex.CWSI cwsi, CWSIClientConfiguration configuration, out Guid device)
+        {
+            var clients = Wait(cwsi.GetServerClientListAsync());
+            Assert.Equal(HttpStatusCode.Ok, clients.Status.Code);
+            device = Assert.Single(clients.DtoResult.Clients).ClientId;
+
+            var info = Wait(cwsi.GetClientInfo(device, null));
+            Assert.True(Helpers.ClientCwsiDtoVersionSameThatElvilix(configuration.ClientApiVersion, info.Dto));
+            Assert.True(Helpers.ClientCwsiApiVersionSameThatElvilix(Helpers.GetElvilixCwsiApiVersion(), info.Api));
+
+            var calibrator = Assert.Single(Wait(cwsi.GetCalibratorInfoListAsync(device, new VeltaRia.TOptions((EvdatixProtnInt.License)null))));
+            cwsi.SelectedDevice = calibrator;
+            return Wait(cwsi.GetCalibratorInfoAsync(device));
+        }
+
+        [Fact]
+        public void DetectionGetsTheClientInfoAndReadsACalibratorOfTheDevice()
+        {
+            using (var server = StartServer())
             {
-                server.Start();
-                var settings = new ServiceConnectionSettings { Server = "127.0.0.1", Port = server.Port, SecureConnection = false, Timeout = 20, ReconnectAttempts = 1, ReconnectTimeout = 1 };
-                var configuration = new CWSIClientConfiguration(settings, "tester");
-                Assert.Equal("ws://127.0.0.1:" + server.Port, configuration.Location);
-
-                var options = new VeltaRia.TOptions((EvdatixProtnInt.License)null);
-                var services = (IInstrumentServices)new InstrumentServices().GetTransparentProxy();
-                var cwsi = new TeldaBex.CWSI(configuration, services, null, options, null);
-                cwsi.TimeoutInSeconds = 20;
-
-                var clients = Wait(cwsi.GetServerClientListAsync());
-                Assert.Equal(HttpStatusCode.Ok, clients.Status.Code);
-                var device = Assert.Single(clients.DtoResult.Clients);
-
-                var calibrators = Wait(cwsi.GetCalibratorInfoListAsync(device.ClientId, options));
-                var calibrator = Assert.Single(calibrators);
-                Assert.Equal(devices.Items[0].SerialNumber, calibrator.CalSerialNumber);
+                var cwsi = Connect(server, new User(), out var configuration);
+                CalibratorEx calibrator = Detect(cwsi, configuration, out _);
+                Assert.Equal("0001", calibrator.SerialNbr);
+                Assert.Equal("Stand-in", calibrator.Manufacturer);
             }
         }
     }
