@@ -70,7 +70,7 @@ namespace Cwsi.Tests
                     var calibrators = Wait(client.GetCalibratorInfoListAsync(device.ClientId, ""));
                     Assert.Equal(HttpStatusCode.Ok, calibrators.Status.Code);
                     var calibrator = Assert.Single(calibrators.DtoResult.Items);
-                    Assert.Equal(devices.Items[0].SerialNumber, calibrator.SerialNumber);
+                    Assert.Equal(devices.Calibrators[0].Info.SerialNumber, calibrator.SerialNumber);
 
                     client.Shutdown();
                 }
