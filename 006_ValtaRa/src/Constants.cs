@@ -246,7 +246,7 @@ namespace ValtaRa
             ABOVE_LRV = 65543,
             BELOW_LRV = 65544,
             ABOVE_URV = 65545,
-            OK = 65546,
+            OK = NoError, // another revision's name of NoError
             MARKED = 65547,
             ACTUAL_MARKED = 65548,
             INVALID = 65549,
@@ -369,8 +369,9 @@ namespace ValtaRa
             Voltage = -3,
             ElecCurrent = -4,
             FixTestPnts = -5,
-            ksmIncrementScalable = -6,
-            ksmNone = -7,
+            // Another revision's names of the codes -1 and -2, which the CWSI form carries
+            ksmIncrementScalable = Fixed,
+            ksmNone = Scalable,
         }
 
         /// <summary>

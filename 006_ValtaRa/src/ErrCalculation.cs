@@ -17,10 +17,10 @@ namespace ValtaRa
             INPUT = 1,
             OUTPUT = 2,
             PROJECTEDINPUT = 3,
-            // Read by TeldaBex (011)
-            MeasSide = 4,
-            RefSide = 5,
-            InpPntSide = 6,
+            // Read by TeldaBex (011): another revision's names of the sides above
+            MeasSide = INPUT,
+            RefSide = OUTPUT,
+            InpPntSide = PROJECTEDINPUT,
             Sensor = 7,
         }
 

@@ -482,16 +482,17 @@ namespace ValtaRa.Constants
 		Pulse = -24,
 		Total = -25,
 		UserDefinedSelectionAndEntries = -26,
-		// Read by TeldaBex (011)
-		OUTPUT_PULSES = -27,
-		INPUT_PULSES = -28,
-		SIMULATION_TEMPERATURE = -29,
-		SIMULATION_AI_UNLINEARIZED = -30,
-		ACTUAL_TEMPERATURE = -31,
-		SIMULATION_UVQ = -32,
-		ACTUAL_FREQ = -33,
-		STATE_CONTROL = -34,
-		NA = -35,
+		// Read by TeldaBex (011): another revision's names of the methods above, with the codes
+		// its send map gives them
+		OUTPUT_PULSES = CONTROLLED,
+		INPUT_PULSES = SOURCED,
+		SIMULATION_TEMPERATURE = DIGITAL_PA,
+		SIMULATION_AI_UNLINEARIZED = DIGITAL_FF,
+		ACTUAL_TEMPERATURE = DIGITAL_HART,
+		SIMULATION_UVQ = CONTROLLED_AND_MEASD,
+		ACTUAL_FREQ = KEYED,
+		STATE_CONTROL = MEASURED,
+		NA = UNDEFINED,
 		None = -36,
 		// Read by TeldaBex (011)
 		TALBEDEX_IOMETHOD_SIMULATED_ACTUAL = -37,

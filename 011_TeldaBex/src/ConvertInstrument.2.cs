@@ -185,9 +185,12 @@ namespace TeldaBex
                     return ProcedureBase.TestPointScalabilityModes.ElecCurrent;
                 case ValtaRa.Constants.ScalabilityModes.FixTestPnts:
                     return ProcedureBase.TestPointScalabilityModes.FixTestPnts;
+                case ValtaRa.Constants.ScalabilityModes.ksmIncrementScalable:
+                    return ProcedureBase.TestPointScalabilityModes.Fixed;
+                case ValtaRa.Constants.ScalabilityModes.ksmNone:
+                    return ProcedureBase.TestPointScalabilityModes.Scalable;
                 default:
-                    // Any scalability mode other than voltage, current or fixed test points is
-                    // rejected rather than mapped to a default.
+                    // Any other scalability mode is rejected rather than mapped to a default.
                     throw new CommunicationException(sm.ToString(), ComStatus.SCALABILITY_MODE_INVALID);
             }
         }

@@ -689,6 +689,10 @@ namespace TeldaBex
                 case (int)IOMethods.TALBEDEX_IOMETHOD_FREQ_PULSECNT: return Constants.IOMethods.TALBEDEX_IOMETHOD_FREQ_PULSECNT;
                 case (int)IOMethods.TALBEDEX_IOMETHOD_FREQ_CONTACT: return Constants.IOMethods.TALBEDEX_IOMETHOD_FREQ_CONTACT;
                 case (int)IOMethods.TALBEDEX_IOMETHOD_MANUAL: return Constants.IOMethods.TALBEDEX_IOMETHOD_MANUAL;
+                // The methods the send map gives come back as the model's method of the same code.
+                case (int)IOMethods.SIMULATION_TEMPERATURE: case (int)IOMethods.SIMULATION_AI_UNLINEARIZED: case (int)IOMethods.ACTUAL_TEMPERATURE:
+                case (int)IOMethods.SIMULATION_UVQ: case (int)IOMethods.ACTUAL_FREQ: case (int)IOMethods.OUTPUT_PULSES:
+                case (int)IOMethods.INPUT_PULSES: case (int)IOMethods.STATE_CONTROL: case (int)IOMethods.NA: return (Constants.IOMethods)iom;
             }
             // The method name is included in the exception to identify which value was refused.
             throw new CommunicationException(iom.ToString(), ComStatus.SC_ERR_TALBEDEX_NOT_SUPPORTED);

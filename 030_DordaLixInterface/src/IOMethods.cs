@@ -36,15 +36,16 @@ namespace DordaLixInterface
         TALBEDEX_IOMETHOD_FREQ_PULSECNT = -35,
         TALBEDEX_IOMETHOD_FREQ_CONTACT = -36,
         TALBEDEX_IOMETHOD_MANUAL = -37,
-        // Read by TeldaBex (011)
-        SIMULATION_TEMPERATURE = -38,
-        SIMULATION_AI_UNLINEARIZED = -39,
-        ACTUAL_TEMPERATURE = -40,
-        SIMULATION_UVQ = -41,
-        ACTUAL_FREQ = -42,
-        OUTPUT_PULSES = -43,
-        INPUT_PULSES = -44,
-        STATE_CONTROL = -45,
-        NA = -46,
+        // Read by TeldaBex (011): another revision's names of the methods above, with the codes
+        // its send map gives them
+        SIMULATION_TEMPERATURE = Digital_PA,
+        SIMULATION_AI_UNLINEARIZED = Digital_FF,
+        ACTUAL_TEMPERATURE = Digital_HART,
+        SIMULATION_UVQ = Controlled_and_Measured,
+        ACTUAL_FREQ = Keyed,
+        OUTPUT_PULSES = Controlled,
+        INPUT_PULSES = Sourced,
+        STATE_CONTROL = Measured,
+        NA = Undefined,
     }
 }

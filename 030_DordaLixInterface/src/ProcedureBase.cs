@@ -153,10 +153,10 @@ namespace DordaLixInterface
       Output,
       /// <remarks/>
       ProjectedInput,
-      // Read by TeldaBex (011)
-      MeasSide = 4,
-      RefSide = 5,
-      InpPntSide = 6,
+      // Read by TeldaBex (011): another revision's names of the sides above
+      MeasSide = Input,
+      RefSide = Output,
+      InpPntSide = ProjectedInput,
       Sensor = 7,
     }
 

@@ -36,7 +36,7 @@ namespace DordaLixInterface
         AboveLrv = 65542,
         BelowLrv = 65543,
         AboveUrv = 65544,
-        Ok = 65545,
+        Ok = NoError, // another revision's name of NoError
         Marked = 65546,
         ActualMarked = 65547,
         Invalid = 65548,
