@@ -431,7 +431,7 @@ namespace TeldaBex
                 {
                     ResultListItem resultListItem = null;
                     CWSIResultListItem cwsiResultListItem = null;
-                    if (instrument.Results != null)
+                    if (instrument.Results != null && instrument.Results.Count > 0)
                     {
                         // Only the first result is adapted; any more results on the instrument are
                         // not listed.
