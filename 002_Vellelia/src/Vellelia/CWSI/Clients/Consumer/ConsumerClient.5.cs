@@ -146,6 +146,11 @@ namespace Vellelia.CWSI.Clients.Consumer
                 {
                     routeMethod.Invoke(args);
                 }
+                else if (args.MessageMetadata.ClientMethod == ClientMethod.UndefinedClientMethod && ConnectEventHandler is RoutingEventHandler connect)
+                {
+                    // A failed connection that OnClose or OnError reports ends the pending connect.
+                    connect(this, args);
+                }
                 else
                 {
                     // ClientMethodId may be null; the fallback text keeps the log line readable in
