@@ -1478,7 +1478,7 @@ namespace CalteRix
             // Blocked serial numbers end the session before any other check.
             if (ValleRo.Helpers.checkIfDisabledSerial(ValleRo.Helpers.SerialType.Calibrator.ToString(), calEx.Model.ToString(), calEx.SerialNbr))
             {
-                MessageBox.Show(this, TalbedexLang.LangMan.GetDialogText("disabled_calibratorserial", "This Calibrator (serial number %1) is Blacklisted and not allowed to be used with Vellelia® ELVILIX. Contact Vellelia Helpdesk (support@helpdesk.example) for more information.", _commonInterface.GetCalibrator().SerialNbr), "ELVILIX", MessageBoxButtons.OK, MessageBoxIcon.Error);
+                MessageBox.Show(this, TalbedexLang.LangMan.GetDialogText("disabled_calibratorserial", "This Calibrator (serial number %1) is Blacklisted and not allowed to be used with Vellelia® ELVILIX. Contact Vellelia Helpdesk (support@helpdesk.example) for more information.", calEx.SerialNbr), "ELVILIX", MessageBoxButtons.OK, MessageBoxIcon.Error);
                 _commonInterface.CancelSendReceive();
                 return;
             }

@@ -88,6 +88,7 @@ namespace CalteRix
 			}
 			finally
 			{
+				comConnect1.EnableCombos();
 				this.Cursor = Cursors.Default;
 			}
 		}
