@@ -104,6 +104,48 @@ namespace Calibrator.Tests
             return Wait(cwsi.GetCalibratorInfoAsync(device));
         }
 
+        // A 0..10 bar pressure transmitter with a linear 4..20 mA output, points at 0, 50 and 100 %.
+        private static CalnProcedureXmtr Transmitter(string position, string device, int dbCode)
+        {
+            var function = new InstrumentFunction(1);
+            function.PositionID = position;
+            function.DeviceID = device;
+            function.Name = "Pressure";
+            function.AppSettings = new AppSettings { PlantSeparator = '.' };
+            function.Input = new IOBlockPressure(1, new Range(Unit.bar, new Value(0, 2, true), new Value(10, 2, true)));
+            function.Output = new IOBlockElectrical(2, new Range(Unit.mA, new Value(4, 3, true), new Value(20, 3, true)));
+            function.Relationship = new StandardTransferFunction(Constants.TrFunTypes.Linear);
+            var procedure = new CalnProcedureXmtr(function, 1, "xmtr", Constants.ScalabilityModes.Fixed);
+            procedure.Scalability = Constants.ScalabilityModes.Fixed;
+            procedure.RdnAcc = Constants.RdngAccModes.Automatic;
+            procedure.PntAdv = Constants.PntAdvModes.Automatic;
+            procedure.SetDbCode(dbCode);
+            procedure.ErrLimits = new MaximumErrorLimits(null, function.ErrCalculation, function.Input, function.Output);
+            procedure.ErrLimits.RejectIfConstant = new Value(0.1, 2, true);
+            procedure.ErrLimits.RejectIfRelative = new Value(0, 2, true);
+            procedure.CalnPointsRef = Constants.EntityRoles.Input;
+            procedure.CalnPoints = new CalnPointsList(new[] { 0.0, 50.0, 100.0 }, Constants.CalPointsStd.SPANVALUES);
+            return procedure;
+        }
+
+        private static CalnProcsList SendTwo(TeldaBex.CWSI cwsi, User user, Guid device)
+        {
+            var procedures = new CalnProcsList();
+            procedures.Add(Transmitter("FT-1", "D-1", 7));
+            procedures.Add(Transmitter("FT-2", "D-2", 8));
+            var person = new Person { ID = "tester", Name = "Tester" };
+            var reference = new ValtaRa.Calibrator { Manufacturer = "Maker", Model = "M1", SerialNbr = "SN42" };
+            var references = new CalibratorList();
+            references.Add(reference);
+
+            var status = Wait(cwsi.SendProcedures(procedures, device, false, new[] { person }, references));
+
+            Assert.Equal(HttpStatusCode.Ok, status.Code);
+            Assert.Equal("", string.Join(" | ", user.Messages));
+            Assert.Equal(new[] { true, true }, user.Sent);
+            return procedures;
+        }
+
         [Fact]
         public void DetectionGetsTheClientInfoAndReadsACalibratorOfTheDevice()
         {
@@ -113,6 +155,43 @@ namespace Calibrator.Tests
                 CalibratorEx calibrator = Detect(cwsi, configuration, out _);
                 Assert.Equal("0001", calibrator.SerialNbr);
                 Assert.Equal("Stand-in", calibrator.Manufacturer);
+            }
+        }
+
+        [Fact]
+        public void SentTransmittersAreListedBackBesideTheResultsTheCalibratorHolds()
+        {
+            using (var server = StartServer())
+            {
+                var user = new User();
+                var cwsi = Connect(server, user, out var configuration);
+                Detect(cwsi, configuration, out var device);
+                SendTwo(cwsi, user, device);
+
+                var list = Wait(cwsi.GetResultsList(device));
+
+                Assert.Equal(new[] { "XD-101", "XD-201", "D-1", "D-2" }, list.Select(i => i.DeviceID));
+                Assert.Equal(new[] { 1, 0, 0, 0 }, list.Select(i => i.AsFoundResultCount));
+                Assert.Equal(new[] { 1, 0, 0, 0 }, list.Select(i => i.AsLeftResultCount));
+            }
+        }
+
+        [Fact]
+        public void ReceivedInstrumentsAreRemovedFromTheCalibrator()
+        {
+            using (var server = StartServer())
+            {
+                var user = new User();
+                var cwsi = Connect(server, user, out var configuration);
+                Detect(cwsi, configuration, out var device);
+                var sent = SendTwo(cwsi, user, device);
+                var first = Wait(cwsi.GetResultsList(device)).Single(i => i.DeviceID == "D-1");
+
+                var received = new CWSIResultItem { InstrumentId = first.InstrumentId, EventResult = new EventResult(sent[0]) };
+                cwsi.RemoveReceivedInstrumentsFromDevice(new[] { received }, device).Wait(TimeSpan.FromSeconds(20));
+
+                Assert.Equal("", string.Join(" | ", user.Messages));
+                Assert.DoesNotContain("D-1", Wait(cwsi.GetResultsList(device)).Select(i => i.DeviceID));
             }
         }
     }
