@@ -144,6 +144,10 @@ namespace CwsiServer
             finally
             {
                 if (connection != null) lock (_connections) _connections.Remove(connection);
+                // A client that goes away holds no calibrator any longer.
+                if (connection != null)
+                    foreach (var calibrator in _devices.Calibrators)
+                        lock (calibrator) if (calibrator.ReservedBy == connection.Client.ClientId) calibrator.ReservedBy = null;
                 socket.Close();
             }
         }
