@@ -1,0 +1,135 @@
+using System;
+using System.Collections.Generic;
+using System.Linq;
+using System.Reflection;
+using System.Runtime.ExceptionServices;
+using System.Runtime.Remoting.Messaging;
+using System.Runtime.Remoting.Proxies;
+using ValleRo;
+using ValtaRa;
+using Vellelia.CWSI.Infrastructure.Adapter.CommonInterface;
+using Xunit;
+using ClientApi = Vellelia.CWSI.Domain.ClientApi.Entities;
+using Constants = ValtaRa.Constants;
+using Range = ValtaRa.Range;
+
+namespace Calibrator.Tests
+{
+    /// <summary>
+    /// A procedure as CWSI sends it to a calibrator and reads it back with the calibrator's
+    /// results: ConvertInstrument to the interface instrument, the adapters to the CWSI form
+    /// and back, and ConvertResult to the event result.
+    /// </summary>
+    public class CwsiConversionTests
+    {
+        /// <summary>
+        /// The database side of the conversion: units by code and the application settings; any
+        /// other call answers the default.
+        /// </summary>
+        private sealed class Database : RealProxy
+        {
+            public Database() : base(typeof(IInstrumentServices)) { }
+
+            public override IMessage Invoke(IMessage msg)
+            {
+                var call = (IMethodCallMessage)msg;
+                object answer;
+                switch (call.MethodName)
+                {
+                    case "GetUnitData":
+                        answer = Unit.GetUnitList().Cast<MeasUnit>().First(u => u.UnitCode == (int)call.Args[0]);
+                        break;
+                    case "GetAppSettings":
+                        answer = new AppSettings();
+                        break;
+                    default:
+                        Type type = ((MethodInfo)call.MethodBase).ReturnType;
+                        answer = type.IsValueType && type != typeof(void) ? Activator.CreateInstance(type) : null;
+                        break;
+                }
+                return new ReturnMessage(answer, null, 0, call.LogicalCallContext, call);
+            }
+        }
+
+        private static Value V(double reading, int resolution)
+        {
+            return new Value(reading, resolution, true);
+        }
+
+        private static object Call(string type, string method, params object[] args)
+        {
+            MethodInfo m = typeof(TeldaBex.CWSI).Assembly.GetType(type).GetMethod(method, BindingFlags.Static | BindingFlags.NonPublic);
+            try { return m.Invoke(null, args); }
+            catch (TargetInvocationException e) { ExceptionDispatchInfo.Capture(e.InnerException).Throw(); throw; }
+        }
+
+        private static CalnProcedureXmtr Transmitter()
+        {
+            var function = new InstrumentFunction(1);
+            function.PositionID = "PT-101";
+            function.DeviceID = "D-7";
+            function.Name = "Pressure";
+            function.ChannelNumber = 1;
+            function.AppSettings = new AppSettings();
+            function.Input = new IOBlockPressure(1, new Range(Unit.bar, V(0, 2), V(10, 2)));
+            function.Input.DataIOMethod = Constants.IOMethods.CONTROLLED;
+            function.Output = new IOBlockElectrical(2, new Range(Unit.V, V(0, 3), V(10, 3)));
+            function.Output.DataIOMethod = Constants.IOMethods.MEASURED;
+            function.Relationship = new StandardTransferFunction(Constants.TrFunTypes.Linear);
+            function.ErrCalculation = new ErrCalculation(function, ErrCalculation.ReferenceSides.INPUT, Constants.MeasErrorTypes.Absolute);
+            var procedure = new CalnProcedureXmtr(function, 1, "xmtr", Constants.ScalabilityModes.Fixed);
+            procedure.Scalability = Constants.ScalabilityModes.Fixed;
+            procedure.SetDbCode(7);
+            procedure.AddCalnPnt(new CalnPoint(0.0));
+            procedure.AddCalnPnt(new CalnPoint(5.0));
+            procedure.AddCalnPnt(new CalnPoint(10.0));
+            procedure.ErrLimits = new MaximumErrorLimits(null, function.ErrCalculation, function.Input, function.Output);
+            procedure.ErrLimits.RejectIfConstant = V(0.5, 2);
+            procedure.DelayTime = new TimeInterval(2, Constants.Units.S, DateTime.Now);
+            procedure.RdnAcc = Constants.RdngAccModes.Automatic;
+            procedure.PntAdv = Constants.PntAdvModes.Automatic;
+            return procedure;
+        }
+
+        [Fact]
+        public void ATransmitterSentAndReadBackWithItsResultsConvertsUnchanged()
+        {
+            var services = (IInstrumentServices)new Database().GetTransparentProxy();
+            CalnProcedureXmtr sent = Transmitter();
+
+            var instrument = (DordaLixInterface.Instrument)Call("TeldaBex.ConvertInstrument", "ConvCalnProcToInstrument", services, sent);
+            ClientApi.Instrument onDevice = CommonInterfaceAdapterFactory.GetInstrumentAdapter().Adapt(instrument);
+
+            // The calibrator's result: the instrument it was given and one run with readings
+            // that have no error.
+            var run = new DordaLixInterface.Repeat
+            {
+                Phase = DordaLixInterface.Repeat.Phases.AsLeft,
+                CalibrationDate = new DateTime(2026, 5, 4, 10, 30, 0),
+                Points = new List<DordaLixInterface.ResultPointBase>
+                {
+                    new DordaLixInterface.ResultPointXmtr { InputValue = new DordaLixInterface.Value(5.0, 2), OutputValue = new DordaLixInterface.Value(12.1, 3) }
+                }
+            };
+            var reported = new DordaLixInterface.Result { Instrument = CommonInterfaceAdapterFactory.GetInstrumentAdapter().Adapt(onDevice), Repeats = new List<DordaLixInterface.Repeat> { run } };
+            // Open: the send map gives the calibration method names of one revision (Standard,
+            // Guided...), the receive map reads those of another (mttv, mtcs...), and no file
+            // gives their codes; the report carries one the receive map reads.
+            ((DordaLixInterface.InstrumentXmtr)reported.Instrument).CalibrationProcedure.CalibrationMethod = DordaLixInterface.ProcedureXmtr.CalibrationMethods.mttv;
+            ClientApi.Result dto = CommonInterfaceAdapterFactory.GetTypeAdapter().Adapt<DordaLixInterface.Result, ClientApi.Result>(reported);
+            DordaLixInterface.Result received = CommonInterfaceAdapterFactory.GetResultAdapter().Adapt(dto);
+
+            // The stored procedure goes along, as ReceiveResult looks it up.
+            var result = (EventResult)Call("TeldaBex.ConvertResult", "ConvertResultToEventResult", new ValtaRa.Calibrator(), received, services, Transmitter(), true);
+
+            var back = (CalnProcedureXmtr)result.CalnProcedure;
+            Assert.Equal(ErrCalculation.ReferenceSides.INPUT, back.InstruFunction.ErrCalculation.ReferenceSide);
+            Assert.Equal(Constants.IOMethods.CONTROLLED, back.InstruFunction.Input.DataIOMethod);
+            Assert.Equal(Constants.IOMethods.MEASURED, back.InstruFunction.Output.DataIOMethod);
+            Assert.Equal(Constants.ScalabilityModes.Fixed, back.Scalability);
+            var point = (ResultPointXmtr)result.Repeats[0].ResultPoints[0];
+            Assert.Equal((Constants.ReadingStatuses.NoError, Constants.ReadingStatuses.NoError), (point.InputVar.ReadingStatus, point.OutputVar.ReadingStatus));
+            Assert.Equal((5.0, 12.1), ((double)point.InputVar.Value, (double)point.OutputVar.Value));
+        }
+    }
+}
