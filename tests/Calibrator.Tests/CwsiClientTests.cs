@@ -1,30 +1,38 @@
 using System;
 using System.Collections.Generic;
+using System.Diagnostics;
 using System.Linq;
+using System.Net.Sockets;
 using System.Reflection;
 using System.Runtime.ExceptionServices;
 using System.Runtime.Remoting.Messaging;
 using System.Runtime.Remoting.Proxies;
+using System.Threading.Tasks;
+using CalteRix;
 using ValleRo;
 using ValtaRa;
+using Vellelia.CWSI.Domain.ClientApi;
+using Vellelia.CWSI.Domain.ClientApi.Interfaces;
+using Vellelia.CWSI.Domain.CommonApi.Entities;
 using Vellelia.CWSI.Infrastructure.Adapter.CommonInterface;
 using Xunit;
 using ClientApi = Vellelia.CWSI.Domain.ClientApi.Entities;
 using Constants = ValtaRa.Constants;
 using Range = ValtaRa.Range;
+using IPAddress = System.Net.IPAddress;
+using IPEndPoint = System.Net.IPEndPoint;
 
 namespace Calibrator.Tests
 {
     /// <summary>
-    /// A procedure as CWSI sends it to a calibrator and reads it back with the calibrator's
-    /// results: ConvertInstrument to the interface instrument, the adapters to the CWSI form
-    /// and back, and ConvertResult to the event result.
+    /// TeldaBex's CWSI client where no stand-in server is needed: the conversions of a procedure
+    /// sent and read back, the result list, and a connection nobody accepts.
     /// </summary>
-    public class CwsiConversionTests
+    public class CwsiClientTests
     {
         /// <summary>
-        /// The database side of the conversion: units by code and the application settings; any
-        /// other call answers the default.
+        /// The application's instrument services as the conversions and the client read them:
+        /// units by code and the application settings; any other call answers the default.
         /// </summary>
         private sealed class Database : RealProxy
         {
@@ -51,6 +59,51 @@ namespace Calibrator.Tests
             }
         }
 
+        /// <summary>
+        /// The CWSI server as far as reading the result list goes: it reserves the device, which
+        /// holds one instrument with no result yet. Any other call fails the test.
+        /// </summary>
+        private sealed class Server : RealProxy
+        {
+            public Server() : base(typeof(IConsumerClientAsync)) { }
+
+            public override IMessage Invoke(IMessage msg)
+            {
+                var call = (IMethodCallMessage)msg;
+                var ok = new Status { Code = HttpStatusCode.Ok };
+                object answer;
+                switch (call.MethodName)
+                {
+                    case "ReserveCalibratorAsync":
+                    case "SetCalibratorCommunicationAsync":
+                        answer = Task.FromResult<ICWSIResponse>(new CWSIResponse(ok));
+                        break;
+                    case "GetCalibratorInstrumentListAsync":
+                        var instruments = new ClientApi.InstrumentCollection();
+                        instruments.Items.Add(new ClientApi.InstrumentCollectionItem { InstrumentId = "7f0d9a52-0000-4000-8000-000000000001", PositionId = "PT-101", DeviceId = "D-7", FunctionName = "Pressure" });
+                        answer = Task.FromResult<ICWSIResponse<ClientApi.InstrumentCollection>>(new CWSIResponse<ClientApi.InstrumentCollection>(ok, instruments));
+                        break;
+                    default:
+                        throw new NotSupportedException(call.MethodName);
+                }
+                return new ReturnMessage(answer, null, 0, call.LogicalCallContext, call);
+            }
+        }
+
+        private static T Wait<T>(Task<T> task)
+        {
+            Assert.True(task.Wait(TimeSpan.FromSeconds(20)), "no answer");
+            return task.Result;
+        }
+
+        private static TeldaBex.CWSI Client(int port)
+        {
+            var settings = new ServiceConnectionSettings { Server = "127.0.0.1", Port = port, SecureConnection = false, Timeout = 180, ReconnectAttempts = 1, ReconnectTimeout = 1 };
+            var cwsi = new TeldaBex.CWSI(new CWSIClientConfiguration(settings, "tester"), (IInstrumentServices)new Database().GetTransparentProxy(), null, new VeltaRia.TOptions((EvdatixProtnInt.License)null), null);
+            cwsi.TimeoutInSeconds = settings.Timeout;
+            return cwsi;
+        }
+
         private static Value V(double reading, int resolution)
         {
             return new Value(reading, resolution, true);
@@ -73,6 +126,8 @@ namespace Calibrator.Tests
             function.AppSettings = new AppSettings();
             function.Input = new IOBlockPressure(1, new Range(Unit.bar, V(0, 2), V(10, 2)));
             function.Input.DataIOMethod = Constants.IOMethods.CONTROLLED;
+            // A voltage output: the loop supply maps of a current loop, like the calibration method
+            // maps below, name members of different revisions in the two directions (open).
             function.Output = new IOBlockElectrical(2, new Range(Unit.V, V(0, 3), V(10, 3)));
             function.Output.DataIOMethod = Constants.IOMethods.MEASURED;
             function.Relationship = new StandardTransferFunction(Constants.TrFunTypes.Linear);
@@ -130,6 +185,39 @@ namespace Calibrator.Tests
             var point = (ResultPointXmtr)result.Repeats[0].ResultPoints[0];
             Assert.Equal((Constants.ReadingStatuses.NoError, Constants.ReadingStatuses.NoError), (point.InputVar.ReadingStatus, point.OutputVar.ReadingStatus));
             Assert.Equal((5.0, 12.1), ((double)point.InputVar.Value, (double)point.OutputVar.Value));
+        }
+
+        [Fact]
+        public void ReadListsAnInstrumentWithoutResultsAsAZeroCountItem()
+        {
+            TeldaBex.CWSI cwsi = Client(1);
+            typeof(TeldaBex.CWSI).GetField("_consumerClient", BindingFlags.Instance | BindingFlags.NonPublic).SetValue(cwsi, new Server().GetTransparentProxy());
+            cwsi.SelectedDevice = new TeldaBex.CWSICalibratorListItem("cal-1", null, "Maker", "M1", "SN1", null);
+
+            var list = Wait(cwsi.GetResultsList(Guid.NewGuid()));
+
+            var item = Assert.Single(list);
+            Assert.Equal(("PT-101", "D-7", "Pressure", 0, 0), (item.PositionID, item.DeviceID, item.FunctionName, item.AsFoundResultCount, item.AsLeftResultCount));
+            Assert.Equal("7f0d9a52-0000-4000-8000-000000000001", item.InstrumentId);
+        }
+
+        [Fact]
+        public void ARefusedConnectionEndsPromptlyWithTheProgramsOwnMessage()
+        {
+            // A loopback port that was free a moment ago: nothing listens on it.
+            var probe = new TcpListener(IPAddress.Loopback, 0);
+            probe.Start();
+            int port = ((IPEndPoint)probe.LocalEndpoint).Port;
+            probe.Stop();
+            TeldaBex.CWSI cwsi = Client(port);
+
+            var clock = Stopwatch.StartNew();
+            var clients = Wait(cwsi.GetServerClientListAsync());
+
+            Assert.True(clock.Elapsed < TimeSpan.FromSeconds(10), clock.Elapsed.ToString());
+            Assert.Equal(HttpStatusCode.NotFound, clients.Status.Code);
+            Assert.Equal("Could not make the connection. Please check configuration.", clients.Status.Message);
+            Assert.Null(clients.DtoResult);
         }
     }
 }
