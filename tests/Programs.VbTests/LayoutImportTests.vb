@@ -44,6 +44,10 @@ Public Class LayoutImportTests
     ''' name box offers, in the folder; a message box is answered Yes where it asks.
     ''' </summary>
     Private Shared Sub WhileAnswering(ByVal form As Form, ByVal action As Action, ByVal folder As String)
+        ' The file dialogs start in the folder, not in a Desktop folder this machine may lack.
+        For Each field As Reflection.FieldInfo In form.GetType().GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Where(Function(f) GetType(FileDialog).IsAssignableFrom(f.FieldType))
+            DirectCast(field.GetValue(form), FileDialog).InitialDirectory = folder
+        Next
         form.Show()
         Using timer As New Timer With {.Interval = 50}
             AddHandler timer.Tick,
