@@ -75,7 +75,10 @@ namespace CwsiServer
         {
             using (var stream = File.OpenRead(fileName))
             {
-                return (Devices)new XmlSerializer(typeof(Devices)).Deserialize(stream);
+                var devices = (Devices)new XmlSerializer(typeof(Devices)).Deserialize(stream);
+                foreach (var calibrator in devices.Calibrators)
+                    if (calibrator.Info.Reserved == true) calibrator.ReservedBy = Guid.NewGuid();
+                return devices;
             }
         }
 

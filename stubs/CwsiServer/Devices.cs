@@ -18,7 +18,11 @@ namespace CwsiServer
         public CalibratorInfoCollection InfoList()
         {
             var list = new CalibratorInfoCollection();
-            foreach (var calibrator in Calibrators) list.Items.Add(calibrator.Info);
+            foreach (var calibrator in Calibrators)
+            {
+                calibrator.Info.Reserved = calibrator.ReservedBy != null;
+                list.Items.Add(calibrator.Info);
+            }
             return list;
         }
     }
@@ -33,6 +37,7 @@ namespace CwsiServer
         /// <summary>Results of those instruments; each names its instrument by InstrumentId alone.</summary>
         public List<Result> Results { get; } = new List<Result>();
 
+        /// <summary>The client that holds the calibrator; one marked Reserved in Devices.xml is held by a client not connected here.</summary>
         [XmlIgnore] public Guid? ReservedBy;
         [XmlIgnore] public Communication Communication;
         [XmlIgnore] public DatabaseInfo DatabaseInfo;
