@@ -80,6 +80,9 @@ Public Module ChildProgram
     Private Sub CloseOpenForms(ByVal sender As Object, ByVal e As EventArgs)
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
             If Not f.Visible OrElse "host".Equals(f.Tag) Then Continue For
+            ' The message: Mono's message box draws it, other dialogs show it in labels.
+            Dim message As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+            Console.WriteLine("Dialog=" & If(message IsNot Nothing, CStr(message.GetValue(f)), String.Join(" ", AllControls(f).OfType(Of Label).Select(Function(l) l.Text))))
             Dim button As Button = AllControls(f).OfType(Of Button)().FirstOrDefault(Function(b) answer <> DialogResult.None AndAlso (b.DialogResult = answer OrElse b.Text = answer.ToString()))
             If button IsNot Nothing Then button.PerformClick() Else f.Close()
         Next
@@ -189,16 +192,40 @@ Public Module ChildProgram
         Click("new node", Shown(plant, area), area, "New", "Node...")
     End Sub
 
-    ''' <summary>Deletes a plant node three times, answering No, Yes To All (OK) and Yes.</summary>
+    ''' <summary>Whether positions lie under the node, and the one right the user lacks (0: none).</summary>
+    Private positionsLinked As Boolean, deniedRight As Integer
+
+    Private Function PositionsUnderNode(ByRef __result As Boolean) As Boolean
+        __result = positionsLinked
+        Return False
+    End Function
+
+    Private Function ActionAllowed(ByVal nActionCode As Integer, ByRef __result As Boolean) As Boolean
+        __result = nActionCode <> deniedRight
+        Return False
+    End Function
+
+    ''' <summary>
+    ''' Deletes a plant node with and without positions under it, with the answers and rights of each
+    ''' of the plant view's branches. Both are read from the database: the reads are answered here.
+    ''' </summary>
     Private Sub DeletePlantNode()
+        Dim harmony As New HarmonyLib.Harmony("TreeTests")
+        harmony.Patch(GetType(BrideLia.DataAware.PlantTreeView).GetMethod("IsPositionsLinkedToNode"), New HarmonyLib.HarmonyMethod(GetType(ChildProgram), "PositionsUnderNode"))
+        harmony.Patch(GetType(BrideLia.Session).GetMethod("ActionAllowed", New Type() {GetType(Integer)}), New HarmonyLib.HarmonyMethod(GetType(ChildProgram), "ActionAllowed"))
         Dim plant As New PlantStruct
         LogIn()
         Dim area As CarrierNode = Node(New PlantItem("Area", "Area", 3))
         Dim tree As EllaLinTreeView = Shown(plant, area)
         Dim deleteDevices As FieldInfo = GetType(Talbedex).GetField("_DeleteDevicesUnderPlant", BindingFlags.NonPublic Or BindingFlags.Static)
         ' The loop sets the module's answer.
-        For Each answer In New DialogResult() {DialogResult.No, DialogResult.OK, DialogResult.Yes}
-            Click("delete node, " & answer.ToString(), tree, area, "Delete")
+        For Each job In New Tuple(Of Boolean, DialogResult, Integer)() {
+                Tuple.Create(True, DialogResult.No, 0), Tuple.Create(True, DialogResult.OK, 0), Tuple.Create(False, DialogResult.Yes, 0),
+                Tuple.Create(True, DialogResult.Yes, 0), Tuple.Create(True, DialogResult.OK, -6300), Tuple.Create(True, DialogResult.Yes, -6200)}
+            positionsLinked = job.Item1
+            answer = job.Item2
+            deniedRight = job.Item3
+            Click(String.Format("delete node, positions {0}, {1}, without {2}", positionsLinked, answer, deniedRight), tree, area, "Delete")
             Console.WriteLine("DeleteDevicesUnderPlant=" & deleteDevices.GetValue(Nothing).ToString())
         Next
     End Sub

@@ -53,18 +53,34 @@ Public Class TreeTests
     End Sub
 
     <Fact>
-    Public Sub DeleteNode_AsksAndSetsTheDevicesChoiceFromTheAnswer()
+    Public Sub DeleteNode_FollowsThePlantViewsBranches()
         Dim lines As String() = TalbedexTests.RunChild("deletenode")
+        Const positionsQuestion As String = "Dialog=There are positions defined for plant node Area. Do you want to delete all"
 
-        Dim no As String = JobOutput(lines, "delete node, No")
+        ' Positions under the node: No deletes nothing, Yes To All also deletes the devices, Yes keeps them.
+        Dim no As String = JobOutput(lines, "delete node, positions True, No, without 0")
+        Assert.Contains(positionsQuestion, no)
         Assert.DoesNotContain("Talbedex.DeleteObject", no)
-        ' Yes To All also deletes the devices; Yes keeps them.
-        Dim yesToAll As String = JobOutput(lines, "delete node, OK")
+        Dim yesToAll As String = JobOutput(lines, "delete node, positions True, OK, without 0")
         Assert.Contains("Talbedex.DeleteObject", yesToAll)
         Assert.Contains("DeleteDevicesUnderPlant=True", yesToAll)
-        Dim yes As String = JobOutput(lines, "delete node, Yes")
+        Dim yes As String = JobOutput(lines, "delete node, positions True, Yes, without 0")
         Assert.Contains("Talbedex.DeleteObject", yes)
         Assert.Contains("DeleteDevicesUnderPlant=False", yes)
+        ' No positions: the plain question, and Yes deletes the node without devices.
+        Dim noPositions As String = JobOutput(lines, "delete node, positions False, Yes, without 0")
+        Assert.Contains("Dialog=Are you sure to delete plant node 'Area' and all underlying sub-nodes?", noPositions)
+        Assert.DoesNotContain(positionsQuestion, noPositions)
+        Assert.Contains("Talbedex.DeleteObject", noPositions)
+        Assert.Contains("DeleteDevicesUnderPlant=False", noPositions)
+        ' Yes To All without the device right, and positions without the position right, are refused.
+        Dim noDeviceRight As String = JobOutput(lines, "delete node, positions True, OK, without -6300")
+        Assert.Contains("Dialog=You are not allowed to delete devices. Operation Canceled.", noDeviceRight)
+        Assert.DoesNotContain("Talbedex.DeleteObject", noDeviceRight)
+        Dim noPositionRight As String = JobOutput(lines, "delete node, positions True, Yes, without -6200")
+        Assert.Contains("Dialog=There are positions defined for plant node Area. You are not allowed to delete positions.", noPositionRight)
+        Assert.DoesNotContain(positionsQuestion, noPositionRight)
+        Assert.DoesNotContain("Talbedex.DeleteObject", noPositionRight)
     End Sub
 
 End Class

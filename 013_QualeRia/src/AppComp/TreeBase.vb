@@ -499,17 +499,11 @@ Public Class TreeBase
 
     Protected Overridable Sub mnuDelete_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuDelete.Click
         If TypeOf treeResults.BxSelectedObject Is PlantItem Then
-            ' OkToDelete leaves a plant node's prompt to its caller. Yes deletes the sub-nodes and
-            ' positions; Yes To All (OK) also deletes the devices installed in those positions.
-            Dim caption As String = GetuniversalText("delete_plant_nodes", "Delete plant nodes")
-            Dim answer As DialogResult = New CalteRix.BxMessageBox(caption, GetDialogText("delete_subnodes_under_plant_nodes", "There are positions defined for plant node %1. " &
-                "Do you want to delete all underlying sub-nodes and positions? " &
-                "If you automatically want to delete also devices installed to positions, select Yes To All.", treeResults.BxSelectedObject.ToString)).ShowDialog()
+            ' OkToDelete leaves a plant node's prompt to its caller, which asks as the plant view does.
+            ' Yes deletes the sub-nodes and positions; Yes To All (OK) also deletes the devices
+            ' installed in those positions.
+            Dim answer As DialogResult = DataForm.PlantView.AskDelete(CType(treeResults.BxSelectedObject, PlantItem), Me)
             If answer <> DialogResult.Yes AndAlso answer <> DialogResult.OK Then Exit Sub
-            If answer = DialogResult.OK AndAlso Not Session.ActionAllowed(-6300) Then
-                MessageBox.Show(GetDialogText("device_deletion_denied", "You are not allowed to delete devices. Operation Canceled."), caption, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-                Exit Sub
-            End If
             Talbedex.DeleteDevicesUnderPlant = (answer = DialogResult.OK)
         End If
         Talbedex.DeleteObject(treeResults.BxSelectedObject)

@@ -260,52 +260,59 @@ Partial Public Class PlantView
     End Sub
 
     Public Sub Delete() Implements ValleRo.IDeletable.Delete
+        ' Yes deletes sub-nodes and positions but keeps devices; OK (Yes To All) also deletes
+        ' devices. Any other result deletes nothing.
+        Dim oResult As DialogResult = AskDelete(Me.PlantNodeViewData1.PlantItem, Me)
+        If oResult = DialogResult.Yes Or oResult = DialogResult.OK Then
+            If oResult = DialogResult.OK Then
+                Me.PlantNodeViewData1.DeleteDevice = True
+            Else
+                Me.PlantNodeViewData1.DeleteDevice = False
+            End If
+            Me.PlantNodeViewData1.Delete()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Asks whether the plant node is to be deleted, for this view and for the plant tree: Yes, OK
+    ''' (Yes To All, with the devices) or, where the user may not delete, Cancel.
+    ''' </summary>
+    Public Shared Function AskDelete(ByVal plantItem As PlantItem, ByVal owner As IWin32Window) As DialogResult
         Dim sMessage As String
         Dim sCaption As String = TalbedexLang.LangMan.GetuniversalText("delete_plant_nodes", "Delete plant nodes")
         Dim oPlantTreeView As New BrideLia.DataAware.PlantTreeView(Talbedex.Session)
+        Dim oResult As DialogResult = DialogResult.Cancel
 
-        If oPlantTreeView.IsPositionsLinkedToNode(Me.PlantNodeViewData1.PlantItem) Then
+        If oPlantTreeView.IsPositionsLinkedToNode(plantItem) Then
             If Talbedex.Session.ActionAllowed(-6200) Then
                 sMessage = TalbedexLang.LangMan.GetDialogText("delete_subnodes_under_plant_nodes", "There are positions defined for plant node %1. " & _
                     "Do you want to delete all underlying sub-nodes and positions? " & _
                     "If you automatically want to delete also devices installed to positions, select Yes To All.", _
-                    Me.PlantNodeViewData1.PlantItem.ToString())
+                    plantItem.ToString())
                 Dim oMessageBox As New CalteRix.BxMessageBox(sCaption, sMessage)
-                Dim oResult As DialogResult = oMessageBox.ShowDialog(Me)
+                oResult = oMessageBox.ShowDialog(owner)
                 ' OK stands for Yes To All, which also deletes devices. It needs the device right
                 ' and is refused before anything is deleted.
                 If oResult = DialogResult.OK AndAlso Not Talbedex.Session.ActionAllowed(-6300) Then
                     sMessage = TalbedexLang.LangMan.GetDialogText("device_deletion_denied", "You are not allowed to delete devices. Operation Canceled.")
                     MessageBox.Show(sMessage, sCaption, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-                    Exit Sub
-                End If
-                ' Yes deletes sub-nodes and positions but keeps devices. Any other result deletes
-                ' nothing.
-                If oResult = DialogResult.Yes Or oResult = DialogResult.OK Then
-                    If oResult = DialogResult.OK Then
-                        Me.PlantNodeViewData1.DeleteDevice = True
-                    Else
-                        Me.PlantNodeViewData1.DeleteDevice = False
-                    End If
-                    Me.PlantNodeViewData1.Delete()
+                    oResult = DialogResult.Cancel
                 End If
             Else
                 sMessage = TalbedexLang.LangMan.GetDialogText("positions_under_plant_nodes_delete_denied", "There are positions defined for plant node %1. " & _
                     "You are not allowed to delete positions. Operation Canceled.", _
-                    Me.PlantNodeViewData1.PlantItem.ToString())
+                    plantItem.ToString())
                 MessageBox.Show(sMessage, sCaption, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
         Else
             sMessage = TalbedexLang.LangMan.GetDialogText("sure_delete_plant_nodes", "Are you sure to delete plant node '%1' and all underlying sub-nodes?", _
-                Me.PlantNodeViewData1.PlantItem.ToString())
+                plantItem.ToString())
             ' No and Cancel both leave the node in place.
-            If MessageBox.Show(sMessage, sCaption, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question) = DialogResult.Yes Then
-                Me.PlantNodeViewData1.DeleteDevice = False
-                Me.PlantNodeViewData1.Delete()
-            End If
+            oResult = MessageBox.Show(sMessage, sCaption, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question)
         End If
         oPlantTreeView.Dispose()
-    End Sub
+        Return oResult
+    End Function
 
     Private Sub butAccessibility_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butAccessibility.Click
         ' The picker is editable only with edit rights and while the form is in edit mode.
