@@ -26,6 +26,7 @@ namespace Vellelia.CWSI.Clients.Consumer
 			var messageMetadata = new MessageMetadata
 			{
 				CalibratorId = calibratorId,
+				UserId = userId,
 				ClientMethod = ClientMethod.GetCalibratorUser,
 				SourceGuid = this.ConnectionInfo.ClientId,
 				SequenceNumber = Interlocked.Increment(ref this._sequenceNumber),
@@ -164,6 +165,7 @@ namespace Vellelia.CWSI.Clients.Consumer
 			var messageMetadata = new MessageMetadata
 			{
 				CalibratorId = calibratorId,
+				UserId = userId,
 				ClientMethod = ClientMethod.DeleteCalibratorUser,
 				SourceGuid = this.ConnectionInfo.ClientId,
 				SequenceNumber = Interlocked.Increment(ref this._sequenceNumber),
@@ -334,6 +336,7 @@ namespace Vellelia.CWSI.Clients.Consumer
 			var messageMetadata = new MessageMetadata
 			{
 				CalibratorId = calibratorId,
+				ReferenceId = referenceId,
 				ClientMethod = ClientMethod.GetCalibratorReference,
 				SourceGuid = this.ConnectionInfo.ClientId,
 				SequenceNumber = Interlocked.Increment(ref this._sequenceNumber),
@@ -417,6 +420,7 @@ namespace Vellelia.CWSI.Clients.Consumer
 			var messageMetadata = new MessageMetadata
 			{
 				CalibratorId = calibratorId,
+				ReferenceId = referenceId,
 				ClientMethod = ClientMethod.UpdateCalibratorReference,
 				SourceGuid = this.ConnectionInfo.ClientId,
 				SequenceNumber = Interlocked.Increment(ref this._sequenceNumber),
@@ -499,6 +503,7 @@ namespace Vellelia.CWSI.Clients.Consumer
 			var messageMetadata = new MessageMetadata
 			{
 				CalibratorId = calibratorId,
+				ReferenceId = referenceId,
 				ClientMethod = ClientMethod.DeleteCalibratorReference,
 				SourceGuid = this.ConnectionInfo.ClientId,
 				SequenceNumber = Interlocked.Increment(ref this._sequenceNumber),
