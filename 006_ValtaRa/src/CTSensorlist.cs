@@ -795,8 +795,12 @@ namespace ValtaRa
 				clone._ExceptionTrigger = (double)(fromspecs*this.ExceptionTrigger);
 				// Each fraction is scaled by the specs value. For example, a fraction of 2 with
 				// specs of 0.05 gives a limit of 0.1.
-				clone._RejectIfCombined = ((double) fromspecs)*_RejectIfCombined;
-				clone._resolution = (new Value((double)fromspecs*this._RejectIfCombined, Value.UseAwayFromZeroRounding)).Resolution;
+				double fraction = (double.IsNaN(_RejectIfConstant) ? 0.0 : _RejectIfConstant) +
+					(double.IsNaN(_RejectIfRelative) ? 0.0 : _RejectIfRelative);
+				clone._RejectIfCombined = ((double) fromspecs)*fraction;
+				clone._RejectIfConstant = clone._RejectIfCombined;
+				clone._RejectIfRelative = 0.0;
+				clone._resolution = (new Value(clone._RejectIfCombined, Value.UseAwayFromZeroRounding)).Resolution;
 				return clone;
 			}
 		}
@@ -820,7 +824,7 @@ namespace ValtaRa
 
 /////////////////// XML ///////////////////////////////////
 		internal MaximumErrorLimits(XmlTextReader xmlRd)
-		{	ValuesType=(Constants.ErrorLimitTypes) CFHelpers.ParseEnum(typeof (Constants.ErrorLimitTypes), xmlRd.GetAttribute("ValuesType"));
+		{	_type=(Constants.ErrorLimitTypes) CFHelpers.ParseEnum(typeof (Constants.ErrorLimitTypes), xmlRd.GetAttribute("ValuesType"));
 			Resolution=XmlConvert.ToInt32(xmlRd.GetAttribute("Resolution"));
 			// A single RejectIf attribute is split into constant or relative according to the
 			// type. The other part is set to zero.

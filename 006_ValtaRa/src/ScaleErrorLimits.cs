@@ -473,11 +473,10 @@ namespace ValtaRa
 		//ScaleErrorRatioLimits is already cleaned because it makes no sense
 		internal ScaleErrorLimits(XmlTextReader xmlRd)
 		{
-			// ValuesType is read first; here no calculation is attached yet, so the setter always
-			// stores it, and FractionOfSpecs throws because no specs are set.
+			// ValuesType is read first and stored as it is; no specs are set here.
 			if(xmlRd.GetAttribute("ValuesType") != null)
 			{
-				ValuesType = (ValtaRa.Constants.ErrorLimitTypes)CFHelpers.ParseEnum(typeof(ValtaRa.Constants.ErrorLimitTypes),xmlRd.GetAttribute("ValuesType"));
+				_type = (ValtaRa.Constants.ErrorLimitTypes)CFHelpers.ParseEnum(typeof(ValtaRa.Constants.ErrorLimitTypes),xmlRd.GetAttribute("ValuesType"));
 			}
 			if (xmlRd.GetAttribute("Resolution") != null)
 			{
