@@ -175,14 +175,28 @@ namespace ValtaRa
 		{
 			_startdate = starttime;
 			_interval = endtime.Subtract(starttime);
-			// The span here is stored as whole days, whatever unit EstimateUnit picks. A later
-			// StartDate assignment rebuilds the interval from this day count using the estimated
-			// unit.
+			// The original value must be assigned before any instance method is called. It is set
+			// again below in the unit EstimateUnit picks, and a later StartDate assignment rebuilds
+			// the interval from that value using that unit.
 			_origIntrvl = _interval.Days;
 			// This assignment is needed only because the struct field must be set before the
 			// instance method EstimateUnit is called.
 			_unit = Constants.Units.YEAR;
 			_unit=EstimateUnit(_interval);
+			_origIntrvl = (_unit == Constants.Units.YEAR || _unit == Constants.Units.MONTH) ? CalendarValue(starttime, endtime, _unit) : GetActualValue(_unit);
+		}
+
+		private static double CalendarValue(DateTime start, DateTime end, Constants.Units unit)
+		{
+			int years = 0;
+			if (unit == Constants.Units.YEAR)
+				while (start.AddYears(years + 1) <= end) years++;
+			DateTime reached = start.AddYears(years);
+			int months = 0;
+			while (reached.AddMonths(months + 1) <= end) months++;
+			reached = reached.AddMonths(months);
+			double monthValue = months + end.Subtract(reached).TotalDays / DateTime.DaysInMonth(reached.Year, reached.Month);
+			return unit == Constants.Units.YEAR ? years + monthValue / 12 : monthValue;
 		}
 
 
@@ -646,9 +660,9 @@ namespace ValtaRa
 		/// <returns></returns>
 		public int CompareTo(Object x)
 		{
-			// Only exact runtime types are compared. A Calibrator against a plain CalrModel gives
-			// -1 both ways, so a mixed list has no consistent order.
-			if(this.GetType()==x.GetType())
+			// Any CalrModel, including a subclass such as Calibrator, is compared by model code.
+			// Other types give -1.
+			if(x is CalrModel)
 			{
 				CalrModel y = (CalrModel) x;
 				if( this._modelCode < y._modelCode)
@@ -782,9 +796,8 @@ namespace ValtaRa
 			// The list is sorted on every lookup because BinarySearch needs sorted input. Items
 			// added after the last sort would otherwise be missed.
 			InnerList.Sort();
-			// A plain CalrModel probe compares -1 against any subclass instance such as
-			// Calibrator, so the search is reliable only when the list holds plain CalrModel
-			// items.
+			// A plain CalrModel probe compares by model code against any subclass instance such
+			// as Calibrator.
 			CalrModel refCalr = new CalrModel();
 			refCalr.ModelCode = calrID;
 			int index = InnerList.BinarySearch(refCalr);
