@@ -70,9 +70,9 @@ namespace ValtaRa
             if (_startDateMode == StartDateModes.FixedDay)
             {
               // Rounds up to the next whole period after the start date. Example: start day 0,
-              // period 30 days, last calibration on day 45: ceil(45/30)=2, so due on day 60. A
+              // period 30 days, last calibration on day 45: floor(45/30)+1=2, so due on day 60. A
               // zero-length period divides to NaN.
-              calnIsDueAt = _startDate.AddDays(calnInterval.Value.TotalDays * Math.Ceiling((_lastCalnDate - _startDate).TotalDays /  (calnInterval.Value.TotalDays)));
+              calnIsDueAt = _startDate.AddDays(calnInterval.Value.TotalDays * (Math.Floor((_lastCalnDate - _startDate).TotalDays /  (calnInterval.Value.TotalDays)) + 1));
             }
             else
             {
@@ -102,8 +102,8 @@ namespace ValtaRa
             }
             set
             {
-                // TimeSpan(long) takes ticks, not days, so a value of 30 gives 30 ticks.
-                this.calnInterval.Value = new TimeSpan(value);
+                // The value is a number of whole days.
+                this.calnInterval.Value = TimeSpan.FromDays(value);
             }
         }
 
