@@ -46,9 +46,9 @@ namespace ValtaRa
             }
             set
             {
-                // TimeSpan(long) takes ticks; this throws NullReferenceException when calnInterval
+                // This throws NullReferenceException when calnInterval
                 // has not been created.
-                this.calnInterval.Value = new TimeSpan(value);
+                this.calnInterval.Value = TimeSpan.FromDays(value);
             }
         }
 
