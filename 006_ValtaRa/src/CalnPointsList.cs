@@ -358,6 +358,7 @@ namespace ValtaRa
       {
         StringReader sr = new StringReader(sXML);
         XmlTextReader xmlRd = new XmlTextReader(sr);
+        xmlRd.MoveToContent();
         CalnPointsList clL = new CalnPointsList(xmlRd);
         xmlRd.Close();
         sr.Close();
