@@ -410,16 +410,19 @@ namespace ValtaRa
                 {
                     // The error limits need data from the function, so this branch assumes
                     // MaximumErrorLimits was read first; if it was not, ErrLimits is null here and
-                    // this throws.
+                    // is left unset.
                     _insFun = new InstrumentFunction(xmlRd);
 
                     // The instrument function is stored after the
                     // error limits. ErrLimits happens to be the only object
                     // that needs to obtain data from InstrumentFunction
                     // before being able to initialize itself.
-                    ErrLimits.ErrorCalculation = _insFun.ErrCalculation;
-                    ErrLimits.InputRange = _insFun.Input.Range;
-                    ErrLimits.OutputRange = _insFun.Output.Range;
+                    if (ErrLimits != null)
+                    {
+                        ErrLimits.ErrorCalculation = _insFun.ErrCalculation;
+                        ErrLimits.InputRange = _insFun.Input.Range;
+                        ErrLimits.OutputRange = _insFun.Output.Range;
+                    }
                     return true;
                 }
                 if (xmlRd.Name == typeof (CalibratorList).Name)
