@@ -82,12 +82,13 @@ namespace ValtaRa
 
         /// <summary>
         /// Fixed scalability stores points as span values and any other mode stores them
-        /// standardized; the parameter shadows the Scalability field, which stays at its default
+        /// standardized; the parameter shadows the Scalability field, which is set from it
         /// here.
         /// </summary>
         public CalnProcedureScale(InstrumentFunction insFun, int dbCode, string name, ValtaRa.Constants.ScalabilityModes Scalability)
             : base(insFun, dbCode, name)
         {
+            this.Scalability = Scalability;
             if (Scalability == Constants.ScalabilityModes.Fixed)
             {
                 _linearityCalnPoints = new CalnPointsList(null, Constants.CalPointsStd.SPANVALUES);
