@@ -35,6 +35,7 @@ namespace ValtaRa
                              Constants.ScalabilityModes Scalability)
       : base(insFun,dbCode,name)
       {
+      this.Scalability = Scalability;
       // Fixed procedures keep points in span values; every other scalability mode keeps them
       // standardized.
       if (Scalability == ScalabilityModes.Fixed)
