@@ -240,7 +240,9 @@ namespace ValtaRa
 
 		public override int GetHashCode()
 		{
-			return base.GetHashCode ();
+			// Manufacturer is left out because Equals can treat an empty manufacturer as matching any.
+			int hash = (_model.Model == null) ? 0 : _model.Model.GetHashCode();
+			return hash ^ ((_serialNbr == null) ? 0 : _serialNbr.GetHashCode());
 		}
 
 

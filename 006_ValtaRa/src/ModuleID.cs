@@ -107,12 +107,12 @@ namespace ValtaRa
         }
 
         /// <summary>
-        /// The hash code uses object identity, so two ModuleIDs that are Equals can have different
-        /// hashes.
+        /// Manufacturer is left out because Equals can treat an empty manufacturer as matching any.
         /// </summary>
         public override int GetHashCode()
         {
-            return base.GetHashCode();
+            int hash = (modelID == null) ? 0 : modelID.GetHashCode();
+            return hash ^ ((serialNumber == null) ? 0 : serialNumber.GetHashCode());
         }
 
         /// <summary>
