@@ -169,7 +169,10 @@ namespace ValtaRa
 
         public override int GetHashCode()
         {
-            return base.GetHashCode();
+            int hash = 17;
+            hash = hash * 31 + (ReferenceEquals(_low, null) ? 0 : _low.GetHashCode());
+            hash = hash * 31 + (ReferenceEquals(_high, null) ? 0 : _high.GetHashCode());
+            return hash;
         }
 
         public override bool Equals(object obj)
