@@ -80,7 +80,9 @@ namespace ValtaRa
 		// assigns data fields from xml-file, for tc-sensor
 		protected void ReadValues(XmlTextReader xmlRd)
 		{
-			// If the closing tag never appears, the reader runs to the end of the document.
+			// A self-closing element (no sensor written) has no closing tag to read up to.
+			if (xmlRd.IsEmptyElement)
+				return;
 			while (xmlRd.Read())
 			{
 				
@@ -138,6 +140,8 @@ namespace ValtaRa
 		// assigns data fields from xml-file, for tc-sensor
 		protected void ReadValues(XmlTextReader xmlRd)
 		{
+			if (xmlRd.IsEmptyElement)
+				return;
 			while (xmlRd.Read())
 			{
 				
