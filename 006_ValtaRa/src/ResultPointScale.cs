@@ -436,7 +436,7 @@ namespace ValtaRa
             100.0d *
             ErrCalculation.RelativeToAccuracyClassLimit(absMeasErr,
                                                         (double)
-                                                        errCalculation.ScaleAccuracyClassLimit(CorrectedOutput, InputVar.Value, eventResult, true));
+                                                        errCalculation.ScaleAccuracyClassLimit(InputVar.Value, CorrectedOutput, eventResult, true));
           break;
         case MeasErrorTypes.PercentOfLoad:
           absMeasErr = 100.0d*ErrCalculation.RelativeToReading(absMeasErr, (double) InputVar.Value);
@@ -462,7 +462,7 @@ namespace ValtaRa
             100.0d *
             ErrCalculation.RelativeToAccuracyClassLimit(err,
                                                         (double)
-                                                        errCalculation.ScaleAccuracyClassLimit(CorrectedOutput, InputVar.Value, eventResult, true));
+                                                        errCalculation.ScaleAccuracyClassLimit(InputVar.Value, CorrectedOutput, eventResult, true));
           break;
         case MeasErrorTypes.PercentOfLoad:
           err = 100.0d*ErrCalculation.RelativeToReading(err, (double) InputVar.Value);
