@@ -57,6 +57,9 @@ namespace ValtaRa
         if (IsValid == false)
           return new Value(Double.NaN, Value.UseAwayFromZeroRounding);
 
+        if (eventResult.CalnProcedure.ErrLimits == null)
+          return Value.ValueWithPreRounding(Error(ValtaRa.Constants.MeasErrorTypes.Absolute), dispErrResolution, eventResult.RoundAwayFromZero);
+
         if (eventResult.CalnProcedure.ErrLimits.ErrorCalculation.ReferenceSide == ErrCalculation.ReferenceSides.OUTPUT)
           dispErrResolution = OutputVar.Value.Resolution;
         else if (eventResult.CalnProcedure.ErrLimits.ErrorCalculation.ReferenceSide == ErrCalculation.ReferenceSides.INPUT  ||
