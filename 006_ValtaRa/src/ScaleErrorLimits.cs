@@ -586,17 +586,24 @@ namespace ValtaRa
 			{
 				this.RejectIfScaleError10 = new Value(double.NaN, Value.UseAwayFromZeroRounding);
 			}
-			// A missing attribute leaves this limit as it was; this constructor never sets it, so
-			// it stays 0.0 and is not treated as unset.
+			// A missing attribute leaves this limit unset (NaN).
 			if (xmlRd.GetAttribute("RejectIfRepeatabilityStdDevError") != null)
 			{
 				this.RejectIfRepeatabilityStdDevError = new Value(XmlConvert.ToDouble(xmlRd.GetAttribute("RejectIfRepeatabilityStdDevError")),
                                                                   Value.UseAwayFromZeroRounding);
 			}
+			else
+			{
+				_RejectIfRepeatabilityStdDevError = double.NaN;
+			}
 			if (xmlRd.GetAttribute("RejectIfMinimumWeightUncertError") != null)
 			{
 				this.RejectIfMinimumWeightUncertError = new Value(XmlConvert.ToDouble(xmlRd.GetAttribute("RejectIfMinimumWeightUncertError")),
                                                                   Value.UseAwayFromZeroRounding);
+			}
+			else
+			{
+				_RejectIfMinimumWeightUncertError = double.NaN;
 			}
 			if (xmlRd.GetAttribute("MinimumWeightKValue") != null)
 			{
