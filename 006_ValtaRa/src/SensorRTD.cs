@@ -504,20 +504,20 @@ namespace ValtaRa
 
         private static SnsrRnge[] NIFE_1_518 = new SnsrRnge[]
         {
-            new SnsrRnge( TempScales.IPTS68,	-100,		0,	 new double[] { 1.0,	8.58992E-06,	   0.00468699     } ),
-	        new SnsrRnge( TempScales.IPTS68,	0,		205,	 new double[] { 1.0,	5.89404E-06,	   0.00459818     } )
+            new SnsrRnge( TempScales.IPTS68,	-100,		0,	 new double[] { 8.58992E-06,	   0.00468699,	1.0     } ),
+	        new SnsrRnge( TempScales.IPTS68,	0,		205,	 new double[] { 5.89404E-06,	   0.00459818,	1.0     } )
         };
 
         private static SnsrRnge[] NIFE_1_527 = new SnsrRnge[]
         {
-            new SnsrRnge( TempScales.IPTS68,	-100,		0,	 new double[] { 1.0,	  -1.72771E-08,  6.96196E-06,	0.00463189	    } ),
-	        new SnsrRnge( TempScales.IPTS68,	0,		205,	 new double[] { 1.0,     	  -5.71203E-09,  6.96196E-06,	0.00463189       } )
+            new SnsrRnge( TempScales.IPTS68,	-100,		0,	 new double[] { -1.72771E-08,  6.96196E-06,	0.00463189,	1.0	    } ),
+	        new SnsrRnge( TempScales.IPTS68,	0,		205,	 new double[] { -5.71203E-09,  6.96196E-06,	0.00463189,	1.0       } )
         };
 
         private static SnsrRnge[] NIFE_1_262 = new SnsrRnge[]
         {
-            new SnsrRnge( TempScales.IPTS68,	-100,	0,	new double[] { 1.0, 2.28742E-10,	-5.99684E-07	,   0.0026816	} ),
-	        new SnsrRnge( TempScales.IPTS68,	0,	205,	new double[] { 1.0,      -5.85579E-07,         0.0026795	    } )
+            new SnsrRnge( TempScales.IPTS68,	-100,	0,	new double[] { 2.28742E-10,	-5.99684E-07	,   0.0026816,	1.0	} ),
+	        new SnsrRnge( TempScales.IPTS68,	0,	205,	new double[] { -5.85579E-07,         0.0026795,	1.0	    } )
         };
     }
 }
