@@ -124,8 +124,31 @@ namespace ValtaRa
 			// <0 ..ELOUT_POZ, = 0 ..ELOUT_EXT, >0 ..ELOUT_NEG
 			int diff = System.Math.Sign (_sensor.ElOut1Derive (t));
 
-			// The linear estimate is returned unrefined: diff and elValue are computed but not
-			// used for any iteration here.
+			// The linear estimate is refined by stepping with deltaT0 and halving the interval to epsT.
+			if (diff != 0)
+			{
+				double g = _sensor.ElOutValue (t) - elValue;
+				double dir = -System.Math.Sign (g) * diff;
+				// The steps stay within the input range (or up to the estimate), where the sensor is defined.
+				double lo = System.Math.Min ((double) _inRange.Low, t);
+				double hi = System.Math.Max ((double) _inRange.High, t);
+				double a = t;
+				double b = System.Math.Max (lo, System.Math.Min (hi, t + dir * deltaT0));
+				while (dir != 0 && System.Math.Sign (_sensor.ElOutValue (b) - elValue) == System.Math.Sign (g) && Foo (b) < Foo (a))
+				{
+					a = b;
+					b = System.Math.Max (lo, System.Math.Min (hi, b + dir * deltaT0));
+				}
+				while (dir != 0 && System.Math.Abs (b - a) > epsT)
+				{
+					double m = (a + b) / 2.0;
+					if (System.Math.Sign (_sensor.ElOutValue (m) - elValue) == System.Math.Sign (g))
+						a = m;
+					else
+						b = m;
+				}
+				t = Foo (a) < Foo (b) ? a : b;
+			}
 			return MeasUnit.Recalculate (new Value (t,
 				Value.UseAwayFromZeroRounding), degC2rnge);
 		}
