@@ -516,8 +516,8 @@ namespace ValtaRa
 		{
 			_relativeTransferFunctionPoints.Clear();
 			_relativeTransferFunctionPointsInverted.Clear();
-			// Without points or both ranges the scaled lists stay empty, so F and G return NaN.
-			if (_transferFunctionPoints != null && _transferFunctionPoints.Count > 0 && _inRange != null && _outRange != null)
+			// Without at least two points or both ranges the scaled lists stay empty, so F and G return NaN.
+			if (_transferFunctionPoints != null && _transferFunctionPoints.Count > 1 && _inRange != null && _outRange != null)
 			{
 				foreach (ResultPointXmtr p in _transferFunctionPoints)
 				{
