@@ -306,7 +306,7 @@ namespace ValtaRa
         private static int VbInt(double value)
         {
             if (value < 0)
-                return (int)value - 1;
+                return (int)Math.Floor(value);
             else
                 return (int)value;
         }
