@@ -183,11 +183,11 @@ namespace ValtaRa
 
 				default:
 				case (ValtaRa.Constants.TrFunTypes.SquarRoot):
-					// The output values are normalised to the output span and squared before
+					// The output values are normalised to the output span before
 					// Pow2N, so the result is a fraction of the input span.
 					outCalErr = _inRange.Span *
-							  (Pow2N (System.Math.Pow ((y - (double) _outRange.Low) / _outRange.Span, 2.0d)) -
-							   Pow2N (System.Math.Pow ((y - (double) _outRange.Low + outCalErr) / _outRange.Span, 2.0d)));
+							  (Pow2N ((y - (double) _outRange.Low) / _outRange.Span) -
+							   Pow2N ((y - (double) _outRange.Low + outCalErr) / _outRange.Span));
 					break;
 			}
 			return outCalErr;
