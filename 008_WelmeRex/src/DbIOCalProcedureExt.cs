@@ -52,7 +52,7 @@ namespace WelmeRex
 		/// Constructor which links the component.
 		/// </summary>
 		/// <param name="Container">The parent container.</param>
-		public DbIOCalProcedureExt(System.ComponentModel.IContainer Container)
+		public DbIOCalProcedureExt(System.ComponentModel.IContainer Container) : this()
 		{
 			Container.Add(this);
 		}

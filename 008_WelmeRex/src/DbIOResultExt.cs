@@ -22,7 +22,7 @@ namespace WelmeRex
 		/// <summary>
 		/// Required by the Windows.Forms Component Designer
 		/// </summary>
-		public DbIOResultExt(System.ComponentModel.IContainer Container)
+		public DbIOResultExt(System.ComponentModel.IContainer Container) : this()
 		{
 			Container.Add(this);
 		}
