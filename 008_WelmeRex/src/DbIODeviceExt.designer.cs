@@ -26,7 +26,7 @@ namespace WelmeRex
 
 		private DbIOPerson DbIOPerson;
 
-		public DbIODeviceExt(IContainer Container) 
+		public DbIODeviceExt(IContainer Container) : this()
 		{
 
 			Container.Add(this);
