@@ -25,6 +25,7 @@ namespace WelmeRex
 		public DbIOGeneralExt(IContainer Container)
 		{
 			Container.Add(this);
+			this.InitializeComponent();
 		}
 
 		public DbIOGeneralExt()
@@ -506,8 +507,10 @@ namespace WelmeRex
 					{
 						mStatus = ReadDb.GetInt32(dr, "STATUS");
 						if (mStatus != 0)
+						{
 							errorMsg = "Position is checked out in ELVILIX database. Position update is not allowed!";
-						return (CheckOutStatus)mStatus;
+							return (CheckOutStatus)mStatus;
+						}
 					}
 				}
 				catch
