@@ -50,7 +50,7 @@ namespace WelmeRex
         internal OleDbCommand cmdGetEntityCode;
 
         [System.Diagnostics.DebuggerStepThrough()]
-        public DbIOInstrumentExt(IContainer Container)
+        public DbIOInstrumentExt(IContainer Container) : this()
         {
 
             // Fügt IComponent zur Containerunterstützung für die Containing-Steuerung hinzu
