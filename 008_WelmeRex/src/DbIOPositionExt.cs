@@ -297,7 +297,7 @@ namespace WelmeRex
                 // This branch is a move away from an existing plant, including a move to an empty
                 // path. A path that differs only in inner whitespace or letter case still counts
                 // as a change.
-                if (!string.IsNullOrEmpty(plantPath) && instruFun.PositionPlant != null && !plantPath.Trim().Equals(instruFun.PositionPlant.Trim()))
+                if (!string.IsNullOrEmpty(plantPath) && (instruFun.PositionPlant == null || !plantPath.Trim().Equals(instruFun.PositionPlant.Trim())))
                 {
                     bUpdatePlantRelations = true;
                 }
