@@ -75,7 +75,7 @@ Partial Class DbIOPerson
         '
         'OleDbConnection1
         '
-        Me.OleDbConnection1.ConnectionString = "Provider=SQLNCLI11;Data Source=dbhost.example\CMXSQLEXPRESS12;Persist Security Info=True;Password=<password>;User ID=sa;Initial Catalog=ELVILIX_Demo_Database"
+        Me.OleDbConnection1.ConnectionString = "Provider=SQLNCLI11;Data Source=dbhost.example\CMXSQLEXPRESS12;Persist Security Info=True;User ID=sa;Initial Catalog=ELVILIX_Demo_Database"
         '
         'cmdAddPerson
         '

@@ -68,7 +68,7 @@ Public Class DbIOPlant
         '
         'OleDbConnection1
         '
-        Me.OleDbConnection1.ConnectionString = "Provider=SQLNCLI11;Data Source=dbserver.example\SQLEXPRESS;Password=<password>;Us" & _
+        Me.OleDbConnection1.ConnectionString = "Provider=SQLNCLI11;Data Source=dbserver.example\SQLEXPRESS;Us" & _
             "er ID=sa;Initial Catalog=ELVILIX_Database"
         '
         'cmdGetPlantData

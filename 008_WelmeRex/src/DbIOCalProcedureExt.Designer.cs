@@ -47,7 +47,7 @@ namespace WelmeRex
             // 
             // OleDbConnection1
             // 
-            this.OleDbConnection1.ConnectionString = "Provider=SQLNCLI11;Data Source=dbserver.example\\SQLEXPRESS;Password=<password>;User" +
+            this.OleDbConnection1.ConnectionString = "Provider=SQLNCLI11;Data Source=dbserver.example\\SQLEXPRESS;User" +
     " ID=sa;Initial Catalog=ELVILIX_Database";
             this.OleDbConnection1.InfoMessage += new System.Data.OleDb.OleDbInfoMessageEventHandler(this.OleDbConnection1_InfoMessage);
             // 

@@ -66,7 +66,7 @@ namespace WelmeRex
 			//
 			//OleDbConnection1
 			//
-			this.OleDbConnection1.ConnectionString = "Provider=SQLNCLI.1;Data Source=db-host.example\\CMXSQLEXPRESS;Password=<password>;User " + "ID=sa;Initial Catalog=ELVILIX_Demo_Database";
+			this.OleDbConnection1.ConnectionString = "Provider=SQLNCLI.1;Data Source=db-host.example\\CMXSQLEXPRESS;User " + "ID=sa;Initial Catalog=ELVILIX_Demo_Database";
 			this.OleDbConnection1.InfoMessage += new OleDbInfoMessageEventHandler(this.OleDbConnection1_InfoMessage);
 			//
 			//cmdGetDeviceDataByDevID

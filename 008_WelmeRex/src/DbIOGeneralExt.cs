@@ -60,7 +60,7 @@ namespace WelmeRex
 			// 
 			//OleDbConnection1
 			//
-			this.OleDbConnection1.ConnectionString = "Provider=SQLNCLI11;Data Source=dbserver.example\\CMXSQLEXPRESS12;Password=<password>;Us" +
+			this.OleDbConnection1.ConnectionString = "Provider=SQLNCLI11;Data Source=dbserver.example\\CMXSQLEXPRESS12;Us" +
 			"er ID=<user>;Initial Catalog=ELVILIX_Database";
 			this.OleDbConnection1.InfoMessage += new System.Data.OleDb.OleDbInfoMessageEventHandler(this.OleDbConnection1_InfoMessage);
 			// 

@@ -129,7 +129,7 @@ namespace WelmeRex
             // 
             // OleDbConnection1
             // 
-            this.OleDbConnection1.ConnectionString = "Provider=SQLNCLI11;Data Source=dbserver.example\\CMXSQLEXPRESS12;Password=<password>;Use" +
+            this.OleDbConnection1.ConnectionString = "Provider=SQLNCLI11;Data Source=dbserver.example\\CMXSQLEXPRESS12;Use" +
     "r ID=sa;Initial Catalog=ELVILIX_Database";
             this.OleDbConnection1.InfoMessage += new OleDbInfoMessageEventHandler(this.OleDbConnection1_InfoMessage);
             // 

@@ -33,7 +33,7 @@ namespace WelmeRex
             this.cmdGetPositionDataByEventCode = new System.Data.OleDb.OleDbCommand();
             this.cmdGetPositionPlantCode = new System.Data.OleDb.OleDbCommand();
             //"OleDbConnection1"
-            this.OleDbConnection1.ConnectionString = "Provider=SQLNCLI11;Data Source=dbserver.example\\CMXSQLEXPRESS12;Password=<password>;User ID=sa;Initial Catalog=ELVILIX_Database";
+            this.OleDbConnection1.ConnectionString = "Provider=SQLNCLI11;Data Source=dbserver.example\\CMXSQLEXPRESS12;User ID=sa;Initial Catalog=ELVILIX_Database";
             this.OleDbConnection1.InfoMessage += new System.Data.OleDb.OleDbInfoMessageEventHandler(OleDbConnection1_InfoMessage);
             //"cmdGetPositionDataByPosID"
             this.cmdGetPositionDataByPosID.CommandText = resources.GetString("cmdGetPositionDataByPosID.CommandText");

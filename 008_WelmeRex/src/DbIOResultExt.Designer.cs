@@ -41,8 +41,8 @@ namespace WelmeRex
             // 
             // OleDbConnection1
             // 
-            this.OleDbConnection1.ConnectionString = "Provider=SQLNCLI11;Data Source=dbhost.example\\CMXSQLEXPRESS12;Password=PLACEHOLDER_PASSWORD;Us" +
-                "er ID=sa;Initial Catalog=ELVILIX_Demo_Database";
+            this.OleDbConnection1.ConnectionString = "Provider=SQLNCLI11;Data Source=dbhost.example\\CMXSQLEXPRESS12;" +
+                "Initial Catalog=ELVILIX_Demo_Database";
             this.OleDbConnection1.InfoMessage += new System.Data.OleDb.OleDbInfoMessageEventHandler(this.OleDbConnection1_InfoMessage);
             // 
             // cmdSelectFuncHistory

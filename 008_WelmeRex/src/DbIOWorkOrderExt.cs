@@ -123,7 +123,7 @@ namespace WelmeRex
             // 
             // OleDbConnection1
             // 
-            this.OleDbConnection1.ConnectionString = "Provider=SQLNCLI11;Data Source=dbserver.example\\CMXSQLEXPRESS12;Password=PASSWORD_PLACEHOLDER;Us" +
+            this.OleDbConnection1.ConnectionString = "Provider=SQLNCLI11;Data Source=dbserver.example\\CMXSQLEXPRESS12;Us" +
                 "er ID=sa;Initial Catalog=ELVILIX_Database";
             // Server info messages are received but ignored.
             this.OleDbConnection1.InfoMessage += new System.Data.OleDb.OleDbInfoMessageEventHandler(this.OleDbConnection1_InfoMessage);

@@ -96,7 +96,7 @@ Public Class DbhAuditTrail
         '
         'OleDbConnection1
         '
-        Me.OleDbConnection1.ConnectionString = "Provider=SQLOLEDB;Data Source=dbhost.example\ELVILIX;Password=<PASSWORD>;User ID=sa;Initial Catalog=elvilixDemo21_new7"
+        Me.OleDbConnection1.ConnectionString = "Provider=SQLOLEDB;Data Source=dbhost.example\ELVILIX;User ID=sa;Initial Catalog=elvilixDemo21_new7"
         '
         'cmdSelectAuditTrail
         '

@@ -131,7 +131,7 @@ Public Class DbhCalProcedure
       '
       'OleDbConnection1
       '
-      Me.OleDbConnection1.ConnectionString = "Provider=SQLNCLI11;Data Source=dbserver.example\CMXSQLEXPRESS12;Password=<password>;Use" &
+      Me.OleDbConnection1.ConnectionString = "Provider=SQLNCLI11;Data Source=dbserver.example\CMXSQLEXPRESS12;Use" &
     "r ID=sa;Initial Catalog=ELVILIX_Demo_Database"
       '
       'cmdGetOuputEntityCategory

@@ -62,7 +62,7 @@ Public Class DbhDevice
         '
         'OleDbConnection1
         '
-        Me.OleDbConnection1.ConnectionString = "Provider=SQLNCLI11;Data Source=dbserver.example\CMXSQLEXPRESS12;Password=<password>;Us" &
+        Me.OleDbConnection1.ConnectionString = "Provider=SQLNCLI11;Data Source=dbserver.example\CMXSQLEXPRESS12;Us" &
     "er ID=sa;Initial Catalog=ELVILIX_Database"
         '
         'cmdGetFreeActiveDeviceFunctions

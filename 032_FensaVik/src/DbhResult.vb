@@ -110,7 +110,7 @@ Public Class DbhResult
         'OleDbConnection1
         '
         Me.OleDbConnection1.ConnectionString = "Provider=SQLNCLI11;Data Source=dbserver.example\CMXSQLEXPRESS12;Persist Security Info=Tru" &
-    "e;Password=<password>;User ID=sa;Initial Catalog=ELVILIX_Demo_Database"
+    "e;User ID=sa;Initial Catalog=ELVILIX_Demo_Database"
         '
         'cmdGetResultsByDevFunc
         '

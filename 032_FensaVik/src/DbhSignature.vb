@@ -73,7 +73,7 @@ Public Class DbhSignature
         '
         'OleDbConnection1
         '
-        Me.OleDbConnection1.ConnectionString = "Provider=SQLNCLI11;Data Source=dbserver.example\SQLEXPRESS;Password=<password>;Us" &
+        Me.OleDbConnection1.ConnectionString = "Provider=SQLNCLI11;Data Source=dbserver.example\SQLEXPRESS;Us" &
     "er ID=sa;Initial Catalog=ELVILIX_Demo_Database"
         '
         'cmdInsertSignature
