@@ -934,8 +934,8 @@ namespace WelmeRex
 				// Both local and UTC pairs come from the same instant.
 				if ((woStatus == ValtaRa.Constants.WorkOrderStatuses.Completed || woStatus == ValtaRa.Constants.WorkOrderStatuses.Delivered || woStatus == ValtaRa.Constants.WorkOrderStatuses.Failed)) //NOT THE FIRST COLUMN
 				{
-					cmdUpdateWoStatus.Parameters["WORKORDERTIME"].Value = previousWoTime;
-					cmdUpdateWoStatus.Parameters["WORKORDERUTCTIME"].Value = previousWoUTCTime;
+					cmdUpdateWoStatus.Parameters["WORKORDERTIME"].Value = (object)previousWoTime ?? DBNull.Value;
+					cmdUpdateWoStatus.Parameters["WORKORDERUTCTIME"].Value = (object)previousWoUTCTime ?? DBNull.Value;
                     DateTime woEndedDate = DateTime.Now;
                     cmdUpdateWoStatus.Parameters["RETURNTIME"].Value = woEndedDate;
                     cmdUpdateWoStatus.Parameters["RETURNUTCTIME"].Value = woEndedDate.ToUniversalTime();
@@ -943,8 +943,8 @@ namespace WelmeRex
                     DateTime newWoStartDate = DateTime.Now;
                     cmdUpdateWoStatus.Parameters["WORKORDERTIME"].Value = newWoStartDate;
                     cmdUpdateWoStatus.Parameters["WORKORDERUTCTIME"].Value = newWoStartDate.ToUniversalTime();
-					cmdUpdateWoStatus.Parameters["RETURNTIME"].Value = previousReturnTime;
-					cmdUpdateWoStatus.Parameters["RETURNUTCTIME"].Value = previousReturnUTCTime;
+					cmdUpdateWoStatus.Parameters["RETURNTIME"].Value = (object)previousReturnTime ?? DBNull.Value;
+					cmdUpdateWoStatus.Parameters["RETURNUTCTIME"].Value = (object)previousReturnUTCTime ?? DBNull.Value;
 				}
 				cmdUpdateWoStatus.ExecuteNonQuery();
 
@@ -1246,13 +1246,17 @@ namespace WelmeRex
 				//FOR ALL GOOD, DO THEY APPEAR REPEAT?
                     bool bOk = true;
 					// A work order is not queried when it shares its event code with one already
-					// rejected. It is then neither checked nor added to the removal list.
+					// rejected. It is then not checked but, unless cancelled, added to the removal list.
 					foreach (WoObj availableWo in workOrdersToDelete)
 					{
 						if (availableWo.EventHistoryCode == preparedWo.EventHistoryCode)
 						{
 							bOk = false;
 						}
+					}
+					if (!bOk && preparedWo.WoStatusCode != (int)ValtaRa.Constants.WorkOrderStatuses.Cancelled)
+					{
+						workOrdersToDelete.Add(preparedWo);
 					}
 					if (bOk)
 					{
