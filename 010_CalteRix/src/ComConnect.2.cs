@@ -32,6 +32,8 @@ namespace CalteRix
         public string LastErrorMsg = "";
         private ValleRo.Communication.IComDriver _pdaComDriver;
         private ValleRo.Communication.IComDriver _pdaComDriverCwsi;
+        private TeldaBex.CWSI _pdaComDriverCwsiInterface;
+        private Guid _pdaComDriverCwsiDestinationId;
         private ValleRo.Communication.IComDriver _pdaComDriverActiveSync;
         private System.ComponentModel.IContainer components;
         /// <summary>
@@ -561,10 +563,15 @@ namespace CalteRix
                     if (!Helpers.IsSending)
                     {
                         Helpers.IsSending = true;
-                        await SendToPocketPC(proceduresList);
-                        // The flag is cleared only after a successful send; an exception leaves it
-                        // set.
-                        Helpers.IsSending = false;
+                        try
+                        {
+                            await SendToPocketPC(proceduresList);
+                        }
+                        finally
+                        {
+                            // The flag is cleared whether or not the send succeeds.
+                            Helpers.IsSending = false;
+                        }
                     }
                 }
                 else
@@ -1047,8 +1054,15 @@ namespace CalteRix
                 {
                     await _pdaComDriver.StoreWeightSetListAsync(weightSetListInDevice);
                 }
-                // Results are written before procedures. The merged list still holds only the
-                // procedures that were already on the device.
+                // Results are written before procedures. The requested procedures that were not
+                // rejected are merged into the list of procedures already on the device.
+                foreach (object requested in proceduresList)
+                {
+                    if (requested is ValtaRa.CalnProcedure)
+                    {
+                        calnProcsListInPDA.Add((ValtaRa.CalnProcedure)requested);
+                    }
+                }
                 await _pdaComDriver.StoreResultsAsync(eventResultsListInPDA);
                 await _pdaComDriver.StoreProceduresAsync(calnProcsListInPDA);
                 // Every requested index is reported: an error if the item was ignored, otherwise
@@ -1512,15 +1526,17 @@ namespace CalteRix
 
         /// <summary>
         /// Picks the handheld PC driver for the protocol and creates each kind once. The CWSI
-        /// driver is bound to the destination that was selected on first use.
+        /// driver is rebuilt when the selected destination or the CWSI client changes.
         /// </summary>
         private void InitPPCDriver()
         {
             if (IsWebService())
             {
-                if (_pdaComDriverCwsi == null)
+                if (_pdaComDriverCwsi == null || _pdaComDriverCwsiInterface != _cwsiInterface || _pdaComDriverCwsiDestinationId != CwsiDestinationId)
                 {
                     _pdaComDriverCwsi = new CMXPPCDriver.CwsiCommunicationDriver(_cwsiInterface, CwsiDestinationId);
+                    _pdaComDriverCwsiInterface = _cwsiInterface;
+                    _pdaComDriverCwsiDestinationId = CwsiDestinationId;
                     _pdaComDriver = _pdaComDriverCwsi;
                 }
                 else
@@ -1995,6 +2011,7 @@ namespace CalteRix
             if (list == null || list.Count < 1 || index >= list.Count)
             {
                 try { SendReceiveError(this, null, index, 0, null); } catch { }
+                return;
             }
 
             ValtaRa.Instrument instrument = null;
