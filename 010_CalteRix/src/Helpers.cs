@@ -97,7 +97,7 @@ namespace CalteRix
 			string[] array2 = elvilixVer.Split(new char[] { '.' });
 			for (int i = 0; i < array.Length; i++)
 			{
-				if (array[i] != array2[i])
+				if (i >= array2.Length || array[i] != array2[i])
 				{
 					return false;
 				}
