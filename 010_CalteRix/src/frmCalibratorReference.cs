@@ -82,9 +82,11 @@ namespace CalteRix
 			// PopulateCalpointList. The calibrator and module lists come next, and field
 			// visibility is set last.
 			PopulateRepeatList();
+			bJustShow = true;
 			PopulateCalibratorsLists();
 			PopulateInputModulesList();
 			PopulateOutputModulesList();
+			bJustShow = false;
 
 			ShowCalibratorReferences();
 

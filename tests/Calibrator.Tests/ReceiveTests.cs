@@ -93,5 +93,24 @@ namespace Calibrator.Tests
             Assert.Equal(new[] { 2 }, database.SavedRepeatCounts);
             Assert.Equal(Constants.WorkOrderStatuses.Open, database.WorkOrder);
         }
+
+        [Fact]
+        public void OpeningTheCalibratorReferenceDialogKeepsThePointsStoredReferences()
+        {
+            var function = new InstrumentFunction(1);
+            function.PositionID = "P1";
+            function.Input = new IOBlockTemperature(1, new ValtaRa.Range(Unit.C, new Value(0, 2, true), new Value(100, 2, true)));
+            function.Input.DataIOMethod = Constants.IOMethods.CONTROLLED;
+            function.Output = new IOBlockElectrical(2, new ValtaRa.Range(Unit.mA, new Value(4, 3, true), new Value(20, 3, true)));
+            var result = new EventResult(new CalnProcedureXmtr(function, 1, "xmtr", Constants.ScalabilityModes.Fixed));
+            var point = (ResultPointXmtr)result.CreateRepeatResult().ResultPoints.Add();
+            point.InputVar.CalibratorID = new List<CalibratorID> { new CalibratorID("Maker", "M1", "SN1") };
+            point.InputVar.ModuleID = new List<ModuleID> { new ModuleID("Maker", "MOD1", "SN2") };
+
+            using (new frmCalibratorReference(result, new CalibratorList(), false, false, false)) { }
+
+            Assert.Equal("SN1", point.InputVar.CalibratorID[0].SerialNumber);
+            Assert.Equal("SN2", point.InputVar.ModuleID[0].SerialNumber);
+        }
     }
 }
