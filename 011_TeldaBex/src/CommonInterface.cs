@@ -237,7 +237,7 @@ namespace TeldaBex
                             {
                                 // Abort only once a scale has been fixed. With Intl still in
                                 // tempS, the first temperature input just sets it.
-                                if (tempS != Constants.TempScales.Intl)
+                                if (tempS != Constants.TempScales.Intl && (cp.InstruFunction.Input as IOBlockTemperature).TempSensor != null)
                                     if (tempS != (cp.InstruFunction.Input as IOBlockTemperature).TempSensor.TempScale)
                                     {
                                         // Changing Source code temperature definition is not possible, because scales differ.
@@ -246,13 +246,15 @@ namespace TeldaBex
                                             TalbedexLang.LangMan.GetuniversalText("TemperatureScaleDiffers_caption", "Temperature Scale Differs"),
                                             System.Windows.Forms.MessageBoxButtons.OK,
                                             System.Windows.Forms.MessageBoxIcon.Exclamation);
+                                        CloseConnection();
+                                        _commonInterfaceUser.CommonInterface_EndProcess();
                                         return;
                                     }
 
-                                // The input sensor is not null-checked here, unlike the output
-                                // sensor below. A null TempSensor on an input throws
-                                // NullReferenceException.
-                                tempS = (cp.InstruFunction.Input as IOBlockTemperature).TempSensor.TempScale;
+                                // An input block without a sensor, like an output block below,
+                                // neither triggers the mismatch message nor changes the fixed scale.
+                                if ((cp.InstruFunction.Input as IOBlockTemperature).TempSensor != null)
+                                    tempS = (cp.InstruFunction.Input as IOBlockTemperature).TempSensor.TempScale;
                             }
                             if (cp.InstruFunction.Output is ValtaRa.IOBlockTemperature)
                             {
@@ -267,6 +269,8 @@ namespace TeldaBex
                                             TalbedexLang.LangMan.GetuniversalText("TemperatureScaleDiffers_caption", "Temperature Scale Differs"),
                                             System.Windows.Forms.MessageBoxButtons.OK,
                                             System.Windows.Forms.MessageBoxIcon.Exclamation);
+                                        CloseConnection();
+                                        _commonInterfaceUser.CommonInterface_EndProcess();
                                         return;
                                     }
                                 if ((cp.InstruFunction.Output as IOBlockTemperature).TempSensor != null)
