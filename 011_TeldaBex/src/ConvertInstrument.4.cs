@@ -616,7 +616,7 @@ namespace TeldaBex
                         {
                             if (electrical3.LoopSupply != LoopSupplys.Internal_SenseWire)
                             {
-                                throw new CommunicationException((instr as InstrumentXmtr).Input.ToString(), ComStatus.SPSConversionNotPossible);
+                                throw new CommunicationException((instr as InstrumentSwitch).Input.ToString(), ComStatus.SPSConversionNotPossible);
                             }
                             cpmain.LoopSupplyInput = Constants.LoopSupplys.Internal_SenseWire;
                         }
@@ -647,7 +647,7 @@ namespace TeldaBex
                     {
                         if (digital3.LoopSupply != LoopSupplys.Internal_SenseWire)
                         {
-                            throw new CommunicationException((instr as InstrumentXmtr).Input.ToString(), ComStatus.SPSConversionNotPossible);
+                            throw new CommunicationException((instr as InstrumentSwitch).Input.ToString(), ComStatus.SPSConversionNotPossible);
                         }
                         cpmain.LoopSupplyInput = Constants.LoopSupplys.Internal_SenseWire;
                     }
