@@ -49,6 +49,7 @@ namespace TeldaBex
             calibrator.MobileSecurityEnabled = connectedCalibrator.MobileSecurityEnabled;
             
             // check the modules
+            if (connectedCalibrator.Modules != null)
             foreach (DordaLixInterface.Module ciModule in connectedCalibrator.Modules)
             {
                 ValtaRa.Module module = ConvCIModuleToModule(ciModule, instrumentServices);

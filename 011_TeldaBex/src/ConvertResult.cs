@@ -561,6 +561,7 @@ namespace TeldaBex
 						foreach (ValtaRa.Module saveModules in modulesOfSCalibrator)
 						{
 							/* 引数になった校正器にモジュールがつけてあるなら･･･ */
+							if (usedCalibrator.Modules != null)
 							foreach (DordaLixInterface.Module usedmodule in usedCalibrator.Modules)
 							{
 								// Any used module without a model, serial number or manufacturer
@@ -602,7 +603,7 @@ namespace TeldaBex
 						if (!modulefound)
 						{
 							//なんかしたエラーが出て保存できないので謎のカウントを追加･･･
-							if (usedCalibrator.Modules.Count > 0)
+							if (usedCalibrator.Modules != null && usedCalibrator.Modules.Count > 0)
 							{
 								ValtaRa.Module module = ConvertReference.ConvCIModuleToModule(
 									usedCalibrator.Modules[0],
