@@ -30,9 +30,11 @@ namespace ExtControls {
 
 			if (isCtrlV || isShiftInsert) {
 				// The check ignores any selected text that the paste would replace.
-				if (Clipboard.ContainsText() &&
+				if (!ReadOnly && Clipboard.ContainsText() &&
 				    Text.Length + Clipboard.GetText().Length > MaxLength) {
-					base.Paste();
+					SelectedText = Clipboard.GetText().Substring(0, Math.Max(0, MaxLength - Text.Length));
+					e.Handled = true;
+					e.SuppressKeyPress = true;
 					OnTooLongTextPasted(EventArgs.Empty);
 				}
 			}
