@@ -464,10 +464,10 @@ namespace BxChartControlLibrary
 		//returns minimum height axis can be resized
 		public int GetAxisMinimumHeight()
 		{
-			//if graphics object is not created, wait. Fokes up some times in initialization phase.
-			while(Created == false)
+			//if graphics object is not created, create the handle first. Fokes up some times in initialization phase.
+			if(IsHandleCreated == false)
 			{
-				Thread.Sleep(100);
+				CreateHandle();
 			}
 			using (Graphics g = this.CreateGraphics())
 			{
@@ -477,10 +477,10 @@ namespace BxChartControlLibrary
 
 		public int GetAxisMinimumWidth()
 		{
-			//if graphics object is not created, wait. Fokes up some times in initialization phase.
-			while(Created == false)
+			//if graphics object is not created, create the handle first. Fokes up some times in initialization phase.
+			if(IsHandleCreated == false)
 			{
-				Thread.Sleep(100);
+				CreateHandle();
 			}
 			using (Graphics g = this.CreateGraphics())
 			{
