@@ -102,11 +102,11 @@ namespace BxChartControlLibrary {
         }
         /// <summary>
         /// Returns 0 when the legend is hidden, and a fixed size in the designer, where measuring
-        /// text is skipped; Parent must be set.
+        /// text is skipped.
         /// </summary>
         public Int32 GetMinWidth() {
             if (!Legend.LegendVisible) { return 0; }
-            if (this.Parent.Site != null && this.Parent.Site.DesignMode) {
+            if (this.Parent != null && this.Parent.Site != null && this.Parent.Site.DesignMode) {
                 return 100;
             }
             using (Graphics graphics = CreateGraphics()) {
@@ -115,7 +115,7 @@ namespace BxChartControlLibrary {
         }
         public Int32 GetMinHeight() {
             if (!Legend.LegendVisible) { return 0; }
-            if (this.Parent.Site != null && this.Parent.Site.DesignMode) {
+            if (this.Parent != null && this.Parent.Site != null && this.Parent.Site.DesignMode) {
                 return 50;
             }
             using (Graphics graphics = CreateGraphics()) {
