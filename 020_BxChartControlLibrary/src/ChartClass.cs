@@ -27,15 +27,15 @@ namespace BxChartControlLibrary
 			bool swappedminmax = (info.Min > info.Max);
 			if (swappedminmax)
 			{
-				// Swapping first puts Min below Max, so subtracting the padding widens the range
-				// downward instead of shrinking it.
+				// The padded range below is built from the smaller and larger values, whatever
+				// order these come in.
 				Swap(ref minmax);
 			}
 
 			// Abs keeps the padding positive whatever order the values came in. A zero span (all
 			// points equal) adds no padding and leaves Min equal to Max.
-			result.Min = minmax.Min - System.Math.Abs((minmax.Max - minmax.Min) * 0.25 / 1.0);
-			result.Max = minmax.Max + System.Math.Abs((minmax.Max - minmax.Min) * 0.25 / 1.0);
+			result.Min = System.Math.Min(minmax.Min, minmax.Max) - System.Math.Abs((minmax.Max - minmax.Min) * 0.25 / 1.0);
+			result.Max = System.Math.Max(minmax.Min, minmax.Max) + System.Math.Abs((minmax.Max - minmax.Min) * 0.25 / 1.0);
 			if (swappedminmax)
 			{
 				// Restores the reversed order that the axis settings ask for.
