@@ -409,7 +409,7 @@ namespace BxChartControlLibrary
 		{
 			int Sel = LegendVisibleCheckedListBox.SelectedIndex;
 			// This also raises NameTextBox_TextChanged, which copies the text to SeriesName.
-			NameTextBox.Text = (string)LegendVisibleCheckedListBox.Items[Sel];
+			NameTextBox.Text = ParentLegend.Chart.Series[Sel].SeriesName;
 			NameTextBox.Enabled = true;
 			SeriesColorButton.Enabled = true;
 			LabelColorButton.Enabled = true;
