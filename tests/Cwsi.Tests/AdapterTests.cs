@@ -61,6 +61,30 @@ namespace Cwsi.Tests
         }
 
         [Fact]
+        public void TransmitterSettingsWithoutAGeneralProcedureStillAdapt()
+        {
+            var instrument = new InstrumentXmtr
+            {
+                PositionID = "PT-101",
+                ChannelName = "PT",
+                Input = new IOBlockPressure { IOMethod = IOMethods.Measured, Low = new Value(0.0), High = new Value(10.0, 2), Unit = new Unit("bar") },
+                Output = new IOBlockElectrical { IOMethod = IOMethods.Sourced, Low = new Value(4.0), High = new Value(20.0), Unit = new Unit("mA") },
+                TransferFunction = new TransferFunctionFixed(TransferFunctions.Linear),
+                CalibrationProcedure = new ProcedureXmtr
+                {
+                    TestPoints = new List<TestPoint> { new TestPoint(new Value(0.0)), new TestPoint(new Value(50.0)) }
+                }
+            };
+            var adapter = CommonInterfaceAdapterFactory.GetInstrumentAdapter();
+            var dto = adapter.Adapt(instrument);
+            dto.InstrumentXmtr.CalibrationProcedureBase = null;
+
+            var back = Assert.IsType<InstrumentXmtr>(adapter.Adapt(dto));
+
+            Assert.Equal(new[] { 0.0, 50.0 }, back.CalibrationProcedure.TestPoints.ConvertAll(p => p.Value.Reading));
+        }
+
+        [Fact]
         public void ResultKeepsItsRepeatTimesFreeFieldsAndPointsThroughTheDto()
         {
             var repeat = new Repeat

@@ -60,6 +60,7 @@ namespace Vellelia.CWSI.Infrastructure.Adapter.CommonInterface.ValueResolvers.CI
                 if (instrument.CalibrationProcedureXmtr != null)
                 {
                     var clientApiCalibrationProcedureXmtrEntity = instrument.CalibrationProcedureXmtr;
+                    value = value ?? new ProcedureXmtr();
 
                     if (clientApiCalibrationProcedureXmtrEntity.TestPointCollection != null)
                     {
@@ -199,6 +200,7 @@ namespace Vellelia.CWSI.Infrastructure.Adapter.CommonInterface.ValueResolvers.CI
                 if (instrument1.CalibrationProcedureSwitch != null)
                 {
                     var clientApiCalibrationProcedureSwitchEntity = instrument1.CalibrationProcedureSwitch;
+                    value = value ?? new ProcedureSwitch();
                     if (clientApiCalibrationProcedureSwitchEntity.ScanLowLimit.HasValue)
                     {
                         value.ScanLowLimit = clientApiCalibrationProcedureSwitchEntity.ScanLowLimit.Value;
@@ -320,6 +322,7 @@ namespace Vellelia.CWSI.Infrastructure.Adapter.CommonInterface.ValueResolvers.CI
                 if (instrument2.CalibrationProcedureCheckList != null)
                 {
                     var procedureCheckListEntity = instrument2.CalibrationProcedureCheckList;
+                    value = value ?? new ProcedureCheckList();
 
                     // Mapped groups are appended to the existing CheckListGroups collection rather
                     // than replacing it. Any groups already present stay ahead of the mapped ones.
@@ -351,6 +354,12 @@ namespace Vellelia.CWSI.Infrastructure.Adapter.CommonInterface.ValueResolvers.CI
                 var value = GetProcedureBase<ProcedureWeighing>(instrument3.CalibrationProcedureBase, mappingEngine);
 
                 var procedureWeighingEntity = instrument3.CalibrationProcedureWeighing;
+                if (procedureWeighingEntity == null)
+                {
+                    return source.New(value, typeof(ProcedureWeighing));
+                }
+
+                value = value ?? new ProcedureWeighing();
 
                 // These four values are mapped without a presence check. The outcome for a null
                 // source value depends on the configured Value map.
