@@ -950,7 +950,7 @@ namespace Conversion
 			unit.StdUnit = this.StdUnit;
 			unit.Constant = this.Constant;
 			unit.Factor = this.Factor;
-			unit.Symbol = String.Copy(this.Symbol);
+			unit.Symbol = (this.Symbol == null) ? null : String.Copy(this.Symbol);
 			return unit;
 		}
 	}
