@@ -128,6 +128,16 @@ namespace Ipc.Tests
         }
 
         [Fact]
+        public void OutputMethodIsReadBackFromTheOutputMessage()
+        {
+            OutputDef output = new OutputDef(false);
+            output.Normal.Unit.Symbol = "mA";
+            output.Normal.out_method = 1;
+
+            Assert.Equal(1, new OutputDef((Message)output, false).Normal.out_method);
+        }
+
+        [Fact]
         public void ProcedureTheCalibratorCannotTakeIsReported()
         {
             InstrumentFunction function = new InstrumentFunction(1);

@@ -436,6 +436,7 @@ namespace Conversion
                 msg.info[107] = (sbyte)output.Normal.Wires;           
                 msg.info[108] = (sbyte)output.Normal.tScale;
                 Conv.SetString(msg.info,109,16,output.Normal.tsDesc);
+                msg.info[125] = (sbyte)output.Normal.out_method;
             }
             
             return msg;
@@ -827,7 +828,7 @@ namespace Conversion
         public Point this[int index]  // Declaracion de un indexador de la clase
         {
             get{ return (Point)list[index]; }
-            set{ list.Add(value.Clone()); }
+            set{ list[index] = value.Clone(); }
         }
         public void Add(Point p)
         {
