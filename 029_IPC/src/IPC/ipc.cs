@@ -586,6 +586,8 @@ namespace IPC
 
                 MySLot.Dispose();
 
+				--InterProcessProtocol.InstanceCounter;
+
 				Invoker(ErrorId.CALIBINT_EXE_NOT_FOUND);
                 return;
             }
