@@ -45,7 +45,13 @@ namespace DordaLixInterface {
         }
 
         public override int GetHashCode () {
-            return base.GetHashCode ();
+            unchecked {
+                int hash = 17;
+                hash = hash * 31 + (this.Symbol == null ? 0 : this.Symbol.GetHashCode ());
+                hash = hash * 31 + this.Factor.GetHashCode ();
+                hash = hash * 31 + (this.BaseUnitSymbol == null ? 0 : this.BaseUnitSymbol.GetHashCode ());
+                return hash;
+            }
         }
     }
 }
