@@ -260,7 +260,7 @@ namespace DordaLixInterface {
             return (obj is Value) && (this.CompareTo(obj) == 0);
         }
         public override int GetHashCode () {
-            return base.GetHashCode();
+            return this.ToDouble().GetHashCode();
         }
 
         public static implicit operator double (Value m) {
