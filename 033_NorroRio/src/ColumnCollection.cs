@@ -169,6 +169,12 @@ namespace NorroRio {
 		}
 
 		protected override void OnSet(int index, Object oldValue, Object newValue) {
+			((Column)(newValue)).ColumnCollection = this;
+		}
+
+		protected override void OnSetComplete(int index, Object oldValue, Object newValue) {
+			((Column)(newValue)).Rows.SetRowCount(lastSetRowCount, true);
+			RaiseSizeChangedEvent();
 		}
 
 		/// <summary>

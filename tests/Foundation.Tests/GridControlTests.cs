@@ -63,5 +63,33 @@ namespace Foundation.Tests
             Assert.Equal(4.0, column.Rows[0].Value);
             Assert.Equal("4", editor.Text);
         }
+
+        [Fact]
+        public void AColumnPutInPlaceThroughTheIndexerCanBeEdited()
+        {
+            var replacement = new Column("Other", 80, typeof(double));
+            grid.Columns[0] = replacement;
+
+            EditFirstCell("7", Keys.Up);
+
+            Assert.Equal(7.0, replacement.Rows[0].Value);
+        }
+
+        [Fact]
+        public void TabMovesToTheNextColumnAfterAClickIntoTheEditor()
+        {
+            var second = new Column("Next", 80, typeof(double));
+            grid.Columns.Add(second);
+
+            Raise(pane, "OnMouseDown", new MouseEventArgs(MouseButtons.Left, 1, 10, 5, 0));
+            var editor = pane.Controls.OfType<TextBox>().Single();
+            Raise(editor, "OnClick", EventArgs.Empty);
+            var tab = Message.Create(editor.Handle, 0x100, (IntPtr)Keys.Tab, IntPtr.Zero);
+            ((IMessageFilter)editor).PreFilterMessage(ref tab);
+            editor.Text = "6";
+            Raise(editor, "OnKeyDown", new KeyEventArgs(Keys.Up));
+
+            Assert.Equal(6.0, second.Rows[0].Value);
+        }
     }
 }
