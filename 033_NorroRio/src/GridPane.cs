@@ -243,9 +243,9 @@ namespace NorroRio {
 		}
 
 		private void dropDownButton_Click(object sender, EventArgs e) {
-			// Columns that are not SelectionListOnly fall back to the checked list, including
-			// columns that only have a SelectionList.
-			if (txtInput.ActiveRow.Column.SelectionListOnly) {
+			// Only CheckedSelectionListOnly columns open the checked list. All other columns,
+			// including those that only have a SelectionList, open the single selection list.
+			if (!txtInput.ActiveRow.Column.CheckedSelectionListOnly) {
 				txtInput.ToggleSelectList();
 			} else {
 				txtInput.ToggleCheckedSelectList();
@@ -606,6 +606,7 @@ namespace NorroRio {
 				if(m.Msg == WM_KEYDOWN && m.HWnd == Handle) {
 					if(m.WParam.ToInt32() == (int) Keys.Tab) {
 						// Tab acts like Right, including skipping read-only columns.
+						editRow = false;
 						OnKeyDown(new KeyEventArgs(Keys.Right));
 						return true;
 					}
