@@ -88,7 +88,7 @@ namespace NorroRio {
 					Object newVal;
 					foreach(object item in (ArrayList)value) {
 						if( null != this.Column ) {
-							if( null != value ) {
+							if( null != item ) {
 								newVal = System.Convert.ChangeType(item, this.Column.DataType);
 							} else {
 								newVal = null;
