@@ -182,11 +182,13 @@ namespace NorroRio {
 		}
 
 		protected override void OnSet(int index, object oldValue, object newValue) {
+			Row row = (Row)newValue;
+			row.RowCollection = this;
 		}
 
 		/// <summary>
-		/// Inserting is what attaches a row to this collection. Rows added through this indexer's
-		/// setter are not reattached.
+		/// Inserting is what attaches a row to this collection. Rows placed through this indexer's
+		/// setter are attached in OnSet.
 		/// </summary>
 		protected override void OnInsert(int index, object value) {
 			Row row = (Row)value;
