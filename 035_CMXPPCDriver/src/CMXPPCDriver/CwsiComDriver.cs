@@ -470,7 +470,9 @@ namespace CMXPPCDriver
             // The encoding is chosen from the byte order mark, with UTF-8 as the fallback, which
             // is also the encoding SetXmlFileData writes.
             var encoding = DetectEncodingFromBom(bytes);
-            return encoding.GetString(bytes);
+            var preamble = encoding.GetPreamble();
+            int offset = preamble.Length <= bytes.Length && preamble.SequenceEqual(bytes.Take(preamble.Length)) ? preamble.Length : 0;
+            return encoding.GetString(bytes, offset, bytes.Length - offset);
         }
 
         private void SetXmlFileData(string fileName, string sXml)
