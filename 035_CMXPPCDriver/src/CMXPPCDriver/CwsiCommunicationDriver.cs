@@ -434,8 +434,10 @@ namespace CMXPPCDriver
             // The byte order mark decides the decoding. Files without one are read as UTF-8, which
             // matches what SetXmlFileData writes.
             var encoding = DetectEncodingFromBom(bytes);
+            var preamble = encoding.GetPreamble();
+            int skip = preamble.Length > 0 && preamble.Length <= bytes.Length && preamble.SequenceEqual(bytes.Take(preamble.Length)) ? preamble.Length : 0;
 
-            return encoding.GetString(bytes);
+            return encoding.GetString(bytes, skip, bytes.Length - skip);
         }
 
         private async Task SetXmlFileData(string fileName, string sXml)
