@@ -265,6 +265,17 @@ namespace SytaFen
             // cover a later transmitter or switch.
             panScaleError.Visible = false;
 
+            // The reject rows start shown and at their designer places, so a layout left by an
+            // earlier switch does not carry over to the next procedure.
+            txtRejectIfError.Visible = true;
+            lblRejectIfError.Visible = true;
+            txtRejectIfErrRelative.Visible = true;
+            lblRelativeError.Visible = true;
+            lblRelativeError.Location = new Point(8, 64);
+            txtRejectIfErrRelative.Location = new Point(180, 64);
+            lblAdjustToError.Location = new Point(8, 84);
+            txtAdjustToError.Location = new Point(180, 84);
+
             // Each supported type has its own branch. A checklist falls through all of them and
             // keeps only the work order text. Any other type throws at the end.
             if (_calnProcedure is CalnProcedureXmtr)
@@ -318,6 +329,10 @@ namespace SytaFen
                         pTransmitter.ErrLimits.ToAbsolute(0).RejectIfConstant != 0)
                     {
                         txtRejectIfError.Text = pTransmitter.ErrLimits.ToAbsolute(0).RejectIfConstant.ToString() + " " + errTypeUnit;
+                    }
+                    else
+                    {
+                        txtRejectIfError.Text = "";
                     }
 
                     // The relative limit is shown as a percentage of reading, and only when it is
