@@ -194,8 +194,8 @@ namespace SytaFen
                 // the As Found average and LastCaln the As Left average.
                 if (showAverage)
                 {
-                    // Scale functions also land in the else branch and are averaged with
-                    // AddRegularResultToGraph, which expects ResultPointXmtr points.
+                    // Scale functions are averaged with AddScaleResultToGraph, which expects
+                    // ResultPointScale points.
                     if (result.InstruFunction.IsSwitch())
                     {
                         if (asFoundRepeats > 1 && result.AverageResultList != null && result.AverageResultList.Count > 0)
@@ -206,6 +206,18 @@ namespace SytaFen
                         if (asLeftRepeats > 1 && result.AverageResultList != null && result.AverageResultList.Count > 0)
                         {
                             AddSwitchResultToGraph(result.AverageResultList.LastCaln, result.InstruFunction, true);
+                        }
+                    }
+                    else if (result.InstruFunction.IsScale())
+                    {
+                        if (asFoundRepeats > 1 && result.AverageResultList != null && result.AverageResultList.Count > 0)
+                        {
+                            AddScaleResultToGraph(result.AverageResultList.FirstCaln, result.InstruFunction.ErrCalculation, true);
+                        }
+
+                        if (asLeftRepeats > 1 && result.AverageResultList != null && result.AverageResultList.Count > 0)
+                        {
+                            AddScaleResultToGraph(result.AverageResultList.LastCaln, result.InstruFunction.ErrCalculation, true);
                         }
                     }
                     else
