@@ -483,9 +483,12 @@ namespace SytaFen
 						ColPointNr.Rows[i].Value = point.PointNumber;
 				}
 
-				ColSubstitutionLoad.Rows[i].Value = point.SubstitutionLoad.ToString();
-				ColTareWeight.Rows[i].Value = point.TareWeight.ToString();
-				ColAdditionalWeight.Rows[i].Value = point.AdditionalWeight.ToString();
+				if (!average)
+				{
+					ColSubstitutionLoad.Rows[i].Value = point.SubstitutionLoad.ToString();
+					ColTareWeight.Rows[i].Value = point.TareWeight.ToString();
+					ColAdditionalWeight.Rows[i].Value = point.AdditionalWeight.ToString();
+				}
 				if (point.InputVar.ReadingStatus == Constants.ReadingStatuses.NoError)
 				{
 					ColInput.Rows[i].Value = point.InputVar.Value.ToString();

@@ -164,5 +164,39 @@ namespace ManualEntry.Tests
                 Assert.Equal(Color.Red, error.Rows[1].Color);
             }
         }
+
+        [Fact]
+        public void ResultGridShowsTheAverageOfAScale()
+        {
+            var gram = new MeasUnit(-15, -150, "g", 1.0, 0.0, -150);
+            var function = new InstrumentFunction(1);
+            function.Input = new IOBlockMass(1, new Range(gram, V(0, 1), V(1000, 1)));
+            function.Output = new IOBlockMass(2, new Range(gram, V(0, 1), V(1000, 1)));
+            function.Relationship = new StandardTransferFunction(Constants.TrFunTypes.Linear);
+            function.ErrCalculation.DisplayErrorType = Constants.MeasErrorTypes.Absolute;
+            var procedure = new CalnProcedureScale(function, 1, "scale", Constants.ScalabilityModes.Fixed);
+            procedure.ScaleErrorLimits = new ScaleErrorLimits(null, function.ErrCalculation);
+            procedure.CalnPointsRef = Constants.EntityRoles.Input;
+            CalnRepeatResult average = new EventResult(procedure).CreateRepeatResult();
+            var point = (ResultPointScale)average.ResultPoints.Add();
+            point.InputVar.Value = V(500, 1);
+            point.OutputVar.Value = V(500.2, 1);
+
+            using (var grid = new ResultRegularGridUI())
+            {
+                grid.SetData(average, procedure, true);
+                Assert.Equal("500.0", Field<Column>(grid, "ColInput").Rows[0].Value);
+            }
+        }
+
+        static int jobRuns;
+        static void CountRun(frmWait sender, object args) { jobRuns++; }
+
+        [Fact]
+        public void WaitDialogRunsAJobGivenAsAStaticMethod()
+        {
+            frmWait.Show("Reading data", "Please wait!", null, CountRun);
+            Assert.Equal(1, jobRuns);
+        }
     }
 }
