@@ -155,16 +155,14 @@ namespace SytaFen
         public int ViewHeight(bool displayEnhancedWorkOrder)
         {
             // The enhanced work-order rows sit at y 152, 172 and 192, three 20-pixel rows, which
-            // is where the extra 60 comes from. The 60 is added to _viewHeight itself, not only to
-            // the returned value, so it stays in the field until UpdateUIWithData assigns the
-            // height again.
+            // is where the extra 60 comes from. The 60 is added only to the returned value;
+            // _viewHeight itself keeps the height that UpdateUIWithData assigned.
             if (displayEnhancedWorkOrder)
             {
                 ViewEnhancedWorkOrderFields(true);
                 // Example: a scale result with seven rows leaves 212 here, so this call returns
                 // 272.
-                _viewHeight = _viewHeight + 60;                
-                return _viewHeight;
+                return _viewHeight + 60;
             }
             else
             {
@@ -626,6 +624,8 @@ namespace SytaFen
 
                 // The checklist panel starts at (407, 3) and overlaps the fields on the right-hand
                 // side. Bringing it to the front makes the description take their place.
+                panScaleError.SendToBack();
+                panScaleError.Visible = false;
                 panCheckList.BringToFront();
                 panCheckList.Visible = true;
                 // This cast requires CalnProcedure to be a CalnProcedureCheckList whenever
