@@ -50,11 +50,11 @@ namespace SytaFen
             this.WaitProcessEvent = WaitProcess;
             this.TopLevel = true;
 
-            // The job thread starts here, before the dialog is shown. The job receives this form
-            // as its first argument.
+            // The job thread is created here and started once the dialog is shown. The job receives
+            // this form as its first argument.
             _processing = new Thread(new ThreadStart(Prosessing));
             _processing.Priority = System.Threading.ThreadPriority.BelowNormal;
-            _processing.Start();
+            this.Shown += delegate { _processing.Start(); };
         }
 
         /// <summary> 
@@ -65,6 +65,10 @@ namespace SytaFen
             if (disposing && components != null)
             {
                 components.Dispose();
+            }
+            if (disposing && timer != null)
+            {
+                timer.Dispose();
             }
             base.Dispose(disposing);
         }
@@ -166,7 +170,7 @@ namespace SytaFen
             finally
             {
                 // This runs whether the job succeeds or fails, so ShowDialog always returns.
-                this.Close();
+                this.BeginInvoke(new MethodInvoker(this.Close));
             }
         }
 
@@ -188,9 +192,10 @@ namespace SytaFen
         public static void Show(string caption, string message, object args, WaitProcessDelegate WaitProcess)
         {
             frmWait fWait = new frmWait(message, caption, args, WaitProcess);
-            // The timing record is keyed by the type name of the delegate's target, so all jobs on
-            // one class share a record.
-            LoadTimeSerializer time = LoadTimeSerializer.Get(WaitProcess.Target.GetType().Name);
+            // The timing record is keyed by the type name of the delegate's target (or the declaring
+            // type for a static method), so all jobs on one class share a record.
+            string timeName = (WaitProcess.Target != null ? WaitProcess.Target.GetType() : WaitProcess.Method.DeclaringType).Name;
+            LoadTimeSerializer time = LoadTimeSerializer.Get(timeName);
            
             DateTime now = DateTime.Now;
             // The timer ticks once per second, so the bar fills in about the last duration plus 3
@@ -208,7 +213,7 @@ namespace SytaFen
                 time.LastLoadTime = (int)DateTime.Now.Subtract(now).TotalSeconds;
                 // This is reached only when the job did not throw, so failed runs keep the
                 // previous duration. The value is truncated to whole seconds: 4.8 s is saved as 4.
-                LoadTimeSerializer.Set(time, WaitProcess.Target.GetType().Name);
+                LoadTimeSerializer.Set(time, timeName);
             }
             finally
             {
