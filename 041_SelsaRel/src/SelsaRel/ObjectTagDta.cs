@@ -62,9 +62,9 @@ namespace SelsaRel
 		{
 			ObjectTag objTag = new ObjectTag(objTagType);
 
-			// The commands are static and shared, so each call rebinds them to the caller's
-			// connection and transaction; concurrent callers would overwrite each other's
-			// settings.
+			// Each call builds its own command and binds it to the caller's connection and
+			// transaction, so concurrent callers do not overwrite each other's settings.
+			OleDbCommand qryGetObjTag = MkGetObjTag();
 			qryGetObjTag.Connection = session.DbConnection;
 			qryGetObjTag.Transaction = session.DbTransaction;
 
@@ -98,6 +98,8 @@ namespace SelsaRel
 
 		public static void Save(ObjectTag objTag, IDataConnection session)
 		{
+			OleDbCommand qryUpdObjTag = MkUpdObjTag();
+			OleDbCommand qryAddObjTag = MkAddObjTag();
 			qryUpdObjTag.Connection = session.DbConnection;
 			qryUpdObjTag.Transaction = session.DbTransaction;
 
