@@ -30,11 +30,22 @@ namespace QuariVo {
         private static bool _running;
 
         private void BlinkThread() {
-            for (int i = 0; i < 6; i++) {
-                _button.Enabled = state;
-                Thread.Sleep(200);
+            try {
+                for (int i = 0; i < 6; i++) {
+                    bool s = state;
+                    ToolBar bar = _button.Parent;
+                    if (bar != null && bar.InvokeRequired) {
+                        bar.Invoke(new MethodInvoker(delegate { _button.Enabled = s; }));
+                    }
+                    else {
+                        _button.Enabled = s;
+                    }
+                    Thread.Sleep(200);
+                }
             }
-            _running = false;
+            finally {
+                _running = false;
+            }
         }
         public Blink(ToolBarButton b) {
             // _running is static, so only one blink runs at a time across all instances. A call
