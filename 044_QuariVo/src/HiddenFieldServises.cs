@@ -151,10 +151,11 @@ namespace QuariVo {
                 }
                 ((BrideLia.Session)Talbedex.Session).CommitTransaction();
             }
-            catch {
+            catch (Exception err) {
                 if (((BrideLia.Session)Talbedex.Session).IsTransactionPending()) {
                     ((BrideLia.Session)Talbedex.Session).RollbackTransaction();
                 }
+                ErrorForm.Show(err);
             }
         }
 

@@ -69,6 +69,9 @@ namespace QuariVo.Tests
                 Control caption = ChangeCaption(editor, "Position name");
                 Assert.Equal("Position name", caption.Text);
 
+                // The stand-in session has no database, so writing the hidden fields fails and
+                // the error dialog tells so; it is closed here.
+                WhenDialogOpens("ErrorForm", dlg => dlg.Close());
                 Click(editor, "toolBarSave");
                 Assert.False(LangMan.IsEditMode);
                 Assert.NotNull(_source.Saved);
@@ -76,6 +79,27 @@ namespace QuariVo.Tests
                 saved.LoadXml(_source.Saved);
                 Assert.Equal("Position name", saved.SelectSingleNode("/CLIENT_SIDE/FORMS/NameScreen/lblName/@text").Value);
                 Assert.True(QuariVo.Editor.Edited);
+            }
+        }
+
+        [Fact]
+        public void SaveTellsTheUserWhenTheHiddenFieldsCannotBeWritten()
+        {
+            using (Form editor = OpenEditor())
+            {
+                Click(editor, "toolBarEdit");
+                string error = null;
+                // The stand-in session has no database, so the hidden fields can't be written.
+                WhenDialogOpens("ErrorForm", dlg =>
+                {
+                    error = dlg.Controls.Find("msgTextBox", true).Single().Text;
+                    dlg.Close();
+                });
+
+                Click(editor, "toolBarSave");
+
+                Assert.NotNull(error);
+                Assert.False(LangMan.IsEditMode);
             }
         }
 
