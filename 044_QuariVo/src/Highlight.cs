@@ -157,7 +157,7 @@ namespace QuariVo {
                         foreach (Control contr in bx.Control.Parent.Controls) {
                             // A visible sibling that overlaps the box is cut out of the region and
                             // gets its own outline 1 px outside its bounds.
-                            if (contr.Visible && contr != bx.Control && contr != (bx.Label.BxLabelField as Control) && contr != bx.ParallelControl) {
+                            if (contr.Visible && contr != bx.Control && (bx.Label == null || contr != (bx.Label.BxLabelField as Control)) && contr != bx.ParallelControl) {
                                 Rectangle Rect = contr.Bounds;
                                 if (R.IntersectsWith(Rect)) {
                                     region.Exclude(Rect);
