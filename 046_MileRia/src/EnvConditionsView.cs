@@ -385,38 +385,54 @@ namespace MileRia {
 
             txtNote.Text = repeatResult.CalNote;
 
-            // A null quantity leaves the text box unchanged, so a value from the previously shown
-            // run can stay on screen.
+            // A null quantity clears the text box, so no value from the previously shown run
+            // stays on screen.
             if(repeatResult.EnviTemp != null) {
                 txtEnvTemp.Text = repeatResult.EnviTemp.Value.ToString();
+            } else {
+                txtEnvTemp.Text = "";
             }
 
             if(repeatResult.EnviTemp2 != null) {
                 txtEnvTemp2.Text = repeatResult.EnviTemp2.Value.ToString();
+            } else {
+                txtEnvTemp2.Text = "";
             }
 
             if(repeatResult.EnviPressure != null) {
                 txtEnvPress.Text = repeatResult.EnviPressure.Value.ToString();
+            } else {
+                txtEnvPress.Text = "";
             }
 
             if(repeatResult.EnviHumidity != null) {
                 txtEnvhumidity.Text = repeatResult.EnviHumidity.Value.ToString();
+            } else {
+                txtEnvhumidity.Text = "";
             }
 
             if(repeatResult.InstruTemp != null) {
                 txtInstruTemp.Text = repeatResult.InstruTemp.Value.ToString();
+            } else {
+                txtInstruTemp.Text = "";
             }
 
             if(repeatResult.InCalibratorTemp != null) {
                 txtInCalTemp.Text = repeatResult.InCalibratorTemp.Value.ToString();
+            } else {
+                txtInCalTemp.Text = "";
             }
 
             if(repeatResult.OutCalibratorTemp != null) {
                 txtOutCalTemp.Text = repeatResult.OutCalibratorTemp.Value.ToString();
+            } else {
+                txtOutCalTemp.Text = "";
             }
 
             if(repeatResult.RJTemp != null) {
                 txtRJTemp.Text = repeatResult.RJTemp.Value.ToString();
+            } else {
+                txtRJTemp.Text = "";
             }
 
             // The RJ row needs both the settings flag and the run using RJ. Otherwise the row is
@@ -455,32 +471,47 @@ namespace MileRia {
                 OutputUncertaintyVariables.SetUnit(instruFunc.Input.Unit.ToString());
             }
 
-            // Illegal values are skipped, so the box keeps its previous text instead of showing an
-            // invalid number.
+            // Illegal values clear the box instead of showing an invalid number.
             if(repeatResult.InputUncertainty.Uncertainty1.IsIllegalValue == false) {
                 InputUncertaintyVariables.txtUncert1.Text = repeatResult.InputUncertainty.Uncertainty1.ToString();
+            } else {
+                InputUncertaintyVariables.txtUncert1.Text = "";
             }
             if(repeatResult.InputUncertainty.Uncertainty2.IsIllegalValue == false) {
                 InputUncertaintyVariables.txtUncert2.Text = repeatResult.InputUncertainty.Uncertainty2.ToString();
+            } else {
+                InputUncertaintyVariables.txtUncert2.Text = "";
             }
             if(repeatResult.InputUncertainty.Uncertainty3.IsIllegalValue == false) {
                 InputUncertaintyVariables.txtUncert3.Text = repeatResult.InputUncertainty.Uncertainty3.ToString();
+            } else {
+                InputUncertaintyVariables.txtUncert3.Text = "";
             }
             if(repeatResult.InputUncertainty.Uncertainty4.IsIllegalValue == false) {
                 InputUncertaintyVariables.txtUncert4.Text = repeatResult.InputUncertainty.Uncertainty4.ToString();
+            } else {
+                InputUncertaintyVariables.txtUncert4.Text = "";
             }
 
             if(repeatResult.OutputUncertainty.Uncertainty1.IsIllegalValue == false) {
                 OutputUncertaintyVariables.txtUncert1.Text = repeatResult.OutputUncertainty.Uncertainty1.ToString();
+            } else {
+                OutputUncertaintyVariables.txtUncert1.Text = "";
             }
             if(repeatResult.OutputUncertainty.Uncertainty2.IsIllegalValue == false) {
                 OutputUncertaintyVariables.txtUncert2.Text = repeatResult.OutputUncertainty.Uncertainty2.ToString();
+            } else {
+                OutputUncertaintyVariables.txtUncert2.Text = "";
             }
             if(repeatResult.OutputUncertainty.Uncertainty3.IsIllegalValue == false) {
                 OutputUncertaintyVariables.txtUncert3.Text = repeatResult.OutputUncertainty.Uncertainty3.ToString();
+            } else {
+                OutputUncertaintyVariables.txtUncert3.Text = "";
             }
             if(repeatResult.OutputUncertainty.Uncertainty4.IsIllegalValue == false) {
                 OutputUncertaintyVariables.txtUncert4.Text = repeatResult.OutputUncertainty.Uncertainty4.ToString();
+            } else {
+                OutputUncertaintyVariables.txtUncert4.Text = "";
             }
 
             // Repeat UF
