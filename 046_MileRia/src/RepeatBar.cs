@@ -186,9 +186,8 @@ namespace MileRia
 			{
 				// Add repeat and corresponding tree node
 				crNew = eventResult.CreateRepeatResult(true, repeatType, bInputAndOutput);
-				// The node is built before the phase and type are set below, so its text and image
-				// come from the values CreateRepeatResult gave.
-				tree.Nodes.Add(GetTreeNodeByCalnRepeatResult(crNew));			
+				// The node is built after the phase and type are set below, so its text and image
+				// come from the chosen values.
 
 				// Add, set start values
 				if (asLeft)
@@ -201,6 +200,7 @@ namespace MileRia
 				}
 				crNew.SaveSource = Constants.SaveSources.ManualEntry;
 				crNew.RepeatType = repeatType;
+				tree.Nodes.Add(GetTreeNodeByCalnRepeatResult(crNew));			
 
 				// Current time, time zone
 				crNew.CalnTime		 = DateTime.Now;
@@ -355,10 +355,14 @@ namespace MileRia
 
 		/// <summary>
 		/// Only As Found is wired to this handler; the paired As Left button raises its change
-		/// through it. CurrentCalnResult must not be null here.
+		/// through it. Does nothing when CurrentCalnResult is null.
 		/// </summary>
 		private void rbutAsFound_CheckedChanged(object sender, EventArgs e)
 		{			
+			if (handler.CurrentCalnResult == null)
+			{
+				return;
+			}
 			if (rbutAsFound.Checked)
 			{
 				handler.CurrentCalnResult.CalnPhase = Constants.CalnPhases.AsFound;				
