@@ -2029,9 +2029,20 @@ namespace MileRia
 
         /// <summary>
         /// A picked value is copied to the following empty rows until a filled row is reached.
-        /// Modules stop at once for linearity, and are copied only where the calibrator text
-        /// matches.
+        /// Modules stop at once for linearity, and are copied only where the calibrators
+        /// match.
         /// </summary>
+        private static bool SameCalibrators(object first, object second)
+        {
+            IList firstList = first as IList;
+            IList secondList = second as IList;
+            if (firstList == null || secondList == null)
+            {
+                return false;
+            }
+            return firstList.Cast<object>().SequenceEqual(secondList.Cast<object>());
+        }
+
         private void gridControl1_SelectionListSelectEvent(object sender, NorroRio.GridEventArgs e)
         {
             for (int i = e.Row.Index + 1; i < e.Row.Column.Rows.Count; i++)
@@ -2046,7 +2057,7 @@ namespace MileRia
                         {
                             break;
                         }
-                        if (this.inCalColumn.Rows[i].Values.ToString() == this.inCalColumn.Rows[e.Row.Index].Values.ToString())
+                        if (SameCalibrators(this.inCalColumn.Rows[i].Values, this.inCalColumn.Rows[e.Row.Index].Values))
                         {
                             e.Row.Column.Rows[i].Values = e.Row.Values;
                         }
