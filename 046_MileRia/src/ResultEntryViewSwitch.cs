@@ -1048,10 +1048,11 @@ namespace MileRia
 				if (ctlLocation.GridColumns != null)
 				{// set grid column sizes
 					int i = 0;
-					// Saved widths are applied in order by column position. A saved list longer
-					// than the current column set would index past the end.
+					// Saved widths are applied in order by column position. Widths beyond the
+					// current column set are ignored.
 					foreach (int j in ctlLocation.GridColumns)
 					{
+						if (i >= gridControl1.Columns.Count) break;
 						gridControl1.Columns[i].Width = j;
 						i++;
 					}
@@ -1723,7 +1724,7 @@ namespace MileRia
 						}
 						else
 						{
-							if (setCalColumn.Rows[i].Values.ToString() == setCalColumn.Rows[e.Row.Index].Values.ToString())
+							if (setCalColumn.Rows[i].ToString() == setCalColumn.Rows[e.Row.Index].ToString())
 							{
 								e.Row.Column.Rows[i].Values = e.Row.Values;
 							}
@@ -1742,7 +1743,7 @@ namespace MileRia
 						}
 						else
 						{
-							if (resetCalColumn.Rows[i].Values.ToString() == resetCalColumn.Rows[e.Row.Index].Values.ToString())
+							if (resetCalColumn.Rows[i].ToString() == resetCalColumn.Rows[e.Row.Index].ToString())
 							{
 								e.Row.Column.Rows[i].Values = e.Row.Values;
 							}

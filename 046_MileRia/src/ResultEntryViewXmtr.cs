@@ -1226,11 +1226,11 @@ namespace MileRia
 				if (ctlLocation.GridColumns != null)
 				{				
 					int i = 0;
-					// Saved widths are applied by position. A layout saved with the uncertainty
-					// columns present has more entries than the grid has columns when those
-					// columns are removed.
+					// Saved widths are applied by position. Widths beyond the current column set
+					// are ignored.
 					foreach (Int32 width in ctlLocation.GridColumns)
 					{
+						if (i >= this.gridControl1.Columns.Count) break;
 						this.gridControl1.Columns[i].Width = width;
 						i += 1;
 					}

@@ -133,6 +133,26 @@ namespace ManualEntry.Tests
         }
 
         [Fact]
+        public void ResultGridTakesALayoutSavedWhileTheUncertaintyColumnsWereShown()
+        {
+            var func = new ValleRo.RenleRo.PosFunc("TT-101", 5, true) { CanBeCalibrated = true, NamePrefix = "TT-101" };
+            using (var form = Open(func, Transmitter()))
+            {
+                var view = Find<ResultEntryViewXmtr>(form);
+                var grid = Field<GridControl>(view, "gridControl1");
+                int shown = grid.Columns.Count;
+                // The default settings hide the four uncertainty and resolution columns; the
+                // layout was saved with them on screen.
+                var widths = new System.Collections.Generic.List<int>();
+                for (int i = 0; i < shown + 4; i++) widths.Add(70 + i);
+
+                view.SetControlLocation(new ControlLocation { GridColumns = widths });
+
+                for (int i = 0; i < shown; i++) Assert.Equal(70 + i, grid.Columns[i].Width);
+            }
+        }
+
+        [Fact]
         public void ManualEntryRefusesAPositionFunctionWithNoDevice()
         {
             var func = new ValleRo.RenleRo.PosFunc("TT-101", 5, false) { CanBeCalibrated = false, NamePrefix = "TT-101" };
