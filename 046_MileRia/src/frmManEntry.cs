@@ -194,6 +194,7 @@ namespace MileRia
       }
 			// CheckOutObject runs only after every refusal below has passed. From then on,
 			// FormClosing is responsible for checking the object back in.
+			bool checkedOut = false;
 			try
 			{
 				_currentFunc = func;
@@ -255,6 +256,7 @@ namespace MileRia
         }
 
 				_instrumentServices.CheckOutObject(_currentFunc.FuncCode);
+				checkedOut = true;
 				InitiateRepeats(true);
       // Previous results fill a repeat only when a last result of the same repeat type exists, is
       // not all empty, and has the same number of points.
@@ -296,10 +298,14 @@ namespace MileRia
       {
         // This exception is rethrown unchanged because the user has already seen a message. Any
         // other failure is replaced by the generic "can't be calibrated" error.
+        if (checkedOut)
+          _instrumentServices.CheckInObject(_currentFunc.FuncCode);
         throw;
       }
       catch (Exception)
       {
+        if (checkedOut)
+          _instrumentServices.CheckInObject(_currentFunc.FuncCode);
         string textToUser = LangMan.GetDialogText("function_cannot_calibrate_message", "Function '%1' can't be calibrated! Check that calibration procedure exists or function settings are correct.", func.NamePrefix + ":" + func.ToString());
         string capt = LangMan.GetDialogText("function_cannot_calibrate_caption", "Function can't be calibrated");
         throw new BxErrorMessageException(
@@ -1869,7 +1875,15 @@ namespace MileRia
 				foreach (ResultPointScale xp in fromcr.ResultPoints)
 				{
 					ResultPointScale nxp = new ResultPointScale(ev);
-					nxp = xp;
+					nxp.InputVar = xp.InputVar;
+					nxp.OutputVar = xp.OutputVar;
+					nxp.AdditionalWeight = xp.AdditionalWeight;
+					nxp.IsCentricPoint = xp.IsCentricPoint;
+					nxp.PointNumber = xp.PointNumber;
+					nxp.SubstitutionLoad = xp.SubstitutionLoad;
+					nxp.SubstitutionLoadUncertainty = xp.SubstitutionLoadUncertainty;
+					nxp.TareWeight = xp.TareWeight;
+					nxp.Remark = xp.Remark;
 					cr.ResultPoints.Add(nxp);
 				}
 			}
@@ -2239,12 +2253,13 @@ namespace MileRia
           {
             EventResult ev = this.resultView.GetEventResult();
 
-            if (ev == null || ev.Repeats.Count < 1)
-              return;
-
             // Passes false because the form is closing, so repeats need not be rebuilt. A failed
             // save keeps the form open.
-            if (!this.SaveRepeats(_entrySettings, false))
+            if (ev == null || ev.Repeats.Count < 1)
+            {
+              this._instrumentServices.CheckInObject(this._currentFunc.FuncCode);
+            }
+            else if (!this.SaveRepeats(_entrySettings, false))
             {
               e.Cancel = true;
             }
