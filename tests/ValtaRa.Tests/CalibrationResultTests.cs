@@ -177,6 +177,44 @@ namespace ValtaRa.Tests
         }
 
         [Fact]
+        public void ScaleProcedureWithoutErrorLimitsWrittenToXmlAndReadBack()
+        {
+            // A scale procedure has no MaximumErrorLimits, so none is written; reading it back
+            // must still give the procedure.
+            var list = new CalnProcsList();
+            list.Add(Scale().CalnProcedure);
+
+            CalnProcsList read = CalnProcsList.CreateNewFromXml(list.GetXml());
+
+            var procedure = Assert.IsType<CalnProcedureScale>(Assert.Single(read));
+            Assert.Null(procedure.ErrLimits);
+            Assert.Equal(500, procedure.ScaleErrorRange2);
+        }
+
+        [Fact]
+        public void CalibrationPointsListReadBackFromItsXml()
+        {
+            var points = new CalnPointsList(new double[] { 0, 50, 100 }, CalPointsStd.STANDARDIZED);
+
+            CalnPointsList read = CalnPointsList.CreateNewFromXML(points.GetXml());
+
+            Assert.Equal(3, read.Count);
+            Assert.Equal(CalPointsStd.STANDARDIZED, read.Standardization);
+        }
+
+        [Fact]
+        public void FixedCalibrationIntervalSetInDays()
+        {
+            var lastCalibration = new DateTime(2024, 1, 31);
+            var interval = new CalnIntrvlFixed(lastCalibration, 30, Units.DAY);
+
+            interval.CalibrationInterval = 60;
+
+            Assert.Equal(60, interval.CalibrationInterval);
+            Assert.Equal(lastCalibration.AddDays(60), interval.DueDate);
+        }
+
+        [Fact]
         public void SwitchResultWrittenToXmlAndReadBack()
         {
             EventResult eventResult = Switch(2);
@@ -209,6 +247,32 @@ namespace ValtaRa.Tests
             var typeK = new SensorTC((int)Sensors.TC_K);
             Assert.Equal(4.096, typeK.ElOutValue(100.0), 0.001);
             Assert.Equal(100.0, typeK.TempValue(4.096, 50.0, 0.0001), 0.05);
+        }
+
+        [Fact]
+        public void NickelIronRtdGivesItsResistanceRatio()
+        {
+            // NiFe 527: R(100 C) / R0 = 1.527; R0 = 908.4 ohm.
+            var nife = new SensorRTD((int)Sensors.RTD_NIFE1000_527);
+            Assert.Equal(908.4 * 1.5271, nife.ElOutValue(100.0), 0.1);
+            Assert.Equal(908.4, nife.ElOutValue(0.0), 0.001);
+        }
+
+        [Fact]
+        public void SensorTransferFunctionInvertsToTheTemperature()
+        {
+            var function = new TrSensor((int)SensorFamilies.RTD, (int)Sensors.RTD_PT100_385,
+                new Range(Unit.C, V(-200, 2), V(600, 2)), TempScales.ITS90);
+            function.EndOfCreation();
+            foreach (double t in new[] { -195.0, 0.0, 300.0, 595.0 })
+                Assert.Equal(t, function.G(function.F(t)), 0.01);
+        }
+
+        [Fact]
+        public void ToEvenRoundingKeepsNegativeEvenHalves()
+        {
+            Assert.Equal(-2.0, Value.BRound(-1.5, 1, false));
+            Assert.Equal(-2.0, Value.BRound(-2.5, 1, false));
         }
 
         [Fact]
