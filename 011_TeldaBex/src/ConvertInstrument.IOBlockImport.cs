@@ -33,8 +33,7 @@ namespace TeldaBex
 
             if (iobb is DordaLixInterface.IOBlockPressure)
             {
-                bool r_ = ioBlockInELVILIX != null;
-                if (r_)
+                if (ioBlockInELVILIX != null)
                 {
                     bool r__ = ioBlockInELVILIX is ValtaRa.IOBlockPressure;
                     if (r__)
@@ -61,8 +60,7 @@ namespace TeldaBex
             }
             else if (iobb is DordaLixInterface.IOBlockElectrical)
             {
-                bool r_ = ioBlockInELVILIX is ValtaRa.IOBlockElectrical;
-                if (r_)
+                if (ioBlockInELVILIX is ValtaRa.IOBlockElectrical)
                 {
                     r = ((ValtaRa.IOBlockElectrical)ioBlockInELVILIX);
                 }
@@ -77,8 +75,7 @@ namespace TeldaBex
             {
                 // Frequency blocks have no model type of their own. They reuse IOBlockElectrical
                 // and fill in the contact or amplitude fields.
-                bool r_ = ioBlockInELVILIX is ValtaRa.IOBlockElectrical;
-                if (r_)
+                if (ioBlockInELVILIX is ValtaRa.IOBlockElectrical)
                 {
                     r = ((ValtaRa.IOBlockElectrical)ioBlockInELVILIX);
                 }
@@ -126,8 +123,7 @@ namespace TeldaBex
             }
             else if (iobb is IOBlockTemperatureBase)
             {
-                bool r_ = ioBlockInELVILIX is IOBlockTemperature;
-                if (r_)
+                if (ioBlockInELVILIX is IOBlockTemperature)
                 {
                     r = ((IOBlockTemperature)ioBlockInELVILIX);
                 }
@@ -145,16 +141,14 @@ namespace TeldaBex
                 {
                     // rjOld is taken only for thermocouple input whose current model sensor is
                     // already a SensorTC with a junction. In every other case it stays null.
-                    var r_1 = iobb is IOBlockTemperatureTC && ((IOBlockTemperature)r).TempSensor != null && ((IOBlockTemperature)r).TempSensor is SensorTC && ((SensorTC)((IOBlockTemperature)r).TempSensor).RJ != null;
-                    if (r_1)
+                    if (iobb is IOBlockTemperatureTC && ((IOBlockTemperature)r).TempSensor != null && ((IOBlockTemperature)r).TempSensor is SensorTC && ((SensorTC)((IOBlockTemperature)r).TempSensor).RJ != null)
                     {
                         rjOld = ((SensorTC)((IOBlockTemperature)r).TempSensor).RJ;
                     }
 
                     // Only TC and RTD input replace the sensor. Other temperature blocks keep
                     // whatever TempSensor the reused block had.
-                    var r_3 = iobb is IOBlockTemperatureTC || iobb is IOBlockTemperatureRTD;
-                    if (r_3)
+                    if (iobb is IOBlockTemperatureTC || iobb is IOBlockTemperatureRTD)
                     {
                         ((IOBlockTemperature)r).TempSensor = GetSensor(iobb as IOBlockTemperatureBase, ((IOBlockTemperature)r).TempSensor);
                     }
@@ -167,8 +161,7 @@ namespace TeldaBex
                     RefJunction rj;
                     // Automatic mode is represented as an ExternalRJ built with the automatic mode
                     // code, so both modes share the external-sensor handling below.
-                    var r_2 = ((IOBlockTemperatureTC)iobb).RJMode == IOBlockTemperatureTC.RJModes.EXTERNAL || ((IOBlockTemperatureTC)iobb).RJMode == IOBlockTemperatureTC.RJModes.AUTOMATIC;
-                    if (r_2)
+                    if (((IOBlockTemperatureTC)iobb).RJMode == IOBlockTemperatureTC.RJModes.EXTERNAL || ((IOBlockTemperatureTC)iobb).RJMode == IOBlockTemperatureTC.RJModes.AUTOMATIC)
                     {
                         if (((IOBlockTemperatureTC)iobb).RJMode == IOBlockTemperatureTC.RJModes.EXTERNAL)
                         {
@@ -186,11 +179,9 @@ namespace TeldaBex
                             // A wire count of zero or less means "not given". In that case the
                             // count is copied from the previous junction's sensor, but only when
                             // old and new sensors are the same kind (RTD to RTD or CVD to CVD).
-                            var r_5 = ((ExternalRJ)rj).Sensor != null && ((IOBlockTemperatureTC)iobb).ExternalRJWirecount > 0;
-                            if (r_5)
+                            if (((ExternalRJ)rj).Sensor != null && ((IOBlockTemperatureTC)iobb).ExternalRJWirecount > 0)
                             {
-                                var r_6 = ((ExternalRJ)rj).Sensor is SensorRTD;
-                                if (r_6)
+                                if (((ExternalRJ)rj).Sensor is SensorRTD)
                                 {
                                     ((SensorRTD)((ExternalRJ)rj).Sensor).WiresNbr = ((IOBlockTemperatureTC)iobb).ExternalRJWirecount;
                                 }
@@ -203,15 +194,13 @@ namespace TeldaBex
                             {
                                 // When the kinds differ or there is no previous external junction,
                                 // the new sensor keeps the wire count GetExtSensor gave it.
-                                var r_7 = rjOld != null && rjOld is ExternalRJ && ((ExternalRJ)rj).Sensor is SensorRTD && ((ExternalRJ)rjOld).Sensor is SensorRTD;
-                                if (r_7)
+                                if (rjOld != null && rjOld is ExternalRJ && ((ExternalRJ)rj).Sensor is SensorRTD && ((ExternalRJ)rjOld).Sensor is SensorRTD)
                                 {
                                     ((SensorRTD)((ExternalRJ)rj).Sensor).WiresNbr = ((SensorRTD)((ExternalRJ)rjOld).Sensor).WiresNbr;
                                 }
                                 else
                                 {
-                                    var r_8 = rjOld != null && rjOld is ExternalRJ && ((ExternalRJ)rj).Sensor is SensorCallendarVanDusen && ((ExternalRJ)rjOld).Sensor is SensorCallendarVanDusen;
-                                    if (r_8)
+                                    if (rjOld != null && rjOld is ExternalRJ && ((ExternalRJ)rj).Sensor is SensorCallendarVanDusen && ((ExternalRJ)rjOld).Sensor is SensorCallendarVanDusen)
                                     {
                                         ((SensorCallendarVanDusen)((ExternalRJ)rj).Sensor).WiresNbr = ((SensorCallendarVanDusen)((ExternalRJ)rjOld).Sensor).WiresNbr;
                                     }
@@ -279,8 +268,7 @@ namespace TeldaBex
             }
             else if (iobb is DordaLixInterface.IOBlockDigital)
             {
-                bool r_ = ioBlockInELVILIX is ValtaRa.IOBlockDigital;
-                if (r_)
+                if (ioBlockInELVILIX is ValtaRa.IOBlockDigital)
                 {
                     r = ((ValtaRa.IOBlockDigital)ioBlockInELVILIX);
                 }
@@ -294,8 +282,7 @@ namespace TeldaBex
             }
             else if (iobb is DordaLixInterface.IOBlockState)
             {
-                bool r_ = ioBlockInELVILIX is ValtaRa.IOBlockState;
-                if (r_)
+                if (ioBlockInELVILIX is ValtaRa.IOBlockState)
                 {
                     r = ((ValtaRa.IOBlockState)ioBlockInELVILIX);
                 }
@@ -328,8 +315,7 @@ namespace TeldaBex
             }
             else if (iobb is DordaLixInterface.IOBlockMass)
             {
-                bool r_ = ioBlockInELVILIX is ValtaRa.IOBlockMass;
-                if (r_)
+                if (ioBlockInELVILIX is ValtaRa.IOBlockMass)
                 {
                     r = (ValtaRa.IOBlockMass)ioBlockInELVILIX;
                 }
@@ -341,8 +327,7 @@ namespace TeldaBex
             }
             else if (iobb is DordaLixInterface.IOBlockCheckList)
             {
-                bool r_ = ioBlockInELVILIX is ValtaRa.IOBlockCheckList;
-                if (r_)
+                if (ioBlockInELVILIX is ValtaRa.IOBlockCheckList)
                 {
                     r = ((ValtaRa.IOBlockCheckList)ioBlockInELVILIX);
                 }
@@ -354,8 +339,7 @@ namespace TeldaBex
             }
             else if (iobb is IOBlockGeneric)
             {
-                bool r_ = ioBlockInELVILIX is IOBlockValue;
-                if (r_)
+                if (ioBlockInELVILIX is IOBlockValue)
                 {
                     r = ((IOBlockValue)ioBlockInELVILIX);
                 }
@@ -407,12 +391,12 @@ namespace TeldaBex
                 }
                 else
                 {
-                    var r_1 = GetUnitCodeByName(((IOBlockSpanBase)iobb).Unit.ToString());
+                    var unitCodeByName = GetUnitCodeByName(((IOBlockSpanBase)iobb).Unit.ToString());
                     // Generic blocks and GENERIC or USERDEFINED keyed quantities always keep the
                     // literal symbol as a custom unit, even when the name matches a known unit.
-                    if (r_1 != Constants.Units.UNDEFINED && !IsCiIoBlockCustomQuantity(iobb) && !(r is IOBlockValue))
+                    if (unitCodeByName != Constants.Units.UNDEFINED && !IsCiIoBlockCustomQuantity(iobb) && !(r is IOBlockValue))
                     {
-                        r.Range.Unit = instrumentServices.GetUnitData((int)r_1);
+                        r.Range.Unit = instrumentServices.GetUnitData((int)unitCodeByName);
                     }
                     else
                     {
@@ -459,43 +443,33 @@ namespace TeldaBex
         private static bool IsCiIoBlockCustomQuantity(IOBlockBase iobb)
         {
             bool r = false;
-            var r_ = iobb is IOBlockGeneric;
-            if (r_)
+            if (iobb is IOBlockGeneric)
             {
                 r = true;
             }
             else
             {
-                var r_1 = iobb is IOBlockDigitalReadout;
-                if (r_1)
+                if (iobb is IOBlockDigitalReadout)
                 {
-                    var r_2 = ((IOBlockDigitalReadout)iobb).KeyedQuantity == KeyedValueQuantity.Generic;
-                    var r_3 = ((IOBlockDigitalReadout)iobb).KeyedQuantity == KeyedValueQuantity.USERDEFINED;
-                    if (r_2 || r_3)
+                    if (((IOBlockDigitalReadout)iobb).KeyedQuantity == KeyedValueQuantity.Generic || ((IOBlockDigitalReadout)iobb).KeyedQuantity == KeyedValueQuantity.USERDEFINED)
                     {
                         r = true;
                     }
                 }
                 else
                 {
-                    var r_4 = iobb is IOBlockAnalogReadout;
-                    if (r_4)
+                    if (iobb is IOBlockAnalogReadout)
                     {
-                        var r_5 = ((IOBlockAnalogReadout)iobb).KeyedQuantity == KeyedValueQuantity.Generic;
-                        var r_6 = ((IOBlockAnalogReadout)iobb).KeyedQuantity == KeyedValueQuantity.USERDEFINED;
-                        if (r_5 || r_6)
+                        if (((IOBlockAnalogReadout)iobb).KeyedQuantity == KeyedValueQuantity.Generic || ((IOBlockAnalogReadout)iobb).KeyedQuantity == KeyedValueQuantity.USERDEFINED)
                         {
                             r = true;
                         }
                     }
                     else
                     {
-                        var r_7 = iobb is DordaLixInterface.IOBlockDigital;
-                        if (r_7)
+                        if (iobb is DordaLixInterface.IOBlockDigital)
                         {
-                            var r_8 = ((DordaLixInterface.IOBlockDigital)iobb).KeyedQuantity == KeyedValueQuantity.Generic;
-                            var r_9 = ((DordaLixInterface.IOBlockDigital)iobb).KeyedQuantity == KeyedValueQuantity.USERDEFINED;
-                            if (r_8 || r_9)
+                            if (((DordaLixInterface.IOBlockDigital)iobb).KeyedQuantity == KeyedValueQuantity.Generic || ((DordaLixInterface.IOBlockDigital)iobb).KeyedQuantity == KeyedValueQuantity.USERDEFINED)
                             {
                                 r = true;
                             }
@@ -542,8 +516,7 @@ namespace TeldaBex
 
                 if (q == Constants.Quantities.PRESSURE)
                 {
-                    bool r_ = ioBlockInELVILIX != null;
-                    if (r_)
+                    if (ioBlockInELVILIX != null)
                     {
                         bool r__ = ioBlockInELVILIX is ValtaRa.IOBlockPressure;
                         if (r__)
@@ -562,8 +535,7 @@ namespace TeldaBex
                 }
                 else if (q == Constants.Quantities.TEMPERATURE)
                 {
-                    bool r_ = ioBlockInELVILIX != null;
-                    if (r_)
+                    if (ioBlockInELVILIX != null)
                     {
                         bool r__ = ioBlockInELVILIX is IOBlockTemperature;
                         if (r__)
@@ -582,8 +554,7 @@ namespace TeldaBex
                 }
                 else if (q == Constants.Quantities.ELECTRICAL)
                 {
-                    bool r_ = ioBlockInELVILIX != null;
-                    if (r_)
+                    if (ioBlockInELVILIX != null)
                     {
                         bool r__ = ioBlockInELVILIX is ValtaRa.IOBlockElectrical;
                         if (r__)
@@ -602,8 +573,7 @@ namespace TeldaBex
                 }
                 else if (q == Constants.Quantities.MASS)
                 {
-                    bool r_ = ioBlockInELVILIX != null;
-                    if (r_)
+                    if (ioBlockInELVILIX != null)
                     {
                         bool r__ = ioBlockInELVILIX is ValtaRa.IOBlockMass;
                         if (r__)
@@ -622,8 +592,7 @@ namespace TeldaBex
                 }
                 else
                 {
-                    bool r_ = ioBlockInELVILIX != null;
-                    if (r_)
+                    if (ioBlockInELVILIX != null)
                     {
                         bool r__ = ioBlockInELVILIX is IOBlockValue;
                         if (r__)
@@ -644,8 +613,7 @@ namespace TeldaBex
             }
             else
             {
-                bool r_ = ioBlockInELVILIX != null;
-                if (r_)
+                if (ioBlockInELVILIX != null)
                 {
                     bool r__ = ioBlockInELVILIX is IOBlockValue;
                     if (r__)
