@@ -38,7 +38,7 @@ Partial Public Class DbIOCalibrator
         Dim dbio As New DbIOGeneral
         ' DateTime() is 0001-01-01 00:00, the value an unset date holds. It serves as one of the
         ' two no-date markers.
-        Dim srefMole As New DateTime()
+        Dim unsetDate As New DateTime()
         Dim calrMod As New Calibrator
 
         ' calmod.Model must not be Nothing, or this line throws NullReferenceException.
@@ -109,7 +109,7 @@ Partial Public Class DbIOCalibrator
                         .Parameters.Item("CALIBHIERCODE").Value = dbio.GetPickUpRelation(DirectCast(calrMod, BxCalibrator).Hierarchy, "CALIBHIER", "VALUE", "CODE", connection, transaction)
 
                         'calibration date
-                        If Not DirectCast(calrMod, BxCalibrator).CalibrationDate.Equals(srefMole) AndAlso _
+                        If Not DirectCast(calrMod, BxCalibrator).CalibrationDate.Equals(unsetDate) AndAlso _
                            Not DirectCast(calrMod, BxCalibrator).CalibrationDate.Equals(New DateTime(1900, 1, 1)) Then
                             .Parameters.Item("CALDATE").Value = DirectCast(calrMod, BxCalibrator).CalibrationDate
                         Else
@@ -129,7 +129,7 @@ Partial Public Class DbIOCalibrator
 
                         'Due Date
                         'When creating an extended version of this sub, remember to set the CalibrationDate to no date, (convert the value from calrMod.DueCaln.DueDate), but not here...
-                        If Not DirectCast(calrMod, BxCalibrator).DueDate.Equals(srefMole) AndAlso
+                        If Not DirectCast(calrMod, BxCalibrator).DueDate.Equals(unsetDate) AndAlso
                            Not DirectCast(calrMod, BxCalibrator).DueDate.Equals(New DateTime(1900, 1, 1)) AndAlso
                            DirectCast(calrMod, BxCalibrator).IntervalUnit AndAlso
                            DirectCast(calrMod, BxCalibrator).Interval Then
@@ -169,7 +169,7 @@ Partial Public Class DbIOCalibrator
 
                         'Due Date
                         'When creating an extended version of this sub, remember to set the CalibrationDate to no date, (convert the value from calrMod.DueCaln.DueDate), but not here...
-                        If calrMod.DueCaln IsNot Nothing AndAlso Not calrMod.DueCaln.DueDate.Equals(srefMole) AndAlso Not calrMod.DueCaln.DueDate.Equals(New DateTime(1900, 1, 1)) AndAlso calrMod.DueCaln.IntervalUnit <> Constants.Units.UNDEFINED AndAlso calrMod.DueCaln.DispValue Then
+                        If calrMod.DueCaln IsNot Nothing AndAlso Not calrMod.DueCaln.DueDate.Equals(unsetDate) AndAlso Not calrMod.DueCaln.DueDate.Equals(New DateTime(1900, 1, 1)) AndAlso calrMod.DueCaln.IntervalUnit <> Constants.Units.UNDEFINED AndAlso calrMod.DueCaln.DispValue Then
                             ' The due date follows the same rule as the interval. It is stored
                             ' only when the interval and unit are set, and it goes in as a short
                             ' date string.

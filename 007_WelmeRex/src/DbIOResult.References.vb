@@ -33,7 +33,7 @@ Partial Public Class DbIOResult
         Dim switchResultPointCode = ""
         Dim isSPTarget = ""
         Dim switchCalibratorCode = ""
-        Dim mururCol = ""
+        Dim moduleUncertaintyCol = ""
 
         ' The type picks the reference table, its result point key and the column linking it to
         ' the calibrator. "WI" has no set point or module uncertainty column, so those fragments
@@ -46,19 +46,19 @@ Partial Public Class DbIOResult
                 ' fragment drops out of the select list cleanly.
                 isSPTarget = "RR.ISINPUTPOINT,"
                 switchCalibratorCode = "CALIBRATORCODE"
-                mururCol = "RR.MODULEUNCERTAINTY,"
+                moduleUncertaintyCol = "RR.MODULEUNCERTAINTY,"
             Case "SWITCH"
                 switchResultPointRS = "SWITCHRESULTPOINTREFERENCES"
                 switchResultPointCode = "SWITCHRESULTPOINTCODE"
                 isSPTarget = "RR.ISSETPOINT,"
                 switchCalibratorCode = "CALIBRATORCODE"
-                mururCol = "RR.MODULEUNCERTAINTY,"
+                moduleUncertaintyCol = "RR.MODULEUNCERTAINTY,"
             Case "WI"
                 switchResultPointRS = "SCALEWEIGHT"
                 switchResultPointCode = "SCALERESULTPOINTCODE"
                 isSPTarget = ""
                 switchCalibratorCode = "WEIGHTSETCODE"
-                mururCol = ""
+                moduleUncertaintyCol = ""
         End Select
 
         Dim count As Integer = 0
@@ -67,7 +67,7 @@ Partial Public Class DbIOResult
 
         With SQL
             .Append("SELECT RR." & switchResultPointCode & ", " & _
-                          mururCol & " " & _
+                          moduleUncertaintyCol & " " & _
                           isSPTarget & " CALIBRATOR.SERNO, CALMODEL.MODEL, MANUFACTUR.NAME AS MANUFACTURER ")
             .Append("FROM MANUFACTUR ")
             .Append("INNER JOIN CALMODEL ON MANUFACTUR.CODE = CALMODEL.MANUFCODE ")
@@ -124,7 +124,7 @@ Partial Public Class DbIOResult
         Dim switchResultPointCode = ""
         Dim isSPTarget = ""
         Dim switchModuleCode = ""
-        Dim mururCol = ""
+        Dim moduleUncertaintyCol = ""
 
         Select Case type
             Case "XMTR"
@@ -132,20 +132,20 @@ Partial Public Class DbIOResult
                 switchResultPointCode = "REGULARRESULTPOINTCODE"
                 isSPTarget = "RR.ISINPUTPOINT,"
                 switchModuleCode = "CALMODULECODE"
-                mururCol = "RR.MODULEUNCERTAINTY,"
+                moduleUncertaintyCol = "RR.MODULEUNCERTAINTY,"
             Case "SWITCH"
                 switchResultPointRS = "SWITCHRESULTPOINTREFERENCES"
                 switchResultPointCode = "SWITCHRESULTPOINTCODE"
                 isSPTarget = "RR.ISSETPOINT,"
                 switchModuleCode = "CALMODULECODE"
-                mururCol = "RR.MODULEUNCERTAINTY,"
+                moduleUncertaintyCol = "RR.MODULEUNCERTAINTY,"
             Case "WI"
                 switchResultPointRS = "SCALEWEIGHT"
                 switchResultPointCode = "SCALERESULTPOINTCODE"
                 isSPTarget = ""
                 ' Weighing references link on WEIGHTCODE rather than CALMODULECODE.
                 switchModuleCode = "WEIGHTCODE"
-                mururCol = ""
+                moduleUncertaintyCol = ""
         End Select
 
         Dim count As Integer = 0
@@ -154,7 +154,7 @@ Partial Public Class DbIOResult
 
         With SQL
             .Append("SELECT RR." & switchResultPointCode & ", " & _
-                          mururCol & " " & _
+                          moduleUncertaintyCol & " " & _
                           isSPTarget & " CALMODULE.CODE, CALMODULE.SERNO, MODULEMODEL.MODEL, MANUFACTUR.NAME AS MANUFACTURER ")
             ' Every join here is inner, so a module without a matching model or manufacturer is
             ' left out of the result.

@@ -1161,9 +1161,9 @@ Partial Public Class DbIOResult
                 'event code that was created in this transaction. Otherwise, the data will not be
                 'read correctly.
                 '------------------------
-                Dim ellalin As New CytaTor.TalbedexDbCommand("")
+                Dim cacheCommand As New CytaTor.TalbedexDbCommand("")
 
-                ellalin.removeAllCachedResultsRow()
+                cacheCommand.removeAllCachedResultsRow()
                 '------------------------
                 'set data in table Result
                 '------------------------
@@ -2295,7 +2295,7 @@ Partial Public Class DbIOResult
 
                 ' Cached result rows are dropped again once all repeats have been inserted, as
                 ' they were before the first insert.
-                ellalin.removeAllCachedResultsRow()
+                cacheCommand.removeAllCachedResultsRow()
 
                 ' The average result is written after every repeat and its points, keyed by the
                 ' event code.
