@@ -134,7 +134,7 @@ namespace ValtaRa
 				double hi = System.Math.Max ((double) _inRange.High, t);
 				double a = t;
 				double b = System.Math.Max (lo, System.Math.Min (hi, t + dir * deltaT0));
-				while (dir != 0 && System.Math.Sign (_sensor.ElOutValue (b) - elValue) == System.Math.Sign (g) && Foo (b) < Foo (a))
+				while (dir != 0 && System.Math.Sign (_sensor.ElOutValue (b) - elValue) == System.Math.Sign (g) && Residual (b) < Residual (a))
 				{
 					a = b;
 					b = System.Math.Max (lo, System.Math.Min (hi, b + dir * deltaT0));
@@ -147,13 +147,13 @@ namespace ValtaRa
 					else
 						b = m;
 				}
-				t = Foo (a) < Foo (b) ? a : b;
+				t = Residual (a) < Residual (b) ? a : b;
 			}
 			return MeasUnit.Recalculate (new Value (t,
 				Value.UseAwayFromZeroRounding), degC2rnge);
 		}
 
-		private double Foo (double t)
+		private double Residual (double t)
 		{
 			return System.Math.Abs (_sensor.ElOutValue (t) - elValue);
 		}
