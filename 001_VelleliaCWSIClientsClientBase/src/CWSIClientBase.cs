@@ -117,8 +117,7 @@ namespace Vellelia.CWSI.Clients.ClientBase
         /// <returns></returns>
         private ClientList GetServerClientListCallback(CWSIMessageArgs messageArgs)
         {
-            var clientList = Serializer.GetPayload<ClientList>(messageArgs.Message);
-            return clientList;
+            return Serializer.GetPayload<ClientList>(messageArgs.Message);
         }
 
         /// <summary>

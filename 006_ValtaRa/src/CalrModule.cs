@@ -37,8 +37,7 @@ namespace ValtaRa
 
                 if (Count > 0)
                 {
-                    CalrIOModule ret = (CalrIOModule)InnerList[indx % Count];
-                    return ret;
+                    return (CalrIOModule)InnerList[indx % Count];
                 }
                 else
                     return null;

@@ -666,8 +666,7 @@ namespace ValtaRa
 				{
 					return true;
 				}
-				bool check = CheckSetLimit(eventResult.CalnProcedure.ErrLimits.RejectIfCombined(SetPoint.Value), SetPointDeviation);
-				return check;
+				return CheckSetLimit(eventResult.CalnProcedure.ErrLimits.RejectIfCombined(SetPoint.Value), SetPointDeviation);
 			}
 		}
 
@@ -693,8 +692,7 @@ namespace ValtaRa
 					return true;
 				}
 
-				bool check = CheckResetLimit(eventResult.CalnProcedure.ErrLimits.RejectIfCombined(ResetPoint.Value), (double)ResetPointDeviation);
-				return check;
+				return CheckResetLimit(eventResult.CalnProcedure.ErrLimits.RejectIfCombined(ResetPoint.Value), (double)ResetPointDeviation);
 			}
 		}
 

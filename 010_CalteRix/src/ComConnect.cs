@@ -168,8 +168,7 @@ namespace CalteRix
                     it = CalibratorExistsInItems(tmp, "Fluke74x.1");
                     if (it != null)
                     {
-                        var mkr = new DordaLixInterface.CalibratorListItem(it.CommunicationID, it.DriverPath, "Honeywell", "Honeywell Loveland 2020", it.CalSerialNumber, it.driver_clsid);
-                        list.Add(mkr);
+                        list.Add(new DordaLixInterface.CalibratorListItem(it.CommunicationID, it.DriverPath, "Honeywell", "Honeywell Loveland 2020", it.CalSerialNumber, it.driver_clsid));
                     }
                 }
                 if (_options.OptionDruckComm)

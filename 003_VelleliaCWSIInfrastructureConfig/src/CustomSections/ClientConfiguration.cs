@@ -26,8 +26,7 @@ namespace Vellelia.CWSI.Infrastructure.Configuration.CustomSections
         {
             get
             {
-                var config = (LocationElement) this["serverlocation"];
-                return config;
+                return (LocationElement) this["serverlocation"];
             }
         }
 
@@ -40,8 +39,7 @@ namespace Vellelia.CWSI.Infrastructure.Configuration.CustomSections
         {
             get
             {
-                var config = (SubprotocolElement) this["subprotocol"];
-                return config;
+                return (SubprotocolElement) this["subprotocol"];
             }
         }
 
@@ -50,8 +48,7 @@ namespace Vellelia.CWSI.Infrastructure.Configuration.CustomSections
         {
             get
             {
-                var config = (AuthenticationElement) this["authentication"];
-                return config;
+                return (AuthenticationElement) this["authentication"];
             }
         }
 
@@ -60,8 +57,7 @@ namespace Vellelia.CWSI.Infrastructure.Configuration.CustomSections
         {
             get
             {
-                var config = (ClientTypeConfigElement) this["clienttype"];
-                return config;
+                return (ClientTypeConfigElement) this["clienttype"];
             }
         }
 
@@ -70,8 +66,7 @@ namespace Vellelia.CWSI.Infrastructure.Configuration.CustomSections
         {
             get
             {
-                var config = (ReconnectElement) this["reconnect"];
-                return config;
+                return (ReconnectElement) this["reconnect"];
             }
         }
     }

@@ -26,8 +26,7 @@ namespace Vellelia.CWSI.Infrastructure.Configuration.CustomSections
         {
             get
             {
-                var config = (LocationElement) this["location"];
-                return config;
+                return (LocationElement) this["location"];
             }
         }
 
@@ -36,8 +35,7 @@ namespace Vellelia.CWSI.Infrastructure.Configuration.CustomSections
         {
             get
             {
-                var config = (ServerSecurityElement) this["security"];
-                return config;
+                return (ServerSecurityElement) this["security"];
             }
         }
 
@@ -49,8 +47,7 @@ namespace Vellelia.CWSI.Infrastructure.Configuration.CustomSections
         {
             get
             {
-                var config = (SubprotocolElementCollection) this["subprotocols"];
-                return config;
+                return (SubprotocolElementCollection) this["subprotocols"];
             }
         }
     }

@@ -10,8 +10,7 @@ namespace Vellelia.CWSI.Infrastructure.Configuration.Utilities
         /// </summary>
         public static T GetAttributeFromAssembly(Assembly assembly)
         {
-            var attribute = (T) assembly.GetCustomAttributes(typeof (T), false).FirstOrDefault();
-            return attribute;
+            return (T) assembly.GetCustomAttributes(typeof (T), false).FirstOrDefault();
         }
     }
 }
