@@ -58,7 +58,7 @@ Partial Public Class frmPrintCert
         Dim dtUtcTime           As DateTime
         Dim dtUtcSIGNTime       As DateTime
         Dim bShowDate           As Boolean
-        Dim nCurResultItem      As Integer        '#3436 2018-11-06 Index starting at 1
+        Dim nCurResultItem      As Integer        ' Index starting at 1
         Dim carrier     As CarrierItem
         Dim sFieldValue As String = Nothing
         Dim dTime       As DateTime
@@ -133,7 +133,7 @@ Partial Public Class frmPrintCert
         nCurResultItem = 0
         ' The label text is saved once, because in the designer it is overwritten with
         ' "Defining Fields" and restored after the loop.
-        sLayoutDescText = LblLayoutDesc.Text      '#3867 2018-05-14 make outside the paging loop
+        sLayoutDescText = LblLayoutDesc.Text      ' make outside the paging loop
 
         If (e.IsDesignMode) Then
             ' The bar is sized to the record count and stepped once per record in the loop, so
@@ -143,20 +143,19 @@ Partial Public Class frmPrintCert
             LblLayoutDesc.Refresh()
         End If
 
-        '#4286, #4253, #4447 2018-12-14
         Dim bIsNumeric          As Boolean = IsNumeric(_sUncertaintyDecimals)
-        Dim nExpandedUncDigits  As Integer = 0          '#4286
-        Dim nInIntvUnitUncDigits As Integer = 0         '#4775 2019-10-10
-        Dim nOutIntvUnitUncDigits As Integer = 0        '#4775 2019-10-10
-        Dim nSetModUncDigits    As Integer = 0          '#4506 19.02.2019
-        Dim nResetModUncDigits  As Integer = 0          '#4286
-        Dim IntervalCalList     As ArrayList = New ArrayList         '#4775 2019-10-10
-        Dim IntervalOutHList    As ArrayList = New ArrayList         '#4775 2019-10-10
-        Dim ModuleCalList       As ArrayList = New ArrayList         '#4775 2019-10-10
-        Dim ModuleOutHList      As ArrayList = New ArrayList         '#4775 2019-10-10
+        Dim nExpandedUncDigits  As Integer = 0
+        Dim nInIntvUnitUncDigits As Integer = 0
+        Dim nOutIntvUnitUncDigits As Integer = 0
+        Dim nSetModUncDigits    As Integer = 0
+        Dim nResetModUncDigits  As Integer = 0
+        Dim IntervalCalList     As ArrayList = New ArrayList
+        Dim IntervalOutHList    As ArrayList = New ArrayList
+        Dim ModuleCalList       As ArrayList = New ArrayList
+        Dim ModuleOutHList      As ArrayList = New ArrayList
         Dim sReadStatTxt        As String = ""
         Dim sReadStatTxtOut     As String = ""
-        Dim InputStability      As String = "" '#4553 07.03.2019
+        Dim InputStability      As String = ""
         Dim OutputStabilty      As String = ""
         Dim CurveStability      As String = ""
         Dim sAdditionalStatTxt  As String = ""
@@ -200,14 +199,14 @@ Partial Public Class frmPrintCert
                 End If
             End If
 
-            If dataRecord.Field = "SETRESOLUTION" Then			'#4264 2018-04-20 Setpoint resolution
+            If dataRecord.Field = "SETRESOLUTION" Then			' Setpoint resolution
                 ' nUncSPR formats SETVALUE and is the base of nSetModUncDigits.
                 If Not dataRecord.Value Is Nothing AndAlso dataRecord.Value.ToString.Length > 0 Then
                     nUncSPR = dataRecord.Value
                 End If
             End If
 
-            If dataRecord.Field = "SETERRORVALUERESOL" Then			'#4264 2018-04-20 Setpoint resolution
+            If dataRecord.Field = "SETERRORVALUERESOL" Then			' Setpoint resolution
                 ' nUncSMR formats SETERRORVALUE and ABSOLUTESETERROR when no property
                 ' resolution is found.
                 If Not dataRecord.Value Is Nothing AndAlso dataRecord.Value.ToString.Length > 0 Then
@@ -215,7 +214,6 @@ Partial Public Class frmPrintCert
                 End If
             End If
 
-            '#4506 19.02.2019 >
             If dataRecord.Field = "RESETRESOLUTION" Then
                 ' nUncSMAR formats RESETVALUE and is the base of nResetModUncDigits.
                 If Not dataRecord.Value Is Nothing AndAlso dataRecord.Value.ToString.Length > 0 Then
@@ -230,9 +228,7 @@ Partial Public Class frmPrintCert
                     nUncRMR = dataRecord.Value
                 End If
             End If
-            '<#4506 19.02.2019
 
-            ' #4286 2018-11-30 >
             If dataRecord.Field = "ICAL_INTERVALUNITCODE" Or dataRecord.Field = "SETCAL_INTERVALUNITCODE" Then
                 ' Input and set codes share one list, so whichever of the two records comes
                 ' last decides IntervalCalList. The value is split at ";" and later handed to
@@ -263,16 +259,14 @@ Partial Public Class frmPrintCert
                     ModuleOutHList = ParseObjectsFromString(dataRecord.Value.ToString(), ";", 1)
                 End If
             End If
-            ' <#4286 2018-11-30
 
-            ' #4554 08.03.2019 >
-            If dataRecord.Field = "INPUTREADINGSTATUSCODE" Or dataRecord.Field = "SETREADINGSTATUSCODE" Then    '#4555 06.03.2019 add SETREADINGSTATUSCODE
+            If dataRecord.Field = "INPUTREADINGSTATUSCODE" Or dataRecord.Field = "SETREADINGSTATUSCODE" Then    ' add SETREADINGSTATUSCODE
                 ' A status text is kept only for codes other than 123 and 0. It replaces an
                 ' empty INPUT or SETVALUE reading. Together with sReadStatTxtOut, it makes
                 ' empty error fields show the 1024 status text.
                 If Not (dataRecord.Value Is DBNull.Value Or dataRecord.Value Is "") Then
                     If dataRecord.Value.ToString().Trim() <> "123" Then 'in case of no value in database input reading status is fixed to 123, in this case no reason needs to be printed
-                        If CInt(dataRecord.Value) <> 0 Then                               '#4560 06.03.2019 in case of no value in database input reading status is 0
+                        If CInt(dataRecord.Value) <> 0 Then                               ' in case of no value in database input reading status is 0
                             sReadStatTxt = Talbedex.GetReadingStatusText(CType(dataRecord.Value, ReadingStatuses))
 
                         End If
@@ -283,10 +277,10 @@ Partial Public Class frmPrintCert
 
             ' Output and reset counterpart: sReadStatTxtOut replaces an empty OUTPUT or
             ' RESETVALUE reading.
-            If dataRecord.Field = "OUTPUTREADINGSTATUSCODE" Or dataRecord.Field = "RESETREADINGSTATUSCODE" Then    '#4555 06.03.2019 add RESETREADINGSTATUSCODE
+            If dataRecord.Field = "OUTPUTREADINGSTATUSCODE" Or dataRecord.Field = "RESETREADINGSTATUSCODE" Then    ' add RESETREADINGSTATUSCODE
                 If Not (dataRecord.Value Is DBNull.Value Or dataRecord.Value Is "") Then
                     If dataRecord.Value.ToString().Trim() <> "123" Then
-                        If CInt(dataRecord.Value) <> 0 Then                               '#4560 06.03.2019 in case of no value in database input reading status is 0
+                        If CInt(dataRecord.Value) <> 0 Then                               ' in case of no value in database input reading status is 0
                             sReadStatTxtOut = Talbedex.GetReadingStatusText(CType(dataRecord.Value, ReadingStatuses))
 
                         End If
@@ -336,7 +330,7 @@ Partial Public Class frmPrintCert
                     ' This text is printed in place of the ADDITIONALERRORSTATUS field, so
                     ' this record has to come before that field.
                     Select Case CType(dataRecord.Value, AdditionalErrorStatuses)
-                        Case AdditionalErrorStatuses.PassedAdjust	        '#4260 2018-04-20
+                        Case AdditionalErrorStatuses.PassedAdjust
                             sAdditionalStatTxt = LangMan.GetuniversalText("adjust_text", "ADJUST")
                         Case AdditionalErrorStatuses.PassedDoNotAdjust
                             sAdditionalStatTxt = LangMan.GetuniversalText("do_not_adjust_text", "DO NOT ADJUST")
@@ -372,9 +366,7 @@ Partial Public Class frmPrintCert
                     dtUtcSIGNTime = CType(dataRecord.Value, DateTime)
                 End If
             End If
-            '<#4554 08.03.2019
 
-            '#4286 2018-11-30 >
             If bIsNumeric = True Then
                 ' The digit limits are recomputed for every record from the resolutions read
                 ' so far, so a resolution counts only after its record has been passed.
@@ -413,7 +405,6 @@ Partial Public Class frmPrintCert
                 End If
 
             End If
-            '<#4286 2018-11-30
 
             Dim strNameOfField As New StringBuilder
 
@@ -518,10 +509,10 @@ Partial Public Class frmPrintCert
 
                                 If PropertyResolutionExists(strNameOfField.ToString, nOmitValRes, ResultArray) Then
 
-                                    LL.Fields.Add(strNameOfField.ToString, Value.FormatByResolution(dataRecord.Value, nOmitValRes, _bRoundAwayFromZero) & CurveStability, LlFieldType.Text) '#4255 2018-12-13
+                                    LL.Fields.Add(strNameOfField.ToString, Value.FormatByResolution(dataRecord.Value, nOmitValRes, _bRoundAwayFromZero) & CurveStability, LlFieldType.Text)
 
                                 Else
-                                    LL.Fields.Add(strNameOfField.ToString, Value.FormatByResolution(dataRecord.Value, nUncIMR, _bRoundAwayFromZero) & CurveStability, LlFieldType.Text) '#4255 2018-12-13
+                                    LL.Fields.Add(strNameOfField.ToString, Value.FormatByResolution(dataRecord.Value, nUncIMR, _bRoundAwayFromZero) & CurveStability, LlFieldType.Text)
 
                                 End If
 
@@ -574,7 +565,6 @@ Partial Public Class frmPrintCert
                         End If
 
 
-                        ' #3436 2018-11-06 >
                     ElseIf strNameOfField.ToString = "Calibration_Points.Process_Instruments.MAXERROR" Then
 
                         ' Numeric MAXERROR field plus a _STRING text. The text uses the
@@ -595,7 +585,7 @@ Partial Public Class frmPrintCert
                                     ' CLB_ERRORRESOLUTIONCODE's type count as unset, and
                                     ' nUncIMR is used instead.
                                     If Not CLB_ERRORRESOLUTIONCODE = Nothing Then
-                                        LL.Fields.Add(strNameOfField.ToString & "_STRING", Value.FormatByResolution(dataRecord.Value, CInt(CLB_ERRORRESOLUTIONCODE), _bRoundAwayFromZero), LlFieldType.Text) '#4723 06.06.2019
+                                        LL.Fields.Add(strNameOfField.ToString & "_STRING", Value.FormatByResolution(dataRecord.Value, CInt(CLB_ERRORRESOLUTIONCODE), _bRoundAwayFromZero), LlFieldType.Text)
                                     Else
                                         LL.Fields.Add(strNameOfField.ToString & "_STRING", Value.FormatByResolution(dataRecord.Value, (nUncIMR), _bRoundAwayFromZero), LlFieldType.Text)
                                     End If
@@ -605,7 +595,7 @@ Partial Public Class frmPrintCert
 
                             Else
                                 If Not CLB_ERRORRESOLUTIONCODE = Nothing Then
-                                    LL.Fields.Add(strNameOfField.ToString & "_STRING", Value.FormatByResolution(sFieldValue, CInt(CLB_ERRORRESOLUTIONCODE), _bRoundAwayFromZero), LlFieldType.Text) '#4723 06.06.2019
+                                    LL.Fields.Add(strNameOfField.ToString & "_STRING", Value.FormatByResolution(sFieldValue, CInt(CLB_ERRORRESOLUTIONCODE), _bRoundAwayFromZero), LlFieldType.Text)
                                 Else
                                     LL.Fields.Add(strNameOfField.ToString & "_STRING", Value.FormatByResolution(sFieldValue, (nUncIMR), _bRoundAwayFromZero), LlFieldType.Text)
                                 End If
@@ -613,7 +603,6 @@ Partial Public Class frmPrintCert
                         Else
                             LL.Fields.Add(strNameOfField.ToString & "_STRING", sFieldValue, LlFieldType.Text)
                         End If
-                        '<#3436 2018-11-06
 
                     ElseIf strNameOfField.ToString = "Calibration_Points.Process_Instruments.ABSOLUTEERROR" Then
                         If sFieldValue <> "" Then
@@ -622,11 +611,11 @@ Partial Public Class frmPrintCert
                                     LL.Fields.Add(strNameOfField.ToString, Value.FormatByResolution(dataRecord.Value, nOmitValRes, _bRoundAwayFromZero), LlFieldType.Text)
 
                                 Else
-                                    LL.Fields.Add(strNameOfField.ToString, Value.FormatByResolution(dataRecord.Value, nUncIMR, _bRoundAwayFromZero), LlFieldType.Text) '#4723 06.06.2019
+                                    LL.Fields.Add(strNameOfField.ToString, Value.FormatByResolution(dataRecord.Value, nUncIMR, _bRoundAwayFromZero), LlFieldType.Text)
 
                                 End If
                             Else
-                                LL.Fields.Add(strNameOfField.ToString, Value.FormatByResolution(sFieldValue, nUncIMR, _bRoundAwayFromZero), LlFieldType.Text) '#4723 06.06.2019
+                                LL.Fields.Add(strNameOfField.ToString, Value.FormatByResolution(sFieldValue, nUncIMR, _bRoundAwayFromZero), LlFieldType.Text)
                             End If
 
                         Else
@@ -641,7 +630,7 @@ Partial Public Class frmPrintCert
                     ElseIf strNameOfField.ToString = "Calibration_Points.Process_Instruments.IUNCERT" Then
                         If sFieldValue <> "" Then
 
-                            '#4620 17.07.2019 Use Value-function
+                            ' Use Value-function
                             Dim UncI As New ValtaRa.Value(sFieldValue, _bRoundAwayFromZero)
                             ' The resolution is only ever lowered here, never raised. With
                             ' nInIntvUnitUncDigits = 5, a value whose Resolution is 7 prints
@@ -650,7 +639,6 @@ Partial Public Class frmPrintCert
                             ' Reading.ToString.
                             If UncI.Resolution > nInIntvUnitUncDigits Then UncI.Resolution = nInIntvUnitUncDigits
                             LL.Fields.Add(strNameOfField.ToString, UncI.Reading.ToString(SetFormatStringByResolution(UncI.Resolution)), LlFieldType.Text)
-                            '<#4620 17.07.2019
 
                         Else
 
@@ -660,11 +648,10 @@ Partial Public Class frmPrintCert
                     ElseIf strNameOfField.ToString = "Calibration_Points.Process_Instruments.OUNCERT" Then
                         If sFieldValue <> "" Then
 
-                            '#4620 17.07.2019 Use Value-function
+                            ' Use Value-function
                             Dim UncO As New ValtaRa.Value(sFieldValue, _bRoundAwayFromZero)
                             If UncO.Resolution > nOutIntvUnitUncDigits Then UncO.Resolution = nOutIntvUnitUncDigits
                             LL.Fields.Add(strNameOfField.ToString, UncO.Reading.ToString(SetFormatStringByResolution(UncO.Resolution)), LlFieldType.Text)
-                            '<#4620 17.07.2019
 
                         Else
                             LL.Fields.Add(strNameOfField.ToString, sFieldValue, LlFieldType.Text)
@@ -673,7 +660,7 @@ Partial Public Class frmPrintCert
                     ElseIf strNameOfField.ToString = "Calibration_Points.Process_Instruments.IMODULEUNCERTAINTY" Then
                         If sFieldValue <> "" Then
 
-                            '#4620 17.07.2019 Use Value-function
+                            ' Use Value-function
                             Try
                                 ' If building or formatting the Value fails, the raw text is
                                 ' printed instead.
@@ -683,7 +670,6 @@ Partial Public Class frmPrintCert
                             Catch
                                 LL.Fields.Add(strNameOfField.ToString, sFieldValue, LlFieldType.Text)
                             End Try
-                            '<#4620 17.07.2019
 
 
                         Else
@@ -693,7 +679,7 @@ Partial Public Class frmPrintCert
                     ElseIf strNameOfField.ToString = "Calibration_Points.Process_Instruments.OMODULEUNCERTAINTY" Then
                         If sFieldValue <> "" Then
 
-                            '#4620 17.07.2019 Use Value-function
+                            ' Use Value-function
                             Try
                                 Dim OutModU As New ValtaRa.Value(sFieldValue, _bRoundAwayFromZero)
                                 If OutModU.Resolution > nOutIntvUnitUncDigits Then OutModU.Resolution = nOutIntvUnitUncDigits
@@ -701,7 +687,6 @@ Partial Public Class frmPrintCert
                             Catch
                                 LL.Fields.Add(strNameOfField.ToString, sFieldValue, LlFieldType.Text)
                             End Try
-                            '<#4620 17.07.2019
 
 
                         Else
@@ -711,14 +696,13 @@ Partial Public Class frmPrintCert
                     ElseIf strNameOfField.ToString = "Calibration_Points.Process_Instruments.TOTALUNCERT" Then
                         If sFieldValue <> "" Then
 
-                            '#4620 17.02.2019 Use Value-function
+                            ' Use Value-function
                             Dim TUnc As New ValtaRa.Value(sFieldValue, _bRoundAwayFromZero)
                             ' TOTALUNCERT and EXPANDEDUNCERTAINTY share the nExpandedUncDigits
                             ' cap.
                             If TUnc.Resolution > nExpandedUncDigits Then TUnc.Resolution = nExpandedUncDigits
                             LL.Fields.Add(strNameOfField.ToString, TUnc.Reading.ToString(SetFormatStringByResolution(TUnc.Resolution)), LlFieldType.Text)
 
-                            '<#4620 17.02.2019
 
                         Else
                             LL.Fields.Add(strNameOfField.ToString, sFieldValue, LlFieldType.Text)
@@ -726,11 +710,10 @@ Partial Public Class frmPrintCert
                     ElseIf strNameOfField.ToString = "Calibration_Points.Process_Instruments.EXPANDEDUNCERTAINTY" Then
                         If sFieldValue <> "" Then
 
-                            '#4620 17.07.2019 Use Value-function
+                            ' Use Value-function
                             Dim ExpU As New ValtaRa.Value(sFieldValue, _bRoundAwayFromZero)
                             If ExpU.Resolution > nExpandedUncDigits Then ExpU.Resolution = nExpandedUncDigits
                             LL.Fields.Add(strNameOfField.ToString, ExpU.Reading.ToString(SetFormatStringByResolution(ExpU.Resolution)), LlFieldType.Text)
-                            '<#4620 17.07.2019
 
                         Else
                             LL.Fields.Add(strNameOfField.ToString, sFieldValue, LlFieldType.Text)
@@ -754,7 +737,7 @@ Partial Public Class frmPrintCert
                     ElseIf strNameOfField.ToString = "Calibration_Points.Process_Instruments.ABSOLUTESTDDEVIATIONOFAVERAGE" Or strNameOfField.ToString = "Calibration_Points.Process_Instruments.STDDEVIATION" Then
                         If sFieldValue <> "" Then
 
-                            '#4620 17.07.2019 Use Value-function
+                            ' Use Value-function
                             If PropertyResolutionExists(strNameOfField.ToString, nOmitValRes, ResultArray) Then
                                 LL.Fields.Add(strNameOfField.ToString, Value.FormatByResolution(dataRecord.Value, nOmitValRes, _bRoundAwayFromZero), LlFieldType.Text)
                             Else
@@ -762,7 +745,6 @@ Partial Public Class frmPrintCert
                                 If IStcdDiv.Resolution > 5 Then IStcdDiv.Resolution = 5
                                 LL.Fields.Add(strNameOfField.ToString, IStcdDiv.Reading.ToString(SetFormatStringByResolution(IStcdDiv.Resolution)), LlFieldType.Text)
                             End If
-                            '#4620 17.07.2019
                         Else
                             LL.Fields.Add(strNameOfField.ToString, sFieldValue, LlFieldType.Text)
                         End If
@@ -810,13 +792,13 @@ Partial Public Class frmPrintCert
                                     LL.Fields.Add(strNameOfField.ToString, Value.FormatByResolution(dataRecord.Value, nOmitValRes, _bRoundAwayFromZero) & InputStability, LlFieldType.Text)
 
                                 Else
-                                    LL.Fields.Add(strNameOfField.ToString, Value.FormatByResolution(dataRecord.Value, nUncSMR, _bRoundAwayFromZero) & InputStability, LlFieldType.Text) '#4723 06.06.2019
+                                    LL.Fields.Add(strNameOfField.ToString, Value.FormatByResolution(dataRecord.Value, nUncSMR, _bRoundAwayFromZero) & InputStability, LlFieldType.Text)
 
                                 End If
 
 
                             Else
-                                LL.Fields.Add(strNameOfField.ToString, Value.FormatByResolution(sFieldValue, nUncSMR, _bRoundAwayFromZero), LlFieldType.Text) '#4723 06.06.2019
+                                LL.Fields.Add(strNameOfField.ToString, Value.FormatByResolution(sFieldValue, nUncSMR, _bRoundAwayFromZero), LlFieldType.Text)
                             End If
                         Else
                             If sReadStatTxt <> "" Or sReadStatTxtOut <> "" Then
@@ -860,11 +842,11 @@ Partial Public Class frmPrintCert
                                     LL.Fields.Add(strNameOfField.ToString, Value.FormatByResolution(dataRecord.Value, nOmitValRes, _bRoundAwayFromZero) & InputStability, LlFieldType.Text)
 
                                 Else
-                                    LL.Fields.Add(strNameOfField.ToString, Value.FormatByResolution(dataRecord.Value, nUncSMR, _bRoundAwayFromZero), LlFieldType.Text) '#4723 06.06.2019
+                                    LL.Fields.Add(strNameOfField.ToString, Value.FormatByResolution(dataRecord.Value, nUncSMR, _bRoundAwayFromZero), LlFieldType.Text)
 
                                 End If
                             Else
-                                LL.Fields.Add(strNameOfField.ToString, Value.FormatByResolution(sFieldValue, nUncSMR, _bRoundAwayFromZero), LlFieldType.Text) '#4723 06.06.2019
+                                LL.Fields.Add(strNameOfField.ToString, Value.FormatByResolution(sFieldValue, nUncSMR, _bRoundAwayFromZero), LlFieldType.Text)
                             End If
 
                         Else
@@ -902,14 +884,13 @@ Partial Public Class frmPrintCert
                     ElseIf strNameOfField.ToString = "Calibration_Points.Switches.SETUNCERT" Then
                         If sFieldValue <> "" Then
 
-                            '#4620 17.07.2019 Use Value-function
+                            ' Use Value-function
                             Dim UncItmp As New ValtaRa.Value(sFieldValue, _bRoundAwayFromZero)
                             ' SETUNCERT, SETMODULEUNCERTAINTY and SETEXPANDEDUNCERTAINTY share
                             ' the nSetModUncDigits cap. Their reset counterparts share
                             ' nResetModUncDigits.
                             If UncItmp.Resolution > nSetModUncDigits Then UncItmp.Resolution = nSetModUncDigits
                             LL.Fields.Add(strNameOfField.ToString, UncItmp.Reading.ToString(SetFormatStringByResolution(UncItmp.Resolution)), LlFieldType.Text)
-                            '<#4620 17.07.2019
 
                         Else
                             LL.Fields.Add(strNameOfField.ToString, sFieldValue, LlFieldType.Text)
@@ -917,11 +898,10 @@ Partial Public Class frmPrintCert
                     ElseIf strNameOfField.ToString = "Calibration_Points.Switches.RESETUNCERT" Then
                         If sFieldValue <> "" Then
 
-                            '#4620 17.07.2019 Use Value-function
+                            ' Use Value-function
                             Dim UncItmp As New ValtaRa.Value(sFieldValue, _bRoundAwayFromZero)
                             If UncItmp.Resolution > nResetModUncDigits Then UncItmp.Resolution = nResetModUncDigits
                             LL.Fields.Add(strNameOfField.ToString, UncItmp.Reading.ToString(SetFormatStringByResolution(UncItmp.Resolution)), LlFieldType.Text)
-                            '<#4620 17.07.2019
 
                         Else
                             LL.Fields.Add(strNameOfField.ToString, sFieldValue, LlFieldType.Text)
@@ -930,7 +910,7 @@ Partial Public Class frmPrintCert
                     ElseIf strNameOfField.ToString = "Calibration_Points.Switches.SETMODULEUNCERTAINTY" Then
                         If sFieldValue <> "" Then
 
-                            '#4620 17.07.2019 Use Value-function
+                            ' Use Value-function
                             Try
                                 Dim ModIncert As New ValtaRa.Value(sFieldValue, _bRoundAwayFromZero)
                                 If ModIncert.Resolution > nSetModUncDigits Then ModIncert.Resolution = nSetModUncDigits
@@ -938,7 +918,6 @@ Partial Public Class frmPrintCert
                             Catch
                                 LL.Fields.Add(strNameOfField.ToString, sFieldValue, LlFieldType.Text)
                             End Try
-                            '<#4620 17.07.2019
                         Else
                             LL.Fields.Add(strNameOfField.ToString, sFieldValue, LlFieldType.Text)
                         End If
@@ -946,7 +925,7 @@ Partial Public Class frmPrintCert
                     ElseIf strNameOfField.ToString = "Calibration_Points.Switches.RESETMODULEUNCERTAINTY" Then
                         If sFieldValue <> "" Then
 
-                            '#4620 17.07.2019 Use Value-function
+                            ' Use Value-function
                             Try
                                 Dim ModIncert As New ValtaRa.Value(sFieldValue, _bRoundAwayFromZero)
                                 If ModIncert.Resolution > nResetModUncDigits Then ModIncert.Resolution = nResetModUncDigits
@@ -954,7 +933,6 @@ Partial Public Class frmPrintCert
                             Catch
                                 LL.Fields.Add(strNameOfField.ToString, sFieldValue, LlFieldType.Text)
                             End Try
-                            '<#4620 17.07.2019
                         Else
                             LL.Fields.Add(strNameOfField.ToString, sFieldValue, LlFieldType.Text)
                         End If
@@ -962,11 +940,10 @@ Partial Public Class frmPrintCert
                     ElseIf strNameOfField.ToString = "Calibration_Points.Switches.SETEXPANDEDUNCERTAINTY" Then
                         If sFieldValue <> "" Then
 
-                            '#4620 17.02.2019 Use Value-function
+                            ' Use Value-function
                             Dim ExpUtmp As New ValtaRa.Value(sFieldValue, _bRoundAwayFromZero)
                             If ExpUtmp.Resolution > nSetModUncDigits Then ExpUtmp.Resolution = nSetModUncDigits
                             LL.Fields.Add(strNameOfField.ToString, ExpUtmp.Reading.ToString(SetFormatStringByResolution(ExpUtmp.Resolution)), LlFieldType.Text)
-                            '<#4620 17.02.2019
 
 
                         Else
@@ -975,11 +952,10 @@ Partial Public Class frmPrintCert
                     ElseIf strNameOfField.ToString = "Calibration_Points.Switches.RESETEXPANDEDUNCERTAINTY" Then
                         If sFieldValue <> "" Then
 
-                            '#4620 17.02.2019 Use Value-function
+                            ' Use Value-function
                             Dim ExpUtmp As New ValtaRa.Value(sFieldValue, _bRoundAwayFromZero)
                             If ExpUtmp.Resolution > nResetModUncDigits Then ExpUtmp.Resolution = nResetModUncDigits
                             LL.Fields.Add(strNameOfField.ToString, ExpUtmp.Reading.ToString(SetFormatStringByResolution(ExpUtmp.Resolution)), LlFieldType.Text)
-                            '<#4620 17.02.2019
 
 
                         Else
@@ -990,11 +966,10 @@ Partial Public Class frmPrintCert
                             If PropertyResolutionExists(strNameOfField.ToString, nOmitValRes, ResultArray) Then
                                 LL.Fields.Add(strNameOfField.ToString, Value.FormatByResolution(dataRecord.Value, nOmitValRes, _bRoundAwayFromZero), LlFieldType.Text)
                             Else
-                                '#4620 17.07.2019 Use Value-function
+                                ' Use Value-function
                                 Dim StdDev As New ValtaRa.Value(sFieldValue, _bRoundAwayFromZero)
                                 If StdDev.Resolution > 5 Then StdDev.Resolution = 5
                                 LL.Fields.Add(strNameOfField.ToString, StdDev.Reading.ToString(SetFormatStringByResolution(StdDev.Resolution)), LlFieldType.Text)
-                                '#4620 17.07.2019
                             End If
                         Else
                             LL.Fields.Add(strNameOfField.ToString, sFieldValue, LlFieldType.Text)
@@ -1005,11 +980,10 @@ Partial Public Class frmPrintCert
                             If PropertyResolutionExists(strNameOfField.ToString, nOmitValRes, ResultArray) Then
                                 LL.Fields.Add(strNameOfField.ToString, Value.FormatByResolution(dataRecord.Value, nOmitValRes, _bRoundAwayFromZero), LlFieldType.Text)
                             Else
-                                '#4620 17.07.2019 Use Value-function
+                                ' Use Value-function
                                 Dim StdDev As New ValtaRa.Value(sFieldValue, _bRoundAwayFromZero)
                                 If StdDev.Resolution > 5 Then StdDev.Resolution = 5
                                 LL.Fields.Add(strNameOfField.ToString, StdDev.Reading.ToString(SetFormatStringByResolution(StdDev.Resolution)), LlFieldType.Text)
-                                '#4620 17.07.2019
                             End If
                         Else
                             LL.Fields.Add(strNameOfField.ToString, sFieldValue, LlFieldType.Text)
@@ -1019,11 +993,10 @@ Partial Public Class frmPrintCert
                             If PropertyResolutionExists(strNameOfField.ToString, nOmitValRes, ResultArray) Then
                                 LL.Fields.Add(strNameOfField.ToString, Value.FormatByResolution(dataRecord.Value, nOmitValRes, _bRoundAwayFromZero), LlFieldType.Text)
                             Else
-                                '#4620 17.07.2019 Use Value-function
+                                ' Use Value-function
                                 Dim StdDev As New ValtaRa.Value(sFieldValue, _bRoundAwayFromZero)
                                 If StdDev.Resolution > 5 Then StdDev.Resolution = 5
                                 LL.Fields.Add(strNameOfField.ToString, StdDev.Reading.ToString(SetFormatStringByResolution(StdDev.Resolution)), LlFieldType.Text)
-                                '<#4620 17.02.2019
                             End If
                         Else
                             LL.Fields.Add(strNameOfField.ToString, sFieldValue, LlFieldType.Text)
@@ -1033,11 +1006,10 @@ Partial Public Class frmPrintCert
                             If PropertyResolutionExists(strNameOfField.ToString, nOmitValRes, ResultArray) Then
                                 LL.Fields.Add(strNameOfField.ToString, Value.FormatByResolution(dataRecord.Value, nOmitValRes, _bRoundAwayFromZero), LlFieldType.Text)
                             Else
-                                '#4620 17.02.2019 Use Value-function
+                                ' Use Value-function
                                 Dim DeadBand As New ValtaRa.Value(sFieldValue, _bRoundAwayFromZero)
                                 If DeadBand.Resolution > 5 Then DeadBand.Resolution = 5
                                 LL.Fields.Add(strNameOfField.ToString, DeadBand.Reading.ToString(SetFormatStringByResolution(DeadBand.Resolution)), LlFieldType.Text)
-                                '<#4620 17.02.2019
                             End If
                         Else
                             LL.Fields.Add(strNameOfField.ToString, sFieldValue, LlFieldType.Text)
@@ -1053,30 +1025,30 @@ Partial Public Class frmPrintCert
                             If Not dataRecord.Value Is Nothing AndAlso dataRecord.Value.ToString.Length > 0 Then
                                 'Apply resolution from table Property_Resolutions
                                 If PropertyResolutionExists(strNameOfField.ToString, nOmitValRes, ResultArray) Then
-                                    LL.Fields.Add(strNameOfField.ToString & "_STRING", Value.FormatByResolution(dataRecord.Value, nOmitValRes, _bRoundAwayFromZero), LlFieldType.Text) '#4723 06.06.2019
+                                    LL.Fields.Add(strNameOfField.ToString & "_STRING", Value.FormatByResolution(dataRecord.Value, nOmitValRes, _bRoundAwayFromZero), LlFieldType.Text)
 
 
                                 Else
                                     If Not CLB_ERRORRESOLUTIONCODE = Nothing Then
-                                        LL.Fields.Add(strNameOfField.ToString & "_STRING", Value.FormatByResolution(dataRecord.Value, CInt(CLB_ERRORRESOLUTIONCODE), _bRoundAwayFromZero), LlFieldType.Text) '#4723 06.06.2019
+                                        LL.Fields.Add(strNameOfField.ToString & "_STRING", Value.FormatByResolution(dataRecord.Value, CInt(CLB_ERRORRESOLUTIONCODE), _bRoundAwayFromZero), LlFieldType.Text)
                                     Else
-                                        LL.Fields.Add(strNameOfField.ToString & "_STRING", Value.FormatByResolution(dataRecord.Value, 5, _bRoundAwayFromZero), LlFieldType.Text) '#4723 06.06.2019
+                                        LL.Fields.Add(strNameOfField.ToString & "_STRING", Value.FormatByResolution(dataRecord.Value, 5, _bRoundAwayFromZero), LlFieldType.Text)
                                     End If
 
                                 End If
 
                             Else
                                 If Not CLB_ERRORRESOLUTIONCODE = Nothing Then
-                                    LL.Fields.Add(strNameOfField.ToString & "_STRING", Value.FormatByResolution(sFieldValue, CInt(CLB_ERRORRESOLUTIONCODE), _bRoundAwayFromZero), LlFieldType.Text) '#4723 06.06.2019
+                                    LL.Fields.Add(strNameOfField.ToString & "_STRING", Value.FormatByResolution(sFieldValue, CInt(CLB_ERRORRESOLUTIONCODE), _bRoundAwayFromZero), LlFieldType.Text)
                                 Else
-                                    LL.Fields.Add(strNameOfField.ToString & "_STRING", Value.FormatByResolution(sFieldValue, 5, _bRoundAwayFromZero), LlFieldType.Text) '#4723 06.06.2019
+                                    LL.Fields.Add(strNameOfField.ToString & "_STRING", Value.FormatByResolution(sFieldValue, 5, _bRoundAwayFromZero), LlFieldType.Text)
                                 End If
                             End If
                         Else
                             LL.Fields.Add(strNameOfField.ToString & "_STRING", sFieldValue, LlFieldType.Text)
                         End If
 
-                        'Weighing Instrument calculation fields, #3155
+                        'Weighing Instrument calculation fields
 
                     ElseIf strNameOfField.ToString = "Calibration_Points.Weighing_Instruments.INPUT" Then
                         If sFieldValue <> "" Then
@@ -1120,7 +1092,7 @@ Partial Public Class frmPrintCert
 
                             If Not dataRecord.Value Is Nothing AndAlso dataRecord.Value.ToString.Length > 0 Then
 
-                                LL.Fields.Add(strNameOfField.ToString, Value.FormatByResolution(dataRecord.Value, nUncIMR, _bRoundAwayFromZero) & CurveStability, LlFieldType.Text) '#4255 2018-12-13
+                                LL.Fields.Add(strNameOfField.ToString, Value.FormatByResolution(dataRecord.Value, nUncIMR, _bRoundAwayFromZero) & CurveStability, LlFieldType.Text)
 
                             Else
                                 LL.Fields.Add(strNameOfField.ToString, Value.FormatByResolution(sFieldValue, nUncIMR, _bRoundAwayFromZero), LlFieldType.Text)
@@ -1151,9 +1123,9 @@ Partial Public Class frmPrintCert
                                 If Not dataRecord.Value Is Nothing AndAlso dataRecord.Value.ToString.Length > 0 Then
 
 
-                                    LL.Fields.Add(strNameOfField.ToString & "_STRING", Value.FormatByResolution(dataRecord.Value, 3, _bRoundAwayFromZero), LlFieldType.Text) '#4723 06.06.2019
+                                    LL.Fields.Add(strNameOfField.ToString & "_STRING", Value.FormatByResolution(dataRecord.Value, 3, _bRoundAwayFromZero), LlFieldType.Text)
                                 Else
-                                    LL.Fields.Add(strNameOfField.ToString & "_STRING", Value.FormatByResolution(sFieldValue, 3, _bRoundAwayFromZero), LlFieldType.Text) '#4723 06.06.2019
+                                    LL.Fields.Add(strNameOfField.ToString & "_STRING", Value.FormatByResolution(sFieldValue, 3, _bRoundAwayFromZero), LlFieldType.Text)
                                 End If
                             End If
 
@@ -1164,11 +1136,10 @@ Partial Public Class frmPrintCert
                     ElseIf strNameOfField.ToString = "Calibration_Points.Weighing_Instruments.IUNCERT" Then
                         If sFieldValue <> "" Then
 
-                            '#4620 17.02.2019 Use Value-function
+                            ' Use Value-function
                             Dim UncI As New ValtaRa.Value(sFieldValue, _bRoundAwayFromZero)
                             If UncI.Resolution > nInIntvUnitUncDigits Then UncI.Resolution = nInIntvUnitUncDigits
                             LL.Fields.Add(strNameOfField.ToString, UncI.Reading.ToString(SetFormatStringByResolution(UncI.Resolution)), LlFieldType.Text)
-                            '<#4620 17.02.2019
 
                         Else
 
@@ -1178,11 +1149,10 @@ Partial Public Class frmPrintCert
                     ElseIf strNameOfField.ToString = "Calibration_Points.Weighing_Instruments.OUNCERT" Then
                         If sFieldValue <> "" Then
 
-                            '#4620 17.07.2019 Use Value-function
+                            ' Use Value-function
                             Dim UncO As New ValtaRa.Value(sFieldValue, _bRoundAwayFromZero)
                             If UncO.Resolution > nOutIntvUnitUncDigits Then UncO.Resolution = nOutIntvUnitUncDigits
                             LL.Fields.Add(strNameOfField.ToString, UncO.Reading.ToString(SetFormatStringByResolution(UncO.Resolution)), LlFieldType.Text)
-                            '<#4620 17.07.2019
 
                         Else
                             LL.Fields.Add(strNameOfField.ToString, sFieldValue, LlFieldType.Text)
@@ -1231,11 +1201,10 @@ Partial Public Class frmPrintCert
 
                         If sFieldValue <> "" Then
 
-                            '#4620 17.07.2019 Use Value-function
+                            ' Use Value-function
                             Dim WeighU As New ValtaRa.Value(sFieldValue, _bRoundAwayFromZero)
                             If WeighU.Resolution > nInIntvUnitUncDigits Then WeighU.Resolution = nInIntvUnitUncDigits
                             LL.Fields.Add(strNameOfField.ToString, WeighU.Reading.ToString(SetFormatStringByResolution(WeighU.Resolution)), LlFieldType.Text)
-                            '<#4620 17.07.2019
                         Else
                             LL.Fields.Add(strNameOfField.ToString, sFieldValue, LlFieldType.Text)
                         End If
@@ -1365,12 +1334,12 @@ Partial Public Class frmPrintCert
                             ' ShowDateTimeWithUTCOffset as DateTime.MinValue. Every field
                             ' whose name contains REPEATTIME gets this text, and bShowDate
                             ' selects the date-only form.
-                            LL.Fields.Add(strNameOfField.ToString & "_STRING", DateTimeHandler.ShowDateTimeWithUTCOffset(CType(dTime, DateTime), CType(dtUtcTime, DateTime?), _showUTCOffset, bShowDate), LlFieldType.Text)    '#3886 2018-05-02
+                            LL.Fields.Add(strNameOfField.ToString & "_STRING", DateTimeHandler.ShowDateTimeWithUTCOffset(CType(dTime, DateTime), CType(dtUtcTime, DateTime?), _showUTCOffset, bShowDate), LlFieldType.Text)
 
-                        ElseIf strNameOfField.ToString = "Signature.SIGNTIME" Then                       '#4319 22.02.2018 'add print utc offset for accreditation
+                        ElseIf strNameOfField.ToString = "Signature.SIGNTIME" Then                       ' add print utc offset for accreditation
                             ' The signature time always passes False for date-only and uses
                             ' its own UTC time from SIGNUTCTIME, not UTCTIME.
-                            LL.Fields.Add(strNameOfField.ToString & "_STRING", DateTimeHandler.ShowDateTimeWithUTCOffset(CType(dTime, DateTime), CType(dtUtcSIGNTime, DateTime?), _showUTCOffset, False), LlFieldType.Text) '#4319 22.02.2018 'add print utc offset for accreditation
+                            LL.Fields.Add(strNameOfField.ToString & "_STRING", DateTimeHandler.ShowDateTimeWithUTCOffset(CType(dTime, DateTime), CType(dtUtcSIGNTime, DateTime?), _showUTCOffset, False), LlFieldType.Text) ' add print utc offset for accreditation
 
                         End If
                     Else
@@ -1388,8 +1357,6 @@ Partial Public Class frmPrintCert
                 ' empty text and the "-VALUE-" and "-Text-" placeholders unchanged.
                 Case Else
 
-                    '#4286 2018-11-30 >
-                    '#4775 2019-10-10 >  
                     If strNameOfField.ToString = "Calibration_Points.Process_Instruments.ICAL_INTERVALUNIT" Or strNameOfField.ToString = "Calibration_Points.Switches.SETCAL_INTERVALUNIT" Then
 
                         If Not sFieldValue = "" And Not sFieldValue = "-VALUE-" And Not sFieldValue = "-Text-" Then
@@ -1469,13 +1436,12 @@ Partial Public Class frmPrintCert
                             LL.Fields.Add(strNameOfField.ToString, sFieldValue, LlFieldType.Text)
                         End If
 
-                        '#4775 2019-10-10 <
                     ElseIf strNameOfField.ToString = "Calibration_Points.Process_Instruments.IMODULEUNCERTAINTY" Then
 
                         If Not sFieldValue = "" And Not sFieldValue = "-VALUE-" And Not sFieldValue = "-Text-" Then
                             Try
 
-                                '#4620 18.07.2019 Check for ';' insert if list is given
+                                ' Check for ';' insert if list is given
                                 If sFieldValue.Contains(";") = True Then
                                     ' A ";" separated list is reformatted item by item with
                                     ' the same digit limit as a single value.
@@ -1485,13 +1451,11 @@ Partial Public Class frmPrintCert
 
                                     LL.Fields.Add(strNameOfField.ToString, sNewList, LlFieldType.Text)
                                 Else
-                                    '<#4620 17.07.2019
                                     Dim Modincer As New ValtaRa.Value(sFieldValue, _bRoundAwayFromZero)
 
                                     If Modincer.Resolution > nInIntvUnitUncDigits Then Modincer.Resolution = nInIntvUnitUncDigits
 
                                     LL.Fields.Add(strNameOfField.ToString, Modincer.Reading.ToString(SetFormatStringByResolution(Modincer.Resolution)), LlFieldType.Text)
-                                    '#4620 17.07.2019
 
                                 End If
 
@@ -1502,21 +1466,19 @@ Partial Public Class frmPrintCert
                             LL.Fields.Add(strNameOfField.ToString, sFieldValue, LlFieldType.Text)
                         End If
 
-                        '#4775 2019-10-10 add condition 27.10.2019
                     ElseIf strNameOfField.ToString = "Calibration_Points.Process_Instruments.OMODULEUNCERTAINTY" Then
 
                         If Not sFieldValue = "" And Not sFieldValue = "-VALUE-" And Not sFieldValue = "-Text-" Then
                             Try
 
-                                '#4620 18.07.2019 Check for ';' insert if list is given
+                                ' Check for ';' insert if list is given
                                 If sFieldValue.Contains(";") = True Then
                                     Dim sNewList As String = ""
-                                    sNewList = ReCreateListUsingResolution(sFieldValue, ";", nOutIntvUnitUncDigits, _bRoundAwayFromZero)  '#4775 2019-10-10
+                                    sNewList = ReCreateListUsingResolution(sFieldValue, ";", nOutIntvUnitUncDigits, _bRoundAwayFromZero)
                                     LL.Fields.Add(strNameOfField.ToString, sNewList, LlFieldType.Text)
                                 Else
-                                    '<#4620 17.07.2019
                                     Dim OutMod As New ValtaRa.Value(sFieldValue, _bRoundAwayFromZero)
-                                    If OutMod.Resolution > nOutIntvUnitUncDigits Then OutMod.Resolution = nOutIntvUnitUncDigits                   '#4775 2019-10-10
+                                    If OutMod.Resolution > nOutIntvUnitUncDigits Then OutMod.Resolution = nOutIntvUnitUncDigits
                                     LL.Fields.Add(strNameOfField.ToString, OutMod.Reading.ToString(SetFormatStringByResolution(OutMod.Resolution)), LlFieldType.Text)
                                 End If
 
@@ -1532,19 +1494,17 @@ Partial Public Class frmPrintCert
                         If Not sFieldValue = "" And Not sFieldValue = "-VALUE-" And Not sFieldValue = "-Text-" Then
 
                             Try
-                                '#4620 18.07.2019 Check for ';' insert if list is given
+                                ' Check for ';' insert if list is given
                                 If sFieldValue.Contains(";") = True Then
                                     Dim sNewList As String = ""
                                     sNewList = ReCreateListUsingResolution(sFieldValue, ";", nSetModUncDigits, _bRoundAwayFromZero)
                                     LL.Fields.Add(strNameOfField.ToString, sNewList, LlFieldType.Text)
 
                                 Else
-                                    '<#4620 17.07.2019
                                     Dim SetModincer As New ValtaRa.Value(sFieldValue, _bRoundAwayFromZero)
-                                    If SetModincer.Resolution > nSetModUncDigits Then SetModincer.Resolution = nSetModUncDigits                       '#4506 19.02.2019
+                                    If SetModincer.Resolution > nSetModUncDigits Then SetModincer.Resolution = nSetModUncDigits
 
                                     LL.Fields.Add(strNameOfField.ToString, SetModincer.Reading.ToString(SetFormatStringByResolution(SetModincer.Resolution)), LlFieldType.Text)
-                                    '#4620 17.07.2019
                                 End If
 
                             Catch
@@ -1559,19 +1519,17 @@ Partial Public Class frmPrintCert
                         If Not sFieldValue = "" And Not sFieldValue = "-VALUE-" And Not sFieldValue = "-Text-" Then
 
                             Try
-                                '#4620 18.07.2019 Check for ';' insert if list is given
+                                ' Check for ';' insert if list is given
                                 If sFieldValue.Contains(";") = True Then
                                     Dim sNewList As String = ""
                                     sNewList = ReCreateListUsingResolution(sFieldValue, ";", nResetModUncDigits, _bRoundAwayFromZero)
                                     LL.Fields.Add(strNameOfField.ToString, sNewList, LlFieldType.Text)
                                 Else
 
-                                    '<#4620 17.07.2019
                                     Dim ResetModincer As New ValtaRa.Value(sFieldValue, _bRoundAwayFromZero)
-                                    If ResetModincer.Resolution > nResetModUncDigits Then ResetModincer.Resolution = nResetModUncDigits                       '#4506 19.02.2019
+                                    If ResetModincer.Resolution > nResetModUncDigits Then ResetModincer.Resolution = nResetModUncDigits
 
                                     LL.Fields.Add(strNameOfField.ToString, ResetModincer.Reading.ToString(SetFormatStringByResolution(ResetModincer.Resolution)), LlFieldType.Text)
-                                    '<#4620 17.07.2019
                                 End If
 
                             Catch
@@ -1580,11 +1538,9 @@ Partial Public Class frmPrintCert
                         Else
                             LL.Fields.Add(strNameOfField.ToString, sFieldValue, LlFieldType.Text)
                         End If
-                        '<#4286 2018-11-30
 
-                        '#4507 20.02.2019 >
                     ElseIf strNameOfField.ToString = "Calibration_Points.Process_Instruments.ADDITIONALERRORSTATUS" Or strNameOfField.ToString = "Calibration_Points.Switches.ADDITIONALERRORSTATUS" Then
-                        If Not sFieldValue = "" And Not sFieldValue = "-VALUE-" And Not sFieldValue = "-Text-" Then  '#4506 19.02.2019
+                        If Not sFieldValue = "" And Not sFieldValue = "-VALUE-" And Not sFieldValue = "-Text-" Then
                             ' The field's own value is replaced by sAdditionalStatTxt, so an
                             ' unrecognised code prints as empty text.
                             LL.Fields.Add(strNameOfField.ToString, sAdditionalStatTxt, LlFieldType.Text)
@@ -1592,7 +1548,6 @@ Partial Public Class frmPrintCert
 
                             LL.Fields.Add(strNameOfField.ToString, sFieldValue, LlFieldType.Text)
                         End If
-                        '<#4507 20.02.2019
                     Else
 
                         LL.Fields.Add(strNameOfField.ToString, sFieldValue, LlFieldType.Text)
@@ -1600,7 +1555,7 @@ Partial Public Class frmPrintCert
 
             End Select
 
-            ' Inform the user if a resolution error occured                 '#3436 2018-11-06
+            ' Inform the user if a resolution error occured
             If (nErr <> 0) Then
                 sCaption = LangMan.GetuniversalText("print_error_caption", "Print error")
                 Dim sErrMsg As String = LangMan.GetDialogText("print_error_dialog", "Error defining field: %1", strNameOfField.ToString)
@@ -1615,7 +1570,6 @@ Partial Public Class frmPrintCert
             ' record.
             If Not e.IsDesignMode Then
 
-                '#728 30.07.2014
                 'calculate the index of current result item
                 'the index starts at 1
                 nCurResultItem += 1
@@ -1670,7 +1624,6 @@ Partial Public Class frmPrintCert
                     ' Reset current result item index for next paging loop
                     nCurResultItem = 0
                 End If
-                '<#728
 
             End If
 
@@ -1679,7 +1632,7 @@ Partial Public Class frmPrintCert
 
         If e.IsDesignMode Then
             ' The label gets back the text saved before the loop.
-            LblLayoutDesc.Text = sLayoutDescText      '#3867 2018-05-14 restore text
+            LblLayoutDesc.Text = sLayoutDescText      ' restore text
             ProgressBar1.Hide()
             ProgressBar1.SendToBack()
         End If
