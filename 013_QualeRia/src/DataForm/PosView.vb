@@ -781,7 +781,6 @@ Partial Public Class PosView
         ' and if a modification is needed caused by ADV decision this last
         ' modification is done inside the View, away from the core. 
         ' But QueryDev is still enhanced with GIVErro.Init() core internals.
-        ' See issue fb 2977
 
         If Not (QueryToExecute Is Nothing) AndAlso TypeOf QueryToExecute Is Position.QueryPosBase Then
             ' The check state, including Indeterminate, goes to the position or device query. A

@@ -119,7 +119,7 @@ namespace Vellelia.CWSI.Infrastructure.Adapter.CommonInterface.ValueResolvers.CW
                 var xmtrInstrument = sourceResult.Instrument as DordaLixInterface.InstrumentXmtr;
                 var switchInstrument = sourceResult.Instrument as DordaLixInterface.InstrumentSwitch;
 
-                // Set wire count value to each point if it was found from calibration. (#51481)
+                // Set wire count value to each point if it was found from calibration.
                 if (xmtrInstrument != null)
                 {
                     // The wire count is copied onto each point only for an RTD block measured by
