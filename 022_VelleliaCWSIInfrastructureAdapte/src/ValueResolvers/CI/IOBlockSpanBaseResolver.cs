@@ -267,8 +267,7 @@ namespace Vellelia.CWSI.Infrastructure.Adapter.CommonInterface.ValueResolvers.CI
 
             // Mass blocks carry no type-specific settings; only the shared fields set by the
             // caller apply.
-            var ioBlockMass = new DordaLixInterface.IOBlockMass();
-            return ioBlockMass;
+            return new DordaLixInterface.IOBlockMass();
         }
 
         /// <summary>
