@@ -238,7 +238,7 @@ Partial Public Class frmPrintReport
             ' sDefineErr always holds the value text, or "" when the value is Nothing. In design
             ' mode it may be replaced by a sample below.
             If Not rec.Value Is Nothing Then
-                sDefineErr = CStr(rec.Value.ToString())
+                sDefineErr = rec.Value.ToString()
             Else
                 sDefineErr = ""
             End If
@@ -1233,7 +1233,7 @@ Partial Public Class frmPrintReport
                 Case "System.DateTime"
                     ' Date fields are sent as an OLE date from DateToJulian. Only the six time
                     ' fields below also get a _STRING with the time-zone offset.
-                    If Not rec.Value Is Nothing AndAlso CStr(rec.Value.ToString()) <> "" Then
+                    If Not rec.Value Is Nothing AndAlso rec.Value.ToString() <> "" Then
                         ' CDate parses a string value with the current culture, and a DateTime
                         ' value is passed through.
                         tmpDateTime = CDate(rec.Value)

@@ -160,7 +160,7 @@ Public Class CalModuleView
         ' Accessibility is written only when the list string differs from the stored one, so an
         ' unchanged list causes no save.
         If Not currentAccessibility.Equals(newAccessibility) Then
-            CalibModuleViewData1.SaveModuleAccessibility(newAccessibilityListCode, addFlag, CStr(Me.lblAccessibility.Text), currentAccessibility, newAccessibility)
+            CalibModuleViewData1.SaveModuleAccessibility(newAccessibilityListCode, addFlag, Me.lblAccessibility.Text, currentAccessibility, newAccessibility)
 
         End If
 

@@ -195,14 +195,14 @@ Namespace DataForm
                 ' separate control. Whatever precision the user enters becomes the resolution on
                 ' save.
                 If Trim(txtMinimumWeightErrorLimit.Text).Length > 0 Then
-                    Dim newValue As New Value(CStr(txtMinimumWeightErrorLimit.Text), ValtaRa.Value.UseAwayFromZeroRounding)
+                    Dim newValue As New Value(txtMinimumWeightErrorLimit.Text, ValtaRa.Value.UseAwayFromZeroRounding)
                     Return newValue.Resolution
                 Else
                     Return ""
                 End If
             ElseIf sTable = "CALPROCEDURE" And sField = "SCAREPACCURACYLIMITRESOL" Then
                 If Trim(txtScaRepeabilityAccuracyLimit.Text).Length > 0 Then
-                    Dim newValue = New Value(CStr(txtScaRepeabilityAccuracyLimit.Text), ValtaRa.Value.UseAwayFromZeroRounding)
+                    Dim newValue = New Value(txtScaRepeabilityAccuracyLimit.Text, ValtaRa.Value.UseAwayFromZeroRounding)
                     Return newValue.Resolution
                 Else
                     Return ""

@@ -150,7 +150,7 @@ Partial Public Class DevView
         Me.DocumentLinkView.BxUpdateFromSource()
         MyBase.CreateNew()
         Me.SetAccessibilityPermission()
-        Me._origIsActive = CType(Me.chkActiveDev.Checked, Boolean)
+        Me._origIsActive = Me.chkActiveDev.Checked
         DevViewData1.UpdateProcedureActivation(False)
         If Talbedex.Session.AppSettings.AuditTrail.ElectronicSignature Then
             ' A new device has no code yet, so the signature view is loaded for code 0.
@@ -164,7 +164,7 @@ Partial Public Class DevView
         MyBase.BeginEdit()
         ' This is the reference value used by chkActiveDev_CheckedChanged and EndEdit to detect
         ' a change of activation.
-        Me._origIsActive = CType(Me.chkActiveDev.Checked, Boolean)
+        Me._origIsActive = Me.chkActiveDev.Checked
         DevViewData1.UpdateProcedureActivation(False)
 
         Me.SetAccessibilityPermission()

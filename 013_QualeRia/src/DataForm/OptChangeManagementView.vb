@@ -87,10 +87,10 @@ Public Class OptChangeManagementView
 
         ' Non-numeric text leaves the method at once, so nothing is logged or stored for any
         ' setting. Empty text becomes the default of 90.
-        If CStr(Me.txtReviewPeriod.Text).Length > 0 And Not IsNumeric(CStr(Me.txtReviewPeriod.Text)) Then
+        If Me.txtReviewPeriod.Text.Length > 0 And Not IsNumeric(Me.txtReviewPeriod.Text) Then
             Exit Sub
         Else
-            If CStr(Me.txtReviewPeriod.Text).Length = 0 Then
+            If Me.txtReviewPeriod.Text.Length = 0 Then
                 Me.txtReviewPeriod.Text = "90"
             End If
         End If
@@ -202,7 +202,7 @@ Public Class OptChangeManagementView
         'assign a review Due date from control. It could be Nothing
         If IsDate(Me.DtReviewDueDate.Text) Then
             Talbedex.Session.AppSettings.AuditTrail.ReviewDueDate = CDate(Me.DtReviewDueDate.Text)
-        ElseIf CStr(Me.DtReviewDueDate.Text).Length = 0 Then
+        ElseIf Me.DtReviewDueDate.Text.Length = 0 Then
             ' Empty text clears the due date. Other non-date text was already emptied above.
             Talbedex.Session.AppSettings.AuditTrail.ReviewDueDate = Nothing
         End If
@@ -287,7 +287,7 @@ Public Class OptChangeManagementView
 
         ' Period must be numeric and within 0 to 32767 (Short.MaxValue), the same range that
         ' txtReviewPeriod_Validating enforces.
-        If CStr(Me.lblDtLastReviewDate.Text).Length = 0 Or Not IsDate(Me.lblDtLastReviewDate.Text) _
+        If Me.lblDtLastReviewDate.Text.Length = 0 Or Not IsDate(Me.lblDtLastReviewDate.Text) _
                 Or Not IsNumeric(Me.txtReviewPeriod.Text) Or Val(Me.txtReviewPeriod.Text) < 0 Or Val(Me.txtReviewPeriod.Text) > Short.MaxValue Then
             Exit Sub
         End If
@@ -312,7 +312,7 @@ Public Class OptChangeManagementView
             Exit Sub
         End If
 
-        If CStr(Me.lblDtLastReviewDate.Text).Length = 0 Or Not IsDate(Me.lblDtLastReviewDate.Text) _
+        If Me.lblDtLastReviewDate.Text.Length = 0 Or Not IsDate(Me.lblDtLastReviewDate.Text) _
                 Or Not IsNumeric(Me.txtReviewPeriod.Text) Or Val(Me.txtReviewPeriod.Text) < 0 Or Val(Me.txtReviewPeriod.Text) > Short.MaxValue Then
             Exit Sub
         End If
@@ -332,7 +332,7 @@ Public Class OptChangeManagementView
     ''' becomes 90 on save.
     ''' </summary>
     Private Sub txtReviewPeriod_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtReviewPeriod.Validating
-        If CStr(Me.txtReviewPeriod.Text).Length > 0 And (Not IsNumeric(Me.txtReviewPeriod.Text) _
+        If Me.txtReviewPeriod.Text.Length > 0 And (Not IsNumeric(Me.txtReviewPeriod.Text) _
                 Or Val(Me.txtReviewPeriod.Text) < 0 Or Val(Me.txtReviewPeriod.Text) > Short.MaxValue) Then
             Dim DialogText As String = TalbedexLang.LangMan.GetuniversalText("invalid_data", "Invalid Data")
             Dim ErrorMessage As String = TalbedexLang.LangMan.GetDialogText("wrong_data", "Wrong data! The data entered in field can't be formatted to correct type.")
@@ -345,7 +345,7 @@ Public Class OptChangeManagementView
     ''' Empty text is allowed and means no due date.
     ''' </summary>
     Private Sub DtReviewDueDate_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles DtReviewDueDate.Validating
-        If CStr(Me.DtReviewDueDate.Text).Length > 0 And Not IsDate(Me.DtReviewDueDate.Text) Then
+        If Me.DtReviewDueDate.Text.Length > 0 And Not IsDate(Me.DtReviewDueDate.Text) Then
             Dim DialogText As String = TalbedexLang.LangMan.GetuniversalText("invalid_data", "Invalid Data")
             Dim ErrorMessage As String = TalbedexLang.LangMan.GetDialogText("wrong_data", "Wrong data! The data entered in field can't be formatted to correct type.")
             MessageBox.Show(Me, ErrorMessage, DialogText, MessageBoxButtons.OK, MessageBoxIcon.Error)
