@@ -66,7 +66,7 @@ Partial Public Class ReportServices
                                 Else
                                     ' The offset uses this row's RANGE0, while the subtracted low
                                     ' end is the _rangelow field, not the row value.
-                                    resultPoint = New ValtaRa.Value(rangelow + slope * ValtaRa.TrFunction.PowN2((CDbl(dbReader("POINTVALUE")) - Me._rangelow), CType(transformType, ValtaRa.Constants.TrFunTypes)), round)
+                                    resultPoint = New ValtaRa.Value(rangelow + slope * ValtaRa.TrFunction.PowN2((CDbl(dbReader("POINTVALUE")) - Me._rangelow), transformType), round)
                                 End If
                                 resultPoint.Resolution = CInt(dbReader("POINTRESOLUTION"))
                                 pointStrings.Add(resultPoint.ToString)
@@ -95,7 +95,7 @@ Partial Public Class ReportServices
                                 resultPoint = New ValtaRa.Value(CDbl(dbReader("POINTVALUE")), round)
                                 ' Input branches use Pow2N and output branches use PowN2; keep
                                 ' that pairing when adding a case.
-                                resultPoint = New ValtaRa.Value(rangelow + slope * ValtaRa.TrFunction.Pow2N((CDbl(dbReader("POINTVALUE")) - Me._rangelow), CType(transformType, ValtaRa.Constants.TrFunTypes)), round)
+                                resultPoint = New ValtaRa.Value(rangelow + slope * ValtaRa.TrFunction.Pow2N((CDbl(dbReader("POINTVALUE")) - Me._rangelow), transformType), round)
                                 resultPoint.Resolution = CInt(dbReader("POINTRESOLUTION"))
                                 pointStrings.Add(resultPoint.ToString)
                                 If Not IsDBNull(dbReader("REMARK")) Then
@@ -168,7 +168,7 @@ Partial Public Class ReportServices
                                 Else
                                     ' Here the transform takes the raw point value with no
                                     ' _rangelow offset, then maps it into the first row's range.
-                                    outpoint = New ValtaRa.Value(range0 + span * ValtaRa.TrFunction.PowN2((CDbl(dbReader("POINTVALUE"))), CType(transformType, ValtaRa.Constants.TrFunTypes)), round)
+                                    outpoint = New ValtaRa.Value(range0 + span * ValtaRa.TrFunction.PowN2((CDbl(dbReader("POINTVALUE"))), transformType), round)
                                 End If
                                 ' The transformed value takes the resolution of the linearly
                                 ' scaled point, not one of its own.
@@ -218,7 +218,7 @@ Partial Public Class ReportServices
                                 tempOutputValue = New ValtaRa.Value(CDbl(dbReader("POINTVALUE")), round)
                                 ' The reported input value comes from the transform over the first
                                 ' row's range, not from the linear scaling above.
-                                tempOutputValue = New ValtaRa.Value(range0 + span * ValtaRa.TrFunction.Pow2N(CDbl(dbReader("POINTVALUE")), CType(transformType, ValtaRa.Constants.TrFunTypes)), round)
+                                tempOutputValue = New ValtaRa.Value(range0 + span * ValtaRa.TrFunction.Pow2N(CDbl(dbReader("POINTVALUE")), transformType), round)
                                 tempOutputValue.Resolution = resultPoint.Resolution
                                 pointStrings.Add(tempOutputValue.ToString)
                                 If Not IsDBNull(dbReader("REMARK")) Then

@@ -635,7 +635,7 @@ Public Class DbhAuditTrail
     ''' </summary>
     Private Function GetReviewedUserName(ByVal reviewedBy As String, ByVal reviewTime As Date, ByRef reader As IDataReader) As String
         If Not reader("REVIEWUTCTIME") Is DBNull.Value Then
-            Return reviewedBy & " " & DateTimeHandler.ShowDateTimeWithUTCOffset(CType(reviewTime, Date), CType(reader("REVIEWUTCTIME"), Date), _getShowUtcOffset())
+            Return reviewedBy & " " & DateTimeHandler.ShowDateTimeWithUTCOffset(reviewTime, CType(reader("REVIEWUTCTIME"), Date), _getShowUtcOffset())
         Else
             Return reviewedBy & " " & reviewTime.ToString
         End If

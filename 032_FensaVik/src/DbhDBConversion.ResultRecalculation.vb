@@ -1179,7 +1179,7 @@ Partial Public Class DbhDBConversion
                                 ' The point is added first and then fetched with LastPoint.
                                 ' The cast requires a switch function's ResultPoints to be a
                                 ' ResultPointsListSwitch.
-                                calRepeatResult.ResultPoints.Add(New ValtaRa.ResultPointSwitch(CType(eventResult, ValtaRa.EventResult)))
+                                calRepeatResult.ResultPoints.Add(New ValtaRa.ResultPointSwitch(eventResult))
                                 switchResultPoint = CType(calRepeatResult.ResultPoints, ValtaRa.ResultPointsListSwitch).LastPoint
                                 ' Remark carries the result row's CODE as text. The UPDATE
                                 ' further down turns it back into the row key with CInt, so
@@ -1231,7 +1231,7 @@ Partial Public Class DbhDBConversion
                             dataReader = cmdSelectRegularResultPoint.ExecuteReader(CommandBehavior.SingleResult)
                             Do While dataReader.Read
                                 Dim regularResultPoint As ValtaRa.ResultPointXmtr
-                                calRepeatResult.ResultPoints.Add(New ValtaRa.ResultPointXmtr(CType(eventResult, ValtaRa.EventResult)))
+                                calRepeatResult.ResultPoints.Add(New ValtaRa.ResultPointXmtr(eventResult))
                                 ' Same pattern as the switch case. A regular function's
                                 ' ResultPoints must be a ResultPointsListXmtr for this cast.
                                 regularResultPoint = CType(calRepeatResult.ResultPoints, ValtaRa.ResultPointsListXmtr).LastPoint

@@ -551,7 +551,7 @@ namespace SytaFen
 				// procedure's points refer to the input side and an input reading exists. It runs
 				// after the status colouring, so a point outside its limit turns the input cell
 				// red even when the reading status left it black.
-				if (point.InputVar.Exists && ((CalnProcedure) calnProc).CalnPointsRef == Constants.EntityRoles.Input)
+				if (point.InputVar.Exists && calnProc.CalnPointsRef == Constants.EntityRoles.Input)
 				{
 					// A procedure point with a MaxDeviation of zero or less has no limit and
 					// leaves the colour as it is. A result point with no procedure point at its
@@ -887,7 +887,7 @@ namespace SytaFen
 				else
 					ColOutputError.Rows[i].Color = System.Drawing.Color.Red;
 
-				if (point.InputVar.Exists && ((CalnProcedure) calnProc).CalnPointsRef == Constants.EntityRoles.Input)
+				if (point.InputVar.Exists && calnProc.CalnPointsRef == Constants.EntityRoles.Input)
 				{
 					// This assumes a non-switch, non-scale procedure is a CalnProcedureXmtr; any
 					// other type throws here.
@@ -901,7 +901,7 @@ namespace SytaFen
 					}
 					else
 					{
-						if (point.InputVar.Exists && ((CalnProcedure) calnProc).CalnPointsRef == Constants.EntityRoles.Input)
+						if (point.InputVar.Exists && calnProc.CalnPointsRef == Constants.EntityRoles.Input)
 						{
 							if (i >= ((CalnProcedureXmtr) calnProc).CalnPoints.Count)
 							{
@@ -914,7 +914,7 @@ namespace SytaFen
 				// This is the output-side twin of the input check above. CalnPointsRef holds a
 				// single role, so at most one of the two checks runs for a point. Pairing is again
 				// by index, and a missing procedure point turns the cell red.
-				if (point.OutputVar.Exists && ((CalnProcedure) calnProc).CalnPointsRef == Constants.EntityRoles.Output)
+				if (point.OutputVar.Exists && calnProc.CalnPointsRef == Constants.EntityRoles.Output)
 				{
 					if ((i < ((CalnProcedureXmtr) calnProc).CalnPoints.Count) && (((CalnProcedureXmtr) calnProc).CalnPoints[i].MaxDeviation > 0))
 					{
@@ -926,7 +926,7 @@ namespace SytaFen
 					}
 					else
 					{
-						if (point.OutputVar.Exists && ((CalnProcedure) calnProc).CalnPointsRef == Constants.EntityRoles.Output)
+						if (point.OutputVar.Exists && calnProc.CalnPointsRef == Constants.EntityRoles.Output)
 						{
 							if (i >= ((CalnProcedureXmtr) calnProc).CalnPoints.Count)
 							{

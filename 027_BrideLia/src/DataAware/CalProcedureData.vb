@@ -1202,14 +1202,14 @@ Namespace DataAware
 
                                 End If
                             End If
-                            If calPoint.Remark <> CType(CType(oldCalPointListtemp, CalnPointsList).Item(i), CalnPoint).Remark Then
+                            If calPoint.Remark <> CType(oldCalPointListtemp.Item(i), CalnPoint).Remark Then
                                 If DbhGeneral.GetValueWhereX(_ownerFuncCode, "TEMPLATE", "FUNC", "FUNCCODE", Me.Session) = "1" Then
                                     Me._session.DbhAuditTrail.ProcessAuditTrailLog(Me.Session.DbhAuditTrail.GetFriendlyObjectName("PROCEDURETEMPLATE"), GetObjectKeyFieldValue(), Me.Session.User.DbCode, "", Me.Session.UIText.GetuniversalText("MODIFIED", "Modified"), "", "", GetCalPointListName(repeatType) & " (" & CStr(i + 1) & ") " & Me.Session.UIText.GetuniversalText("Instruction", "Instruction"), CType(oldCalPointListtemp.Item(i), CalnPoint).Remark, calPoint.Remark)
                                 Else
                                     Me._session.DbhAuditTrail.ProcessAuditTrailLog(Me.Session.DbhAuditTrail.GetFriendlyObjectName(CalProcedureObj), GetObjectKeyFieldValue(), Me.Session.User.DbCode, "", Me.Session.UIText.GetuniversalText("MODIFIED", "Modified"), "", "", GetCalPointListName(repeatType) & " (" & CStr(i + 1) & ") " & Me.Session.UIText.GetuniversalText("Instruction", "Instruction"), CType(oldCalPointListtemp.Item(i), CalnPoint).Remark, calPoint.Remark)
                                 End If
                             End If
-                            If calPoint.MaxDeviation <> CType(CType(oldCalPointListtemp, CalnPointsList).Item(i), CalnPoint).MaxDeviation Then
+                            If calPoint.MaxDeviation <> CType(oldCalPointListtemp.Item(i), CalnPoint).MaxDeviation Then
                                 If DbhGeneral.GetValueWhereX(_ownerFuncCode, "TEMPLATE", "FUNC", "FUNCCODE", Me.Session) = "1" Then
                                     Me._session.DbhAuditTrail.ProcessAuditTrailLog(Me.Session.DbhAuditTrail.GetFriendlyObjectName("PROCEDURETEMPLATE"), GetObjectKeyFieldValue(), Me.Session.User.DbCode, "", Me.Session.UIText.GetuniversalText("MODIFIED", "Modified"), "", "", GetCalPointListName(repeatType) & " (" & CStr(i + 1) & ") " & Me.Session.UIText.GetuniversalText("Max_deviation", "Max Deviation"), CType(oldCalPointListtemp.Item(i), CalnPoint).MaxDeviation.ToString(), calPoint.MaxDeviation.ToString())
                                 Else

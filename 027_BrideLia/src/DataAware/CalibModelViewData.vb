@@ -209,7 +209,7 @@ Public NotInheritable Class CalibModelViewData
     End Property
     Public ReadOnly Property ManufacturerList() As ManufacturerList
         Get
-            Return CType(_ManufacturerList, ManufacturerList)
+            Return _ManufacturerList
         End Get
     End Property
 

@@ -375,7 +375,7 @@ Namespace DataAware
 
             If Not (UserObj Is Nothing) Then
                 If Session.AppSettings.AuditTrail.Enabled Then
-                    _session.DbhAuditTrail.ProcessAuditTrailLog(Session.DbhAuditTrail.GetFriendlyObjectName(UserObj), CStr(UserObj.ToString), Session.User.DbCode, "", Session.UIText.GetuniversalText("DELETED", "Deleted"), "", "", "", "", "", False, 0, False)
+                    _session.DbhAuditTrail.ProcessAuditTrailLog(Session.DbhAuditTrail.GetFriendlyObjectName(UserObj), UserObj.ToString, Session.User.DbCode, "", Session.UIText.GetuniversalText("DELETED", "Deleted"), "", "", "", "", "", False, 0, False)
                 End If
                 DeleteUser(UserObj, _session)
 
