@@ -133,8 +133,7 @@ Public Class ClientServices
     End Sub
 
     Public Function GetSession(ByVal client As ValleRo.IClient) As DataAware.DataAwareSession
-        Dim oSession As New DataAware.DataAwareSession(client)
-        Return oSession
+        Return New DataAware.DataAwareSession(client)
     End Function
 
     Public Function GetSessionList() As ArrayList

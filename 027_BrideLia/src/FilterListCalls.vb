@@ -118,8 +118,7 @@ Public Class FilterListCalls
 
             myTrans.Commit()
 
-            Dim insertedObj As ListObj = New ListObj(sFilterName, lastAddedId)
-            Return insertedObj
+            Return New ListObj(sFilterName, lastAddedId)
         Catch ex As OleDbException
             myTrans.Rollback()
             Throw New BxInvalidOperationExeption(ex)
@@ -186,8 +185,7 @@ Public Class FilterListCalls
 
             myTrans.Commit()
 
-            Dim insertedObj As ListObj = New ListObj(sFilterName, filterCode)
-            Return insertedObj
+            Return New ListObj(sFilterName, filterCode)
         Catch ex As OleDbException
             myTrans.Rollback()
             Throw New BxInvalidOperationExeption(ex)

@@ -416,9 +416,7 @@ Public Class PickListCalls
   ''' still returned. With both False, every version of every calibrator matches.
   ''' </summary>
   Friend Overloads Shared Function GetIfPickListIsInCalibratorList(ByVal sColumn As String, ByVal PickObj As PickListObj, ByVal session As Session, Optional ByVal isNewest As Boolean = False, Optional notremoved As Boolean = False) As Calibrator()
-    Dim res As Calibrator()
-    res = GetIfPickListIsInCalibratorList(sColumn, PickObj, session.DbConnection, session.DbTransaction, isNewest, notremoved)
-    Return res
+    Return GetIfPickListIsInCalibratorList(sColumn, PickObj, session.DbConnection, session.DbTransaction, isNewest, notremoved)
   End Function
 
   Private Overloads Shared Function GetIfPickListIsInCalibratorList(ByVal sColumn As String, ByVal PickObj As PickListObj, ByVal dbConn As System.Data.OleDb.OleDbConnection, ByVal dbTrans As System.Data.OleDb.OleDbTransaction, Optional ByVal isNewest As Boolean = False, Optional ByVal notremoved As Boolean = False) As Calibrator()
@@ -448,9 +446,7 @@ Public Class PickListCalls
   End Function
 
   Friend Overloads Shared Function GetIfPickListIsInSignature(ByVal sColumn As String, ByVal PickObj As PickListObj, ByVal session As Session) As Signature()
-    Dim res As Signature()
-    res = GetIfPickListIsInSignature(sColumn, PickObj, session.DbConnection, session.DbTransaction)
-    Return res
+    Return GetIfPickListIsInSignature(sColumn, PickObj, session.DbConnection, session.DbTransaction)
   End Function
 
   Private Overloads Shared Function GetIfPickListIsInSignature(ByVal sColumn As String, ByVal PickObj As PickListObj, ByVal dbConn As System.Data.OleDb.OleDbConnection, ByVal dbTrans As System.Data.OleDb.OleDbTransaction) As Signature()
@@ -476,9 +472,7 @@ Public Class PickListCalls
   End Function
 
   Friend Overloads Shared Function GetIfPickListIsInPositionList(ByVal sColumn As String, ByVal PickObj As PickListObj, ByVal session As Session) As Pos()
-    Dim res As Pos()
-    res = GetIfPickListIsInPositionList(sColumn, PickObj, session.DbConnection, session.DbTransaction)
-    Return res
+    Return GetIfPickListIsInPositionList(sColumn, PickObj, session.DbConnection, session.DbTransaction)
   End Function
 
   Private Overloads Shared Function GetIfPickListIsInPositionList(ByVal sColumn As String, ByVal PickObj As PickListObj, ByVal dbConn As System.Data.OleDb.OleDbConnection, ByVal dbTrans As System.Data.OleDb.OleDbTransaction) As Pos()
@@ -506,9 +500,7 @@ Public Class PickListCalls
   ''' Returns Nothing, not an empty array, when no row matches. Callers test Is Nothing.
   ''' </summary>
   Friend Overloads Shared Function GetIfPickListIsInPositionHistoryList(ByVal whereColumn As String, ByVal PickObj As PickListObj, ByVal session As Session) As Pos()
-    Dim res As Pos()
-    res = GetIfPickListIsInPositionHistoryList(whereColumn, PickObj, session.DbConnection, session.DbTransaction)
-    Return res
+    Return GetIfPickListIsInPositionHistoryList(whereColumn, PickObj, session.DbConnection, session.DbTransaction)
   End Function
 
   Private Overloads Shared Function GetIfPickListIsInPositionHistoryList(ByVal whereColumn As String, ByVal PickObj As PickListObj, ByVal dbConn As System.Data.OleDb.OleDbConnection, ByVal dbTrans As System.Data.OleDb.OleDbTransaction) As Pos()

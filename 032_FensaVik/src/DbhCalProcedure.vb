@@ -896,8 +896,7 @@ Public Class DbhCalProcedure
    ''' and the result is sorted by VALUE in both cases.
    ''' </summary>
    Public Shared Function GetWorkOrderStatusList(ByVal IsELVILIX As Boolean, ByVal dataConnection As ValleRo.IDataConnection) As ValleRo.RenleRo.ListObj()
-      Dim workOrderStatusList As ValleRo.RenleRo.ListObj() = DbhCalProcedure.GetWorkOrderStatusList(IsELVILIX, dataConnection.DbConnection, dataConnection.DbTransaction)
-      Return workOrderStatusList
+      Return DbhCalProcedure.GetWorkOrderStatusList(IsELVILIX, dataConnection.DbConnection, dataConnection.DbTransaction)
    End Function
    Private Shared Function GetWorkOrderStatusList(ByVal IsELVILIX As Boolean, ByVal dbConn As OleDb.OleDbConnection, ByVal dbTrans As OleDb.OleDbTransaction) As ValleRo.RenleRo.ListObj()
       Dim cmdSearch As System.Data.IDbCommand

@@ -1392,8 +1392,7 @@ Namespace DataAware
             If _ownerFuncCode IsNot Nothing Then
                 Return Me.Session.DbhFunction.GetLastCalibrationDate(_ownerFuncCode)
             Else
-                Dim dt As DateTime = Nothing
-                Return dt
+                Return Nothing
             End If
         End Function
 

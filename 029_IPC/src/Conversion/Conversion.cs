@@ -680,9 +680,7 @@ namespace Conversion
 				month="0"+month;
 			if(day.Length<2)
 				day="0"+day;
-			string sresult;
-			sresult = year+month+day;			
-			return sresult;
+			return year+month+day;
 		}	
 		/// <summary>
 		/// The expected format is hhmm, for example "0930" becomes 9:30. Shorter text or a
