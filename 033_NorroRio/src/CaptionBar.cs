@@ -6,7 +6,7 @@ namespace NorroRio {
 	internal class CaptionBar : UserControl {
 
 		private ColumnCollection columns;
-		private Column coumnToResize;
+		private Column columnToResize;
 
 
 		internal CaptionBar(ColumnCollection columns) {
@@ -38,8 +38,8 @@ namespace NorroRio {
 
 		protected override void OnMouseDown(MouseEventArgs e) {
 			base.OnMouseDown (e);
-			coumnToResize = GetColumnRelativeToX(e.X);
-			if (coumnToResize != null) {
+			columnToResize = GetColumnRelativeToX(e.X);
+			if (columnToResize != null) {
 				//MouseMove does not work if I do not set set this.Cursor here!
 				this.Cursor = Cursors.SizeWE;
 			}
@@ -48,13 +48,13 @@ namespace NorroRio {
 		protected override void OnMouseMove(MouseEventArgs e) {
 			base.OnMouseMove (e);
 
-			if (coumnToResize != null) {
+			if (columnToResize != null) {
 				// Converts the pointer to unscrolled coordinates and measures from the column's
 				// left edge: left 82, AutoScrollPosition.X -20 and pointer at 100 give 38.
-				int newWidth = e.X - AutoScrollPosition.X - coumnToResize.GetLeft();
+				int newWidth = e.X - AutoScrollPosition.X - columnToResize.GetLeft();
 				// Drags to MinWidth or below are ignored.
-				if (newWidth > coumnToResize.MinWidth) {
-					coumnToResize.Width = newWidth;
+				if (newWidth > columnToResize.MinWidth) {
+					columnToResize.Width = newWidth;
 				}
 			}else {
 				if (GetColumnRelativeToX(e.X) != null) {
@@ -67,9 +67,9 @@ namespace NorroRio {
 
 		protected override void OnMouseUp(MouseEventArgs e) {
 			base.OnMouseUp (e);
-			if (coumnToResize != null) {
+			if (columnToResize != null) {
 				this.Cursor = Cursors.Default;
-				coumnToResize = null;
+				columnToResize = null;
 			}
 		}
 

@@ -58,14 +58,14 @@ namespace SytaFen
                     // and which reads Open.
                     if (((IOBlockState)result.InstruFunction.Output).SetState == Constants.States.OPEN)
                     {
-                        string resetCose = TalbedexLang.LangMan.GetuniversalText("graph_switch_reset_close", "Reset/Close");
+                        string resetClose = TalbedexLang.LangMan.GetuniversalText("graph_switch_reset_close", "Reset/Close");
                         string setOpen = TalbedexLang.LangMan.GetuniversalText("graph_switch_set_open", "Set/Open");
 
                         // Switch points are plotted as set/reset states, not against a measured
                         // input, so the bottom axis and its grid are hidden.
                         BxChartControl1.BottomAxisVisible = false;
                         BxChartControl1.BottomGridLinesVisible = false;
-                        BxChartControl1.LeftAxisLabel =  resetCose + " [" + result.InstruFunction.Input.Unit.Symbol + "] " + setOpen;
+                        BxChartControl1.LeftAxisLabel =  resetClose + " [" + result.InstruFunction.Input.Unit.Symbol + "] " + setOpen;
                     }
                     else
                     {

@@ -20,7 +20,7 @@ namespace CMXPPCDriver
 
         // file list
         private const string procListFn = "ProcedureList.xml";
-        private const string eventResltsFn = "EventResults.xml";
+        private const string eventResultsFn = "EventResults.xml";
         private const string unitListFn = "UnitList.xml";
         private const string uiTextFn = "UITexts.xml";
         private const string calibratorListFn = "CalibratorList.xml";
@@ -54,7 +54,7 @@ namespace CMXPPCDriver
         {
             try
             {
-                return await System.Threading.Tasks.Task.FromResult(FileExists(eventResltsFn));
+                return await System.Threading.Tasks.Task.FromResult(FileExists(eventResultsFn));
             }
             catch (Exception)
             {
@@ -194,7 +194,7 @@ namespace CMXPPCDriver
         {
             // Avoid bad data by handling storage in two steps.
             // In case of any problem, the current file will be intact.
-            string tempDeviceFilePath = eventResltsFn + ".temp";
+            string tempDeviceFilePath = eventResultsFn + ".temp";
             string xml = resultsList.GetXml();
             
             try
@@ -207,11 +207,11 @@ namespace CMXPPCDriver
                 if (this.FileExists(tempDeviceFilePath))
                 {
                     // Exception thrown if the storage operation fails
-                    this.SetXmlFileData(eventResltsFn, xml);
+                    this.SetXmlFileData(eventResultsFn, xml);
 
                     // The temporary file is removed only once the final file is visible on the
                     // device. Otherwise it remains as a copy of the new data.
-                    if (this.FileExists(eventResltsFn))
+                    if (this.FileExists(eventResultsFn))
                     {
                         // New file is in place, remove the temporary file
                         this.DeleteFileData(tempDeviceFilePath);
@@ -241,7 +241,7 @@ namespace CMXPPCDriver
         
         async System.Threading.Tasks.Task<EventResultsList> IComDriver.GetResultsAsync()
         {
-            string xml = this.GetXmlFileData(eventResltsFn);
+            string xml = this.GetXmlFileData(eventResultsFn);
 
             if (EventResultsList.XmlFileIsNewerThanELVILIX(xml))
             {
@@ -258,9 +258,9 @@ namespace CMXPPCDriver
             EventResultsList tempResultsList = null;
 
             // Get results
-            if (this.FileExists(eventResltsFn))
+            if (this.FileExists(eventResultsFn))
             {
-                string resultsXml = this.GetXmlFileData(eventResltsFn);
+                string resultsXml = this.GetXmlFileData(eventResultsFn);
 
                 if (EventResultsList.XmlFileIsNewerThanELVILIX(resultsXml))
                 {
@@ -281,7 +281,7 @@ namespace CMXPPCDriver
             CalnProcsList procList = CalnProcsList.CreateNewFromXml(procXml);
             
             // Instantiate an event result list variable
-            EventResultsList reaultsList = new EventResultsList();
+            EventResultsList resultsList = new EventResultsList();
 
             // Builds one EventResult per procedure. Results that do not match any procedure in the
             // list are not carried over.
@@ -307,7 +307,7 @@ namespace CMXPPCDriver
                     }
                     
                     // Add calculated new event result to result list
-                    reaultsList.Add(anEventResult);
+                    resultsList.Add(anEventResult);
                 }
             }
             else
@@ -315,11 +315,11 @@ namespace CMXPPCDriver
                 // If no existing results exist, just create empty EventResult for procedures
                 foreach (CalnProcedure calcProc in procList)
                 {
-                    reaultsList.Add(new EventResult(calcProc));
+                    resultsList.Add(new EventResult(calcProc));
                 }
             }
             
-            return await System.Threading.Tasks.Task.FromResult(reaultsList);
+            return await System.Threading.Tasks.Task.FromResult(resultsList);
         }
 
         /// <summary>
@@ -398,9 +398,9 @@ namespace CMXPPCDriver
         {
             try
             {
-                if (this.FileExists(eventResltsFn))
+                if (this.FileExists(eventResultsFn))
                 {
-                    this.DeleteFileData(eventResltsFn);
+                    this.DeleteFileData(eventResultsFn);
                 }
             }
             catch (Exception ex)

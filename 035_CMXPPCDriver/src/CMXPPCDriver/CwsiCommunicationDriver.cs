@@ -249,7 +249,7 @@ namespace CMXPPCDriver
             var procList = CalnProcsList.CreateNewFromXml(procXml);
 
             // Instantiate an event result list variable
-            var reaultsList = new EventResultsList();
+            var resultsList = new EventResultsList();
 
             // Exactly one EventResult is produced per procedure, in procedure order. Result
             // entries whose procedure is not in the list are dropped.
@@ -276,7 +276,7 @@ namespace CMXPPCDriver
                     }
 
                     // Add calculated new event result to result list
-                    reaultsList.Add(anEventResult);
+                    resultsList.Add(anEventResult);
                 }
             }
             else
@@ -284,11 +284,11 @@ namespace CMXPPCDriver
                 // If no existing results exist, just create empty EventResult for procedures
                 foreach (CalnProcedure calcProc in procList)
                 {
-                    reaultsList.Add(new EventResult(calcProc));
+                    resultsList.Add(new EventResult(calcProc));
                 }
             }
 
-            return await Task.FromResult(reaultsList);
+            return await Task.FromResult(resultsList);
         }
 
         /// <summary>
