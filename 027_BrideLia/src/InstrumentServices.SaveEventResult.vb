@@ -35,7 +35,7 @@ Partial Public Class InstrumentServices
             Dim calBoxReq As Boolean = _session.AppSettings.Calibration.CalibratorReferenceRequired
             Dim sPlantSeparator As Char = _session.AppSettings.GeneralSettings.PlantSeparator
             Dim sCancelElecSign As String = _session.UIText.GetMessageText("cancelElecSig", "Receiving of results canceled by user!")
-            Dim CalReoultSignature As Signature = Nothing
+            Dim CalResultSignature As Signature = Nothing
             Dim PosSignature As Signature = Nothing
             Dim DevSignature As Signature = Nothing
 
@@ -708,7 +708,7 @@ Partial Public Class InstrumentServices
                 'Electronic Signature 
                 If _session.AppSettings.AuditTrail.ElectronicSignature Then
                     If eventResult.Repeats.Count > 0 Then
-                        CalReoultSignature = _session.ElectronicSignatureServices.VerifySignature(BxConst.ApproveTypes.ElectronicSignature, BxConst.QSignatureTargets.EVENTCODE, DateTimeHandler.ShowDateTimeWithUTCOffset(eventResult.Time, eventResult.CalibrationTimeUTCOffsetIncludingDayLightSaving, _session.AppSettings.GeneralSettings.ShowUTCOffset, eventResult.ShowDateOnly))
+                        CalResultSignature = _session.ElectronicSignatureServices.VerifySignature(BxConst.ApproveTypes.ElectronicSignature, BxConst.QSignatureTargets.EVENTCODE, DateTimeHandler.ShowDateTimeWithUTCOffset(eventResult.Time, eventResult.CalibrationTimeUTCOffsetIncludingDayLightSaving, _session.AppSettings.GeneralSettings.ShowUTCOffset, eventResult.ShowDateOnly))
                     End If
                 End If
 
@@ -870,7 +870,7 @@ Partial Public Class InstrumentServices
                 If _session.AppSettings.AuditTrail.ElectronicSignature Then
                     'check how many results are received
                     If eventResult.Repeats.Count > 0 Then
-                        If _session.ElectronicSignatureServices.SaveSignature(CalReoultSignature, New ValleRo.RenleRo.Result("", 0, SaveEventResult.EventCode), Nothing) Then
+                        If _session.ElectronicSignatureServices.SaveSignature(CalResultSignature, New ValleRo.RenleRo.Result("", 0, SaveEventResult.EventCode), Nothing) Then
                             If _session.AppSettings.AuditTrail.UseElecSignatureAsCalBy Then
                                 dbioResult.UpdateResult(SaveEventResult.EventCode, _session.DbConnection, _session.DbTransaction) ' update calibrated by with signature user
                             End If

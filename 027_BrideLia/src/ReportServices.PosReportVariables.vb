@@ -95,7 +95,7 @@ Partial Public Class ReportServices
         allVariables.AddRange(GetDocumentLinks(instrumentCodes.EventCode, ParentTypes.EVENTHISTORY, "Calibration.Results", dataConnection))
 
 
-        Dim svRrefInputAveragedValuesObj As ArrayList
+        Dim svRefInputAveragedValuesObj As ArrayList
         Dim svRefOutputAveragedValuesObj As ArrayList
 
         ' Regular points are read only when neither the switch flag nor the scale flag is set. A
@@ -131,9 +131,9 @@ Partial Public Class ReportServices
                 ' Input references follow the input calibration fields, and output references
                 ' follow the output fields. The first argument of ReferenceVariables is True only
                 ' in the switch block.
-                svRrefInputAveragedValuesObj = _
+                svRefInputAveragedValuesObj = _
                     GetRegularReferencesForCertificateVariables(repeatObj.RepeatCode, True, dataConnection)
-                allVariables.AddRange(ReferenceVariables(False, True, svRrefInputAveragedValuesObj))
+                allVariables.AddRange(ReferenceVariables(False, True, svRefInputAveragedValuesObj))
 
                 With cmdSelResRegOutputCalib
                     .TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)

@@ -1005,7 +1005,7 @@ Partial Public Class DbhDBConversion
 
             Dim reader As System.Data.IDataReader
             reader = Nothing
-            Dim entityResoltuion As New ArrayList
+            Dim entityResolutions As New ArrayList
             cmdSelectEntityHistoryResolution.Connection = connection
             cmdSelectEntityHistoryResolution.Transaction = transaction
 
@@ -1021,7 +1021,7 @@ Partial Public Class DbhDBConversion
                     ' 0.000288675. A NULL in REQUIREDRESOLUTION or CODE makes the cast throw; the
                     ' outer handler rethrows that, which ends the whole conversion.
                     oldReq.RequiredResolution = CType(reader.Item("REQUIREDRESOLUTION"), Double) / Math.Sqrt(12)
-                    entityResoltuion.Add(oldReq)
+                    entityResolutions.Add(oldReq)
                 End With
             End While
             ' All rows are collected into the list and the reader is closed before any update
@@ -1029,7 +1029,7 @@ Partial Public Class DbhDBConversion
             ' would still be holding that connection.
             reader.Close()
 
-            For Each oldReq In entityResoltuion
+            For Each oldReq In entityResolutions
                 ' Each row's update sits in its own Try. A row that fails is skipped silently and
                 ' the loop goes on with the next one.
                 Try

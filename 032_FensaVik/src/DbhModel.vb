@@ -339,8 +339,8 @@ Public Class DbhModel
         Try
             ' This passes False, so even removed models keep the manufacturer row. It is then
             ' only marked removed and is deleted only when no table refers to it.
-            Dim MaufacturerLinks As Integer = GetIfCurrentManufacturerLinks(False, manufObj, dataConnection)
-            If MaufacturerLinks = 0 Then
+            Dim ManufacturerLinks As Integer = GetIfCurrentManufacturerLinks(False, manufObj, dataConnection)
+            If ManufacturerLinks = 0 Then
                 executeCommand = New OleDbCommand("DELETE FROM MANUFACTUR WHERE CODE = " & CStr(manufObj.DbCode), dataConnection.DbConnection, dataConnection.DbTransaction)
                 executeCommand.ExecuteNonQuery()
             Else

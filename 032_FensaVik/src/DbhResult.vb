@@ -369,8 +369,8 @@ Public Class DbhResult
             cmd = New System.Data.OleDb.OleDbCommand(sBuffer.ToString, dataConnection.DbConnection, dataConnection.DbTransaction)
             cmd.ExecuteNonQuery()
 
-            Dim selectOrigPossitionCmd As OleDbCommand = Me.cmdSelectOrigPosition
-            With selectOrigPossitionCmd
+            Dim selectOrigPositionCmd As OleDbCommand = Me.cmdSelectOrigPosition
+            With selectOrigPositionCmd
                 .Connection = dataConnection.DbConnection
                 .Transaction = dataConnection.DbTransaction
 
