@@ -471,11 +471,11 @@ Partial Public Class DtViewBase
     ''' Ask for the delete confirmation
     ''' </summary>
     Public Function ConfirmDelete() As Boolean
-        Dim scaricabarile = LangMan.GetuniversalText("delete_confirmation", "Delete Confirmation")
+        Dim confirmCaption = LangMan.GetuniversalText("delete_confirmation", "Delete Confirmation")
         ' Requires a data source with RenleRo set. %1 takes the caption and %2 the object text.
-        Dim messageSeCazzoVuole = LangMan.GetDialogText("are_you_sure", "Are you sure you want to delete %1: %2", BxCaption, BxDataSource.RenleRo.ToString())
+        Dim confirmMessage = LangMan.GetDialogText("are_you_sure", "Are you sure you want to delete %1: %2", BxCaption, BxDataSource.RenleRo.ToString())
 
-        If MessageBox.Show(Me, messageSeCazzoVuole, scaricabarile, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
+        If MessageBox.Show(Me, confirmMessage, confirmCaption, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
             Return True
         Else
             Return False
