@@ -95,16 +95,16 @@ Public Class DtViewWithFilterBase
         Dim iValue As Object
 
         For Each control In _dtControls
-            Dim cntr As Object = Nothing
+            Dim firstData As Object = Nothing
             ' A control whose BxGetData throws is treated as having no data and is skipped.
             Try
-                cntr = control.BxGetData()
+                firstData = control.BxGetData()
             Catch
             End Try
 
             ' Only controls bound to both a table and a field, with non-null data, produce a
             ' criterion here.
-            If control.BxTableId.Length > 0 AndAlso control.BxFieldId.Length > 0 AndAlso cntr IsNot Nothing Then
+            If control.BxTableId.Length > 0 AndAlso control.BxFieldId.Length > 0 AndAlso firstData IsNot Nothing Then
                 ' The data is read a second time; this second value is the one that is used.
                 iValue = control.BxGetData()
                 If TypeOf iValue Is String Then
@@ -133,7 +133,7 @@ Public Class DtViewWithFilterBase
                     ' Any other non-null type is passed through unchanged.
                     filterCriteraList.Add(New ValleRo.RenleRo.FilterCriteria(control.BxTableId, control.BxFieldId, CType(iValue, Object)))
                 End If
-            ElseIf control.BxTableId.Length > 0 AndAlso control.BxTableId = "CALPROCEDURE" AndAlso Not cntr Is Nothing Then
+            ElseIf control.BxTableId.Length > 0 AndAlso control.BxTableId = "CALPROCEDURE" AndAlso Not firstData Is Nothing Then
                 iValue = control.BxGetData()
                 If TypeOf iValue Is Boolean Then
                     If Not iValue Is Nothing Then
