@@ -116,7 +116,7 @@ Public Class DtViewWithFilterBase
                                 ' The entered value is divided by 100 and written with en-US
                                 ' formatting so the decimal separator is always a point. For
                                 ' example, 250 becomes "2.5".
-                                iValue = (Convert.ToDouble(CDbl(New ValtaRa.Value(iValue.ToString(), ValtaRa.Value.UseAwayFromZeroRounding))) / 100).ToString(New System.Globalization.CultureInfo("en-US"))
+                                iValue = (CDbl(New ValtaRa.Value(iValue.ToString(), ValtaRa.Value.UseAwayFromZeroRounding)) / 100).ToString(New System.Globalization.CultureInfo("en-US"))
                                 If ValleRo.Helpers.IsOracle Then
                                     ' Leading '0' characters are trimmed, so "0.5" becomes ".5".
                                     iValue = iValue.ToString.TrimStart(Chr(48))
@@ -131,7 +131,7 @@ Public Class DtViewWithFilterBase
                     End If
                 Else
                     ' Any other non-null type is passed through unchanged.
-                    filterCriteraList.Add(New ValleRo.RenleRo.FilterCriteria(control.BxTableId, control.BxFieldId, CType(iValue, Object)))
+                    filterCriteraList.Add(New ValleRo.RenleRo.FilterCriteria(control.BxTableId, control.BxFieldId, iValue))
                 End If
             ElseIf control.BxTableId.Length > 0 AndAlso control.BxTableId = "CALPROCEDURE" AndAlso Not firstData Is Nothing Then
                 iValue = control.BxGetData()
