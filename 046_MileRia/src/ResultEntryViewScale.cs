@@ -1660,7 +1660,7 @@ namespace MileRia
                 {
                     if (e.Row.Value != null)
                     {
-                        if (!((string)e.Row.Value).ToString().Equals(resultPointsList[e.Row.Index].InputVar.Value.ToString()))
+                        if (!((string)e.Row.Value).Equals(resultPointsList[e.Row.Index].InputVar.Value.ToString()))
                         {
                             isValueChanged = true;
                         }
@@ -1681,7 +1681,7 @@ namespace MileRia
                 {
                     if (e.Row.Value != null)
                     {
-                        if (!((string)e.Row.Value).ToString().Equals(resultPointsList[e.Row.Index].TareWeight.ToString()))
+                        if (!((string)e.Row.Value).Equals(resultPointsList[e.Row.Index].TareWeight.ToString()))
                         {
                             isValueChanged = true;
                         }
@@ -1699,7 +1699,7 @@ namespace MileRia
                 {
                     if (e.Row.Value != null)
                     {
-                        if (!((string)e.Row.Value).ToString().Equals(resultPointsList[e.Row.Index].SubstitutionLoad.ToString()))
+                        if (!((string)e.Row.Value).Equals(resultPointsList[e.Row.Index].SubstitutionLoad.ToString()))
                         {
                             isValueChanged = true;
                         }
@@ -1717,7 +1717,7 @@ namespace MileRia
                 {
                     if (e.Row.Value != null)
                     {
-                        if (!((string)e.Row.Value).ToString().Equals(resultPointsList[e.Row.Index].SubstitutionLoadUncertainty.ToString()))
+                        if (!((string)e.Row.Value).Equals(resultPointsList[e.Row.Index].SubstitutionLoadUncertainty.ToString()))
                         {
                             isValueChanged = true;
                         }
@@ -1735,7 +1735,7 @@ namespace MileRia
                 {
                     if (e.Row.Value != null)
                     {
-                        if (!((string)e.Row.Value).ToString().Equals(resultPointsList[e.Row.Index].AdditionalWeight.ToString()))
+                        if (!((string)e.Row.Value).Equals(resultPointsList[e.Row.Index].AdditionalWeight.ToString()))
                         {
                             isValueChanged = true;
                         }
@@ -1753,7 +1753,7 @@ namespace MileRia
                 {
                     if (e.Row.Value != null)
                     {
-                        if (!((string)e.Row.Value).ToString().Equals(resultPointsList[e.Row.Index].OutputVar.Value.ToString()))
+                        if (!((string)e.Row.Value).Equals(resultPointsList[e.Row.Index].OutputVar.Value.ToString()))
                         {
                             isValueChanged = true;
                         }

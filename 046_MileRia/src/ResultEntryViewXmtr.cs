@@ -1288,16 +1288,16 @@ namespace MileRia
                             stuffChanged = true;
 
                         //update the input value
-                        if (((Object)e.Row.Value).ToString().Length < 1)
+                        if (e.Row.Value.ToString().Length < 1)
 						{
 							// An empty cell clears the reading to NaN and sets ReadingStatus to
 							// AllStatuses instead of leaving the old value in place.
 							rpList[e.Row.Index].InputVar.Value			= new Value( double.NaN, Value.UseAwayFromZeroRounding );
 							rpList[e.Row.Index].InputVar.ReadingStatus	= Constants.ReadingStatuses.SkippedValue;
 						}
-						else if(((string)((Object)e.Row.Value)).StartsWith("~") || ((string)((Object)e.Row.Value)).TrimEnd().EndsWith("~"))
+						else if(((string)e.Row.Value).StartsWith("~") || ((string)e.Row.Value).TrimEnd().EndsWith("~"))
 						{                            
-							rpList[e.Row.Index].InputVar.Value = new Value(((string)((Object)e.Row.Value)).Replace("~", ""), Value.UseAwayFromZeroRounding);
+							rpList[e.Row.Index].InputVar.Value = new Value(((string)e.Row.Value).Replace("~", ""), Value.UseAwayFromZeroRounding);
 							// A reading typed with a leading or trailing "~" is stored without the
 							// tilde and flagged unstable with Stability -2. UpdateUIWithRowValues
 							// adds the "~" back on display for any stability other than -1 or 0,
@@ -1306,7 +1306,7 @@ namespace MileRia
 						}
 						else
 						{
-							rpList[e.Row.Index].InputVar.Value = new Value( (string)((Object)e.Row.Value), Value.UseAwayFromZeroRounding);
+							rpList[e.Row.Index].InputVar.Value = new Value( (string)e.Row.Value, Value.UseAwayFromZeroRounding);
 							// A plain entry resets Stability to -1. The display treats -1 as
 							// stable, so any earlier "~" disappears.
 							rpList[e.Row.Index].InputVar.Stability = -1;
@@ -1321,21 +1321,21 @@ namespace MileRia
                         if (!e.Row.Value.ToString().Equals(rpList[e.Row.Index].OutputVar.Value.ToString()))
                             stuffChanged = true;
 
-						if(((Object)e.Row.Value).ToString().Length < 1)
+						if(e.Row.Value.ToString().Length < 1)
 						{
 							rpList[e.Row.Index].OutputVar.Value			= new Value( double.NaN, Value.UseAwayFromZeroRounding );
 							rpList[e.Row.Index].OutputVar.ReadingStatus	= Constants.ReadingStatuses.SkippedValue;
 						}
-						else if(((string)((Object)e.Row.Value)).StartsWith("~") || ((string)((Object)e.Row.Value)).TrimEnd().EndsWith("~"))
+						else if(((string)e.Row.Value).StartsWith("~") || ((string)e.Row.Value).TrimEnd().EndsWith("~"))
 						{                            
-							rpList[e.Row.Index].OutputVar.Value = new Value(((string)((Object)e.Row.Value)).Replace("~", ""), Value.UseAwayFromZeroRounding);
+							rpList[e.Row.Index].OutputVar.Value = new Value(((string)e.Row.Value).Replace("~", ""), Value.UseAwayFromZeroRounding);
 							// Same tilde rule as the input column: "~" is stripped from the value
 							// and Stability -2 marks the output reading as unstable.
 							rpList[e.Row.Index].OutputVar.Stability = -2;
 						}
 						else
 						{                            
-							rpList[e.Row.Index].OutputVar.Value = new Value( (string)((Object)e.Row.Value), Value.UseAwayFromZeroRounding);
+							rpList[e.Row.Index].OutputVar.Value = new Value( (string)e.Row.Value, Value.UseAwayFromZeroRounding);
 							rpList[e.Row.Index].OutputVar.Stability = -1;
 						}
 					}
