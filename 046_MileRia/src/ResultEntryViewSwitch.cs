@@ -297,8 +297,7 @@ namespace MileRia
 		protected void AddErrorLimitToGraph (EventResult eventData)
 		{
 			//Scaling of the graph based on the error limit
-			bool _scaleAuto = _entrySettings.AutoScale;
-			if(!_scaleAuto)
+			if(!_entrySettings.AutoScale)
 			{
 				bxChartControl1.LeftAutomaticMinMax = false;
 				// The axis range spans from the lower of the set and reset points to the higher
