@@ -1359,7 +1359,7 @@ Partial Public Class frmAuditTrail
                     Dim x As Integer = LL.Core.LlPrintFields()
                     ' Only one retry: if the repeat after LlPrint also fails, the row is not
                     ' printed again.
-                    If x = -998 Then
+                    If x = combit.ListLabel20.Constants.LL_WRN_REPEAT_DATA Then
                         LL.Core.LlPrint()
                         LL.Core.LlPrintFields()
                     End If
@@ -1403,7 +1403,7 @@ Partial Public Class frmAuditTrail
                 If Not e.IsDesignMode Then
                     Try
                         Dim x As Integer = LL.Core.LlPrintFields()
-                        If x = -998 Then
+                        If x = combit.ListLabel20.Constants.LL_WRN_REPEAT_DATA Then
                             LL.Core.LlPrint()
                             LL.Core.LlPrintFields()
                         End If
