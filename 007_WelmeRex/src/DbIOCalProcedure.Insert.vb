@@ -737,7 +737,7 @@ Partial Public Class DbIOCalProcedure
                 .Parameters("NOLOADRESOLUNCERTCODE").Value = DBNull.Value
                 .Parameters("SCAMINIMUMWEIGHTKVALUE").Value = DBNull.Value
 
-                'Bug 4810 - a free text field on the Procedure General Info markup may be overlaid
+                ' a free text field on the Procedure General Info markup may be overlaid
                 'over the checklist description. Need to truncate the value passed to the database
                 If ValleRo.Helpers.IsOracle Then
                     ' On Oracle the limit is applied by _dbIOGeneral.TruncateStringToByteLimit

@@ -174,7 +174,7 @@ Partial Public Class DbIOCalibrator
                 End Try
             End If
 
-            'Updated to fix a bug, DASM-375
+            ' Updated to fix a bug
             If calr.IOModules.Count > 0 Then
                 ' Walks backwards so RemoveAt does not shift the modules still to be visited.
                 For i As Integer = calr.IOModules.Count - 1 To 0 Step -1

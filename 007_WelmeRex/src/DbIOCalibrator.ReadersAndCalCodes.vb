@@ -251,14 +251,13 @@ Partial Public Class DbIOCalibrator
         If calID Is Nothing Then Return System.DBNull.Value
 
         Try
-            Dim tableForCalABC As DataTable ' Ticket #6655
-            Dim rowForCalABC As DataRow     ' Ticket #6655
-            Dim cod As Integer = 0   ' Ticket #6655
+            Dim tableForCalABC As DataTable
+            Dim rowForCalABC As DataRow
+            Dim cod As Integer = 0
 
             ' Without a DataSet, the query that filters by manufacturer is used only when a
             ' non-blank manufacturer is given. Otherwise only model and serial number are matched.
             Dim code As Object = Nothing
-            ' Start Ticket #6655
             If dsAllCalCodeFromCalID IsNot Nothing Then
                 tableForCalABC = dsAllCalCodeFromCalID.Tables(0)
                 cod = 0
@@ -289,7 +288,6 @@ Partial Public Class DbIOCalibrator
             End If
 
 
-            ' End Ticket #6655
 
             If calID.Manufacturer IsNot Nothing AndAlso calID.Manufacturer.Trim.Length > 0 Then
                 calID.Manufacturer = Me.AdaptManufacturer(calID.Manufacturer, connection, transaction)
@@ -421,9 +419,7 @@ Partial Public Class DbIOCalibrator
         If calID Is Nothing Then Return System.DBNull.Value
         Try
             If calID.Manufacturer IsNot Nothing AndAlso calID.Manufacturer.Trim.Length > 0 Then
-                'Start Ticket #7244
                 calID.Manufacturer = Me.AdaptManufacturer(calID.Manufacturer, connection, transaction)
-                'End Ticket #7244
                 ClearParameters(Me.cmdGetCalibCodeUsingManufacturer.Parameters)
                 Me.cmdGetCalibCodeUsingManufacturer.Connection = connection
                 Me.cmdGetCalibCodeUsingManufacturer.Transaction = transaction
@@ -436,10 +432,8 @@ Partial Public Class DbIOCalibrator
                 Me.cmdGetCalibCode.Connection = connection
                 Me.cmdGetCalibCode.Transaction = transaction
                 Me.cmdGetCalibCode.Parameters("MODEL").Value = calID.ModelID
-                'Start Ticket #7306
                 Me.cmdGetCalibCode.Parameters("SERNO").Value = calID.SerialNumber
                 code = Me.cmdGetCalibCode.ExecuteScalar
-                'End Ticket #7306
             End If
             If code Is Nothing Then Return System.DBNull.Value
 

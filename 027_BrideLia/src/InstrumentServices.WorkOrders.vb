@@ -31,7 +31,6 @@ Partial Public Class InstrumentServices
     ''' Return Database Info
     ''' </summary>
     ''' <returns>CalDatabase object</returns>
-    ''' <remarks>#4869</remarks>
     Public Function GetDatabaseInfo(ByVal guid As Guid) As ValtaRa.Database Implements ValleRo.IInstrumentServices.GetDatabaseInfo
         dbIOCalibrator.ResetManufacturerAdaptation()
 
@@ -301,7 +300,6 @@ Partial Public Class InstrumentServices
     ''' </summary>
     ''' <param name="resObj">Calibration results object</param>
     ''' <param name="locked">Locking status</param>
-    ''' <remarks>#4197</remarks>
     Public Sub ChangeCalibrationResultLocking(ByVal resObj As ValleRo.RenleRo.Result, ByVal locked As Boolean) Implements ValleRo.IInstrumentServices.ChangeCalibrationResultLocking
         ' The lock state is written first. The audit entry follows only after this update call
         ' returns.
@@ -484,7 +482,6 @@ Partial Public Class InstrumentServices
     ''' <param name="fieldList">List of hidden fields</param>
     ''' <param name="targetField">Field</param>
     ''' <returns>True if the targetField is present into the fieldList otherwise False</returns>
-    ''' <remarks>#4197</remarks>
     Private Function IsFieldHidden(ByVal fieldList As ArrayList, ByVal targetField As String) As Boolean
 
         ' For Each converts each item to String, so a non-string entry throws
@@ -508,7 +505,6 @@ Partial Public Class InstrumentServices
     ''' </summary>
     ''' <param name="sKey">Key to look up.</param>
     ''' <returns>Value as string</returns>
-    ''' <remarks>// #4374 TTP 50323</remarks>
     Public Function GetUserDefinedData(ByVal sKey As String) As String Implements DordaLixInterface.ICallback.GetUserDefinedData
         Return dbIOGeneral.GetUserDefinedData(sKey, _session.DbConnection, _session.DbTransaction)
     End Function
@@ -518,7 +514,6 @@ Partial Public Class InstrumentServices
     ''' Returns array of existing user defined keys.
     ''' </summary>
     ''' <returns>Key list.</returns>
-    ''' <remarks>// #4374 TTP 50323</remarks>
     Public Function GetUserDefinedKeys() As String() Implements DordaLixInterface.ICallback.GetUserDefinedKeys
         Return dbIOGeneral.GetUserDefinedKeys(_session.DbConnection, _session.DbTransaction).ToArray
     End Function
@@ -530,7 +525,6 @@ Partial Public Class InstrumentServices
     ''' </summary>
     ''' <param name="sKey">Key to remove.</param>
     ''' <returns>Removing flag.</returns>
-    ''' <remarks>// #4374 TTP 50323</remarks>
     Public Function RemoveUserDefinedData(ByVal sKey As String) As Boolean Implements DordaLixInterface.ICallback.RemoveUserDefinedData
         Return dbIOGeneral.RemoveUserDefinedData(sKey, _session.DbConnection, _session.DbTransaction)
     End Function
@@ -541,7 +535,6 @@ Partial Public Class InstrumentServices
     ''' </summary>
     ''' <param name="sKey">Key.</param>
     ''' <param name="sValue">Value.</param>
-    ''' <remarks>// #4374 TTP 50323</remarks>
     Public Sub SetUserDefinedData(ByVal sKey As String, ByVal sValue As String) Implements DordaLixInterface.ICallback.SetUserDefinedData
         dbIOGeneral.SetUserDefinedData(sKey, sValue, _session.DbConnection, _session.DbTransaction)
     End Sub

@@ -150,7 +150,7 @@ Partial Public Class ReportServices
 
         'Average Regular Results
         If ValleRo.Helpers.IsOracle Then
-            'BXP-16328 TFS 11094: ORA-01811, aggregate on Date on Oracle
+            ' ORA-01811, aggregate on Date on Oracle
             cmdSelectAverageRegularResultOracle.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
             ' The average queries are keyed by EventCode and AsFound, not RepeatCode, so they
             ' cover every result of the event for that as-found state. On Oracle a separate
@@ -301,7 +301,7 @@ Partial Public Class ReportServices
 
         'average switch results 
         If ValleRo.Helpers.IsOracle Then
-            'BXP-16328 TFS 11094: ORA-01811, aggregate on Date on Oracle
+            ' ORA-01811, aggregate on Date on Oracle
             cmdSelectAverageSwitchResultOracle.TalbedexDbSetDbInfo(dataConnection.DbConnection, Nothing)
             CType(cmdSelectAverageSwitchResultOracle.Parameters("EVENTCODE"), IDataParameter).Value = resObj.EventCode
             CType(cmdSelectAverageSwitchResultOracle.Parameters("ASFOUND"), IDataParameter).Value = resObj.AsFound

@@ -198,7 +198,7 @@ Public Class AppHandler
         ' Due-for-calibration query nodes open the due-date options dialog instead of a data view.
         ' The dialog is modal and disposed right after it closes.
         If TypeOf carrierNode.RenleRo Is ElreTix.Position.QueryDueForCal OrElse TypeOf carrierNode.RenleRo Is ElreTix.Device.QueryDevDueForCal Then
-            'BXP-2477: dialog for days interval Due to Calibration Later
+            ' dialog for days interval Due to Calibration Later
             Dim availableSettings As QualeRia.Settings = QualeRia.Settings.FUNCTIONDUE
             Dim optionsWindow As frmOptions
             Dim availableOptions As VeltaRia.TOptions = CType(Talbedex.Session, Session).GetSAMModuleOptions
@@ -506,7 +506,6 @@ Public Class AppHandler
                 If _frmPrintLabel Is Nothing Then
                     CreateFrmPrintLabel(design)
                 End If
-                'BXP-14671
                 _frmPrintLabel.MdiParent = frmMDI
                 _frmPrintLabel.Show()
             Else
@@ -518,7 +517,6 @@ Public Class AppHandler
                 If _frmPrintLabel Is Nothing Then
                     CreateFrmPrintLabel(design)
                 End If
-                'BXP-14671
                 _frmPrintLabel.MdiParent = frmMDI
                 _frmPrintLabel.Show()
             End If
@@ -654,21 +652,17 @@ Public Class AppHandler
         If allowed Then
             If _frmPrintCert Is Nothing Then
                 CType(Talbedex.Session, Session).TestLogin()
-                'BXP-14671
                 If _frmPrintCert Is Nothing Then
                     CreateFrmPrintCert(design)
                 End If
-                'BXP-14671
                 _frmPrintCert.MdiParent = frmMDI
                 _frmPrintCert.Show()
             Else
                 _frmPrintCert.Close()
                 CType(Talbedex.Session, Session).TestLogin()
-                'BXP-14671
                 If _frmPrintCert Is Nothing Then
                     CreateFrmPrintCert(design)
                 End If
-                'BXP-14671
                 _frmPrintCert.MdiParent = frmMDI
                 _frmPrintCert.Show()
             End If
@@ -692,7 +686,6 @@ Public Class AppHandler
                 If _frmPrintHistory Is Nothing Then
                     CreateFrmPrintHistory(design)
                 End If
-                'BXP-14671
                 _frmPrintHistory.MdiParent = frmMDI
                 _frmPrintHistory.Show()
             Else
@@ -701,7 +694,6 @@ Public Class AppHandler
                 If _frmPrintHistory Is Nothing Then
                     CreateFrmPrintHistory(design)
                 End If
-                'BXP-14671
                 _frmPrintHistory.MdiParent = frmMDI
                 _frmPrintHistory.Show()
             End If
@@ -900,21 +892,17 @@ Public Class AppHandler
         If allowed Then
             If _frmPrintReport Is Nothing Then
                 CType(Talbedex.Session, Session).TestLogin()
-                'BXP-14671
                 If _frmPrintReport Is Nothing Then
                     CreateFrmPrintReport(design)
                 End If
-                'BXP-14671
                 _frmPrintReport.MdiParent = frmMDI
                 _frmPrintReport.Show()
             Else
                 _frmPrintReport.Close()
                 CType(Talbedex.Session, Session).TestLogin()
-                'BXP-14671
                 If _frmPrintReport Is Nothing Then
                     CreateFrmPrintReport(design)
                 End If
-                'BXP-14671
                 _frmPrintReport.MdiParent = frmMDI
                 _frmPrintReport.Show()
             End If
@@ -1214,10 +1202,9 @@ Public Class AppHandler
                     oSignature = signatureServices.VerifySignature(ValleRo.BxConst.ApproveTypes.RegularApprove, ValleRo.BxConst.QSignatureTargets.POSCODE, posView1.BxViewID & " + " & devView1.BxViewID)
                 End If
 
-                'BXP-7857 - disable Mainform - FrmMDI.
+                ' disable Mainform - FrmMDI.
                 frmMDI.Cursor = Cursors.WaitCursor
 
-                'BXP-3947
                 CType(Talbedex.Session, Session).ReserveDataBase(BrideLia.Session.dblocks.Locations)
                 CType(Talbedex.Session, Session).ReserveDataBase(BrideLia.Session.dblocks.InstrumentsAndCalibrators)
 
@@ -1259,7 +1246,6 @@ Public Class AppHandler
                     signatureServices.SaveSignatureData(oSignature, posView1.BxGetPos(), devView1.BxGetDev())
                 End If
 
-                'BXP-3947
                 'and release
                 CType(Talbedex.Session, Session).ReleaseDataBase(BrideLia.Session.dblocks.Locations)
                 CType(Talbedex.Session, Session).ReleaseDataBase(BrideLia.Session.dblocks.InstrumentsAndCalibrators)
@@ -1300,9 +1286,8 @@ Public Class AppHandler
             End If
 
             CType(Talbedex.Session, Session).RollbackTransaction()
-            'BXP-2498: Roll back DataViews anyway.
+            ' Roll back DataViews anyway.
             posView1.RollBackAdd()
-            'BXP-3947
             CType(Talbedex.Session, Session).ReleaseDataBase(BrideLia.Session.dblocks.Locations)
             CType(Talbedex.Session, Session).ReleaseDataBase(BrideLia.Session.dblocks.InstrumentsAndCalibrators)
 
@@ -1318,7 +1303,6 @@ Public Class AppHandler
             ' locks.
             posView1.RollBackAdd()
             CType(Talbedex.Session, Session).RollbackTransaction()
-            'BXP-3947
             CType(Talbedex.Session, Session).ReleaseDataBase(BrideLia.Session.dblocks.Locations)
             CType(Talbedex.Session, Session).ReleaseDataBase(BrideLia.Session.dblocks.InstrumentsAndCalibrators)
             Talbedex.RefreshUI()
@@ -1350,7 +1334,6 @@ Public Class AppHandler
 
             CType(Talbedex.Session, Session).RollbackTransaction()
             posView1.RollBackAdd()
-            'BXP-3947
             CType(Talbedex.Session, Session).ReleaseDataBase(BrideLia.Session.dblocks.Locations)
             CType(Talbedex.Session, Session).ReleaseDataBase(BrideLia.Session.dblocks.InstrumentsAndCalibrators)
             Talbedex.RefreshUI()
@@ -1358,7 +1341,7 @@ Public Class AppHandler
             Dim msg As String = LangMan.GetDialogText("Wizard_error", "Error '%1' occured during Wizard. Data saving canceled", ex.Message)
             MessageBox.Show(msg, msgHead, MessageBoxButtons.OK)
         Finally
-            'BXP-7857 - enable Mainform - FrmMDI.
+            ' enable Mainform - FrmMDI.
             frmMDI.Cursor = Cursors.Default
             ' Runs on every path. The views are created per call and never reused, so each one is
             ' disposed here.

@@ -18,7 +18,7 @@ Partial Public Class DbhDBConversion
             ' sql.Length = 0 so text from the previous statement never leaks in.
             Dim sql As New Text.StringBuilder
 
-            ' Bug 255372: Monitor - Function range error numbering conflict
+            ' Monitor - Function range error numbering conflict
             '   Delete all standard FlukeRanges if un-modified but data exist in database
             '   Modify the name of the standard FlukeRanges that are modified but data exist in database
 
@@ -496,7 +496,7 @@ Partial Public Class DbhDBConversion
                 ExecuteConversionSentence("ALTER TABLE JOINT ADD CONSTRAINT FK_JOINT_DEVICE FOREIGN KEY(DEVCODE) REFERENCES DEVICE(DEVCODE)", connection, transaction)
                 ExecuteConversionSentence("ALTER TABLE JOINT ADD CONSTRAINT FK_JOINT_POSITION FOREIGN KEY(POSCODE) REFERENCES POSITION(POSCODE)", connection, transaction)
 
-                ' Bug 255343: Tables JOINT and FUNCHISTORY blocks deleting FUNCCODE in FUNC
+                ' Tables JOINT and FUNCHISTORY blocks deleting FUNCCODE in FUNC
                 ExecuteConversionSentence("ALTER TABLE JOINT ADD CONSTRAINT FK_JOINT_DEVFUNCTION FOREIGN KEY(DEVFUNCCODE) REFERENCES FUNC(FUNCCODE)", connection, transaction)
                 ' Links a JOINT row to two FUNC rows, one on the device side and one on the
                 ' position side. Each column is checked on its own.
@@ -615,7 +615,6 @@ Partial Public Class DbhDBConversion
                 ExecuteConversionSentence("ALTER TABLE REPORTLAYOUT ADD CONSTRAINT FK_REPORTLAYOUT_REPORTTYPE FOREIGN KEY(REPORTTYPECODE) REFERENCES REPORTTYPE(CODE)", connection, transaction)
                 ExecuteConversionSentence("ALTER TABLE SENSORTYPE ADD CONSTRAINT FK_SENSORTYPE_SENSORFAMILY FOREIGN KEY(SENSORFAMILYCODE) REFERENCES SENSORFAMILY(CODE)", connection, transaction)
 
-                ' Bug 252985
                 ExecuteConversionSentence("ALTER TABLE SETCONTENT ADD CONSTRAINT FK_SETCONTENT_FUNCTION FOREIGN KEY(FUNCCODE) REFERENCES FUNC(FUNCCODE)", connection, transaction)
 
                 ExecuteConversionSentence("ALTER TABLE SETCONTENT ADD CONSTRAINT FK_SETCONTENT_SETDESCRIPTION FOREIGN KEY(SETCODE) REFERENCES SETDESCRIPTION(CODE)", connection, transaction)
@@ -633,7 +632,7 @@ Partial Public Class DbhDBConversion
                 ExecuteConversionSentence("ALTER TABLE SWITCHRESULTPOINT ADD CONSTRAINT FK_SWITCHRESULT_SETCALMODULE FOREIGN KEY(SETCALMODULECODE) REFERENCES CALMODULE(CODE)", connection, transaction)
                 ExecuteConversionSentence("ALTER TABLE SWITCHRESULTPOINT ADD CONSTRAINT FK_SWITCHRESULT_SETPOINTSTABIL FOREIGN KEY(SETSTABILITY) REFERENCES POINTSTABILITY(CODE)", connection, transaction)
 
-                ' Bug 257573: In VERSION, TRANSFERTABLE should have FK to FUNC
+                ' In VERSION, TRANSFERTABLE should have FK to FUNC
                 ExecuteConversionSentence("ALTER TABLE TRANSFERTABLE ADD CONSTRAINT FK_TRANSFERTABLE_FUNCTION FOREIGN KEY(FUNCCODE) REFERENCES FUNC(FUNCCODE)", connection, transaction)
 
                 ExecuteConversionSentence("ALTER TABLE TRANSFERTABLEHISTORY ADD CONSTRAINT FK_TRANSFERTABLEHISTORY_EVENTH FOREIGN KEY(EVENTCODE) REFERENCES EVENTHISTORY(EVENTCODE)", connection, transaction)
@@ -675,8 +674,8 @@ Partial Public Class DbhDBConversion
                 ExecuteConversionSentence("ALTER TABLE FUNC ADD TEMPLATE tinyint", connection, transaction)
                 ' Column-level constraint: FOREIGN KEY without a column list applies to the
                 ' column added in the same clause. Existing rows get NULL.
-                ExecuteConversionSentence("ALTER TABLE FUNC ADD REPEATABILITYFORMULACODE int CONSTRAINT FK_FUNC_FORMULA FOREIGN KEY REFERENCES FORMULA(CODE) NOT FOR REPLICATION", connection, transaction) 'Bug 281955
-                ExecuteConversionSentence("ALTER TABLE FUNCHISTORY ADD REPEATABILITYFORMULACODE int CONSTRAINT FK_FUNCHISTORY_FORMULA FOREIGN KEY REFERENCES FORMULA(CODE) NOT FOR REPLICATION", connection, transaction) 'Bug 281955
+                ExecuteConversionSentence("ALTER TABLE FUNC ADD REPEATABILITYFORMULACODE int CONSTRAINT FK_FUNC_FORMULA FOREIGN KEY REFERENCES FORMULA(CODE) NOT FOR REPLICATION", connection, transaction)
+                ExecuteConversionSentence("ALTER TABLE FUNCHISTORY ADD REPEATABILITYFORMULACODE int CONSTRAINT FK_FUNCHISTORY_FORMULA FOREIGN KEY REFERENCES FORMULA(CODE) NOT FOR REPLICATION", connection, transaction)
                 ExecuteConversionSentence("ALTER TABLE ENTITY ADD REQUIREDRESOLUTION int", connection, transaction)
                 ExecuteConversionSentence("ALTER TABLE ENTITYHISTORY ADD REQUIREDRESOLUTION int", connection, transaction)
                 ExecuteConversionSentence("ALTER TABLE CALREPEATHISTORY ADD SWSTDDEVOFAVERAGESETPOINT float", connection, transaction)
@@ -689,7 +688,7 @@ Partial Public Class DbhDBConversion
                 ExecuteConversionSentence("ALTER TABLE CALPROCEDUREHISTORY ADD NEXTDUEDATE datetime", connection, transaction)
             End If
 
-            ' Bug 256077: Pre-defined Device and Function templates - flag as template for those with negative codes.
+            ' Pre-defined Device and Function templates - flag as template for those with negative codes.
             ExecuteConversionSentence("UPDATE FUNC SET TEMPLATE = 1 WHERE FUNCCODE < 0", connection, transaction)
 
             ' Exclude new FUNC fields from reports
@@ -699,7 +698,7 @@ Partial Public Class DbhDBConversion
             ExecuteConversionSentence("INSERT INTO REPORTEXCLUDE(TABLENAME,FIELDNAME) VALUES('FUNC','REPEATABILITYFORMULACODE')", connection, transaction)
             ExecuteConversionSentence("INSERT INTO REPORTEXCLUDE(TABLENAME,FIELDNAME) VALUES('FUNCHISTORY','REPEATABILITYFORMULACODE')", connection, transaction)
 
-            ' Make Edit Function range Protected. Bug 272324.
+            ' Make Edit Function range Protected.
             ExecuteConversionSentence("UPDATE ACTION SET SECURITY = 1 WHERE CODE = -2160", connection, transaction)
 
             ' Tell DB users default for CALPROCEDURE Booleans is false bug 284239
@@ -713,7 +712,7 @@ Partial Public Class DbhDBConversion
             ExecuteConversionSentence("UPDATE CALPROCEDURE SET UFBOOLEAN4 = 0 WHERE UFBOOLEAN4 IS NULL", connection, transaction)
             ExecuteConversionSentence("UPDATE CALPROCEDURE SET UFBOOLEAN5 = 0 WHERE UFBOOLEAN5 IS NULL", connection, transaction)
 
-            ' Now add four new codes for History Trend printing. Bug 273783.
+            ' Now add four new codes for History Trend printing.
             ExecuteConversionSentence("INSERT INTO ACTION(CODE,NAME,VIEWONLY,SECURITY)  VALUES(-10420,'Printing - History Trend',1,1)", connection, transaction)
             ' The action codes are fixed literals. VIEWONLY is 1 for the two trend codes and 0
             ' for the two accessibility codes. All four get SECURITY = 1.
@@ -727,7 +726,6 @@ Partial Public Class DbhDBConversion
             Dim reportTypeText As String = uiText.GetUniversalText("DBconv_ReportType_HistoryTrend", "History Trend")
             ExecuteConversionSentenceWithParameter("INSERT INTO REPORTTYPE(CODE, VALUE, REMOVED) VALUES(8,?,0)", "VALUEPARAM", reportTypeText, connection, transaction)
 
-            ' Bug 284239
             ExecuteConversionSentence("ALTER TABLE CALREPEATHISTORY DROP COLUMN IERRORCONST", connection, transaction)
             ExecuteConversionSentence("ALTER TABLE CALREPEATHISTORY DROP COLUMN OERRORCONST", connection, transaction)
 

@@ -29,7 +29,7 @@ Partial Public Class DbhDBConversion
         ' Progress values rise through this step from 75 to 90; keep new calls in that order.
         Me._updateProgressBar(75)
 
-        'BWC-949, user action for document links
+        ' user action for document links
         Try
             ' The name is passed as a parameter, so quotes in the text cannot break the statement.
             ' Actions -551 to -553 replace the single permission -550 with separate view, add and
@@ -55,7 +55,7 @@ Partial Public Class DbhDBConversion
                 sqlStr.Append("SELECT CODE FROM PERSONGROUP WHERE EXISTS " _
                         & " (SELECT * " _
                         & " FROM ACTIONLINK " _
-                        & " WHERE PERSONGROUP.CODE = ACTIONLINK.PGRPCODE) AND (ISSITEGROUP <> 1 OR ISSITEGROUP IS NULL)") '#5688 
+                        & " WHERE PERSONGROUP.CODE = ACTIONLINK.PGRPCODE) AND (ISSITEGROUP <> 1 OR ISSITEGROUP IS NULL)")
                 cmd = New OleDb.OleDbCommand(sqlStr.ToString(), connection, transaction)
                 reader = cmd.ExecuteReader(CommandBehavior.SingleResult)
 
@@ -126,7 +126,7 @@ Partial Public Class DbhDBConversion
             sqlStr.Append("DELETE FROM ACTION WHERE CODE=-550")
             Me.ExecuteConversionSentence(sqlStr.ToString, connection, transaction)
 
-            '#7135, BWC-1129, user action layouts import/export
+            ' user action layouts import/export
             Me._updateProgressBar(77)
             desc = Me.GetTruncatedActionText("ACTION_-10415", "Document Layouts import/export")
             Me.ExecuteConversionSentenceWithParameter("INSERT INTO ACTION(CODE,NAME,VIEWONLY,SECURITY)  VALUES(-10415, ? ,0,1)", "NAME", desc, connection, transaction)
@@ -158,14 +158,14 @@ Partial Public Class DbhDBConversion
             Next
 
 
-            '#6670, user action for manual check in/out
+            ' user action for manual check in/out
             desc = Me.GetTruncatedActionText("ACTION_-8650", "Manual Check In/Check Out")
             ' -8650 is created without any group links.
             Me.ExecuteConversionSentenceWithParameter("INSERT INTO ACTION(CODE,NAME,VIEWONLY,SECURITY)  VALUES(-8650, ? ,0,1)", "NAME", desc, connection, transaction)
             Me._updateProgressBar(80)
 
 
-            '#8256, #8051: add resolution fields to the repeat and history tables, (keep the old ones for backwards compatibility but they will not be displayed to the user."
+            ' add resolution fields to the repeat and history tables, (keep the old ones for backwards compatibility but they will not be displayed to the user."
             'these fields are now used to provide the correct formatting when these values are displayed on reports and history pages.
             If IsOracle Then
                 'new resolution fields
@@ -233,7 +233,7 @@ Partial Public Class DbhDBConversion
                 Me.ExecuteConversionSentence(sqlStr.ToString, connection, transaction)
             End If
 
-            'BWC-956, change reporttext for standard deviation fields
+            ' change reporttext for standard deviation fields
             Me.ExecuteConversionSentence("DELETE FROM REPORTTEXTLINK WHERE REPORTVARIABLEPATH='Results.SWSTDDEVOFAVERAGESETPOINT' AND LANGUAGEFILEPATH='/CLIENT_SIDE/FORMS/ResultSwitchProperty/lblSetStdDev'", connection, transaction)
             ' Each DELETE matches the exact old variable and label pair, so a link to any other
             ' label is left as it is. The inserts below point the average values at the new
@@ -253,7 +253,7 @@ Partial Public Class DbhDBConversion
             Me.ExecuteConversionSentence("INSERT INTO REPORTTEXTLINK(REPORTVARIABLEPATH, LANGUAGEFILEPATH) VALUES('Switches.RESETSTDDEVIATION','/CLIENT_SIDE/REPORTS/ADDEDTEXTVARIABLES/lblResetStdDev')", connection, transaction)
 
 
-            '#7419, add resolution fields for scaling reject tolerances
+            ' add resolution fields for scaling reject tolerances
             'these fields are now used to provide the correct formatting when these values are displayed on reports and history pages.
             If IsOracle Then
                 'new resolution fields
@@ -323,7 +323,7 @@ Partial Public Class DbhDBConversion
             Me.ExecuteConversionSentence("UPDATE CALPROCEDUREHISTORY SET SCALEREJECTIFERRORRESOLUTION9=SCALEREJECTIFERRORRESOLUTION WHERE SCALEREJECTIFERROR9 IS NOT NULL", connection, transaction)
             Me.ExecuteConversionSentence("UPDATE CALPROCEDUREHISTORY SET SCALEREJECTIFERRORRESOLUTION10=SCALEREJECTIFERRORRESOLUTION WHERE SCALEREJECTIFERROR10 IS NOT NULL", connection, transaction)
 
-            '#8988, #8982 remove the binary option and add mobile password fields and choices for biometric and numericpin
+            ' remove the binary option and add mobile password fields and choices for biometric and numericpin
             Me._updateProgressBar(82)
             If IsOracle Then
                 sqlStr.Length = 0 'PERSON
@@ -345,7 +345,6 @@ Partial Public Class DbhDBConversion
                 Me.ExecuteConversionSentence(sqlStr.ToString, connection, transaction)
             End If
 
-            '#8622, BWC-1611
             desc = Me.GetTruncatedActionText("ACTION_-1055", "Option maintain - Mobile Security")
             ' Neither -1055 here nor -9110 and -9111 below get group links in this step; only
             ' -8620 is linked.
@@ -362,14 +361,13 @@ Partial Public Class DbhDBConversion
                 Me.ExecuteConversionSentence(sqlStr.ToString, connection, transaction)
             Next
 
-            'user action for calibration lock/unlock BWC-1633, #8803
+            ' user action for calibration lock/unlock
             Me._updateProgressBar(85)
             desc = Me.GetTruncatedActionText("ACTION_-9110", "Calibration - Lock")
             Me.ExecuteConversionSentenceWithParameter("INSERT INTO ACTION(CODE,NAME,VIEWONLY,SECURITY)  VALUES(-9110, ? ,0,1)", "NAME", desc, connection, transaction)
             desc = Me.GetTruncatedActionText("ACTION_-9111", "Calibration - Unlock")
             Me.ExecuteConversionSentenceWithParameter("INSERT INTO ACTION(CODE,NAME,VIEWONLY,SECURITY)  VALUES(-9111, ? ,0,1)", "NAME", desc, connection, transaction)
 
-            '#8803
             sqlStr.Length = 0 'EventHistory
             If IsOracle Then
                 ' The lock columns are not backfilled, so existing events keep NULL in LOCKED.
@@ -676,10 +674,10 @@ Partial Public Class DbhDBConversion
             ' The barometric module has only an absolute range, 55.2 to 117.2, and no gauge row.
             StdRangeAdd("-15007,-1500,?,-2,-1,55.2,117.2,-21,4,NULL,NULL,NULL,NULL,15,45,15,45,NULL,NULL,-10,0.02,2,NULL,NULL,1,0", abs & "/55.2-117.2/" & measured, connection, transaction)
 
-            'BWC-12723 - set reference side code to primary for all pressure procedures
+            ' set reference side code to primary for all pressure procedures
             Me.ExecuteConversionSentence("UPDATE CALPROCEDURE SET REFERENCESIDECODE = 1 WHERE CODE IN (SELECT CODE FROM CALPROCEDURE INNER JOIN FUNC ON CALPROCEDURE.FUNCCODE = FUNC.FUNCCODE WHERE FUNC.EVENTCLASSCODE = 2)", connection, transaction)
 
-            'BWC-12730 - set error type and resolution to null for all single value procedures
+            ' set error type and resolution to null for all single value procedures
             Me.ExecuteConversionSentence("UPDATE CALPROCEDURE SET ERRORTYPECODE = NULL, REFERENCESIDECODE = NULL, ERRORRESOLUTION = NULL, SUPERPOSMETHODCODE= NULL WHERE CODE IN (SELECT CODE FROM CALPROCEDURE INNER JOIN FUNC ON CALPROCEDURE.FUNCCODE = FUNC.FUNCCODE WHERE FUNC.EVENTCLASSCODE = 5)", connection, transaction)
 
             'EMDAS-906 - Enlarge CalProcedure notes
