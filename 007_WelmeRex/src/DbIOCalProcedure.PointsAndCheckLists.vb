@@ -457,8 +457,8 @@ Partial Public Class DbIOCalProcedure
 
     ''' <summary>
     ''' Items are deleted before their groups because items point to a group through
-    ''' CHECKLISTGROUPCODE. An OleDbException is only written to the console and is not rethrown, so
-    ''' the caller's transaction goes on as if the delete had succeeded.
+    ''' CHECKLISTGROUPCODE. An OleDbException is written to the console and then rethrown to the
+    ''' caller.
     ''' </summary>
     Public Sub DeleteCheckListByProcCode(ByVal calProcCode As Integer, _
                                          ByVal connection As IDbConnection, ByVal transaction As IDbTransaction)
@@ -474,6 +474,7 @@ Partial Public Class DbIOCalProcedure
                                                     CType(connection, OleDbConnection), CType(transaction, OleDbTransaction))
                 DirectCast(cmdCheckListItems, OleDbCommand).Parameters.AddWithValue("CHECKLISTGROUPCODE", CInt(CheckListGroupCode))
                 cmdCheckListItems.ExecuteNonQuery()
+                cmdCheckListItems.Dispose()
             Next
 
             cmdCheckListItems = New OleDbCommand("DELETE FROM CHECKLISTGROUP WHERE PROCCODE = ?", _
@@ -482,6 +483,7 @@ Partial Public Class DbIOCalProcedure
             cmdCheckListItems.ExecuteNonQuery()
         Catch myOleDbException As OleDb.OleDbException
             Console.WriteLine(myOleDbException.Message)
+            Throw
         Finally
             If cmdCheckListItems IsNot Nothing Then
                 cmdCheckListItems.Dispose()
