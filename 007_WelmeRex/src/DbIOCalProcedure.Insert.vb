@@ -1146,8 +1146,8 @@ Partial Public Class DbIOCalProcedure
 
 #Region "Update the newly created procedure columns AdjustmentNote and BeforeCalnNote "
 
-        ' Any exception in the notes block is discarded, so a failed note update does not stop the
-        ' points and calibrators from being saved. The truncation below writes back into
+        ' Any exception in the notes block is passed on to the caller, and the points and
+        ' calibrators are not saved. The truncation below writes back into
         ' calnProcedure, so the caller's object keeps the shortened notes after the call.
         Try
             'truncate fields if neccessary...
@@ -1247,6 +1247,7 @@ Partial Public Class DbIOCalProcedure
                 End With
             End If
         Catch ex As Exception
+            Throw
         End Try
 
 #End Region
@@ -1282,8 +1283,8 @@ Partial Public Class DbIOCalProcedure
             'Save Scale Calnpoints
             Dim linearityCalnPoints, eccentricityCalnPoints, repeatabilityCalnPoints, minimumWeightcalnPoints As ValtaRa.CalnPointsList
 
-            ' An exception while converting scale points is discarded. Lists converted before the
-            ' failure keep their values, and the rest stay Nothing and are skipped when saving.
+            ' An exception while converting scale points is passed on to the caller, and no scale
+            ' lists are saved.
             Try
                 'if scale by process range insert the scaled cal points
                 'The Repeatability needs to be saved back to level 1 as this behaves like level 2 in the scale.
@@ -1323,13 +1324,13 @@ Partial Public Class DbIOCalProcedure
                     minimumWeightcalnPoints = CType(calnProcedure, ValtaRa.CalnProcedureScale).MinimumWeightCalnPoints
                 End If
             Catch
-
+                Throw
             End Try
 
 
             ' Scale lists are saved in this order: eccentricity, repeatability, linearity, then
-            ' minimum weight. Null lists are skipped. An exception is discarded and stops the
-            ' lists after it.
+            ' minimum weight. Null lists are skipped. An exception is passed on to the caller and
+            ' stops the lists after it.
             Try
                 ' repeatabilityCalnPoints is getting stored here
                 If Not eccentricityCalnPoints Is Nothing Then
@@ -1348,6 +1349,7 @@ Partial Public Class DbIOCalProcedure
                 End If
 
             Catch
+                Throw
             End Try
 
 
@@ -1356,8 +1358,8 @@ Partial Public Class DbIOCalProcedure
 #End Region
 
 #Region "Insert Recommended Calibrators"
-        ' Calibrator rows are inserted one by one. An exception is discarded and stops the
-        ' remaining entries, while rows already inserted stay in the transaction.
+        ' Calibrator rows are inserted one by one. An exception is passed on to the caller and
+        ' stops the remaining entries, while rows already inserted stay in the transaction.
         Try
 
 
@@ -1390,6 +1392,7 @@ Partial Public Class DbIOCalProcedure
                 Next
             End If
         Catch
+            Throw
         End Try
 #End Region
 
