@@ -1655,7 +1655,8 @@ Partial Public Class DbIOCalProcedure
                     End If
 
                 Catch
-                    ' Do nothing
+                    ' Pass the error on before any stored points are deleted
+                    Throw
                 End Try
 
                 Try
@@ -1690,7 +1691,8 @@ Partial Public Class DbIOCalProcedure
                                                        transaction, Nothing)
                     End If
                 Catch
-                    ' Do nothing
+                    ' Pass the error on so the caller can roll back
+                    Throw
                 End Try
 
             End If
