@@ -347,9 +347,10 @@ Partial Public Class DbIOCalProcedure
                 ' The ELVILIX amplitude fills a missing result amplitude with no row for the amplitude
                 ' itself.
                 CType(ResultIOBlock, IOBlockElectrical).Amplitude = CType(CMXIOBlock, IOBlockElectrical).Amplitude
-                If CType(ResultIOBlock, IOBlockElectrical).WaveForm Then
+                If CType(CMXIOBlock, IOBlockElectrical).WaveForm <> CType(ResultIOBlock, IOBlockElectrical).WaveForm Then
                     CreateLogRow(LogRows, "WAVEFORMCODE", "ENTITY", "ENTITY", PosDevID & "/" & _
-                             CMXinstrument.InstruFunction.Name, GetValueForCode("WAVEFORM", CType(CMXIOBlock, IOBlockElectrical).WaveForm, connection, transaction), "")
+                             CMXinstrument.InstruFunction.Name, GetValueForCode("WAVEFORM", CType(CMXIOBlock, IOBlockElectrical).WaveForm, connection, transaction), _
+                             GetValueForCode("WAVEFORM", CType(ResultIOBlock, IOBlockElectrical).WaveForm, connection, transaction))
                 End If
             End If
 
