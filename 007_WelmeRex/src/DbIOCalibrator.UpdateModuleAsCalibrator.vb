@@ -324,19 +324,19 @@ Partial Public Class DbIOCalibrator
         If ioCounter = 0 Then
           ' OLE DB placeholders are positional. Every "?" appended must be matched by a
           ' queryParams entry added in the same order.
-          .Append("WHERE ((MODULEMODEL.TYPECODE = " & CInt(moduleType).ToString & ") AND (MODULEMODEL.COMMNAME = ?")
+          .Append("WHERE (((MODULEMODEL.TYPECODE = " & CInt(moduleType).ToString & ") AND (MODULEMODEL.COMMNAME = ?")
           queryParams.Add(ioMod.Model.Model)
           .Append(") AND (CALMODMODEL.CALMODELCODE = " & CalModelCode.ToString & ")")
           .Append(" OR (MODULEMODEL.TYPECODE = " & CInt(moduleType).ToString & ") AND (CALMODMODEL.CALMODELCODE = " & CalModelCode.ToString & ") AND (MODULEMODEL.MODEL = ?")
           queryParams.Add(ioMod.Model.Model)
-          .Append(")")
+          .Append("))")
         Else
-          .Append("OR ((MODULEMODEL.TYPECODE = " & CInt(moduleType).ToString & ") AND (MODULEMODEL.COMMNAME = ?")
+          .Append("OR (((MODULEMODEL.TYPECODE = " & CInt(moduleType).ToString & ") AND (MODULEMODEL.COMMNAME = ?")
           queryParams.Add(ioMod.Model.Model)
           .Append(") AND (CALMODMODEL.CALMODELCODE = " & CalModelCode.ToString & ")")
           .Append(" OR (MODULEMODEL.TYPECODE = " & CInt(moduleType).ToString & ") AND (CALMODMODEL.CALMODELCODE = " & CalModelCode.ToString & ") AND (MODULEMODEL.MODEL = ?")
           queryParams.Add(ioMod.Model.Model)
-          .Append(")")
+          .Append("))")
         End If
 
         ' The manufacturer filter is added only when both the calibrator and the module name a
@@ -513,8 +513,8 @@ Partial Public Class DbIOCalibrator
   End Function
 
   ''' <summary>
-  ''' Carries accessibility from the superseded record to the new one. An OleDbException here is
-  ''' swallowed and the caller continues. Other exceptions propagate.
+  ''' Carries accessibility from the superseded record to the new one. Exceptions propagate to the
+  ''' caller.
   ''' </summary>
   Private Sub UpdateCalibratorAccessibility(curCode As Integer, nNewCode As Integer, connection As IDbConnection, transaction As IDbTransaction)
     Try
@@ -526,6 +526,7 @@ Partial Public Class DbIOCalibrator
         .ExecuteNonQuery()
       End With
     Catch e As OleDbException
+      Throw
     End Try
   End Sub
 #End Region
