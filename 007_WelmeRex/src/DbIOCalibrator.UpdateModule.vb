@@ -63,8 +63,9 @@ Partial Public Class DbIOCalibrator
 
             docs = CType(alDocs.ToArray(GetType(ValleRo.RenleRo.DocumentLink)), ValleRo.RenleRo.DocumentLink())
         Catch exc As Exception
-            cmdSelectDoc.Dispose()
-            If Not dataReader.IsClosed Then dataReader.Close()
+            If Not cmdSelectDoc Is Nothing Then cmdSelectDoc.Dispose()
+            If Not dataReader Is Nothing AndAlso Not dataReader.IsClosed Then dataReader.Close()
+            Throw
         End Try
 
         'update parentcode for new calModuleCode 
@@ -76,12 +77,12 @@ Partial Public Class DbIOCalibrator
             .Append(" AND PARENTTYPECODE = " & CInt(parentTypeCode) & "")
         End With
 
-        ' An OleDbException from the move is swallowed and the method carries on.
+        ' An OleDbException from the move is passed on to the caller.
         Try
             cmd = New System.Data.OleDb.OleDbCommand(cmdUpdate.ToString, connection, transaction)
             cmd.ExecuteNonQuery()
         Catch exp As System.Data.OleDb.OleDbException
-
+            Throw
         Finally
             cmd.Dispose()
         End Try
@@ -174,7 +175,7 @@ Partial Public Class DbIOCalibrator
         If Not dsAllCalModuleCode Is Nothing Then
             '===== Get current stored calModule data from dataset. ==========
             For i = 0 To dsAllCalModules.Tables(0).Rows.Count - 1
-                If dsAllCalModules.Tables(0).Rows(i)("CALMODULECODE").ToString = CalModuleCode.ToString Then
+                If dsAllCalModules.Tables(0).Rows(i)("CODE").ToString = CalModuleCode.ToString Then
                     intI = i
                 End If
             Next
@@ -215,11 +216,13 @@ Partial Public Class DbIOCalibrator
             If GetIfInResult(0, CalModuleCode, connection, transaction) = True Then
                 '=============Update CalModule in database===============================
                 'update CALMODULE table ISNEWEST = 0
-                cmdUpdateNewestMod.Connection = CType(connection, OleDbConnection)
-                cmdUpdateNewestMod.Transaction = CType(transaction, OleDbTransaction)
-                ' The old row stops being newest before the new row goes in with ISNEWEST = 1.
-                cmdUpdateNewestMod.Parameters("CODE").Value = CalModuleCode  'Currently stored calModule code 
-                cmdUpdateNewestMod.ExecuteNonQuery()
+                If ModModelCode <> 0 Then
+                    cmdUpdateNewestMod.Connection = CType(connection, OleDbConnection)
+                    cmdUpdateNewestMod.Transaction = CType(transaction, OleDbTransaction)
+                    ' The old row stops being newest before the new row goes in with ISNEWEST = 1.
+                    cmdUpdateNewestMod.Parameters("CODE").Value = CalModuleCode  'Currently stored calModule code 
+                    cmdUpdateNewestMod.ExecuteNonQuery()
+                End If
 
                 'insert newest calModule
                 cmdInsertCalModule.Connection = CType(connection, OleDbConnection)
@@ -501,10 +504,10 @@ Partial Public Class DbIOCalibrator
             Dim dtAllCalModuleCode As DataTable = dsAllCalModuleCode.Tables(0)
             Dim drAllCalModuleCode As DataRow
             For Each drAllCalModuleCode In dtAllCalModuleCode.Rows
-                ' This matches on the CODE column of dsAllCalModuleCode, while the earlier
-                ' cache lookup uses CALMODULECODE of dsAllCalModules.
+                ' This matches on the CODE column of dsAllCalModuleCode, as the earlier
+                ' cache lookup does on dsAllCalModules.
                 If drAllCalModuleCode("CODE").ToString = CalModuleCode.ToString Then
-                    bolNewAutomaticSpecs = (CBool(drAllCalModuleCode("AUTOMATICSPECS")))
+                    If Not IsDBNull(drAllCalModuleCode("AUTOMATICSPECS")) Then bolNewAutomaticSpecs = (CBool(drAllCalModuleCode("AUTOMATICSPECS")))
                     Exit For
                 End If
             Next
