@@ -80,7 +80,7 @@ Partial Public Class DbIOCalibrator
             If Not (dataReader Is Nothing) Then
                 dataReader.Close()
             End If
-            Return dbsyscode
+            Throw
         End Try
 
     End Function
@@ -124,23 +124,22 @@ Partial Public Class DbIOCalibrator
                 calmod.Model.Manufacturer = AdaptManufacturer(calmod.Model.Manufacturer, connection, transaction)
 
                 For Each dr In dt.Rows
-                    ' And and AndAlso bind tighter than Or, so a row matches in two ways.
-                    ' Either the manufacturer, type code, COMMNAME and CALMODELCODE all match,
-                    ' or MODEL and CALMODELCODE alone match, whatever the manufacturer or
-                    ' type. A null or blank manufacturer matches any NAME. The first matching
-                    ' row wins.
+                    ' A row matches when the manufacturer and type code match and either
+                    ' COMMNAME or MODEL matches together with CALMODELCODE. A null or blank
+                    ' manufacturer matches any NAME. The first matching row wins.
                     If ((calmod.Model.Manufacturer IsNot Nothing AndAlso calmod.Model.Manufacturer.Trim().Length > 0 AndAlso dr.Item("NAME").ToString() = calmod.Model.Manufacturer) Or
                        calmod.Model.Manufacturer Is Nothing Or
                        (calmod.Model.Manufacturer IsNot Nothing AndAlso calmod.Model.Manufacturer.Trim().Length = 0)) AndAlso
                        CInt(dr.Item("TYPECODE")) = CInt(cod) AndAlso
-                       (dr.Item("COMMNAME").ToString() = calmod.Model.Model.ToString() And
+                       ((dr.Item("COMMNAME").ToString() = calmod.Model.Model.ToString() And
                        dr.Item("CALMODELCODE").ToString() = CalModelCode.ToString()) _
-                       Or dr.Item("MODEL").ToString() = calmod.Model.Model.ToString() And
-                       dr.Item("CALMODELCODE").ToString() = CalModelCode.ToString() Then
+                       Or (dr.Item("MODEL").ToString() = calmod.Model.Model.ToString() And
+                       dr.Item("CALMODELCODE").ToString() = CalModelCode.ToString())) Then
                         dbsyscode = CInt(dr.Item("CODE"))
-                        ' A null REMOVED throws here, unlike the reader branch. The catch then
-                        ' returns the code already set, without restoring it.
-                        removed = CType(dr.Item("REMOVED"), Boolean)
+                        ' A null REMOVED is taken as not removed, as in the reader branch.
+                        If Not IsDBNull(dr.Item("REMOVED")) Then
+                            removed = CType(dr.Item("REMOVED"), Boolean)
+                        End If
                         Exit For
                     End If
                 Next
@@ -210,7 +209,7 @@ Partial Public Class DbIOCalibrator
             If Not (dataReader Is Nothing) Then
                 dataReader.Close()
             End If
-            Return dbsyscode
+            Throw
         End Try
     End Function
 
@@ -301,6 +300,8 @@ Partial Public Class DbIOCalibrator
                 Return CBool(res)
             End If
 
+        Catch ex As OleDbException
+            Throw
         Catch ex As Exception
             Return False
         End Try
@@ -448,7 +449,7 @@ Partial Public Class DbIOCalibrator
                     CreateLogRow(Me._LogRows, "INTERVAL", "CALIBRATOR", _
                             "CALIBRATOR", _
                             CType(calib, CalrModel).Model & "-" & calib.SerialNbr, _
-                            CStr(ds.Tables(0).Rows(0)("INTERVAL")) & " " & _
+                            ds.Tables(0).Rows(0)("INTERVAL").ToString() & " " & _
                                     _dbIOQuantity.GetMeasUnitData(CInt(ds.Tables(0).Rows(0)("INTERVALUNITCODE")), connection, transaction).Symbol, _
                             calib.DueCaln.DispValue.ToString & " " & _
                                     _dbIOQuantity.GetMeasUnitData(CInt(calib.DueCaln.IntervalUnit)).Symbol)
@@ -474,8 +475,9 @@ Partial Public Class DbIOCalibrator
             Return retVal
         End If
 
-        ' The Bx branch ends here when no compared field differed.
-        Return False
+        ' The Bx branch ends here when no compared field differed; only the certification
+        ' check decides the result.
+        Return retVal
     End Function
 
 #End Region
