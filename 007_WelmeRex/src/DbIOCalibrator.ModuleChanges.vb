@@ -111,7 +111,7 @@ Partial Public Class DbIOCalibrator
                     CreateLogRow(_LogRows, "INTERVAL", "CALMODULE",
                                      "CALMODULE",
                                      calModule.Model.Model & "-" & calModule.SerialNbr,
-                                     CStr(ds.Tables(0).Rows(0)("INTERVAL")) & " " & _dbIOQuantity.GetMeasUnitData(CInt(ds.Tables(0).Rows(0)("INTERVALUNITCODE")), connection, transaction).Symbol,
+                                     ds.Tables(0).Rows(0)("INTERVAL").ToString & " " & If(IsDBNull(ds.Tables(0).Rows(0)("INTERVALUNITCODE")), "", _dbIOQuantity.GetMeasUnitData(CInt(ds.Tables(0).Rows(0)("INTERVALUNITCODE")), connection, transaction).Symbol),
                                      calModule.DueCaln.DispValue.ToString & " " & _dbIOQuantity.GetMeasUnitData(calModule.DueCaln.IntervalUnit).Symbol)
                     localHasDataChanged = True
                 ElseIf IsDBNull(ds.Tables(0).Rows(0)("INTERVAL")) Or IsDBNull(ds.Tables(0).Rows(0)("INTERVALUNITCODE")) Then
@@ -388,7 +388,7 @@ Partial Public Class DbIOCalibrator
             comm.ExecuteNonQuery()
             comm.Dispose()
         Catch ex As OleDbException
-
+            Throw
         Finally
             ' Also releases the command when execution fails before the explicit Dispose.
             If Not comm Is Nothing Then comm.Dispose()
