@@ -39,7 +39,7 @@ Partial Public Class DbIOCalibrator
         Dim sSQLString As New System.Text.StringBuilder
 
         Dim dbCommand As System.Data.IDbCommand = Nothing
-        Dim dataReader As System.Data.IDataReader
+        Dim dataReader As System.Data.IDataReader = Nothing
         Dim isFirstRow As Boolean
         Dim ValueList As Collection
         Dim colClause As System.Text.StringBuilder
@@ -133,9 +133,11 @@ Partial Public Class DbIOCalibrator
             End If
 
         Catch e As OleDb.OleDbException
+            Throw
 
         Finally
 
+            If Not dataReader Is Nothing AndAlso Not dataReader.IsClosed Then dataReader.Close()
             If Not dbCommand Is Nothing Then dbCommand.Dispose()
 
         End Try
@@ -155,7 +157,7 @@ Partial Public Class DbIOCalibrator
         Dim sSQLString As New System.Text.StringBuilder
 
         Dim dbCommand As System.Data.IDbCommand = Nothing
-        Dim dataReader As System.Data.IDataReader
+        Dim dataReader As System.Data.IDataReader = Nothing
         Dim isFirstRow As Boolean
         Dim ValueList As Collection
         Dim colClause As System.Text.StringBuilder
@@ -237,9 +239,11 @@ Partial Public Class DbIOCalibrator
             End If
 
         Catch e As OleDb.OleDbException
+            Throw
 
         Finally
 
+            If Not dataReader Is Nothing AndAlso Not dataReader.IsClosed Then dataReader.Close()
             If Not dbCommand Is Nothing Then dbCommand.Dispose()
 
         End Try
