@@ -38,9 +38,9 @@ Partial Public Class DbIOCalibrator
         Dim range100Res As Integer
         Dim unit As Integer
         Dim relativeError As Double
-        Dim relativeErrorRes As Integer
+        Dim relativeErrorRes As Double
         Dim baseError As Double
-        Dim baseErrorRes As Integer
+        Dim baseErrorRes As Double
         Dim superPosMethod As Integer
 
         ' The table name lookup is fetched once per call and reused for every code-to-text
@@ -95,9 +95,9 @@ Partial Public Class DbIOCalibrator
                 range100Res = 0
                 unit = 0
                 relativeError = Double.NaN
-                relativeErrorRes = 0
+                relativeErrorRes = Double.NaN
                 baseError = Double.NaN
-                baseErrorRes = 0
+                baseErrorRes = Double.NaN
                 superPosMethod = 0
 
                 Dim drMod As DataRow
