@@ -290,6 +290,7 @@ Partial Public Class DbIOCalibrator
                     End If
                     .Append(" ORDER BY CALMODEL.MODEL, CALIBRATOR.SERNO")
                 End With
+                If rdr IsNot Nothing Then rdr.Close()
                 rdr = New OleDbCommand(cmd.ToString(), connection).ExecuteReader(CommandBehavior.SingleResult)
                 While rdr.Read
                     calibratorList.Add(Me.CreateCalibratorFromReader(rdr, connection))
