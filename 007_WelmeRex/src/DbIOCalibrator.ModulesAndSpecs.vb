@@ -167,10 +167,11 @@ Partial Public Class DbIOCalibrator
 
             If getSpecs Then
                 Try
-                    ' Errors are swallowed, so modules are kept with whatever specs were added
-                    ' before the failure.
+                    ' Errors are passed on to the caller, so partial specs are not kept
+                    ' as if loading had succeeded.
                     GetAllSuppData(calr, connection, fromDBVersion)
                 Catch ex As Exception
+                    Throw
                 End Try
             End If
 
@@ -184,8 +185,8 @@ Partial Public Class DbIOCalibrator
 
                         Dim weightModule As Weight = DirectCast(module1, Weight)
 
-                        ' This also runs when getSpecs is False or GetAllSuppData threw. In those
-                        ' cases weights have received no specs from this method and are removed.
+                        ' This also runs when getSpecs is False. In that case weights have
+                        ' received no specs from this method and are removed.
                         If weightModule.Specs.Count = 0 Then
 
                             calr.IOModules.RemoveAt(i)
