@@ -334,16 +334,16 @@ Partial Public Class DbIOCalibrator
                 .Append("SELECT CALIBRATOR.CODE, CALMODEL.MODEL, CALIBRATOR.SERNO, MANUFACTUR.NAME FROM CALMODEL ")
                 .Append("INNER JOIN CALIBRATOR ON CALMODEL.CODE = CALIBRATOR.CALMODELCODE ")
                 .Append("INNER JOIN MANUFACTUR ON MANUFACTUR.CODE = CALMODEL.MANUFCODE ")
+                .Append("WHERE (CALIBRATOR.ISNEWEST <> 0) AND (CALIBRATOR.REMOVED = 0) AND (CALIBRATOR.ISACTIVE = 1)")
                 ' A non-supervisor sees a calibrator only if it has no accessibility row or if it
                 ' is linked to one of the user's person groups. Supervisors skip this filter.
                 If user.Supervisor = False Then
-                    .Append("LEFT OUTER JOIN CALIBRATORACCESSIBILITY ON CALIBRATOR.CODE = CALIBRATORACCESSIBILITY.CALIBRATORCODE ")
                     .Append(" AND (CALIBRATOR.CODE IN (SELECT DISTINCT CALIBRATORCODE FROM CALIBRATORACCESSIBILITY ")
                     .Append("WHERE PGRPCODE IN (SELECT DISTINCT PGRPCODE FROM PERSONLINK WHERE PERSONCODE = ")
                     .Append(user.DbCode)
-                    .Append(")) OR CALIBRATORACCESSIBILITY.CALIBRATORCODE IS NULL) ")
+                    .Append(")) OR NOT EXISTS (SELECT CALIBRATORCODE FROM CALIBRATORACCESSIBILITY ")
+                    .Append("WHERE CALIBRATORACCESSIBILITY.CALIBRATORCODE = CALIBRATOR.CODE)) ")
                 End If
-                .Append("WHERE (CALIBRATOR.ISNEWEST <> 0) AND (CALIBRATOR.REMOVED = 0) AND (CALIBRATOR.ISACTIVE = 1)")
                 ' An empty list adds no criteria, so every calibrator visible to the user is
                 ' returned.
                 If aCalibrators.Count > 0 Then .Append("AND ( ")
