@@ -201,23 +201,26 @@ Partial Public Class DbIOCalibrator
     cmdGetCalibratorFromModelAndSn.Parameters("NAME").Value = manufacturer
 
     Dim reader As System.Data.IDataReader = cmdGetCalibratorFromModelAndSn.ExecuteReader(CommandBehavior.SingleResult)
+    Try
 
-    ' Only the first row returned is considered. No row at all gives False.
-    If reader.Read() Then
-      ' A row is overdue if its active due date, or its module due date, lies strictly before
-      ' comparisionDate. The module side does not look at ISACTIVE. A date equal to
-      ' comparisionDate is not overdue.
-      If (Not IsDBNull(reader("DUEDATE")) AndAlso CBool(reader("ISACTIVE")) AndAlso CDate(reader("DUEDATE")) < comparisionDate) _
-        Or ((Not IsDBNull(reader("MODULEDUEDATE"))) AndAlso CDate(reader("MODULEDUEDATE")) < comparisionDate) Then
-        bResult = True
-      Else
-        bResult = False
+      ' Only the first row returned is considered. No row at all gives False.
+      If reader.Read() Then
+        ' A row is overdue if its active due date, or its module due date, lies strictly before
+        ' comparisionDate. The module side does not look at ISACTIVE. A date equal to
+        ' comparisionDate is not overdue.
+        If (Not IsDBNull(reader("DUEDATE")) AndAlso CBool(reader("ISACTIVE")) AndAlso CDate(reader("DUEDATE")) < comparisionDate) _
+          Or ((Not IsDBNull(reader("MODULEDUEDATE"))) AndAlso CDate(reader("MODULEDUEDATE")) < comparisionDate) Then
+          bResult = True
+        Else
+          bResult = False
+        End If
       End If
-    End If
 
-    If reader IsNot Nothing Then
-      reader.Close()
-    End If
+    Finally
+      If reader IsNot Nothing Then
+        reader.Close()
+      End If
+    End Try
 
     Return bResult
   End Function
