@@ -150,8 +150,8 @@ Partial Public Class DbIOCalibrator
                     Else
 
                         'Calibration Date
-                        If calrMod.DueCaln IsNot Nothing AndAlso Not calrMod.DueCaln.LastCalnDate.Equals(New DateTime(1900, 1, 1)) Then
-                            ' This branch treats only 1900-01-01 as no date. The value is passed
+                        If calrMod.DueCaln IsNot Nothing AndAlso Not calrMod.DueCaln.LastCalnDate.Equals(unsetDate) AndAlso Not calrMod.DueCaln.LastCalnDate.Equals(New DateTime(1900, 1, 1)) Then
+                            ' This branch treats both no-date markers as no date. The value is passed
                             ' as a short date string in the current culture's format.
                             .Parameters.Item("CALDATE").Value = calrMod.DueCaln.LastCalnDate.ToShortDateString
                         Else
@@ -201,10 +201,12 @@ Partial Public Class DbIOCalibrator
                     cmdUpdateCalCode.Parameters.Item("CODE").Value = LastCalCode
 
                     cmdUpdateCalCode.ExecuteNonQuery()
+                    AddModuleAsCalibratorToDatabase = True
                 End With
             End If
         Else
-            ' The calibrator already exists, so its row is updated instead of inserted.
+            ' The calibrator already exists, so its row is updated instead of inserted. The
+            ' result stays False: the callers' flags mark only modules that were added.
             UpdateModAsCalibratorDataToDatabase(calrMod, connection, transaction) 'As a module
         End If
     End Function
