@@ -844,6 +844,7 @@ Public Class DbIODevice
 
         Catch ex As OleDb.OleDbException
             Console.WriteLine(ex)
+            Throw
         Finally
             If reader IsNot Nothing Then
                 reader.Close()
