@@ -168,35 +168,38 @@ Partial Public Class DbIOInstrument
                 Dim tr As TrUserDefinedCalPoints = CType(instruFun.Relationship, TrUserDefinedCalPoints)
                 l = New ArrayList()
 
-                Do While OleDbReader.Read()
+                Try
+                    Do While OleDbReader.Read()
 
-                    ' The overrides carry forward. A non-null ROUNDAWAYFROMZERO applies to
-                    ' that row and every later row until another non-null value appears, and
-                    ' the last non-null INTERPOLATIONMODE wins for the whole list.
-                    If bHistory Then
-                        If Not IsDBNull(OleDbReader("ROUNDAWAYFROMZERO")) Then
-                            bRoundAwayFromZero = ReadDb.GetBool(OleDbReader, "ROUNDAWAYFROMZERO")
+                        ' The overrides carry forward. A non-null ROUNDAWAYFROMZERO applies to
+                        ' that row and every later row until another non-null value appears, and
+                        ' the last non-null INTERPOLATIONMODE wins for the whole list.
+                        If bHistory Then
+                            If Not IsDBNull(OleDbReader("ROUNDAWAYFROMZERO")) Then
+                                bRoundAwayFromZero = ReadDb.GetBool(OleDbReader, "ROUNDAWAYFROMZERO")
+                            End If
+
+                            If Not IsDBNull(OleDbReader("INTERPOLATIONMODE")) Then
+                                intpm = CType(OleDbReader("INTERPOLATIONMODE"), InterpolationModes)
+                            End If
                         End If
 
-                        If Not IsDBNull(OleDbReader("INTERPOLATIONMODE")) Then
-                            intpm = CType(OleDbReader("INTERPOLATIONMODE"), InterpolationModes)
-                        End If
-                    End If
-
-                    Dim currentRP As New ResultPointXmtr()
-                    currentRP.InputVar = New Variable
-                    ' CDbl and CInt throw on DBNull, so a point row with a null value or
-                    ' resolution aborts the read.
-                    currentRP.InputVar.Value = New Value(CDbl(OleDbReader("INPUTVALUE")), _
-                        CInt(OleDbReader("INPUTRESOLUTION")), bRoundAwayFromZero)
-                    currentRP.InputVar.RoundAwayFromZero = bRoundAwayFromZero
-                    currentRP.OutputVar = New Variable
-                    currentRP.OutputVar.Value = New Value(CDbl(OleDbReader("OUTPUTVALUE")), _
-                        CInt(OleDbReader("OUTPUTRESOLUTION")), bRoundAwayFromZero)
-                    currentRP.OutputVar.RoundAwayFromZero = bRoundAwayFromZero
-                    l.Add(currentRP)
-                Loop
-                OleDbReader.Close()
+                        Dim currentRP As New ResultPointXmtr()
+                        currentRP.InputVar = New Variable
+                        ' CDbl and CInt throw on DBNull, so a point row with a null value or
+                        ' resolution aborts the read.
+                        currentRP.InputVar.Value = New Value(CDbl(OleDbReader("INPUTVALUE")), _
+                            CInt(OleDbReader("INPUTRESOLUTION")), bRoundAwayFromZero)
+                        currentRP.InputVar.RoundAwayFromZero = bRoundAwayFromZero
+                        currentRP.OutputVar = New Variable
+                        currentRP.OutputVar.Value = New Value(CDbl(OleDbReader("OUTPUTVALUE")), _
+                            CInt(OleDbReader("OUTPUTRESOLUTION")), bRoundAwayFromZero)
+                        currentRP.OutputVar.RoundAwayFromZero = bRoundAwayFromZero
+                        l.Add(currentRP)
+                    Loop
+                Finally
+                    OleDbReader.Close()
+                End Try
 
                 ' With no rows, the point list becomes Nothing and the previous
                 ' InterpolationMode is left untouched.
