@@ -32,7 +32,7 @@ Partial Public Class DbIOInstrument
         ' #197
         If instruFunc.ChannelNumber = 0 Then
             ' GetMAXChannelNumber returns 0 when the owner has no function yet, or when
-            ' reading fails for any reason, so the new function then gets channel 1.
+            ' the channel read cannot be converted, so the new function then gets channel 1.
             nextChannelNumber = GetMAXChannelNumber(Code, pos, connection, transaction)
             instruFunc.ChannelNumber = nextChannelNumber + 1
         End If
@@ -94,13 +94,13 @@ Partial Public Class DbIOInstrument
                 If CType(instruFunc.Output, IOBlockState).SetPoint.IsIllegalValue Then
                     .Parameters("SWSETPOINT").Value = DBNull.Value
                 Else
-                    .Parameters("SWSETPOINT").Value = CType(instruFunc.Output, IOBlockState).SetPoint
+                    .Parameters("SWSETPOINT").Value = CType(instruFunc.Output, IOBlockState).SetPoint.Reading
                 End If
                 .Parameters("SWSETACTION").Value = CType(instruFunc.Output, IOBlockState).SetState
                 If CType(instruFunc.Output, IOBlockState).ReSetPoint.IsIllegalValue Then
                     .Parameters("SWRESETPOINT").Value = DBNull.Value
                 Else
-                    .Parameters("SWRESETPOINT").Value = CType(instruFunc.Output, IOBlockState).ReSetPoint
+                    .Parameters("SWRESETPOINT").Value = CType(instruFunc.Output, IOBlockState).ReSetPoint.Reading
                 End If
                 If CType(instruFunc.Output, IOBlockState).SetPoint.IsIllegalValue Or CType(instruFunc.Output, IOBlockState).ReSetPoint.IsIllegalValue Then
                     .Parameters("SWDEADBAND").Value = DBNull.Value
@@ -294,13 +294,13 @@ Partial Public Class DbIOInstrument
                 If CType(instruFunc.Output, IOBlockState).SetPoint.IsIllegalValue Then
                     .Parameters("SWSETPOINT").Value = DBNull.Value
                 Else
-                    .Parameters("SWSETPOINT").Value = CType(instruFunc.Output, IOBlockState).SetPoint
+                    .Parameters("SWSETPOINT").Value = CType(instruFunc.Output, IOBlockState).SetPoint.Reading
                 End If
                 .Parameters("SWSETACTION").Value = CType(instruFunc.Output, IOBlockState).SetState
                 If CType(instruFunc.Output, IOBlockState).ReSetPoint.IsIllegalValue Then
                     .Parameters("SWRESETPOINT").Value = DBNull.Value
                 Else
-                    .Parameters("SWRESETPOINT").Value = CType(instruFunc.Output, IOBlockState).ReSetPoint
+                    .Parameters("SWRESETPOINT").Value = CType(instruFunc.Output, IOBlockState).ReSetPoint.Reading
                 End If
                 If CType(instruFunc.Output, IOBlockState).SetPoint.IsIllegalValue Or CType(instruFunc.Output, IOBlockState).ReSetPoint.IsIllegalValue Then
                     .Parameters("SWDEADBAND").Value = DBNull.Value
@@ -346,12 +346,12 @@ Partial Public Class DbIOInstrument
 
     ''' <summary>
     ''' Returns the channel number from the first row for the position (pos True) or the device
-    ''' (pos False). It returns 0 if there is no row or if any exception occurs, including a
-    ''' null CHANNELNUMBER that CType cannot convert.
+    ''' (pos False). It returns 0 if there is no row or if a non-database exception occurs,
+    ''' including a null CHANNELNUMBER that CType cannot convert. Database errors are rethrown.
     ''' </summary>
     Private Function GetMAXChannelNumber(ByVal Code As Integer, ByVal pos As Boolean, ByVal connection As System.Data.IDbConnection, ByVal transaction As System.Data.IDbTransaction) As Integer
+        Dim cmdReader As IDataReader = Nothing
         Try
-            Dim cmdReader As IDataReader = Nothing
             Dim ChannelNumber As Integer = 0
             If pos Then
                 cmdGetPosMaxChannelNumber.Connection = CType(connection, OleDbConnection)
@@ -373,8 +373,14 @@ Partial Public Class DbIOInstrument
                 cmdReader.Close()
             End If
             Return ChannelNumber
+        Catch ex As OleDbException
+            Throw
         Catch ex As Exception
             Return 0
+        Finally
+            If cmdReader IsNot Nothing AndAlso Not cmdReader.IsClosed Then
+                cmdReader.Close()
+            End If
         End Try
     End Function
 End Class
