@@ -403,16 +403,23 @@ Partial Public Class DbIOInstrument
       .Parameters("SERNO").Value = calibID.SerialNbr
 
       reader = .ExecuteReader
-      While reader.Read
-        If CStr(reader.Item("LOCATIONINCAL")).Trim = locationInCalibrator Then
-          posID = CStr(reader.Item("POSID")).Trim
-          devID = CStr(reader.Item("DEVID")).Trim
-          ' The CI methods store the channel number in the AREANO column.
-          channelNumber = CInt(reader.Item("AREANO"))
+      Try
+        While reader.Read
+          If CStr(reader.Item("LOCATIONINCAL")).Trim = locationInCalibrator Then
+            posID = Convert.ToString(reader.Item("POSID")).Trim
+            devID = CStr(reader.Item("DEVID")).Trim
+            ' The CI methods store the channel number in the AREANO column.
+            channelNumber = CInt(reader.Item("AREANO"))
+            reader.Close()
+            Return True
+          End If
+        End While
+      Catch
+        If Not reader.IsClosed Then
           reader.Close()
-          Return True
         End If
-      End While
+        Throw
+      End Try
     End With
     reader.Close()
     Return False      'rekord nenalezen
