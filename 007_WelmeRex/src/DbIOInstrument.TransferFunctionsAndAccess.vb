@@ -555,28 +555,31 @@ Partial Public Class DbIOInstrument
 #Region "Instrument Function - restrict accessibility"
 
     ''' <summary>
-    ''' Removes all access groups of the device. Any error is swallowed, so the caller gets no sign
-    ''' of failure.
+    ''' Removes all access groups of the device. Any error is passed on to the caller.
     ''' </summary>
     Public Sub RemoveDeviceAccessibility(ByVal devCode As Integer, ByVal connection As System.Data.IDbConnection, ByVal transaction As System.Data.IDbTransaction)
         Dim SqlBuffer As New System.Text.StringBuilder
+        Dim dbCommand As OleDb.OleDbCommand = Nothing
         Try
             SqlBuffer.Append("DELETE DEVICEACCESSIBILITY WHERE DEVCODE = ")
             SqlBuffer.Append(devCode.ToString)
-            Dim dbCommand As New OleDb.OleDbCommand(SqlBuffer.ToString, CType(connection, OleDbConnection), CType(transaction, OleDbTransaction))
+            dbCommand = New OleDb.OleDbCommand(SqlBuffer.ToString, CType(connection, OleDbConnection), CType(transaction, OleDbTransaction))
             dbCommand.ExecuteNonQuery()
-            dbCommand.Dispose()
-        Catch
+        Finally
+            If Not dbCommand Is Nothing Then
+                dbCommand.Dispose()
+            End If
         End Try
     End Sub
 
 
     ''' <summary>
     ''' Copies every access group of the position to the device. Existing device rows are not
-    ''' removed here, and any error is swallowed without notice.
+    ''' removed here, and any error is passed on to the caller.
     ''' </summary>
     Public Sub InheritDevicePositionAccessibility(ByVal posCode As Integer, ByVal devCode As Integer, ByVal connection As System.Data.IDbConnection, ByVal transaction As System.Data.IDbTransaction)
         Dim SqlBuffer As New System.Text.StringBuilder
+        Dim dbCommand As OleDb.OleDbCommand = Nothing
         Try
             SqlBuffer.Append("INSERT INTO DEVICEACCESSIBILITY (DEVCODE, PGRPCODE) SELECT ")
             SqlBuffer.Append(devCode.ToString)
@@ -584,10 +587,12 @@ Partial Public Class DbIOInstrument
                 " WHERE POSCODE = ")
             SqlBuffer.Append(posCode.ToString)
 
-            Dim dbCommand As New OleDb.OleDbCommand(SqlBuffer.ToString, CType(connection, OleDbConnection), CType(transaction, OleDbTransaction))
+            dbCommand = New OleDb.OleDbCommand(SqlBuffer.ToString, CType(connection, OleDbConnection), CType(transaction, OleDbTransaction))
             dbCommand.ExecuteNonQuery()
-            dbCommand.Dispose()
-        Catch
+        Finally
+            If Not dbCommand Is Nothing Then
+                dbCommand.Dispose()
+            End If
         End Try
     End Sub
 
