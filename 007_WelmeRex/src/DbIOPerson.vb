@@ -514,7 +514,7 @@ Partial Public Class DbIOPerson
         Dim returnValue As Object
 
         'Check if either PosCode or DevCode is 0
-        If jointInfo.PosCode = 0 Or jointInfo.PosCode = 0 Then
+        If jointInfo.PosCode = 0 Or jointInfo.DevCode = 0 Then
 
             'no valid jointInfo
 
