@@ -391,7 +391,7 @@ Public Class DbIOPosition
         Try
             ' Copies each group that has access to the plant into the position's access list, one
             ' row per PLANTACCESSIBILITY row. A plant with no groups inserts nothing. Errors are
-            ' caught and not passed to the caller, so the caller's transaction goes on.
+            ' passed on to the caller.
             SqlCmd.Append("INSERT INTO POSITIONACCESSIBILITY (POSCODE, PGRPCODE) SELECT ")
             SqlCmd.Append("?")
             SqlCmd.Append(", PGRPCODE FROM PLANTACCESSIBILITY ")
@@ -406,6 +406,7 @@ Public Class DbIOPosition
             myCommand.ExecuteNonQuery()
             myCommand.Dispose()
         Catch
+            Throw
         End Try
     End Sub
     Public Sub RemovePositionAccessibility( _
@@ -414,7 +415,7 @@ Public Class DbIOPosition
                       ByVal transaction As IDbTransaction)
         Dim SqlCmd As New System.Text.StringBuilder
         Try
-            ' Deletes every access row of the position. Errors are caught and not passed on, the
+            ' Deletes every access row of the position. Errors are passed on to the caller, the
             ' same as in InheritPositionPlantAccessibility.
             SqlCmd.Append("DELETE POSITIONACCESSIBILITY ")
             SqlCmd.Append("WHERE POSCODE = ")
@@ -425,6 +426,7 @@ Public Class DbIOPosition
             myCommand.ExecuteNonQuery()
             myCommand.Dispose()
         Catch
+            Throw
         End Try
     End Sub
 
