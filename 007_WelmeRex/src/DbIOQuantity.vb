@@ -488,7 +488,7 @@ Public Class DbIOQuantity
                             unit.Symbol, _
                             unit.Factor, _
                             unit.Const, _
-                            code)
+                            CType(cmdUpdateRefUnitCodeAndSystemCode.Parameters("REFERUNITCODE").Value, Integer))
 
     End Function
 
