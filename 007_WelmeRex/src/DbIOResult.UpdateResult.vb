@@ -394,22 +394,22 @@ Partial Public Class DbIOResult
                         getValue(evResult.AverageResultList(i).OutCalibratorTemp) <> _
                             getValue(avgResultList(i).OutCalibratorTemp) Or _
                         getValue(evResult.AverageResultList(i).RJTemp) <> getValue(avgResultList(i).RJTemp) Or _
-                        getValue(evResult.AverageResultList(i).InputUncertainty.Uncertainty1) <> _
-                            getValue(avgResultList(i).InputUncertainty.Uncertainty1) Or _
-                        getValue(evResult.AverageResultList(i).InputUncertainty.Uncertainty2) <> _
-                            getValue(avgResultList(i).InputUncertainty.Uncertainty2) Or _
-                        getValue(evResult.AverageResultList(i).InputUncertainty.Uncertainty3) <> _
-                            getValue(avgResultList(i).InputUncertainty.Uncertainty3) Or _
-                        getValue(evResult.AverageResultList(i).InputUncertainty.Uncertainty4) <> _
-                            getValue(avgResultList(i).InputUncertainty.Uncertainty4) Or _
-                        getValue(evResult.AverageResultList(i).OutputUncertainty.Uncertainty1) <> _
-                            getValue(avgResultList(i).OutputUncertainty.Uncertainty1) Or _
-                        getValue(evResult.AverageResultList(i).OutputUncertainty.Uncertainty2) <> _
-                            getValue(avgResultList(i).OutputUncertainty.Uncertainty2) Or _
-                        getValue(evResult.AverageResultList(i).OutputUncertainty.Uncertainty3) <> _
-                            getValue(avgResultList(i).OutputUncertainty.Uncertainty3) Or _
-                        getValue(evResult.AverageResultList(i).OutputUncertainty.Uncertainty4) <> _
-                            getValue(avgResultList(i).OutputUncertainty.Uncertainty4) Then
+                        If(evResult.AverageResultList(i).InputUncertainty Is Nothing, 0.0, getValue(evResult.AverageResultList(i).InputUncertainty.Uncertainty1)) <> _
+                            If(avgResultList(i).InputUncertainty Is Nothing, 0.0, getValue(avgResultList(i).InputUncertainty.Uncertainty1)) Or _
+                        If(evResult.AverageResultList(i).InputUncertainty Is Nothing, 0.0, getValue(evResult.AverageResultList(i).InputUncertainty.Uncertainty2)) <> _
+                            If(avgResultList(i).InputUncertainty Is Nothing, 0.0, getValue(avgResultList(i).InputUncertainty.Uncertainty2)) Or _
+                        If(evResult.AverageResultList(i).InputUncertainty Is Nothing, 0.0, getValue(evResult.AverageResultList(i).InputUncertainty.Uncertainty3)) <> _
+                            If(avgResultList(i).InputUncertainty Is Nothing, 0.0, getValue(avgResultList(i).InputUncertainty.Uncertainty3)) Or _
+                        If(evResult.AverageResultList(i).InputUncertainty Is Nothing, 0.0, getValue(evResult.AverageResultList(i).InputUncertainty.Uncertainty4)) <> _
+                            If(avgResultList(i).InputUncertainty Is Nothing, 0.0, getValue(avgResultList(i).InputUncertainty.Uncertainty4)) Or _
+                        If(evResult.AverageResultList(i).OutputUncertainty Is Nothing, 0.0, getValue(evResult.AverageResultList(i).OutputUncertainty.Uncertainty1)) <> _
+                            If(avgResultList(i).OutputUncertainty Is Nothing, 0.0, getValue(avgResultList(i).OutputUncertainty.Uncertainty1)) Or _
+                        If(evResult.AverageResultList(i).OutputUncertainty Is Nothing, 0.0, getValue(evResult.AverageResultList(i).OutputUncertainty.Uncertainty2)) <> _
+                            If(avgResultList(i).OutputUncertainty Is Nothing, 0.0, getValue(avgResultList(i).OutputUncertainty.Uncertainty2)) Or _
+                        If(evResult.AverageResultList(i).OutputUncertainty Is Nothing, 0.0, getValue(evResult.AverageResultList(i).OutputUncertainty.Uncertainty3)) <> _
+                            If(avgResultList(i).OutputUncertainty Is Nothing, 0.0, getValue(avgResultList(i).OutputUncertainty.Uncertainty3)) Or _
+                        If(evResult.AverageResultList(i).OutputUncertainty Is Nothing, 0.0, getValue(evResult.AverageResultList(i).OutputUncertainty.Uncertainty4)) <> _
+                            If(avgResultList(i).OutputUncertainty Is Nothing, 0.0, getValue(avgResultList(i).OutputUncertainty.Uncertainty4)) Then
                             hasChanged = True
                         End If
 
