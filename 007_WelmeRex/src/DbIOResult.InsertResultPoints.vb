@@ -219,9 +219,11 @@ Partial Public Class DbIOResult
                 For Each calID As ValtaRa.CalibratorID In resultPoint.SetPoint.CalibratorID
                   Dim calModule As ValtaRa.MeasModule = GetMeasModule(_calibratorList.GetCalibratorByCalibratorID(calID), modID, connection, transaction)
                   If calModule IsNot Nothing Then
-                    ' This module's value is left out of ModuleUncertainty only when the point
-                    ' has more than one module and this module's model has ExcludeUncertainty
-                    ' set. With a single module it is always counted.
+                    ' This module's value is replaced by a zero placeholder in ModuleUncertainty
+                    ' when it is illegal, or when the point has more than one module and this
+                    ' module's model has ExcludeUncertainty set. The placeholder keeps the list
+                    ' aligned with ModuleID and adds nothing to Uncertainty. With a single module
+                    ' a legal value is always counted.
                     Dim bOnlyOneUncertainty As Boolean = resultPoint.SetPoint.ModuleID.Count > 1 And calModule.Model.ExcludeUncertainty
                     Dim moduleInputUncertainty As ValtaRa.Value = calModule.GetUncertaintyValue(instruFunc.Input, New ValtaRa.QuantityValue(instruFunc.Input.Unit, resultPoint.SetPoint.Value), calnResult.InCalibratorTemp, calnResult.RJTemp, Date.Now, Date.Now).GetNewUnit(instruFunc.Input.Unit).Value
                     ' An illegal result for a Fixed, Dialog or FromCodeList input is retried
@@ -236,7 +238,11 @@ Partial Public Class DbIOResult
                       moduleInputUncertainty = calModule.GetUncertaintyValue(instruFunc.Input, New ValtaRa.QuantityValue(instruFunc.Input.Unit, resultPoint.SetPoint.Value), calnResult.InCalibratorTemp, calnResult.RJTemp, Date.Now, Date.Now).GetNewUnit(instruFunc.Input.Unit).Value
                       instruFunc.Input.DataIOMethod = method
                     End If
-                    If Not bOnlyOneUncertainty AndAlso Not moduleInputUncertainty.IsIllegalValue Then resultPoint.SetPoint.ModuleUncertainty.Add(moduleInputUncertainty)
+                    If Not bOnlyOneUncertainty AndAlso Not moduleInputUncertainty.IsIllegalValue Then
+                      resultPoint.SetPoint.ModuleUncertainty.Add(moduleInputUncertainty)
+                    Else
+                      resultPoint.SetPoint.ModuleUncertainty.Add(New ValtaRa.Value(0.0, ValtaRa.Value.UseAwayFromZeroRounding))
+                    End If
                     ' No resolution component is passed (NaN), and the set side adds
                     ' calnResult.InputUncertainty.
                     resultPoint.SetPoint.Uncertainty = instruFunc.ErrCalculation.Uncertainty(True, resultPoint.SetPoint.ModuleUncertainty, New ValtaRa.Value(Double.NaN, ValtaRa.Value.UseAwayFromZeroRounding), calnResult.InputUncertainty, resultPoint.SetPoint.ReadingStatus, eventResult.RoundAwayFromZero)
@@ -283,7 +289,11 @@ Partial Public Class DbIOResult
                       moduleOutputUncertainty = calModule.GetUncertaintyValue(instruFunc.Input, New ValtaRa.QuantityValue(instruFunc.Input.Unit, resultPoint.ResetPoint.Value), calnResult.InCalibratorTemp, calnResult.RJTemp, Date.Now, Date.Now).GetNewUnit(instruFunc.Input.Unit).Value
                       instruFunc.Input.DataIOMethod = method
                     End If
-                    If Not bOnlyOneUncertainty AndAlso Not moduleOutputUncertainty.IsIllegalValue Then resultPoint.ResetPoint.ModuleUncertainty.Add(moduleOutputUncertainty)
+                    If Not bOnlyOneUncertainty AndAlso Not moduleOutputUncertainty.IsIllegalValue Then
+                      resultPoint.ResetPoint.ModuleUncertainty.Add(moduleOutputUncertainty)
+                    Else
+                      resultPoint.ResetPoint.ModuleUncertainty.Add(New ValtaRa.Value(0.0, ValtaRa.Value.UseAwayFromZeroRounding))
+                    End If
                     resultPoint.ResetPoint.Uncertainty = instruFunc.ErrCalculation.Uncertainty(True, resultPoint.ResetPoint.ModuleUncertainty, New ValtaRa.Value(Double.NaN, ValtaRa.Value.UseAwayFromZeroRounding), calnResult.OutputUncertainty, resultPoint.ResetPoint.ReadingStatus, eventResult.RoundAwayFromZero)
                     Exit For
                   Else
@@ -1262,10 +1272,12 @@ Partial Public Class DbIOResult
                         moduleInputUncertainty = calModule.GetUncertaintyValue(instruFunc.Input, New ValtaRa.QuantityValue(instruFunc.Input.Unit, resultPoint.InputVar.Value), calnResult.InCalibratorTemp, calnResult.RJTemp, Date.Now, Date.Now).GetNewUnit(instruFunc.Input.Unit).Value
                         instruFunc.Input.DataIOMethod = method
                       End If
-                      ' An excluded module adds nothing. Any other module adds its value, or a
-                      ' NaN placeholder when the value is illegal. The calibrator loop stops
-                      ' after the first MeasModule found.
+                      ' An excluded module adds a zero placeholder, which keeps the list aligned
+                      ' with ModuleID and adds nothing to Uncertainty. Any other module adds its
+                      ' value, or a NaN placeholder when the value is illegal. The calibrator loop
+                      ' stops after the first MeasModule found.
                       If bOnlyOneUncertainty Then
+                        resultPoint.InputVar.ModuleUncertainty.Add(New ValtaRa.Value(0.0, ValtaRa.Value.UseAwayFromZeroRounding))
                         Exit For
                       Else
                         If Not moduleInputUncertainty.IsIllegalValue Then
@@ -1316,6 +1328,7 @@ Partial Public Class DbIOResult
                         instruFunc.Output.DataIOMethod = ValtaRa.Constants.IOMethods.Fixed
                       End If
                       If bOnlyOneUncertainty Then
+                        resultPoint.OutputVar.ModuleUncertainty.Add(New ValtaRa.Value(0.0, ValtaRa.Value.UseAwayFromZeroRounding))
                         Exit For
                       Else
                         If Not moduleOutputUncertainty.IsIllegalValue Then
