@@ -41,7 +41,7 @@ Partial Public Class DbIOResult
                 New ValtaRa.ModuleID(Me._dbIOCalibrator.GetCalModuleModelFromCalID(modID, connection, transaction), modID.SerialNumber)
             Return CType(calibrator.IOModules.GetModuleByModuleID(calID), ValtaRa.MeasModule)
 
-        Catch
+        Catch ex As Exception When Not TypeOf ex Is System.Data.Common.DbException
             Return Nothing
         End Try
     End Function
