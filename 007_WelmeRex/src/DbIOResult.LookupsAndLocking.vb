@@ -221,6 +221,7 @@ Partial Public Class DbIOResult
                                             End If
 
                                         End If
+                                        Result = False
 
                                     End If
 
