@@ -175,15 +175,14 @@ Partial Public Class DbIOResult
 
                         Dim deadband As Value = GetResultPropertyAsValue(eventResult.RoundAwayFromZero, iRdr, "DEADBAND", "DEADBANDRESOL")
                         ' When the stored deadband resolution is undefined, the reading is
-                        ' turned back into text and parsed. Any positive resolution in that
-                        ' text forces resolution 5. The deviation checks below only cap when
-                        ' the text resolution is above 5, so a deadband with text resolution 2
-                        ' ends at 5, while a deviation with text resolution 2 stays undefined.
+                        ' turned back into text and parsed. As with the deviation checks
+                        ' below, it becomes 5 only when the text resolution is above 5, and
+                        ' otherwise stays undefined.
                         If deadband.UndefinedResolution Then
                             Dim db As Double = deadband.Reading
                             Dim valdb As Value = New Value(db.ToString, eventResult.RoundAwayFromZero)
 
-                            If valdb.Resolution > 0 Then
+                            If valdb.Resolution > 5 Then
                                 deadband.Resolution = 5
                             End If
                         End If
