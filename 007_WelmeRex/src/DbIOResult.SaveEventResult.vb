@@ -555,6 +555,8 @@ Partial Public Class DbIOResult
                                                    eventInfo.EventCode, _
                                                    CType(connection, OleDbConnection), _
                                                    CType(transaction, OleDbTransaction))
+                    Else
+                        reader.Close()
                     End If
                     ' get original data for other organizations
                     .Parameters("ENTITYROLECODE").Value = EntityRoles.OtherOrganization
