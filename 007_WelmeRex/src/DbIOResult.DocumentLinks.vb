@@ -9,8 +9,7 @@ Partial Public Class DbIOResult
 #Region " Event Processing"
 
     ''' <summary>
-    ''' Returns 0 rather than raising when the query fails or yields DBNull, so callers cannot tell
-    ''' a failure from a code of 0.
+    ''' Raises when the query fails. With no event stored yet, MAX gives NULL and 0 is returned.
     ''' </summary>
     Public Function GetLatestEventCode(ByVal connection As IDbConnection, ByVal transaction As IDbTransaction) As Integer
         Try
@@ -18,9 +17,13 @@ Partial Public Class DbIOResult
             ' the caller's transaction.
             cmdSelectNewEventCode.Connection = CType(connection, OleDb.OleDbConnection)
             cmdSelectNewEventCode.Transaction = CType(transaction, OleDb.OleDbTransaction)
-            Return CInt(cmdSelectNewEventCode.ExecuteScalar)
+            Dim result As Object = cmdSelectNewEventCode.ExecuteScalar
+            If result Is Nothing OrElse TypeOf result Is DBNull Then
+                Return 0
+            End If
+            Return CInt(result)
         Catch
-            Return 0
+            Throw
         End Try
     End Function
 
