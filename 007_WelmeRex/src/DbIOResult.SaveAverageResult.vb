@@ -422,7 +422,7 @@ Partial Public Class DbIOResult
                                         .Parameters("MAXERROR").Value = CType(CalnRepeatResultList.Item(i).ResultPoints, ResultPointsListXmtr).MaxDispError.RawReading
                                         .Parameters("MAXERRORRESOL").Value = CType(CalnRepeatResultList.Item(i).ResultPoints, ResultPointsListXmtr).MaxDispError.Resolution
                                     Else
-                                        .Parameters("MAXERROR").Value = CType(CalnRepeatResultList.Item(i).ResultPoints, ResultPointsListXmtr).MaxDispError.RawReading
+                                        .Parameters("MAXERROR").Value = CType(CalnRepeatResultList.Item(i).ResultPoints, ResultPointsListXmtr).MaxDispError
                                         .Parameters("MAXERRORRESOL").Value = DBNull.Value
                                     End If
                                 End If
