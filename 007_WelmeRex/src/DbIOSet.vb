@@ -147,14 +147,14 @@ Public Class DbIOSet
                 ' The new set's code is taken as the highest CODE in the table, so this relies on
                 ' the row just inserted having the highest code.
                 setcode = Me.GetLastSetCode(connection, transaction)
+                If setcode = 0 Then Throw New System.InvalidOperationException("The code of the new set could not be determined.")
 
                 'now add the setitems
                 For Each setContentIterator In setDescr.Items
                     'get posFunc for device/channel and add set item to table
                     Dim setItem As Integer = Me.GetFunctionCodeForSetItem(setDescr.IsPosition, setContentIterator, connection, transaction)
-                    ' A value of 0 means no function was found for the ID and channel, or the
-                    ' lookup failed. Such an item is not stored, and its ChannelNumber is cleared
-                    ' on the caller's object.
+                    ' A value of 0 means no function was found for the ID and channel. Such an
+                    ' item is not stored, and its ChannelNumber is cleared on the caller's object.
                     If setItem <> 0 Then
                         Me.cmdAddSetContent.Connection = connection
                         Me.cmdAddSetContent.Transaction = transaction
@@ -183,8 +183,8 @@ Public Class DbIOSet
 
     ''' <summary>
     ''' Looks a set up by name and position flag only; description and items are not compared. When
-    ''' there is no row, ExecuteScalar returns Nothing and CInt turns it into 0, so 0 means either
-    ''' not found or an error.
+    ''' there is no row, ExecuteScalar returns Nothing and CInt turns it into 0, so 0 means not
+    ''' found; errors are passed on to the caller.
     ''' </summary>
     Public Function GetSetCodeFromSetData(ByVal setContent As PrivoTia.SetExt, ByVal connection As IDbConnection, ByVal transaction As IDbTransaction) As Integer
 
@@ -202,8 +202,8 @@ Public Class DbIOSet
             iRetVal = CInt(Me.cmdGetSetCode.ExecuteScalar)
 
         Catch
-            'ignore exception
-            iRetVal = 0
+            'pass the exception on
+            Throw
         End Try
 
         Return iRetVal
@@ -271,8 +271,8 @@ Public Class DbIOSet
             End If
 
         Catch
-            'ignore exception
-            iRetVal = 0
+            'pass the exception on
+            Throw
         End Try
 
         Return iRetVal
