@@ -230,8 +230,9 @@ Public Class WorkOrders
             ClientSettings.Save()
 
             Cursor = Cursors.Default
-        Catch
+        Catch ex As Exception
             Cursor = Cursors.Default
+            MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
