@@ -42,7 +42,7 @@ Public Class frmAccessibilitySelect
 		MyBase.OnPaintBackground(pevent)
 		Dim nY As Integer = UserGroupListView.Location.Y + UserGroupListView.Size.Height
 		Dim borderPen As New Pen(Drawing.Color.FromKnownColor(KnownColor.ActiveBorder))
-		pevent.Graphics.DrawLine(borderPen, 0, nY, pevent.ClipRectangle.Width, nY)
+		pevent.Graphics.DrawLine(borderPen, 0, nY, Me.ClientSize.Width, nY)
 		borderPen.Dispose()
 	End Sub
 
@@ -61,7 +61,7 @@ Public Class frmAccessibilitySelect
         Dim sGroup As String
         Dim i As Integer = 1
         Dim j As Integer
-        While (i < sGroups.Length)
+        While (i <= sGroups.Length)
             j = InStr(i, sGroups, ", ")
             If j > 0 Then
                 alsGroups.Add(Mid(sGroups, i, j - i))
