@@ -58,7 +58,7 @@ Partial Public Class frmPlantSelect
         ' Draws a separator along the tree's bottom edge, above the buttons.
         Dim posy As Integer = treePlantStruct.Location.Y + treePlantStruct.Size.Height
         Dim pen As Pen = New Pen(System.Drawing.Color.FromKnownColor(System.Drawing.KnownColor.ActiveBorder))
-        pevent.Graphics.DrawLine(pen, 0, posy, pevent.ClipRectangle.Width, posy)
+        pevent.Graphics.DrawLine(pen, 0, posy, Me.ClientSize.Width, posy)
         pen.Dispose()
     End Sub
 
