@@ -96,13 +96,13 @@ Partial Public Class CalPointsGenerator
                 ' / p = 1, e.g. 4 points give 0, 0.293, 0.707, 1.
                 p = Math.Cos(x)
                 y0 = (1 - p) / 2 'p(j = (npRange - 1)), y0 >= 0
-                percentStartDown(0) = 0 'First value in 0
+                If npRange > 0 Then percentStartDown(0) = 0 'First value in 0
                 For j = 1 To npRange - 2
                     percentStartDown(j) = ((1 - Math.Cos(x * (2 * j + 1))) / 2 - y0) / p 'whole order is done from 1 to (npRange-1)
                 Next
                 ' After the loop j equals npRange - 1 (2 or more points), so this sets the last
                 ' entry.
-                percentStartDown(j) = 1 'End in 1
+                If npRange > 1 Then percentStartDown(j) = 1 'End in 1
             Case Else
                 ' Only reached for a value outside the enum; the result is all zeros of the
                 ' computed size.
