@@ -47,7 +47,14 @@ Public Class CalProcedureWorkOrderView
             End If
         End Get
         Set(ByVal Value As Integer)
-            Me.cboWOStatus.SelectedItem = Value
+            Dim match As Object = Nothing
+            For Each item As Object In Me.cboWOStatus.Items
+                If TypeOf item Is ListObj AndAlso CType(item, ListObj).DbCode = Value Then
+                    match = item
+                    Exit For
+                End If
+            Next
+            Me.cboWOStatus.SelectedItem = match
         End Set
     End Property
 
