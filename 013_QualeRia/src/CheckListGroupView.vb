@@ -166,7 +166,12 @@ Public Class CheckListGroupView
 
     Private Sub UpdateUIWithCheckListGroups()
         'First delete all existing item controls
+        Dim oldItemViews(Me.CheckListItemLayoutPanel.Controls.Count - 1) As Control
+        Me.CheckListItemLayoutPanel.Controls.CopyTo(oldItemViews, 0)
         Me.CheckListItemLayoutPanel.Controls.Clear()
+        For Each oldItemView As Control In oldItemViews
+            oldItemView.Dispose()
+        Next
 
 
         If Me.CheckListItems IsNot Nothing Then
@@ -181,7 +186,12 @@ Public Class CheckListGroupView
 
     Private Sub UpdateUIWithResultCheckListGroups()
         'First delete all existing item controls
+        Dim oldItemViews(Me.CheckListItemLayoutPanel.Controls.Count - 1) As Control
+        Me.CheckListItemLayoutPanel.Controls.CopyTo(oldItemViews, 0)
         Me.CheckListItemLayoutPanel.Controls.Clear()
+        For Each oldItemView As Control In oldItemViews
+            oldItemView.Dispose()
+        Next
 
         'Hide Groups Toolbar buttons
         Me.toolbarGroup.RightToLeft = System.Windows.Forms.RightToLeft.No
@@ -207,6 +217,7 @@ Public Class CheckListGroupView
         ' The sender must be a child of this panel; GetChildIndex throws ArgumentException for a
         ' control it does not hold.
         Me.CheckListItemLayoutPanel.Controls.RemoveAt(intChildIndex)
+        DirectCast(sender, Control).Dispose()
     End Sub
 
     Public Overrides Sub CreateNew()
