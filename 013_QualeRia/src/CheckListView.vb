@@ -121,6 +121,7 @@ Partial Public Class CheckListView
         ' ArgumentException.
         Dim index = CheckListGroupLayoutPanel.Controls.GetChildIndex(DirectCast(sender, Control))
         CheckListGroupLayoutPanel.Controls.RemoveAt(index)
+        DirectCast(sender, Control).Dispose()
     End Sub
 
     ''' <summary>
