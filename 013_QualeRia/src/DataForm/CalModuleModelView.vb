@@ -231,9 +231,11 @@ Public Class CalModuleModelView
 
             Case ViewModes.MAINT_EDIT
                 Me.cboManufacturer.Visible = False
+                Me.Enabled = True
 
             Case ViewModes.ADD_NEW
                 Me.cboManufacturer.Visible = True
+                Me.Enabled = True
 
         End Select
 
@@ -259,7 +261,7 @@ Public Class CalModuleModelView
                                                              & "defined. It can not be deleted.", _
                                                              Me.CalibModuleModelViewData1.CalibModuleModelObj.ToString())
 
-                    MessageBox.Show(sMessage, sCaption, MessageBoxButtons.OK, MessageBoxIcon.Question)
+                    MessageBox.Show(sMessage, sCaption, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                     Return
                 Else
                     Me.CalibModuleModelViewData1.Delete()
