@@ -441,12 +441,13 @@ Partial Public Class CalProcedure
             ' A NothingItem means no start mode is chosen, so nothing is computed.
             If TypeOf cboStartDateMode.SelectedItem Is DtComboBox.NothingItem Then Exit Sub
             If cboStartDateMode.SelectedItem IsNot Nothing AndAlso DirectCast(cboStartDateMode.SelectedItem, ListObj).DbCode = 1 Then 'If user has selected calendar
-                ' A zero or negative interval exits here, because the loop below only ends if each
-                ' step moves EndDate forward. Intervals above 32767 also exit.
+                ' An interval that is zero, negative or rounds to zero exits here, because the loop
+                ' below only ends if each step moves EndDate forward. Intervals above 32767 also exit.
                 If Not (DtInitCalDate.Text.Length <> 0 AndAlso txtInterval.Text.Length <> 0 AndAlso
                         cboInterval.SelectedItem IsNot Nothing AndAlso
                         IsDate(DtInitCalDate.Text) AndAlso IsNumeric(txtInterval.Text) AndAlso
-                        Val(txtInterval.Text) <= 32767) OrElse (Val(txtInterval.Text) <= 0) Then
+                        Val(txtInterval.Text) <= 32767) OrElse (Val(txtInterval.Text) <= 0) OrElse
+                        (CInt(txtInterval.Text) <= 0) Then
                     Exit Sub
                 End If
                 Dim endDate As DateTime = DateTime.MinValue
