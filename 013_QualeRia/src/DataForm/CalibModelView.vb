@@ -161,6 +161,7 @@ Partial Public Class CalibModelView
 	''' VIEW_ONLY disables the whole control. The manufacturer combo shows only when adding new.
 	''' </summary>
 	Private Sub InitViewMode()
+		Me.Enabled = True
 		Select Case _BxViewMode
 			Case ViewModes.VIEW_ONLY
 				cboManufacturer.Visible = False
