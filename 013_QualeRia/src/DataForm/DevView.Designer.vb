@@ -8,8 +8,8 @@ Partial Class DevView
                 components.Dispose()
             End If
             Me.DevViewData1.Dispose()
+            Me.SignStatusList.Dispose()
         End If
-        Me.SignStatusList.Dispose()
         MyBase.Dispose(disposing)
     End Sub
 
