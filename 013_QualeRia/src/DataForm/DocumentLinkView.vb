@@ -376,8 +376,14 @@ Public Class DocumentLinkView
             renleRo.FileStoredInDatabase = CBool(myRow.Item(2))
 
             If renleRo.FileStoredInDatabase = True Then
-                ' Content is fetched by the row's DbCode, not by ftDbCode.
-                renleRo.FileToStore = Me.DocumentLinkList.GetDocumentFromDatabase(CInt(myRow.Item(4)))
+                ' Content is fetched by the row's DbCode, then by ftDbCode, else from the path in the name cell.
+                If CInt(myRow.Item(4)) <> 0 Then
+                    renleRo.FileToStore = Me.DocumentLinkList.GetDocumentFromDatabase(CInt(myRow.Item(4)))
+                ElseIf CInt(myRow.Item(5)) <> 0 Then
+                    renleRo.FileToStore = Me.DocumentLinkList.GetDocumentFromDatabase(CInt(myRow.Item(5)))
+                Else
+                    renleRo.FileToStore = Me.GetFileFromDisk(myRow.Item(1).ToString)
+                End If
             End If
             oArray.Add(renleRo)
         Next
@@ -561,7 +567,7 @@ Public Class DocumentLinkView
 
     Private Sub DocumentGridView_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles DocumentGridView.SizeChanged
         Me.DocumentGridView.Columns(0).Width = CInt(DocumentGridView.Width / 5)
-        Me.DocumentGridView.Columns(1).Width = DocumentGridView.Width - Me.DocumentGridView.Columns(0).Width - Me.DocumentGridView.Columns(3).Width - 3
+        Me.DocumentGridView.Columns(1).Width = DocumentGridView.Width - Me.DocumentGridView.Columns(0).Width - Me.DocumentGridView.Columns(2).Width - 3
     End Sub
 
     Public Overrides Sub BeginEdit()
