@@ -186,8 +186,8 @@ Partial Public Class FuncIOEntityBase
                                     tempcboPort.SelectedIndex = cboPort.SelectedIndex
 
                                     ' Rebuilds cboPort without entries whose text is empty.
-                                    ' Items.Clear drops the selection, so the old index is put
-                                    ' back only if it still falls within the shorter list.
+                                    ' Items.Clear drops the selection, so the old item is put
+                                    ' back only if it is still in the shorter list.
                                     ' Otherwise cboPort is left with no selection.
                                     cboPort.Items.Clear()
 
@@ -197,8 +197,8 @@ Partial Public Class FuncIOEntityBase
                                         End If
                                     Next
 
-                                    If Not tempcboPort.SelectedIndex > cboPort.Items.Count - 1 Then
-                                        cboPort.SelectedIndex = tempcboPort.SelectedIndex
+                                    If tempcboPort.SelectedItem IsNot Nothing AndAlso cboPort.Items.Contains(tempcboPort.SelectedItem) Then
+                                        cboPort.SelectedItem = tempcboPort.SelectedItem
 
                                     End If
 
@@ -247,8 +247,8 @@ Partial Public Class FuncIOEntityBase
                                         End If
                                     Next
 
-                                    If Not tempcboPort.SelectedIndex > cboPort.Items.Count - 1 Then
-                                        cboPort.SelectedIndex = tempcboPort.SelectedIndex
+                                    If tempcboPort.SelectedItem IsNot Nothing AndAlso cboPort.Items.Contains(tempcboPort.SelectedItem) Then
+                                        cboPort.SelectedItem = tempcboPort.SelectedItem
 
                                     End If
                                 End If
