@@ -31,11 +31,11 @@ Namespace DataForm
                         ' Entries whose DbCode is zero or negative still get the menu, but with
                         ' Edit and Delete disabled. Only positive codes can be changed here.
                         If CType(cboEXTSensorType.SelectedItem, ListObj).DbCode > 0 Then
-                            Me.mnuSensorDelete.Enabled = True
-                            Me.mnuSensorEdit.Enabled = True
+                            Me.mnuExtSensorDelete.Enabled = True
+                            Me.mnuExtSensorEdit.Enabled = True
                         Else
-                            Me.mnuSensorDelete.Enabled = False
-                            Me.mnuSensorEdit.Enabled = False
+                            Me.mnuExtSensorDelete.Enabled = False
+                            Me.mnuExtSensorEdit.Enabled = False
                         End If
                         ' The point comes from the mouse event, so it is relative to the combo
                         ' box, which is also the control passed to Show.
@@ -188,7 +188,7 @@ Namespace DataForm
                         Dim title As String = LangMan.GetMenuText("mnuEdit", "&Edit", TalbedexLang.LangMan.ReturnTextTypes.ctNoShortcuts)
                         Dim msg As String = LangMan.GetuniversalText("NoUnitSelected", "Please select a Range Unit first!")
                         MessageBox.Show(msg, title, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-                        cboSensorType.SelectedIndex = -1
+                        cboEXTSensorType.SelectedIndex = -1
                     End If
 
                 Catch ex As ApplicationException
