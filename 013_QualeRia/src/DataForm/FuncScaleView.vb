@@ -255,7 +255,7 @@ Public Class FuncScaleView
                 MyBase.BxUpdateFromSource()
             End If
         Catch
-
+            Throw
         End Try
     End Sub
 
