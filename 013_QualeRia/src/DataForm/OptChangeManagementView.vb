@@ -179,9 +179,13 @@ Public Class OptChangeManagementView
             End If
 
             If Not Talbedex.Session.AppSettings.AuditTrail.ATTimeFormat = Me.cboAuditTrailTimeFormat.SelectedIndex Then
+                Dim atTimeFormatOld As String = ""
+                If Talbedex.Session.AppSettings.AuditTrail.ATTimeFormat >= 0 Then
+                    atTimeFormatOld = Me.cboAuditTrailTimeFormat.Items(Talbedex.Session.AppSettings.AuditTrail.ATTimeFormat).ToString
+                End If
                 Talbedex.Session.ProcessAuditTrailLog( _
                                     TalbedexLang.LangMan.GetuniversalText("Options", "Options"), TalbedexLang.LangMan.GetuniversalText("Change_Management", "Management"), CType(Talbedex.Session.User, ListObj).DbCode, "", _
-                                    TalbedexLang.LangMan.GetuniversalText("MODIFIED", "Modified"), "", "", Me.lblATTimeFormat.Text, Me.cboAuditTrailTimeFormat.Items(Talbedex.Session.AppSettings.AuditTrail.ATTimeFormat).ToString, Me.cboAuditTrailTimeFormat.Text.ToString, False)
+                                    TalbedexLang.LangMan.GetuniversalText("MODIFIED", "Modified"), "", "", Me.lblATTimeFormat.Text, atTimeFormatOld, Me.cboAuditTrailTimeFormat.Text.ToString, False)
             End If
 
             If Not Talbedex.Session.AppSettings.AuditTrail.OwnSignApprovalDeny = Me.chkOwnSignApprovalDeny.Checked Then
