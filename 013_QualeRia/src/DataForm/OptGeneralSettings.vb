@@ -202,7 +202,7 @@ Public Class OptGeneralSettings
 
             ' Each check compares the stored setting with the field, so all audit logging has to
             ' run before the writes further down overwrite the stored values.
-            If Not Talbedex.Session.AppSettings.GeneralSettings.DefaultPosQuery = CType(cboStartUpQuery.SelectedItem, ValleRo.RenleRo.Base).GetHashCode Then
+            If Not cboStartUpQuery.SelectedItem Is Nothing AndAlso Not Talbedex.Session.AppSettings.GeneralSettings.DefaultPosQuery = CType(cboStartUpQuery.SelectedItem, ValleRo.RenleRo.Base).GetHashCode Then
                 ' The stored startup query code is used directly as an index into the combo items
                 ' to get the old value's text.
                 strOldvalue = cboStartUpQuery.Items(Talbedex.Session.AppSettings.GeneralSettings.DefaultPosQuery).ToString
@@ -218,7 +218,7 @@ Public Class OptGeneralSettings
                                                 False)
             End If
 
-            If Not Talbedex.Session.AppSettings.GeneralSettings.DefaultDevQuery = CType(cboDefaultDevQuery.SelectedItem, ValleRo.RenleRo.Base).GetHashCode Then
+            If Not cboDefaultDevQuery.SelectedItem Is Nothing AndAlso Not Talbedex.Session.AppSettings.GeneralSettings.DefaultDevQuery = CType(cboDefaultDevQuery.SelectedItem, ValleRo.RenleRo.Base).GetHashCode Then
                 ' Stored device query codes 1 and 0 map to items 0 and 1 in swapped order. Any
                 ' other code is used directly as the item index. For example, stored 0 logs the
                 ' text of Items(1) as the old value.
@@ -243,7 +243,7 @@ Public Class OptGeneralSettings
                                                     False)
             End If
 
-            If Not Talbedex.Session.AppSettings.GeneralSettings.DefaultCalibratorQuery = CType(cboDefaultCalibratorQuery.SelectedItem, ValleRo.RenleRo.Base).GetHashCode Then
+            If Not cboDefaultCalibratorQuery.SelectedItem Is Nothing AndAlso Not Talbedex.Session.AppSettings.GeneralSettings.DefaultCalibratorQuery = CType(cboDefaultCalibratorQuery.SelectedItem, ValleRo.RenleRo.Base).GetHashCode Then
                 ' Stored calibrator query codes map to combo positions as 0 to 0, 2 to 1 and 3 to
                 ' 2. For example, stored 3 logs Items(2). Any other code leaves iOldvalue as it
                 ' was, which is 0 on first use.
@@ -270,7 +270,7 @@ Public Class OptGeneralSettings
 
             End If
 
-            If Not Talbedex.Session.AppSettings.GeneralSettings.DefaultCalibratorModuleQuery = CType(cboDefaultModuleQuery.SelectedItem, ValleRo.RenleRo.Base).GetHashCode Then
+            If Not cboDefaultModuleQuery.SelectedItem Is Nothing AndAlso Not Talbedex.Session.AppSettings.GeneralSettings.DefaultCalibratorModuleQuery = CType(cboDefaultModuleQuery.SelectedItem, ValleRo.RenleRo.Base).GetHashCode Then
                 ' This uses the same 0/2/3 to 0/1/2 mapping as the calibrator query. Here
                 ' strnewValue carries the text of the stored query, which is logged as the old
                 ' value.
