@@ -38,12 +38,15 @@ Partial Public Class OptLDAPSettings
     Sub GetRootDSEInfo()
         Try
             Using rootDSE As DirectoryEntry = New DirectoryEntry("LDAP://RootDSE")
-                ' If the host name lookup below fails, txtDC has already been changed while
-                ' txtServerName has not.
-                txtDC.Text = rootDSE.Properties("defaultNamingContext").Value.ToString
-                txtServerName.Text = rootDSE.Properties("dnsHostName").Value.ToString
+                ' Both values are read before either box is changed, so a failed lookup leaves
+                ' txtDC and txtServerName as they were.
+                Dim strDC As String = rootDSE.Properties("defaultNamingContext").Value.ToString
+                Dim strServer As String = rootDSE.Properties("dnsHostName").Value.ToString
+                txtDC.Text = strDC
+                txtServerName.Text = strServer
             End Using
         Catch ex As Exception
+            MessageBox.Show(LangMan.GetuniversalText("LDAPinvalidserver", "Invalid LDAP Server Settings!"), "ELVILIX", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Exit Sub
         End Try
     End Sub
@@ -53,6 +56,7 @@ Partial Public Class OptLDAPSettings
     End Sub
 
     Private Sub butConAndAuth_Click(sender As Object, e As EventArgs) Handles butConAndAuth.Click
+        Dim myLdapConnection As LdapConnection = Nothing
         Try
             Dim strDC As String = txtDC.Text
             Dim strLDAPServer As String = txtServerName.Text
@@ -64,7 +68,6 @@ Partial Public Class OptLDAPSettings
             End If
 
             'Get the information from the RootDSE if the UseLDAPServerSettings checkbox is not checked.
-            Dim myLdapConnection As LdapConnection
             If chkLDAPServerSettings.Checked = False Then
                 'First, vet the server name and domain component from RootDSE
                 Using rootDSE As DirectoryEntry = New DirectoryEntry("LDAP://RootDSE")
@@ -76,6 +79,8 @@ Partial Public Class OptLDAPSettings
                 End Using
             ElseIf strDC = "" Or strLDAPServer = "" Then
                 MessageBox.Show(LangMan.GetuniversalText("LDAPinvalidserver", "Invalid LDAP Server Settings!"), "ELVILIX", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                Session.AppSettings.LDAP.LDAPUserIsAuthenticated = False
+                Exit Sub
             End If
 
             'Now we are ready to authenticate!
@@ -133,7 +138,7 @@ Partial Public Class OptLDAPSettings
 
                 ' This rebinds the same connection with the user's credentials. A wrong password
                 ' makes Bind throw, and the catch below reports failure.
-                myLdapConnection.Credential = New System.Net.NetworkCredential(txtLogin.Text, txtpwd.Text)
+                myLdapConnection.Credential = New System.Net.NetworkCredential(If(myLdapConnection.AuthType = AuthType.Basic, distinguishnameofuser, txtLogin.Text), txtpwd.Text)
                 myLdapConnection.Bind()
 
                 'NOW make sure the user  (txtLogin) authenticated into LDAP has 'Option maintain - LDAP' rights in ELVILIX.
@@ -169,6 +174,10 @@ Partial Public Class OptLDAPSettings
                                     MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Session.AppSettings.LDAP.LDAPUserIsAuthenticated = False
 
+        Finally
+            If myLdapConnection IsNot Nothing Then
+                myLdapConnection.Dispose()
+            End If
         End Try
 
     End Sub
