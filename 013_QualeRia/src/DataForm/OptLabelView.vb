@@ -151,7 +151,7 @@ Public Class OptLabelView
 
     Private Sub txtNumber_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtNumber.Validating
         ' Range (-2000000000 to 2000000000) is checked to avoid exponent values
-        If (txtNumber.Text.Length > 0 And (IsNumeric(txtNumber.Text) = False Or Val(txtNumber.Text) > 2000000000 Or Val(txtNumber.Text) < -2000000000)) Then
+        If (txtNumber.Text.Length > 0 And (IsNumeric(txtNumber.Text) = False OrElse CDbl(txtNumber.Text) > 2000000000 OrElse CDbl(txtNumber.Text) < -2000000000)) Then
             Dim sCaption As String = TalbedexLang.LangMan.GetuniversalText("invalid_data", "Invalid Data")
             Dim sMessage As String = TalbedexLang.LangMan.GetDialogText("wrong_data", "Wrong data! The data entered in field can't be formatted to correct type.")
             MessageBox.Show(Me, sMessage, sCaption, MessageBoxButtons.OK, MessageBoxIcon.Error)
