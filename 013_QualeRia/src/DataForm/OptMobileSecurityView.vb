@@ -93,9 +93,10 @@ Public Class OptMobileSecurityView
         If txtPWChangeWarnTime.Text.Length > 0 And Not IsNumeric(txtPWChangeWarnTime.Text) Then Exit Sub
         If txtPWChangeWarnTime.Text.Length = 0 Then txtPWChangeWarnTime.Text = "14"
         If txtPWLifeCycle.Text.Length > 0 And Not IsNumeric(txtPWLifeCycle.Text) Then Exit Sub
-        ' txtIllegalLoginAttempts gets no check or default here. CInt below requires it to hold a
+        ' Empty txtIllegalLoginAttempts keeps the stored value. CInt below requires it to hold a
         ' number.
         If txtPWLifeCycle.Text.Length = 0 Then txtPWLifeCycle.Text = "3"
+        If txtIllegalLoginAttempts.Text.Length = 0 Then txtIllegalLoginAttempts.Text = Talbedex.Session.AppSettings.MobileSecurity.IllegalLoginAttemps.ToString
         ' Must run before the assignments below, because each check compares the stored value with
         ' the field. Once the values are copied, nothing differs and nothing is logged.
         If Talbedex.Session.AppSettings.AuditTrail.Enabled Then
@@ -104,7 +105,7 @@ Public Class OptMobileSecurityView
             If Talbedex.Session.AppSettings.MobileSecurity.PasswordChangePeriod <> CInt(txtPWChangePeriod.Text) Then Talbedex.Session.ProcessAuditTrailLog(LangMan.GetuniversalText("Options", "Options"), LangMan.GetuniversalText("MobileSecurity", "Mobile Security"), Talbedex.Session.User.DbCode, "", LangMan.GetuniversalText("MODIFIED", "Modified"), "", "", lblPWChangePeriod.Text, Talbedex.Session.AppSettings.MobileSecurity.PasswordChangePeriod, txtPWChangePeriod.Text, False)
             If Talbedex.Session.AppSettings.MobileSecurity.PasswordChangeWarningTime <> CInt(txtPWChangeWarnTime.Text) Then Talbedex.Session.ProcessAuditTrailLog(LangMan.GetuniversalText("Options", "Options"), LangMan.GetuniversalText("MobileSecurity", "Mobile Security"), Talbedex.Session.User.DbCode, "", LangMan.GetuniversalText("MODIFIED", "Modified"), "", "", lblPWChangeWarnTime.Text, Talbedex.Session.AppSettings.MobileSecurity.PasswordChangeWarningTime, txtPWChangeWarnTime.Text, False)
             If Talbedex.Session.AppSettings.MobileSecurity.PasswordLifeCycle <> CInt(txtPWLifeCycle.Text) Then Talbedex.Session.ProcessAuditTrailLog(LangMan.GetuniversalText("Options", "Options"), LangMan.GetuniversalText("MobileSecurity", "Mobile Security"), Talbedex.Session.User.DbCode, "", LangMan.GetuniversalText("MODIFIED", "Modified"), "", "", lblPWLifeCycle.Text, Talbedex.Session.AppSettings.MobileSecurity.PasswordLifeCycle, txtPWLifeCycle.Text, False)
-            If Talbedex.Session.AppSettings.MobileSecurity.IllegalLoginAttemps <> CInt(txtIllegalLoginAttempts.Text) Then Talbedex.Session.ProcessAuditTrailLog(LangMan.GetuniversalText("Options", "Options"), LangMan.GetuniversalText("MobileSecurity", "Security"), Talbedex.Session.User.DbCode, "", LangMan.GetuniversalText("MODIFIED", "Modified"), "", "", lblIllegalLoginAttempts.Text, Talbedex.Session.AppSettings.MobileSecurity.IllegalLoginAttemps, txtIllegalLoginAttempts.Text, False)
+            If Talbedex.Session.AppSettings.MobileSecurity.IllegalLoginAttemps <> CInt(txtIllegalLoginAttempts.Text) Then Talbedex.Session.ProcessAuditTrailLog(LangMan.GetuniversalText("Options", "Options"), LangMan.GetuniversalText("MobileSecurity", "Mobile Security"), Talbedex.Session.User.DbCode, "", LangMan.GetuniversalText("MODIFIED", "Modified"), "", "", lblIllegalLoginAttempts.Text, Talbedex.Session.AppSettings.MobileSecurity.IllegalLoginAttemps, txtIllegalLoginAttempts.Text, False)
             If Talbedex.Session.AppSettings.MobileSecurity.PasswordComplexity <> chkPasswordComplexity.Checked Then Talbedex.Session.ProcessAuditTrailLog(LangMan.GetuniversalText("Options", "Options"), LangMan.GetuniversalText("MobileSecurity", "Mobile Security"), Talbedex.Session.User.DbCode, "", LangMan.GetuniversalText("MODIFIED", "Modified"), "", "", lblPasswordComplexity.Text, Talbedex.Session.AppSettings.MobileSecurity.PasswordComplexity, chkPasswordComplexity.Checked.ToString, False)
             If Talbedex.Session.AppSettings.MobileSecurity.DoNotAllowResultsDeleted <> chkDoNotAllowResultsDeleted.Checked Then Talbedex.Session.ProcessAuditTrailLog(LangMan.GetuniversalText("Options", "Options"), LangMan.GetuniversalText("MobileSecurity", "Mobile Security"), Talbedex.Session.User.DbCode, "", LangMan.GetuniversalText("MODIFIED", "Modified"), "", "", lblDoNotAllowResultsDeleted.Text, Talbedex.Session.AppSettings.MobileSecurity.DoNotAllowResultsDeleted, chkDoNotAllowResultsDeleted.Checked.ToString, False)
             ' The old value is logged as item text looked up by the stored index, so that index
@@ -249,8 +250,8 @@ Public Class OptMobileSecurityView
     End Sub
     Private Sub txtIllegalLoginAttempts_Validating(ByVal sender As Object, ByVal e As CancelEventArgs) Handles txtIllegalLoginAttempts.Validating
         If Not (CType(ParentForm.CancelButton, JalriZo.Button)).Focused Then
-            ' Accepts 1 to 99. Empty text passes here, even though GetDataFromFields supplies no
-            ' default for this field.
+            ' Accepts 1 to 99. Empty text passes here; GetDataFromFields then keeps the stored
+            ' value for this field.
             If txtIllegalLoginAttempts.Text.Length > 0 And (Not IsNumeric(txtIllegalLoginAttempts.Text) Or Val(txtIllegalLoginAttempts.Text) < 1 Or Val(txtIllegalLoginAttempts.Text) > 99) Then
                 InvalidDataMessage()
                 e.Cancel = True
@@ -310,13 +311,13 @@ Public Class OptMobileSecurityView
     End Function
     Private Function IsValidIntegerVersionList(inputText As String) As Boolean
         ' Commas are rejected before the regex, so its comma branch can never match. Each entry is
-        ' then one or more of the digits 1 to 9.
+        ' then a whole number that does not start with 0.
         If inputText.Contains(",") Then Return False
         Dim versionList() As String
         versionList = inputText.Split(";"c)
         For Each versionText As String In versionList
-            ' The digit 0 is excluded, so "1; 2" passes but "10" and "0" fail.
-            If Not System.Text.RegularExpressions.Regex.IsMatch(versionText.Trim, "^([1-9]+,)*[1-9]+$") Then
+            ' A leading 0 is excluded, so "1; 2" and "10" pass but "0" fails.
+            If Not System.Text.RegularExpressions.Regex.IsMatch(versionText.Trim, "^([1-9]\d*,)*[1-9]\d*$") Then
                 Return False
             End If
         Next
