@@ -73,8 +73,8 @@ Public Class PasswordView
         ' EndEdit does not check it.
         Dim bIsDifferentUser As Boolean = PasswordViewData1.EditAllowed And Not (CType(PasswordViewData1.Session, BrideLia.Session).User.DbCode = PasswordViewData1.UserObj.DbCode)
         Dim bNoPasswordForMobilePasswordChange As Boolean = Me._changeMobilePassword And Not Talbedex.AppSettings.UserSecurity.Password
-        ' Under LDAP the old password stays visible even for another user, because the mobile
-        ' branch of EndEdit always validates it through nValidUserData.
+        ' Under LDAP the old password stays visible even for another user, so the mobile branch
+        ' of EndEdit validates it through nValidUserData.
         Dim bLDAPAuthentication As Boolean = Me._changeMobilePassword And Talbedex.Session.GetSAMModuleOptions.OptionLDAPAuthentication AndAlso (Not Talbedex.Session.AppSettings Is Nothing AndAlso Talbedex.Session.AppSettings.LDAP.UseLDAPAuthentication)
         If bLDAPAuthentication Then
             Me.txtOldPassword.Focus()
@@ -126,24 +126,26 @@ Public Class PasswordView
                 Throw New Exception()
             End If
         Else
-            Dim oLoginData As ValleRo.BxData.LoginData
-            ' LDAP validates the plain old password; otherwise the hash is compared with the
-            ' stored one.
-            If Talbedex.Session.GetSAMModuleOptions.OptionLDAPAuthentication AndAlso (Not Talbedex.Session.AppSettings Is Nothing AndAlso Talbedex.Session.AppSettings.LDAP.UseLDAPAuthentication) Then
-                oLoginData = New ValleRo.BxData.LoginData(txtUserID.Text, txtOldPassword.Text)
-            Else
-                oLoginData = New ValleRo.BxData.LoginData(txtUserID.Text, GenerateHashDigest(txtOldPassword.Text))
-            End If
-            ' The trimmed length of what was typed is passed along with the login data.
-            oLoginData.EnteredPasswordLength = txtOldPassword.Text.Trim.Length
-            Dim userObj As ValleRo.RenleRo.User = Nothing
-            ' Only a result of 0 counts as valid; any other value rejects the old password.
-            Dim nValidData As Integer = Talbedex.Session.nValidUserData(oLoginData, userObj)
-            If Not nValidData = 0 Then
-                sMsg = TalbedexLang.LangMan.GetDialogText("Wrong_elvilix_password", "ELVILIX Password is incorrect")
-                MessageBox.Show(sMsg, sCaption, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-                txtOldPassword.Focus()
-                Throw New Exception()
+            If txtOldPassword.Visible Then
+                Dim oLoginData As ValleRo.BxData.LoginData
+                ' LDAP validates the plain old password; otherwise the hash is compared with the
+                ' stored one.
+                If Talbedex.Session.GetSAMModuleOptions.OptionLDAPAuthentication AndAlso (Not Talbedex.Session.AppSettings Is Nothing AndAlso Talbedex.Session.AppSettings.LDAP.UseLDAPAuthentication) Then
+                    oLoginData = New ValleRo.BxData.LoginData(txtUserID.Text, txtOldPassword.Text)
+                Else
+                    oLoginData = New ValleRo.BxData.LoginData(txtUserID.Text, GenerateHashDigest(txtOldPassword.Text))
+                End If
+                ' The trimmed length of what was typed is passed along with the login data.
+                oLoginData.EnteredPasswordLength = txtOldPassword.Text.Trim.Length
+                Dim userObj As ValleRo.RenleRo.User = Nothing
+                ' Only a result of 0 counts as valid; any other value rejects the old password.
+                Dim nValidData As Integer = Talbedex.Session.nValidUserData(oLoginData, userObj)
+                If Not nValidData = 0 Then
+                    sMsg = TalbedexLang.LangMan.GetDialogText("Wrong_elvilix_password", "ELVILIX Password is incorrect")
+                    MessageBox.Show(sMsg, sCaption, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                    txtOldPassword.Focus()
+                    Throw New Exception()
+                End If
             End If
             If Not txtNewPassword.Text = txtConfirm.Text Then
                 sMsg = TalbedexLang.LangMan.GetDialogText("Wrong_new_password", "The passwords you typed do not match. Type the new password in both text boxes.")
