@@ -11,6 +11,7 @@ Partial Class ResultFilterView
             UserList1.Dispose()
             CalibratorList1.Dispose()
             CalibratorModuleList1.Dispose()
+            SignStatusList.Dispose()
         End If
         MyBase.Dispose(disposing)
     End Sub
