@@ -67,6 +67,9 @@ Partial Public Class ResultProperties
     End Sub
     Private Sub cboPressUnit_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboPressUnit.SelectedIndexChanged
         Try
+            If cboPressUnit.SelectedItem Is Nothing Then
+                Exit Sub
+            End If
             ' Like the temperature handler, the first unit seen is only recorded and no pressure
             ' value is converted.
             If Me.PressUnitCode = 0 Then
@@ -87,6 +90,7 @@ Partial Public Class ResultProperties
                 Me.PressUnitCode = CType(cboPressUnit.SelectedItem, ListObj).Code
             End If
         Catch ex As Exception
+            MessageBox.Show(ex.Message.ToString)
         End Try
     End Sub
 
@@ -201,7 +205,7 @@ Partial Public Class ResultProperties
             cboTempUnit.Text = AverageResult.InstruTemp.Unit.Symbol.ToString
         ElseIf Not (AverageResult.OutCalibratorTemp.Unit.Symbol Is Nothing) Then
             cboTempUnit.Text = AverageResult.OutCalibratorTemp.Unit.Symbol.ToString
-        ElseIf Not (AverageResult.RJTemp.Unit.Symbol Is Nothing) Then
+        ElseIf Not (AverageResult.RJTemp Is Nothing) AndAlso Not (AverageResult.RJTemp.Unit.Symbol Is Nothing) Then
             cboTempUnit.Text = AverageResult.RJTemp.Unit.Symbol.ToString
         Else
             cboTempUnit.Text = ""
