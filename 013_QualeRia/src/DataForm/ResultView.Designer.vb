@@ -11,17 +11,20 @@ Partial Public Class ResultView
 #Region " Windows Form Designer generated code "
     'Clean up any resources being used.
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
-        _calibratorList = Nothing
-        Talbedex.Session.InstrumentServices.ClearAverageCalibratorList()
-        For Each i As ResultProperties In resultPropertyView
-            i.clearCalibratorList()
-        Next i
+        If disposing Then
+            _calibratorList = Nothing
+            Talbedex.Session.InstrumentServices.ClearAverageCalibratorList()
+            For Each i As ResultProperties In resultPropertyView
+                i.clearCalibratorList()
+            Next i
+        End If
         If disposing Then
             If Not (components Is Nothing) Then
                 components.Dispose()
             End If
         End If
         MyBase.Dispose(disposing)
+        If Not disposing Then Exit Sub
 
         For Each i As ResultRegularGridUI In resultGridView
             i.Dispose()
