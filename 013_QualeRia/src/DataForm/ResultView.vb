@@ -406,6 +406,7 @@ Partial Public Class ResultView
                                    ByVal repeatCounter As Integer)
         If Not AverageResult Is Nothing Then
             If repeatCounter + 1 > resultGridView.Count Then
+                checkListPropertyView.Add(New CheckListView)
                 resultGridView.Add(New ResultRegularGridUI)
                 switchPropertyView.Add(New ResultSwitchProperty)
                 regularPropertyView.Add(New ResultRegularProperty)
