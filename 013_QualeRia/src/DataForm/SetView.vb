@@ -24,7 +24,7 @@ Partial Public Class SetView
         ' set.
         Me.new()
         Me.SetViewData1.SetObj = setObj
-        Me.SetViewData1.SetType = setObj.SetType
+        Me.SetType = setObj.SetType
         Me.SetViewData1.NormalViewOpen = True
         ' Refresh only after the set and type are assigned, so the fields show this set.
         Me.BxUpdateFromSource()
