@@ -235,14 +235,14 @@ Public Class SignatureView : Inherits RenmeNia.DtViewBase
             selectedObjects = SignatureEllaLinListView.BxGetSelectedItems
             Dim i As Integer = 0
             ' Exit While means only the first selected signature opens its audit trail record. An
-            ' empty selection does nothing, and errors are swallowed.
+            ' empty selection does nothing, and errors are shown to the user.
             While i < selectedObjects.Length
                 Dim signature As Signature = selectedObjects(i)
                 Talbedex.ExecuteViewAuditTrailRecord(signature.AuditTrailRef)
                 Exit While
             End While
-        Catch
-
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 
@@ -285,7 +285,8 @@ Public Class SignatureView : Inherits RenmeNia.DtViewBase
                 Talbedex.ExecuteViewAuditTrailRecord(signature.AuditTrailRef)
                 Exit While
             End While
-        Catch
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 End Class
