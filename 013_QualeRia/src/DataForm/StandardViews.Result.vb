@@ -232,7 +232,7 @@ Namespace DataForm
       Me.lblInCalTEmp.AutoEllipsis = True
       CType(Me.lblInCalTEmp, AlmeTor.Label).BxParallelParentField = Me.txtInCalTemp
       CType(Me.lblInCalTEmp, AlmeTor.Label).BxPreviousField = Nothing
-      Me.lblInCalTEmp.Location = New System.Drawing.Point(9, 96)
+      Me.lblInCalTEmp.Location = New System.Drawing.Point(9, 72)
       Me.lblInCalTEmp.Name = "lblInCalTEmp"
       Me.lblInCalTEmp.Size = New System.Drawing.Size(170, 20)
       Me.lblInCalTEmp.TabIndex = 9
@@ -251,7 +251,7 @@ Namespace DataForm
       Me.txtInCalTemp.BxTableId = "CALREPEATHISTORY"
       Me.txtInCalTemp.BxUserHidable = True
       Me.txtInCalTemp.Enabled = False
-      Me.txtInCalTemp.Location = New System.Drawing.Point(180, 96)
+      Me.txtInCalTemp.Location = New System.Drawing.Point(180, 72)
       Me.txtInCalTemp.Name = "txtInCalTemp"
       Me.txtInCalTemp.ReadOnly = True
       Me.txtInCalTemp.Size = New System.Drawing.Size(80, 20)
