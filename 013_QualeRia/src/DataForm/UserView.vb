@@ -90,7 +90,7 @@ Public Class UserView
                     Me.butReleaseUser.BxPreviousField = Me.txtNote
                 End If
                 Me.butReleaseUser.BxParallelField = Nothing
-                If Me.DocumentLinkView.BxPreviousField Is Nothing Then
+                If Me.DocumentLinkView.BxPreviousField Is Nothing OrElse Me.DocumentLinkView.BxPreviousField Is Me.butPassword Then
                     Me.DocumentLinkView.BxPreviousField = Me.butReleaseUser
                 End If
             End If
