@@ -113,11 +113,6 @@ Public Class frmAddNew
                 strMessage = TalbedexLang.LangMan.GetDialogText("RecordLocked", "Record is locked by another user.")
                 Windows.Forms.MessageBox.Show(strMessage, strCaption, System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
 
-            ElseIf ex.ErrorCode = -2147217873 Then
-                strCaption = TalbedexLang.LangMan.GetuniversalText("access_denied", "Access denied")
-                strMessage = TalbedexLang.LangMan.GetDialogText("RecordLocked", "Record is locked by another user.")
-                Windows.Forms.MessageBox.Show(strMessage, strCaption, System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
-
             Else
                 Windows.Forms.MessageBox.Show(ex.Message, "Error occured", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
             End If
