@@ -688,15 +688,18 @@ Partial Public Class frmFilter
 
         If sqlQuery IsNot Nothing Then
             index = sqlQuery.IndexOf("WHERE", 0)
-            index = sqlQuery.IndexOf("WHERE", index + 6)
-            index = sqlQuery.IndexOf("WHERE", index + 6)
-            If Not _isPos Then
+            If index <> -1 Then index = sqlQuery.IndexOf("WHERE", index + 6)
+            If index <> -1 Then index = sqlQuery.IndexOf("WHERE", index + 6)
+            If Not _isPos AndAlso index <> -1 Then
                 index = sqlQuery.IndexOf("WHERE", index + 6)
             End If
         End If
         If sqlQuery IsNot Nothing AndAlso index <> -1 Then
             _sqlQueryHidden = sqlQuery.Substring(0, index)
             _sqlQueryShown = sqlQuery.Substring(index, sqlQuery.Length - index)
+        Else
+            _sqlQueryHidden = Nothing
+            _sqlQueryShown = sqlQuery
         End If
         txtSQLQuery.Text = _sqlQueryShown
 
