@@ -10,8 +10,8 @@ Partial Class frmSelectFuncTempl
             If Not (components Is Nothing) Then
                 components.Dispose()
             End If
+            FuncTemplSelect.Dispose()
         End If
-        FuncTemplSelect.Dispose()
         MyBase.Dispose(disposing)
     End Sub
 
