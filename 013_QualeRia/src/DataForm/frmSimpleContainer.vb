@@ -329,14 +329,17 @@ Public Class frmSimpleContainer
 
     Public Sub UpdateExistingDataView()
         Dim ctrl As System.Windows.Forms.Control
+        Dim ctrls(panDataView.Controls.Count - 1) As System.Windows.Forms.Control
+        panDataView.Controls.CopyTo(ctrls, 0)
 
-        For Each ctrl In panDataView.Controls
+        For Each ctrl In ctrls
             If TypeOf ctrl Is RenmeNia.DtViewBase Then
                 ' Removing the view first means GetExistingDataViewToReuse no longer finds it, so
                 ' BxShowObject builds a new view and reloads that view's object.
                 panDataView.Controls.Remove(ctrl)
 
                 BxShowObject(DirectCast(ctrl, RenmeNia.DtViewBase).BxDataSource.RenleRo)
+                ctrl.Dispose()
             End If
         Next
 
