@@ -154,12 +154,12 @@ Public Class EditButtonBar
         End If
 
         Dim pen As Pen = New Pen(Drawing.Color.FromKnownColor(Drawing.KnownColor.ControlDarkDark))
-        ' The line runs from 0 to the clip rectangle's width, not the control's width.
-        pevent.Graphics.DrawLine(pen, 0, penY, pevent.ClipRectangle.Width, penY)
+        ' The line runs across the horizontal extent of the clip rectangle.
+        pevent.Graphics.DrawLine(pen, pevent.ClipRectangle.Left, penY, pevent.ClipRectangle.Right, penY)
         pen.Dispose()
 
         pen = New Pen(Drawing.Color.FromKnownColor(Drawing.KnownColor.ControlLightLight))
-        pevent.Graphics.DrawLine(pen, 0, penY + 1, pevent.ClipRectangle.Width, penY + 1)
+        pevent.Graphics.DrawLine(pen, pevent.ClipRectangle.Left, penY + 1, pevent.ClipRectangle.Right, penY + 1)
         pen.Dispose()
 
     End Sub
@@ -330,8 +330,11 @@ Public Class EditButtonBar
                     RaiseEvent BxEditActivated(Me, e)
                 Catch ex As Exception
                     ' Any failure while creating is rolled back and the bar returns to
-                    ' INITIAL. No message box is shown.
+                    ' INITIAL, and the error is shown in a message box.
                     OnCancelEdit()
+                    Dim caption As String = LangMan.GetDialogText("data_edition", "Data edition")
+                    Dim message As String = LangMan.GetDialogText("data_editing_failed_msg", "Data edition failed due to error '%1'", ex.Message)
+                    MessageBox.Show(message, caption, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 End Try
 
             ElseIf button Is tbutDelete Then
@@ -431,6 +434,7 @@ Public Class EditButtonBar
                     If ex.Source = "cancelEdit" _
                         Or TypeOf ex Is BrideLia.DataAware.BxConcurrencyException Then
                             OnCancelEdit()
+                            Talbedex.Session.IdleTimeCounterRelease()
                     End If
                     MessageBox.Show(ex.Message, ex.Caption, MessageBoxButtons.OK, MessageBoxIcon.Error)
 
@@ -466,6 +470,7 @@ Public Class EditButtonBar
                     _state = States.INITIAL
                     UpdateAcordingToState()
                     RaiseEvent BxEditEnded(Me, e)
+                    Talbedex.Session.IdleTimeCounterRelease()
                     ' program is closing in case of errors in return from sign applet
                     If ex.SignStatus = 16 Then
                         Application.Exit()
@@ -475,6 +480,7 @@ Public Class EditButtonBar
                 Catch ex As BxNoErrorMessageException
                     Cursor = Cursors.Default
                     OnCancelEdit()
+                    Talbedex.Session.IdleTimeCounterRelease()
                 Finally
                     ' This restores the cursor even when an exception not caught above leaves
                     ' the handler.
