@@ -23,7 +23,7 @@ Public Class FilterView
             ' the text box's left edge to the button's right edge.
             .Location = New Point(PointToScreen(butAccessibility.Location).X - .Size.Width, PointToScreen(butAccessibility.Location).Y + butAccessibility.Size.Height)
             frmAccessibilitySelect.Width += butAccessibility.Width
-            .Opacity = 40
+            .Opacity = 0.4
             .Show()
         End With
         ' Losing focus is the only path that closes and disposes the pop-up; the text changes only
