@@ -102,10 +102,12 @@
             If fl Is Nothing Then
                 fl = New FormLocation
             End If
-            fl.State = form.WindowState
+            If form.WindowState <> FormWindowState.Minimized Then
+                fl.State = form.WindowState
+            End If
             fl.PanContainerWidth = panCont.Width
             ' 0 is FormWindowState.Normal; only then are position and size updated.
-            If fl.State = 0 Then
+            If form.WindowState = 0 Then
                 fl.X = form.Location.X
                 fl.Y = form.Location.Y
                 fl.Width = form.ClientSize.Width
