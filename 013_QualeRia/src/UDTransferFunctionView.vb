@@ -415,7 +415,7 @@ Partial Public Class UDTransferFunctionView
                     colPointResolution.Rows(e.Row.Index).Value = ""
                 End If
             ElseIf e.Row.Column Is colPointResolution Then
-                If Me.colValue.Rows(e.Row.Index).Value.ToString.Trim.Length > 0 Then
+                If Not Me.colValue.Rows(e.Row.Index).Value Is Nothing AndAlso Me.colValue.Rows(e.Row.Index).Value.ToString.Trim.Length > 0 Then
                     colValue.Rows(e.Row.Index).Value = ValtaRa.Value.FormatByResolution(Double.Parse(New ValtaRa.Value(Me.colValue.Rows(e.Row.Index).Value.ToString, ValtaRa.Value.UseAwayFromZeroRounding).ToString), Integer.Parse(New ValtaRa.Value(Me.colPointResolution.Rows(e.Row.Index).Value.ToString, ValtaRa.Value.UseAwayFromZeroRounding).Resolution.ToString), ValtaRa.Value.UseAwayFromZeroRounding)
                     colPointResolution.Rows(e.Row.Index).Value = New ValtaRa.Value(Me.colValue.Rows(e.Row.Index).Value.ToString, ValtaRa.Value.UseAwayFromZeroRounding).ToPrecisionString
                 Else
