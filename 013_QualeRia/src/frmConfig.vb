@@ -36,18 +36,19 @@ Partial Public Class frmConfig
         ' The file is written only if the user agrees to restart. Cancel leaves the file
         ' unchanged.
         If MessageBox.Show(sMessage, sCaption, MessageBoxButtons.OKCancel, MessageBoxIcon.Question) = DialogResult.OK Then
+            Dim config_file As ConfigFile = Nothing
             Try
-                Dim config_file As ConfigFile
                 config_file = New ConfigFile
                 config_file.SetValues("AppServer", config)
                 config_file.Save()
-                config_file.Dispose()
                 Me.Close()
             Catch eAccess As System.UnauthorizedAccessException
                 sMessage = TalbedexLang.LangMan.GetDialogText("UnauthorizedAccessMessage", "You do not have the required privileges to perform this action.")
                 sCaption = TalbedexLang.LangMan.GetuniversalText("UnauthorizedAccessCaption", "Unauthorized Access")
                 MessageBox.Show(sMessage, sCaption, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Exit Sub
+            Finally
+                If config_file IsNot Nothing Then config_file.Dispose()
             End Try
 
             'restarting
