@@ -160,6 +160,7 @@ Public Class frmFuncTemplate
                         functionDataView.FuncViewData1.FuncTemplate = True
                         functionDataView.BxSetObjAndGetData(CType(carrierNode.RenleRo, RenleRo.FuncBase))
                         lblErrorMessage.Visible = False
+                        panContainer.Visible = True
                         functionDataView.BringToFront()
 
                         EditButtonBar1.BxEditableObject = functionDataView
@@ -185,6 +186,7 @@ Public Class frmFuncTemplate
                         functionDataView.FuncViewData1.FuncTemplateCode = CType(CType(carrierNode.Parent, NorleRen.Tree.CarrierNode).RenleRo, RenleRo.FuncBase).FuncCode
                         procedureDataView.BxSetObjAndGetData(CType(carrierNode.RenleRo, RenleRo.CalProcedure))
                         lblErrorMessage.Visible = False
+                        panContainer.Visible = True
                         procedureDataView.BringToFront()
 
                         EditButtonBar1.BxEditableObject = procedureDataView
@@ -297,6 +299,7 @@ Public Class frmFuncTemplate
         For Each m In mnuPopTree.MenuItems
             m.Visible = Not bEdit
         Next
+        If bEdit Then Exit Sub
 
         If treeFuncTemplate.SelectedNode Is Nothing = False Then
             mnuItemNew.Visible = TypeOf CType(treeFuncTemplate.SelectedNode, NorleRen.Tree.CarrierNode).RenleRo Is RenleRo.TemplFunc
@@ -368,17 +371,18 @@ Public Class frmFuncTemplate
                 cf.TemplateFuncCode = curFunction.FuncCode
             End If
 
-            Dim f As New DataForm.frmAddNew(cf, True) 'Hide Function Code
+            Using f As New DataForm.frmAddNew(cf, True) 'Hide Function Code
 
-            If f.ShowDialog() = DialogResult.OK Then
-                bxsess.CommitTransaction()
-                ' The tree is reloaded before the new object is selected, otherwise it would have
-                ' no node yet.
-                treeFuncTemplate.BxUpdateFromSource(False)
-                treeFuncTemplate.BxSelectedObject = cf.FuncObj
-            Else
-                bxsess.RollbackTransaction()
-            End If
+                If f.ShowDialog() = DialogResult.OK Then
+                    bxsess.CommitTransaction()
+                    ' The tree is reloaded before the new object is selected, otherwise it would have
+                    ' no node yet.
+                    treeFuncTemplate.BxUpdateFromSource(False)
+                    treeFuncTemplate.BxSelectedObject = cf.FuncObj
+                Else
+                    bxsess.RollbackTransaction()
+                End If
+            End Using
 
         Catch ex As Exception
             If bxsess.IsTransactionPending Then
@@ -387,6 +391,8 @@ Public Class frmFuncTemplate
 
             Throw ex
 
+        Finally
+            cf.Dispose()
         End Try
 
     End Sub
@@ -416,7 +422,7 @@ Public Class frmFuncTemplate
         MyBase.OnClosing(e)
 
         ' The template flags on the function view are cleared when the form closes.
-        If Not functionDataView Is Nothing AndAlso Not functionDataView.FuncViewData1 Is Nothing Then
+        If Not e.Cancel AndAlso Not functionDataView Is Nothing AndAlso Not functionDataView.FuncViewData1 Is Nothing Then
             functionDataView.FuncViewData1.FuncTemplate = False
             functionDataView.FuncViewData1.FuncTemplateCode = Nothing
         End If
@@ -488,13 +494,23 @@ Public Class frmFuncTemplate
     End Sub
 
     Private Sub mnuItemNewFunction_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuItemNewFunction.Click
+        Dim savedFunction As RenleRo.FuncBase = curFunction
         curFunction = Nothing
-        addFunctionTemplate()
+        Try
+            addFunctionTemplate()
+        Finally
+            If curFunction Is Nothing Then curFunction = savedFunction
+        End Try
     End Sub
 
     Private Sub mnuNewFunction_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNewFunction.Click
+        Dim savedFunction As RenleRo.FuncBase = curFunction
         curFunction = Nothing
-        addFunctionTemplate()
+        Try
+            addFunctionTemplate()
+        Finally
+            If curFunction Is Nothing Then curFunction = savedFunction
+        End Try
     End Sub
 
     Private Sub EditButtonBar1_BxObjectDeleted(ByVal sender As Object, ByVal e As System.EventArgs) Handles EditButtonBar1.BxObjectDeleted
