@@ -78,8 +78,8 @@ Public Class frmMainMDIBase
             ElseIf TypeOf t.Exception Is System.Data.OleDb.OleDbException Then
                 Dim sHeading As String
                 Dim sText As String
-                ' Only these two error codes produce a message; any other OLE DB error falls
-                ' through this branch without one.
+                ' These two error codes produce a specific message; any other OLE DB error rolls
+                ' back a pending transaction and shows its own message.
                 If CType(t.Exception, System.Data.OleDb.OleDbException).ErrorCode = -2147217871 Then
                     sHeading = TalbedexLang.LangMan.GetuniversalText("error_heading", "Error")
                     sText = TalbedexLang.LangMan.GetDialogText("RecordLocked", "Record is locked by another user.")
@@ -88,6 +88,14 @@ Public Class frmMainMDIBase
                     sHeading = TalbedexLang.LangMan.GetuniversalText("access_denied", "Access denied")
                     sText = TalbedexLang.LangMan.GetDialogText("RecordLocked", "Record is locked by another user.")
                     MessageBox.Show(sText, sHeading, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Else
+                    Try
+                        If CType(Session, BrideLia.Session).IsTransactionPending() Then
+                            CType(Session, BrideLia.Session).RollbackTransaction()
+                        End If
+                    Catch
+                    End Try
+                    MessageBox.Show(Me, t.Exception.Message, "Unexpected error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 End If
             ElseIf TypeOf t.Exception Is BxNoErrorMessageException Then
                 MessageBox.Show(Me, t.Exception.Message, CType(t.Exception, BxNoErrorMessageException).Caption, MessageBoxButtons.OK, MessageBoxIcon.Error)
