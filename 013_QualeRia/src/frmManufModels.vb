@@ -145,6 +145,7 @@ Public Class frmManufModels
                 ' Cleared first so that a failed load or an unknown node type never leaves the
                 ' previous manufacturer as the preset for new models.
                 curManufacturer = Nothing
+                panContainer.Visible = True
 
                 If TypeOf carrierNode.RenleRo Is ValleRo.RenleRo.Manufacturer Then
                     If manufacturDataView Is Nothing Then
@@ -542,10 +543,13 @@ Public Class frmManufModels
 
     End Sub
 
+    Private _ctrlHelp As Control
+
     Private Sub mnuHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHelp.Click
-        ' ShowHelp is given a new Control as parent. The topic comes from the edit bar's HelpURL,
+        ' ShowHelp is given a Control, created once per form, as parent. The topic comes from the edit bar's HelpURL,
         ' chosen per mode in the constructor.
-        Dim ctrlHelp As New Control
+        If _ctrlHelp Is Nothing Then _ctrlHelp = New Control
+        Dim ctrlHelp As Control = _ctrlHelp
         System.Windows.Forms.Help.ShowHelp(ctrlHelp, ValleRo.Helpers.GenerateHelpFilePath(Application.StartupPath), Me.EditButtonBar1.HelpURL)
     End Sub
 
