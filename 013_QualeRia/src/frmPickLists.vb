@@ -111,6 +111,7 @@ Public Class frmPickLists
     Public Sub EndEdit() Implements IEditable.EndEdit
         CType(Talbedex.Session, BrideLia.Session).TestLogin()
         bEdit = False
+        bNew = False
         ObjectListView1.LabelEdit = False
         UpdateListView()
         cboPickList.Enabled = True
@@ -343,7 +344,7 @@ Public Class frmPickLists
             For Each item As ListViewItem In ObjectListView1.Items
                 ' This is an exact text match against every other row. The edited row is excluded,
                 ' so keeping its own name is not a duplicate.
-                If e.Label = item.Text And Not e.Item.Equals(item) Then
+                If e.Label = item.Text And item.Index <> e.Item Then
                     Dim sMsg As String = TalbedexLang.LangMan.GetDialogText("MSG_PICKLIST_ITEM_EXIST", "'%1' already exists, please give another name!", e.Label)
                     System.Windows.Forms.MessageBox.Show(sMsg, "", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Exclamation)
                     e.CancelEdit = True
