@@ -461,7 +461,7 @@ Partial Public Class frmBase
             CarrierNode = DirectCast(e.Data.GetData(GetType(CarrierNode)), CarrierNode)
             ' Only the cursor shows whether the dragged type matches the first item's type. The
             ' e.Effect set in DragEnter is left as it is.
-            If CarrierNode.RenleRo.GetType Is DirectCast(BxObjectListView1.Items(0), FenlaTec.List.CarrierItem).RenleRo.GetType Then
+            If Not CarrierNode Is Nothing AndAlso CarrierNode.RenleRo.GetType Is DirectCast(BxObjectListView1.Items(0), FenlaTec.List.CarrierItem).RenleRo.GetType Then
                 BxObjectListView1.Cursor = Cursors.Default
             Else
                 BxObjectListView1.Cursor = Cursors.No
