@@ -142,10 +142,10 @@ Public Class frmExport
                 SaveFileDialog1.Filter = "Layout files (*.lst)|*.lst"
                 If (SaveFileDialog1.ShowDialog = System.Windows.Forms.DialogResult.OK) Then
                     fName = SaveFileDialog1.FileName
+                    Dim data As String = ReportLayoutServices.GetFileData(True, CType(cboCert.SelectedItem, ValleRo.BxData.ReportItem))
                     ' FileMode.Create overwrites an existing file. Encoding.Default writes the
                     ' text in the system's ANSI code page.
                     Dim sw As System.IO.StreamWriter = New System.IO.StreamWriter(System.IO.File.Open(fName, System.IO.FileMode.Create), System.Text.Encoding.Default)
-                    Dim data As String = ReportLayoutServices.GetFileData(True, CType(cboCert.SelectedItem, ValleRo.BxData.ReportItem))
                     sw.Write(data)
                     sw.Flush()
                     sw.Close()
@@ -173,8 +173,8 @@ Public Class frmExport
                 SaveFileDialog1.Filter = "Layout files (*.lst)|*.lst"
                 If (SaveFileDialog1.ShowDialog = System.Windows.Forms.DialogResult.OK) Then
                     fName = SaveFileDialog1.FileName
-                    Dim sw As System.IO.StreamWriter = New System.IO.StreamWriter(System.IO.File.Open(fName, System.IO.FileMode.Create), System.Text.Encoding.Default)
                     Dim data As String = ReportLayoutServices.GetFileData(True, CType(cboReport.SelectedItem, ValleRo.BxData.ReportItem))
+                    Dim sw As System.IO.StreamWriter = New System.IO.StreamWriter(System.IO.File.Open(fName, System.IO.FileMode.Create), System.Text.Encoding.Default)
                     sw.Write(data)
                     sw.Flush()
                     sw.Close()
@@ -197,8 +197,8 @@ Public Class frmExport
                 SaveFileDialog1.Filter = "Layout files (*.lbl)|*.lbl"
                 If (SaveFileDialog1.ShowDialog = System.Windows.Forms.DialogResult.OK) Then
                     fName = SaveFileDialog1.FileName
-                    Dim sw As System.IO.StreamWriter = New System.IO.StreamWriter(System.IO.File.Open(fName, System.IO.FileMode.Create), System.Text.Encoding.Default)
                     Dim data As String = ReportLayoutServices.GetFileData(True, CType(cboLabel.SelectedItem, ValleRo.BxData.ReportItem))
+                    Dim sw As System.IO.StreamWriter = New System.IO.StreamWriter(System.IO.File.Open(fName, System.IO.FileMode.Create), System.Text.Encoding.Default)
                     sw.Write(data)
                     sw.Flush()
                     sw.Close()
@@ -281,8 +281,8 @@ Public Class frmExport
                 SaveFileDialog1.Filter = "Layout files (*.lst)|*.lst"
                 If (SaveFileDialog1.ShowDialog = System.Windows.Forms.DialogResult.OK) Then
                     fName = SaveFileDialog1.FileName
-                    Dim sw As System.IO.StreamWriter = New System.IO.StreamWriter(System.IO.File.Open(fName, System.IO.FileMode.Create), System.Text.Encoding.Default)
                     Dim data As String = ReportLayoutServices.GetFileData(True, CType(cboHistoryTrend.SelectedItem, ValleRo.BxData.ReportItem))
+                    Dim sw As System.IO.StreamWriter = New System.IO.StreamWriter(System.IO.File.Open(fName, System.IO.FileMode.Create), System.Text.Encoding.Default)
                     sw.Write(data)
                     sw.Flush()
                     sw.Close()
@@ -321,8 +321,8 @@ Public Class frmExport
                 SaveFileDialog1.Filter = "Layout files (*.lst)|*.lst"
                 If (SaveFileDialog1.ShowDialog = System.Windows.Forms.DialogResult.OK) Then
                     fName = SaveFileDialog1.FileName
-                    Dim sw As System.IO.StreamWriter = New System.IO.StreamWriter(System.IO.File.Open(fName, System.IO.FileMode.Create), System.Text.Encoding.Default)
                     Dim data As String = ReportLayoutServices.GetFileData(True, CType(cboAuditTrail.SelectedItem, ValleRo.BxData.ReportItem))
+                    Dim sw As System.IO.StreamWriter = New System.IO.StreamWriter(System.IO.File.Open(fName, System.IO.FileMode.Create), System.Text.Encoding.Default)
                     sw.Write(data)
                     sw.Flush()
                     sw.Close()
