@@ -73,7 +73,7 @@ Partial Public Class frmPrintCert
                     .Variables.AddFromHandle("Calibration.Graphic", Nothing, LlFieldType.Drawing_hEMeta)
                 End With
             End Try
-            _metaFile.Dispose()
+            If _metaFile IsNot Nothing Then _metaFile.Dispose()
 
             With LL
                 .Variables.Add("Calibration.Procedure.ECCENTRICITYPIC", PictureBox3.Image)
@@ -81,18 +81,21 @@ Partial Public Class frmPrintCert
 
             Dim layoutData As String
             Dim fs As New IO.StreamWriter(File.Open(layoutFile, FileMode.CreateNew), System.Text.Encoding.Default)
-            'Datei schreiben
-            layoutData = reportLayoutServices.GetFileData(False, CType(CboLayout.SelectedItem, ReportItem))
-            ' InStrRev returns a 1-based position, so pos - 1 is the 0-based index String.Insert
-            ' needs. The demo text goes in front of the last "[Object]" section. If the layout has
-            ' no "[Object]", pos is 0 and Insert throws.
-            If ValleRo.Connection.LimitedDemoVersionDb = True Then
-                Dim pos As Integer = InStrRev(layoutData, "[Object]")
-                layoutData = layoutData.Insert(pos - 1, Me.limitedDemo)
-            End If
-            fs.Write(layoutData)
-            fs.Flush()
-            fs.Close()
+            Try
+                'Datei schreiben
+                layoutData = reportLayoutServices.GetFileData(False, CType(CboLayout.SelectedItem, ReportItem))
+                ' InStrRev returns a 1-based position, so pos - 1 is the 0-based index String.Insert
+                ' needs. The demo text goes in front of the last "[Object]" section. If the layout has
+                ' no "[Object]", pos is 0 and Insert throws.
+                If ValleRo.Connection.LimitedDemoVersionDb = True Then
+                    Dim pos As Integer = InStrRev(layoutData, "[Object]")
+                    layoutData = layoutData.Insert(pos - 1, Me.limitedDemo)
+                End If
+                fs.Write(layoutData)
+                fs.Flush()
+            Finally
+                fs.Close()
+            End Try
 
             Dim strTemp As String = ""
             'Exporting to file
@@ -216,6 +219,7 @@ Partial Public Class frmPrintCert
                             ' event, not once for every repeat.
                             oldEventCode = CType(CType(_en.Current, CarrierItem).RenleRo, ValleRo.RenleRo.Result).EventCode 'Record changed -> not longer to print
                             DefineProperties()
+                            If _metaFile IsNot Nothing Then _metaFile.Dispose()
                             If EventClassCode = 1 Then
                                 Try
                                     _metaFile = Me.CreateRegularGraph(_en, False, bxChartControlPrint, True)
@@ -230,7 +234,7 @@ Partial Public Class frmPrintCert
                                     ' PictureBox6 is used while bImg is still Nothing.
                                     Dim image2 As Image = GetImage()
                                     If image2 IsNot Nothing Then
-                                        bImg = GetImage()
+                                        bImg = image2
                                     End If
                                 Catch
                                 End Try
@@ -319,6 +323,7 @@ Partial Public Class frmPrintCert
                 End If
 
                 SetGraphProperties(_en, bxChartControlPrint, Me.reportLayoutServices.GetAutoScale)
+                If _metaFile IsNot Nothing Then _metaFile.Dispose()
                 Try
                     _metaFile = bxChartControlPrint.GetChartToMetafile("", Imaging.EmfType.EmfPlusDual)
                     _hMF = _metaFile.GetHenhmetafile
@@ -454,7 +459,7 @@ Partial Public Class frmPrintCert
                 File.Delete(layoutFile)
             End If
 
-            _metaFile.Dispose()
+            If _metaFile IsNot Nothing Then _metaFile.Dispose()
 
         Catch ex As Exception
             Me.Cursor = Cursors.Default
@@ -520,12 +525,15 @@ Partial Public Class frmPrintCert
                 ' selected layout is written to the temp file first.
                 If Not (bNew And CboLayout.SelectedIndex = -1) Then
                     Dim fs As New IO.StreamWriter(File.Open(layoutFile, FileMode.CreateNew), System.Text.Encoding.Default)
-                    'Datei schreiben
-                    layoutData = reportLayoutServices.GetFileData(False, CType(CboLayout.SelectedItem, ReportItem))
+                    Try
+                        'Datei schreiben
+                        layoutData = reportLayoutServices.GetFileData(False, CType(CboLayout.SelectedItem, ReportItem))
 
-                    fs.Write(layoutData)
-                    fs.Flush()
-                    fs.Close()
+                        fs.Write(layoutData)
+                        fs.Flush()
+                    Finally
+                        fs.Close()
+                    End Try
 
                     ' The write time is kept so the layout is saved back only if the designer
                     ' changed the file. For a new layout, dateModified keeps its default value.
@@ -559,7 +567,7 @@ Partial Public Class frmPrintCert
                         .Variables.AddFromHandle("Calibration.Graphic", Nothing, LlFieldType.Drawing_hEMeta)
                     End With
                 End Try
-                _metaFile.Dispose()
+                If _metaFile IsNot Nothing Then _metaFile.Dispose()
 
                 With LL
                     .Variables.Add("Calibration.Procedure.ECCENTRICITYPIC", PictureBox3.Image)
