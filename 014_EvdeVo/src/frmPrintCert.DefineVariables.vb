@@ -332,8 +332,8 @@ Partial Public Class frmPrintCert
                                 Me.LL.Variables.Add(sbField.ToString, sDefaultValue, combit.ListLabel20.LlFieldType.String)
                             End If
                         ElseIf sbField.ToString = "Calibration.Function.OUT_DIOMETHOD" Then
-                            If CLB_IN_DIOMCODE <> Nothing Then
-                                Me.LL.Variables.Add(sbField.ToString, TalbedexLang.LangMan.GetuniversalText("CBO-DIOMETHOD" & CLB_IN_DIOMCODE, sDefaultValue), combit.ListLabel20.LlFieldType.String)
+                            If CLB_OUT_DIOMCODE <> Nothing Then
+                                Me.LL.Variables.Add(sbField.ToString, TalbedexLang.LangMan.GetuniversalText("CBO-DIOMETHOD" & CLB_OUT_DIOMCODE, sDefaultValue), combit.ListLabel20.LlFieldType.String)
                             Else
                                 Me.LL.Variables.Add(sbField.ToString, sDefaultValue, combit.ListLabel20.LlFieldType.String)
                             End If
@@ -732,7 +732,7 @@ Partial Public Class frmPrintCert
                             ElseIf CLB_ConstantErrorLimit <> Nothing Then
                                 sDefaultValue = CLB_ConstantErrorLimit.ToString & " " & sUnit
                             ElseIf CLB_RelativeErrorLimit <> Nothing Then
-                                sDefaultValue = CLB_RelativeErrorLimit.ToString & " " & sUnit
+                                sDefaultValue = CLB_RelativeErrorLimit.ToString & " " & TalbedexLang.LangMan.GetuniversalText("percent_of_reading", "% of reading")
                             End If
 
                             Me.LL.Variables.Add(sbField.ToString, sDefaultValue, combit.ListLabel20.LlFieldType.String)
@@ -757,7 +757,7 @@ Partial Public Class frmPrintCert
                             ElseIf ConstantErrorLimit <> Nothing Then
                                 sDefaultValue = ConstantErrorLimit.ToString & " " & sUnit
                             ElseIf RelativeErrorLimit <> Nothing Then
-                                sDefaultValue = RelativeErrorLimit.ToString & " " & sUnit
+                                sDefaultValue = RelativeErrorLimit.ToString & " " & TalbedexLang.LangMan.GetuniversalText("percent_of_reading", "% of reading")
                             End If
 
                             Me.LL.Variables.Add(sbField.ToString, sDefaultValue, combit.ListLabel20.LlFieldType.String)
