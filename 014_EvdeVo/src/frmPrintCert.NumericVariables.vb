@@ -24,9 +24,9 @@ Partial Public Class frmPrintCert : Inherits frmBase
       Dim iVariableResolution As Integer = System.Int32.MinValue
       ' Adjust-type values are multiplied by 100 before anything is registered, so the numeric
       ' variable and every text form get the scaled figure. For example, "0.25" becomes "25".
-      ' Blank input skips the conversion, but any other non-numeric text makes the CType call
-      ' throw.
-      If sValue.Trim.Length > 0 AndAlso sValue.Trim <> "123" AndAlso (sName.Contains("ADJUSTTOERROR") Or sName.Contains("ADJUSTIFERROR") Or sName.Contains("DONTADJUSTIFERROR")) Then
+      ' Blank input and the design sample "123" that stands in for an empty value skip the
+      ' conversion, but any other non-numeric text makes the CType call throw.
+      If sValue.Trim.Length > 0 AndAlso Not (node.Value Is Nothing OrElse node.Value.ToString = "") AndAlso (sName.Contains("ADJUSTTOERROR") Or sName.Contains("ADJUSTIFERROR") Or sName.Contains("DONTADJUSTIFERROR")) Then
          sValue = (CType(sValue, Double) * 100).ToString
       End If
 
