@@ -416,6 +416,8 @@ Partial Public Class frmPrintCert
 
             If Not dataRecord.Value Is Nothing Then
                 sFieldValue = dataRecord.Value.ToString
+            Else
+                sFieldValue = ""
             End If
 
             If e.IsDesignMode Then
@@ -815,7 +817,7 @@ Partial Public Class frmPrintCert
                             If Not dataRecord.Value Is Nothing AndAlso dataRecord.Value.ToString.Length > 0 Then
                                 'Apply resolution from table Property_Resolutions
                                 If PropertyResolutionExists(strNameOfField.ToString, nOmitValRes, ResultArray) Then
-                                    LL.Fields.Add(strNameOfField.ToString, Value.FormatByResolution(dataRecord.Value, nOmitValRes, _bRoundAwayFromZero) & InputStability, LlFieldType.Text)
+                                    LL.Fields.Add(strNameOfField.ToString, Value.FormatByResolution(dataRecord.Value, nOmitValRes, _bRoundAwayFromZero) & OutputStabilty, LlFieldType.Text)
 
                                 Else
                                     LL.Fields.Add(strNameOfField.ToString, Value.FormatByResolution(dataRecord.Value, nUncRMR, _bRoundAwayFromZero) & OutputStabilty, LlFieldType.Text)
@@ -863,7 +865,7 @@ Partial Public Class frmPrintCert
                             If Not dataRecord.Value Is Nothing AndAlso dataRecord.Value.ToString.Length > 0 Then
                                 'Apply resolution from table Property_Resolutions
                                 If PropertyResolutionExists(strNameOfField.ToString, nOmitValRes, ResultArray) Then
-                                    LL.Fields.Add(strNameOfField.ToString, Value.FormatByResolution(dataRecord.Value, nOmitValRes, _bRoundAwayFromZero) & InputStability, LlFieldType.Text)
+                                    LL.Fields.Add(strNameOfField.ToString, Value.FormatByResolution(dataRecord.Value, nOmitValRes, _bRoundAwayFromZero) & OutputStabilty, LlFieldType.Text)
 
                                 Else
                                     LL.Fields.Add(strNameOfField.ToString, Value.FormatByResolution(dataRecord.Value, nUncRMR, _bRoundAwayFromZero), LlFieldType.Text)
