@@ -53,6 +53,8 @@ Partial Public Class frmPrintCert
         f.Append(rc.Field)
         If rc.Value IsNot Nothing Then
           currentReadable = rc.Value.ToString()
+        Else
+          currentReadable = Nothing
         End If
         If e.IsDesignMode Then
           ' leere Signature Placeholder werden in ListLabel nicht korrekt für die Tabellen berücksichtigt
@@ -90,7 +92,7 @@ Partial Public Class frmPrintCert
           Case "System.DateTime"
             ' An empty date is still registered as an empty Date field, and its _STRING companions
             ' as empty text. Layouts that use these names keep working when no date was recorded.
-            If (rc.Value.ToString() <> "") Then
+            If (rc.Value IsNot Nothing AndAlso rc.Value.ToString() <> "") Then
               Dim d As Date = CType(rc.Value, Date)
               ' Date_OLE gets the day count from DateToJulian as text. The value must stay in that
               ' base and must not be formatted as a date string.
