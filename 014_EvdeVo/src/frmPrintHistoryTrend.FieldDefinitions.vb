@@ -73,11 +73,11 @@ Partial Public Class frmPrintHistoryTrend
             strFieldName.Append(rcd.Field)
 
             ' Set standard Value
-            If Not rcd.Value Is Nothing Then x = rcd.Value.ToString
+            If Not rcd.Value Is Nothing Then x = rcd.Value.ToString Else x = Nothing
 
             Dim val As Value
-            ' Design-mode samples apply only when x is still empty. A value from the record, or
-            ' one carried over from an earlier record, is kept instead.
+            ' Design-mode samples apply only when x is still empty. A value from the record is
+            ' kept instead.
             If e.IsDesignMode Then
                 ' Types not listed here (for example System.Single or System.Int64) fall to Case
                 ' Else in both Select blocks and are registered as text.
@@ -98,8 +98,9 @@ Partial Public Class frmPrintHistoryTrend
 
                     ' Inside this group, most error values register a pair of fields: the base
                     ' name formatted by resolution, and "_STRING" with the Value text. The
-                    ' ICALIBTEMP group registers only the companion, the reject limits only the
-                    ' base field, and Case Else adds the companion only on request.
+                    ' ICALIBTEMP group registers the raw base field and a formatted companion, the
+                    ' reject limits only the base field, and Case Else adds the companion only on
+                    ' request.
                     Select Case rcd.Field
                         Case "MAXERROR"
                             ' The same gate opens every error-value group. When CLB_ERRORTYPECODE
@@ -285,18 +286,19 @@ Partial Public Class frmPrintHistoryTrend
                                     End If
                                 End If
                             End If
-                        ' This group registers only the _STRING companion, never a base field. Its
-                        ' resolution comes only from a per-field property. Without one, or with an
-                        ' empty x, x is passed through unformatted.
-                        Case "Calibration.Results.ICALIBTEMP", "Calibration.Results.OCALIBTEMP", "Calibration.Results.RJTEMP", "Calibration.Results.DEVTEMP", "Calibration.Results.ENVTEMP", "Calibration.Results.ENVHUMI", "Calibration.Results.ENVPRESSURE", "Calibration.Results.ENVTEMPAFTER"
+                        ' This group registers the base field with x as it is, as Case Else does,
+                        ' and a _STRING companion whose resolution comes only from a per-field
+                        ' property. Without one, or with an empty x, x is passed through
+                        ' unformatted.
+                        Case "ICALIBTEMP", "OCALIBTEMP", "RJTEMP", "DEVTEMP", "ENVTEMP", "ENVHUMI", "ENVPRESSURE", "ENVTEMPAFTER"
+                            LL.Fields.Add(strFieldName.ToString, x, LlFieldType.Numeric)
                             If x <> "" Then
                                 If PropertyResolutionExists(strFieldName.ToString, resol) Then
                                     If Not rcd.Value Is Nothing AndAlso rcd.Value.ToString.Length > 0 Then
                                         val = New Value(CType(rcd.Value, Double), _bRoundAwayFromZero)
                                     Else
                                         ' With no record value, the Value is built from the text
-                                        ' in x (the design sample or a carried-over value) rather
-                                        ' than from a Double.
+                                        ' in x (the design sample) rather than from a Double.
                                         val = New Value(CType(x, String), _bRoundAwayFromZero)
                                     End If
                                     val.Resolution = resol
@@ -907,7 +909,7 @@ Partial Public Class frmPrintHistoryTrend
                         ElseIf CLB_ConstantErrorLimit <> 0 Then
                             x = CLB_ConstantErrorLimit.ToString() & " " & strD
                         ElseIf CLB_RelativeErrorLimit <> 0 Then
-                            x = CLB_RelativeErrorLimit.ToString() & " " & strD
+                            x = CLB_RelativeErrorLimit.ToString() & " " & LangMan.GetuniversalText("percent_of_reading", "% of reading")
                         End If
                         LL.Fields.Add(strFieldName.ToString, x, LlFieldType.Text)
                     ElseIf strFieldName.ToString = "Current.Procedure.REJECTIFERROR" Then
@@ -930,7 +932,7 @@ Partial Public Class frmPrintHistoryTrend
                         ElseIf ConstantErrorLimit <> 0 Then
                             x = ConstantErrorLimit.ToString() & " " & strD
                         ElseIf RelativeErrorLimit <> 0 Then
-                            x = RelativeErrorLimit.ToString() & " " & strD
+                            x = RelativeErrorLimit.ToString() & " " & LangMan.GetuniversalText("percent_of_reading", "% of reading")
                         End If
                         LL.Fields.Add(strFieldName.ToString, x, LlFieldType.Text)
                     ElseIf strFieldName.ToString = "Calibration.Results.ADDITIONALERRORSTATUS" Then
