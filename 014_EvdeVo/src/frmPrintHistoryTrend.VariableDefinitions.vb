@@ -52,6 +52,8 @@ Partial Public Class frmPrintHistoryTrend
             ObjectName.Append(rec.Field)
             If rec.Value IsNot Nothing Then
                 sVal = rec.Value.ToString
+            Else
+                sVal = ""
             End If
 
             ' In design mode, supply values of correct type for layout display.
@@ -516,8 +518,8 @@ Partial Public Class frmPrintHistoryTrend
                             LL.Variables.Add(ObjectName.ToString, sVal, LlFieldType.Text)
                         End If
                     ElseIf ObjectName.ToString = "Calibration.Function.OUT_DIOMETHOD" Then
-                        If CLB_IN_DIOMCODE <> Nothing Then
-                            LL.Variables.Add(ObjectName.ToString, TalbedexLang.LangMan.GetuniversalText("CBO-DIOMETHOD" & CLB_IN_DIOMCODE, sVal), LlFieldType.Text)
+                        If CLB_OUT_DIOMCODE <> Nothing Then
+                            LL.Variables.Add(ObjectName.ToString, TalbedexLang.LangMan.GetuniversalText("CBO-DIOMETHOD" & CLB_OUT_DIOMCODE, sVal), LlFieldType.Text)
                         Else
                             LL.Variables.Add(ObjectName.ToString, sVal, LlFieldType.Text)
                         End If
