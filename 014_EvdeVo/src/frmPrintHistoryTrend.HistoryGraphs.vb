@@ -613,6 +613,10 @@ Partial Public Class frmPrintHistoryTrend
         ArHistoryGraphs.Add(ChartHistSetError.GetChartToMetafile("", System.Drawing.Imaging.EmfType.EmfOnly))
         ArHistoryGraphs.Add(ChartHistSummary.GetChartToMetafile("", System.Drawing.Imaging.EmfType.EmfOnly))
 
+        ChartHist.Dispose()
+        ChartHistSetError.Dispose()
+        ChartHistSummary.Dispose()
+
         '****************************************
         Return ArHistoryGraphs
 
