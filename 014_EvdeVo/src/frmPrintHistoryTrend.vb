@@ -207,21 +207,22 @@ Partial Public Class frmPrintHistoryTrend
 
             Dim textStr As String
             ' Write LLL-file to disk
-            Dim fsOut As New StreamWriter(File.Open(strFile, FileMode.CreateNew), Encoding.Default)
-            textStr = reportLayoutServices.GetFileData(False, CType(CboLayout.SelectedItem, ValleRo.BxData.ReportItem))
+            Using fsOut As New StreamWriter(File.Open(strFile, FileMode.CreateNew), Encoding.Default)
+                textStr = reportLayoutServices.GetFileData(False, CType(CboLayout.SelectedItem, ValleRo.BxData.ReportItem))
 
-            'Check if the layout is LimitedDemo Database. If so, then add Stamp to LLL file
-            If ValleRo.Connection.LimitedDemoVersionDb Then
-                ' InStrRev is 1-based and Insert is 0-based, so position - 1 puts the watermark
-                ' object just before the last [Object] section. A layout with no [Object] gives
-                ' position 0, and Insert then throws into the catch below.
-                Dim position As Integer = InStrRev(textStr, "[Object]")
-                textStr = textStr.Insert(position - 1, limitedDemo)
-            End If
+                'Check if the layout is LimitedDemo Database. If so, then add Stamp to LLL file
+                If ValleRo.Connection.LimitedDemoVersionDb Then
+                    ' InStrRev is 1-based and Insert is 0-based, so position - 1 puts the watermark
+                    ' object just before the last [Object] section. A layout with no [Object] gives
+                    ' position 0, and Insert then throws into the catch below.
+                    Dim position As Integer = InStrRev(textStr, "[Object]")
+                    textStr = textStr.Insert(position - 1, limitedDemo)
+                End If
 
-            fsOut.Write(textStr)
-            fsOut.Flush()
-            fsOut.Close()
+                fsOut.Write(textStr)
+                fsOut.Flush()
+                fsOut.Close()
+            End Using
 
             'Next, define printing/exporting properties.
             Dim exportFileName As String = ""
@@ -247,9 +248,11 @@ Partial Public Class frmPrintHistoryTrend
 
             If preview = True Then
                 LL.Core.LlPrintWithBoxStart(CType(2, ListLabel20.LlProject), strFile, CType(512, ListLabel20.LlPrintMode), CType(2, ListLabel20.LlBoxType), Me.Handle, LangMan.GetuniversalText("PrintingPreview", "Printing to Preview"))
+                boxOpened = True
             Else
                 'Language Dependent Text: Print
                 LL.Core.LlPrintWithBoxStart(CType(2, ListLabel20.LlProject), strFile, CType(2048, ListLabel20.LlPrintMode), CType(2, ListLabel20.LlBoxType), Me.Handle, LangMan.GetuniversalText("Printing", "Printing") + "...")
+                boxOpened = True
 
                 If exportSettings.useExportSettings Then
                     'Allow changing print options. But lock the type of the printing to export
@@ -371,11 +374,12 @@ Partial Public Class frmPrintHistoryTrend
                 If bNew = True And CboLayout.SelectedIndex = -1 Then
                     'First time to use this certificate. No layout exist.
                 Else
-                    Dim fsOut As New StreamWriter(File.Open(tempFile, FileMode.CreateNew), Encoding.Default)
-                    fileText = reportLayoutServices.GetFileData(False, CType(CboLayout.SelectedItem, ValleRo.BxData.ReportItem))
-                    fsOut.Write(fileText)
-                    fsOut.Flush()
-                    fsOut.Close()
+                    Using fsOut As New StreamWriter(File.Open(tempFile, FileMode.CreateNew), Encoding.Default)
+                        fileText = reportLayoutServices.GetFileData(False, CType(CboLayout.SelectedItem, ValleRo.BxData.ReportItem))
+                        fsOut.Write(fileText)
+                        fsOut.Flush()
+                        fsOut.Close()
+                    End Using
                     ' This timestamp is compared after the designer closes, so an existing layout
                     ' is written back only when the designer saved the file.
                     oldFileDate = File.GetLastWriteTime(tempFile)
@@ -430,6 +434,7 @@ Partial Public Class frmPrintHistoryTrend
                                 Dim strText1 As String = LangMan.GetDialogText("print_error_saving", "Error saving new layout, ")
                                 Dim strText2 As String = LangMan.GetDialogText("print_error_saving2", " saved in temp-directory")
                                 MessageBox.Show(strText1 & tempFile & strText2)
+                                Return
                             End Try
                         Else
                             reportLayoutServices.PutFileData(False, CType(CboLayout.SelectedItem, ValleRo.BxData.ReportItem), fileText)
@@ -437,7 +442,8 @@ Partial Public Class frmPrintHistoryTrend
 
                     End If
                 End If
-                ' The temp file is removed after both save paths.
+                ' The temp file is removed after both save paths; only a new layout that could not
+                ' be saved returns above and keeps it.
                 If File.Exists(tempFile) = True Then
                     File.Delete(tempFile)
                 End If
@@ -494,6 +500,7 @@ Partial Public Class frmPrintHistoryTrend
                 ' to it still find it.
                 LL.Variables.AddFromHandle("HistoryTrendGraphs." & graphName, Nothing, CType(536870918, ListLabel20.LlFieldType))
             End Try
+            wmfOriginal.Dispose()
 
             tmpidx += 1
 
