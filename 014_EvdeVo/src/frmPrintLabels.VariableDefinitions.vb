@@ -107,11 +107,11 @@ Partial Public Class frmPrintLabels
             Select Case oItem.FieldType.ToString
                 Case "System.Double", "System.Int32", "System.Integer", "System.Decimal"
 
-                    If stringValue.Trim.Length > 0 Then
-                        ' A value of exactly "123" is not scaled. That is the design-mode sample
-                        ' set above, so the sample prints as 123 rather than 12300. A stored value
-                        ' that happens to be 123 is handled the same way.
-                        If stringValue.Trim <> "123" Then
+                    If stringValue IsNot Nothing AndAlso stringValue.Trim.Length > 0 Then
+                        ' The design-mode sample "123" set above is not scaled, so the sample
+                        ' prints as 123 rather than 12300. A stored value that happens to be 123
+                        ' is scaled like any other.
+                        If Not (e.IsDesignMode AndAlso (oItem.Value Is Nothing OrElse oItem.Value.ToString = "")) Then
                             ' Names are matched by substring, not by equality. Any name containing
                             ' DONTADJUSTIFERROR also contains ADJUSTIFERROR, so the second branch
                             ' takes it. All three branches multiply by 100, so the printed number
@@ -1031,7 +1031,7 @@ Partial Public Class frmPrintLabels
                         ElseIf CLB_ConstantErrorLimit <> 0 Then
                             stringValue = CLB_ConstantErrorLimit.ToString & " " & strUnit
                         ElseIf CLB_RelativeErrorLimit <> 0 Then
-                            stringValue = CLB_RelativeErrorLimit.ToString & " " & strUnit
+                            stringValue = CLB_RelativeErrorLimit.ToString & " " & LangMan.GetuniversalText("percent_of_reading", "% of reading")
                         End If
                         LL.Variables.Add(PropertyNameSB.ToString, stringValue, combit.ListLabel20.LlFieldType.Text)
                     ElseIf PropertyNameSB.ToString = "Current.Procedure.REJECTIFERROR" Then
@@ -1058,7 +1058,7 @@ Partial Public Class frmPrintLabels
                         ElseIf ConstantErrorLimit <> 0 Then
                             stringValue = ConstantErrorLimit.ToString & " " & strUnit
                         ElseIf RelativeErrorLimit <> 0 Then
-                            stringValue = RelativeErrorLimit.ToString & " " & strUnit
+                            stringValue = RelativeErrorLimit.ToString & " " & LangMan.GetuniversalText("percent_of_reading", "% of reading")
                         End If
                         LL.Variables.Add(PropertyNameSB.ToString, stringValue, combit.ListLabel20.LlFieldType.Text)
 
