@@ -214,11 +214,6 @@ Partial Public Class frmPrintLabels
             'Save to file
             Dim SW As StreamWriter
             Dim s As String
-            ' FileMode.CreateNew throws if the file already exists, which is why the fixed temp
-            ' name is deleted first. Encoding.Default is the system ANSI code page, the same
-            ' encoding Design uses to read layouts back.
-            SW = New StreamWriter(File.Open(TmpFile, FileMode.CreateNew), System.Text.Encoding.Default)
-
             s = reportLayoutServices.GetFileData(False, CboLayout.SelectedItem)
 
             If Connection.LimitedDemoVersionDb Then
@@ -229,6 +224,10 @@ Partial Public Class frmPrintLabels
                 Dim i As Integer = InStrRev(s, "[Object]")
                 s = s.Insert(i - 1, limitedDemo)
             End If
+            ' FileMode.CreateNew throws if the file already exists, which is why the fixed temp
+            ' name is deleted first. Encoding.Default is the system ANSI code page, the same
+            ' encoding Design uses to read layouts back.
+            SW = New StreamWriter(File.Open(TmpFile, FileMode.CreateNew), System.Text.Encoding.Default)
             SW.Write(s)
 
             SW.Flush()
@@ -291,6 +290,7 @@ Partial Public Class frmPrintLabels
         Dim filedata As String
         Dim dTimeOfLayout As Date
         Dim TmpFile As String
+        Dim bKeepTmpFile As Boolean = False
 
         Try
             If Connection.LimitedDemoVersionDb Then
@@ -316,8 +316,8 @@ Partial Public Class frmPrintLabels
                 ' selection starts as a copy of the selected one.
                 If Not (bNew And CboLayout.SelectedIndex = -1) Then
                     Dim SW As StreamWriter
-                    SW = New StreamWriter(File.Open(TmpFile, FileMode.CreateNew), System.Text.Encoding.Default)
                     filedata = reportLayoutServices.GetFileData(False, CboLayout.SelectedItem)
+                    SW = New StreamWriter(File.Open(TmpFile, FileMode.CreateNew), System.Text.Encoding.Default)
                     SW.Write(filedata)
                     SW.Flush()
                     SW.Close()
@@ -360,6 +360,7 @@ Partial Public Class frmPrintLabels
                                 Dim msg1 As String = TalbedexLang.LangMan.GetDialogText("print_error_saving", "Error saving new layout, ")
                                 Dim msg2 As String = TalbedexLang.LangMan.GetDialogText("print_error_saving2", " saved in temp-directory")
                                 MessageBox.Show(msg1 + TmpFile + msg2)
+                                bKeepTmpFile = True
                             End Try
                         Else
                             reportLayoutServices.PutFileData(False, CboLayout.SelectedItem, filedata)
@@ -367,7 +368,7 @@ Partial Public Class frmPrintLabels
                     End If
                 End If
 
-                If File.Exists(TmpFile) Then File.Delete(TmpFile)
+                If Not bKeepTmpFile AndAlso File.Exists(TmpFile) Then File.Delete(TmpFile)
 
             End If
         Catch ex As Exception
