@@ -148,13 +148,13 @@ Partial Public Class frmPrintReport
             End If
 
             If rec.Field = "INPUTREADINGSTATUSCODE" Or rec.Field = "SETREADINGSTATUSCODE" Then
-                If Not (rec.Value Is System.DBNull.Value Or rec.Value Is "") AndAlso rec.Value.ToString().Trim() <> "123" AndAlso CInt(rec.Value) <> 0 Then
+                If Not (rec.Value Is Nothing OrElse rec.Value Is System.DBNull.Value OrElse rec.Value.ToString() = "") AndAlso rec.Value.ToString().Trim() <> "123" AndAlso CInt(rec.Value) <> 0 Then
                     sInputReadStatus = Talbedex.GetReadingStatusText(CType(rec.Value, ValtaRa.Constants.ReadingStatuses))
                 End If
             End If
 
             If rec.Field = "OUTPUTREADINGSTATUSCODE" Or rec.Field = "RESETREADINGSTATUSCODE" Then
-                If Not (rec.Value Is System.DBNull.Value Or rec.Value Is "") AndAlso rec.Value.ToString().Trim() <> "123" AndAlso CInt(rec.Value) <> 0 Then
+                If Not (rec.Value Is Nothing OrElse rec.Value Is System.DBNull.Value OrElse rec.Value.ToString() = "") AndAlso rec.Value.ToString().Trim() <> "123" AndAlso CInt(rec.Value) <> 0 Then
                     sOutputReadStatus = Talbedex.GetReadingStatusText(CType(rec.Value, ValtaRa.Constants.ReadingStatuses))
                 End If
             End If
@@ -1442,8 +1442,8 @@ Partial Public Class frmPrintReport
                             LL.Fields.Add(sRecRecord.ToString, sDefineErr, combit.ListLabel20.LlFieldType.Text)
                         End If
                     ElseIf sRecRecord = "Calibration.Function.OUT_DIOMETHOD" Then
-                        If CLB_IN_DIOMCODE <> Nothing Then
-                            LL.Fields.Add(sRecRecord.ToString, LangMan.GetuniversalText("CBO-DIOMETHOD" & CLB_IN_DIOMCODE, sDefineErr), combit.ListLabel20.LlFieldType.Text)
+                        If CLB_OUT_DIOMCODE <> Nothing Then
+                            LL.Fields.Add(sRecRecord.ToString, LangMan.GetuniversalText("CBO-DIOMETHOD" & CLB_OUT_DIOMCODE, sDefineErr), combit.ListLabel20.LlFieldType.Text)
                         Else
                             LL.Fields.Add(sRecRecord.ToString, sDefineErr, combit.ListLabel20.LlFieldType.Text)
                         End If
@@ -1988,8 +1988,8 @@ Partial Public Class frmPrintReport
                         ' The reject text is built from the error limits; the record value is kept
                         ' only when neither limit is set. Example: constant 0.5, unit "bar" and
                         ' relative 0.1 give "0.5 bar + 0.1 " followed by the percent_of_reading
-                        ' text. A relative limit on its own is followed by sUnit, not by the
-                        ' percent text. A limit that compares equal to Nothing (0 for a numeric
+                        ' text. A relative limit on its own is also followed by the percent
+                        ' text. A limit that compares equal to Nothing (0 for a numeric
                         ' type) counts as absent.
                         Dim sUnit As String = ""
                         If CLB_ERRORTYPECODE <> Nothing Then
@@ -2011,7 +2011,7 @@ Partial Public Class frmPrintReport
                         ElseIf CLB_ConstantErrorLimit <> Nothing Then
                             sDefineErr = CLB_ConstantErrorLimit.ToString() & " " & sUnit
                         ElseIf CLB_RelativeErrorLimit <> Nothing Then
-                            sDefineErr = CLB_RelativeErrorLimit.ToString() & " " & sUnit
+                            sDefineErr = CLB_RelativeErrorLimit.ToString() & " " & LangMan.GetuniversalText("percent_of_reading", "% of reading")
                         End If
                         LL.Fields.Add(sRecRecord.ToString, sDefineErr, combit.ListLabel20.LlFieldType.Text)
                     ElseIf sRecRecord.ToString = "Current.Procedure.REJECTIFERROR" Then
@@ -2035,7 +2035,7 @@ Partial Public Class frmPrintReport
                         ElseIf ConstantErrorLimit <> Nothing Then
                             sDefineErr = ConstantErrorLimit.ToString() & " " & sUnit
                         ElseIf RelativeErrorLimit <> Nothing Then
-                            sDefineErr = RelativeErrorLimit.ToString() & " " & sUnit
+                            sDefineErr = RelativeErrorLimit.ToString() & " " & LangMan.GetuniversalText("percent_of_reading", "% of reading")
                         End If
                         LL.Fields.Add(sRecRecord.ToString, sDefineErr, combit.ListLabel20.LlFieldType.Text)
 
