@@ -247,21 +247,22 @@ Partial Public Class frmPrintReport
             LL_DefineFields(LL, _defineDummyElements)
             ' Written with the system ANSI code page. Design reads layouts back with the same
             ' encoding.
-            Dim sw As New IO.StreamWriter(IO.File.Open(exportFile, IO.FileMode.CreateNew), System.Text.Encoding.Default)
-            Dim FileData As String
-            FileData = reportLayoutServices.GetFileData(False, CboLayout.SelectedItem)
-            If Connection.LimitedDemoVersionDb Then
-                Dim iPos As Integer = InStrRev(FileData, "[Object]")
-                ' InStrRev gives a 1-based position and Insert takes a 0-based index, so iPos - 1
-                ' puts the watermark object just before the last "[Object]" section. For
-                ' "ab[Object]" InStrRev returns 3 and the text goes in at index 2. With no
-                ' "[Object]" section iPos is 0, Insert throws, and the outer Catch shows the
-                ' message.
-                FileData = FileData.Insert(iPos - 1, limitedDemo)
-            End If
-            sw.Write(FileData)
-            sw.Flush()
-            sw.Close()
+            Using sw As New IO.StreamWriter(IO.File.Open(exportFile, IO.FileMode.CreateNew), System.Text.Encoding.Default)
+                Dim FileData As String
+                FileData = reportLayoutServices.GetFileData(False, CboLayout.SelectedItem)
+                If Connection.LimitedDemoVersionDb Then
+                    Dim iPos As Integer = InStrRev(FileData, "[Object]")
+                    ' InStrRev gives a 1-based position and Insert takes a 0-based index, so iPos - 1
+                    ' puts the watermark object just before the last "[Object]" section. For
+                    ' "ab[Object]" InStrRev returns 3 and the text goes in at index 2. With no
+                    ' "[Object]" section iPos is 0, Insert throws, and the outer Catch shows the
+                    ' message.
+                    FileData = FileData.Insert(iPos - 1, limitedDemo)
+                End If
+                sw.Write(FileData)
+                sw.Flush()
+                sw.Close()
+            End Using
 
             'Export Settings
             Dim exportVariable As String = ""
@@ -406,8 +407,8 @@ Partial Public Class frmPrintReport
                 If bNew = True And _
                     CboLayout.SelectedIndex = -1 Then
                 Else
-                    Dim sw As New IO.StreamWriter(IO.File.Open(designFile, IO.FileMode.CreateNew), System.Text.Encoding.Default)
                     FileName = reportLayoutServices.GetFileData(False, CboLayout.SelectedItem)
+                    Dim sw As New IO.StreamWriter(IO.File.Open(designFile, IO.FileMode.CreateNew), System.Text.Encoding.Default)
                     sw.Write(FileName)
 
                     sw.Flush()
@@ -457,6 +458,7 @@ Partial Public Class frmPrintReport
                                 If CboLayout.Items.Count > 0 Then CboLayout.SelectedIndex = 0
                             Catch
                                 MessageBox.Show(LangMan.GetDialogText("print_error_saving", "Error saving new layout, ") & designFile & LangMan.GetDialogText("print_error_saving2", " saved in temp-directory"))
+                                Exit Sub
                             End Try
                         Else
 
