@@ -243,7 +243,7 @@ Public Class SignatureHandler
     End Sub
 
     Public Function DoRequestVerifySignature(ByVal ApproveType As ValleRo.BxConst.ApproveTypes, ByVal signatureParent As ValleRo.BxConst.QSignatureTargets, ByVal sTargetObj As String) As ValleRo.RenleRo.Signature
-        Return VerifySignature(ValleRo.BxConst.ApproveTypes.ElectronicSignature, signatureParent, sTargetObj)
+        Return VerifySignature(ApproveType, signatureParent, sTargetObj)
     End Function
 
 #End Region
