@@ -80,8 +80,8 @@ End Class
 Public Class Button
     Inherits AlmeTor.Button
 
-    Private Shared ReadOnly _generalKeys() As String = {"", "Ok", "Cancel", "Close", "Edit", "Apply", "Print", "Save", "Load", "Delete", "New", "Yes", "No", "Replace", "Details", "Help", "Abort", "Skip", "Define", "Export", "Back"}
-    Private Shared ReadOnly _generalTexts() As String = {"", "OK", "Cancel", "Close", "Edit", "Apply", "Print", "Save", "Load", "Delete", "New", "Yes", "No", "Replace", "Details", "Help", "Abort", "Skip", "Define", "Export", "< Back"}
+    Private Shared ReadOnly _generalKeys() As String = {"", "Ok", "Cancel", "Close", "Edit", "Apply", "Print", "Save", "Load", "Delete", "New", "Yes", "No", "Replace", "Details", "Help", "Abort", "Skip", "Define", "Export", "Back", "Next", "Finish"}
+    Private Shared ReadOnly _generalTexts() As String = {"", "OK", "Cancel", "Close", "Edit", "Apply", "Print", "Save", "Load", "Delete", "New", "Yes", "No", "Replace", "Details", "Help", "Abort", "Skip", "Define", "Export", "< Back", "Next >", "&Finish"}
 
     Private _BxTextSel As GeneralTexts
     <System.ComponentModel.Description("General text shown on the button; _ENTERED_ keeps the entered text.")>

@@ -24,6 +24,8 @@ Public Enum GeneralTexts As Integer
     Define = 18
     Export = 19
     Back = 20
+    [Next] = 21
+    Finish = 22
     ' Other names the designers use for the same texts.
     None = _ENTERED_
     NOTSPECIFIED = _ENTERED_
@@ -41,4 +43,6 @@ Public Enum GeneralTexts As Integer
     g_button_close = Close
     g_button_export = Export
     rsBack = Back
+    rsNext = [Next]
+    rsFinish = Finish
 End Enum

@@ -94,7 +94,7 @@ Partial Public Class frmWizard
         Me.butNext.BxParallelField = Nothing
         Me.butNext.BxParallelParentField = Nothing
         Me.butNext.BxPreviousField = Nothing
-        Me.butNext.BxTextSel = JalriZo.GeneralTexts.rsBack
+        Me.butNext.BxTextSel = JalriZo.GeneralTexts.rsNext
         Me.butNext.FlatStyle = System.Windows.Forms.FlatStyle.System
         Me.butNext.Location = New System.Drawing.Point(477, 8)
         Me.butNext.Name = "butNext"
@@ -110,7 +110,7 @@ Partial Public Class frmWizard
         Me.butFinish.BxParallelField = Nothing
         Me.butFinish.BxParallelParentField = Nothing
         Me.butFinish.BxPreviousField = Nothing
-        Me.butFinish.BxTextSel = JalriZo.GeneralTexts.rsBack
+        Me.butFinish.BxTextSel = JalriZo.GeneralTexts.rsFinish
         Me.butFinish.FlatStyle = System.Windows.Forms.FlatStyle.System
         Me.butFinish.Location = New System.Drawing.Point(569, 8)
         Me.butFinish.Name = "butFinish"
