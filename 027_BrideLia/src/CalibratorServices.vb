@@ -287,7 +287,12 @@ Public Class CalibratorServices
     ''' <param name="calibID">the given calibrator ID</param>
     ''' <returns>the code of Calibrator in CALR</returns>
     Public Function GetCalCodeFromCalID(ByVal calibID As ValtaRa.CalibratorID) As Object Implements ValleRo.ICalibratorServices.GetCalCodeFromCalID
-        Return dbIOCalibrator.GetCalCodeFromCalID(calibID, Me.separateDbConnection, Nothing, Nothing)
+        separateDbConnection.Open()
+        Try
+            Return dbIOCalibrator.GetCalCodeFromCalID(calibID, Me.separateDbConnection, Nothing, Nothing)
+        Finally
+            separateDbConnection.Close()
+        End Try
     End Function
 
     ''' <summary>
@@ -362,7 +367,7 @@ Public Class CalibratorServices
             Catch ex
                 bRetVal = False
                 trans.Rollback()           'roll back the transaction
-                Exit Sub
+                Throw
             End Try
 
             'Audit the New Calibrator
@@ -454,6 +459,7 @@ Public Class CalibratorServices
                     trans.Rollback()           'roll back the transaction
                 End If
             End If
+            Throw
         Finally
             separateDbConnection.Close()
         End Try
