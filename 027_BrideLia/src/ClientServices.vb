@@ -91,6 +91,9 @@ Public Class ClientServices
         ' Falls back to the English file, then to the last language data file found. The chosen
         ' path may therefore be in a different language than requested.
         Dim FILEPATH As String = GetCorrectServerUIFilePath(sFileName, sLanguage)
+        If String.IsNullOrEmpty(FILEPATH) Then
+            Throw New FileNotFoundException("The requested text file was not found on the server.", sFileName)
+        End If
 
         Dim sFileData As StreamReader = Nothing
         Try
@@ -288,6 +291,9 @@ Public Class ClientServices
         Else
             ' get the most current language file we have on the server
             sFilePath = GetLastUILangFile()
+            If sFilePath <> "" Then
+                Return Path.GetDirectoryName(sFilePath)
+            End If
         End If
 
         Return sFilePath.Replace("\" & sFileName, "")
