@@ -47,8 +47,11 @@ Public Class Config
 
         ' get the global data from the settings in the DB
         Dim p_Settings As New FensaVik.DbhSettings(dbConnectionString)
-        strLoad = p_Settings.GetSettingsXml(strKey)
-        p_Settings.Dispose()
+        Try
+            strLoad = p_Settings.GetSettingsXml(strKey)
+        Finally
+            p_Settings.Dispose()
+        End Try
 
         ' A Nothing result from GetSettingsXml makes StringReader throw ArgumentNullException,
         ' which LoadObject treats as a missing record.
@@ -77,7 +80,10 @@ Public Class Config
 
         ' store the global data in the settings in the DB
         Dim p_Settings As New FensaVik.DbhSettings(dbConnectionString)
-        p_Settings.StoreSettingsXml(strKey, sbSave.ToString)
-        p_Settings.Dispose()
+        Try
+            p_Settings.StoreSettingsXml(strKey, sbSave.ToString)
+        Finally
+            p_Settings.Dispose()
+        End Try
     End Sub
 End Class
