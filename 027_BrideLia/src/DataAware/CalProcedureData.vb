@@ -849,12 +849,16 @@ Namespace DataAware
             Dim pCode As Int32 = GetCalProcCode(funcCode)
             If pCode <> 0 Then
                 Dim CalpTemp As New dalProcedure
-                CalpTemp.SetDbParameters(Me.Session)
-                With CalpTemp.daProcedure
-                    .SelectCommand.Parameters("CODE").Value = pCode
-                    .Fill(CalpTemp.DsProcedure1, "CALPROCEDURE")
-                End With
-                Return New TableDataCollection(CalpTemp.DsProcedure1)
+                Try
+                    CalpTemp.SetDbParameters(Me.Session)
+                    With CalpTemp.daProcedure
+                        .SelectCommand.Parameters("CODE").Value = pCode
+                        .Fill(CalpTemp.DsProcedure1, "CALPROCEDURE")
+                    End With
+                    Return New TableDataCollection(CalpTemp.DsProcedure1)
+                Finally
+                    CalpTemp.Dispose()
+                End Try
             Else
                 Return Nothing
             End If
@@ -1156,9 +1160,9 @@ Namespace DataAware
             End If
 
             If Me.Session.AppSettings.AuditTrail.Enabled Then
-                ' This branch requires a snapshot from GetOldCalPointList for this repeat type,
-                ' because oldCalPointListtemp is read without a Nothing check.
-                If Not addNewFlag Then
+                ' This branch needs a snapshot from GetOldCalPointList for this repeat type;
+                ' without one nothing is logged.
+                If Not addNewFlag AndAlso oldCalPointListtemp IsNot Nothing Then
                     ' When the point count changed, one entry is written with the caller's name
                     ' and before/after strings. When the count is unchanged, that whole-list entry
                     ' is written only if the two strings differ, and per-point entries follow.
