@@ -331,9 +331,12 @@ Namespace DataAware
                     ' Audit rows are produced only for EDIT. Storing a new item writes no audit
                     ' entry here.
                     If _currentState = States.EDIT Then
-                        ' Session.User must be a ListObj. Otherwise this cast throws after the
-                        ' changes are already stored.
-                        Dim iUserCode As Integer = DirectCast(Me.Session.User, ValleRo.RenleRo.ListObj).DbCode
+                        ' A Session.User that is set must be a ListObj. Otherwise this cast throws
+                        ' after the changes are already stored. Without a user, DbCode is taken as 0.
+                        Dim iUserCode As Integer = 0
+                        If Me.Session.User IsNot Nothing Then
+                            iUserCode = DirectCast(Me.Session.User, ValleRo.RenleRo.ListObj).DbCode
+                        End If
                         Dim alAuditTrailLogList As New ValleRo.AuditTrail.AuditLogRowCollection
 
                         For Each table As TableData In dataFromUI
