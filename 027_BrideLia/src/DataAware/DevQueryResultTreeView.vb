@@ -148,19 +148,22 @@ Namespace DataAware
 
 
             Dim _resultList As New ArrayList
-            ' Fetching restarts from the first row with a limit of lastNodeIndex plus the maximum,
-            ' so the array includes all earlier nodes, not only the next page. With lastNodeIndex
-            ' 100 and a maximum of 100, up to 200 are requested.
-            _resultList.AddRange(_session.DbhDevice.GetDevicesByQuery( _
-                                                                     _Query, _
-                                                                     Session.User, _
-                                                                     _Filter, _
-                                                                     lastNodeIndex + Session.AppSettings.GeneralSettings.MaxNumberOfResults))
+            Try
+                ' Fetching restarts from the first row with a limit of lastNodeIndex plus the maximum,
+                ' so the array includes all earlier nodes, not only the next page. With lastNodeIndex
+                ' 100 and a maximum of 100, up to 200 are requested.
+                _resultList.AddRange(_session.DbhDevice.GetDevicesByQuery( _
+                                                                         _Query, _
+                                                                         Session.User, _
+                                                                         _Filter, _
+                                                                         lastNodeIndex + Session.AppSettings.GeneralSettings.MaxNumberOfResults))
 
-            currentList = _resultList
+                currentList = _resultList
 
-            MoreConn.Close()
-            MoreConn.Dispose()
+            Finally
+                MoreConn.Close()
+                MoreConn.Dispose()
+            End Try
 
             Dim c As Integer = _resultList.Count - 1
             ' currentList and _resultList are the same list, so the replacement shows in the
