@@ -79,9 +79,9 @@ Public Class Filter
             ' from 120 on. If the last search finds nothing, the whole text is compared.
             If Not sOldFilterCriteria = Nothing Then
                 position = sOldFilterCriteria.IndexOf("WHERE", 0)
-                position = sOldFilterCriteria.IndexOf("WHERE", position + 6)
-                position = sOldFilterCriteria.IndexOf("WHERE", position + 6)
-                If Not isPos Then
+                If position <> -1 Then position = sOldFilterCriteria.IndexOf("WHERE", position + 6)
+                If position <> -1 Then position = sOldFilterCriteria.IndexOf("WHERE", position + 6)
+                If Not isPos AndAlso position <> -1 Then
                     position = sOldFilterCriteria.IndexOf("WHERE", position + 6)
                 End If
                 If Not (position = -1) Then
@@ -91,9 +91,9 @@ Public Class Filter
 
             If Not sNewFilterCriteria = Nothing Then
                 position = sNewFilterCriteria.IndexOf("WHERE", 0)
-                position = sNewFilterCriteria.IndexOf("WHERE", position + 6)
-                position = sNewFilterCriteria.IndexOf("WHERE", position + 6)
-                If Not isPos Then
+                If position <> -1 Then position = sNewFilterCriteria.IndexOf("WHERE", position + 6)
+                If position <> -1 Then position = sNewFilterCriteria.IndexOf("WHERE", position + 6)
+                If Not isPos AndAlso position <> -1 Then
                     position = sNewFilterCriteria.IndexOf("WHERE", position + 6)
                 End If
                 If Not (position = -1) Then
