@@ -84,6 +84,7 @@ Namespace DataAware
                 _TrigAmplUnitList.Dispose()
                 _MethodList.Dispose()
                 _WaveFormList.Dispose()
+                _ChannelList.Dispose()
             End If
             MyBase.Dispose(disposing)
         End Sub
@@ -122,6 +123,7 @@ Namespace DataAware
                 _TrigAmplUnitList.Session = MyBase.Session
                 _MethodList.Session = MyBase.Session
                 _WaveFormList.Session = MyBase.Session
+                _ChannelList.Session = MyBase.Session
             End Set
         End Property
 
