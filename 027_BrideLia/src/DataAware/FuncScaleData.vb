@@ -103,15 +103,16 @@ Public NotInheritable Class FuncScaleData
     ''' </summary>
     Public Function GetFuncScaleTemplateData(ByVal scaleCode As Integer) As TableDataCollection
 
-        Dim dalFuncScale As New dalFunctionScale
-        dalFuncScale.SetDbParameters(_session)
+        Using dalFuncScale As New dalFunctionScale
+            dalFuncScale.SetDbParameters(_session)
 
-        With dalFuncScale.daFunctionScale
-            .SelectCommand.Parameters("CODE").Value = scaleCode
-            .Fill(dalFuncScale.DsFunctionScale, "FUNCSCALE")
-        End With
+            With dalFuncScale.daFunctionScale
+                .SelectCommand.Parameters("CODE").Value = scaleCode
+                .Fill(dalFuncScale.DsFunctionScale, "FUNCSCALE")
+            End With
 
-        Return New TableDataCollection(dalFuncScale.DsFunctionScale)
+            Return New TableDataCollection(dalFuncScale.DsFunctionScale)
+        End Using
 
     End Function
 
@@ -158,7 +159,7 @@ Public NotInheritable Class FuncScaleData
         Dim ter_scaledivision3, ver_scaledivision3, ter_scaledivision4, ver_scaledivision4, sc_div4_range As String
         scaledivision = dataFromUI("FUNCSCALE")("SCALEDIVISION").ToString()
         If Not IsNumeric(scaledivision) Then
-            Throw New BxInvalidDataException("FUNCSCALE", "SCALEINTERVAL", _session.UIText.GetMessageText("err_numeric_value_needed", "Field not allowed to be empty and it must have numeric value."))
+            Throw New BxInvalidDataException("FUNCSCALE", "SCALEDIVISION", _session.UIText.GetMessageText("err_numeric_value_needed", "Field not allowed to be empty and it must have numeric value."))
         End If
 
         ter_scaledivision1 = dataFromUI("FUNCSCALE")("ACTUALSCALEDIVISION1").ToString()
