@@ -474,76 +474,77 @@ Namespace DataAware
                 _dalFunction.DsFunction1.FUNC(0).EVENTCLASSCODE = 1
             End If
 
-            If currentState = States.ADD_NEW Then
-                ' The force-refresh flag is set for the whole insert and cleared at the very end
-                ' of this method. An exception anywhere in between leaves it set, since no Finally
-                ' resets it.
-                _session.SetForceRefresh(True)
-                'The code below handles parent code numbers that span more than 1 table. 
-                Dim parentCode As Integer
-                If TypeOf _ownerObj Is RenleRo.Pos Then
-                    _dalFunction.DsFunction1.FUNC(0).POSCODE = DirectCast(_ownerObj, RenleRo.Pos).PosCode
-                    parentCode = DirectCast(_ownerObj, RenleRo.Pos).PosCode
-                    ' The new channel number is one above the highest number already used by this
-                    ' owner. For example, existing channels 1, 2 and 5 give 6, so numbers are not
-                    ' reused to fill gaps.
-                    Dim tgtChannelNmbr As Integer = DbhGeneral.GetMAXValueWhereX(parentCode.ToString(), _
-                        "CHANNELNUMBER", "FUNC", "POSCODE", Me.Session)
-                    tgtChannelNmbr = tgtChannelNmbr + 1
-                    _dalFunction.DsFunction1.FUNC(0).CHANNELNUMBER = tgtChannelNmbr
-                ElseIf TypeOf _ownerObj Is RenleRo.Dev Then
-                    _dalFunction.DsFunction1.FUNC(0).DEVCODE = DirectCast(_ownerObj, RenleRo.Dev).DevCode
-                    parentCode = DirectCast(_ownerObj, RenleRo.Dev).DevCode
-                    Dim tgtChannelNmbr As Integer = DbhGeneral.GetMAXValueWhereX(parentCode.ToString(), _
-                        "CHANNELNUMBER", "FUNC", "DEVCODE", Me.Session)
-                    tgtChannelNmbr = tgtChannelNmbr + 1
-                    _dalFunction.DsFunction1.FUNC(0).CHANNELNUMBER = tgtChannelNmbr
-                Else
-                    _dalFunction.DsFunction1.FUNC(0).CHANNELNUMBER = 1
-                    _dalFunction.DsFunction1.FUNC(0).TEMPLATE = 1
-                End If
-            Else
-            End If
-
-            ' The modify time is taken from the local clock just before the update, and the linked
-            ' copy receives the same value.
-            _dalFunction.DsFunction1.FUNC(0).LASTMODIFYTIME = System.DateTime.Now
-
-            '' Commit to the database using the primary table in the typed dataset
-            ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
             Try
-                _dalFunction.daFunction.Update(_dalFunction.DsFunction1)
                 If currentState = States.ADD_NEW Then
-                    ' For a new record, the in-memory row has no FUNCCODE until the insert is
-                    ' done. The code of the last added row is read back inside the same
-                    ' transaction, and the dataset is refilled with that one row, so FUNC(0)
-                    ' carries the stored key from here on.
-                    Dim tgtCode As Integer = ValleRo.Helpers.GetCodeForLastAddedRecord("FUNC", "FUNCCODE", _session.DbConnection, _session.DbTransaction)
-                    ' Bind the data to the UI
-                    _dalFunction.DsFunction1.Clear()
-                    _dalFunction.daFunction.SelectCommand.Parameters("FUNCCODE").Value = tgtCode
-                    _dalFunction.daFunction.Fill(_dalFunction.DsFunction1, "FUNC")
-
-                    'Copy the function template if this is a template
-                    If FuncTemplate Then
-                        If FuncTemplateCode <> 0 Then 'Copy procedure 
-                            Session.DbhFunction.CopyProcedure(FuncTemplateCode, tgtCode, True, _session.DbConnection, _session.DbTransaction)
-                        Else
-                            ' Add empty procedure
-                            Session.DbhFunction.InsertEmptyProcedure(True, tgtCode, IsSwitch, IsScale, IsCheckList, Session.UIText.GetuniversalText("Procedure", "Procedure"), _session.DbConnection, _session.DbTransaction)
-                        End If
+                    ' The force-refresh flag is set for the whole insert and cleared at the very end
+                    ' of this method. The Finally below also clears it when an exception occurs in
+                    ' between.
+                    _session.SetForceRefresh(True)
+                    'The code below handles parent code numbers that span more than 1 table. 
+                    Dim parentCode As Integer
+                    If TypeOf _ownerObj Is RenleRo.Pos Then
+                        _dalFunction.DsFunction1.FUNC(0).POSCODE = DirectCast(_ownerObj, RenleRo.Pos).PosCode
+                        parentCode = DirectCast(_ownerObj, RenleRo.Pos).PosCode
+                        ' The new channel number is one above the highest number already used by this
+                        ' owner. For example, existing channels 1, 2 and 5 give 6, so numbers are not
+                        ' reused to fill gaps.
+                        Dim tgtChannelNmbr As Integer = DbhGeneral.GetMAXValueWhereX(parentCode.ToString(), _
+                            "CHANNELNUMBER", "FUNC", "POSCODE", Me.Session)
+                        tgtChannelNmbr = tgtChannelNmbr + 1
+                        _dalFunction.DsFunction1.FUNC(0).CHANNELNUMBER = tgtChannelNmbr
+                    ElseIf TypeOf _ownerObj Is RenleRo.Dev Then
+                        _dalFunction.DsFunction1.FUNC(0).DEVCODE = DirectCast(_ownerObj, RenleRo.Dev).DevCode
+                        parentCode = DirectCast(_ownerObj, RenleRo.Dev).DevCode
+                        Dim tgtChannelNmbr As Integer = DbhGeneral.GetMAXValueWhereX(parentCode.ToString(), _
+                            "CHANNELNUMBER", "FUNC", "DEVCODE", Me.Session)
+                        tgtChannelNmbr = tgtChannelNmbr + 1
+                        _dalFunction.DsFunction1.FUNC(0).CHANNELNUMBER = tgtChannelNmbr
+                    Else
+                        _dalFunction.DsFunction1.FUNC(0).CHANNELNUMBER = 1
+                        _dalFunction.DsFunction1.FUNC(0).TEMPLATE = 1
                     End If
                 Else
-                    'in edit mode also update function type settings
-                    If _isOrigCheckList <> _isCheckList Or _
-                    _isOrigSwitch <> _isSwitch Or _
-                    _isOrigScale <> _isScale Then
-                        _session.DbhFunction.UpdateProcedureDefaults _
-                            (_dalFunction.DsFunction1.FUNC(0).FUNCCODE, _
-                            _isSwitch, _isScale, _isCheckList, _session.DbConnection, _session.DbTransaction)
-                    End If
-
                 End If
+
+                ' The modify time is taken from the local clock just before the update, and the linked
+                ' copy receives the same value.
+                _dalFunction.DsFunction1.FUNC(0).LASTMODIFYTIME = System.DateTime.Now
+
+                '' Commit to the database using the primary table in the typed dataset
+                ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
+                Try
+                    _dalFunction.daFunction.Update(_dalFunction.DsFunction1)
+                    If currentState = States.ADD_NEW Then
+                        ' For a new record, the in-memory row has no FUNCCODE until the insert is
+                        ' done. The code of the last added row is read back inside the same
+                        ' transaction, and the dataset is refilled with that one row, so FUNC(0)
+                        ' carries the stored key from here on.
+                        Dim tgtCode As Integer = ValleRo.Helpers.GetCodeForLastAddedRecord("FUNC", "FUNCCODE", _session.DbConnection, _session.DbTransaction)
+                        ' Bind the data to the UI
+                        _dalFunction.DsFunction1.Clear()
+                        _dalFunction.daFunction.SelectCommand.Parameters("FUNCCODE").Value = tgtCode
+                        _dalFunction.daFunction.Fill(_dalFunction.DsFunction1, "FUNC")
+
+                        'Copy the function template if this is a template
+                        If FuncTemplate Then
+                            If FuncTemplateCode <> 0 Then 'Copy procedure 
+                                Session.DbhFunction.CopyProcedure(FuncTemplateCode, tgtCode, True, _session.DbConnection, _session.DbTransaction)
+                            Else
+                                ' Add empty procedure
+                                Session.DbhFunction.InsertEmptyProcedure(True, tgtCode, IsSwitch, IsScale, IsCheckList, Session.UIText.GetuniversalText("Procedure", "Procedure"), _session.DbConnection, _session.DbTransaction)
+                            End If
+                        End If
+                    Else
+                        'in edit mode also update function type settings
+                        If _isOrigCheckList <> _isCheckList Or _
+                        _isOrigSwitch <> _isSwitch Or _
+                        _isOrigScale <> _isScale Then
+                            _session.DbhFunction.UpdateProcedureDefaults _
+                                (_dalFunction.DsFunction1.FUNC(0).FUNCCODE, _
+                                _isSwitch, _isScale, _isCheckList, _session.DbConnection, _session.DbTransaction)
+                        End If
+
+                    End If
             Catch ex As Exception
                 Throw ex
             End Try
@@ -721,9 +722,11 @@ Namespace DataAware
                 _session.SignalUpdateTo(GetType(WorkOrderTreeView))
             End If
 
-            If currentState = States.ADD_NEW Then
-                _session.SetForceRefresh(False)
-            End If
+            Finally
+                If currentState = States.ADD_NEW Then
+                    _session.SetForceRefresh(False)
+                End If
+            End Try
         End Sub
 
 #Region " Properties for accessing the Function Input and Output sides "
