@@ -217,9 +217,9 @@ Namespace DataAware
         '''     This method and the method AddNewObject must be overridden, if the implementing
         '''     class supports adding of new objects.</remarks>
         Public Overridable Function IsAddNewAllowed() As Boolean Implements ValleRo.IListDataSource.IsAddNewAllowed
-            ' Defaults to True even though the base AddNewObject throws. A subclass that does not
-            ' support adding must override this to return False so consumers do not offer adding.
-            Return True
+            ' Defaults to False because the base AddNewObject throws. A subclass that supports
+            ' adding must override this to return True so consumers offer adding.
+            Return False
         End Function
 
         ''' <summary>

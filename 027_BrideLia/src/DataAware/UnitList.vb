@@ -53,6 +53,10 @@ Public Class UnitList
         Return
     End Sub
 
+    Public Overrides Function IsAddNewAllowed() As Boolean
+        Return True
+    End Function
+
     ''' <summary>Function AddNewUserDefinedUnit
     ''' Description: Add unit
     ''' </summary>
