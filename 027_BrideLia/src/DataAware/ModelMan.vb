@@ -750,9 +750,13 @@ Public NotInheritable Class ManufacturViewData
     FensaVik.DbhModel.DeleteManufacturer(Me.ManufacturObj, Me._session)
 
     Dim tree As ManufModelTreeView
-    ' Only tree views are signalled after a delete. ManufacturerList instances are not.
+    ' Tree views and ManufacturerList instances are signalled after a delete.
     For Each tree In Me._session.GetObjList(GetType(ManufModelTreeView))
       tree.SignalUpdate()
+    Next
+    Dim list As ManufacturerList
+    For Each list In Me._session.GetObjList(GetType(ManufacturerList))
+      list.SignalUpdate()
     Next
   End Sub
 
