@@ -253,6 +253,7 @@ Public NotInheritable Class PosViewData
 
     Protected Overrides Sub StoreChanges(ByVal dataFromUI As TableDataCollection, ByVal currentState As DataFormBase.States)
         Dim iTempCode As Integer
+        Dim bForceRefresh As Boolean = False
 
         ' A PLANTCODE of 0 means no plant and is stored as null. Non-numeric text makes CInt
         ' throw.
@@ -266,72 +267,76 @@ Public NotInheritable Class PosViewData
         dataFromUI("POSITION").UpdateToDataset(dalPosition.DsPosition1)
 
         Try
-            dalPosition.daPosition.Update(dalPosition.DsPosition1)
+            Try
+                dalPosition.daPosition.Update(dalPosition.DsPosition1)
+                If currentState = States.ADD_NEW Then
+                    ' Force-refresh stays on for the whole add, including the tree notifications and
+                    ' audit entry, and is switched off at the end.
+                    _session.SetForceRefresh(True)
+                    bForceRefresh = True
+                    ' The new key is read on the session connection and transaction. The dataset is
+                    ' then cleared and refilled with only that row, so row 0 is the new position with
+                    ' its database-assigned values.
+                    iTempCode = Helpers.GetCodeForLastAddedRecord("POSITION", "POSCODE", _session.DbConnection, _session.DbTransaction)
+                    dalPosition.DsPosition1.Clear()
+
+                    dalPosition.daPosition.SelectCommand.Parameters("POSCODE").Value = iTempCode
+                    dalPosition.daPosition.Fill(dalPosition.DsPosition1, "POSITION")
+                End If
+            Catch ex As Exception
+                Throw ex
+            End Try
+
+            ' After either branch, row 0 of POSITION is the saved position, so the object is rebuilt
+            ' from its stored ID and code.
+            _bxBaseObj = New Pos(dalPosition.DsPosition1.POSITION(0).POSID, dalPosition.DsPosition1.POSITION(0).POSCODE)
+
             If currentState = States.ADD_NEW Then
-                ' Force-refresh stays on for the whole add, including the tree notifications and
-                ' audit entry, and is switched off at the end.
-                _session.SetForceRefresh(True)
-                ' The new key is read on the session connection and transaction. The dataset is
-                ' then cleared and refilled with only that row, so row 0 is the new position with
-                ' its database-assigned values.
-                iTempCode = Helpers.GetCodeForLastAddedRecord("POSITION", "POSCODE", _session.DbConnection, _session.DbTransaction)
-                dalPosition.DsPosition1.Clear()
+                ' Wizard-created positions get the chosen image. They also skip the refresh signals to
+                ' the device, plant, set and work order trees below.
+                If Wizarded Then CType(_bxBaseObj, Pos).SetVisibleType(ImageIndex)
+                ' Every open position tree then lists the new position under its new-position node.
+                For Each objPos As PosQueryResultTreeView In _session.GetObjList(GetType(PosQueryResultTreeView))
+                    objPos.OnNewPosAdded(PosObj)
+                Next
 
-                dalPosition.daPosition.SelectCommand.Parameters("POSCODE").Value = iTempCode
-                dalPosition.daPosition.Fill(dalPosition.DsPosition1, "POSITION")
+                'Audit Trail
+                If Me.Session.AppSettings.AuditTrail.Enabled Then
+                    _session.DbhAuditTrail.ProcessAuditTrailLog( _
+                        Me.Session.DbhAuditTrail.GetFriendlyObjectName(PosObj), _
+                        GetObjectKeyFieldValue, _
+                        Me.Session.User.DbCode, _
+                        "", _
+                        Me.Session.UIText.GetuniversalText("CREATED", "Created"), _
+                        "POSITION", _
+                        "", _
+                        "", _
+                        "", _
+                        "", _
+                        False, _
+                        0, _
+                        False)
+                End If
+            Else
+                ' Procedure activation is changed only when UpdateProcedureActivation flagged a
+                ' change. The new state follows ISACTIVE, where nonzero means active.
+                If _bActiveChanged Then Me.Session.DbhCalProcedure.UpdateProcedureActivation(True, (dalPosition.DsPosition1.POSITION(0).ISACTIVE <> 0), PosObj.PosCode)
+
+                For Each objPos As PosQueryResultTreeView In _session.GetObjList(GetType(PosQueryResultTreeView))
+                    objPos.NewPosEdited(PosObj, PosObj.ToString)
+                Next
+                _session.SignalUpdateTo(GetType(PosQueryResultTreeView))
             End If
-        Catch ex As Exception
-            Throw ex
+
+            If Not Wizarded Then
+                _session.SignalUpdateTo(GetType(DevQueryResultTreeView))
+                _session.SignalUpdateTo(GetType(PlantTreeView))
+                _session.SignalUpdateTo(GetType(SetContentsTreeView))
+                _session.SignalUpdateTo(GetType(WorkOrderTreeView))
+            End If
+        Finally
+            If bForceRefresh Then _session.SetForceRefresh(False)
         End Try
-
-        ' After either branch, row 0 of POSITION is the saved position, so the object is rebuilt
-        ' from its stored ID and code.
-        _bxBaseObj = New Pos(dalPosition.DsPosition1.POSITION(0).POSID, dalPosition.DsPosition1.POSITION(0).POSCODE)
-
-        If currentState = States.ADD_NEW Then
-            ' Wizard-created positions get the chosen image. They also skip the refresh signals to
-            ' the device, plant, set and work order trees below.
-            If Wizarded Then CType(_bxBaseObj, Pos).SetVisibleType(ImageIndex)
-            ' Every open position tree then lists the new position under its new-position node.
-            For Each objPos As PosQueryResultTreeView In _session.GetObjList(GetType(PosQueryResultTreeView))
-                objPos.OnNewPosAdded(PosObj)
-            Next
-
-            'Audit Trail
-            If Me.Session.AppSettings.AuditTrail.Enabled Then
-                _session.DbhAuditTrail.ProcessAuditTrailLog( _
-                    Me.Session.DbhAuditTrail.GetFriendlyObjectName(PosObj), _
-                    GetObjectKeyFieldValue, _
-                    Me.Session.User.DbCode, _
-                    "", _
-                    Me.Session.UIText.GetuniversalText("CREATED", "Created"), _
-                    "POSITION", _
-                    "", _
-                    "", _
-                    "", _
-                    "", _
-                    False, _
-                    0, _
-                    False)
-            End If
-        Else
-            ' Procedure activation is changed only when UpdateProcedureActivation flagged a
-            ' change. The new state follows ISACTIVE, where nonzero means active.
-            If _bActiveChanged Then Me.Session.DbhCalProcedure.UpdateProcedureActivation(True, (dalPosition.DsPosition1.POSITION(0).ISACTIVE <> 0), PosObj.PosCode)
-
-            For Each objPos As PosQueryResultTreeView In _session.GetObjList(GetType(PosQueryResultTreeView))
-                objPos.NewPosEdited(PosObj, PosObj.ToString)
-            Next
-            _session.SignalUpdateTo(GetType(PosQueryResultTreeView))
-        End If
-
-        If Not Wizarded Then
-            _session.SignalUpdateTo(GetType(DevQueryResultTreeView))
-            _session.SignalUpdateTo(GetType(PlantTreeView))
-            _session.SignalUpdateTo(GetType(SetContentsTreeView))
-            _session.SignalUpdateTo(GetType(WorkOrderTreeView))
-        End If
-        If currentState = States.ADD_NEW Then _session.SetForceRefresh(False)
     End Sub
 
     Public Overrides Function GetObjectKeyFieldValue() As String
