@@ -173,6 +173,7 @@ Public Class SetContentsTreeView
             _session.DbhAuditTrail.ProcessAuditTrailLog(GetIfPosDev & " " & Me.Session.DbhAuditTrail.GetFriendlyObjectName(_SetObj), _SetObj.ToString, CType(Me.Session.User, ValleRo.RenleRo.ListObj).DbCode, "", Session.UIText.GetuniversalText("DELETED", "Deleted"), "SETDESCRIPTION", "", "", "", "", False)
         End If
         _SetObj = Nothing
+        OnForceUpdate()
     End Sub
 
 End Class
