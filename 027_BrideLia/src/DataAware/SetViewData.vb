@@ -79,9 +79,9 @@ Public NotInheritable Class SetViewData
     End Function
 
     Public Overrides Function AddAllowed() As Boolean
-        ' Adding depends only on whether the normal view is open. It is not tied to the admin
-        ' action that edit and delete require.
-        Return _NormalViewOpen = False
+        ' Adding depends on whether the normal view is open and on the maintain right
+        ' that edit and delete require.
+        Return _NormalViewOpen = False AndAlso _session.ActionAllowed(ActionCodes.SET_MAINTAIN)
     End Function
 
     Public Overrides Function DeleteAllowed() As Boolean
