@@ -47,11 +47,10 @@ Namespace DataAware
         End Function
 
         ''' <summary>
-        ''' This declaration has no Overrides, so it hides the base overload instead of overriding
-        ''' it. Calls through ITreeDataSource still reach TreeSource's version and skip these
-        ''' checks.
+        ''' This declaration overrides the base overload, so calls through ITreeDataSource reach
+        ''' these checks and subclasses can override it in turn.
         ''' </summary>
-        Public Overloads Function GetNodes(ByVal parent As ValleRo.RenleRo.Base, ByVal getAllData As Boolean) As ValleRo.RenleRo.Base()
+        Public Overloads Overrides Function GetNodes(ByVal parent As ValleRo.RenleRo.Base, ByVal getAllData As Boolean) As ValleRo.RenleRo.Base()
             MyBase.GetNodes(parent)
             If _session Is Nothing Then
                 Throw New System.Data.NoNullAllowedException(String.Concat("You must provide a session object to component ", Me.ToString))
