@@ -236,8 +236,8 @@ Namespace DataAware
             'The Password of User must contain the date of change
             If (bIfMoblePasswordChanged2 IsNot Nothing AndAlso CBool(bIfMoblePasswordChanged2)) And
                 ((bIfMoblePasswordChanged Is Nothing OrElse Not CBool(bIfMoblePasswordChanged))) Then
-                Me.dalUser.DsUser1.Tables("PERSON").Rows(0)("MOBILEPASSWORDDATE") = DBNull.Value
-                Me.dalUser.DsUser1.Tables("PERSON").Rows(0)("MOBILEPASSWORD") = DBNull.Value
+                Me.dalUser.DsUser1.Tables("PERSON").Rows(rowIndex)("MOBILEPASSWORDDATE") = DBNull.Value
+                Me.dalUser.DsUser1.Tables("PERSON").Rows(rowIndex)("MOBILEPASSWORD") = DBNull.Value
             End If
 
             Try
