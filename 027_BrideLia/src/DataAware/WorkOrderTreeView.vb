@@ -27,7 +27,7 @@ Namespace DataAware
         ''' </summary>
         Public Overrides Function GetNodes(ByVal parent As ValleRo.RenleRo.Base) As ValleRo.RenleRo.Base()
             Dim results As New List(Of Base)
-            Dim bCon As OleDbConnection
+            Dim bCon As OleDbConnection = Nothing
             Try
                 MyBase.GetNodes(parent)
                 ' Create BottomLayerData connection to read device names from BottomLayerData DB
@@ -83,6 +83,9 @@ Namespace DataAware
 
                 End If
             Finally
+                If bCon IsNot Nothing Then
+                    bCon.Dispose()
+                End If
             End Try
 
             Return results.ToArray()
