@@ -393,9 +393,9 @@ Public Class FilterListCalls
             For Each code As Integer In al
                 sql = "INSERT INTO FILTERACCESSIBILITY (FILTERCODE, PGRPCODE) VALUES (" + filterCode.ToString + " , " + code.ToString + " ) "
                 dbCmd = New OleDbCommand(sql, session.DbConnection, session.DbTransaction)
-                dbCmd.ExecuteReader(CommandBehavior.SingleResult)
+                dbCmd.ExecuteNonQuery()
+                dbCmd.Dispose()
             Next
-            dbCmd.Dispose()
         End If
 
         If session.AppSettings.UserSecurity.SiteGroupEnabled AndAlso Not hiddenGroups Is Nothing Then
@@ -413,7 +413,8 @@ Public Class FilterListCalls
                 If add Then
                     sql = "INSERT INTO FILTERACCESSIBILITY (FILTERCODE, PGRPCODE) VALUES (" + filterCode.ToString + " , " + grp.DbCode.ToString + " ) "
                     dbCmd = New OleDbCommand(sql, session.DbConnection, session.DbTransaction)
-                    dbCmd.ExecuteReader(CommandBehavior.SingleResult)
+                    dbCmd.ExecuteNonQuery()
+                    dbCmd.Dispose()
                 End If
             Next
         End If
