@@ -249,6 +249,7 @@ Partial Public Class InstrumentServices
             If cantStartedTransaction Then
                 _session.RollbackTransaction()
             End If
+            Throw
         End Try
     End Sub
 
