@@ -474,10 +474,10 @@ Partial Public Class InstrumentServices
             End If
 
 
-            ' The not-active state is read on the session connection, and the same flag goes
+            ' The not-active state is read on separateDbConnection, and the same flag goes
             ' both to GetInstrumentFunction and to GetProcedureData. That keeps the function
             ' and its procedure loaded under one setting.
-            Dim notActive As Boolean = dbioCalProcedure.IsPosDevNotActive(funcCode, _session.DbConnection)
+            Dim notActive As Boolean = dbioCalProcedure.IsPosDevNotActive(funcCode, separateDbConnection)
             GetProcedure = dbioCalProcedureExt.GetProcedureData(GetInstrumentFunction(funcCode, bIncludePlantPath, _
                             notActive), _
                             notActive, separateDbConnection, Nothing)
