@@ -208,13 +208,17 @@ Public Class PickListCalls
               Throw ex
             End If
           Case Actions.DELETE
-            UpdatePickListBaseItem("POSITION", "PMEDCODE", "PMEDCODE", PickObj, 0, session)
+            If mediumPos.Length <> 0 Then
+              UpdatePickListBaseItem("POSITION", "PMEDCODE", "PMEDCODE", PickObj, 0, session)
+            End If
 
           Case Actions.REPLACE
-            If PickObj.DbCode = replaceValue Then
-              UpdatePickListBaseItem("POSITION", "PMEDCODE", "PMEDCODE", PickObj, 0, session)
-            Else
-              UpdatePickListBaseItem("POSITION", "PMEDCODE", "PMEDCODE", PickObj, replaceValue, session)
+            If mediumPos.Length <> 0 Then
+              If PickObj.DbCode = replaceValue Then
+                UpdatePickListBaseItem("POSITION", "PMEDCODE", "PMEDCODE", PickObj, 0, session)
+              Else
+                UpdatePickListBaseItem("POSITION", "PMEDCODE", "PMEDCODE", PickObj, replaceValue, session)
+              End If
             End If
         End Select
 
