@@ -114,7 +114,7 @@ Partial Public Class ReportServices
                     ' The typed side keeps the raw DefinedPoints text, non-numeric entries
                     ' included. The computed side holds only numeric entries, so the two lists can
                     ' differ in count.
-                    outputValues = DefinedPoints
+                    outputValues = If(DefinedPoints, "")
                     For Each pointText As String In definedValues
                         Dim previous As String = inputValues
                         Dim calculated As Double = calPoints.G(CDbl(New ValtaRa.Value(pointText, roundAwayFromZero)))
@@ -127,7 +127,7 @@ Partial Public Class ReportServices
                         inputValues = previous & tmpValue.ToString() & "; "
                     Next
                 Else
-                    inputValues = DefinedPoints
+                    inputValues = If(DefinedPoints, "")
                     For Each pointText As String In definedValues
                         Dim previous As String = outputValues
                         Dim calculated As Double = calPoints.F(CDbl(New ValtaRa.Value(pointText, roundAwayFromZero)))
