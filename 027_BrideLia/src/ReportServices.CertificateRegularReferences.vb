@@ -518,11 +518,12 @@ Partial Public Class ReportServices
             sCalIntervalUnitCode = MakeListFromArray(arrCalIntervalUnitCode, sCalIntervalUnitCode, False)
             sCalCalibHier = MakeListFromArray(arrCalCalibHier, sCalCalibHier, False)
             sCalNote = MakeListFromArray(arrCalNote, sCalNote, False)
+            Dim arrCalLinksJoined As New ArrayList
             For Each ro As RecordObj In arrCalDocumentLinks
-                ' InStr looks for a case-sensitive substring of the joined text, not for an equal
-                ' entry. A link contained in one already joined is not added: with "data.pdf"
-                ' joined, "a.pdf" is found at position 4 and skipped.
-                If InStr(sCalDocumentLinks, ro.Value.ToString, CompareMethod.Binary) = 0 Then
+                ' Each link is compared case-sensitively for equality with the links already
+                ' joined, so "a.pdf" is still added when "data.pdf" is already joined.
+                If ro.Value.ToString.Length > 0 AndAlso Not arrCalLinksJoined.Contains(ro.Value.ToString) Then
+                    arrCalLinksJoined.Add(ro.Value.ToString)
                     If sCalDocumentLinks.Length > 0 Then sCalDocumentLinks &= "; "
                     sCalDocumentLinks &= ro.Value.ToString
                 End If
@@ -546,8 +547,10 @@ Partial Public Class ReportServices
             sModIntervalUnitCode = MakeListFromArray(arrModIntervalUnitCode, sModIntervalUnitCode, False)
             sModNote = MakeListFromArray(arrModNote, sModNote, False)
             sModUncertainty = MakeListFromArray(arrModUncertainty, sModUncertainty, False)
+            Dim arrModLinksJoined As New ArrayList
             For Each ro As RecordObj In arrModDocumentLinks
-                If InStr(sModDocumentLinks, ro.Value.ToString, CompareMethod.Binary) = 0 Then
+                If ro.Value.ToString.Length > 0 AndAlso Not arrModLinksJoined.Contains(ro.Value.ToString) Then
+                    arrModLinksJoined.Add(ro.Value.ToString)
                     If sModDocumentLinks.Length > 0 Then sModDocumentLinks &= "; "
                     sModDocumentLinks &= ro.Value.ToString
                 End If
