@@ -337,11 +337,10 @@ Partial Public Class ReportServices
             sCalHier = Me.MakeListFromArray(tempCalCalHier, sCalHier, False)
             sCalNotes = Me.MakeListFromArray(tempCalNotes, sCalNotes, False)
 
-            ' Duplicates are dropped with a substring test on the joined string. A link that
-            ' occurs inside an earlier one, e.g. "A1" after "A12", is also treated as present and
-            ' left out. Links are joined with "; ".
+            ' Duplicates are dropped by looking for the whole link between "; " separators in the
+            ' joined string, so "A1" after "A12" is still added. Links are joined with "; ".
             For Each tempObj As ValleRo.BxData.RecordObj In tempCalDocLinks
-                If InStr(sCalDocLinks, tempObj.Value.ToString()) = 0 Then
+                If InStr("; " & sCalDocLinks & "; ", "; " & tempObj.Value.ToString() & "; ") = 0 Then
                     If sCalDocLinks.Length > 0 Then sCalDocLinks += "; "
                     sCalDocLinks += tempObj.Value.ToString()
                 End If
@@ -367,10 +366,10 @@ Partial Public Class ReportServices
             sMoNote = Me.MakeListFromArray(tempMoNotes, sMoNote, False)
             sProcInstUncert = Me.MakeListFromArray(tempProcInstUncerts, sProcInstUncert, False)
 
-            ' Module document links use the same substring-based duplicate check and "; "
+            ' Module document links use the same whole-link duplicate check and "; "
             ' separator as calibrator links.
             For Each tempObj As ValleRo.BxData.RecordObj In tempMoDocLinks
-                If InStr(sMoDocLinks, tempObj.Value.ToString()) = 0 Then
+                If InStr("; " & sMoDocLinks & "; ", "; " & tempObj.Value.ToString() & "; ") = 0 Then
                     If sMoDocLinks.Length > 0 Then sMoDocLinks += "; "
                     sMoDocLinks += tempObj.Value.ToString()
                 End If
