@@ -100,6 +100,8 @@ Partial Public Class ReportServices : Inherits Component : Implements ValleRo.IR
         Dim sCalIntervalList As String = ""
         Dim sModuleIntervalList As String = ""
         Dim alRepeatCodes As New ArrayList
+        Dim alListedCalibrators As New ArrayList
+        Dim alListedModules As New ArrayList
 
         ' The two OleDbCommand fields get the connection assigned directly. The TalbedexDbCommand
         ' fields get it through TalbedexDbSetDbInfo.
@@ -211,14 +213,15 @@ Partial Public Class ReportServices : Inherits Component : Implements ValleRo.IR
                         sCalibratorMoC = drSwitch.Item("CAL_SERNO").ToString
                     End If
                     ' A calibrator's dates and interval are taken only from the first row that
-                    ' names it. The InStr test runs against sCalibratorsList, which carries over
+                    ' names it. The test runs against alListedCalibrators, which carries over
                     ' across every subrepeat and switch point, so a calibrator is listed once per
-                    ' certificate. InStr matches substrings, so "M1" is skipped once "M1 : 42" is
-                    ' in the list.
+                    ' certificate. Whole entries are compared, so "M1" and "M1 : 42" are both
+                    ' listed.
                     If ((sCalibratorMoC.Length > 0) _
                             AndAlso ((Not alDischargeAssetnumber.Contains(sCalibratorMoC)) _
-                            AndAlso (InStr(sCalibratorsList, sCalibratorMoC) = 0))) Then
+                            AndAlso (Not alListedCalibrators.Contains(sCalibratorMoC)))) Then
                         alDischargeAssetnumber.Add(sCalibratorMoC)
+                        alListedCalibrators.Add(sCalibratorMoC)
 
                         ' If the date is missing or not a date, "N/A" is added only when
                         ' _bShowAllReferenceDates is set. Otherwise nothing is added, the date
@@ -254,8 +257,8 @@ Partial Public Class ReportServices : Inherits Component : Implements ValleRo.IR
                     End If
 
                     ' Modules follow the same rule as calibrators: dates and interval come only
-                    ' from the first row naming the module, checked against sModuleList across the
-                    ' whole certificate.
+                    ' from the first row naming the module, checked against alListedModules across
+                    ' the whole certificate.
                     Dim sModuleMoC As String = ""
                     If Not (IsDBNull(drSwitch.Item("MOD_MODEL"))) AndAlso Not (IsDBNull(drSwitch.Item("MOD_SERNO"))) Then
                         sModuleMoC = drSwitch.Item("MOD_MODEL").ToString + " : " + drSwitch.Item("MOD_SERNO").ToString
@@ -266,8 +269,9 @@ Partial Public Class ReportServices : Inherits Component : Implements ValleRo.IR
                     End If
                     If ((sModuleMoC.Length > 0) _
                             AndAlso ((Not alDischargeModuleAssetnumber.Contains(sModuleMoC)) _
-                            AndAlso (InStr(sModuleList, sModuleMoC) = 0))) Then
+                            AndAlso (Not alListedModules.Contains(sModuleMoC)))) Then
                         alDischargeModuleAssetnumber.Add(sModuleMoC)
+                        alListedModules.Add(sModuleMoC)
 
                         If Not (IsDBNull((drSwitch.Item("MOD_CALDATE")))) AndAlso IsDate(drSwitch.Item("MOD_CALDATE")) Then
                             alDischargeModuleCalDate.Add(CType(drSwitch.Item("MOD_CALDATE"), Date).ToShortDateString)
