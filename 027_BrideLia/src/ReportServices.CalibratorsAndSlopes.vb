@@ -94,9 +94,9 @@ Partial Public Class ReportServices
                 Else
                     sRecomendedCalibrators = sRecomendedCalibrators & sCaliibMask & dataReader("CALMODEL").ToString
                 End If
-                ' The separator is empty before the first row and ", " after it, so the list never
+                ' The separator is empty before the first entry and ", " after it, so the list never
                 ' starts with a comma.
-                sCaliibMask = ", "
+                If sRecomendedCalibrators <> "" Then sCaliibMask = ", "
             End While
         Catch e As OleDb.OleDbException
             recordArray.Add( _
