@@ -238,7 +238,7 @@ Partial Public Class ReportServices
      Catch
      End Try
      ' dbReader is assigned only when _bSwitch is False, hence the same guard here.
-     If Not _bSwitch Then
+     If Not _bSwitch AndAlso dbReader IsNot Nothing Then
       If Not dbReader.IsClosed Then
        dbReader.Close()
       End If
@@ -445,11 +445,9 @@ Partial Public Class ReportServices
                     sWeightsetTraceDoc = MakeListFromArray(alWeightsetTraceDoc, sWeightsetTraceDoc, False)
                     sWeightsetManufacturer = MakeListFromArray(alWeightsetManufacturer, sWeightsetManufacturer, False)
                     For Each tempObj As Object In alDocLinkInstrWeights
-                        ' A link is skipped when its text already occurs anywhere in the joined
-                        ' string, so a link that is a substring of an earlier one is dropped too.
-                        ' For example, after "DATA.pdf" a later "A.pdf" is not added. Links are
-                        ' joined with "; ".
-                        If InStr(sDocLinkInstrWeights, DirectCast(tempObj, ValleRo.BxData.RecordObj).Value.ToString()) = 0 Then
+                        ' A link is skipped when the same whole link is already in the joined
+                        ' string. Links are joined with "; ".
+                        If InStr("; " & sDocLinkInstrWeights & "; ", "; " & DirectCast(tempObj, ValleRo.BxData.RecordObj).Value.ToString() & "; ") = 0 Then
                             If sDocLinkInstrWeights.Length > 0 Then sDocLinkInstrWeights &= "; "
                             sDocLinkInstrWeights &= DirectCast(tempObj, ValleRo.BxData.RecordObj).Value.ToString()
                         End If
@@ -461,7 +459,7 @@ Partial Public Class ReportServices
                     sWeightCalLaboratory = MakeListFromArray(alWeightCalLaboratory, sWeightCalLaboratory, False)
                     sWeightManufacturer = MakeListFromArray(alWeightManufacturer, sWeightManufacturer, False)
                     For Each tempObj As Object In alDocLinkWeights
-                        If InStr(sDocLinkWeights, DirectCast(tempObj, ValleRo.BxData.RecordObj).Value.ToString()) = 0 Then
+                        If InStr("; " & sDocLinkWeights & "; ", "; " & DirectCast(tempObj, ValleRo.BxData.RecordObj).Value.ToString() & "; ") = 0 Then
                             If sDocLinkWeights.Length > 0 Then sDocLinkWeights &= "; "
                             sDocLinkWeights &= DirectCast(tempObj, ValleRo.BxData.RecordObj).Value.ToString()
                         End If
@@ -545,7 +543,7 @@ Partial Public Class ReportServices
         Catch ex As Exception
         End Try
         ' dbReader is assigned only inside the _bScale branch, hence the same guard here.
-        If _bScale Then
+        If _bScale AndAlso dbReader IsNot Nothing Then
             If Not dbReader.IsClosed Then
                 dbReader.Close()
             End If
