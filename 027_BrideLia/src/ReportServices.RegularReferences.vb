@@ -386,11 +386,10 @@ Partial Public Class ReportServices
 				sCalNote = MakeListFromArray(oCalNote, sCalNote, False)
 
 				For Each oLink As Object In aLinks
-					' The duplicate test is a substring search over the text joined so far. A link
-					' contained in an earlier one, such as "a.pdf" after "data.pdf", is therefore
-					' skipped. An empty link value is never added, because InStr returns 1 for an
-					' empty search string.
-					If InStr(sCalDocumentLink, CType(oLink, RecordObj).Value.ToString) = 0 Then
+					' The duplicate test looks for the whole link between "; " separators in the
+					' text joined so far. An empty link value is never added.
+					If CType(oLink, RecordObj).Value.ToString.Length > 0 AndAlso _
+					  InStr("; " & sCalDocumentLink & "; ", "; " & CType(oLink, RecordObj).Value.ToString & "; ") = 0 Then
 						If sCalDocumentLink.Length > 0 Then
 							' Links are separated by "; ". No separator comes before the first
 							' link.
@@ -422,9 +421,10 @@ Partial Public Class ReportServices
 				sModUncertainty = MakeListFromArray(oModUncertainty, sModUncertainty, False)
 
 				For Each oLink As Object In aModLinks
-					' This uses the same substring-based duplicate test and "; " separator as the
+					' This uses the same whole-link duplicate test and "; " separator as the
 					' calibrator links.
-					If InStr(sModDocumentLink, CType(oLink, RecordObj).Value.ToString) = 0 Then
+					If CType(oLink, RecordObj).Value.ToString.Length > 0 AndAlso _
+					  InStr("; " & sModDocumentLink & "; ", "; " & CType(oLink, RecordObj).Value.ToString & "; ") = 0 Then
 						If sModDocumentLink.Length > 0 Then
 							sModDocumentLink = sModDocumentLink & "; "
 						End If
@@ -536,7 +536,7 @@ Partial Public Class ReportServices
 		If (Not _bScale) AndAlso _
 			 (Not _bSwitch) AndAlso _
 			 (Not _bCheckList) Then
-			If (oReader.IsClosed = False) Then oReader.Close()
+			If oReader IsNot Nothing AndAlso (oReader.IsClosed = False) Then oReader.Close()
 		End If
 
 		' The typed array holds only RecordObj items. It is empty if the first construction in the
