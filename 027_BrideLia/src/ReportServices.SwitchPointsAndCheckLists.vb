@@ -301,7 +301,7 @@ Partial Public Class ReportServices
                 Dim currentGroup As String = dbReader.Item("GROUPNAME").ToString
                 ' Groups are added only on first sight, so repeated group names across items
                 ' appear once. IDs and descriptions keep every row, duplicates included.
-                If Not strGroups.Contains(currentGroup) Then
+                If currentGroup.Length > 0 AndAlso Not ("; " & strGroups).Contains("; " & currentGroup & "; ") Then
                     strGroups = strGroups & currentGroup & "; "
                 End If
             End While
