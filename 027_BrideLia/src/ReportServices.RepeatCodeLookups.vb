@@ -91,15 +91,18 @@ Partial Public Class ReportServices
     Me.cmdSelHisFunctionSpanByRepeatCode.Parameters("CODE").Value = repeatCode
 
     Dim reader As IDataReader = Me.cmdSelHisFunctionSpanByRepeatCode.ExecuteReader(CommandBehavior.SingleResult)
-    ' With no row or a null column, that bound keeps its incoming value.
-    If reader.Read Then
-      If Not IsDBNull(reader("ROUNDAWAYFROMZERO")) Then roundAwayFromZero = CType(reader("ROUNDAWAYFROMZERO"), Boolean)
-      If Not IsDBNull(reader("INPUTRANGE0")) Then iRange.Low = New Value(CType(reader("INPUTRANGE0"), String), roundAwayFromZero)
-      If Not IsDBNull(reader("INPUTRANGE100")) Then iRange.High = New Value(CType(reader("INPUTRANGE100"), String), roundAwayFromZero)
-      If Not IsDBNull(reader("OUTPUTRANGE0")) Then oRange.Low = New Value(CType(reader("OUTPUTRANGE0"), String), roundAwayFromZero)
-      If Not IsDBNull(reader("OUTPUTRANGE100")) Then oRange.High = New Value(CType(reader("OUTPUTRANGE100"), String), roundAwayFromZero)
-    End If
-    If Not reader.IsClosed Then reader.Close()
+    Try
+      ' With no row or a null column, that bound keeps its incoming value.
+      If reader.Read Then
+        If Not IsDBNull(reader("ROUNDAWAYFROMZERO")) Then roundAwayFromZero = CType(reader("ROUNDAWAYFROMZERO"), Boolean)
+        If Not IsDBNull(reader("INPUTRANGE0")) Then iRange.Low = New Value(CType(reader("INPUTRANGE0"), String), roundAwayFromZero)
+        If Not IsDBNull(reader("INPUTRANGE100")) Then iRange.High = New Value(CType(reader("INPUTRANGE100"), String), roundAwayFromZero)
+        If Not IsDBNull(reader("OUTPUTRANGE0")) Then oRange.Low = New Value(CType(reader("OUTPUTRANGE0"), String), roundAwayFromZero)
+        If Not IsDBNull(reader("OUTPUTRANGE100")) Then oRange.High = New Value(CType(reader("OUTPUTRANGE100"), String), roundAwayFromZero)
+      End If
+    Finally
+      If Not reader.IsClosed Then reader.Close()
+    End Try
 
     ' The result is the rounding mode, not whether a row was found.
     Return roundAwayFromZero
