@@ -132,10 +132,8 @@ Partial Public Class ReportServices
 			If Not dbReader Is Nothing Then
 				dbReader.Close()
 			End If
-			' Any failure returns an all-zero joint, which callers cannot tell apart from a
-			' position that was not found.
-			Joint = New BxData.JointObj(0, 0, 0, 0)
-			Return Joint
+			' Any failure is passed on to the caller after the reader is closed.
+			Throw
 		End Try
 
 	End Function
@@ -211,9 +209,8 @@ Partial Public Class ReportServices
 			If Not dbReader Is Nothing Then
 				dbReader.Close()
 			End If
-			' Any failure returns an all-zero joint, so the requested DevFuncCode is not kept.
-			Joint = New BxData.JointObj(0, 0, 0, 0)
-			Return Joint
+			' Any failure is passed on to the caller after the reader is closed.
+			Throw
 		End Try
 
 	End Function
@@ -366,17 +363,19 @@ Partial Public Class ReportServices
 		Me.cmdGetReportTextLink.Connection = dataConnection.DbConnection
 		dbReader = Me.cmdGetReportTextLink.ExecuteReader(CommandBehavior.SingleResult)
 
-		While dbReader.Read
-			' CStr throws on DBNull, so both columns must be filled. Without a Try the
-			' exception reaches the caller.
-			reportTextLink = New ValleRo.BxData.ReportTextLinkObj( _
-				CStr(dbReader("REPORTVARIABLEPATH")), CStr(dbReader("LANGUAGEFILEPATH")))
+		Try
+			While dbReader.Read
+				' CStr throws on DBNull, so both columns must be filled. The
+				' exception reaches the caller after the reader is closed.
+				reportTextLink = New ValleRo.BxData.ReportTextLinkObj( _
+					CStr(dbReader("REPORTVARIABLEPATH")), CStr(dbReader("LANGUAGEFILEPATH")))
 
-			reportTextLinks.Add(reportTextLink)
-		End While
-
-		' Close the Reader.
-		dbReader.Close()
+				reportTextLinks.Add(reportTextLink)
+			End While
+		Finally
+			' Close the Reader.
+			dbReader.Close()
+		End Try
 
 		Return reportTextLinks
 
