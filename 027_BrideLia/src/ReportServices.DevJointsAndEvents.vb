@@ -81,13 +81,13 @@ Partial Public Class ReportServices
         ' not added when _bScale or _bCheckList is set.
         If showAverage AndAlso Not _bScale AndAlso Not _bCheckList Then
             If positiveCount > 1 Then
-                ' The averaged entries take their event code from the second collected entry.
+                ' The averaged entries take the event code of the run that was read.
                 events.Add(New ValleRo.RenleRo.Result("", positiveRepeatCode, _
-                    CType(events.Item(1), ValleRo.RenleRo.Result).EventCode, 1, 0, 0, True))
+                    eventCode, 1, 0, 0, True))
             End If
             If negativeCount > 1 Then
                 events.Add(New ValleRo.RenleRo.Result("", negativeRepeatCode, _
-                    CType(events.Item(1), ValleRo.RenleRo.Result).EventCode, 0, 0, 0, True))
+                    eventCode, 0, 0, 0, True))
             End If
         End If
         Return events
@@ -316,16 +316,16 @@ Partial Public Class ReportServices
             End If
         Loop
         dataReader.Close()
-        ' Here _bCheckList does not suppress averages. Averages take their event code from the
-        ' second collected entry.
+        ' Here _bCheckList does not suppress averages. Averages take the event code of the
+        ' run that was read.
         If showAverage And Not _bScale Then
             If positiveCount > 1 Then
                 events.Add(New ValleRo.RenleRo.Result("", positiveRepeatCode, _
-                    CType(events.Item(1), ValleRo.RenleRo.Result).EventCode, 1, 0, 0, True))
+                    eventCode, 1, 0, 0, True))
             End If
             If negativeCount > 1 Then
                 events.Add(New ValleRo.RenleRo.Result("", negativeRepeatCode, _
-                    CType(events.Item(1), ValleRo.RenleRo.Result).EventCode, 0, 0, 0, True))
+                    eventCode, 0, 0, 0, True))
             End If
         End If
         Return events
