@@ -33,8 +33,6 @@ Partial Public MustInherit Class Session
     Protected Friend serverDbConnectionObject As ValleRo.Connection
 
     Private aliveTimer As System.Timers.Timer
-    Private m_clientMessage As String
-    Private m_clientMessageCaption As String
     Private randNum As Integer
     Private randNumFunc As Integer
     Private randNumProc As Integer

@@ -29,14 +29,13 @@ Partial Public MustInherit Class Session
 
 
     Public Shared Sub DispatchMessage(ByVal message As String)
-        For Each S As Session In _activeSessionsList
-            S.m_clientMessage = message
-            S.m_clientMessageCaption = "Server message"
+        For Each S As Session In _activeSessionsList.ToArray()
+            Dim target As Session = S
             Dim thr As Threading.Thread
-            thr = New Threading.Thread(AddressOf S.ThreadShowClientMessage)
+            thr = New Threading.Thread(Sub() target.ShowClientMessage("Server message", message))
             thr.Start()
-            ' Each thread reads its own session's message fields. The 100 ms pause is a delay,
-            ' not a guarantee that the thread has started.
+            ' Each thread gets its own copy of the caption and message. The 100 ms pause is a
+            ' delay, not a guarantee that the thread has started.
             Threading.Thread.Sleep(100)
         Next
     End Sub
@@ -312,18 +311,12 @@ Partial Public MustInherit Class Session
         End Try
     End Sub
 
-    Private Sub ThreadShowClientMessage()
-        ShowClientMessage(m_clientMessageCaption, m_clientMessage)
-    End Sub
-
     Public Sub ShowClientMessageNoWait(ByVal message As String)
-        m_clientMessage = message
-        m_clientMessageCaption = "ELVILIX Server message"
         Dim thr As Threading.Thread
-        thr = New Threading.Thread(AddressOf ThreadShowClientMessage)
+        thr = New Threading.Thread(Sub() ShowClientMessage("ELVILIX Server message", message))
         thr.Start()
-        ' The pause gives the thread time to read the message fields before another call
-        ' overwrites them.
+        ' The thread gets its own copy of the caption and message, so another call cannot
+        ' change what it shows.
         Threading.Thread.Sleep(100)
     End Sub
 
@@ -913,7 +906,7 @@ Partial Public MustInherit Class Session
 
             ' licSession.Use is called at most once every 60 s, however often the connection
             ' is fetched.
-            If (DateTime.Now - lastUsedHybrid).TotalSeconds > 60 Then
+            If licSession IsNot Nothing AndAlso (DateTime.Now - lastUsedHybrid).TotalSeconds > 60 Then
                 licSession.Use()
                 lastUsedHybrid = DateTime.Now
             End If
