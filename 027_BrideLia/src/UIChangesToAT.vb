@@ -57,18 +57,24 @@ Partial Public Class UIChangesToAT
                 For loopC = 0 To iNumChildsOfNewDoc1 - 1
                     Dim sChildNameOfNewDoc3 As String = xmlDocNew.ChildNodes(loopA).ChildNodes(loopB).ChildNodes(loopC).Name
                     If Not xmlDocNew.ChildNodes(loopA).ChildNodes(loopB).ChildNodes(loopC).Attributes("text") Is Nothing Then
-                        ' If the path is absent from the old document, the access throws and
-                        ' the empty Catch drops the node. A key added since the last save
-                        ' therefore gives no audit entry.
+                        ' If the path or its text is absent from the old document, the node
+                        ' is recorded with an empty before value. A key added since the last
+                        ' save therefore still gives an audit entry.
                         Try
-                            If xmlDocNew.ChildNodes(loopA).ChildNodes(loopB).ChildNodes(loopC).Attributes("text").Value <> _
-                                    xmlDocOld.SelectSingleNode(sChildNameOfNewDoc).SelectSingleNode(sChildNameOfNewDoc1).SelectSingleNode(sChildNameOfNewDoc3).Attributes("text").Value Then
+                            Dim oldNode As System.Xml.XmlNode = xmlDocOld.SelectSingleNode(sChildNameOfNewDoc)
+                            If oldNode IsNot Nothing Then oldNode = oldNode.SelectSingleNode(sChildNameOfNewDoc1)
+                            If oldNode IsNot Nothing Then oldNode = oldNode.SelectSingleNode(sChildNameOfNewDoc3)
+                            Dim bOldMissing As Boolean = oldNode Is Nothing OrElse oldNode.Attributes("text") Is Nothing
+                            Dim sOldText As String = ""
+                            If Not bOldMissing Then sOldText = oldNode.Attributes("text").Value
+                            If bOldMissing OrElse xmlDocNew.ChildNodes(loopA).ChildNodes(loopB).ChildNodes(loopC).Attributes("text").Value <> _
+                                    sOldText Then
                                 ' ObjectRef is the path without the root, and the changed
                                 ' element goes in the field. Example: CLIENT_SIDE/UNIVERSAL
                                 ' changed gives ref "CLIENT_SIDE/UNIVERSAL" and field
                                 ' "UNIVERSAL".
                                 sObjectRef = xmlDocNew.ChildNodes(loopA).ChildNodes(loopB).Name & "/" & xmlDocNew.ChildNodes(loopA).ChildNodes(loopB).ChildNodes(loopC).Name
-                                sTextBefore = xmlDocOld.SelectSingleNode(sChildNameOfNewDoc).SelectSingleNode(sChildNameOfNewDoc1).SelectSingleNode(sChildNameOfNewDoc3).Attributes("text").Value
+                                sTextBefore = sOldText
                                 sTextAfter = xmlDocNew.ChildNodes(loopA).ChildNodes(loopB).ChildNodes(loopC).Attributes("text").Value
                                 existingAuditEntries.Add(addrow(sObjectRef, sTextBefore, sTextAfter, xmlDocNew.ChildNodes(loopA).ChildNodes(loopB).ChildNodes(loopC).Name))
                             End If
@@ -82,13 +88,20 @@ Partial Public Class UIChangesToAT
                         Dim sChildNameOfNewDoc2 As String = xmlDocNew.ChildNodes(loopA).ChildNodes(loopB).ChildNodes(loopC).ChildNodes(loopD).Name
                         If Not xmlDocNew.ChildNodes(loopA).ChildNodes(loopB).ChildNodes(loopC).ChildNodes(loopD).Attributes("text") Is Nothing Then
                             Try
-                                If xmlDocNew.ChildNodes(loopA).ChildNodes(loopB).ChildNodes(loopC).ChildNodes(loopD).Attributes("text").Value <> _
-                                    xmlDocOld.SelectSingleNode(sChildNameOfNewDoc).SelectSingleNode(sChildNameOfNewDoc1).SelectSingleNode(sChildNameOfNewDoc3).SelectSingleNode(sChildNameOfNewDoc2).Attributes("text").Value Then
+                                Dim oldNode As System.Xml.XmlNode = xmlDocOld.SelectSingleNode(sChildNameOfNewDoc)
+                                If oldNode IsNot Nothing Then oldNode = oldNode.SelectSingleNode(sChildNameOfNewDoc1)
+                                If oldNode IsNot Nothing Then oldNode = oldNode.SelectSingleNode(sChildNameOfNewDoc3)
+                                If oldNode IsNot Nothing Then oldNode = oldNode.SelectSingleNode(sChildNameOfNewDoc2)
+                                Dim bOldMissing As Boolean = oldNode Is Nothing OrElse oldNode.Attributes("text") Is Nothing
+                                Dim sOldText As String = ""
+                                If Not bOldMissing Then sOldText = oldNode.Attributes("text").Value
+                                If bOldMissing OrElse xmlDocNew.ChildNodes(loopA).ChildNodes(loopB).ChildNodes(loopC).ChildNodes(loopD).Attributes("text").Value <> _
+                                    sOldText Then
                                     ' At this depth the ref stays two segments long and the
                                     ' key is the field. For example, UNIVERSAL/OK gives
                                     ' "CLIENT_SIDE/UNIVERSAL" and field "OK".
                                     sObjectRef = xmlDocNew.ChildNodes(loopA).ChildNodes(loopB).Name & "/" & xmlDocNew.ChildNodes(loopA).ChildNodes(loopB).ChildNodes(loopC).Name
-                                    sTextBefore = xmlDocOld.SelectSingleNode(sChildNameOfNewDoc).SelectSingleNode(sChildNameOfNewDoc1).SelectSingleNode(sChildNameOfNewDoc3).SelectSingleNode(sChildNameOfNewDoc2).Attributes("text").Value
+                                    sTextBefore = sOldText
                                     sTextAfter = xmlDocNew.ChildNodes(loopA).ChildNodes(loopB).ChildNodes(loopC).ChildNodes(loopD).Attributes("text").Value
                                     existingAuditEntries.Add(addrow(sObjectRef, sTextBefore, sTextAfter, xmlDocNew.ChildNodes(loopA).ChildNodes(loopB).ChildNodes(loopC).ChildNodes(loopD).Name))
                                 End If
@@ -101,12 +114,20 @@ Partial Public Class UIChangesToAT
                             Dim sChildNameOfNewDoc4 As String = xmlDocNew.ChildNodes(loopA).ChildNodes(loopB).ChildNodes(loopC).ChildNodes(loopD).ChildNodes(loopE).Name
                             If Not xmlDocNew.ChildNodes(loopA).ChildNodes(loopB).ChildNodes(loopC).ChildNodes(loopD).ChildNodes(loopE).Attributes("text") Is Nothing Then
                                 Try
-                                    If xmlDocNew.ChildNodes(loopA).ChildNodes(loopB).ChildNodes(loopC).ChildNodes(loopD).ChildNodes(loopE).Attributes("text").Value <> _
-                                        xmlDocOld.SelectSingleNode(sChildNameOfNewDoc).SelectSingleNode(sChildNameOfNewDoc1).SelectSingleNode(sChildNameOfNewDoc3).SelectSingleNode(sChildNameOfNewDoc2).SelectSingleNode(sChildNameOfNewDoc4).Attributes("text").Value Then
+                                    Dim oldNode As System.Xml.XmlNode = xmlDocOld.SelectSingleNode(sChildNameOfNewDoc)
+                                    If oldNode IsNot Nothing Then oldNode = oldNode.SelectSingleNode(sChildNameOfNewDoc1)
+                                    If oldNode IsNot Nothing Then oldNode = oldNode.SelectSingleNode(sChildNameOfNewDoc3)
+                                    If oldNode IsNot Nothing Then oldNode = oldNode.SelectSingleNode(sChildNameOfNewDoc2)
+                                    If oldNode IsNot Nothing Then oldNode = oldNode.SelectSingleNode(sChildNameOfNewDoc4)
+                                    Dim bOldMissing As Boolean = oldNode Is Nothing OrElse oldNode.Attributes("text") Is Nothing
+                                    Dim sOldText As String = ""
+                                    If Not bOldMissing Then sOldText = oldNode.Attributes("text").Value
+                                    If bOldMissing OrElse xmlDocNew.ChildNodes(loopA).ChildNodes(loopB).ChildNodes(loopC).ChildNodes(loopD).ChildNodes(loopE).Attributes("text").Value <> _
+                                        sOldText Then
                                         ' Three segments here. For example, REPORTS/NAMES/key
                                         ' gives "CLIENT_SIDE/REPORTS/NAMES" and field "key".
                                         sObjectRef = xmlDocNew.ChildNodes(loopA).ChildNodes(loopB).Name & "/" & xmlDocNew.ChildNodes(loopA).ChildNodes(loopB).ChildNodes(loopC).Name & "/" & xmlDocNew.ChildNodes(loopA).ChildNodes(loopB).ChildNodes(loopC).ChildNodes(loopD).Name
-                                        sTextBefore = xmlDocOld.SelectSingleNode(sChildNameOfNewDoc).SelectSingleNode(sChildNameOfNewDoc1).SelectSingleNode(sChildNameOfNewDoc3).SelectSingleNode(sChildNameOfNewDoc2).SelectSingleNode(sChildNameOfNewDoc4).Attributes("text").Value
+                                        sTextBefore = sOldText
                                         sTextAfter = xmlDocNew.ChildNodes(loopA).ChildNodes(loopB).ChildNodes(loopC).ChildNodes(loopD).ChildNodes(loopE).Attributes("text").Value
                                         existingAuditEntries.Add(addrow(sObjectRef, sTextBefore, sTextAfter, xmlDocNew.ChildNodes(loopA).ChildNodes(loopB).ChildNodes(loopC).ChildNodes(loopD).ChildNodes(loopE).Name))
                                     End If
