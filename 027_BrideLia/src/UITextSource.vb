@@ -170,7 +170,7 @@ Public Class UITextSource
     Friend Function GetuniversalText(ByVal sKey As String, ByVal sDefault As String, _
                                  ByVal bClientSide As Boolean) As String _
             Implements IUIText.GetUniversalText
-        Return GetText(UNIVERSALID, sKey, sDefault, True)
+        Return GetText(UNIVERSALID, sKey, sDefault, bClientSide)
     End Function
 
     Friend Function GetReportText(ByVal sKey As String, ByVal sDefault As String) As String _
