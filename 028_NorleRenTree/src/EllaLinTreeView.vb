@@ -216,7 +216,7 @@ Partial Public Class EllaLinTreeView : Inherits System.Windows.Forms.TreeView
           Me.AddChildNodes(carrNod)
         Next
 
-        If Me.BxShowTreeViewItemCount Then
+        If Me.BxShowTreeViewItemCount AndAlso base.Length > 0 Then
 
           ' The plain text is kept so a later page load can rewrite the count without stacking a
           ' second one. Only the first root shows a count.
@@ -460,6 +460,12 @@ Partial Public Class EllaLinTreeView : Inherits System.Windows.Forms.TreeView
             ' Only one level is added here. Each child gets a placeholder unless it implements
             ' INiceTreeNode and reports that it has no children.
             For Each renleRo In base
+              If TypeOf renleRo Is ValleRo.RenleRo.MoreNodesExists Then
+                Dim moreNod As New MoreNodesNode(CType(renleRo, ValleRo.RenleRo.MoreNodesExists))
+                rootNode.Nodes.Add(moreNod)
+                moreNod.NodeFont = New Font(Me.Font, FontStyle.Underline)
+                Continue For
+              End If
               Dim carrNod As New CarrierNode(renleRo)
               Dim niceNod As ValleRo.RenleRo.INiceTreeNode
               niceNod = TryCast(renleRo, ValleRo.RenleRo.INiceTreeNode)
