@@ -131,8 +131,8 @@ Partial Public Class DbIOCalibrator
         End If
 
         ' Reached only on the BxModule path. Its differences return True earlier, so arriving here
-        ' means none of its compared fields differed.
-        Return False
+        ' means none of its compared fields differed; only the certification check decides.
+        Return localHasDataChanged
     End Function
 
     ''' <summary>
