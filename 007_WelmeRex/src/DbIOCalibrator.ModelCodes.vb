@@ -450,7 +450,7 @@ Partial Public Class DbIOCalibrator
                             "CALIBRATOR", _
                             CType(calib, CalrModel).Model & "-" & calib.SerialNbr, _
                             ds.Tables(0).Rows(0)("INTERVAL").ToString() & " " & _
-                                    _dbIOQuantity.GetMeasUnitData(CInt(ds.Tables(0).Rows(0)("INTERVALUNITCODE")), connection, transaction).Symbol, _
+                                    If(IsDBNull(ds.Tables(0).Rows(0)("INTERVALUNITCODE")), "", _dbIOQuantity.GetMeasUnitData(CInt(ds.Tables(0).Rows(0)("INTERVALUNITCODE")), connection, transaction).Symbol), _
                             calib.DueCaln.DispValue.ToString & " " & _
                                     _dbIOQuantity.GetMeasUnitData(CInt(calib.DueCaln.IntervalUnit)).Symbol)
 
