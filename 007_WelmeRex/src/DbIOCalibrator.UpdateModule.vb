@@ -541,8 +541,7 @@ Partial Public Class DbIOCalibrator
     End Function
 
     ''' <summary>
-    ''' Re-points accessibility rows from curCode to nNewCode. An OleDbException is swallowed so
-    ''' the caller's transaction continues; other exceptions propagate.
+    ''' Re-points accessibility rows from curCode to nNewCode. Exceptions propagate to the caller.
     ''' </summary>
     Private Sub UpdateCalibratorModuleAccessibility(ByVal curCode As Integer, ByVal nNewCode As Integer, _
                                                    ByVal connection As IDbConnection, ByVal transaction As IDbTransaction)
@@ -553,7 +552,7 @@ Partial Public Class DbIOCalibrator
             cmdUpdateCalibratorModuleAccessibility.Parameters("OLDCODE").Value = curCode
             cmdUpdateCalibratorModuleAccessibility.ExecuteNonQuery()
         Catch ex As OleDbException
-
+            Throw
         End Try
 
     End Sub
