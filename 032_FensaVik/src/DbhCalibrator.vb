@@ -1547,7 +1547,7 @@ Public Class DbhCalibrator
     Public Shared Sub AddModRangeFromStdRange(ByVal modObj As ValleRo.RenleRo.CalModule, ByVal dataConnection As IDataConnection)
         Dim sSQL As New StringBuilder
         Dim el As IDbCommand = Nothing
-        Dim rdStdr As IDataReader
+        Dim rdStdr As IDataReader = Nothing
         Dim ninx As Integer
         Dim bFirstRecord As Boolean
 
@@ -1624,6 +1624,7 @@ Public Class DbhCalibrator
         Catch exc As OleDb.OleDbException
             Throw New ValleRo.BxInvalidOperationExeption(exc)
         Finally
+            If Not rdStdr Is Nothing AndAlso Not rdStdr.IsClosed Then rdStdr.Close()
             If Not el Is Nothing Then el.Dispose()
         End Try
     End Sub
