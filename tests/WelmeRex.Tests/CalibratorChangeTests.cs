@@ -49,5 +49,17 @@ namespace WelmeRex.Tests
 
             Assert.True(Invoke("CheckCalDataChanged", stored, calib, 7, null, null));
         }
+
+        [Fact]
+        public void NewCertificationOfAnOtherwiseUnchangedBxModuleIsSaved()
+        {
+            var module = new BxModule(3, 5) { CalibrationDate = NoDate, DueDate = NoDate };
+            module.SerialNbr = "456";
+            module.Certification = "CERT-2";
+            DataSet stored = Stored("CALIBRATORCODE", 9, "MODMODELCODE", 5, "SERNO", "456", "TRACEDOC", "CERT-1");
+            DataSet modelCache = Stored("CODE", 5, "EXTERNALMODULE", false);
+
+            Assert.True(Invoke("CheckModDataChanged", stored, 9, 5, module, null, null, modelCache));
+        }
     }
 }
