@@ -465,7 +465,7 @@ Public Class DbIOPosition
 
     ''' <summary>
     ''' Runs without a transaction. No row or a NULL value gives False. An OleDbException is written
-    ''' to the console and also gives False.
+    ''' to the console and passed on to the caller.
     ''' </summary>
     Public Function IsApproved(ByVal sPosID As String, ByVal connection As IDbConnection) As Boolean
         Dim isApprovedBit As Object
@@ -479,6 +479,7 @@ Public Class DbIOPosition
             If Not isApprovedBit Is Nothing AndAlso Not isApprovedBit Is System.DBNull.Value Then isApprovedResult = CBool(isApprovedBit)
         Catch ex As OleDbException
             System.Console.WriteLine(ex)
+            Throw
         End Try
 
         Return isApprovedResult
