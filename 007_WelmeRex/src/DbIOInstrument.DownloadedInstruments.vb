@@ -469,10 +469,6 @@ Partial Public Class DbIOInstrument
         .Parameters("JOINTSTATUS").Value = joint.JointStatus
 
         .ExecuteNonQuery()
-
-        ' retValue is set right after the insert, so the function returns True even if one of the
-        ' two accessibility steps below throws.
-        retValue = True
       End With
 
       'zakázání nápojení přístroje na pozici
@@ -480,6 +476,7 @@ Partial Public Class DbIOInstrument
 
       'zdědění nové pozice
       InheritDevicePositionAccessibility(joint.PosCode, joint.DevCode, connection, transaction)
+      retValue = True
 
     Catch ex As System.Exception
 
