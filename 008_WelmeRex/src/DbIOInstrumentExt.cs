@@ -813,7 +813,7 @@ namespace WelmeRex
                     }
                     else
                     {
-                        cmdUpdateFunction.Parameters["SWSETPOINT"].Value = (instruFunc.Output as ValtaRa.IOBlockState).SetPoint;
+                        cmdUpdateFunction.Parameters["SWSETPOINT"].Value = (instruFunc.Output as ValtaRa.IOBlockState).SetPoint.Reading;
                     }
                     cmdUpdateFunction.Parameters["SWSETACTION"].Value = (instruFunc.Output as ValtaRa.IOBlockState).SetState;
                     if ((instruFunc.Output as ValtaRa.IOBlockState).ReSetPoint.IsIllegalValue)
@@ -822,7 +822,7 @@ namespace WelmeRex
                     }
                     else
                     {
-                        cmdUpdateFunction.Parameters["SWRESETPOINT"].Value = (instruFunc.Output as ValtaRa.IOBlockState).ReSetPoint;
+                        cmdUpdateFunction.Parameters["SWRESETPOINT"].Value = (instruFunc.Output as ValtaRa.IOBlockState).ReSetPoint.Reading;
                     }
                     if (((instruFunc.Output as ValtaRa.IOBlockState).SetPoint.IsIllegalValue || (instruFunc.Output as ValtaRa.IOBlockState).ReSetPoint.IsIllegalValue))
                     {
