@@ -194,7 +194,7 @@ Partial Public Class CalibModelView
 					Caption = LangMan.GetuniversalText("delete_calibmodel", "Delete Calibrator Model") ' "Delete Calibrator Model"
 					Message = LangMan.GetDialogText("model_in_calibrator", "The selected calibrator model '%1' is having calibrator defined. It can not be deleted.", _
 					CalibModelViewData1.CalibModelObj.ToString)
-					MessageBox.Show(Message, Caption, MessageBoxButtons.OK, MessageBoxIcon.Question)
+					MessageBox.Show(Message, Caption, MessageBoxButtons.OK, MessageBoxIcon.Warning)
 					' Leaves without deleting anything.
 					Exit Try
 				End If
