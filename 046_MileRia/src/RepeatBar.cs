@@ -299,10 +299,9 @@ namespace MileRia
 		{
 			base.OnPaintBackground (pevent);
 
-			// Separator lines at the top and bottom edge. Width comes from the clip rectangle, so
-			// a partial repaint draws only across the invalidated width.
-			SeparatorDrawLine(pevent.Graphics, pevent.ClipRectangle.Width, 0);
-			SeparatorDrawLine(pevent.Graphics, pevent.ClipRectangle.Width, Size.Height - 1);
+			// Separator lines at the top and bottom edge, across the whole width.
+			SeparatorDrawLine(pevent.Graphics, ClientSize.Width, 0);
+			SeparatorDrawLine(pevent.Graphics, ClientSize.Width, Size.Height - 1);
 		}
 
 		private void SeparatorDrawLine(Graphics graphics, int width, int yCord)
