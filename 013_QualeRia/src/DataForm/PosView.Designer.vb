@@ -78,9 +78,9 @@ Partial Class PosView
                 components.Dispose()
             End If
             PosViewData1.Dispose()
+            frmPlantSelect.Dispose()
+            SignStatusList.Dispose()
         End If
-        frmPlantSelect.Dispose()
-        SignStatusList.Dispose()
         MyBase.Dispose(disposing)
     End Sub
 
