@@ -8,8 +8,8 @@ Partial Class frmPlantSelect
             If Not (components Is Nothing) Then
                 components.Dispose()
             End If
+            PlantTreeView1.Dispose()
         End If
-        PlantTreeView1.Dispose()
         MyBase.Dispose(disposing)
     End Sub
 
