@@ -17,8 +17,8 @@ Partial Class frmAccessibilitySelect
 			If components IsNot Nothing Then
 				components.Dispose()
 			End If
+			UserGroupList1.Dispose()
 		End If
-		UserGroupList1.Dispose()
 		MyBase.Dispose(disposing)
 	End Sub
 
