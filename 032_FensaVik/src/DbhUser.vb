@@ -311,7 +311,7 @@ Public Class DbhUser
                 Dim filter As String = "(&(objectClass=*)(" & ldap.LDAPSearchFilter & "=" & EscapeLdapFilterValue(userID) & "))"
                 Dim response As SearchResponse = CType(connection.SendRequest(New SearchRequest(dc, filter, System.DirectoryServices.Protocols.SearchScope.Subtree)), SearchResponse)
                 If response.Entries.Count = 0 Then Return False
-                connection.Credential = New System.Net.NetworkCredential(userID, password)
+                connection.Credential = New System.Net.NetworkCredential(If(authType = AuthType.Basic, response.Entries(0).DistinguishedName, userID), password)
                 connection.Bind()
                 Return True
             End Using
