@@ -218,7 +218,7 @@ Public Class OptMobileSecurityView
         If Not (CType(ParentForm.CancelButton, JalriZo.Button)).Focused Then
             ' Empty text passes; GetDataFromFields fills in the default. The accepted range is 0
             ' to 32767, although MaxLength limits the digits further.
-            If txtPWLength.Text.Length > 0 And (Not IsNumeric(txtPWLength.Text) Or Val(txtPWLength.Text) < 0 Or Val(txtPWLength.Text) > 32767) Then
+            If txtPWLength.Text.Length > 0 And (Not IsNumeric(txtPWLength.Text) OrElse CDbl(txtPWLength.Text) < 0 OrElse CDbl(txtPWLength.Text) > 32767) Then
                 InvalidDataMessage()
                 e.Cancel = True
             End If
@@ -226,7 +226,7 @@ Public Class OptMobileSecurityView
     End Sub
     Private Sub txtPWChangePeriod_Validating(ByVal sender As Object, ByVal e As CancelEventArgs) Handles txtPWChangePeriod.Validating
         If Not (CType(ParentForm.CancelButton, JalriZo.Button)).Focused Then
-            If txtPWChangePeriod.Text.Length > 0 And (Not IsNumeric(txtPWChangePeriod.Text) Or Val(txtPWChangePeriod.Text) < 0 Or Val(txtPWChangePeriod.Text) > 32767) Then
+            If txtPWChangePeriod.Text.Length > 0 And (Not IsNumeric(txtPWChangePeriod.Text) OrElse CDbl(txtPWChangePeriod.Text) < 0 OrElse CDbl(txtPWChangePeriod.Text) > 32767) Then
                 InvalidDataMessage()
                 e.Cancel = True
             End If
@@ -234,7 +234,7 @@ Public Class OptMobileSecurityView
     End Sub
     Private Sub txtPWChangeWarnTime_Validating(ByVal sender As Object, ByVal e As CancelEventArgs) Handles txtPWChangeWarnTime.Validating
         If Not (CType(ParentForm.CancelButton, JalriZo.Button)).Focused Then
-            If txtPWChangeWarnTime.Text.Length > 0 And (Not IsNumeric(txtPWChangeWarnTime.Text) Or Val(txtPWChangeWarnTime.Text) < 0 Or Val(txtPWChangeWarnTime.Text) > 32767) Then
+            If txtPWChangeWarnTime.Text.Length > 0 And (Not IsNumeric(txtPWChangeWarnTime.Text) OrElse CDbl(txtPWChangeWarnTime.Text) < 0 OrElse CDbl(txtPWChangeWarnTime.Text) > 32767) Then
                 InvalidDataMessage()
                 e.Cancel = True
             End If
@@ -242,7 +242,7 @@ Public Class OptMobileSecurityView
     End Sub
     Private Sub txtPWLifeCycle_Validating(ByVal sender As Object, ByVal e As CancelEventArgs) Handles txtPWLifeCycle.Validating
         If Not (CType(ParentForm.CancelButton, JalriZo.Button)).Focused Then
-            If txtPWLifeCycle.Text.Length > 0 And (Not IsNumeric(txtPWLifeCycle.Text) Or Val(txtPWLifeCycle.Text) < 0 Or Val(txtPWLifeCycle.Text) > 32767) Then
+            If txtPWLifeCycle.Text.Length > 0 And (Not IsNumeric(txtPWLifeCycle.Text) OrElse CDbl(txtPWLifeCycle.Text) < 0 OrElse CDbl(txtPWLifeCycle.Text) > 32767) Then
                 InvalidDataMessage()
                 e.Cancel = True
             End If
@@ -252,7 +252,7 @@ Public Class OptMobileSecurityView
         If Not (CType(ParentForm.CancelButton, JalriZo.Button)).Focused Then
             ' Accepts 1 to 99. Empty text passes here; GetDataFromFields then keeps the stored
             ' value for this field.
-            If txtIllegalLoginAttempts.Text.Length > 0 And (Not IsNumeric(txtIllegalLoginAttempts.Text) Or Val(txtIllegalLoginAttempts.Text) < 1 Or Val(txtIllegalLoginAttempts.Text) > 99) Then
+            If txtIllegalLoginAttempts.Text.Length > 0 And (Not IsNumeric(txtIllegalLoginAttempts.Text) OrElse CDbl(txtIllegalLoginAttempts.Text) < 1 OrElse CDbl(txtIllegalLoginAttempts.Text) > 99) Then
                 InvalidDataMessage()
                 e.Cancel = True
             End If
