@@ -188,7 +188,7 @@ Public Class OptUserSecurityView
             ' An empty entry passes here because GetDataFromFields fills in the default. The range
             ' is 0 to 32767, but MaxLength caps entries at 99 or 999. Fractional entries pass
             ' IsNumeric, and CInt later rounds them half to even, so 2.5 becomes 2.
-            If ((txtPWLength.Text.Length > 0) And ((Not IsNumeric(txtPWLength.Text)) Or (Val(txtPWLength.Text) < 0) Or (Val(txtPWLength.Text) > 32767))) Then
+            If ((txtPWLength.Text.Length > 0) And ((Not IsNumeric(txtPWLength.Text)) OrElse (CDbl(txtPWLength.Text) < 0) OrElse (CDbl(txtPWLength.Text) > 32767))) Then
                 InvalidDataMessage()
                 e.Cancel = True
             End If
@@ -197,7 +197,7 @@ Public Class OptUserSecurityView
 
     Private Sub txtPWChangePeriod_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtPWChangePeriod.Validating
         If Not CType(CType(Me.ParentForm, Form).CancelButton, JalriZo.Button).Focused Then
-            If ((txtPWChangePeriod.Text.Length > 0) And ((Not IsNumeric(txtPWChangePeriod.Text)) Or (Val(txtPWChangePeriod.Text) < 0) Or (Val(txtPWChangePeriod.Text) > 32767))) Then
+            If ((txtPWChangePeriod.Text.Length > 0) And ((Not IsNumeric(txtPWChangePeriod.Text)) OrElse (CDbl(txtPWChangePeriod.Text) < 0) OrElse (CDbl(txtPWChangePeriod.Text) > 32767))) Then
                 InvalidDataMessage()
                 e.Cancel = True
             End If
@@ -206,7 +206,7 @@ Public Class OptUserSecurityView
 
     Private Sub txtPWChangeWarnTime_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtPWChangeWarnTime.Validating
         If Not CType(CType(Me.ParentForm, Form).CancelButton, JalriZo.Button).Focused Then
-            If ((txtPWChangeWarnTime.Text.Length > 0) And ((Not IsNumeric(txtPWChangeWarnTime.Text)) Or (Val(txtPWChangeWarnTime.Text) < 0) Or (Val(txtPWChangeWarnTime.Text) > 32767))) Then
+            If ((txtPWChangeWarnTime.Text.Length > 0) And ((Not IsNumeric(txtPWChangeWarnTime.Text)) OrElse (CDbl(txtPWChangeWarnTime.Text) < 0) OrElse (CDbl(txtPWChangeWarnTime.Text) > 32767))) Then
                 InvalidDataMessage()
                 e.Cancel = True
             End If
@@ -215,7 +215,7 @@ Public Class OptUserSecurityView
 
     Private Sub txtPWLifeCycle_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtPWLifeCycle.Validating
         If Not CType(CType(Me.ParentForm, Form).CancelButton, JalriZo.Button).Focused Then
-            If ((txtPWLifeCycle.Text.Length > 0) And ((Not IsNumeric(txtPWLifeCycle.Text)) Or (Val(txtPWLifeCycle.Text) < 0) Or (Val(txtPWLifeCycle.Text) > 32767))) Then
+            If ((txtPWLifeCycle.Text.Length > 0) And ((Not IsNumeric(txtPWLifeCycle.Text)) OrElse (CDbl(txtPWLifeCycle.Text) < 0) OrElse (CDbl(txtPWLifeCycle.Text) > 32767))) Then
                 InvalidDataMessage()
                 e.Cancel = True
             End If
@@ -224,7 +224,7 @@ Public Class OptUserSecurityView
 
     Private Sub txtUEWarnTime_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtUEWarnTime.Validating
         If Not CType(CType(Me.ParentForm, Form).CancelButton, JalriZo.Button).Focused Then
-            If ((txtUEWarnTime.Text.Length > 0) And ((Not IsNumeric(txtUEWarnTime.Text)) Or (Val(txtUEWarnTime.Text) < 0) Or (Val(txtUEWarnTime.Text) > 32767))) Then
+            If ((txtUEWarnTime.Text.Length > 0) And ((Not IsNumeric(txtUEWarnTime.Text)) OrElse (CDbl(txtUEWarnTime.Text) < 0) OrElse (CDbl(txtUEWarnTime.Text) > 32767))) Then
                 InvalidDataMessage()
                 e.Cancel = True
             End If
@@ -233,7 +233,7 @@ Public Class OptUserSecurityView
 
     Private Sub txtIllegalLoginAttempts_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtIllegalLoginAttempts.Validating
         If Not CType(CType(Me.ParentForm, Form).CancelButton, JalriZo.Button).Focused Then
-            If ((txtIllegalLoginAttempts.Text.Length > 0) And ((Not IsNumeric(txtIllegalLoginAttempts.Text)) Or (Val(txtIllegalLoginAttempts.Text) < 0) Or (Val(txtIllegalLoginAttempts.Text) > 32767))) Then
+            If ((txtIllegalLoginAttempts.Text.Length > 0) And ((Not IsNumeric(txtIllegalLoginAttempts.Text)) OrElse (CDbl(txtIllegalLoginAttempts.Text) < 0) OrElse (CDbl(txtIllegalLoginAttempts.Text) > 32767))) Then
                 InvalidDataMessage()
                 e.Cancel = True
             End If
