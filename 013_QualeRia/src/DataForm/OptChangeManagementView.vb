@@ -337,7 +337,7 @@ Public Class OptChangeManagementView
     ''' </summary>
     Private Sub txtReviewPeriod_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtReviewPeriod.Validating
         If Me.txtReviewPeriod.Text.Length > 0 And (Not IsNumeric(Me.txtReviewPeriod.Text) _
-                Or Val(Me.txtReviewPeriod.Text) < 0 Or Val(Me.txtReviewPeriod.Text) > Short.MaxValue) Then
+                OrElse CDbl(Me.txtReviewPeriod.Text) < 0 OrElse CDbl(Me.txtReviewPeriod.Text) > Short.MaxValue) Then
             Dim DialogText As String = TalbedexLang.LangMan.GetuniversalText("invalid_data", "Invalid Data")
             Dim ErrorMessage As String = TalbedexLang.LangMan.GetDialogText("wrong_data", "Wrong data! The data entered in field can't be formatted to correct type.")
             MessageBox.Show(Me, ErrorMessage, DialogText, MessageBoxButtons.OK, MessageBoxIcon.Error)
