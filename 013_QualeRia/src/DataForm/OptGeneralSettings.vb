@@ -564,7 +564,7 @@ Public Class OptGeneralSettings
     ''' </summary>
     Private Sub txtMaxItemsInTrees_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtMaxItemsInTrees.KeyUp
         'check that max number don't got over 50000
-        If IsNumeric(txtMaxItemsInTrees.Text) And Val(txtMaxItemsInTrees.Text) > 50000 Then
+        If IsNumeric(txtMaxItemsInTrees.Text) AndAlso CDbl(txtMaxItemsInTrees.Text) > 50000 Then
             txtMaxItemsInTrees.Text = 50000
         End If
     End Sub
