@@ -155,7 +155,7 @@ Public Class QueryDueForCalView
         Dim myError As String
         ' Empty text passes. Otherwise the value must be numeric and between 0 and 32767
         ' (Short.MaxValue) before the unit-based date check runs.
-        If txtInterval.Text.Length > 0 And (Not IsNumeric(Me.txtInterval.Text) Or Val(txtInterval.Text) < 0 Or Val(txtInterval.Text) > Short.MaxValue) Then
+        If txtInterval.Text.Length > 0 And (Not IsNumeric(Me.txtInterval.Text) OrElse CDbl(txtInterval.Text) < 0 OrElse CDbl(txtInterval.Text) > Short.MaxValue) Then
             myError = TalbedexLang.LangMan.GetuniversalText("invalid_data", "Invalid Data")
             Dim mystring As String = TalbedexLang.LangMan.GetDialogText("wrong_data", "Wrong data! The data entered in field can't be formatted to correct type.")
             MessageBox.Show(Me, mystring, myError, MessageBoxButtons.OK, MessageBoxIcon.Error)
