@@ -290,7 +290,7 @@ Public Class CalModuleView
         Me.cboCalPeriod.SelectedItem Is Nothing OrElse _
         Not IsDate(DtCalibrationDate.Text) OrElse _
         Not IsNumeric(Me.txtCalPeriod.Text) OrElse _
-        Val(Me.txtCalPeriod.Text) < 0 OrElse Val(Me.txtCalPeriod.Text) > Short.MaxValue Then Exit Sub
+        CDbl(Me.txtCalPeriod.Text) < 0 OrElse CDbl(Me.txtCalPeriod.Text) > Short.MaxValue Then Exit Sub
 
         Dim interval As New TimeInterval(CInt(Me.txtCalPeriod.Text), CType(Me.cboCalPeriod.SelectedItem, ValleRo.RenleRo.ListObj).DbCode, CDate(DtCalibrationDate.Text))
         DtDueDate.Text = interval.EndDate.ToShortDateString
@@ -302,7 +302,7 @@ Public Class CalModuleView
         Me.cboCalPeriod.SelectedItem Is Nothing OrElse _
         Not IsDate(DtCalibrationDate.Text) OrElse _
         Not IsNumeric(Me.txtCalPeriod.Text) OrElse _
-        Val(Me.txtCalPeriod.Text) < 0 OrElse Val(Me.txtCalPeriod.Text) > Short.MaxValue Then Exit Sub
+        CDbl(Me.txtCalPeriod.Text) < 0 OrElse CDbl(Me.txtCalPeriod.Text) > Short.MaxValue Then Exit Sub
 
         Dim interval As New TimeInterval(CInt(Me.txtCalPeriod.Text), CType(Me.cboCalPeriod.SelectedItem, ValleRo.RenleRo.ListObj).DbCode, CDate(DtCalibrationDate.Text))
         DtDueDate.Text = interval.EndDate.ToShortDateString
@@ -314,7 +314,7 @@ Public Class CalModuleView
         Me.cboCalPeriod.SelectedItem Is Nothing OrElse _
         Not IsDate(DtCalibrationDate.Text) OrElse _
         Not IsNumeric(Me.txtCalPeriod.Text) OrElse _
-        Val(Me.txtCalPeriod.Text) < 0 OrElse Val(Me.txtCalPeriod.Text) > Short.MaxValue Then Exit Sub
+        CDbl(Me.txtCalPeriod.Text) < 0 OrElse CDbl(Me.txtCalPeriod.Text) > Short.MaxValue Then Exit Sub
 
         Dim interval As New TimeInterval(CInt(Me.txtCalPeriod.Text), CType(Me.cboCalPeriod.SelectedItem, ValleRo.RenleRo.ListObj).DbCode, CDate(DtCalibrationDate.Text))
         DtDueDate.Text = interval.EndDate.ToShortDateString
