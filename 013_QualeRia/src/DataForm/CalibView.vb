@@ -204,8 +204,8 @@ Namespace DataForm
                 txtCalPeriod.Text.Length = 0 OrElse _
                 Me.cboCalPeriod.SelectedItem Is Nothing OrElse _
                 Not IsDate(Me.DtCalibrationDate.Text) OrElse _
-                Not IsNumeric(Me.txtCalPeriod.Text) OrElse Val(Me.txtCalPeriod.Text) < 0 OrElse _
-                Val(Me.txtCalPeriod.Text) > Short.MaxValue Then Return
+                Not IsNumeric(Me.txtCalPeriod.Text) OrElse CDbl(Me.txtCalPeriod.Text) < 0 OrElse _
+                CDbl(Me.txtCalPeriod.Text) > Short.MaxValue Then Return
 
 
             Dim ti As ValtaRa.TimeInterval = New ValtaRa.TimeInterval(CInt(txtCalPeriod.Text), _
@@ -221,8 +221,8 @@ Namespace DataForm
                 txtCalPeriod.Text.Length = 0 OrElse _
                 Me.cboCalPeriod.SelectedItem Is Nothing OrElse _
                 Not IsDate(Me.DtCalibrationDate.Text) OrElse _
-                Not IsNumeric(Me.txtCalPeriod.Text) OrElse Val(Me.txtCalPeriod.Text) > Short.MaxValue OrElse _
-                Val(Me.txtCalPeriod.Text) < 0 Then Return
+                Not IsNumeric(Me.txtCalPeriod.Text) OrElse CDbl(Me.txtCalPeriod.Text) > Short.MaxValue OrElse _
+                CDbl(Me.txtCalPeriod.Text) < 0 Then Return
 
             Dim ti As ValtaRa.TimeInterval = New ValtaRa.TimeInterval(CInt(txtCalPeriod.Text), _
                        CType(cboCalPeriod.SelectedItem, ValleRo.RenleRo.ListObj).DbCode, _
@@ -237,8 +237,8 @@ Namespace DataForm
                 txtCalPeriod.Text.Length = 0 OrElse _
                 Me.cboCalPeriod.SelectedItem Is Nothing OrElse _
                 Not IsDate(Me.DtCalibrationDate.Text) OrElse _
-                Not IsNumeric(Me.txtCalPeriod.Text) OrElse Val(Me.txtCalPeriod.Text) < 0 OrElse _
-                Val(Me.txtCalPeriod.Text) > Short.MaxValue Then Return
+                Not IsNumeric(Me.txtCalPeriod.Text) OrElse CDbl(Me.txtCalPeriod.Text) < 0 OrElse _
+                CDbl(Me.txtCalPeriod.Text) > Short.MaxValue Then Return
 
             Dim ti As ValtaRa.TimeInterval = New ValtaRa.TimeInterval(CInt(txtCalPeriod.Text), _
                        CType(cboCalPeriod.SelectedItem, ValleRo.RenleRo.ListObj).DbCode, _
