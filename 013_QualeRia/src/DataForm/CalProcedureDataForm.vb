@@ -446,7 +446,7 @@ Partial Public Class CalProcedure
                 If Not (DtInitCalDate.Text.Length <> 0 AndAlso txtInterval.Text.Length <> 0 AndAlso
                         cboInterval.SelectedItem IsNot Nothing AndAlso
                         IsDate(DtInitCalDate.Text) AndAlso IsNumeric(txtInterval.Text) AndAlso
-                        Val(txtInterval.Text) <= 32767) OrElse (Val(txtInterval.Text) <= 0) OrElse
+                        CDbl(txtInterval.Text) <= 32767) OrElse (Val(txtInterval.Text) <= 0) OrElse
                         (CInt(txtInterval.Text) <= 0) Then
                     Exit Sub
                 End If
@@ -482,7 +482,7 @@ Partial Public Class CalProcedure
                 If Not (txtInterval.Text.Length <> 0 AndAlso Not resultDate.Equals(endDate) AndAlso
                         cboInterval.SelectedItem IsNot Nothing AndAlso
                         IsDate(resultDate) AndAlso IsNumeric(txtInterval.Text) AndAlso
-                        Val(txtInterval.Text) <= 32767) OrElse (Val(txtInterval.Text) < 0) Then
+                        CDbl(txtInterval.Text) <= 32767) OrElse (Val(txtInterval.Text) < 0) Then
                     Exit Sub
                 End If
                 ' The due date is one interval after the last calibration date and is not stepped
