@@ -442,17 +442,11 @@ Public Class EditButtonBar
                     Cursor = Cursors.Default
                     Dim caption As String = LangMan.GetuniversalText("save_failed_caption", "Saving error")
 
-                    ' Both of these error codes show the "RecordLocked" text, and the second
-                    ' uses the "access denied" caption. In every OleDb branch, edit mode and
-                    ' the open transaction are kept.
+                    ' This error code shows the "RecordLocked" text; any other shows the
+                    ' provider's own message. In every OleDb branch, edit mode and the open
+                    ' transaction are kept.
                     If ex.ErrorCode = &H80040E31 Then
 
-                        Dim msg As String = LangMan.GetDialogText("RecordLocked", "Record is locked by another user.")
-
-                        MessageBox.Show(msg, caption, MessageBoxButtons.OK, MessageBoxIcon.Error)
-                    ElseIf ex.ErrorCode = &H80040E2F Then
-
-                        caption = LangMan.GetuniversalText("access_denied", "Access denied")
                         Dim msg As String = LangMan.GetDialogText("RecordLocked", "Record is locked by another user.")
 
                         MessageBox.Show(msg, caption, MessageBoxButtons.OK, MessageBoxIcon.Error)
