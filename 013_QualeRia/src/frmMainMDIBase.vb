@@ -78,15 +78,15 @@ Public Class frmMainMDIBase
             ElseIf TypeOf t.Exception Is System.Data.OleDb.OleDbException Then
                 Dim sHeading As String
                 Dim sText As String
-                ' These two error codes produce a specific message; any other OLE DB error rolls
-                ' back a pending transaction and shows its own message.
+                ' These two error codes show a message without a rollback; any other OLE DB error
+                ' rolls back a pending transaction and shows its own message.
                 If CType(t.Exception, System.Data.OleDb.OleDbException).ErrorCode = -2147217871 Then
                     sHeading = TalbedexLang.LangMan.GetuniversalText("error_heading", "Error")
                     sText = TalbedexLang.LangMan.GetDialogText("RecordLocked", "Record is locked by another user.")
                     MessageBox.Show(sText, sHeading, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 ElseIf CType(t.Exception, System.Data.OleDb.OleDbException).ErrorCode = -2147217873 Then
-                    sHeading = TalbedexLang.LangMan.GetuniversalText("access_denied", "Access denied")
-                    sText = TalbedexLang.LangMan.GetDialogText("RecordLocked", "Record is locked by another user.")
+                    sHeading = TalbedexLang.LangMan.GetuniversalText("error_heading", "Error")
+                    sText = t.Exception.Message
                     MessageBox.Show(sText, sHeading, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Else
                     Try
