@@ -390,7 +390,7 @@ Namespace DataForm
                 .Width = txtAccessibility.Width + 3
                 .Location = New Point(PointToScreen(butAccessibility.Location).X - .Size.Width, PointToScreen(butAccessibility.Location).Y + Me.butAccessibility.Size.Height)
                 .Width += butAccessibility.Width
-                .Opacity = 40
+                .Opacity = 0.4
                 .Show()
 
                 ' The popup has no OK path of its own here; losing focus ends it.
