@@ -325,7 +325,7 @@ Partial Public Class PlantView
             ' at screen X = s, the popup spans s-363 to s+26.
             .Location = New Point(Me.PointToScreen(Me.butAccessibility.Location).X - .Size.Width, Me.PointToScreen(Me.butAccessibility.Location).Y + Me.butAccessibility.Size.Height)
             .Width += Me.butAccessibility.Width
-            .Opacity = 40
+            .Opacity = 0.4
             .Show()
         End With
         ' The popup closes as soon as it loses focus. The text is taken over only when ok is set.
