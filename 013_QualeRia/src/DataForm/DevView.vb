@@ -599,7 +599,7 @@ Partial Public Class DevView
                                   Me.PointToScreen(butAccessibility.Location).Y _
                                                                       + butAccessibility.Size.Height)
             .Width += butAccessibility.Width
-            .Opacity = 40
+            .Opacity = 0.4
             .Show()
             ' The selection is read when the popup loses focus, not when it closes.
             AddHandler frmAccessibilitySelect.Deactivate, AddressOf Me.DeactivateAccessibilityEventHandler
