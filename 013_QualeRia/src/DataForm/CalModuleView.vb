@@ -431,7 +431,7 @@ Public Class CalModuleView
             .Width = Me.txtAccessibility.Width + 3
             .Location = New Point(Me.PointToScreen(Me.butAccessibility.Location).X - .Size.Width, Me.PointToScreen(Me.butAccessibility.Location).Y + Me.butAccessibility.Size.Height)
             .Width += Me.butAccessibility.Width
-            .Opacity = 40
+            .Opacity = 0.4
             .Show()
             ' The form closes as soon as it loses focus. Its selection is applied only when ok is
             ' set.
