@@ -361,7 +361,7 @@ Partial Public Class PosView
             ' popup spans 211 to 600 in client coordinates.
             .Location = New Point(Me.PointToScreen(butPlant.Location).X - .Size.Width, Me.PointToScreen(butPlant.Location).Y + butPlant.Size.Height)
             .Width += butPlant.Width
-            .Opacity = 40 'When .40 it's about 60% transparent
+            .Opacity = 0.4 'When .40 it's about 60% transparent
             .Show()
         End With
         ' The choice is read when the popup loses focus. Each click builds a new form, so each
@@ -828,7 +828,7 @@ Partial Public Class PosView
             .Width = txtAccessibility.Width
             .Location = New Point(Me.PointToScreen(butAccessibility.Location).X - .Size.Width, Me.PointToScreen(butAccessibility.Location).Y + butAccessibility.Size.Height)
             .Width += butAccessibility.Width
-            .Opacity = 40 'When .40 it's about 60% transparent
+            .Opacity = 0.4 'When .40 it's about 60% transparent
             .Show()
         End With
         AddHandler frmAccessibilitySelect.Deactivate, AddressOf DeactivateAccessibilityEventHandler
