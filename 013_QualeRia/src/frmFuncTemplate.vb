@@ -459,8 +459,9 @@ Public Class frmFuncTemplate
         mnuClose.Enabled = Not bEdit
     End Sub
 
+    Private mywin As New Control
+
     Private Sub mnuHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHelp.Click
-        Dim mywin As New Control
         System.Windows.Forms.Help.ShowHelp(mywin, GenerateHelpFilePath(Application.StartupPath()), Me.BxHelpURL)
     End Sub
 
