@@ -285,6 +285,8 @@ Public Class EditButtonBar
         ToolBar1_ButtonClick(Me, args)
     End Sub
 
+    Private helpOwner As New Control
+
     ''' <summary>Performs expected actions for each button of toolbar.</summary>
     ''' <param name="sender">The toolbar object that fires the 'clicked' event.</param>
     ''' <param name="e">The specific arguments provided for 'clicked' events. Form these
@@ -482,10 +484,9 @@ Public Class EditButtonBar
                 End Try
 
             ElseIf button Is tbutHelp Then
-                ' A new, unparented Control serves only as the owner argument that
-                ' Help.ShowHelp requires.
-                Dim d As New Control
-                Help.ShowHelp(d, Helpers.GenerateHelpFilePath(Application.StartupPath), HelpURL)
+                ' An unparented Control, kept for the bar's life, serves only as the owner
+                ' argument that Help.ShowHelp requires.
+                Help.ShowHelp(helpOwner, Helpers.GenerateHelpFilePath(Application.StartupPath), HelpURL)
             End If
         End If
     End Sub
