@@ -478,10 +478,12 @@ Public Class frmPickLists
     '############################################################################################
 
     '##ModelId=410E7519022C
+    Private helpOwner As New Control
+
     Private Sub mnuHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHelp.Click
-        ' A throwaway Control is used as the help parent, and the help file path is built from the
-        ' startup folder.
-        Help.ShowHelp(New Control(), ValleRo.Helpers.GenerateHelpFilePath(Application.StartupPath), Me.BxHelpURL)
+        ' One Control, kept for the window's life, is used as the help parent, and the help file path
+        ' is built from the startup folder.
+        Help.ShowHelp(helpOwner, ValleRo.Helpers.GenerateHelpFilePath(Application.StartupPath), Me.BxHelpURL)
     End Sub
 
 
