@@ -519,11 +519,12 @@ Public Class frmOptions
         End If
     End Sub
 
+    ' One control per window, kept for its life, acts only as the parent for the help window.
+    Private helpOwner As New Control
+
     Private Sub mnuHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHelp.Click
 
-        ' A new control is created here only to act as the parent for the help window.
-        Dim ctrl As New Control
-        System.Windows.Forms.Help.ShowHelp(ctrl, ValleRo.Helpers.GenerateHelpFilePath(System.Windows.Forms.Application.StartupPath), "WordDocuments\theoptionswindow.htm")
+        System.Windows.Forms.Help.ShowHelp(helpOwner, ValleRo.Helpers.GenerateHelpFilePath(System.Windows.Forms.Application.StartupPath), "WordDocuments\theoptionswindow.htm")
 
     End Sub
 
