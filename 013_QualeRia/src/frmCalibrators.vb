@@ -1270,9 +1270,9 @@ Public Class frmCalibrators
         Me.butDetectCal.Enabled = (Not bEdit) AndAlso Talbedex.Session.ActionAllowed(-3502)
     End Sub
 
-    Private Sub mnuHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHelp.Click
-        Dim helpOwner As New Control
+    Private helpOwner As New Control
 
+    Private Sub mnuHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHelp.Click
         System.Windows.Forms.Help.ShowHelp(helpOwner, ValleRo.Helpers.GenerateHelpFilePath(Application.StartupPath), Me.BxHelpURL)
     End Sub
 
