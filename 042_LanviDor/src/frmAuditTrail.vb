@@ -724,6 +724,8 @@ Partial Public Class frmAuditTrail
         End If
     End Sub
 
+    Private helpOwner As New Control
+
     Private Sub ToolBar2_ButtonClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolBarButtonClickEventArgs) Handles ToolBar2.ButtonClick
 
         If e.Button Is Me.toolBarSave Then
@@ -775,7 +777,7 @@ Partial Public Class frmAuditTrail
             Close()
         Else
             If e.Button Is Me.toolbarHelp Then
-                Help.ShowHelp(New Control, Helpers.GenerateHelpFilePath(Application.StartupPath), HelpProvider1.GetHelpKeyword(Me))
+                Help.ShowHelp(helpOwner, Helpers.GenerateHelpFilePath(Application.StartupPath), HelpProvider1.GetHelpKeyword(Me))
             End If
         End If
     End Sub
