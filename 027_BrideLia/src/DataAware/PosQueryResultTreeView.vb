@@ -145,11 +145,13 @@ Public Class PosQueryResultTreeView
         separateDbConnection.Open()
 
         baseList = New ArrayList
-        baseList.AddRange(_session.DbhPosition.GetPositionsByQueryFilterAndPlant(_Query, Me.Session.User, _Filter, _PlantCriteria, separateDbConnection, Nothing, lastNodeIndex + Me.Session.AppSettings.GeneralSettings.MaxNumberOfResults))
-        currentList = baseList
-
-        separateDbConnection.Close()
-        separateDbConnection.Dispose()
+        Try
+            baseList.AddRange(_session.DbhPosition.GetPositionsByQueryFilterAndPlant(_Query, Me.Session.User, _Filter, _PlantCriteria, separateDbConnection, Nothing, lastNodeIndex + Me.Session.AppSettings.GeneralSettings.MaxNumberOfResults))
+            currentList = baseList
+        Finally
+            separateDbConnection.Close()
+            separateDbConnection.Dispose()
+        End Try
 
         Dim lastIndex As Integer = baseList.Count - 1
         ' The whole list from the first row is returned, not just the new page. For example, with
