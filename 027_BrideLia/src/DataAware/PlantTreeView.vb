@@ -133,12 +133,14 @@ Public Class PlantTreeView : Inherits TreeViewBase
             End If
         Next objctx
 
-        list.AddRange(_session.DbhPosition.GetPositionsNotLinkedToPlant(Session.User, separateDbConnection, Nothing, CInt(lastNodeIndex + Session.AppSettings.GeneralSettings.MaxNumberOfResults)))
+        Try
+            list.AddRange(_session.DbhPosition.GetPositionsNotLinkedToPlant(Session.User, separateDbConnection, Nothing, CInt(lastNodeIndex + Session.AppSettings.GeneralSettings.MaxNumberOfResults)))
 
-        currentList = list
-
-        separateDbConnection.Close()
-        separateDbConnection.Dispose()
+            currentList = list
+        Finally
+            separateDbConnection.Close()
+            separateDbConnection.Dispose()
+        End Try
 
         Dim listCount As Integer = list.Count - 1
         ' currentList refers to the same ArrayList as list. The marker therefore takes the place
