@@ -196,47 +196,50 @@ Public NotInheritable Class DevViewData
         ' The save uses Rows(0) and DEVICE(0), so the DEVICE table must hold exactly this one
         ' device.
         dataFromUI.Item("DEVICE").UpdateToDataset(dalDevice.DsDevice1)
-        If currentState = States.ADD_NEW Then
-            _session.SetForceRefresh(True)
-            If (AutoCreated) Then
-                CType(dalDevice.DsDevice1.DEVICE, System.Data.DataTable).Rows(0).Item("AUTOCREATED") = 1
-            Else
-                CType(dalDevice.DsDevice1.DEVICE, System.Data.DataTable).Rows(0).Item("AUTOCREATED") = 0
-            End If
-        End If
         Try
-            dalDevice.daDevice.Update(dalDevice.DsDevice1)
             If currentState = States.ADD_NEW Then
-                ' The new DEVCODE is assigned by the database. It is read on the same connection
-                ' and transaction, and the dataset is refilled so row 0 carries it for the Dev
-                ' object built below.
-                Dim lastDevCode As Integer = Helpers.GetCodeForLastAddedRecord("DEVICE", "DEVCODE", _session.DbConnection, _session.DbTransaction)
-                dalDevice.DsDevice1.Clear()
-                dalDevice.daDevice.SelectCommand.Parameters("DEVCODE").Value = lastDevCode
-                dalDevice.daDevice.Fill(dalDevice.DsDevice1, "DEVICE")
+                _session.SetForceRefresh(True)
+                If (AutoCreated) Then
+                    CType(dalDevice.DsDevice1.DEVICE, System.Data.DataTable).Rows(0).Item("AUTOCREATED") = 1
+                Else
+                    CType(dalDevice.DsDevice1.DEVICE, System.Data.DataTable).Rows(0).Item("AUTOCREATED") = 0
+                End If
             End If
-        Catch ex As Exception
-            Throw ex
+            Try
+                dalDevice.daDevice.Update(dalDevice.DsDevice1)
+                If currentState = States.ADD_NEW Then
+                    ' The new DEVCODE is assigned by the database. It is read on the same connection
+                    ' and transaction, and the dataset is refilled so row 0 carries it for the Dev
+                    ' object built below.
+                    Dim lastDevCode As Integer = Helpers.GetCodeForLastAddedRecord("DEVICE", "DEVCODE", _session.DbConnection, _session.DbTransaction)
+                    dalDevice.DsDevice1.Clear()
+                    dalDevice.daDevice.SelectCommand.Parameters("DEVCODE").Value = lastDevCode
+                    dalDevice.daDevice.Fill(dalDevice.DsDevice1, "DEVICE")
+                End If
+            Catch ex As Exception
+                Throw ex
+            End Try
+            ' After an add, DevObj points at the new record. The activation update and the audit entry
+            ' below both read DevObj.
+            _bxBaseObj = New ValleRo.RenleRo.Dev(dalDevice.DsDevice1.DEVICE(0).DEVID, dalDevice.DsDevice1.DEVICE(0).DEVCODE)
+            If _bActiveChanged Then
+                ' _bActiveChanged is set only through UpdateProcedureActivation, so the caller must
+                ' report an ISACTIVE change before saving.
+                Me.Session.DbhCalProcedure.UpdateProcedureActivation(Nothing, dalDevice.DsDevice1.DEVICE(0).ISACTIVE, DevObj.DevCode)
+            End If
+            ' In wizard mode the open tree views are not told about the change.
+            If Not Me.Wizarded Then
+                _session.SignalUpdateTo(GetType(PosQueryResultTreeView))
+                _session.SignalUpdateTo(GetType(DevQueryResultTreeView))
+                _session.SignalUpdateTo(GetType(PlantTreeView))
+                _session.SignalUpdateTo(GetType(SetContentsTreeView))
+                _session.SignalUpdateTo(GetType(WorkOrderTreeView))
+            End If
+        Finally
+            If currentState = States.ADD_NEW Then _session.SetForceRefresh(False)
         End Try
-        ' After an add, DevObj points at the new record. The activation update and the audit entry
-        ' below both read DevObj.
-        _bxBaseObj = New ValleRo.RenleRo.Dev(dalDevice.DsDevice1.DEVICE(0).DEVID, dalDevice.DsDevice1.DEVICE(0).DEVCODE)
-        If _bActiveChanged Then
-            ' _bActiveChanged is set only through UpdateProcedureActivation, so the caller must
-            ' report an ISACTIVE change before saving.
-            Me.Session.DbhCalProcedure.UpdateProcedureActivation(Nothing, dalDevice.DsDevice1.DEVICE(0).ISACTIVE, DevObj.DevCode)
-        End If
-        ' In wizard mode the open tree views are not told about the change.
-        If Not Me.Wizarded Then
-            _session.SignalUpdateTo(GetType(PosQueryResultTreeView))
-            _session.SignalUpdateTo(GetType(DevQueryResultTreeView))
-            _session.SignalUpdateTo(GetType(PlantTreeView))
-            _session.SignalUpdateTo(GetType(SetContentsTreeView))
-            _session.SignalUpdateTo(GetType(WorkOrderTreeView))
-        End If
 
         If currentState = States.ADD_NEW Then
-            _session.SetForceRefresh(False)
             ' Only a creation is audited here. Later changes are not logged by this method.
             If Me.Session.AppSettings.AuditTrail.Enabled Then
                 _session.DbhAuditTrail.ProcessAuditTrailLog(Me.Session.DbhAuditTrail.GetFriendlyObjectName(Me.DevObj), Me.GetObjectKeyFieldValue, Me.Session.User.DbCode, "", Me.Session.UIText.GetuniversalText("CREATED", "Created"), "", "", "", "", "", False, 0, False)
