@@ -556,116 +556,119 @@ Namespace DataAware
 
 
             Try
-                dalprocedure.daProcedure.Update(dalprocedure.DsProcedure1)
-
-                ' The database generates the new CODE, so it is read back as the last added record
-                ' within the same transaction. The dataset is then refilled with that one row, and
-                ' everything below treats row 0 as the saved procedure.
-                If currentState = States.ADD_NEW Then
-                    ' Force refresh stays on until the end of this method.
-                    _session.SetForceRefresh(True)
-                    Dim lastAddedCode As Integer = Helpers.GetCodeForLastAddedRecord("CALPROCEDURE", "CODE", Me._session.DbConnection, Me._session.DbTransaction)
-                    dalprocedure.DsProcedure1.Clear()
-                    dalprocedure.daProcedure.SelectCommand.Parameters("CODE").Value = lastAddedCode
-                    dalprocedure.daProcedure.Fill(dalprocedure.DsProcedure1, "CALPROCEDURE")
-                End If
-            Catch ex As Exception
-                Throw ex
-            End Try
-
-            'recreate the object
-            _bxBaseObj = New CalProcedure(dalprocedure.DsProcedure1.CALPROCEDURE(0).NAME, dalprocedure.DsProcedure1.CALPROCEDURE(0).CODE)
-
-            'write data to function calnprocedure table
-            If currentState = States.EDIT Then
-                ' Copies the edit into the procedure linked to the same function. That procedure
-                ' is found by the name this one had before the save. A DBConcurrencyException from
-                ' that update is ignored; any other exception is rethrown.
                 Try
-                    Dim ownerFunc2 As ValleRo.RenleRo.Base = Me.Session.DbhFunction.GetFuncOwner(OwnerFuncCode)
-                    Dim linkedProcCode As Object
+                    dalprocedure.daProcedure.Update(dalprocedure.DsProcedure1)
 
-                    If TypeOf ownerFunc2 Is ValleRo.RenleRo.Pos Then
-                        linkedProcCode = _session.DbhFunction.GetLinkedFuncProcedureCode(True, CInt(OwnerFuncCode), procName)
-                    Else
-                        linkedProcCode = _session.DbhFunction.GetLinkedFuncProcedureCode(False, CInt(OwnerFuncCode), procName)
+                    ' The database generates the new CODE, so it is read back as the last added record
+                    ' within the same transaction. The dataset is then refilled with that one row, and
+                    ' everything below treats row 0 as the saved procedure.
+                    If currentState = States.ADD_NEW Then
+                        ' Force refresh stays on until the end of this method.
+                        _session.SetForceRefresh(True)
+                        Dim lastAddedCode As Integer = Helpers.GetCodeForLastAddedRecord("CALPROCEDURE", "CODE", Me._session.DbConnection, Me._session.DbTransaction)
+                        dalprocedure.DsProcedure1.Clear()
+                        dalprocedure.daProcedure.SelectCommand.Parameters("CODE").Value = lastAddedCode
+                        dalprocedure.daProcedure.Fill(dalprocedure.DsProcedure1, "CALPROCEDURE")
                     End If
-
-                    If linkedProcCode IsNot Nothing Then
-
-                        Dim LinkedListDs As New DataSet, LinkedListDa As New OleDb.OleDbDataAdapter
-                        Dim i As Integer
-                        With LinkedListDa
-                            ' The code goes through CInt, so only an integer ends up in the SQL
-                            ' text. The command runs on the session's connection and transaction,
-                            ' so it takes part in the same transaction as the save above.
-                            .SelectCommand = New OleDb.OleDbCommand( _
-                             "SELECT * FROM CALPROCEDURE WHERE (CODE = " & CInt(linkedProcCode) & ")", _session.DbConnection, _session.DbTransaction)
-
-                            .Fill(LinkedListDs, "CALPROCEDURE")
-                        End With
-                        ' Copies this procedure's row into the linked procedure's row by column
-                        ' position, starting at index 2, so columns 0 and 1 are never copied and
-                        ' both tables must list their columns in the same order. A column is
-                        ' copied only when the procedure table has more than i columns. If the
-                        ' select finds no row, Rows(0) throws and the exception is rethrown below.
-                        For i = 2 To LinkedListDs.Tables("CALPROCEDURE").Columns.Count - 1
-                            'To avoid copying from the PK field
-                            If i <> 26 Then
-                                If dalprocedure.DsProcedure1.CALPROCEDURE.Columns.Count > i Then
-                                    LinkedListDs.Tables("CALPROCEDURE").Rows(0).Item(i) = dalprocedure.DsProcedure1.CALPROCEDURE(0)(i)
-                                End If
-                            End If
-                        Next
-                        Dim LinkedListCb As OleDb.OleDbCommandBuilder
-                        ' The command builder derives the UPDATE from the SELECT * above, which
-                        ' needs the table's primary key in the result set.
-                        LinkedListCb = New OleDb.OleDbCommandBuilder(LinkedListDa)
-                        LinkedListDa.Update(LinkedListDs, "CALPROCEDURE")
-                    End If
-                Catch dbcEx As System.Data.DBConcurrencyException
                 Catch ex As Exception
                     Throw ex
                 End Try
-            End If
 
-            ' Handle references for the owning function.
-            If currentState = States.ADD_NEW Then
-                If _ownerFuncCode IsNot Nothing Then
-                    DbhGeneral.SetFieldInTable(CalProcedureObj.DbCode, _ownerFuncCode, "CALPROCEDURE", _
-                        "FUNCCODE", "CODE", Me.Session)
+                'recreate the object
+                _bxBaseObj = New CalProcedure(dalprocedure.DsProcedure1.CALPROCEDURE(0).NAME, dalprocedure.DsProcedure1.CALPROCEDURE(0).CODE)
+
+                'write data to function calnprocedure table
+                If currentState = States.EDIT Then
+                    ' Copies the edit into the procedure linked to the same function. That procedure
+                    ' is found by the name this one had before the save. A DBConcurrencyException from
+                    ' that update is ignored; any other exception is rethrown.
+                    Try
+                        Dim ownerFunc2 As ValleRo.RenleRo.Base = Me.Session.DbhFunction.GetFuncOwner(OwnerFuncCode)
+                        Dim linkedProcCode As Object
+
+                        If TypeOf ownerFunc2 Is ValleRo.RenleRo.Pos Then
+                            linkedProcCode = _session.DbhFunction.GetLinkedFuncProcedureCode(True, CInt(OwnerFuncCode), procName)
+                        Else
+                            linkedProcCode = _session.DbhFunction.GetLinkedFuncProcedureCode(False, CInt(OwnerFuncCode), procName)
+                        End If
+
+                        If linkedProcCode IsNot Nothing Then
+
+                            Dim LinkedListDs As New DataSet, LinkedListDa As New OleDb.OleDbDataAdapter
+                            Dim i As Integer
+                            With LinkedListDa
+                                ' The code goes through CInt, so only an integer ends up in the SQL
+                                ' text. The command runs on the session's connection and transaction,
+                                ' so it takes part in the same transaction as the save above.
+                                .SelectCommand = New OleDb.OleDbCommand( _
+                                 "SELECT * FROM CALPROCEDURE WHERE (CODE = " & CInt(linkedProcCode) & ")", _session.DbConnection, _session.DbTransaction)
+
+                                .Fill(LinkedListDs, "CALPROCEDURE")
+                            End With
+                            ' Copies this procedure's row into the linked procedure's row by column
+                            ' position, starting at index 2, so columns 0 and 1 are never copied and
+                            ' both tables must list their columns in the same order. A column is
+                            ' copied only when the procedure table has more than i columns. If the
+                            ' select finds no row, Rows(0) throws and the exception is rethrown below.
+                            For i = 2 To LinkedListDs.Tables("CALPROCEDURE").Columns.Count - 1
+                                'To avoid copying from the PK field
+                                If i <> 26 Then
+                                    If dalprocedure.DsProcedure1.CALPROCEDURE.Columns.Count > i Then
+                                        LinkedListDs.Tables("CALPROCEDURE").Rows(0).Item(i) = dalprocedure.DsProcedure1.CALPROCEDURE(0)(i)
+                                    End If
+                                End If
+                            Next
+                            Dim LinkedListCb As OleDb.OleDbCommandBuilder
+                            ' The command builder derives the UPDATE from the SELECT * above, which
+                            ' needs the table's primary key in the result set.
+                            LinkedListCb = New OleDb.OleDbCommandBuilder(LinkedListDa)
+                            LinkedListDa.Update(LinkedListDs, "CALPROCEDURE")
+                        End If
+                    Catch dbcEx As System.Data.DBConcurrencyException
+                    Catch ex As Exception
+                        Throw ex
+                    End Try
                 End If
 
-                If Me.Session.AppSettings.AuditTrail.Enabled Then
-                    ' When the owning function's TEMPLATE field reads "1", the entry is logged
-                    ' under the procedure template object name, otherwise under the procedure's
-                    ' own name. Every audit entry in this class follows the same rule.
-                    If DbhGeneral.GetValueWhereX(_ownerFuncCode, "TEMPLATE", "FUNC", "FUNCCODE", Me.Session) = "1" Then
-                        Me._session.DbhAuditTrail.ProcessAuditTrailLog(Me.Session.DbhAuditTrail.GetFriendlyObjectName("PROCEDURETEMPLATE"), GetObjectKeyFieldValue(), Me.Session.User.DbCode, "", Me.Session.UIText.GetuniversalText("CREATED", _
-                                   "Created"), "", "", "", "", "")
-                    Else
-                        Me._session.DbhAuditTrail.ProcessAuditTrailLog(Me.Session.DbhAuditTrail.GetFriendlyObjectName(CalProcedureObj), GetObjectKeyFieldValue(), Me.Session.User.DbCode, "", Me.Session.UIText.GetuniversalText("CREATED", _
-                                   "Created"), "", "", "", "", "")
+                ' Handle references for the owning function.
+                If currentState = States.ADD_NEW Then
+                    If _ownerFuncCode IsNot Nothing Then
+                        DbhGeneral.SetFieldInTable(CalProcedureObj.DbCode, _ownerFuncCode, "CALPROCEDURE", _
+                            "FUNCCODE", "CODE", Me.Session)
                     End If
+
+                    If Me.Session.AppSettings.AuditTrail.Enabled Then
+                        ' When the owning function's TEMPLATE field reads "1", the entry is logged
+                        ' under the procedure template object name, otherwise under the procedure's
+                        ' own name. Every audit entry in this class follows the same rule.
+                        If DbhGeneral.GetValueWhereX(_ownerFuncCode, "TEMPLATE", "FUNC", "FUNCCODE", Me.Session) = "1" Then
+                            Me._session.DbhAuditTrail.ProcessAuditTrailLog(Me.Session.DbhAuditTrail.GetFriendlyObjectName("PROCEDURETEMPLATE"), GetObjectKeyFieldValue(), Me.Session.User.DbCode, "", Me.Session.UIText.GetuniversalText("CREATED", _
+                                       "Created"), "", "", "", "", "")
+                        Else
+                            Me._session.DbhAuditTrail.ProcessAuditTrailLog(Me.Session.DbhAuditTrail.GetFriendlyObjectName(CalProcedureObj), GetObjectKeyFieldValue(), Me.Session.User.DbCode, "", Me.Session.UIText.GetuniversalText("CREATED", _
+                                       "Created"), "", "", "", "", "")
+                        End If
+                    End If
+
+                Else
+
                 End If
 
-            Else
+                ' Saves made from the wizard send no tree refresh signals.
+                If Not Me.Wizarded Then
+                    ' Notify others that the tree structure might have changed
+                    _session.SignalUpdateTo(GetType(PosQueryResultTreeView))
+                    _session.SignalUpdateTo(GetType(DevQueryResultTreeView))
+                    _session.SignalUpdateTo(GetType(PlantTreeView))
+                    _session.SignalUpdateTo(GetType(SetContentsTreeView))
+                    _session.SignalUpdateTo(GetType(WorkOrderTreeView))
+                End If
 
-            End If
-
-            ' Saves made from the wizard send no tree refresh signals.
-            If Not Me.Wizarded Then
-                ' Notify others that the tree structure might have changed
-                _session.SignalUpdateTo(GetType(PosQueryResultTreeView))
-                _session.SignalUpdateTo(GetType(DevQueryResultTreeView))
-                _session.SignalUpdateTo(GetType(PlantTreeView))
-                _session.SignalUpdateTo(GetType(SetContentsTreeView))
-                _session.SignalUpdateTo(GetType(WorkOrderTreeView))
-            End If
-
-            If currentState = States.ADD_NEW Then
-                _session.SetForceRefresh(False)
-            End If
+            Finally
+                If currentState = States.ADD_NEW Then
+                    _session.SetForceRefresh(False)
+                End If
+            End Try
         End Sub
 #End Region
 
