@@ -1000,6 +1000,10 @@ Public NotInheritable Class ModelViewData
     For Each tree In Me._session.GetObjList(GetType(ManufModelTreeView))
       tree.SignalUpdate()
     Next
+    Dim list As ModelManufList
+    For Each list In Me._session.GetObjList(GetType(ModelManufList))
+      list.SignalUpdate()
+    Next
   End Sub
 
   Public Function IsCurrentModelLinks(ByVal model As ValleRo.RenleRo.ListObj) As Integer
