@@ -222,7 +222,8 @@ Public NotInheritable Class CalibModelViewData
 #Region " Delete "
     ''' <summary>
     ''' Does nothing when no model is loaded. The audit entry is written before the delete.
-    ''' Afterwards, open manufacturer and model tree views are told to refresh.
+    ''' Afterwards, open manufacturer and model tree views and calibrator model lists are told
+    ''' to refresh.
     ''' </summary>
     Public Sub Delete() Implements ValleRo.IDeletable.Delete
         If Not Me.CalibModelObj Is Nothing Then
@@ -235,6 +236,9 @@ Public NotInheritable Class CalibModelViewData
 
             dalCalibModel.DeleteCalibratorModel(Me.CalibModelObj, Me._session)
             For Each listobj As ManufModelTreeView In _session.GetObjList(GetType(ManufModelTreeView))
+                listobj.SignalUpdate()
+            Next
+            For Each listobj As CalModelManufList In _session.GetObjList(GetType(CalModelManufList))
                 listobj.SignalUpdate()
             Next
         End If
