@@ -253,6 +253,9 @@ Namespace DataAware
                 For Each OMClist In _session.GetObjList(GetType(ManufModelTreeView))
                     OMClist.SignalUpdate()
                 Next
+                For Each list As CalModuleModelList In _session.GetObjList(GetType(CalModuleModelList))
+                    list.SignalUpdate()
+                Next
 
             End If
         End Sub
