@@ -854,15 +854,16 @@ Namespace DataAware
         ''' </summary>
         Public Function GetFunctionTemplateData(ByVal funccode As Integer) As TableDataCollection
             ' Add a new DAL object for holding the recordset
-            Dim funcdependant As New dalFunction
-            funcdependant.SetDbParameters(Session)
-            With funcdependant.daFunction
-                '' The select command should already be set to return a collection including the desired record
-                .SelectCommand.Parameters("FUNCCODE").Value = funccode
-                .Fill(funcdependant.DsFunction1, "FUNC")
-            End With
-            ' Return TableDataCollection of recordset
-            Return New TableDataCollection(funcdependant.DsFunction1)
+            Using funcdependant As New dalFunction
+                funcdependant.SetDbParameters(Session)
+                With funcdependant.daFunction
+                    '' The select command should already be set to return a collection including the desired record
+                    .SelectCommand.Parameters("FUNCCODE").Value = funccode
+                    .Fill(funcdependant.DsFunction1, "FUNC")
+                End With
+                ' Return TableDataCollection of recordset
+                Return New TableDataCollection(funcdependant.DsFunction1)
+            End Using
         End Function
 
 #End Region
