@@ -187,15 +187,16 @@ Namespace DataAware
         Public Function GetEntityTemplateData(ByVal EntCode As Integer) As TableDataCollection
             ' Uses its own dalEntityBlock, so the form's dataset is not affected. Parameters are
             ' set from the session before the adapter is used.
-            Dim local As New dalEntityBlock
-            Dim cmdr As OleDb.OleDbDataAdapter
-            local.SetDbParameters(Me.Session)
-            cmdr = local.daEntityBlock
+            Using local As New dalEntityBlock
+                Dim cmdr As OleDb.OleDbDataAdapter
+                local.SetDbParameters(Me.Session)
+                cmdr = local.daEntityBlock
 
-            cmdr.SelectCommand.Parameters("CODE").Value = EntCode
-            cmdr.Fill(local.DsEntityBlock1, "ENTITY")
-            cmdr = Nothing
-            Return New TableDataCollection(local.DsEntityBlock1)
+                cmdr.SelectCommand.Parameters("CODE").Value = EntCode
+                cmdr.Fill(local.DsEntityBlock1, "ENTITY")
+                cmdr = Nothing
+                Return New TableDataCollection(local.DsEntityBlock1)
+            End Using
         End Function
 
         Protected Overrides Sub ExecuteQuery(ByVal currentState As DataFormBase.States)
