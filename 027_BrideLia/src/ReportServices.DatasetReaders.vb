@@ -34,10 +34,10 @@ Partial Public Class ReportServices
         ' An empty array returns sList unchanged.
         If sListArray.Count > 0 Then
             For Each c In sListArray
-                ' An item is skipped when its text already occurs anywhere in sList as a
-                ' substring, unless bShowAll is set. Example: sList "A" and items {"A", "B"}
-                ' give "A; B". With bShowAll they give "A; A; B".
-                If ((bShowAll = False And InStr(sList, c) = 0) Or bShowAll) Then
+                ' An empty item, or one already in sList as a whole entry, is skipped unless
+                ' bShowAll is set. Example: sList "A" and items {"A", "B"} give "A; B". With
+                ' bShowAll they give "A; A; B". "M1" after "M1 : 42" is still added.
+                If ((bShowAll = False And c <> "" And InStr("; " & sList & "; ", "; " & c & "; ") = 0) Or bShowAll) Then
                     If sList.Length > 0 Then sList += "; "
                     sList += c
                 End If
