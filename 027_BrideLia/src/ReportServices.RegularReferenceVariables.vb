@@ -174,10 +174,9 @@ Partial Public Class ReportServices
 					If calibrator_model_serno.Length > 0 Then
 						If Not alCAL_CALIBRATOR_MODEL_SERNO.Contains(calibrator_model_serno) Then
 							' A calibrator already listed for an earlier test point is skipped,
-							' together with its dates and interval. InStr is a substring test, so
-							' a label contained in a longer label that is already listed also
-							' counts as present.
-							If InStr(sAll_Calibrators, calibrator_model_serno) = 0 Then
+							' together with its dates and interval. Whole labels between "; "
+							' separators are compared, so "M1" after "M1 : 42" is still listed.
+							If InStr("; " & sAll_Calibrators & "; ", "; " & calibrator_model_serno & "; ") = 0 Then
 
 								alCAL_CALIBRATOR_MODEL_SERNO.Add(calibrator_model_serno)
 
@@ -232,7 +231,7 @@ Partial Public Class ReportServices
 
 					If module_model_serno.Length > 0 Then
 						If Not alMOD_CALIBRATOR_MODEL_SERNO.Contains(module_model_serno) Then
-							If InStr(sAll_Measurement_Modules, module_model_serno) = 0 Then
+							If InStr("; " & sAll_Measurement_Modules & "; ", "; " & module_model_serno & "; ") = 0 Then
 
 								alMOD_CALIBRATOR_MODEL_SERNO.Add(module_model_serno)
 
