@@ -305,10 +305,9 @@ Partial Public Class ReportServices
 				sAll_Manufacturers = MakeListFromArray(alCAL_MANUFACTURERS, sAll_Manufacturers)
 
 				For Each tempRecObj As BxData.RecordObj In alCAL_All_DocumentLinks
-					' Builds a "; "-separated list and skips any value already contained in it.
-					' For example, "A", "B", "A" gives "A; B". Because InStr matches substrings, a
-					' value inside a longer listed value is also skipped.
-					If InStr(sCAL_All_DocumentLinks, tempRecObj.Value.ToString()) = 0 Then
+					' Builds a "; "-separated list and skips any value already in it as a whole
+					' entry. For example, "A", "B", "A" gives "A; B".
+					If InStr("; " & sCAL_All_DocumentLinks & "; ", "; " & tempRecObj.Value.ToString() & "; ") = 0 Then
 						If sCAL_All_DocumentLinks.Length > 0 Then
 							sCAL_All_DocumentLinks = sCAL_All_DocumentLinks & "; "
 						End If
@@ -331,7 +330,7 @@ Partial Public Class ReportServices
 				sAll_Manufacturers_MODULE = MakeListFromArray(alMOD_MANUFACTURERS, sAll_Manufacturers_MODULE)
 
 				For Each tempRecObj As BxData.RecordObj In alMOD_All_DocumentLinks
-					If InStr(sMOD_All_DocumentLinks, tempRecObj.Value.ToString()) = 0 Then
+					If InStr("; " & sMOD_All_DocumentLinks & "; ", "; " & tempRecObj.Value.ToString() & "; ") = 0 Then
 						If sMOD_All_DocumentLinks.Length > 0 Then
 							sMOD_All_DocumentLinks = sMOD_All_DocumentLinks & "; "
 						End If
