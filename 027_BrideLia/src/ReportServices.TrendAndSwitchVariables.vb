@@ -306,8 +306,8 @@ Partial Public Class ReportServices : Inherits Component : Implements ValleRo.IR
                     End If
 
                     ' This runs once per row for every calibrator code gathered so far at this
-                    ' switch point, so the same links are added repeatedly. The substring check at
-                    ' join time drops the repeats.
+                    ' switch point, so the same links are added repeatedly. The check at join time
+                    ' drops the repeats.
                     For Each iCalibratorCode As Integer In alDischargeCalibratorCodes
                         ' sIsSetPoint prefixes the field name, giving "SETCAL_DOCUMENTLINKXML" or
                         ' "RESETCAL_DOCUMENTLINKXML".
@@ -329,10 +329,10 @@ Partial Public Class ReportServices : Inherits Component : Implements ValleRo.IR
                 sTraceDocNumber = MakeListFromArray(alDischargeCalDocNumber, sTraceDocNumber, False)
                 sManufacturer = MakeListFromArray(alDischargeCalManufacturer, sManufacturer, False)
                 sCalIntervalList = MakeListFromArray(alDischargeCalInterval, sCalIntervalList, _bShowAllReferenceDates)
-                ' Links are joined with "; " and skipped when their text already appears anywhere
-                ' in the accumulated string.
+                ' Links are joined with "; " and skipped when the whole link is already in the
+                ' accumulated string.
                 For Each DocumentLink As Object In alDischargeDocumentLinks
-                    If (InStr(sAdditionalDocuments, CType(DocumentLink, ValleRo.BxData.RecordObj).Value.ToString) = 0) Then
+                    If (InStr("; " & sAdditionalDocuments & "; ", "; " & CType(DocumentLink, ValleRo.BxData.RecordObj).Value.ToString & "; ") = 0) Then
                         If (sAdditionalDocuments.Length > 0) Then
                             sAdditionalDocuments += "; "
                         End If
@@ -348,9 +348,9 @@ Partial Public Class ReportServices : Inherits Component : Implements ValleRo.IR
                 sModuleAdditionalDocuments = MakeListFromArray(alDischargeModuleCalManufacturer, sModuleAdditionalDocuments, False)
                 sModuleIntervalList = MakeListFromArray(alDischargeModuleInterval, sModuleIntervalList, _bShowAllReferenceDates)
                 ' Module document links go into sConnectorList with the same "; " join and
-                ' substring check.
+                ' whole-link check.
                 For Each SwitchModuleDocumentLink As Object In alDischargeModuleDocumentLinks
-                    If (InStr(sConnectorList, CType(SwitchModuleDocumentLink, ValleRo.BxData.RecordObj).Value.ToString) = 0) Then
+                    If (InStr("; " & sConnectorList & "; ", "; " & CType(SwitchModuleDocumentLink, ValleRo.BxData.RecordObj).Value.ToString & "; ") = 0) Then
                         If (sConnectorList.Length > 0) Then
                             sConnectorList += "; "
                         End If
