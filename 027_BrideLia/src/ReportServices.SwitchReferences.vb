@@ -475,10 +475,10 @@ Partial Public Class ReportServices
                 notesSet = MakeListFromArray(noteArray, notesSet, False)
 
                 ' Links are joined with "; " and kept once each. The check is a case-sensitive
-                ' substring search, not an exact match. A link whose text is already contained
-                ' in an earlier one is skipped, so "doc1" after "doc12" is dropped.
+                ' search for the whole link between "; " separators, so "doc1" after "doc12" is
+                ' still added.
                 For Each linkRecord As RecordObj In calDocumentLinkArray
-                    If InStr(calDocumentLinkSet, linkRecord.Value.ToString(), CompareMethod.Binary) = 0 Then
+                    If InStr("; " & calDocumentLinkSet & "; ", "; " & linkRecord.Value.ToString() & "; ", CompareMethod.Binary) = 0 Then
                         ' The separator goes only between entries, so one link gives plain
                         ' text with no leading "; ".
                         If calDocumentLinkSet.Length > 0 Then
@@ -512,10 +512,10 @@ Partial Public Class ReportServices
                 'module building
                 moduleUncertaintySet = MakeListFromArray(moduleUncertaintyArray, moduleUncertaintySet, False)
 
-                ' This is the same substring-based dedup and "; " joining as for calibrator
+                ' This is the same whole-link dedup and "; " joining as for calibrator
                 ' links. Entries are held as Object here and need the cast to RecordObj.
                 For Each linkRecord As Object In dehumidDocumentLinkArray
-                    If InStr(dehumidDocumentLinkSet, CType(linkRecord, RecordObj).Value.ToString(), CompareMethod.Binary) = 0 Then
+                    If InStr("; " & dehumidDocumentLinkSet & "; ", "; " & CType(linkRecord, RecordObj).Value.ToString() & "; ", CompareMethod.Binary) = 0 Then
                         If dehumidDocumentLinkSet.Length > 0 Then
                             dehumidDocumentLinkSet += "; "
                         End If
