@@ -664,7 +664,7 @@ Partial Public Class ReportServices
 
         ' A reader exists only when _bSwitch is on. It is closed here, after both Try blocks,
         ' so it stays open while the records are built.
-        If _bSwitch = True Then
+        If _bSwitch = True AndAlso dataReader IsNot Nothing Then
             If dataReader.IsClosed = False Then
                 dataReader.Close()
             End If
