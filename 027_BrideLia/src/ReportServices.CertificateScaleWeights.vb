@@ -222,10 +222,10 @@ Partial Public Class ReportServices
             stSetManufactur = MakeListFromArray(lstw_setmanu, stSetManufactur, False)
 
             ' Certificate numbers are joined with "; " in first-seen order; a number already
-            ' contained in the joined text is not added again.
+            ' in the joined text as a whole entry is not added again.
             For Each doclink In lstw_certrefers
                 'list of unique certificate serial numbers
-                If InStr(stCalCert, CType(doclink, ValleRo.BxData.RecordObj).Value.ToString) = 0 Then
+                If InStr("; " & stCalCert & "; ", "; " & CType(doclink, ValleRo.BxData.RecordObj).Value.ToString & "; ") = 0 Then
                     If stCalCert.Length > 0 Then
                         stCalCert = stCalCert & "; "
                     End If
@@ -242,7 +242,7 @@ Partial Public Class ReportServices
 
             'list of unique weight certificate serial numbers
             For Each weightsdoc In lstw_weightsdoclinks
-                If InStr(stWeightsCertDoc, CType(weightsdoc, ValleRo.BxData.RecordObj).Value.ToString) = 0 Then
+                If InStr("; " & stWeightsCertDoc & "; ", "; " & CType(weightsdoc, ValleRo.BxData.RecordObj).Value.ToString & "; ") = 0 Then
                     If stWeightsCertDoc.Length > 0 Then
                         stWeightsCertDoc = stWeightsCertDoc & "; "
                     End If
