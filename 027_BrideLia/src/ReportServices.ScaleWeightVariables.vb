@@ -141,10 +141,10 @@ Partial Public Class ReportServices
                     End If
                     ' The set is skipped if it was already seen at this point, or if it
                     ' already appears in the text built from earlier points and repeats. The
-                    ' text check is a substring match.
+                    ' text check compares whole entries between "; " separators.
                     If strWeightSet.Length > 0 _
                        AndAlso slWISM.Contains(strWeightSet) = False _
-                       AndAlso InStr(strWISM, strWeightSet) = 0 Then
+                       AndAlso InStr("; " & strWISM & "; ", "; " & strWeightSet & "; ") = 0 Then
                         slWISM.Add(strWeightSet)
                         ' Dates and the interval are only added when the set name is new.
                         ' IsDate guards CDate against values that are not dates.
@@ -179,7 +179,7 @@ Partial Public Class ReportServices
                     ' Single weights follow the same rules as the sets above.
                     If strWeight.Length > 0 _
                        AndAlso slWSM.Contains(strWeight) = False _
-                       AndAlso InStr(strWSM, strWeight) = 0 Then
+                       AndAlso InStr("; " & strWSM & "; ", "; " & strWeight & "; ") = 0 Then
                         slWSM.Add(strWeight)
                         If IsDBNull(rdr("SCALEWEIGHTCALDATE")) = False _
                            AndAlso IsDate(rdr("SCALEWEIGHTCALDATE")) = True Then
