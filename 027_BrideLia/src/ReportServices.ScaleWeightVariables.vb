@@ -240,9 +240,9 @@ Partial Public Class ReportServices
                 strTrace = MakeListFromArray(slWSTraceDoc, strTrace, False)
                 strWIManu = MakeListFromArray(slWSManu, strWIManu, False)
                 For Each item As Object In slUnitsSetDocLinks
-                    ' A link value is skipped if it already occurs anywhere in strPCs,
-                    ' including as part of a longer value. The rest are joined with "; ".
-                    If InStr(strPCs, CType(item, RecordObj).Value.ToString) = 0 Then
+                    ' A link value is skipped if it is already in strPCs as a whole entry.
+                    ' The rest are joined with "; ".
+                    If InStr("; " & strPCs & "; ", "; " & CType(item, RecordObj).Value.ToString & "; ") = 0 Then
                         If strPCs.Length > 0 Then
                             strPCs &= "; "
                         End If
@@ -257,7 +257,7 @@ Partial Public Class ReportServices
                 strWSLab = MakeListFromArray(slWILab, strWSLab, False)
                 strWSManu = MakeListFromArray(slWIManu, strWSManu, False)
                 For Each item As Object In slUnitsDocLinks
-                    If InStr(strUnits, CType(item, RecordObj).Value.ToString) = 0 Then
+                    If InStr("; " & strUnits & "; ", "; " & CType(item, RecordObj).Value.ToString & "; ") = 0 Then
                         If strUnits.Length > 0 Then
                             strUnits &= "; "
                         End If
