@@ -25,4 +25,13 @@ Public Class ReportServicesTests
         Assert.Equal("Group 10; Group 1 ", records.Cast(Of RecordObj)().Single(Function(r) r.Field = "CHECKLISTGROUPS").Value)
     End Sub
 
+    <Fact>
+    Public Sub ReferenceList_ListsACalibratorWhoseNameIsPartOfAnother()
+        Dim makeList As MethodInfo = GetType(BrideLia.ReportServices).GetMethod("MakeListFromArray", BindingFlags.Static Or BindingFlags.NonPublic)
+
+        Dim list As Object = makeList.Invoke(Nothing, New Object() {New ArrayList From {"M1", "", "M1"}, "M1 : 42", False})
+
+        Assert.Equal("M1 : 42; M1", list)
+    End Sub
+
 End Class
