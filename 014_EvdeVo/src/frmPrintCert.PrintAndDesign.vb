@@ -608,6 +608,7 @@ Partial Public Class frmPrintCert
                                 msg = LangMan.GetDialogText("print_error_saving", "Error saving new layout, ")
                                 Dim msg2 As String = LangMan.GetDialogText("print_error_saving2", " saved in temp-directory")
                                 MessageBox.Show(msg & layoutFile & msg2)
+                                Return
                             End Try
                         Else
                             reportLayoutServices.PutFileData(False, CType(CboLayout.SelectedItem, ReportItem), layoutData)
