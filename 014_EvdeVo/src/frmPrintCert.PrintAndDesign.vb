@@ -460,6 +460,7 @@ Partial Public Class frmPrintCert
             End If
 
             If _metaFile IsNot Nothing Then _metaFile.Dispose()
+            bxChartControlPrint.Dispose()
 
         Catch ex As Exception
             Me.Cursor = Cursors.Default
@@ -568,6 +569,7 @@ Partial Public Class frmPrintCert
                     End With
                 End Try
                 If _metaFile IsNot Nothing Then _metaFile.Dispose()
+                bxChartControlDummy.Dispose()
 
                 With LL
                     .Variables.Add("Calibration.Procedure.ECCENTRICITYPIC", PictureBox3.Image)
