@@ -527,8 +527,8 @@ Partial Public Class frmPrintHistoryTrend
                             LL.Fields.Add(strFieldName.ToString, x, LlFieldType.Text)
                         End If
                     ElseIf strFieldName.ToString = "Calibration.Function.OUT_DIOMETHOD" Then
-                        If CLB_IN_DIOMCODE <> Nothing Then
-                            LL.Fields.Add(strFieldName.ToString, LangMan.GetuniversalText("CBO-DIOMETHOD" & CLB_IN_DIOMCODE, x), LlFieldType.Text)
+                        If CLB_OUT_DIOMCODE <> Nothing Then
+                            LL.Fields.Add(strFieldName.ToString, LangMan.GetuniversalText("CBO-DIOMETHOD" & CLB_OUT_DIOMCODE, x), LlFieldType.Text)
                         Else
                             LL.Fields.Add(strFieldName.ToString, x, LlFieldType.Text)
                         End If
