@@ -606,8 +606,8 @@ Partial Public Class frmPrintLabels
                             LL.Variables.Add(PropertyNameSB.ToString, stringValue, combit.ListLabel20.LlFieldType.Text)
                         End If
                     ElseIf PropertyNameSB.ToString = "Calibration.Function.OUT_DIOMETHOD" Then
-                        If CLB_IN_DIOMCODE <> Nothing Then
-                            LL.Variables.Add(PropertyNameSB.ToString, LangMan.GetuniversalText("CBO-DIOMETHOD" & CLB_IN_DIOMCODE, stringValue), combit.ListLabel20.LlFieldType.Text)
+                        If CLB_OUT_DIOMCODE <> Nothing Then
+                            LL.Variables.Add(PropertyNameSB.ToString, LangMan.GetuniversalText("CBO-DIOMETHOD" & CLB_OUT_DIOMCODE, stringValue), combit.ListLabel20.LlFieldType.Text)
                         Else
                             LL.Variables.Add(PropertyNameSB.ToString, stringValue, combit.ListLabel20.LlFieldType.Text)
                         End If
