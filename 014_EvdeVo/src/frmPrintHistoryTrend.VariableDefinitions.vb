@@ -875,10 +875,11 @@ Partial Public Class frmPrintHistoryTrend
                             sVal = CLB_ConstantErrorLimit.ToString & " " & sErrUnit & " + " & _
                                 CLB_RelativeErrorLimit.ToString & " " & TalbedexLang.LangMan.GetuniversalText("percent_of_reading", "% of reading")
                         ElseIf CLB_ConstantErrorLimit <> 0 Then
-                            ' With only one limit set, only that limit and the unit are shown.
+                            ' With only one limit set, only that limit is shown, with the unit or
+                            ' the percent-of-reading text.
                             sVal = CLB_ConstantErrorLimit.ToString & " " & sErrUnit
                         ElseIf CLB_RelativeErrorLimit <> 0 Then
-                            sVal = CLB_RelativeErrorLimit.ToString & " " & sErrUnit
+                            sVal = CLB_RelativeErrorLimit.ToString & " " & TalbedexLang.LangMan.GetuniversalText("percent_of_reading", "% of reading")
                         End If
                         ' When both limits are zero, none of the texts above is built and the
                         ' record's own text is used.
@@ -906,7 +907,7 @@ Partial Public Class frmPrintHistoryTrend
                         ElseIf ConstantErrorLimit <> 0 Then
                             sVal = ConstantErrorLimit.ToString & " " & sErrUnit
                         ElseIf RelativeErrorLimit <> 0 Then
-                            sVal = RelativeErrorLimit.ToString & " " & sErrUnit
+                            sVal = RelativeErrorLimit.ToString & " " & TalbedexLang.LangMan.GetuniversalText("percent_of_reading", "% of reading")
                         End If
                         LL.Variables.Add(ObjectName.ToString, sVal, LlFieldType.Text)
 
