@@ -78,11 +78,12 @@ Partial Public Class frmPrintHistoryTrend
             Select Case rec.FieldType.ToString
                 Case "System.Double", "System.Int32", "System.Integer", "System.Decimal"
                     If sVal.Trim.Length > 0 Then
-                        If sVal.Trim <> "123" Then
+                        If Not (e.IsDesignMode AndAlso (rec.Value Is Nothing OrElse rec.Value.ToString = "")) Then
                             ' The fraction-to-percent scaling applies to every numeric field whose
                             ' Table.Field name contains one of these texts. For example, a stored
                             ' 0.05 is handed to the report as 5. The design placeholder "123" is
-                            ' skipped, so the layout preview shows it unchanged.
+                            ' skipped, so the layout preview shows it unchanged. A stored value
+                            ' that happens to be 123 is scaled like any other.
                             If ObjectName.ToString.Contains("ADJUSTTOERROR") Or _
                             ObjectName.ToString.Contains("ADJUSTIFERROR") Or _
                             ObjectName.ToString.Contains("DONTADJUSTIFERROR") Then
