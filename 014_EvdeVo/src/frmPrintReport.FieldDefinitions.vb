@@ -969,10 +969,10 @@ Partial Public Class frmPrintReport
                         End If
                     Else
                         ' The adjust values are multiplied by 100, so 0.25 becomes 25. Empty text
-                        ' and the design sample "123" are left unscaled. The string is parsed and
-                        ' written back with the current culture. The Numeric field added next
-                        ' holds the scaled text.
-                        If sDefineErr.Trim().Length > 0 AndAlso sDefineErr.Trim() <> "123" AndAlso (sRecRecord.ToString().Contains("ADJUSTTOERROR") _
+                        ' and the design sample "123" are left unscaled; a stored 123 is scaled.
+                        ' The string is parsed and written back with the current culture. The
+                        ' Numeric field added next holds the scaled text.
+                        If sDefineErr.Trim().Length > 0 AndAlso Not (e.IsDesignMode AndAlso (rec.Value Is Nothing OrElse rec.Value.ToString() = "")) AndAlso (sRecRecord.ToString().Contains("ADJUSTTOERROR") _
                             Or sRecRecord.ToString().Contains("ADJUSTIFERROR") Or sRecRecord.ToString().Contains("DONTADJUSTIFERROR")) Then
                             sDefineErr = (CType(sDefineErr, Double) * 100).ToString
                         End If
