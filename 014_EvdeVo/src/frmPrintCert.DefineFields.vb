@@ -264,7 +264,7 @@ Partial Public Class frmPrintCert
                 ' A status text is kept only for codes other than 123 and 0. It replaces an
                 ' empty INPUT or SETVALUE reading. Together with sReadStatTxtOut, it makes
                 ' empty error fields show the 1024 status text.
-                If Not (dataRecord.Value Is DBNull.Value Or dataRecord.Value Is "") Then
+                If Not (dataRecord.Value Is Nothing OrElse dataRecord.Value Is DBNull.Value OrElse dataRecord.Value.ToString() = "") Then
                     If dataRecord.Value.ToString().Trim() <> "123" Then 'in case of no value in database input reading status is fixed to 123, in this case no reason needs to be printed
                         If CInt(dataRecord.Value) <> 0 Then                               ' in case of no value in database input reading status is 0
                             sReadStatTxt = Talbedex.GetReadingStatusText(CType(dataRecord.Value, ReadingStatuses))
@@ -278,7 +278,7 @@ Partial Public Class frmPrintCert
             ' Output and reset counterpart: sReadStatTxtOut replaces an empty OUTPUT or
             ' RESETVALUE reading.
             If dataRecord.Field = "OUTPUTREADINGSTATUSCODE" Or dataRecord.Field = "RESETREADINGSTATUSCODE" Then    ' add RESETREADINGSTATUSCODE
-                If Not (dataRecord.Value Is DBNull.Value Or dataRecord.Value Is "") Then
+                If Not (dataRecord.Value Is Nothing OrElse dataRecord.Value Is DBNull.Value OrElse dataRecord.Value.ToString() = "") Then
                     If dataRecord.Value.ToString().Trim() <> "123" Then
                         If CInt(dataRecord.Value) <> 0 Then                               ' in case of no value in database input reading status is 0
                             sReadStatTxtOut = Talbedex.GetReadingStatusText(CType(dataRecord.Value, ReadingStatuses))
