@@ -1091,9 +1091,6 @@ Partial Public Class frmAuditTrail
                 ' Get the report
                 Dim fs As System.IO.StreamWriter
 
-                ' Encoding.Default is the system ANSI code page. Design reads layouts back with
-                ' the same encoding, and both sides must match.
-                fs = New System.IO.StreamWriter(System.IO.File.Open(temporaryFileName, IO.FileMode.CreateNew), System.Text.Encoding.Default)
                 Dim data As String = _reportLayoutServices.GetFileData(False, _report)
                 If Connection.LimitedDemoVersionDb Then
                     ' InStrRev is 1-based while Insert is 0-based, hence the -1. Example:
@@ -1102,6 +1099,9 @@ Partial Public Class frmAuditTrail
                     Dim position As Integer = InStrRev(data, "[Object]", , CompareMethod.Binary)
                     data = data.Insert(position - 1, limitedDemo)
                 End If
+                ' Encoding.Default is the system ANSI code page. Design reads layouts back with
+                ' the same encoding, and both sides must match.
+                fs = New System.IO.StreamWriter(System.IO.File.Open(temporaryFileName, IO.FileMode.CreateNew), System.Text.Encoding.Default)
                 fs.Write(data)
                 fs.Flush()
                 fs.Close()
@@ -1197,9 +1197,9 @@ Partial Public Class frmAuditTrail
                         Exit Try
                     End If
                     Dim fs As System.IO.StreamWriter
-                    fs = New System.IO.StreamWriter(System.IO.File.Open(temporaryFileName, IO.FileMode.CreateNew), System.Text.Encoding.Default)
-
                     bDataWrite = _reportLayoutServices.GetFileData(False, _report)
+
+                    fs = New System.IO.StreamWriter(System.IO.File.Open(temporaryFileName, IO.FileMode.CreateNew), System.Text.Encoding.Default)
 
 
                     fs.Write(bDataWrite)
@@ -1258,7 +1258,7 @@ Partial Public Class frmAuditTrail
                             Dim msg1 As String = TalbedexLang.LangMan.GetDialogText("print_error_saving", "Error saving new layout, ")
                             Dim msg2 As String = TalbedexLang.LangMan.GetDialogText("print_error_saving2", " saved in temp-directory")
                             MessageBox.Show(msg1 + temporaryFileName + msg2)
-
+                            Return
                         End Try
                     Else
                         ' An existing layout is overwritten under the same report code.
