@@ -105,6 +105,25 @@ Public Class PrintFormTests
     End Sub
 
     <Fact>
+    Public Sub CertificateShowsARelativeRejectLimitAsPercentOfReading()
+        _services.Setup(Function(s) s.GetRepeatsByEvent(It.IsAny(Of IDataConnection)(), It.IsAny(Of Result)(), It.IsAny(Of Boolean)())).Returns(New Result() {New Result("PT-101 / 1", 11, 5)})
+        _services.Setup(Function(s) s.GetEventClass(It.IsAny(Of IDataConnection)(), It.IsAny(Of Integer)())).Returns(1)
+        _services.Setup(Function(s) s.GetCertificateVariables(It.IsAny(Of String)(), It.IsAny(Of IDataConnection)(), It.IsAny(Of Result)(), It.IsAny(Of Boolean)())) _
+            .Returns(New RecordObj() {New RecordObj("Calibration.Procedure", "REJECTIFRELATIVEERROR", GetType(Double), 2.0, 0),
+                                      New RecordObj("Calibration.Procedure", "REJECTIFERROR", GetType(String), "", 0)})
+        _services.Setup(Function(s) s.GetCertificateResults(It.IsAny(Of IDataConnection)(), It.IsAny(Of Result)())).Returns(New RecordObj() {New RecordObj("Calibration.Results", "MAXERROR", GetType(String), "0.5", 0)})
+        _services.Setup(Function(s) s.GetDummyCertificateResults(It.IsAny(Of IDataConnection)(), It.IsAny(Of Result)())).Returns(New RecordObj() {New RecordObj("Calibration.Results", "MAXERROR", GetType(String), "-Text-", 0)})
+        _layouts.Setup(Function(l) l.GetCertificateList()).Returns(New ReportItem() {New ReportItem("Certificate.lst", "", 1, "Certificate")})
+        Using form As New EvdeVo.frmPrintCert("user", _session.Object, _services.Object, _layouts.Object, Nothing, False, False)
+            form.BxAddObjects(New CarrierNode(New Result("PT-101", 5) With {.IsValid = True}))
+            Dim messages As List(Of String) = WhileClosingOtherForms(form, Sub() form.PrintObjects(True))
+
+            Assert.Empty(messages)
+            Assert.Equal("2 % of reading", Engine(form).Variables("Calibration.Procedure.REJECTIFERROR").Value)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub PrintHistoryTrendDefinesOneRowForEachRepeatOfTheHistory()
         Dim rows As New List(Of Integer)
         _services.Setup(Function(s) s.GetPosEventsForHistoryTrend(It.IsAny(Of IDataConnection)(), 70)).Returns(New ArrayList From {11, 12})
