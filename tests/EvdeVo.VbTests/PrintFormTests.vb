@@ -85,6 +85,19 @@ Public Class PrintFormTests
     End Sub
 
     <Fact>
+    Public Sub PrintLabelsTakesANumericValueThatIsMissing()
+        _services.Setup(Function(s) s.GetPosLabelData(It.IsAny(Of String)(), It.IsAny(Of IDataConnection)(), It.IsAny(Of JointObj)(), 5, False)) _
+            .Returns(New RecordObj() {New RecordObj("Position", "RANGE", GetType(Double), Nothing, 0)})
+        Using form As New EvdeVo.frmPrintLabels("user", _session.Object, _services.Object, _layouts.Object, Nothing, False, False)
+            form.BxAddObjects(New CarrierNode(New Pos("PT-101", 7)))
+            Dim messages As List(Of String) = WhileClosingOtherForms(form, Sub() form.PrintObjects(True))
+
+            Assert.Empty(messages)
+            Assert.NotNull(Engine(form).Variables("Position.RANGE"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub PrintCertificateDefinesTheVariablesAndResultsOfTheOneRepeatInTheList()
         _services.Setup(Function(s) s.GetRepeatsByEvent(It.IsAny(Of IDataConnection)(), It.IsAny(Of Result)(), It.IsAny(Of Boolean)())).Returns(New Result() {New Result("PT-101 / 1", 11, 5)})
         _services.Setup(Function(s) s.GetEventClass(It.IsAny(Of IDataConnection)(), It.IsAny(Of Integer)())).Returns(1)
