@@ -128,8 +128,8 @@ Public Class AppHandler
 
     Protected Overrides Sub OnObjectDoubleClick(ByVal carrierNode As CarrierNode)
         ' When the container is already open, OnObjectSelected has already shown the node, so a
-        ' double-click opens nothing more.
-        If _frmContainer Is Nothing Then
+        ' double-click opens nothing more except for the due-date query nodes.
+        If _frmContainer Is Nothing OrElse (carrierNode IsNot Nothing AndAlso (TypeOf carrierNode.RenleRo Is ElreTix.Position.QueryDueForCal OrElse TypeOf carrierNode.RenleRo Is ElreTix.Device.QueryDevDueForCal OrElse TypeOf carrierNode.RenleRo Is ElreTix.Position.QueryDueWithin OrElse TypeOf carrierNode.RenleRo Is ElreTix.Device.QueryDevDueWithin)) Then
             ObjectOpenDataView(carrierNode)
         End If
     End Sub
@@ -450,7 +450,7 @@ Public Class AppHandler
                     , .DisableCommunicationForNotSupportingMobileSecurity = CType(Talbedex.Session, Session).AppSettings.MobileSecurity.DisableCommunicationForNotSupportingMobileSecurity And CType(Talbedex.Session, Session).GetSAMModuleOptions.OptionMobileSecurityPlus And CType(Talbedex.Session, Session).AppSettings.GeneralSettings.MobileSecurityPlus _
                     , .RequiredCwsiDtoVersions = If(CType(Talbedex.Session, Session).GetSAMModuleOptions.OptionMobileSecurityPlus And CType(Talbedex.Session, Session).AppSettings.GeneralSettings.MobileSecurityPlus, CType(Talbedex.Session, Session).AppSettings.MobileSecurity.RequiredCwsiDtoVersions, "") _
                     , .RequiredCwsiApiVersions = If(CType(Talbedex.Session, Session).GetSAMModuleOptions.OptionMobileSecurityPlus And CType(Talbedex.Session, Session).AppSettings.GeneralSettings.MobileSecurityPlus, CType(Talbedex.Session, Session).AppSettings.MobileSecurity.RequiredCwsiApiVersions, "") _
-                    , .MobileSecurityPlus = CType(Talbedex.Session, Session).AppSettings.GeneralSettings.MobileSecurityPlus _
+                    , .MobileSecurityPlus = CType(Talbedex.Session, Session).GetSAMModuleOptions.OptionMobileSecurityPlus AndAlso CType(Talbedex.Session, Session).AppSettings.GeneralSettings.MobileSecurityPlus _
                       }
                 _frmCalRecv = New frmCalRecv(Talbedex.Session.GetInstrumentservices(), Talbedex.Session.GetCalibratorServices(), AddressOf frmCalRecv_Closed, CType(Talbedex.Session, Session).GetSAMModuleOptions, receiveSettings)
                 _frmCalRecv.ImageList = _ilsObjects
@@ -802,13 +802,19 @@ Public Class AppHandler
             If TypeOf selectedFuncNode.RenleRo Is ValleRo.RenleRo.PosFunc Then
                 saveTip = CType(selectedFuncNode.RenleRo, ValleRo.RenleRo.PosFunc).Tip
                 CType(selectedFuncNode.RenleRo, ValleRo.RenleRo.PosFunc).Tip = "HISTORY"
-                ObjectOpenDataView(selectedFuncNode)
-                CType(selectedFuncNode.RenleRo, ValleRo.RenleRo.PosFunc).Tip = saveTip
+                Try
+                    ObjectOpenDataView(selectedFuncNode)
+                Finally
+                    CType(selectedFuncNode.RenleRo, ValleRo.RenleRo.PosFunc).Tip = saveTip
+                End Try
             ElseIf TypeOf selectedFuncNode.RenleRo Is ValleRo.RenleRo.DevFunc Then
                 saveTip = CType(selectedFuncNode.RenleRo, ValleRo.RenleRo.DevFunc).Tip
                 CType(selectedFuncNode.RenleRo, ValleRo.RenleRo.DevFunc).Tip = "HISTORY"
-                ObjectOpenDataView(selectedFuncNode)
-                CType(selectedFuncNode.RenleRo, ValleRo.RenleRo.DevFunc).Tip = saveTip
+                Try
+                    ObjectOpenDataView(selectedFuncNode)
+                Finally
+                    CType(selectedFuncNode.RenleRo, ValleRo.RenleRo.DevFunc).Tip = saveTip
+                End Try
             End If
         End If
     End Sub
@@ -1168,6 +1174,7 @@ Public Class AppHandler
 
         Dim newFunc As Integer
         Dim callNewFunc As Boolean = False
+        Dim frmWiz As PriroVio.frmWizard = Nothing
 
         Try
             ' The transaction opens before CreateNew, so the new objects are created inside it and
@@ -1184,7 +1191,7 @@ Public Class AppHandler
             Next
 
             'Start Wizard
-            Dim frmWiz As New PriroVio.frmWizard(LangMan.GetuniversalText("PositionWizardCaption", "Position Wizard"), tabbedDtViews)
+            frmWiz = New PriroVio.frmWizard(LangMan.GetuniversalText("PositionWizardCaption", "Position Wizard"), tabbedDtViews)
             frmWiz.Height = 400
             If frmWiz.ShowDialog = Windows.Forms.DialogResult.OK Then
                 ' Processes pending window messages left by the closing wizard dialog before the
@@ -1348,6 +1355,7 @@ Public Class AppHandler
             For Each d As Control In tabbedDtViews
                 d.Dispose()
             Next
+            If frmWiz IsNot Nothing Then frmWiz.Dispose()
             dbCmd.removeAllCachedResultsRow()
         End Try
     End Sub
@@ -1366,6 +1374,7 @@ Public Class AppHandler
         auditTrailDialog.setSelectedRow(id)
         frmMDI.Cursor = Cursors.Default
         auditTrailDialog.ShowDialog()
+        auditTrailDialog.Dispose()
     End Sub
 
     ''' <summary>
@@ -1498,9 +1507,9 @@ Public Class AppHandler
 
     Protected Overridable Overloads Sub Dispose(ByVal disposing As Boolean)
         If disposing Then
-            ' Ownership: the ImageList given to the constructor and the settings object last
-            ' fetched are disposed here, so callers must not use them after this handler is
-            ' disposed. Open windows are disposed as well.
+            ' Ownership: the ImageList given to the constructor is disposed here, so callers must
+            ' not use it after this handler is disposed. The settings object belongs to the
+            ' session and is only released. Open windows are disposed as well.
             If _ilsObjects IsNot Nothing Then _ilsObjects.Dispose()
             If _frmContainer IsNot Nothing Then _frmContainer.Dispose()
             If _frmDevQuery IsNot Nothing Then _frmDevQuery.Dispose()
@@ -1514,7 +1523,7 @@ Public Class AppHandler
             If _frmPrintCert IsNot Nothing Then _frmPrintCert.Dispose()
             If _frmPrintReport IsNot Nothing Then _frmPrintReport.Dispose()
             If _frmPrintHistory IsNot Nothing Then _frmPrintHistory.Dispose()
-            If _appSettingsCopy IsNot Nothing Then _appSettingsCopy.Dispose()
+            If _appSettingsCopy IsNot Nothing Then _appSettingsCopy = Nothing
         End If
     End Sub
 
