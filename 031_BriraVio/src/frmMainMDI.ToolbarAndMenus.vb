@@ -494,6 +494,7 @@ Partial Public Class frmMainMDI
         Cursor = Cursors.Default
 
         dlg_ats.ShowDialog(Me)
+        dlg_ats.Dispose()
     End Sub
 
     Private Sub TabControl1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TabControl1.SelectedIndexChanged
