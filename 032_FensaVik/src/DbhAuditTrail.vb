@@ -249,6 +249,7 @@ Public Class DbhAuditTrail
                 logRow.ElectronicSignature = nElSignCode
                 ProcessAuditTrailLog(logRow, bURights)
             Catch ex As Exception
+                Throw
             End Try
         End If
     End Sub
@@ -269,10 +270,11 @@ Public Class DbhAuditTrail
     ''' _LastLogRowsAdded still gets this connection's MAX(CODE).
     ''' </summary>
     Public Sub ProcessAuditTrailLog(ByVal logRow As AuditLogRow, ByVal separateConnectionString As String) Implements IAuditTrailServices.ProcessAuditTrailLog
-        Dim separateConnection As New OleDbConnection(separateConnectionString)
-        separateConnection.Open()
-        StoreLogRow(separateConnection, Nothing, logRow.ObjectName, logRow.ObjectRef, logRow.UserId, logRow.UserName, logRow.UserTitle, logRow.ChangeDescription, logRow.ChangeAction, logRow.Table, logRow.Field, logRow.FriendField, logRow.ValueBefore, logRow.ValueAfter, logRow.Reviewed)
-        separateConnection.Close()
+        Using separateConnection As New OleDbConnection(separateConnectionString)
+            separateConnection.Open()
+            StoreLogRow(separateConnection, Nothing, logRow.ObjectName, logRow.ObjectRef, logRow.UserId, logRow.UserName, logRow.UserTitle, logRow.ChangeDescription, logRow.ChangeAction, logRow.Table, logRow.Field, logRow.FriendField, logRow.ValueBefore, logRow.ValueAfter, logRow.Reviewed)
+            separateConnection.Close()
+        End Using
     End Sub
 
     Public Property saveAtNow() As Boolean Implements IAuditTrailServices.saveAtNow
@@ -302,7 +304,7 @@ Public Class DbhAuditTrail
                     End If
                 Else
                     AddToTrail(logRows)
-                    atClient.HandleLogRows(logRows, bURights)
+                    If Not atClient Is Nothing Then atClient.HandleLogRows(logRows, bURights)
                 End If
             Else
                 updateDescription(logRows)
@@ -323,8 +325,6 @@ Public Class DbhAuditTrail
             If Not (Me.updateDesc(logRows, logrow.ChangeDescription, logrow.Code)) Then
                 If Not (Me.updateDesc(logRows, logrow.ChangeDescription, logrow.Code)) Then
                     bValidDesc = False
-                Else
-                    bValidDesc = True
                 End If
             End If
         Next
@@ -489,6 +489,8 @@ Public Class DbhAuditTrail
                 sqlquery.Append(" WHERE ")
             End If
 
+            Dim storedFromATDate As Date = _FromATDate
+            Dim storedToATDate As Date = _ToATDate
             setValidDates()
             If Not Helpers.IsOracle Then
                 ' Only the date part is formatted, so both bounds fall on whole days.
@@ -506,6 +508,8 @@ Public Class DbhAuditTrail
                 sqlquery.Append(Format(_FromATDate, "MM-dd-yyyy"))
                 sqlquery.Append("', 'MM-dd-yyyy'))")
             End If
+            _FromATDate = storedFromATDate
+            _ToATDate = storedToATDate
         Else
             If (state = AuditTrailStates.NOTREVIEWED) Or (state = AuditTrailStates.Reviewed) Then
                 ' The parentheses keep the OR chain under the REVIEWED filter. AND binds tighter
@@ -790,8 +794,8 @@ Public Class DbhAuditTrail
     End Function
 
     ''' <summary>
-    ''' Changes the stored FromATDate and ToATDate, not a copy. Each call through the two-argument
-    ''' GetAuditTrail pushes ToATDate one more day forward unless the dates are set again first.
+    ''' Changes the stored FromATDate and ToATDate, not a copy. GetAuditTrail restores the stored
+    ''' dates after building its query.
     ''' </summary>
     Private Sub setValidDates()
         'swap if necessary
@@ -830,9 +834,11 @@ Public Class DbhAuditTrail
                         logRow.ObjectName, logRow.ObjectRef, logRow.UserId, logRow.UserName, logRow.UserTitle, logRow.ChangeDescription, logRow.ChangeAction, logRow.Table, logRow.Field, logRow.FriendField, logRow.ValueBefore, logRow.ValueAfter, logRow.Reviewed)
             ' Code is taken from the MAX(CODE) that StoreLogRow read after this insert. The
             ' signature link below uses that same value.
-            logRow.Code = _LastLogRowsAdded
-            If logRow.ElectronicSignature <> 0 Then
-                UpdateAuditTrailReference(logRow.ElectronicSignature, _LastLogRowsAdded)
+            If _getAuditTrailEnabled() = True Then
+                logRow.Code = _LastLogRowsAdded
+                If logRow.ElectronicSignature <> 0 Then
+                    UpdateAuditTrailReference(logRow.ElectronicSignature, _LastLogRowsAdded)
+                End If
             End If
         Next
     End Sub
