@@ -884,9 +884,10 @@ Public Class DbhCalProcedure
             Me.cmdInsertRecommendedCalibrators.ExecuteNonQuery()
          Next
       Catch exSQL As System.Data.OleDb.OleDbException
-         ' An OleDb error ends the remaining steps and is only written to the console. Statements
-         ' already executed stay in the current transaction.
+         ' An OleDb error ends the remaining steps, is written to the console and is passed on to
+         ' the caller. Statements already executed stay in the current transaction.
          Console.WriteLine(exSQL)
+         Throw New ValleRo.BxInvalidOperationExeption(exSQL)
       End Try
    End Sub
 #End Region
@@ -1293,7 +1294,7 @@ Public Class DbhCalProcedure
 
    ''' <summary>
    ''' range, limit and resolution must each hold at least ten entries; index 0 to 9 map to fields 1
-   ''' to 10. OleDb errors are written to the console and not passed on.
+   ''' to 10. OleDb errors are written to the console and passed on to the caller.
    ''' </summary>
    Public Sub UpdateScaleErrorLimits(ByVal procCode As Integer, ByVal range As ArrayList, ByVal limit As ArrayList, ByVal resolution As ArrayList)
       Me.cmdUpdateScaleErrorLimits.Connection = Me.DataConnection.DbConnection
@@ -1338,6 +1339,7 @@ Public Class DbhCalProcedure
          Me.cmdUpdateScaleErrorLimits.ExecuteNonQuery()
       Catch exSQL As System.Data.OleDb.OleDbException
          Console.WriteLine(exSQL)
+         Throw New ValleRo.BxInvalidOperationExeption(exSQL)
       End Try
    End Sub
 
