@@ -649,7 +649,7 @@ Public Class DbhCalibrator
         End With
 
         Dim el As IDbCommand
-        el = New OleDb.OleDbCommand(sSQL.ToString(), DataConnection.DbConnection, DataConnection.DbTransaction)
+        el = New OleDb.OleDbCommand(sSQL.ToString(), connctn, transctn)
         Try
             dbReader = el.ExecuteReader(CommandBehavior.SingleResult)
             While dbReader.Read()
@@ -725,7 +725,7 @@ Public Class DbhCalibrator
 
         Dim el As IDbCommand
 
-        el = New OleDb.OleDbCommand(sSQL.ToString(), DataConnection.DbConnection, DataConnection.DbTransaction)
+        el = New OleDb.OleDbCommand(sSQL.ToString(), connctn, transctn)
 
         Try
             dbReader = el.ExecuteReader(CommandBehavior.SingleResult)
@@ -813,7 +813,7 @@ Public Class DbhCalibrator
         Dim sItemfield As String
 
         With sSQL
-            .Append("SELECT CALMODULE.CODE, CALMODULE.SERNO, MODULEMODEL.MODEL, MODULEMODEL.DESCRIPTION,")
+            .Append("SELECT DISTINCT CALMODULE.CODE, CALMODULE.SERNO, MODULEMODEL.MODEL, MODULEMODEL.DESCRIPTION,")
             .Append("MODULEMODEL.EXTERNALMODULE, MODULEMODEL.TYPECODE, CALMODULE.DUEDATE, CALMODULE.ISACTIVE FROM MODULEMODEL ")
             .Append("INNER JOIN CALMODMODEL ON MODULEMODEL.CODE = CALMODMODEL.MODMODELCODE INNER JOIN ")
             .Append("CALMODEL ON CALMODMODEL.CALMODELCODE = CALMODEL.CODE INNER JOIN ")
@@ -1262,7 +1262,7 @@ Public Class DbhCalibrator
         Dim hiddenUser As New ValleRo.RenleRo.User("", 0)
         hiddenUser.Supervisor = True
         If GetModuleListByCalibrator(calObj, hiddenUser).Length > 0 Then
-            Throw New ValleRo.BxNoErrorMessageException(uiText.GetMessageText("err_calibrator_deletion_failed", "Calibrator deletion is not possible. Some other user group may have modules which prevents calibrator deletion."), "")
+            Throw New ValleRo.BxNoErrorMessageException(If(uiText Is Nothing, "Calibrator deletion is not possible. Some other user group may have modules which prevents calibrator deletion.", uiText.GetMessageText("err_calibrator_deletion_failed", "Calibrator deletion is not possible. Some other user group may have modules which prevents calibrator deletion.")), "")
         End If
         'remove accessibility
         el = New OleDb.OleDbCommand("DELETE FROM CALIBRATORACCESSIBILITY WHERE CALIBRATORCODE = " & CType(calObj, ValleRo.RenleRo.ListObj).DbCode, dataConnection.DbConnection, dataConnection.DbTransaction)
@@ -1792,7 +1792,7 @@ Public Class DbhCalibrator
             exc.ToString()
             Throw exc
         Finally
-            dbReader.Close()
+            If Not dbReader Is Nothing Then dbReader.Close()
             queryCommand.Dispose()
         End Try
         Return CType(ArrList.ToArray(GetType(ValleRo.RenleRo.Calibrator)), ValleRo.RenleRo.Calibrator())
@@ -1858,7 +1858,7 @@ Public Class DbhCalibrator
             exc.ToString()
             Throw exc
         Finally
-            dbReader.Close()
+            If Not dbReader Is Nothing Then dbReader.Close()
             queryCommand.Dispose()
         End Try
         Return CType(ArrList.ToArray(GetType(ValleRo.RenleRo.CalModule)), ValleRo.RenleRo.CalModule())
