@@ -729,8 +729,8 @@ Partial Public Class DbhDBConversion
             SystemCodeGenerationSetting("SENSORTYPE", True, connection, transaction)
 
             ' An exception anywhere in the MC4 block, which covers CALMODEL, MODULEMODEL,
-            ' CALMODMODEL and all StdRangeAdd rows, is caught here and not rethrown. Rows written
-            ' before the failure stay in the transaction, and the step still reports progress.
+            ' CALMODMODEL and all StdRangeAdd rows, is caught here and rethrown, so the step does
+            ' not report progress and the caller decides whether to roll back.
             Try
                 '------------------------------------
                 'Add new values into tables MODULEMODEL, CALMODEL and CALMODMODEL. New record in CALMODEL:
@@ -1795,6 +1795,7 @@ Partial Public Class DbhDBConversion
                 StdRangeAdd("-905,-90,?,-2,-1,100,16100,-21,4,NULL,NULL,NULL,NULL,-10,50,15,35,0.001,3,-10,2.5,1,0.035,3,1,0", _
                                      "abs/100-16100/measured", Connection, Transaction)
             Catch ex As Exception
+                Throw
             End Try
 
             ' 18 is reported only after the whole step has run. When the outer Catch rethrows,
