@@ -31,9 +31,9 @@ Partial Public Class DbhDBConversion
         Me.ExecuteConversionSentence(sbSql.ToString, connection, transaction)
 
         sbSql.Length = 0
-        ' Without WITH VALUES, SQL Server leaves existing rows NULL here, whereas Oracle sets them
-        ' to 1; tinyint also stops at 255, NUMBER(3) at 999.
-        sbSql.Append("ALTER TABLE DOWNLOAD ADD CUTTYPE tinyint DEFAULT " & 1.ToString)
+        ' WITH VALUES makes SQL Server set existing rows to 1, as Oracle does; tinyint also stops
+        ' at 255, NUMBER(3) at 999.
+        sbSql.Append("ALTER TABLE DOWNLOAD ADD CUTTYPE tinyint DEFAULT " & 1.ToString & " WITH VALUES")
         Me.ExecuteConversionSentence(sbSql.ToString, connection, transaction)
       End If
 
