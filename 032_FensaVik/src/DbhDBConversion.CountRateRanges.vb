@@ -50,7 +50,7 @@ Partial Public Class DbhDBConversion
          StdRangeAdd("-801, -80, ?, -1, -1, 0.168, 3000000, -9, NULL, NULL, NULL, NULL, NULL, -10, 50, 15, 35, 0.001, 3, -10, NULL, NULL, 0.01, 2, 1, 0", "cpm/" + measured, connection, transaction)
          StdRangeAdd("-801, -80, ?, -1, -1, 10.08, 180000000, -8, NULL, NULL, NULL, NULL, NULL, -10, 50, 15, 35, 0.001, 3, -10, NULL, NULL, 0.01, 2, 1, 0", "cph/" + measured, connection, transaction)
          StdRangeAdd("-800, -80, ?, -1, -2, 0.0168, 3000000, -9, NULL, NULL, NULL, NULL, NULL, -10, 50, 15, 35, 0.001, 3, -10, NULL, NULL, 0.01, 2, 1, 0", "cpm/" + sourced, connection, transaction)
-         StdRangeAdd("-801, -80, ?, -1, -2, 1.008, 180000000, -8, NULL, NULL, NULL, NULL, NULL, -10, 50, 15, 35, 0.001, 3, -10, NULL, NULL, 0.01, 2, 1, 0", "cph/" + sourced, connection, transaction)
+         StdRangeAdd("-800, -80, ?, -1, -2, 1.008, 180000000, -8, NULL, NULL, NULL, NULL, NULL, -10, 50, 15, 35, 0.001, 3, -10, NULL, NULL, 0.01, 2, 1, 0", "cph/" + sourced, connection, transaction)
 
          ' These channels leave NULL where the others have 0.001, 3. Their sourced span differs
          ' from the measured one (0.03-600000 against 0.162-3000000), so the span is written into
