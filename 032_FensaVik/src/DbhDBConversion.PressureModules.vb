@@ -16,8 +16,8 @@ Partial Public Class DbhDBConversion
     ''' </summary>
     Private Sub ConvertToVersion_1_28(ByVal connection As OleDbConnection, ByVal transaction As OleDbTransaction)
 
-        ' An exception in any of these updates is caught and ignored. The remaining updates are
-        ' skipped, but the module and range steps below still run.
+        ' An exception in any of these updates is passed on to the caller, and the module and
+        ' range steps below do not run.
         Try
             'now for LANGUAGETEXTS they have been changed from INSTALLATION to FORMS
             'rather than changes the columns to form, and the textid to be conpound (formid, ui elementid)
@@ -35,10 +35,10 @@ Partial Public Class DbhDBConversion
             ExecuteConversionSentence("UPDATE REPORTTEXTLINK SET LANGUAGEFILEPATH= '/CLIENT_SIDE/FORMS/ResultSummaryUI1/lblMPE10' WHERE REPORTVARIABLEPATH = 'Procedure.SCALEREJECTIFERROR10'", connection, transaction)
 
         Catch ex As Exception
-
+            Throw
         End Try
 
-        ' Reports 53 even when the text link updates above failed.
+        ' Reports 53 once the text link updates above have succeeded.
         _updateProgressBar.Invoke(53)
 
         'Incorporate new mc6c module pressure
