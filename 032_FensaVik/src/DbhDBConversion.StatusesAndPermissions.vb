@@ -632,7 +632,7 @@ Partial Public Class DbhDBConversion
             Me.InsertModuleModel(Me.uiText.GetUniversalText("DBconv_POC8-P", "POC8 Pressure Module"), "-15006,'210bar/3045psi',?,'210bar/3045psi',256,0,1,0)", connection, transaction)
             ' The barometric module uses the translated word in both text columns instead of a
             ' pressure range string.
-            Me.InsertModuleModel(Me.uiText.GetUniversalText("DBconv_POC8-P", "POC8 Pressure Module"), "-15007,'" & barometric & "',?,'" & barometric & "',256,0,1,0)", connection, transaction)
+            Me.InsertModuleModel(Me.uiText.GetUniversalText("DBconv_POC8-P", "POC8 Pressure Module"), "-15007,'" & ValleRo.Helpers.DuplicateApostrophe(barometric) & "',?,'" & ValleRo.Helpers.DuplicateApostrophe(barometric) & "',256,0,1,0)", connection, transaction)
             Me.SystemCodeGenerationSetting("MODULEMODEL", True, connection, transaction)
             'add new model to the compatibility
             Me.Insert_CALMODMODEL("-1500,-15001", connection, transaction)
@@ -778,13 +778,13 @@ Partial Public Class DbhDBConversion
             ' set to 99999999 is not matched again. With the default text the name becomes
             ' "cph/18000000-99999999/measured". The lower bound in the name is fixed text and is
             ' not read from the row.
-            sqlStr.Append("UPDATE STDRANGE SET RANGENAME = 'cph/18000000-99999999/" & measured & "', RANGE100 = 99999999 WHERE MODULEMODELCODE = -14001 AND RANGE100 = 183600000 AND RANGEUNITCODE = -8")
+            sqlStr.Append("UPDATE STDRANGE SET RANGENAME = 'cph/18000000-99999999/" & ValleRo.Helpers.DuplicateApostrophe(measured) & "', RANGE100 = 99999999 WHERE MODULEMODELCODE = -14001 AND RANGE100 = 183600000 AND RANGEUNITCODE = -8")
             Me.ExecuteConversionSentence(sqlStr.ToString, connection, transaction)
 
             sqlStr.Length = 0
             ' Applies the same change to the module ranges of modules built on model -14001,
             ' keeping them in step with the standard range above.
-            sqlStr.Append("UPDATE MODRANGE SET RANGENAME = 'cph/18000000-99999999/" & measured & "', RANGE100 = 99999999 WHERE RANGE100 = 183600000 AND RANGEUNITCODE = -8 AND CALMODULECODE IN (SELECT CODE FROM CALMODULE WHERE MODMODELCODE = -14001)")
+            sqlStr.Append("UPDATE MODRANGE SET RANGENAME = 'cph/18000000-99999999/" & ValleRo.Helpers.DuplicateApostrophe(measured) & "', RANGE100 = 99999999 WHERE RANGE100 = 183600000 AND RANGEUNITCODE = -8 AND CALMODULECODE IN (SELECT CODE FROM CALMODULE WHERE MODMODELCODE = -14001)")
             Me.ExecuteConversionSentence(sqlStr.ToString, connection, transaction)
 
             Dim sourced As String = Me.uiText.GetUniversalText("DBconv_spec_sourced", "sourced")
@@ -792,11 +792,11 @@ Partial Public Class DbhDBConversion
             sqlStr.Length = 0
             ' Model -14002 gets the same treatment, matched on its own old upper value 180000000
             ' and named with the sourced suffix.
-            sqlStr.Append("UPDATE STDRANGE SET RANGENAME = 'cph/18000000-99999999/" & sourced & "', RANGE100 = 99999999 WHERE MODULEMODELCODE = -14002 AND RANGE100 = 180000000 AND RANGEUNITCODE = -8")
+            sqlStr.Append("UPDATE STDRANGE SET RANGENAME = 'cph/18000000-99999999/" & ValleRo.Helpers.DuplicateApostrophe(sourced) & "', RANGE100 = 99999999 WHERE MODULEMODELCODE = -14002 AND RANGE100 = 180000000 AND RANGEUNITCODE = -8")
             Me.ExecuteConversionSentence(sqlStr.ToString, connection, transaction)
 
             sqlStr.Length = 0
-            sqlStr.Append("UPDATE MODRANGE SET RANGENAME = 'cph/18000000-99999999/" & sourced & "', RANGE100 = 99999999 WHERE RANGE100 = 180000000 AND RANGEUNITCODE = -8 AND CALMODULECODE IN (SELECT CODE FROM CALMODULE WHERE MODMODELCODE = -14002)")
+            sqlStr.Append("UPDATE MODRANGE SET RANGENAME = 'cph/18000000-99999999/" & ValleRo.Helpers.DuplicateApostrophe(sourced) & "', RANGE100 = 99999999 WHERE RANGE100 = 180000000 AND RANGEUNITCODE = -8 AND CALMODULECODE IN (SELECT CODE FROM CALMODULE WHERE MODMODELCODE = -14002)")
             Me.ExecuteConversionSentence(sqlStr.ToString, connection, transaction)
 
         Catch ex As Exception
