@@ -12,7 +12,7 @@ Partial Public Class DbhDBConversion
         Dim saTemp As String = uiText.GetUniversalText(sActionReference, sActionText)
         ' The result is at most 64 characters. For example, an 80-character text keeps its first
         ' 64.
-        GetTruncatedActionText = saTemp.Substring(0, Math.Min(saTemp.Trim.Length, 64))
+        GetTruncatedActionText = saTemp.Substring(0, Math.Min(saTemp.Length, 64))
     End Function
 
     ''' <summary>
