@@ -252,7 +252,8 @@ Partial Public Class DbhDBConversion
                                 Next aySoll
                                 ' Clear the rest of limit fields otherwise trash data may remain
                                 For iFieldIdx As Integer = iRangeIndex To 10
-                                    .Append(", SCALEREJECTIFERROR")
+                                    If iFieldIdx > 1 Then .Append(", ")
+                                    .Append("SCALEREJECTIFERROR")
                                     .Append(iFieldIdx.ToString.Trim)
                                     .Append(" = NULL")
                                     .Append(", SCALEERRORRANGE")
