@@ -34,28 +34,29 @@ Partial Public Class DbhDBConversion
     ' skipped.
     Try
       ' This is the Wow6432Node path, so the value is read from the 32-bit registry view.
-      Dim b3Key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\Wow6432Node\Vellelia Oy Ab\Vellelia Business Bridge")
-      Dim installDir As String = ""
-      If (b3Key IsNot Nothing) Then
-        installDir = b3Key.GetValue("InstallDir").ToString()
+        Using b3Key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\Wow6432Node\Vellelia Oy Ab\Vellelia Business Bridge")
+        Dim installDir As String = ""
+        If (b3Key IsNot Nothing) Then
+          installDir = b3Key.GetValue("InstallDir").ToString()
 
-        If installDir.Length > 0 Then
+          If installDir.Length > 0 Then
 
-          Dim map As New  _
-            System.Configuration.ExeConfigurationFileMap()
+            Dim map As New  _
+              System.Configuration.ExeConfigurationFileMap()
 
-          ' No separator is added here, so InstallDir must already end with one.
-          map.ExeConfigFilename = installDir + "B3.Core.ElvilixModel.Dao.dll.config"
-          Dim config As System.Configuration.Configuration = _
-            System.Configuration.ConfigurationManager.OpenMappedExeConfiguration( _
-              map, System.Configuration.ConfigurationUserLevel.None)
+            ' No separator is added here, so InstallDir must already end with one.
+            map.ExeConfigFilename = installDir + "B3.Core.ElvilixModel.Dao.dll.config"
+            Dim config As System.Configuration.Configuration = _
+              System.Configuration.ConfigurationManager.OpenMappedExeConfiguration( _
+                map, System.Configuration.ConfigurationUserLevel.None)
 
-          ' A missing setting makes Settings(...) return Nothing, and .Value then throws into
-          ' the empty Catch.
-          sDataSource = config.AppSettings.Settings("DeviceLevelWorkorderNumberField").Value
-        End If
+            ' A missing setting makes Settings(...) return Nothing, and .Value then throws into
+            ' the empty Catch.
+            sDataSource = config.AppSettings.Settings("DeviceLevelWorkorderNumberField").Value
+          End If
 
       End If
+      End Using
     Catch ex As Exception
 
     End Try
@@ -280,9 +281,9 @@ Partial Public Class DbhDBConversion
     End If
     sSQL.Length = 0
     ' This self-join matches entities with equal FUNCCODE and role and equal values in every
-    ' listed field. Each row also matches itself, so COUNT > 1 means at least one other
-    ' identical row exists.
-    sSQL.Append("SELECT ENTITY.FUNCCODE, ENTITY.ENTITYROLECODE, ENTITY.CODE FROM ENTITY INNER JOIN ENTITY ENTITY_2 ON ENTITY.FUNCCODE = ENTITY_2.FUNCCODE AND ENTITY.ENTITYROLECODE = ENTITY_2.ENTITYROLECODE")
+    ' listed field, where the other row's CODE is not higher. Each row also matches itself, so
+    ' COUNT > 1 means an identical row with a lower code exists.
+    sSQL.Append("SELECT ENTITY.FUNCCODE, ENTITY.ENTITYROLECODE, ENTITY.CODE FROM ENTITY INNER JOIN ENTITY ENTITY_2 ON ENTITY.FUNCCODE = ENTITY_2.FUNCCODE AND ENTITY.ENTITYROLECODE = ENTITY_2.ENTITYROLECODE AND ENTITY_2.CODE <= ENTITY.CODE")
     sSQL.Append(CreateEntityFieldQuery("CATEGORYCODE"))
     sSQL.Append(CreateEntityFieldQuery("QUANTITYCODE"))
     sSQL.Append(CreateEntityFieldQuery("RANGE0"))
@@ -312,17 +313,14 @@ Partial Public Class DbhDBConversion
     sSQL.Append(" GROUP BY ENTITY.FUNCCODE, ENTITY.ENTITYROLECODE, ENTITY.CODE HAVING (COUNT(ENTITY.ENTITYROLECODE) > 1) ORDER BY ENTITY.FUNCCODE, ENTITY.ENTITYROLECODE")
     command = New OleDbCommand(sSQL.ToString, connection, transaction)
     reader = command.ExecuteReader(CommandBehavior.SingleResult)
-    ' Zero is the start marker. A first row with function 0 and role 0 would be counted as a
-    ' repeat.
+    ' The function and role of the last row read.
     Dim iFuncCode As Integer = 0
     Dim iEntityRole As Integer = 0
     Dim oDuplicateEntities As New List(Of Integer)
     Do While reader.Read
-      ' Rows arrive ordered by function and role. The first row of each run is kept, and every
-      ' following row with the same pair is collected for deletion.
-      If CInt(reader("FUNCCODE")) = iFuncCode AndAlso CInt(reader("ENTITYROLECODE")) = iEntityRole Then
-        oDuplicateEntities.Add(CType(reader("CODE"), Integer))
-      End If
+      ' Every returned row has an identical row with a lower code, so it is collected for
+      ' deletion. The lowest code of each identical set is kept.
+      oDuplicateEntities.Add(CType(reader("CODE"), Integer))
       iFuncCode = CInt(reader("FUNCCODE"))
       iEntityRole = CInt(reader("ENTITYROLECODE"))
     Loop
