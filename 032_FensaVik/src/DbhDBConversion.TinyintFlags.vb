@@ -378,8 +378,14 @@ Partial Public Class DbhDBConversion
         Try
             ' Se debe borrar la vista auxiliar
             ExecuteConversionSentence("DROP VIEW CALNTIME", connection, transaction)
+        Catch ex As Exception
+        End Try
+        Try
             ' Se debe borrar la vista auxiliar
             ExecuteConversionSentence("DROP VIEW MODULEMODELS", connection, transaction)
+        Catch ex As Exception
+        End Try
+        Try
             ' Existia la vista en la red local
             ExecuteConversionSentence("DROP VIEW POSFUNDEV", connection, transaction)
         Catch ex As Exception
@@ -392,8 +398,9 @@ Partial Public Class DbhDBConversion
 
     ''' <summary>
     ''' Gives every function of a device its own channel number. Functions with no device are left
-    ''' alone, as are rows whose channel is already unique on their device. Every selected row must
-    ''' have a non-null DEVCODE and CHANNELNUMBER, because CType from DBNull to Integer throws.
+    ''' alone, as are rows whose channel is above every number handed out before on their device.
+    ''' Every selected row must have a non-null DEVCODE and CHANNELNUMBER, because CType from DBNull
+    ''' to Integer throws.
     ''' </summary>
     Private Sub DeviceFunctionChannelNumberCorrection(ByVal connection As OleDb.OleDbConnection,
             ByVal transaction As OleDb.OleDbTransaction)
@@ -418,12 +425,12 @@ Partial Public Class DbhDBConversion
             ' Only one result set is expected, since the statement is a single SELECT.
             reader = cmd.ExecuteReader(CommandBehavior.SingleResult)
             Do While reader.Read()
-                ' Duplicates are found only against the row just before, and the comparison uses
-                ' that row's stored CHANNELNUMBER, not the number just assigned to it. Because the
+                ' A row is renumbered when its stored CHANNELNUMBER is not above the last number
+                ' handed out on the same device. Because the
                 ' query is sorted by DEVCODE and CHANNELNUMBER, all functions of one device that
                 ' share a channel come out next to each other.
                 If devCode = CType(reader("DEVCODE"), Integer) AndAlso
-                        tempChannelNumber = CType(reader("CHANNELNUMBER"), Integer) Then
+                        CType(reader("CHANNELNUMBER"), Integer) <= channelNumber Then
                     ' Only FuncCode and the new ChannelNumber are set. The UPDATE below uses
                     ' nothing else from this object.
                     Dim tmpfunct As New Funct
@@ -437,15 +444,15 @@ Partial Public Class DbhDBConversion
                     channelNumber = channelNumber + 1
                     functionChannels.Add(tmpfunct)
                 Else
-                    ' A row whose channel or device differs from the previous row keeps its stored
-                    ' number, and the running counter restarts from that value.
+                    ' A row on another device, or whose channel is above the running counter, keeps
+                    ' its stored number, and the running counter restarts from that value.
                     channelNumber = CType(reader("CHANNELNUMBER"), Integer)
                 End If
                 ' The device and stored channel are remembered after every row, renumbered or not,
                 ' so the next row is compared with what is in the table.
                 devCode = CType(reader("DEVCODE"), Integer)
-                ' This is the stored value from the row, not the renumbered one. That is why a run
-                ' of identical channels keeps matching.
+                ' This is the stored value from the row, not the renumbered one. The comparison
+                ' itself uses the running counter.
                 tempChannelNumber = CType(reader("CHANNELNUMBER"), Integer)
             Loop
         Catch exc As OleDb.OleDbException
