@@ -520,7 +520,7 @@ Partial Public Class DbhDBConversion
 			'B/CJ_INT/500-800 out
 			StdRangeAdd("-9000,-900,?,-3,-2,500,800,-10,NULL,1,-1,NULL,-2,-10,50,15,35,0.001,3,-10,0.9,1,NULL,NULL,1,0", "B/CJ_INT/500-800 out", connection, transaction)
 			'B/CJ_INT/0-200 out
-			StdRangeAdd("-9000,-900,?,-3,-2,0,200,-10,NULL,1,-1,NULL,-2,-10,50,15,35,0.001,3,-10,NULL,NULL,0.02,2,1,0", "B/CJ_INT/0-200 out", connection, transaction)
+			StdRangeAdd("-9000,-900,?,-3,-2,0,200,-10,NULL,1,-1,NULL,-2,-10,50,15,35,0.001,3,-10,0.1,1,0.02,2,1,0", "B/CJ_INT/0-200 out", connection, transaction)
 			'B/CJ_INT/800-1820 out
 			StdRangeAdd("-9000,-900,?,-3,-2,800,1820,-10,NULL,1,-1,NULL,-2,-10,50,15,35,0.001,3,-10,0.7,1,NULL,NULL,1,0", "B/CJ_INT/800-1820 out", connection, transaction)
 
