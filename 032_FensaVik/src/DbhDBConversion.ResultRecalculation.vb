@@ -1455,7 +1455,7 @@ Partial Public Class DbhDBConversion
                     End If
 
                 Catch ex As Exception
-
+                    If dataReader IsNot Nothing AndAlso Not dataReader.IsClosed Then dataReader.Close()
                 End Try
             Next
 
