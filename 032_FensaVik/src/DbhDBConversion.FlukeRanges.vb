@@ -103,6 +103,7 @@ Partial Public Class DbhDBConversion
             ' skips this call.
             _updateProgressBar(12)
         Catch ex As Exception
+            Throw
 
         End Try
 
