@@ -1012,22 +1012,25 @@ Partial Public Class DbhDBConversion
             reader = cmdSelectEntityHistoryResolution.ExecuteReader(CommandBehavior.SingleResult)
 
             Dim oldReq As EntityResolution
-            While reader.Read
-                With reader
-                    oldReq = New EntityResolution
-                    oldReq.repeatCode = CType(reader.Item("CODE"), Integer)
-                    ' The value read is divided by √12 (about 3.4641), the standard deviation of a
-                    ' uniform spread one step wide. For example, a step of 0.001 gives about
-                    ' 0.000288675. A NULL in REQUIREDRESOLUTION or CODE makes the cast throw; the
-                    ' outer handler rethrows that, which ends the whole conversion.
-                    oldReq.RequiredResolution = CType(reader.Item("REQUIREDRESOLUTION"), Double) / Math.Sqrt(12)
-                    entityResolutions.Add(oldReq)
-                End With
-            End While
-            ' All rows are collected into the list and the reader is closed before any update
-            ' runs. The updates use the same connection and transaction, and an open data reader
-            ' would still be holding that connection.
-            reader.Close()
+            Try
+                While reader.Read
+                    With reader
+                        oldReq = New EntityResolution
+                        oldReq.repeatCode = CType(reader.Item("CODE"), Integer)
+                        ' The value read is divided by √12 (about 3.4641), the standard deviation of a
+                        ' uniform spread one step wide. For example, a step of 0.001 gives about
+                        ' 0.000288675. A NULL in REQUIREDRESOLUTION or CODE makes the cast throw; the
+                        ' outer handler rethrows that, which ends the whole conversion.
+                        oldReq.RequiredResolution = CType(reader.Item("REQUIREDRESOLUTION"), Double) / Math.Sqrt(12)
+                        entityResolutions.Add(oldReq)
+                    End With
+                End While
+            Finally
+                ' All rows are collected into the list and the reader is closed before any update
+                ' runs. The updates use the same connection and transaction, and an open data reader
+                ' would still be holding that connection.
+                reader.Close()
+            End Try
 
             For Each oldReq In entityResolutions
                 ' Each row's update sits in its own Try. A row that fails is skipped silently and
