@@ -74,6 +74,7 @@ Public Class DbhDocumentLink
     ''' </summary>
     Public Overloads Shared Function DocumentLinkList(ByVal parentTypeCode As ValtaRa.Constants.ParentTypes, ByVal parentCode As Integer, ByVal connection As System.Data.IDbConnection, ByVal transaction As System.Data.IDbTransaction) As ValleRo.RenleRo.DocumentLink()
         Dim sqlCommand As System.Text.StringBuilder = New System.Text.StringBuilder
+        Dim reader As System.Data.OleDb.OleDbDataReader = Nothing
 
         Try
             With sqlCommand
@@ -87,7 +88,6 @@ Public Class DbhDocumentLink
             command.Parameters.AddWithValue("PARENTCODE", parentCode)
             ' The enum is passed as its Integer value to match the integer column.
             command.Parameters.AddWithValue("PARENTTYPECODE", CInt(parentTypeCode))
-            Dim reader As System.Data.OleDb.OleDbDataReader
             ' Only one result set is expected, and the reader is closed before returning so
             ' the shared connection can run the next command.
             reader = command.ExecuteReader(CommandBehavior.SingleResult)
@@ -117,6 +117,9 @@ Public Class DbhDocumentLink
             Return DirectCast(list.ToArray(GetType(ValleRo.RenleRo.DocumentLink)), ValleRo.RenleRo.DocumentLink())
         Catch ex As Exception
             'Some error occured.
+            If reader IsNot Nothing AndAlso Not reader.IsClosed Then
+                reader.Close()
+            End If
             Return Nothing
         End Try
 
@@ -168,9 +171,9 @@ Public Class DbhDocumentLink
                     AddCommand.Parameters("NAME").Value = NewObj.Name
                     AddCommand.Parameters("DESCRIPTION").Value = NewObj.Description
                     AddCommand.Parameters("SENDTOCALIBRATOR").Value = NewObj.SendToCalibrator
-                    ' FileToStore is sent as given. CopyDocumentList fills it only for links
+                    ' A missing FileToStore is sent as a database null. CopyDocumentList fills it only for links
                     ' whose file is stored in the database.
-                    AddCommand.Parameters("STOREDFILE").Value = NewObj.FileToStore
+                    AddCommand.Parameters("STOREDFILE").Value = If(NewObj.FileToStore Is Nothing, CObj(DBNull.Value), NewObj.FileToStore)
                     AddCommand.Parameters("FILESTOREDINDATABASE").Value = NewObj.FileStoredInDatabase
                     AddCommand.ExecuteNonQuery()
                 Next
@@ -320,6 +323,12 @@ Public Class DbhDocumentLink
             Finally
                 cmd.Dispose()
             End Try
+
+            For Each doc As ValleRo.RenleRo.DocumentLink In sourceDocList
+                If doc.FileStoredInDatabase Then
+                    doc.FileToStore = GetStoredFile(doc.DbCode, dataConnection.DbConnection, dataConnection.DbTransaction)
+                End If
+            Next
 
             'Add the array back into the database (as a new record)
             AddDocumentList(sourceDocList, dataConnection.DbConnection, dataConnection.DbTransaction)
