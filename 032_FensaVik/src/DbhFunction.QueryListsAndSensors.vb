@@ -309,7 +309,7 @@ Partial Public Class DbhFunction
             dbCmd.Parameters.Add(Param)
             Return (dbCmd.ExecuteScalar() IsNot Nothing)
         Catch e As Exception
-            Return False
+            Throw
         Finally
             If dbCmd IsNot Nothing Then dbCmd.Dispose()
         End Try
@@ -430,6 +430,7 @@ Partial Public Class DbhFunction
             strSql.Append("SELECT STYPECODE FROM ENTITYHISTORY WHERE STYPECODE = " & sensorCode)
             dbCmd = New OleDbCommand(strSql.ToString, dataConnection.DbConnection, dataConnection.DbTransaction)
             scalarResult = dbCmd.ExecuteScalar()
+            dbCmd.Dispose()
 
             ' A sensor still referenced by ENTITYHISTORY is only flagged REMOVED = 1. The row
             ' stays so those history rows still point at an existing SENSORTYPE row. Because the
@@ -519,6 +520,7 @@ Partial Public Class DbhFunction
             ' The new row's code is taken as the highest CODE in SENSORTYPE, read on the same
             ' connection and transaction as the insert. If nothing numeric comes back, returnCode
             ' stays 0 and the SYSTEMCODE update below targets CODE 0.
+            dbCmd.Dispose()
             dbCmd = New OleDbCommand("SELECT MAX (CODE) AS CODE FROM SENSORTYPE", dataConnection.DbConnection, _
                                      dataConnection.DbTransaction)
             Dim o As Object
@@ -530,6 +532,7 @@ Partial Public Class DbhFunction
             End If
             ' SYSTEMCODE is set equal to the row's own CODE, e.g. a new row with CODE 57 gets
             ' SYSTEMCODE 57.
+            dbCmd.Dispose()
             dbCmd = New OleDbCommand("UPDATE SENSORTYPE SET SYSTEMCODE = " & returnCode & " WHERE CODE = " & _
             returnCode & "  ", dataConnection.DbConnection, dataConnection.DbTransaction)
             dbCmd.ExecuteNonQuery()
