@@ -109,7 +109,7 @@ Partial Public Class DbhFunction
     Public Function GetLastCalibrationDate(funcCode As Integer) As DateTime
         Dim retDate, retVal As DateTime
         Dim reader As IDataReader = Nothing
-        Dim command As IDbCommand
+        Dim command As IDbCommand = Nothing
         Dim query As New StringBuilder()
 
         Try
@@ -143,6 +143,9 @@ Partial Public Class DbhFunction
         Finally
             If Not reader Is Nothing Then
                 reader.Close()
+            End If
+            If command IsNot Nothing Then
+                command.Dispose()
             End If
         End Try
 
@@ -305,15 +308,15 @@ Partial Public Class DbhFunction
                     retVal = RTrim(CStr(reader("POSITIONUSER")))
                     ' The time is appended only when a user is present, giving "user / time".
                     ' With a user but no time, only the user is shown.
-                    If (Not IsDBNull(reader("POSITIONTIME"))) Then
-                        ' POSITIONUTCTIME is cast without a DBNull check, so a NULL there
-                        ' lands in the catch and the whole result becomes an empty string.
+                    If (Not IsDBNull(reader("POSITIONTIME"))) AndAlso (Not IsDBNull(reader("POSITIONUTCTIME"))) Then
+                        ' Both the local and the UTC time must be present for the time to be
+                        ' appended.
                         retVal = retVal & " / " & RTrim(DateTimeHandler.ShowDateTimeWithUTCOffset(CDate(reader("POSITIONTIME")), CDate(reader("POSITIONUTCTIME")), _getShowUtcOffset()))
                     End If
                 Else
                     If (Not IsDBNull(reader("DEVICEUSER"))) Then
                         retVal = RTrim(CStr(reader("DEVICEUSER")))
-                        If (Not IsDBNull(reader("DEVICETIME"))) Then
+                        If (Not IsDBNull(reader("DEVICETIME"))) AndAlso (Not IsDBNull(reader("DEVICEUTCTIME"))) Then
                             retVal = retVal & " / " & RTrim(DateTimeHandler.ShowDateTimeWithUTCOffset(CDate(reader("DEVICETIME")), CDate(reader("DEVICEUTCTIME")), _getShowUtcOffset()))
                         End If
                     End If
