@@ -50,7 +50,7 @@ Partial Public Class DbhFunction
 
                 If Not IsDBNull(dbReader.Item("DUEDATE")) Then
                     ' Due state and tip are set only for active procedures.
-                    If CBool(dbReader.Item("ISACTIVE")) Then
+                    If IsDBNull(dbReader.Item("ISACTIVE")) OrElse CBool(dbReader.Item("ISACTIVE")) Then
                         procObj.Tip = Format(dbReader.Item("DUEDATE"), "Short Date")
                         ' A due date before today is OverDue. One from today up to the limit date
                         ' inclusive is Due. A later date leaves DueState unchanged. Example: today
