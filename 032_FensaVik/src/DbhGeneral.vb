@@ -456,6 +456,7 @@ Public Class DbhGeneral
                 ' There is no WHERE clause, so every INFO row receives the new GUID. The cache is
                 ' set only after the update succeeds.
                 sql = "UPDATE INFO SET DATABASEGUID = '" & newGuid.ToString & "'"
+                cmd.Dispose()
                 cmd = New System.Data.OleDb.OleDbCommand(sql, dataConnection, dataTransaction)
                 cmd.ExecuteNonQuery()
 
