@@ -138,7 +138,7 @@ Public Class DbhHiddenFields
                 End If
             End While
         Finally
-            If Not SqlDataReader1.IsClosed Then
+            If SqlDataReader1 IsNot Nothing AndAlso Not SqlDataReader1.IsClosed Then
                 SqlDataReader1.Close()
             End If
         End Try
@@ -167,7 +167,7 @@ Public Class DbhHiddenFields
                 End If
             End While
         Finally
-            If Not reader.IsClosed Then
+            If reader IsNot Nothing AndAlso Not reader.IsClosed Then
                 reader.Close()
             End If
         End Try
@@ -178,8 +178,8 @@ Public Class DbhHiddenFields
     ''' <summary>
     ''' Replaces the table's whole hidden set. All its rows are deleted before the new ones are
     ''' inserted, so an empty list clears it. An empty field is not inserted, and when table is
-    ''' empty no field is inserted. A field listed twice is inserted twice. Exceptions are caught
-    ''' here and not passed on. A failure after the delete leaves only the rows inserted before it,
+    ''' empty no field is inserted. A field listed twice is inserted twice. Exceptions are passed
+    ''' on to the caller. A failure after the delete leaves only the rows inserted before it,
     ''' unless the caller's transaction is rolled back.
     ''' </summary>
     Public Sub SetHiddenFieldsListForTable(ByVal table As String, ByVal fields As System.Collections.ArrayList) Implements ValleRo.IHiddenFieldServices.SetHiddenFieldsListForTable
@@ -205,6 +205,7 @@ Public Class DbhHiddenFields
                 End If
             Next
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
