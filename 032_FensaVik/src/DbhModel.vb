@@ -527,6 +527,7 @@ Public Class DbhModel
             sqlcmd.ExecuteNonQuery()
 
         Catch OleEx As OleDbException
+            Throw
         Finally
             sqlcmd.Dispose()
         End Try
