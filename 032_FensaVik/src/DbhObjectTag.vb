@@ -19,7 +19,7 @@ Partial Public Class DbhObjectTag
             Me.separateDbConnection.Open()
         End If
 
-        Dim trans As IDbTransaction = Me.separateDbConnection.BeginTransaction()
+        Dim trans As IDbTransaction = Me.separateDbConnection.BeginTransaction(IsolationLevel.Serializable)
 
         Try
 
