@@ -614,9 +614,10 @@ Public Class DbhPlant
                 Next
             End If
         Catch oleDbEx As System.Data.OleDb.OleDbException
-            ' The exception is only written to the console and not rethrown. Rows already
+            ' The exception is written to the console and rethrown. Rows already
             ' cleared stay cleared unless the caller's transaction is rolled back.
             Console.WriteLine(oleDbEx)
+            Throw
         End Try
     End Sub
 
@@ -778,7 +779,7 @@ Public Class DbhPlant
 
     ''' <summary>
     ''' CODE &lt;&gt; plantCode leaves the node itself out, so saving a node again under its own
-    ''' tag is not a clash. Any exception, including a Nothing parent, yields False.
+    ''' tag is not a clash. Any exception, including a Nothing parent, reaches the caller.
     ''' </summary>
     Public Function IsExistingNode(ByVal parent As Object, ByVal plantCode As Integer, ByVal tag As String) As Boolean
         Dim bExists As Boolean = False
@@ -811,6 +812,7 @@ Public Class DbhPlant
                 bExists = True 'hi ha un germà amb el mateix nom
             End If
         Catch ex As Exception
+            Throw
         End Try
 
         Return bExists
