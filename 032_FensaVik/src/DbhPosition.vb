@@ -413,7 +413,7 @@ Public Class DbhPosition
         posItem.Tip = dbReader("NAME").ToString
         ' The due date is shown and rated only for active positions that have one.
         If IsDBNull(dbReader("EARLIESTDUEDATE")) = False _
-             AndAlso CBool(dbReader("ISACTIVE")) Then
+             AndAlso (IsDBNull(dbReader("ISACTIVE")) OrElse CBool(dbReader("ISACTIVE"))) Then
             ' The "Short Date" format follows the current culture.
             posItem.Tip &= ": " & Format(dbReader("EARLIESTDUEDATE"), "Short Date")
             ' Before Today gives OverDue. Up to and including getDueLimitDate() gives Due. A later
@@ -743,7 +743,8 @@ Public Class DbhPosition
             End While
             If devObj IsNot Nothing Then alResults.Add(devObj)
         Finally
-            dbRdr.Close()
+            If dbRdr IsNot Nothing Then dbRdr.Close()
+            If dbCmd IsNot Nothing Then dbCmd.Dispose()
         End Try
 
         'Listing also spare devices
@@ -1010,7 +1011,7 @@ Public Class DbhPosition
 
     ''' <summary>
     ''' Installed devices are refused. A device already spare for this position is not inserted
-    ''' again. An OleDbException from the insert is written to the console and not rethrown.
+    ''' again. An OleDbException from the insert is written to the console and rethrown.
     ''' </summary>
     Public Sub LinkAsSpare(ByVal posObj As RenleRo.Pos, ByVal devObj As RenleRo.Dev, ByVal dataConnection As IDataConnection)
         If dbhDevice.IsInstalledDevice(devObj) Then
@@ -1031,6 +1032,7 @@ Public Class DbhPosition
                 End If
             Catch ex As OleDbException
                 System.Console.WriteLine(ex)
+                Throw
             End Try
         End If
     End Sub
@@ -1088,7 +1090,7 @@ Public Class DbhPosition
     End Sub
 
     ''' <summary>
-    ''' On an OleDbException the rows read so far are returned without error.
+    ''' An OleDbException is passed on to the caller.
     ''' </summary>
     Public Function GetEmptyPositionFunctions(ByVal posObj As RenleRo.Pos) As RenleRo.PosFunc()
         Dim alResults As New ArrayList
@@ -1110,8 +1112,9 @@ Public Class DbhPosition
                 alResults.Add(posFuncObj)
             End While
         Catch ex As OleDbException
+            Throw
         Finally
-            dbRdr.Close()
+            If dbRdr IsNot Nothing Then dbRdr.Close()
         End Try
 
         Return CType(alResults.ToArray(GetType(RenleRo.PosFunc)), RenleRo.PosFunc())
@@ -1277,15 +1280,15 @@ Public Class DbhPosition
                     .Parameters("UFBOOLEAN5").Value = dbRdr("UFBOOLEAN5")
                     .Parameters("NOTE").Value = dbRdr("NOTE")
                 End With
+                cmdUpdatePosition.Parameters("Original_POSCODE").Value = toPosCode
+                cmdUpdatePosition.ExecuteNonQuery()
             End If
-            cmdUpdatePosition.Parameters("Original_POSCODE").Value = toPosCode
-            cmdUpdatePosition.ExecuteNonQuery()
 
             'For the document links data
             DbhDocumentLink.CopyDocumentList(fromPosCode, toPosCode, _
                 ValtaRa.Constants.ParentTypes.Position, connection, transaction)
         Finally
-            dbRdr.Close()
+            If dbRdr IsNot Nothing Then dbRdr.Close()
             ' The reading transaction is never committed. Closing the connection ends it.
             separateTransaction = Nothing
             separateConnection.Close()
@@ -1529,9 +1532,10 @@ Public Class DbhPosition
                 Next
             End If
         Catch ex As OleDbException
-            ' A failure after the clear is only written to the console. Any earlier deletes and
+            ' A failure is written to the console and passed on to the caller. Any earlier deletes and
             ' inserts stay in the current transaction.
             Console.WriteLine(ex)
+            Throw
         End Try
     End Sub
 #End Region
@@ -1680,6 +1684,7 @@ Public Class DbhPosition
             End If
         Catch ex As OleDbException
             Console.WriteLine(ex)
+            Throw
         End Try
 
     End Sub
