@@ -316,6 +316,10 @@ Public Class DbhReport : Inherits DbhBase
             cmdDeleteReport.ExecuteNonQuery()
             transaction.Commit()
             transaction.Dispose()
+            'also remove from cache
+            Me.cmdGetLayout.TalbedexDbSetDbInfo(DataConnection.DbConnection, DataConnection.DbTransaction)
+            Me.cmdGetLayout.Parameters("CODE").Value = layoutCode
+            Me.cmdGetLayout.removeCachedResultsRow()
             DeleteReport = True
         Catch ex As System.Data.OleDb.OleDbException
             transaction.Rollback()
