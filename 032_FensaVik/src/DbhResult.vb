@@ -585,6 +585,20 @@ Public Class DbhResult
             cmd = New System.Data.OleDb.OleDbCommand(sBuffer.ToString, dataConnection.DbConnection, dataConnection.DbTransaction)
             cmd.ExecuteNonQuery()
 
+            'PARAMETERVALUEHISTORY- ENTITYHISTORY 
+            sBuffer.Length = 0
+            With sBuffer
+                .Append("DELETE FROM PARAMETERVALUEHISTORY WHERE (ENTITYHISTORYCODE IN (SELECT CODE FROM ")
+                .Append("ENTITYHISTORY WHERE REPEATCODE IN (SELECT CODE FROM ")
+                .Append("CALREPEATHISTORY WHERE EVENTCODE = ")
+                .Append(eventCode)
+                .Append(") OR EVENTCODE = ")
+                .Append(eventCode)
+                .Append("))")
+            End With
+            cmd = New System.Data.OleDb.OleDbCommand(sBuffer.ToString, dataConnection.DbConnection, dataConnection.DbTransaction)
+            cmd.ExecuteNonQuery()
+
             'ENTITYHISTORY - CALREPEATHISTORY. This is a very tricky one, since some records of Calibration points in other events in the chain
             'can be a part of the very complex calibration (for logistical reasons), and at other time it is only a part fo the standalone calibration
             'since the same repetition will always contain eentities of one type, we can delete all entities for all CalRepeatHistory entries of the given
@@ -600,17 +614,6 @@ Public Class DbhResult
                 .Append(") OR EVENTCODE = ")
                 .Append(eventCode)
                 .Append(")")
-            End With
-            cmd = New System.Data.OleDb.OleDbCommand(sBuffer.ToString, dataConnection.DbConnection, dataConnection.DbTransaction)
-            cmd.ExecuteNonQuery()
-
-            'PARAMETERVALUEHISTORY- ENTITYHISTORY 
-            sBuffer.Length = 0
-            With sBuffer
-                .Append("DELETE FROM PARAMETERVALUEHISTORY WHERE (ENTITYHISTORYCODE IN (SELECT CODE FROM ")
-                .Append("ENTITYHISTORY WHERE EVENTCODE = ")
-                .Append(eventCode)
-                .Append("))")
             End With
             cmd = New System.Data.OleDb.OleDbCommand(sBuffer.ToString, dataConnection.DbConnection, dataConnection.DbTransaction)
             cmd.ExecuteNonQuery()
