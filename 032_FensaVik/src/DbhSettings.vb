@@ -110,7 +110,6 @@ Public Class DbhSettings
         Finally
             If locConnOpened Then
                 Me.dbConnection.Close()
-                Me.dbConnection.Dispose()
             End If
         End Try
     End Sub
