@@ -253,6 +253,7 @@ Public Class DbhSignature
                     .Append("SELECT DEVICE.DEVID AS SIGNTARGET FROM DEVICE WHERE DEVCODE = ")
                     .Append(dbcode2)
                 End With
+                oleDbCmd.Dispose()
                 oleDbCmd = New System.Data.OleDb.OleDbCommand(sqlString.ToString, dataConnection.
                                 DbConnection, dataConnection.DbTransaction)
                 targetObject = oleDbCmd.ExecuteScalar()
@@ -350,12 +351,14 @@ Public Class DbhSignature
             End If
         Catch ex As System.Data.OleDb.OleDbException
             Console.WriteLine(ex)
+            Throw
         Finally
             oleDbCmd.Dispose()
         End Try
 
-        ' The comparison ignores case, so "jdoe" matches a stored "JDOE". With no rows or a failed
-        ' query, lastSignedBy is "" and only an empty userId matches. userId must not be Nothing.
+        ' The comparison ignores case, so "jdoe" matches a stored "JDOE". A failed
+        ' query error reaches the caller. With no rows, lastSignedBy is "" and only an empty userId
+        ' matches. userId must not be Nothing.
         Return userId.ToUpper.Equals(lastSignedBy.ToUpper)
     End Function
 
@@ -410,6 +413,7 @@ Public Class DbhSignature
                                                            DataConnection.DbConnection, DataConnection.DbTransaction)
 
             Dim codeObject As Object = cmFetchLastCode.ExecuteScalar
+            cmFetchLastCode.Dispose()
 
             If codeObject IsNot Nothing AndAlso codeObject IsNot DBNull.Value AndAlso
                     IsNumeric(codeObject) Then
@@ -464,8 +468,7 @@ Public Class DbhSignature
     End Function
 
     ''' <summary>
-    ''' Deletes every signature of the target. An OleDbException is swallowed, and other exceptions
-    ''' reach the caller.
+    ''' Deletes every signature of the target. Any exception reaches the caller.
     ''' </summary>
     Public Shared Sub ClearSignatures(signatureParent As BxConst.QSignatureTargets, dbCode As Integer,
                                       dataConnection As IDataConnection)
@@ -483,6 +486,7 @@ Public Class DbhSignature
         Try
             cmSignatureClear.ExecuteNonQuery()
         Catch oleH As OleDb.OleDbException
+            Throw
 
         Finally
             cmSignatureClear.Dispose()
@@ -552,7 +556,7 @@ Public Class DbhSignature
 
     ''' <summary>
     ''' Deletes every signature row of the event, whatever its ISAPPROVED value. An OleDbException
-    ''' is only written to the console.
+    ''' is written to the console and rethrown.
     ''' </summary>
     Public Sub RemoveApprovals(dbCode As Integer, dataConnection As IDataConnection)
         cmdRemoveApprovals.Connection = dataConnection.DbConnection
@@ -562,6 +566,7 @@ Public Class DbhSignature
             cmdRemoveApprovals.ExecuteNonQuery()
         Catch ex As OleDb.OleDbException
             Console.WriteLine(ex)
+            Throw
         End Try
     End Sub
 End Class
