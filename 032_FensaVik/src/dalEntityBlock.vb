@@ -207,7 +207,7 @@ Public Class dalEntityBlock
             "TEMPSCALECODE = ?, STYPECODE = ?, RJMODECODE = ?, RJVALUE = ?, RJUNITCODE = ?, W" & _
             "IRECOUNTCODE = ?, EXTSTYPECODE = ?, EXTWIRECOUNTCODE = ?, FREQTRIG = ?, FREQAMPLI" & _
             "TUDE = ?, TRIGAMPLUNITCODE = ?, WAVEFORMCODE = ?, REQUIREDRESOLUTION = ?, FREQUEN" & _
-            "CYDUTYCYCLE = ?, SWITCHINVERTOPENCLOSE =?, MEASUREMENTCHANNEL =?, CONTACTTYPECOD" & _
+            "CYDUTYCYCLE = ?, SWITCHINVERTOPENCLOSE =?, MEASUREMENTCHANNEL =?, DIGITALINSTRUMENTDATA =?, CONTACTTYPECOD" & _
             "E=? WHERE (CODE = ?) AND (CATEGORYCODE = ? OR ? IS NULL AND CATEGORYCODE IS NULL" & _
             ") AND (DIOMCODE = ? OR ? IS NULL AND DIOMCODE IS NULL) AND (ENTITYROLECODE = ? O" & _
             "R ? IS NULL AND ENTITYROLECODE IS NULL) AND (EXTSTYPECODE = ? OR ? IS NULL AND E" & _
@@ -256,6 +256,7 @@ Public Class dalEntityBlock
         Me.OleDbUpdateCommand1.Parameters.Add(New System.Data.OleDb.OleDbParameter("FREQUENCYDUTYCYCLE", System.Data.OleDb.OleDbType.[Integer], 4, "FREQUENCYDUTYCYCLE"))
         Me.OleDbUpdateCommand1.Parameters.Add(New System.Data.OleDb.OleDbParameter("SWITCHINVERTOPENCLOSE", System.Data.OleDb.OleDbType.UnsignedTinyInt, 1, "SWITCHINVERTOPENCLOSE"))
         Me.OleDbUpdateCommand1.Parameters.Add(New System.Data.OleDb.OleDbParameter("MEASUREMENTCHANNEL", System.Data.OleDb.OleDbType.[Integer], 4, "MEASUREMENTCHANNEL"))
+        Me.OleDbUpdateCommand1.Parameters.Add(New System.Data.OleDb.OleDbParameter("DIGITALINSTRUMENTDATA", System.Data.OleDb.OleDbType.BigInt, 8, "DIGITALINSTRUMENTDATA"))
         Me.OleDbUpdateCommand1.Parameters.Add(New System.Data.OleDb.OleDbParameter("CONTACTTYPECODE", System.Data.OleDb.OleDbType.[Integer], 4, "CONTACTTYPECODE"))
         Me.OleDbUpdateCommand1.Parameters.Add(New System.Data.OleDb.OleDbParameter("Original_CODE", System.Data.OleDb.OleDbType.[Integer], 4, System.Data.ParameterDirection.Input, False, CType(0, Byte), CType(0, Byte), "CODE", System.Data.DataRowVersion.Original, Nothing))
         Me.OleDbUpdateCommand1.Parameters.Add(New System.Data.OleDb.OleDbParameter("Original_CATEGORYCODE", System.Data.OleDb.OleDbType.[Integer], 4, System.Data.ParameterDirection.Input, False, CType(0, Byte), CType(0, Byte), "CATEGORYCODE", System.Data.DataRowVersion.Original, Nothing))
