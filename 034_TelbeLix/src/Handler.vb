@@ -59,7 +59,7 @@ Public Class Handler
             End If
 
             MyServiceController.Stop()
-            MyServiceController.WaitForStatus(ServiceControllerStatus.Stopped)
+            MyServiceController.WaitForStatus(ServiceControllerStatus.Stopped, ts)
         Catch ex As System.ServiceProcess.TimeoutException
             MessageBox.Show("Server Service could not be stopped. Please check the event log for a more detailed description of the error.")
             Throw ex
@@ -130,6 +130,7 @@ Public Class Handler
         If IsRunning() Then
             wasRunning = True
             Handler.StopService()
+            If Not IsStopped() Then Return
         End If
         Handler.UpdateConfigFile()
         If initRemoting Then
@@ -242,6 +243,7 @@ Public Class Handler
 
     Friend Shared Sub EndRemoting()
         ChannelServices.UnregisterChannel(serverTcpChannel)
+        serverTcpChannel = Nothing
         ' Clearing the flag makes the next GetRemotingObjects register a channel again.
         remotingInitialized = False
     End Sub
@@ -267,7 +269,9 @@ Public Class Handler
         asm = System.Reflection.Assembly.GetExecutingAssembly()
         fs = asm.GetManifestResourceStream(sName)
         If Not fs Is Nothing Then
-            Return New System.Drawing.Icon(fs)
+            Using fs
+                Return New System.Drawing.Icon(fs)
+            End Using
         End If
         Return Nothing
     End Function
