@@ -59,24 +59,26 @@ Public Class frmDbList
             conn.DbName = appSetting("DbName").ToString
         End If
 
-        Dim frmDbConn As New frmDbConnection(conn, False)
-        If frmDbConn.ShowDialog() = Windows.Forms.DialogResult.OK Then
-            lstConnections.Items.Add(frmDbConn.Connection)
-            clientSer.SaveConnectionList(CreateConnectionsList())
-            UpdateUI()
-        End If
+        Using frmDbConn As New frmDbConnection(conn, False)
+            If frmDbConn.ShowDialog() = Windows.Forms.DialogResult.OK Then
+                lstConnections.Items.Add(frmDbConn.Connection)
+                clientSer.SaveConnectionList(CreateConnectionsList())
+                UpdateUI()
+            End If
+        End Using
         SetButtonStates()
     End Sub
 
     Private Sub EditConnection()
         If lstConnections.SelectedItem IsNot Nothing Then
-            Dim frmDbConn As New frmDbConnection(CType(lstConnections.SelectedItem, ValleRo.Connection), True)
-            If frmDbConn.ShowDialog() = Windows.Forms.DialogResult.OK Then
-                ' Nothing is written back to the list box here; the save takes its items as they
-                ' stand.
-                clientSer.SaveConnectionList(CreateConnectionsList())
-                UpdateUI()
-            End If
+            Using frmDbConn As New frmDbConnection(CType(lstConnections.SelectedItem, ValleRo.Connection), True)
+                If frmDbConn.ShowDialog() = Windows.Forms.DialogResult.OK Then
+                    ' Nothing is written back to the list box here; the save takes its items as they
+                    ' stand.
+                    clientSer.SaveConnectionList(CreateConnectionsList())
+                    UpdateUI()
+                End If
+            End Using
         End If
     End Sub
 
