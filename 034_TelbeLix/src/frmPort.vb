@@ -28,9 +28,12 @@ Public Class frmPort
             ' Stored as "True" or "False", which CBool reads back when the dialog opens.
             dict("useIpAddress") = chkUseIPAddress.Checked.ToString
             Dim cfgFile As New MeldaTra.ConfigFile
-            cfgFile.SetValues("AppServer", dict)
-            cfgFile.Save()
-            cfgFile.Dispose()
+            Try
+                cfgFile.SetValues("AppServer", dict)
+                cfgFile.Save()
+            Finally
+                cfgFile.Dispose()
+            End Try
             Me.DialogResult = DialogResult.OK
             Me.Close()
 
@@ -44,9 +47,9 @@ Public Class frmPort
 
     Private Sub txtPort_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtPort.TextChanged
         Dim tempPort As Integer
-        ' Only a whole number above zero enables OK; empty or non-numeric text disables it.
+        ' Only a whole number from 1 to 65535 enables OK; empty or non-numeric text disables it.
         If Integer.TryParse(txtPort.Text, tempPort) Then
-            butOK.Enabled = tempPort > 0
+            butOK.Enabled = tempPort > 0 AndAlso tempPort <= 65535
         Else
             butOK.Enabled = False
         End If
