@@ -16,14 +16,15 @@ Public Class frmSettings
 
         Dim appSettingsDictionary As System.Collections.IDictionary = CType(ConfigurationManager.GetSection("AppServer"), System.Collections.IDictionary)
 
-        ' A missing key makes ToString throw, and the empty Catch then skips any assignments that
-        ' follow, so those controls keep their defaults.
+        ' A missing key makes ToString throw, and the Catch then skips any assignments that
+        ' follow, so those controls keep their defaults and the user is told so.
         Try
             Me.chkEventLog.Checked = CBool(appSettingsDictionary.Item("writeToEventLog"))
             Me.chkNotifyLogin.Checked = CBool(appSettingsDictionary.Item("writeLoginsToEventLog"))
             Me.chkLogoutDelay.Checked = CBool(appSettingsDictionary.Item("logoutDelay"))
             Me.txtDelayMinutes.Text = appSettingsDictionary.Item("logoutDelayMinutes").ToString
         Catch ex As Exception
+            System.Windows.Forms.MessageBox.Show("The current settings could not be read; the values shown are defaults and saving will replace the stored settings." & Environment.NewLine & ex.Message, Me.Text, System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Warning)
         End Try
         ' CheckedChanged fires only when a value changes from unchecked, so this call also covers
         ' settings loaded as False.
@@ -41,9 +42,12 @@ Public Class frmSettings
             appSettingsDictionary.Item("logoutDelayMinutes") = Me.txtDelayMinutes.Text
 
             Dim configFile As New BxLibCS.ConfigFile
-            configFile.SetValues("AppServer", appSettingsDictionary)
-            configFile.Save()
-            configFile.Dispose()
+            Try
+                configFile.SetValues("AppServer", appSettingsDictionary)
+                configFile.Save()
+            Finally
+                configFile.Dispose()
+            End Try
 
             Me.DialogResult = System.Windows.Forms.DialogResult.OK
             Me.Close()
