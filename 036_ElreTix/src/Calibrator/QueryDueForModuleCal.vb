@@ -18,7 +18,7 @@ Namespace Calibrator
             MyBase.New(uiText.GetUniversalText("QueryDueForModuleCal", "Due for calibration"), False)
             Me.dueForCalibratorCalibrationGetLimitDate = dueForCalibratorCalibrationGetLimitDate
             MyBase._imageIndex = ImageIndexes.QUERY_DUE
-            Tip = uiText.GetUniversalText("QueryDueForCalibratorCalDesc", "Query returns calibrator modules due for calibration")
+            Tip = uiText.GetUniversalText("QueryDueForModuleCalDesc", "Query returns calibrator modules due for calibration")
         End Sub
 
         Public Sub New()
