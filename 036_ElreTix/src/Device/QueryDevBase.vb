@@ -15,7 +15,7 @@ Namespace Device
 
 
     Sub New(ByVal sText As String, ByVal fHistory As Boolean)
-        MyBase.New(sText, True)
+        MyBase.New(sText, fHistory)
         Me.IsDevQuery = True
     End Sub
 
