@@ -35,8 +35,8 @@ Public Class DtDateTimePicker
     End Function
     Friend Sub BxSetData(ByVal value As Object) Implements IDtControl.BxSetData
 
-        ' Nothing shows today's date; any other value must convert with CDate.
-        If (Not (value Is Nothing)) Then
+        ' Nothing, an empty string or a database null shows today's date; any other value must convert with CDate.
+        If (Not (value Is Nothing)) AndAlso Not IsDBNull(value) AndAlso Not "".Equals(value) Then
 
             Me.Value = CDate(value)
         Else
