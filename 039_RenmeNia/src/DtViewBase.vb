@@ -47,7 +47,8 @@ Partial Public Class DtViewBase
         Me._uIEditHandler = uIEditHandler
 
         For Each ctrl As Control In Me.Controls
-            ' Only direct children are wired, and each call adds another handler.
+            ' Only direct children are wired, once each however often this is called.
+            RemoveHandler ctrl.Click, AddressOf Control_Click
             AddHandler ctrl.Click, AddressOf Control_Click
         Next
     End Sub
@@ -94,6 +95,7 @@ Partial Public Class DtViewBase
         End Get
         Set(value As IHiddenFieldServices)
             _HiddenFieldServices = value
+            Me.fieldHidingUpToDate = False
         End Set
     End Property
 
@@ -140,8 +142,8 @@ Partial Public Class DtViewBase
                 Me.BxSignalReCreateLayout()
             End If
         End If
-        ' This is set even when no service is attached, so assigning HiddenFieldServices later
-        ' has no effect until HideUserDefinedHiddenFields resets the flag.
+        ' This is set even when no service is attached. Assigning HiddenFieldServices resets
+        ' the flag, so the next load applies hiding.
         Me.fieldHidingUpToDate = True
     End Sub
 
@@ -288,9 +290,10 @@ Partial Public Class DtViewBase
                     Throw ex
                 End Try
 
-                ' This throw comes before the inner Try, so it leaves through the Finally only
-                ' and subviews are not reopened here. A Nothing validator skips the check.
+                ' This throw comes before the inner Try, so subviews are reopened here before
+                ' it. A Nothing validator skips the check.
                 If Not _BxExternalDataValidator Is Nothing AndAlso Not _BxExternalDataValidator(_tableDatas, IsAutoPosSubView()) Then
+                    BxSubViewBeginEdit()
                     Throw New ValleRo.BxErrorMessageException("Data could not be properly validated.", "Application Error")
                 End If
                 Try
@@ -349,12 +352,12 @@ Partial Public Class DtViewBase
         Catch obj As BxInvalidDataException
             strCaption = LangMan.GetuniversalText("invalid_data", "Invalid Data")
             strMessage = obj.ToString()
-            ' The box runs on its own thread so that this method can go on to select the view,
+            ' The box is posted to the UI thread so that this method can go on to select the view,
             ' focus the bad field and rethrow without waiting for the user to close it. The
-            ' thread reads strMessage and strCaption when it runs, so both are set before
-            ' Start.
-            Dim messageTh As Thread = New Thread(AddressOf SecondaryMessageThread)
-            messageTh.Start()
+            ' text and caption are copied now, so a later failure cannot change them.
+            Dim boxMessage As String = strMessage
+            Dim boxCaption As String = strCaption
+            Me.BeginInvoke(New MethodInvoker(Sub() MessageBox.Show(Me, boxMessage, boxCaption, MessageBoxButtons.OK, MessageBoxIcon.Error)))
             Me.Select()
             SetFocusOnField(obj.Table, obj.Field)
             ' The flag is set before rethrowing, so it travels with the exception and tells
@@ -1002,7 +1005,7 @@ Partial Public Class DtViewBase
                                     Return DirectCast(DirectCast(dtCtrl, ComboBox).Items(f), ListObj).ToString()
                                 End If
                             Else
-                                Return ""
+                                Continue For
                             End If
                         Next
                         ' search in all other data outside combos handled by this method
