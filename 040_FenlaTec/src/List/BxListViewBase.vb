@@ -56,6 +56,8 @@ Public Class BxListViewBase
 
     Protected Overrides Sub OnMouseMove(ByVal e As System.Windows.Forms.MouseEventArgs)
 
+        MyBase.OnMouseMove(e)
+
         'This is to make the tooltip and the item change reasonably. 
         Static oldItem As CarrierItem
 
@@ -175,7 +177,7 @@ Partial Public Class BxObjectListView
 
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
         If disposing Then
-            If bMenuVisible Then
+            If cmnuList IsNot Nothing Then
                 cmnuList.Dispose()
                 mnuListRemove.Dispose()
                 mnuListClearAll.Dispose()
