@@ -8,6 +8,7 @@ Public Class AuditTrailHandler
     Private tmpDesc As String = ""
     Private isDescriptionNeeded As IsDescriptionNeededDelegate
     Private m_Mutex As New System.Threading.Mutex
+    Private m_HandleLock As New Object
     Private m_frmOwner As System.Windows.Forms.Form
     Private bATRights As Boolean = False
 
@@ -63,6 +64,7 @@ Public Class AuditTrailHandler
                     ' written back.
                     logRow.ChangeDescription = ""
                 End If
+                dlg.Dispose()
             Next
             auditTrailServices.updateDescription(atLogRows)
             ' Reset so the next batch asks again for each change.
@@ -73,18 +75,20 @@ Public Class AuditTrailHandler
     End Sub
 
     Public Sub HandleLogRows(ByVal atLogRows As ValleRo.AuditTrail.AuditLogRowCollection, bURights As Boolean) Implements ValleRo.AuditTrail.IAuditTrailClient.HandleLogRows
-        ' remember these to be used by HandleLogRows
-        m_atLogRows = atLogRows
-        bATRights = bURights
-        If m_frmOwner.InvokeRequired Then
-            ' Off the owner's thread, the dialogs run on a separate thread and Join blocks the
-            ' caller until every row has a description.
-            Dim dlgThread = New System.Threading.Thread(New System.Threading.ThreadStart(AddressOf HandleLogRows))
-            dlgThread.Start()
-            dlgThread.Join()
-        Else
-            HandleLogRows()
-        End If
+        SyncLock m_HandleLock
+            ' remember these to be used by HandleLogRows
+            m_atLogRows = atLogRows
+            bATRights = bURights
+            If m_frmOwner.InvokeRequired Then
+                ' Off the owner's thread, the dialogs run on a separate thread and Join blocks the
+                ' caller until every row has a description.
+                Dim dlgThread = New System.Threading.Thread(New System.Threading.ThreadStart(AddressOf HandleLogRows))
+                dlgThread.Start()
+                dlgThread.Join()
+            Else
+                HandleLogRows()
+            End If
+        End SyncLock
     End Sub
 
     ''' <summary>
