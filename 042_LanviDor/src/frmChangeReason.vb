@@ -86,7 +86,8 @@ Public Class frmChangeReason
     End Sub
 
     Private Sub chkSaveAsTemplate_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles chkSaveAsTemplate.KeyUp
-        If e.KeyCode = Keys.Enter Then
+        If e.KeyCode = Keys.Enter And _
+            Len(Trim(Me.cboDescription.Text)) > 0 Then
             Me.DialogResult = Windows.Forms.DialogResult.OK
             Close()
             at.OkForAll = False
