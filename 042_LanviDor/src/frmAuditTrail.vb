@@ -178,11 +178,12 @@ Partial Public Class frmAuditTrail
             Select Case columnIndex
                 Case 0
                     If _appSettings.GeneralSettings.ShowUTCOffset Then
-                        ' With UTC offsets shown, rows are ordered by instant rather than by local
-                        ' clock time. Rows logged under different offsets then still sort
-                        ' chronologically.
+                        ' With UTC offsets shown, rows are ordered by their stored UTC time rather
+                        ' than by local clock time. Rows logged under different offsets then still
+                        ' sort chronologically. A row without a stored UTC time (MinValue) falls
+                        ' back to its local time converted on this machine.
                         Me._rowList = _rowList.OrderBy(Function(x)
-                                                           Return x.Date.ToUniversalTime()
+                                                           Return If(x.UtcDate = DateTime.MinValue, x.Date.ToUniversalTime(), x.UtcDate)
                                                        End Function).ToList()
                     Else
                         Me._rowList = _rowList.OrderBy(Function(x)
@@ -255,7 +256,7 @@ Partial Public Class frmAuditTrail
                 Case 0
                     If _appSettings.GeneralSettings.ShowUTCOffset Then
                         Me._rowList = _rowList.OrderByDescending(Function(x)
-                                                                     Return x.Date.ToUniversalTime()
+                                                                     Return If(x.UtcDate = DateTime.MinValue, x.Date.ToUniversalTime(), x.UtcDate)
                                                                  End Function).ToList()
                     Else
                         Me._rowList = _rowList.OrderByDescending(Function(x)
