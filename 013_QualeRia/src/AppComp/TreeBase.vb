@@ -594,13 +594,19 @@ Public Class TreeBase
                 ' Tip is set to "HISTORY" only for this call and then restored, so the data view
                 ' opens the history for the function.
                 CType(selectedNode.RenleRo, PosFunc).Tip = "HISTORY"
-                BxActionHandler.ObjectOpenDataView(selectedNode)
-                CType(selectedNode.RenleRo, PosFunc).Tip = temp
+                Try
+                    BxActionHandler.ObjectOpenDataView(selectedNode)
+                Finally
+                    CType(selectedNode.RenleRo, PosFunc).Tip = temp
+                End Try
             ElseIf TypeOf selectedNode.RenleRo Is DevFunc Then
                 Dim temp As String = CType(selectedNode.RenleRo, DevFunc).Tip
                 CType(selectedNode.RenleRo, DevFunc).Tip = "HISTORY"
-                BxActionHandler.ObjectOpenDataView(selectedNode)
-                CType(selectedNode.RenleRo, DevFunc).Tip = temp
+                Try
+                    BxActionHandler.ObjectOpenDataView(selectedNode)
+                Finally
+                    CType(selectedNode.RenleRo, DevFunc).Tip = temp
+                End Try
             End If
         End If
     End Sub
