@@ -115,7 +115,7 @@ Public Class DbIOGeneral
 					cmdWriter.Parameters("DESCRIPTION").Value = DBNull.Value
 				End If
 				cmdWriter.Parameters("SENDTOCALIBRATOR").Value = nwLink.SendToCalibrator
-				cmdWriter.Parameters("STOREDFILE").Value = nwLink.FileToStore
+				cmdWriter.Parameters("STOREDFILE").Value = If(nwLink.FileToStore Is Nothing, CObj(DBNull.Value), nwLink.FileToStore)
 				cmdWriter.Parameters("FILESTOREDINDATABASE").Value = nwLink.FileStoredInDatabase
         cmdWriter.ExecuteNonQuery()
 			Next
