@@ -902,9 +902,10 @@ Public Class DbhDevice
             End If
 
         Catch exc As OleDb.OleDbException
-            ' A database error stops the remaining inserts, is only written to the console, and is
-            ' not rethrown.
+            ' A database error stops the remaining inserts, is written to the console, and is
+            ' passed on to the caller.
             Console.WriteLine(exc)
+            Throw
         End Try
     End Sub
     ''' <summary>
