@@ -30,7 +30,7 @@ Public Class DtTextBox
         Return Text
     End Function
     Friend Sub BxSetData(ByVal value As Object) Implements IDtControl.BxSetData
-        Text = value
+        Text = If(value Is DBNull.Value, String.Empty, value)
     End Sub
     ''' <summary>
     ''' Zero lets the box take the largest length TextBox allows.
