@@ -28,7 +28,7 @@ Public Class DtRichTextBox
         Return Text
     End Function
     Friend Sub BxSetData(ByVal value As Object) Implements IDtControl.BxSetData
-        Text = value
+        Text = If(value Is DBNull.Value, String.Empty, value)
     End Sub
     Friend Sub BxSetMaxLength(ByVal newMaxLength As Integer) Implements IDtControl.BxSetMaxLength
         MaxLength = newMaxLength
