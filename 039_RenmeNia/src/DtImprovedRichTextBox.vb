@@ -31,7 +31,7 @@ Public Class DtImprovedRichTextBox
     End Function
     Friend Sub BxSetData(ByVal value As Object) Implements IDtControl.BxSetData
         ' The Object value is converted to String at run time when it is assigned to Text.
-        Text = value
+        Text = If(value Is DBNull.Value, String.Empty, value)
     End Sub
     Friend Sub BxSetMaxLength(ByVal newMaxLength As Integer) Implements IDtControl.BxSetMaxLength
         MaxLength = newMaxLength
