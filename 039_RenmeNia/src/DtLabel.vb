@@ -23,7 +23,7 @@ Public Class DtLabel
         Return Text
     End Function
     Friend Sub BxSetData(ByVal value As Object) Implements IDtControl.BxSetData
-        Text = value
+        Text = If(value Is DBNull.Value, String.Empty, value)
     End Sub
 
     ''' <summary>
