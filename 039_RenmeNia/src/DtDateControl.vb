@@ -41,7 +41,7 @@ Public Class DtDateControl
     ''' BxGetData.
     ''' </summary>
     Friend Sub BxSetData(ByVal value As Object) Implements IDtControl.BxSetData
-        Text = CStr(value)
+        Text = If(value Is DBNull.Value, String.Empty, CStr(value))
     End Sub
     Friend Sub BxSetMaxLength(ByVal maxLength As Integer) Implements IDtControl.BxSetMaxLength
     End Sub
