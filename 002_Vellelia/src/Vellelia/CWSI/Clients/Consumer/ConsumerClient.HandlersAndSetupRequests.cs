@@ -218,11 +218,9 @@ namespace Vellelia.CWSI.Clients.Consumer
         private ICWSIResponse<CalibratorInfoCollection> GetCalibratorInfoListCallback(CWSIMessageArgs messageArgs)
         {
             MessageMetadata metadata = messageArgs.MessageMetadata;
-            // Despite the variable name, this holds the calibrator info list. The same name is
-            // reused in the callbacks below for whatever payload type each one reads.
-            CalibratorInfoCollection communication = Serializer.GetPayload<CalibratorInfoCollection>(messageArgs.Message);
+            CalibratorInfoCollection calibratorInfoList = Serializer.GetPayload<CalibratorInfoCollection>(messageArgs.Message);
 
-            return new CWSIResponse<CalibratorInfoCollection>(metadata.Status, communication);
+            return new CWSIResponse<CalibratorInfoCollection>(metadata.Status, calibratorInfoList);
         }
 
         #endregion GetCalibratorInfoList
@@ -267,9 +265,9 @@ namespace Vellelia.CWSI.Clients.Consumer
         private ICWSIResponse<CalibratorInfo> GetCalibratorInfoCallback(CWSIMessageArgs messageArgs)
         {
             MessageMetadata metadata = messageArgs.MessageMetadata;
-            CalibratorInfo communication = Serializer.GetPayload<CalibratorInfo>(messageArgs.Message);
+            CalibratorInfo calibratorInfo = Serializer.GetPayload<CalibratorInfo>(messageArgs.Message);
 
-            return new CWSIResponse<CalibratorInfo>(metadata.Status, communication);
+            return new CWSIResponse<CalibratorInfo>(metadata.Status, calibratorInfo);
         }
 
         #endregion GetCalibratorInfo
@@ -399,9 +397,9 @@ namespace Vellelia.CWSI.Clients.Consumer
         private ICWSIResponse<Settings> GetCalibratorSettingsCallback(CWSIMessageArgs messageArgs)
         {
             MessageMetadata metadata = messageArgs.MessageMetadata;
-            Settings communication = Serializer.GetPayload<Settings>(messageArgs.Message);
+            Settings settings = Serializer.GetPayload<Settings>(messageArgs.Message);
 
-            return new CWSIResponse<Settings>(metadata.Status, communication);
+            return new CWSIResponse<Settings>(metadata.Status, settings);
         }
 
         #endregion GetCalibratorSettings
@@ -573,9 +571,9 @@ namespace Vellelia.CWSI.Clients.Consumer
         private ICWSIResponse<InstrumentCollection> GetCalibratorInstrumentListCallback(CWSIMessageArgs messageArgs)
         {
             MessageMetadata metadata = messageArgs.MessageMetadata;
-            InstrumentCollection communication = Serializer.GetPayload<InstrumentCollection>(messageArgs.Message);
+            InstrumentCollection instruments = Serializer.GetPayload<InstrumentCollection>(messageArgs.Message);
 
-            return new CWSIResponse<InstrumentCollection>(metadata.Status, communication);
+            return new CWSIResponse<InstrumentCollection>(metadata.Status, instruments);
         }
 
         #endregion GetCalibratorInstrumentList
@@ -624,9 +622,9 @@ namespace Vellelia.CWSI.Clients.Consumer
         private ICWSIResponse<InstrumentCollectionItem> AddCalibratorInstrumentCallback(CWSIMessageArgs messageArgs)
         {
             MessageMetadata metadata = messageArgs.MessageMetadata;
-            InstrumentCollectionItem communication = Serializer.GetPayload<InstrumentCollectionItem>(messageArgs.Message);
+            InstrumentCollectionItem instrumentItem = Serializer.GetPayload<InstrumentCollectionItem>(messageArgs.Message);
 
-            return new CWSIResponse<InstrumentCollectionItem>(metadata.Status, communication);
+            return new CWSIResponse<InstrumentCollectionItem>(metadata.Status, instrumentItem);
         }
 
         #endregion AddCalibratorInstrument
