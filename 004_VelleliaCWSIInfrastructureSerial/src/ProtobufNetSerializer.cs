@@ -125,7 +125,7 @@ namespace Vellelia.CWSI.Infrastructure.Serialization
             CheckMetadataLength(message, currentMetaDataLength);
             // For example, a 1000-byte message with 300 bytes of metadata has 1000 - 300 - 4 = 696
             // payload bytes.
-            int payloadLength = (int)message.Length - currentMetaDataLength - HeaderLength;
+            int payloadLength = message.Length - currentMetaDataLength - HeaderLength;
 
             // Only the metadata is replaced. The version byte and the payload bytes are copied
             // unchanged, whatever their type.
