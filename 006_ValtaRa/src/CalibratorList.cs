@@ -83,7 +83,7 @@ namespace ValtaRa
         {
             foreach (Calibrator calr in this.InnerList)
             {
-                if(calr.Equals((object) calID))
+                if(calr.Equals(calID))
                 {
                     return calr;
                 }
