@@ -68,9 +68,7 @@ namespace Vellelia.CWSI.Clients.Consumer
 			// type.
 			var payload = Serializer.GetPayload<User>(messageArgs.Message);
 
-			var response = new CWSIResponse<User>(metadata.Status, payload);
-
-			return response;
+			return new CWSIResponse<User>(metadata.Status, payload);
 		}
 
 		private void SendAddCalibratorUserRequest(System.Guid destinationId, string secret, string calibratorId, User user)
@@ -112,10 +110,8 @@ namespace Vellelia.CWSI.Clients.Consumer
 		{
 			var messageMetadata = messageArgs.MessageMetadata;
 
-			var response = new CWSIResponse(
+			return new CWSIResponse(
 				messageMetadata.Status);
-
-			return response;
 		}
 
 		private void SendUpdateCalibratorUserListRequest(System.Guid destinationId, string secret, string calibratorId, UserCollection userCollection)
@@ -154,10 +150,8 @@ namespace Vellelia.CWSI.Clients.Consumer
 		{
 			var messageMetadata = messageArgs.MessageMetadata;
 
-			var response = new CWSIResponse(
+			return new CWSIResponse(
 				messageMetadata.Status);
-
-			return response;
 		}
 
 		private void SendDeleteCalibratorUserRequest(System.Guid destinationId, string secret, string calibratorId, string userId)
@@ -195,10 +189,8 @@ namespace Vellelia.CWSI.Clients.Consumer
 		{
 			var messageMetadata = messageArgs.MessageMetadata;
 
-			var response = new CWSIResponse(
+			return new CWSIResponse(
 				messageMetadata.Status);
-
-			return response;
 		}
 
 		/// <summary>
@@ -242,10 +234,8 @@ namespace Vellelia.CWSI.Clients.Consumer
 		{
 			var messageMetadata = messageArgs.MessageMetadata;
 
-			var response = new CWSIResponse(
+			return new CWSIResponse(
 				messageMetadata.Status);
-
-			return response;
 		}
 
 		private void SendSetCalibratorDatabaseInfoRequest(System.Guid destinationId, string secret, string calibratorId, DatabaseInfo databaseInfo)
@@ -282,10 +272,8 @@ namespace Vellelia.CWSI.Clients.Consumer
 		{
 			var messageMetadata = messageArgs.MessageMetadata;
 
-			var response = new CWSIResponse(
+			return new CWSIResponse(
 				messageMetadata.Status);
-
-			return response;
 		}
 
 		private void SendGetCalibratorReferenceListRequest(System.Guid destinationId, string secret, string calibratorId)
@@ -326,9 +314,7 @@ namespace Vellelia.CWSI.Clients.Consumer
 			var metadata = messageArgs.MessageMetadata;
 			var payload = Serializer.GetPayload<ReferenceCollection>(messageArgs.Message);
 
-			var response = new CWSIResponse<ReferenceCollection>(metadata.Status, payload);
-
-			return response;
+			return new CWSIResponse<ReferenceCollection>(metadata.Status, payload);
 		}
 
 		private void SendGetCalibratorReferenceRequest(System.Guid destinationId, string secret, string calibratorId, string referenceId)
@@ -370,9 +356,7 @@ namespace Vellelia.CWSI.Clients.Consumer
 			var metadata = messageArgs.MessageMetadata;
 			var payload = Serializer.GetPayload<Reference>(messageArgs.Message);
 
-			var response = new CWSIResponse<Reference>(metadata.Status, payload);
-
-			return response;
+			return new CWSIResponse<Reference>(metadata.Status, payload);
 		}
 
 		private void SendAddCalibratorReferenceRequest(System.Guid destinationId, string secret, string calibratorId, Reference reference)
@@ -409,10 +393,8 @@ namespace Vellelia.CWSI.Clients.Consumer
 		{
 			var messageMetadata = messageArgs.MessageMetadata;
 
-			var response = new CWSIResponse(
+			return new CWSIResponse(
 				messageMetadata.Status);
-
-			return response;
 		}
 
 		private void SendUpdateCalibratorReferenceRequest(System.Guid destinationId, string secret, string calibratorId, string referenceId, Reference reference)
@@ -451,10 +433,8 @@ namespace Vellelia.CWSI.Clients.Consumer
 		{
 			var messageMetadata = messageArgs.MessageMetadata;
 
-			var response = new CWSIResponse(
+			return new CWSIResponse(
 				messageMetadata.Status);
-
-			return response;
 		}
 
 		private void SendUpdateCalibratorReferenceListRequest(System.Guid destinationId, string secret, string calibratorId, ReferenceCollection referenceCollection)
@@ -492,10 +472,8 @@ namespace Vellelia.CWSI.Clients.Consumer
 		{
 			var messageMetadata = messageArgs.MessageMetadata;
 
-			var response = new CWSIResponse(
+			return new CWSIResponse(
 				messageMetadata.Status);
-
-			return response;
 		}
 
 		private void SendDeleteCalibratorReferenceRequest(System.Guid destinationId, string secret, string calibratorId, string referenceId)
@@ -533,10 +511,8 @@ namespace Vellelia.CWSI.Clients.Consumer
 		{
 			var messageMetadata = messageArgs.MessageMetadata;
 
-			var response = new CWSIResponse(
+			return new CWSIResponse(
 				messageMetadata.Status);
-
-			return response;
 		}
 
 		/// <summary>
@@ -576,10 +552,8 @@ namespace Vellelia.CWSI.Clients.Consumer
 		{
 			var messageMetadata = messageArgs.MessageMetadata;
 
-			var response = new CWSIResponse(
+			return new CWSIResponse(
 				messageMetadata.Status);
-
-			return response;
 		}
 
 		/// <summary>
