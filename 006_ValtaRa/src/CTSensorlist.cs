@@ -630,10 +630,10 @@ namespace ValtaRa
 			}
 			else if(_calculation.DisplayErrorType==Constants.MeasErrorTypes.Absolute)
 			{
-				double val2=0.0;
+				double relativePart=0.0;
 				if(reading.Reading!=0.0) 
-				{ val2=_RejectIfRelative/100.0*Math.Abs(reading.Reading); }
-				return Value.ValueWithPreRounding(_RejectIfConstant+val2,_resolution,Value.UseAwayFromZeroRounding);
+				{ relativePart=_RejectIfRelative/100.0*Math.Abs(reading.Reading); }
+				return Value.ValueWithPreRounding(_RejectIfConstant+relativePart,_resolution,Value.UseAwayFromZeroRounding);
 			}
 			else if(_calculation.DisplayErrorType==Constants.MeasErrorTypes.PercentOfSpan)
 			{
