@@ -74,7 +74,7 @@ namespace Vellelia.CWSI.Clients.Consumer
 		{
 			// CancellationToken.None never cancels, so this task ends only through the reply or an
 			// exception.
-			return ( this as IConsumerClientAsync ).DeleteCalibratorInstrumentAsync( destinationId, secret, calibratorId, instrumentId, CancellationToken.None );
+			return this.DeleteCalibratorInstrumentAsync( destinationId, secret, calibratorId, instrumentId, CancellationToken.None );
 		}
 
 		public Task<ICWSIResponse> DeleteCalibratorInstrumentAsync(
@@ -124,7 +124,7 @@ namespace Vellelia.CWSI.Clients.Consumer
 			String calibratorId )
 		{
 			// Forwards with CancellationToken.None, which never cancels.
-			return ( this as IConsumerClientAsync ).GetCalibratorResultListAsync( destinationId, secret, calibratorId, CancellationToken.None );
+			return this.GetCalibratorResultListAsync( destinationId, secret, calibratorId, CancellationToken.None );
 		}
 
 		public Task<ICWSIResponse<ResultCollection>> GetCalibratorResultListAsync(
@@ -172,7 +172,7 @@ namespace Vellelia.CWSI.Clients.Consumer
 			String resultId )
 		{
 			// Forwards with CancellationToken.None, which never cancels.
-			return ( this as IConsumerClientAsync ).GetCalibratorResultAsync( destinationId, secret, calibratorId, resultId, CancellationToken.None );
+			return this.GetCalibratorResultAsync( destinationId, secret, calibratorId, resultId, CancellationToken.None );
 		}
 
 		public Task<ICWSIResponse<Result>> GetCalibratorResultAsync(
@@ -221,7 +221,7 @@ namespace Vellelia.CWSI.Clients.Consumer
 			String resultId )
 		{
 			// Forwards with CancellationToken.None, which never cancels.
-			return ( this as IConsumerClientAsync ).DeleteCalibratorResultAsync( destinationId, secret, calibratorId, resultId, CancellationToken.None );
+			return this.DeleteCalibratorResultAsync( destinationId, secret, calibratorId, resultId, CancellationToken.None );
 		}
 
 		public Task<ICWSIResponse> DeleteCalibratorResultAsync(
@@ -268,7 +268,7 @@ namespace Vellelia.CWSI.Clients.Consumer
 			String calibratorId )
 		{
 			// Forwards with CancellationToken.None, which never cancels.
-			return ( this as IConsumerClientAsync ).GetCalibratorDataAsync( destinationId, secret, calibratorId, CancellationToken.None );
+			return this.GetCalibratorDataAsync( destinationId, secret, calibratorId, CancellationToken.None );
 		}
 
 		public Task<ICWSIResponse<Data>> GetCalibratorDataAsync(
@@ -316,7 +316,7 @@ namespace Vellelia.CWSI.Clients.Consumer
 			Data data )
 		{
 			// Forwards with CancellationToken.None, which never cancels.
-			return ( this as IConsumerClientAsync ).AddCalibratorDataAsync( destinationId, secret, calibratorId, data, CancellationToken.None );
+			return this.AddCalibratorDataAsync( destinationId, secret, calibratorId, data, CancellationToken.None );
 		}
 
 		public Task<ICWSIResponse> AddCalibratorDataAsync(
@@ -363,7 +363,7 @@ namespace Vellelia.CWSI.Clients.Consumer
 			String calibratorId )
 		{
 			// Forwards with CancellationToken.None, which never cancels.
-			return ( this as IConsumerClientAsync ).DeleteCalibratorDataAsync( destinationId, secret, calibratorId, CancellationToken.None );
+			return this.DeleteCalibratorDataAsync( destinationId, secret, calibratorId, CancellationToken.None );
 		}
 
 		public Task<ICWSIResponse> DeleteCalibratorDataAsync(
@@ -409,7 +409,7 @@ namespace Vellelia.CWSI.Clients.Consumer
 			String calibratorId )
 		{
 			// Forwards with CancellationToken.None, which never cancels.
-			return ( this as IConsumerClientAsync ).GetCalibratorFileListAsync( destinationId, secret, calibratorId, CancellationToken.None );
+			return this.GetCalibratorFileListAsync( destinationId, secret, calibratorId, CancellationToken.None );
 		}
 
 		public Task<ICWSIResponse<FileCollection>> GetCalibratorFileListAsync(
@@ -457,7 +457,7 @@ namespace Vellelia.CWSI.Clients.Consumer
 			String fileId )
 		{
 			// Forwards with CancellationToken.None, which never cancels.
-			return ( this as IConsumerClientAsync ).GetCalibratorFileAsync( destinationId, secret, calibratorId, fileId, CancellationToken.None );
+			return this.GetCalibratorFileAsync( destinationId, secret, calibratorId, fileId, CancellationToken.None );
 		}
 
 		public Task<ICWSIResponse<File>> GetCalibratorFileAsync(
@@ -505,7 +505,7 @@ namespace Vellelia.CWSI.Clients.Consumer
 			File file )
 		{
 			// Forwards with CancellationToken.None, which never cancels.
-			return ( this as IConsumerClientAsync ).AddCalibratorFileAsync( destinationId, secret, calibratorId, file, CancellationToken.None );
+			return this.AddCalibratorFileAsync( destinationId, secret, calibratorId, file, CancellationToken.None );
 		}
 
 		public Task<ICWSIResponse<FileCollectionItem>> AddCalibratorFileAsync(
@@ -555,7 +555,7 @@ namespace Vellelia.CWSI.Clients.Consumer
 			String fileId )
 		{
 			// Forwards with CancellationToken.None, which never cancels.
-			return ( this as IConsumerClientAsync ).DeleteCalibratorFileAsync( destinationId, secret, calibratorId, fileId, CancellationToken.None );
+			return this.DeleteCalibratorFileAsync( destinationId, secret, calibratorId, fileId, CancellationToken.None );
 		}
 
 		public Task<ICWSIResponse> DeleteCalibratorFileAsync(
@@ -603,7 +603,7 @@ namespace Vellelia.CWSI.Clients.Consumer
 			Instrument instrument )
 		{
 			// Forwards with CancellationToken.None, which never cancels.
-			return ( this as IConsumerClientAsync ).DoesCalibratorInstrumentExistAsync( destinationId, secret, calibratorId, instrument, CancellationToken.None );
+			return this.DoesCalibratorInstrumentExistAsync( destinationId, secret, calibratorId, instrument, CancellationToken.None );
 		}
 
 		public Task<ICWSIResponse<Instrument>> DoesCalibratorInstrumentExistAsync(
