@@ -204,7 +204,7 @@ namespace ValtaRa
 			else if(GetType() == type)
 				return this;
 			else if(GetType().IsSubclassOf(type))
-				return (System.Object)this;
+				return this;
 			else
 				throw new InvalidCastException("Invalid Cast from Module to" + type.ToString());
 		}
