@@ -266,7 +266,7 @@ namespace ValtaRa
             {
                 if (bestSpecs.SpecsCalcAlgorithm == select_list[i].SpecsCalcAlgorithm)
                 {
-                    UncertaintySpecs specs = (UncertaintySpecs)select_list[i];
+                    UncertaintySpecs specs = select_list[i];
 
                     if (specs.Get(rdngValue).GetNewDeltaUnit(maxError.Unit).Value > maxError.Value)
                     {
