@@ -180,12 +180,12 @@ namespace ValtaRa
       // unit codes, and only for measured signals. Every other case is left as Null.
       if (ContactType == Constants.ContactTypes.Undefined)
       {
-        if (this.Unit.UnitCode == -5 ||
-             this.Unit.UnitCode == -6 ||
-             this.Unit.UnitCode == -7 ||
-             this.Unit.UnitCode == -120 ||
-             this.Unit.UnitCode == -121 ||
-             this.Unit.UnitCode == -122)
+        if (this.Unit.UnitCode == (int)Constants.Units.HZ ||
+             this.Unit.UnitCode == (int)Constants.Units.KHZ ||
+             this.Unit.UnitCode == (int)Constants.Units.MHZ ||
+             this.Unit.UnitCode == (int)Constants.Units.ONE_PER_HZ ||
+             this.Unit.UnitCode == (int)Constants.Units.ONE_PER_KHZ ||
+             this.Unit.UnitCode == (int)Constants.Units.ONE_PER_MHZ)
         {
           //it should be measured signal or nothing
           if (DataIOMethod == Constants.IOMethods.MEASURED)
