@@ -197,7 +197,7 @@ namespace ValtaRa
 		/// </summary>
 		public bool IsScale()
 		{	
-			if(_input.Range!=null) return (_input.Unit.QuantityCode == -15);
+			if(_input.Range!=null) return (_input.Unit.QuantityCode == (int)Constants.Quantities.MASS);
 			return false;
 		}
 
