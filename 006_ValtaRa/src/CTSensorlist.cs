@@ -754,9 +754,8 @@ namespace ValtaRa
 
 				for(int i=0;i<=numberOfCoordinates;i++)
 				{
-					double toutput_value=x;
 					Value rj_value=this.RejectIfCombined(
-						new Value(toutput_value, Value.UseAwayFromZeroRounding));
+						new Value(x, Value.UseAwayFromZeroRounding));
 					if(rj_value.Reading<0.0) return null; // no reject coordinates.
 
 					double[] nest=new double[2];
