@@ -88,7 +88,7 @@ Partial Public Class DbIOResult
             ' row has been inserted.
             Dim eventInfo As EventInfo = New EventInfo(jointInfo)
 
-            Dim num As Integer = 1
+            Dim nextRepeatNr As Integer = 1
 
             ' As-found repeats are numbered first and as-left repeats continue from the next
             ' number, whatever their order in the list. Example: phases AsLeft, AsFound, AsFound,
@@ -96,18 +96,18 @@ Partial Public Class DbIOResult
             ' already had.
             For I As Integer = 0 To eventResult.Repeats.Count() - 1
                 If eventResult.Repeats.Item(I).CalnPhase = CalnPhases.AsFound Then
-                    eventResult.Repeats.Item(I).RepeatNr = num
-                    num += 1
+                    eventResult.Repeats.Item(I).RepeatNr = nextRepeatNr
+                    nextRepeatNr += 1
                 End If
             Next
 
 
-            ' num carries over from the first pass, so as-left numbers never overlap as-found
+            ' nextRepeatNr carries over from the first pass, so as-left numbers never overlap as-found
             ' numbers. This loop must stay after the as-found loop.
             For I As Integer = 0 To eventResult.Repeats.Count() - 1
                 If eventResult.Repeats.Item(I).CalnPhase = CalnPhases.AsLeft Then
-                    eventResult.Repeats.Item(I).RepeatNr = num
-                    num += 1
+                    eventResult.Repeats.Item(I).RepeatNr = nextRepeatNr
+                    nextRepeatNr += 1
                 End If
             Next
             ' add the event.
