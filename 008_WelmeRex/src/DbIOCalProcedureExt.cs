@@ -165,7 +165,7 @@ namespace WelmeRex
 			{
 				// The list holds the CODE column of each row in reader order, and duplicate codes
 				// are kept.
-				InstruFuncCodes.Add((int)ReadDb.GetInt32(dbReader, "CODE"));
+				InstruFuncCodes.Add(ReadDb.GetInt32(dbReader, "CODE"));
 			}
 			// Closed before returning so the connection is free for the next command.
 			dbReader.Close();
