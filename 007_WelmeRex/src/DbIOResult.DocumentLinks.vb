@@ -89,7 +89,7 @@ Partial Public Class DbIOResult
                     insertDocHistory.Parameters("NAME").Value = System.DBNull.Value
                 End If
                 ' The description follows the same rule as the name.
-                If Not fileLink.Description Is Nothing AndAlso CStr(fileLink.Description).Length > 0 Then
+                If Not fileLink.Description Is Nothing AndAlso fileLink.Description.Length > 0 Then
                     insertDocHistory.Parameters("DESCRIPTION").Value = fileLink.Description
                 Else
                     insertDocHistory.Parameters("DESCRIPTION").Value = System.DBNull.Value
