@@ -249,7 +249,7 @@ Public Class DbIOPlant
         cmdGetRootForFriendlyPath.Transaction = CType(transaction, OleDb.OleDbTransaction)
 
 
-        cmdGetRootForFriendlyPath.Parameters("TAG").Value = CType(tags(0), String)
+        cmdGetRootForFriendlyPath.Parameters("TAG").Value = tags(0)
         sPath_Previous = Nothing
         dr = cmdGetRootForFriendlyPath.ExecuteReader(CommandBehavior.SingleResult)
 
@@ -270,8 +270,8 @@ Public Class DbIOPlant
                     If i > 0 And Len(sTAG) > 0 Then
                         ' Reset so a tag with no match under the current parent yields 0.
                         current = 0
-                        cmdGetRecursiveNodeForFriendlyPath.Parameters("TAG").Value = CType(sTAG, String)
-                        cmdGetRecursiveNodeForFriendlyPath.Parameters("PARENT").Value = CType(last, Int32)
+                        cmdGetRecursiveNodeForFriendlyPath.Parameters("TAG").Value = sTAG
+                        cmdGetRecursiveNodeForFriendlyPath.Parameters("PARENT").Value = last
                         dr = cmdGetRecursiveNodeForFriendlyPath.ExecuteReader(CommandBehavior.SingleResult)
                         If dr.Read Then
                             current = CType(dr("CODE"), Int32)
