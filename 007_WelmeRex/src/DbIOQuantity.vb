@@ -592,7 +592,7 @@ Public Class DbIOQuantity
                 Dim i As Integer
                 For i = 0 To measUnitList.Count - 1
                     If measUnitList.Item(i).UnitCode = snsr.ElOutUnit.UnitCode Then
-                        snsr.SetUnit(measUnitList.Item(CType(i, Integer)))
+                        snsr.SetUnit(measUnitList.Item(i))
                     End If
                 Next
             Catch
