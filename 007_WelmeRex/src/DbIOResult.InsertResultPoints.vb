@@ -227,14 +227,14 @@ Partial Public Class DbIOResult
                     Dim bOnlyOneUncertainty As Boolean = resultPoint.SetPoint.ModuleID.Count > 1 And calModule.Model.ExcludeUncertainty
                     Dim moduleInputUncertainty As ValtaRa.Value = calModule.GetUncertaintyValue(instruFunc.Input, New ValtaRa.QuantityValue(instruFunc.Input.Unit, resultPoint.SetPoint.Value), calnResult.InCalibratorTemp, calnResult.RJTemp, Date.Now, Date.Now).GetNewUnit(instruFunc.Input.Unit).Value
                     ' An illegal result for a Fixed, Dialog or FromCodeList input is retried
-                    ' with DataIOMethod set to -1. instruFunc is shared by every point and by
+                    ' with DataIOMethod set to MEASURED. instruFunc is shared by every point and by
                     ' the caller, so the original method must be written back right after the
                     ' retry.
                     If moduleInputUncertainty.IsIllegalValue AndAlso (instruFunc.Input.DataIOMethod = ValtaRa.Constants.IOMethods.Fixed _
                       OrElse instruFunc.Input.DataIOMethod = ValtaRa.Constants.IOMethods.Dialog _
                       OrElse instruFunc.Input.DataIOMethod = ValtaRa.Constants.IOMethods.FromCodeList) Then
                       Dim method As ValtaRa.Constants.IOMethods = instruFunc.Input.DataIOMethod
-                      instruFunc.Input.DataIOMethod = -1
+                      instruFunc.Input.DataIOMethod = ValtaRa.Constants.IOMethods.MEASURED
                       moduleInputUncertainty = calModule.GetUncertaintyValue(instruFunc.Input, New ValtaRa.QuantityValue(instruFunc.Input.Unit, resultPoint.SetPoint.Value), calnResult.InCalibratorTemp, calnResult.RJTemp, Date.Now, Date.Now).GetNewUnit(instruFunc.Input.Unit).Value
                       instruFunc.Input.DataIOMethod = method
                     End If
@@ -285,7 +285,7 @@ Partial Public Class DbIOResult
                       OrElse instruFunc.Input.DataIOMethod = ValtaRa.Constants.IOMethods.Dialog _
                       OrElse instruFunc.Input.DataIOMethod = ValtaRa.Constants.IOMethods.FromCodeList) Then
                       Dim method As ValtaRa.Constants.IOMethods = instruFunc.Input.DataIOMethod
-                      instruFunc.Input.DataIOMethod = -1
+                      instruFunc.Input.DataIOMethod = ValtaRa.Constants.IOMethods.MEASURED
                       moduleOutputUncertainty = calModule.GetUncertaintyValue(instruFunc.Input, New ValtaRa.QuantityValue(instruFunc.Input.Unit, resultPoint.ResetPoint.Value), calnResult.InCalibratorTemp, calnResult.RJTemp, Date.Now, Date.Now).GetNewUnit(instruFunc.Input.Unit).Value
                       instruFunc.Input.DataIOMethod = method
                     End If
@@ -1268,7 +1268,7 @@ Partial Public Class DbIOResult
                         OrElse instruFunc.Input.DataIOMethod = ValtaRa.Constants.IOMethods.Dialog _
                         OrElse instruFunc.Input.DataIOMethod = ValtaRa.Constants.IOMethods.FromCodeList) Then
                         Dim method As ValtaRa.Constants.IOMethods = instruFunc.Input.DataIOMethod
-                        instruFunc.Input.DataIOMethod = -1
+                        instruFunc.Input.DataIOMethod = ValtaRa.Constants.IOMethods.MEASURED
                         moduleInputUncertainty = calModule.GetUncertaintyValue(instruFunc.Input, New ValtaRa.QuantityValue(instruFunc.Input.Unit, resultPoint.InputVar.Value), calnResult.InCalibratorTemp, calnResult.RJTemp, Date.Now, Date.Now).GetNewUnit(instruFunc.Input.Unit).Value
                         instruFunc.Input.DataIOMethod = method
                       End If
@@ -1319,11 +1319,11 @@ Partial Public Class DbIOResult
                     If calModule IsNot Nothing Then
                       Dim bOnlyOneUncertainty As Boolean = resultPoint.OutputVar.ModuleID.Count > 1 And calModule.Model.ExcludeUncertainty
                       Dim moduleOutputUncertainty As ValtaRa.Value = calModule.GetUncertaintyValue(instruFunc.Output, New ValtaRa.QuantityValue(instruFunc.Output.Unit, resultPoint.OutputVar.Value), calnResult.OutCalibratorTemp, calnResult.RJTemp, Date.Now, Date.Now).GetNewUnit(instruFunc.Output.Unit).Value
-                      ' For the output only a Fixed method is retried with -1, and Fixed is
+                      ' For the output only a Fixed method is retried as MEASURED, and Fixed is
                       ' written back directly afterwards. instruFunc is shared, so that
                       ' write-back must stay right after the retry.
                       If moduleOutputUncertainty.IsIllegalValue AndAlso instruFunc.Output.DataIOMethod = ValtaRa.Constants.IOMethods.Fixed Then
-                        instruFunc.Output.DataIOMethod = -1
+                        instruFunc.Output.DataIOMethod = ValtaRa.Constants.IOMethods.MEASURED
                         moduleOutputUncertainty = calModule.GetUncertaintyValue(instruFunc.Output, New ValtaRa.QuantityValue(instruFunc.Output.Unit, resultPoint.OutputVar.Value), calnResult.OutCalibratorTemp, calnResult.RJTemp, Date.Now, Date.Now).GetNewUnit(instruFunc.Output.Unit).Value
                         instruFunc.Output.DataIOMethod = ValtaRa.Constants.IOMethods.Fixed
                       End If

@@ -83,14 +83,14 @@ Partial Public Class DbIOResult
                                          DateTime.Now _
                                        ).GetNewUnit(eventResult.InstruFunction.Input.Unit).Value
                     ' When the module returns no legal value for these IO methods, the input is
-                    ' evaluated again with DataIOMethod set to -1. The method is restored afterwards
+                    ' evaluated again with DataIOMethod set to MEASURED. The method is restored afterwards
                     ' because eventResult is shared by every point and by both halves of each point.
                     If moduleUncertainty.IsIllegalValue AndAlso (eventResult.InstruFunction.Input.DataIOMethod = IOMethods.UNDEFINED Or _
                                                                  eventResult.InstruFunction.Input.DataIOMethod = IOMethods.UserDefinedSelectionAndEntries Or _
                                                                  eventResult.InstruFunction.Input.DataIOMethod = IOMethods.KEYED) Then
                       ' use the Fixed or ScriptExpression instead
                       Dim IOmType = eventResult.InstruFunction.Input.DataIOMethod
-                      eventResult.InstruFunction.Input.DataIOMethod = -1
+                      eventResult.InstruFunction.Input.DataIOMethod = IOMethods.MEASURED
                       moduleUncertainty = measMod.GetUncertaintyValue( _
                               eventResult.InstruFunction.Input, _
                               New QuantityValue(eventResult.InstruFunction.Input.Unit, backupResultPoints(Count).SetPoint.Value), _
@@ -178,7 +178,7 @@ Partial Public Class DbIOResult
                                                                       eventResult.InstruFunction.Input.DataIOMethod = IOMethods.KEYED) Then
                       ' use the Fixed or ScriptExpression instead
                       Dim IOmType = eventResult.InstruFunction.Input.DataIOMethod
-                      eventResult.InstruFunction.Input.DataIOMethod = -1
+                      eventResult.InstruFunction.Input.DataIOMethod = IOMethods.MEASURED
                       resetModuleUncertainty = measMod.GetUncertaintyValue( _
                                                     eventResult.InstruFunction.Input, _
                                                     New QuantityValue(eventResult.InstruFunction.Input.Unit, backupResultPoints(Count).ResetPoint.Value), _
@@ -372,7 +372,7 @@ Partial Public Class DbIOResult
                                               DateTime.Now, _
                                               DateTime.Now _
                                             ).GetNewUnit(eventResult.InstruFunction.Input.Unit).Value
-                    ' The fallback to DataIOMethod -1 applies to the input side only for the
+                    ' The fallback to DataIOMethod MEASURED applies to the input side only for the
                     ' Illegal, user-defined and manual-entry methods. The original method is
                     ' restored after the second evaluation.
                     If inputModuleUncertainty.IsIllegalValue AndAlso (eventResult.InstruFunction.Input.DataIOMethod = IOMethods.UNDEFINED Or _
@@ -380,7 +380,7 @@ Partial Public Class DbIOResult
                                                                       eventResult.InstruFunction.Input.DataIOMethod = IOMethods.KEYED) Then
                       ' use the Fixed or ScriptExpression Input instead
                       Dim IOmType = eventResult.InstruFunction.Input.DataIOMethod
-                      eventResult.InstruFunction.Input.DataIOMethod = -1
+                      eventResult.InstruFunction.Input.DataIOMethod = IOMethods.MEASURED
                       inputModuleUncertainty = measMod.GetUncertaintyValue( _
                                 eventResult.InstruFunction.Input, _
                                 New QuantityValue(eventResult.InstruFunction.Input.Unit, backupResultPoints(Count).InputVar.Value), _
@@ -443,7 +443,7 @@ Partial Public Class DbIOResult
                     ' before.
                     If outputModuleUncertainty.IsIllegalValue AndAlso (eventResult.InstruFunction.Output.DataIOMethod = IOMethods.UNDEFINED) Then
                       ' use the Fixed or ScriptExpression instead
-                      eventResult.InstruFunction.Output.DataIOMethod = -1
+                      eventResult.InstruFunction.Output.DataIOMethod = IOMethods.MEASURED
                       outputModuleUncertainty = measMod.GetUncertaintyValue( _
                                   eventResult.InstruFunction.Output, _
                                   New QuantityValue(eventResult.InstruFunction.Output.Unit, backupResultPoints(Count).OutputVar.Value), _
