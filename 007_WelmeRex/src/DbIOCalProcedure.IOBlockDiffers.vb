@@ -251,11 +251,11 @@ Partial Public Class DbIOCalProcedure
                     CreateLogRow(LogRows, "SENSORSUPPLYLEVELUNITCODE", "ENTITY", "ENTITY", PosDevID & "/" & CMXinstrument.InstruFunction.Name, CType(CMXIOBlock, IOBlockElectrical).Range.Unit.Symbol, CType(ResultIOBlock, IOBlockElectrical).Range.Unit.Symbol)
                 End If
             End If
-            ' The wire count is compared only when both units are code -70 or -83. It is also
+            ' The wire count is compared only when both units are OHM or KOHM. It is also
             ' compared only for DCTSaveIOBlocks and DCTImportSaveIOBlocks, a narrower set than the
             ' five DCT save sources used elsewhere.
-            If ((CMXIOBlock.Unit.UnitCode = -70 Or CMXIOBlock.Unit.UnitCode = -83) _
-                And (ResultIOBlock.Unit.UnitCode = -70 Or ResultIOBlock.Unit.UnitCode = -83)) Then
+            If ((CMXIOBlock.Unit.UnitCode = Constants.Units.OHM Or CMXIOBlock.Unit.UnitCode = Constants.Units.KOHM) _
+                And (ResultIOBlock.Unit.UnitCode = Constants.Units.OHM Or ResultIOBlock.Unit.UnitCode = Constants.Units.KOHM)) Then
                 If (saveSource = Constants.SaveSources.DCTSaveIOBlocks Or saveSource = Constants.SaveSources.DCTImportSaveIOBlocks) Then
                     If CType(CMXIOBlock, IOBlockElectrical).WiresNbr <> CType(ResultIOBlock, IOBlockElectrical).WiresNbr Then
                         CreateLogRow(LogRows, "WIRECOUNTCODE", "ENTITY", "ENTITY", PosDevID & "/" & CMXinstrument.InstruFunction.Name, CStr(CType(CMXIOBlock, IOBlockElectrical).WiresNbr), CStr(CType(ResultIOBlock, IOBlockElectrical).WiresNbr))

@@ -360,13 +360,13 @@ Partial Public Class DbIOInstrument
 
                 ' Port numbers above 0 are stored as the channel. A reference block that is not
                 ' measuring gets channel 1 by default; for electrical blocks this applies only to
-                ' unit codes -70 and -83.
+                ' the units OHM and KOHM.
                 If TypeOf ioBlock Is IOBlockElectrical Or TypeOf ioBlock Is IOBlockTemperature Then
                     If TypeOf ioBlock Is IOBlockElectrical Then
                         Dim electricalPortBlock As IOBlockElectrical = CType(ioBlock, IOBlockElectrical)
                         If electricalPortBlock.Port > 0 Then
                             .Parameters("MEASUREMENTCHANNEL").Value = electricalPortBlock.Port
-                        ElseIf ioBlock.Role = EntityRoles.Reference AndAlso ioBlock.DataIOMethod <> IOMethods.MEASURED AndAlso (ioBlock.Unit.UnitCode = -70 Or ioBlock.Unit.UnitCode = -83) Then
+                        ElseIf ioBlock.Role = EntityRoles.Reference AndAlso ioBlock.DataIOMethod <> IOMethods.MEASURED AndAlso (ioBlock.Unit.UnitCode = Units.OHM Or ioBlock.Unit.UnitCode = Units.KOHM) Then
                             .Parameters("MEASUREMENTCHANNEL").Value = 1
                         Else
                             .Parameters("MEASUREMENTCHANNEL").Value = DBNull.Value
