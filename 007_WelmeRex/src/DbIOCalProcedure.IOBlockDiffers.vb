@@ -390,11 +390,11 @@ Partial Public Class DbIOCalProcedure
                     saveSource = Constants.SaveSources.DCTAddIOBlock OrElse saveSource = Constants.SaveSources.DCTImportIOBlocks OrElse _
                     saveSource = Constants.SaveSources.DCTImportSaveIOBlocks Then
                     ' The reference unit and factor are compared only when the range symbols are
-                    ' equal, the ELVILIX unit code is positive and the quantity code is -2. These
+                    ' equal, the ELVILIX unit code is positive and the quantity is PRESSURE. These
                     ' checks read the block Unit, not Range.Unit.
                     If CType(CMXIOBlock, IOBlockPressure).Range.Unit.Symbol = CType(ResultIOBlock, IOBlockPressure).Range.Unit.Symbol AndAlso _
                         CType(CMXIOBlock, IOBlockPressure).Range.Unit.UnitCode > 0 AndAlso _
-                        CType(CMXIOBlock, IOBlockPressure).Range.Unit.QuantityCode = -2 Then
+                        CType(CMXIOBlock, IOBlockPressure).Range.Unit.QuantityCode = Constants.Quantities.PRESSURE Then
                         'If units match compare must be by unit code not by name.
                         'Check differences in factor for user defined units.
                         'Test for Gauge to absolute
@@ -413,7 +413,7 @@ Partial Public Class DbIOCalProcedure
                         'user defined unit but the unit symbol text values are different
                         'Not sure if this test is necessary unless ELVILIX transfers the units by unit codes and transducer by name
                         'ELVILIX may support modification of User Units. Transducer current does not.
-                        If CType(ResultIOBlock, IOBlockPressure).Range.Unit.QuantityCode = -2 Then
+                        If CType(ResultIOBlock, IOBlockPressure).Range.Unit.QuantityCode = Constants.Quantities.PRESSURE Then
                             Dim UnitInst As ValtaRa.MeasUnit = Nothing
                             UnitInst = GetUnitDataForUDUnit(CType(ResultIOBlock, IOBlockPressure).Range.Unit, connection, transaction)
                             ' The user defined unit found for the result range symbol is compared
