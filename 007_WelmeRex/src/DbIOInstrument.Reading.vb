@@ -703,8 +703,8 @@ Partial Public Class DbIOInstrument
     Private Function IsFrequencyUnit(ByVal UnitCode As Int32) As Boolean
         ' TFSup 644620
         ' UCPrec comparison was wrong
-        If UnitCode = -5 Or UnitCode = -6 Or UnitCode = -7 Or UnitCode = -120 Or UnitCode = -121 Or _
-        UnitCode = -122 Or UnitCode = -9 Or UnitCode = -8 Then
+        If UnitCode = Units.HZ Or UnitCode = Units.KHZ Or UnitCode = Units.MHZ Or UnitCode = Units.ONE_PER_HZ Or UnitCode = Units.ONE_PER_KHZ Or _
+        UnitCode = Units.ONE_PER_MHZ Or UnitCode = Units.CPM Or UnitCode = Units.CPH Then
             Return True
         Else
             Return False
