@@ -530,13 +530,13 @@ Partial Public Class DbIOInstrument
 
 #Region "UpdateDigitalInstrumentData"
   ''' <summary>
-  ''' Writes digital settings only for blocks of category -2 whose DigitalInstrumentData differs
+  ''' Writes digital settings only for blocks of category DigitalVariable whose DigitalInstrumentData differs
   ''' from its default value. Any other block writes nothing.
   ''' </summary>
   Public Sub UpdateDigitalInstrumentData(ByVal SaveSource As Constants.SaveSources, ByVal ioBlock As IOBlock,
     ByVal funcCode As Integer, ByVal connection As IDbConnection, ByVal transaction As IDbTransaction)
     ' AndAlso keeps the cast to IOBlockDigital from running for blocks of other categories.
-    If CInt(ioBlock.Category) = -2 AndAlso CType(ioBlock, IOBlockDigital).DigitalInstrumentData <> Nothing Then    'ľe to nad tím nejukřižuju pomocí And...
+    If ioBlock.Category = Constants.Categories.DigitalVariable AndAlso CType(ioBlock, IOBlockDigital).DigitalInstrumentData <> Nothing Then    'ľe to nad tím nejukřižuju pomocí And...
       Helpers.ClearParameters(cmdUpdateDigitalInstrumentData.Parameters)
       With cmdUpdateDigitalInstrumentData
 
