@@ -381,7 +381,7 @@ namespace WelmeRex
 					siStCode = this.cmdGetSignStatusCodeByValue.ExecuteScalar();
 				}
 
-				object sigV1 = null;
+				object posSignVersion = null;
 				// A zero code means skip. With both codes non-zero, two SIGNATURE rows are
 				// written, each with its own version and its own timestamp. With both zero,
 				// nothing is signed but true is still returned.
@@ -395,16 +395,16 @@ namespace WelmeRex
 					this.cmdGetMaxSignatureVersionByPosCode.Connection = (OleDbConnection)connection;
 					this.cmdGetMaxSignatureVersionByPosCode.Transaction = (OleDbTransaction)transaction;
 					this.cmdGetMaxSignatureVersionByPosCode.Parameters["POSCODE"].Value = posCode;
-					sigV1 = this.cmdGetMaxSignatureVersionByPosCode.ExecuteScalar();
+					posSignVersion = this.cmdGetMaxSignatureVersionByPosCode.ExecuteScalar();
 					// Versions count per position, and separately per device below. The first
 					// signature gets 1. If the current max is 3, the new row gets 4.
-					if (sigV1 == null || sigV1 == System.DBNull.Value)
+					if (posSignVersion == null || posSignVersion == System.DBNull.Value)
 					{
-						sigV1 = 1;
+						posSignVersion = 1;
 					}
 					else
 					{
-						sigV1 = int.Parse(sigV1.ToString()) + 1;
+						posSignVersion = int.Parse(posSignVersion.ToString()) + 1;
 					}
 					
 					//Insert new SIGNATURE record
@@ -424,7 +424,7 @@ namespace WelmeRex
 					{
 						this.cmdInsertApprove.Parameters["DBLOGCODE"].Value = System.DBNull.Value;
 					}
-					this.cmdInsertApprove.Parameters["SIGNVERSION"].Value = sigV1;
+					this.cmdInsertApprove.Parameters["SIGNVERSION"].Value = posSignVersion;
 					this.cmdInsertApprove.Parameters["SIGNSTATUSCODE"].Value = siStCode;
 					this.cmdInsertApprove.Parameters["SIGNEDBYID"].Value = signedByID;
 					this.cmdInsertApprove.Parameters["SIGNEDBYNAME"].Value = signedByName;
@@ -433,7 +433,7 @@ namespace WelmeRex
 					this.cmdInsertApprove.ExecuteNonQuery();
 				}
 
-				object sigV2 = null;
+				object devSignVersion = null;
 				if (devCode != 0)
 				{
 					//SIGNTIME and SIGNUTCTIME of the SIGNATURE record
@@ -444,14 +444,14 @@ namespace WelmeRex
 					this.cmdGetMaxSignatureVersionByDevCode.Connection = (OleDbConnection)connection;
 					this.cmdGetMaxSignatureVersionByDevCode.Transaction = (OleDbTransaction)transaction;
 					this.cmdGetMaxSignatureVersionByDevCode.Parameters["DEVCODE"].Value = devCode;
-					sigV2 = this.cmdGetMaxSignatureVersionByDevCode.ExecuteScalar();
-					if (sigV2 == null || sigV2 == System.DBNull.Value)
+					devSignVersion = this.cmdGetMaxSignatureVersionByDevCode.ExecuteScalar();
+					if (devSignVersion == null || devSignVersion == System.DBNull.Value)
 					{
-						sigV2 = 1;
+						devSignVersion = 1;
 					}
 					else
 					{
-						sigV2 = int.Parse(sigV2.ToString()) + 1;
+						devSignVersion = int.Parse(devSignVersion.ToString()) + 1;
 					}
 					
 					//Insert new SIGNATURE record
@@ -469,7 +469,7 @@ namespace WelmeRex
 					{
 						this.cmdInsertApprove.Parameters["DBLOGCODE"].Value = System.DBNull.Value;
 					}
-					this.cmdInsertApprove.Parameters["SIGNVERSION"].Value = sigV2;
+					this.cmdInsertApprove.Parameters["SIGNVERSION"].Value = devSignVersion;
 					this.cmdInsertApprove.Parameters["SIGNSTATUSCODE"].Value = siStCode;
 					this.cmdInsertApprove.Parameters["SIGNEDBYID"].Value = signedByID;
 					this.cmdInsertApprove.Parameters["SIGNEDBYNAME"].Value = signedByName;
