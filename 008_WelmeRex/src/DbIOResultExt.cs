@@ -1046,22 +1046,22 @@ namespace WelmeRex
                     this.cmdSelectCheckListItemResult.Connection = connection as OleDbConnection;
                     // The group's CODE links its items through CHECKLISTGROUPRESULTCODE.
                     this.cmdSelectCheckListItemResult.Parameters["CHECKLISTGROUPRESULTCODE"].Value = ReadDb.GetInt32(dbReader, "CODE");
-                    IDataReader dbReader2 = this.cmdSelectCheckListItemResult.ExecuteReader(CommandBehavior.SingleResult);
+                    IDataReader itemReader = this.cmdSelectCheckListItemResult.ExecuteReader(CommandBehavior.SingleResult);
 
-                    if (dbReader2 != null)
+                    if (itemReader != null)
                     {
-                        while (dbReader2.Read())
+                        while (itemReader.Read())
                         {
                             ResultCheckListItem oResultCheckListItem = new ResultCheckListItem();
 
-                            oResultCheckListItem.ID = ReadDb.GetString(dbReader2, "ID");
-                            oResultCheckListItem.Description = ReadDb.GetString(dbReader2, "DESCRIPTION");
-                            oResultCheckListItem.Index = ReadDb.GetInt32(dbReader2, "ITEMINDEX");
-                            oResultCheckListItem.Note = ReadDb.GetString(dbReader2, "NOTE");
-                            oResultCheckListItem.Status = (Constants.CheckStatus)ReadDb.GetInt32(dbReader2, "STATUSCODE");
+                            oResultCheckListItem.ID = ReadDb.GetString(itemReader, "ID");
+                            oResultCheckListItem.Description = ReadDb.GetString(itemReader, "DESCRIPTION");
+                            oResultCheckListItem.Index = ReadDb.GetInt32(itemReader, "ITEMINDEX");
+                            oResultCheckListItem.Note = ReadDb.GetString(itemReader, "NOTE");
+                            oResultCheckListItem.Status = (Constants.CheckStatus)ReadDb.GetInt32(itemReader, "STATUSCODE");
                             oResultCheckListGroup.ResultCheckListItems.Add(oResultCheckListItem);
                         }
-                        dbReader2.Close();
+                        itemReader.Close();
                     }
                     calnResult.ResultPoints.Add(oResultCheckListGroup);
                 }
