@@ -1518,14 +1518,14 @@ Partial Public Class DbIOCalProcedure
                 ' This reader must be closed before the delete and insert below run on the
                 ' same connection and transaction. The Do loop and the Close call have to stay
                 ' ahead of DeleteCalPointsByProcCode.
-                Dim _DataReader5 As IDataReader = cmdOldPoints.ExecuteReader()
+                Dim oldPointsReader As IDataReader = cmdOldPoints.ExecuteReader()
 
-                Do While _DataReader5.Read()
-                    oldCalPoints.Add(GetCalPoint(_DataReader5))
+                Do While oldPointsReader.Read()
+                    oldCalPoints.Add(GetCalPoint(oldPointsReader))
                 Loop
 
-                If Not _DataReader5.IsClosed Then
-                    _DataReader5.Close()
+                If Not oldPointsReader.IsClosed Then
+                    oldPointsReader.Close()
                 End If
 
                 ' Save Calibration Values
