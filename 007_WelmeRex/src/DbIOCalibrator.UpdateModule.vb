@@ -203,10 +203,10 @@ Partial Public Class DbIOCalibrator
 
         '=======Check if data is changed from downloading =======
         Dim LastCalnDate As New Date(1900, 1, 1)
-        ' The year-1900 date in LastCalnDate and a zero in i1 (INTERVAL) or i2
-        ' (INTERVALUNITCODE) both mean "no value".
-        Dim i1 As Integer
-        Dim i2 As Integer
+        ' The year-1900 date in LastCalnDate and a zero in storedInterval (INTERVAL) or
+        ' storedIntervalUnitCode (INTERVALUNITCODE) both mean "no value".
+        Dim storedInterval As Integer
+        Dim storedIntervalUnitCode As Integer
 
         If CheckModDataChanged(dtCalModData, CalibCode, ModModelCode, calModule, connection, transaction, dsAllModModelCode) = True Then
             '=======Data Changed from download =============================================
@@ -347,8 +347,8 @@ Partial Public Class DbIOCalibrator
                         If Not IsDBNull(rdModuleDatesIntervalAutomaticSpecs("TRACEDOC")) Then TraceDoc = rdModuleDatesIntervalAutomaticSpecs("TRACEDOC").ToString
                         If Not IsDBNull(rdModuleDatesIntervalAutomaticSpecs("CALDATE")) Then dtNextCalibDate = CDate(rdModuleDatesIntervalAutomaticSpecs("CALDATE"))
                         If Not IsDBNull(rdModuleDatesIntervalAutomaticSpecs("DUEDATE")) Then dtNextDueDate = CDate(rdModuleDatesIntervalAutomaticSpecs("DUEDATE"))
-                        If Not IsDBNull(rdModuleDatesIntervalAutomaticSpecs("INTERVAL")) Then i1 = CInt(rdModuleDatesIntervalAutomaticSpecs("INTERVAL"))
-                        If Not IsDBNull(rdModuleDatesIntervalAutomaticSpecs("INTERVALUNITCODE")) Then i2 = CInt(rdModuleDatesIntervalAutomaticSpecs("INTERVALUNITCODE"))
+                        If Not IsDBNull(rdModuleDatesIntervalAutomaticSpecs("INTERVAL")) Then storedInterval = CInt(rdModuleDatesIntervalAutomaticSpecs("INTERVAL"))
+                        If Not IsDBNull(rdModuleDatesIntervalAutomaticSpecs("INTERVALUNITCODE")) Then storedIntervalUnitCode = CInt(rdModuleDatesIntervalAutomaticSpecs("INTERVALUNITCODE"))
                         If Not IsDBNull(rdModuleDatesIntervalAutomaticSpecs("AUTOMATICSPECS")) Then bolAutomaticSpecs = CBool(rdModuleDatesIntervalAutomaticSpecs("AUTOMATICSPECS"))
                     End If
                 Finally
@@ -436,9 +436,9 @@ Partial Public Class DbIOCalibrator
                         If calModule.DueCaln.IntervalUnit <> ValtaRa.Constants.Units.UNDEFINED AndAlso calModule.DueCaln.DispValue <> 0 Then
                             cmdUpdateCalModule.Parameters("INTERVAL").Value = calModule.DueCaln.DispValue
                             cmdUpdateCalModule.Parameters("INTERVALUNITCODE").Value = CInt(calModule.DueCaln.IntervalUnit)
-                        ElseIf i2 <> 0 AndAlso i1 <> 0 Then
-                            cmdUpdateCalModule.Parameters("INTERVAL").Value = i1
-                            cmdUpdateCalModule.Parameters("INTERVALUNITCODE").Value = i2
+                        ElseIf storedIntervalUnitCode <> 0 AndAlso storedInterval <> 0 Then
+                            cmdUpdateCalModule.Parameters("INTERVAL").Value = storedInterval
+                            cmdUpdateCalModule.Parameters("INTERVALUNITCODE").Value = storedIntervalUnitCode
                         Else
                             cmdUpdateCalModule.Parameters("INTERVAL").Value = DBNull.Value
                             cmdUpdateCalModule.Parameters("INTERVALUNITCODE").Value = DBNull.Value
@@ -451,9 +451,9 @@ Partial Public Class DbIOCalibrator
                         Else
                             cmdUpdateCalModule.Parameters("CALDATE").Value = DBNull.Value
                         End If
-                        If i2 <> 0 AndAlso i1 <> 0 Then
-                            cmdUpdateCalModule.Parameters("INTERVAL").Value = i1
-                            cmdUpdateCalModule.Parameters("INTERVALUNITCODE").Value = i2
+                        If storedIntervalUnitCode <> 0 AndAlso storedInterval <> 0 Then
+                            cmdUpdateCalModule.Parameters("INTERVAL").Value = storedInterval
+                            cmdUpdateCalModule.Parameters("INTERVALUNITCODE").Value = storedIntervalUnitCode
                         Else
                             cmdUpdateCalModule.Parameters("INTERVAL").Value = DBNull.Value
                             cmdUpdateCalModule.Parameters("INTERVALUNITCODE").Value = DBNull.Value
