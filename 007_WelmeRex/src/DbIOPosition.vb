@@ -209,7 +209,7 @@ Public Class DbIOPosition
                 If localPlantCode = 0 Then
                     myCommand.Parameters.Item("PLANTCODE").Value = DBNull.Value
                 Else
-                    myCommand.Parameters.Item("PLANTCODE").Value = CInt(localPlantCode)
+                    myCommand.Parameters.Item("PLANTCODE").Value = localPlantCode
                 End If
             End If
 
@@ -229,7 +229,7 @@ Public Class DbIOPosition
                 ' The Integer is tested as a Boolean. Any nonzero code is stored, and 0 (not found
                 ' or not looked up) becomes NULL.
                 If localModelCode Then
-                    myCommand.Parameters.Item("PRIMMODELCODE").Value = CInt(localModelCode)
+                    myCommand.Parameters.Item("PRIMMODELCODE").Value = localModelCode
                 Else
                     myCommand.Parameters.Item("PRIMMODELCODE").Value = DBNull.Value
                 End If
@@ -245,7 +245,7 @@ Public Class DbIOPosition
                         connection, transaction)
                 End If
                 If localModelCode Then
-                    myCommand.Parameters.Item("SECNDMODELCODE").Value = CInt(localModelCode)
+                    myCommand.Parameters.Item("SECNDMODELCODE").Value = localModelCode
                 Else
                     myCommand.Parameters.Item("SECNDMODELCODE").Value = DBNull.Value
                 End If
@@ -259,7 +259,7 @@ Public Class DbIOPosition
                         connection, transaction)
                 End If
                 If localModelCode Then
-                    myCommand.Parameters.Item("TERTMODELCODE").Value = CInt(localModelCode)
+                    myCommand.Parameters.Item("TERTMODELCODE").Value = localModelCode
                 Else
                     myCommand.Parameters.Item("TERTMODELCODE").Value = DBNull.Value
                 End If
@@ -286,7 +286,7 @@ Public Class DbIOPosition
                     If localPersonCode = 0 Then
                         myCommand.Parameters.Item("OWNERPERSONCODE").Value = DBNull.Value
                     Else
-                        myCommand.Parameters.Item("OWNERPERSONCODE").Value = CInt(localPersonCode)
+                        myCommand.Parameters.Item("OWNERPERSONCODE").Value = localPersonCode
                     End If
                 Else
                     myCommand.Parameters.Item("OWNERPERSONCODE").Value = DBNull.Value
@@ -298,7 +298,7 @@ Public Class DbIOPosition
                     If localPersonGroupCode = 0 Then
                         myCommand.Parameters.Item("OWNERGROUPCODE").Value = DBNull.Value
                     Else
-                        myCommand.Parameters.Item("OWNERGROUPCODE").Value = CInt(localPersonGroupCode)
+                        myCommand.Parameters.Item("OWNERGROUPCODE").Value = localPersonGroupCode
                     End If
                 Else
                     myCommand.Parameters.Item("OWNERGROUPCODE").Value = DBNull.Value
