@@ -333,7 +333,7 @@ Public Class DbIOPlant
                 If parentCode = 0 Then
                     .Parameters("PARENT").Value = System.DBNull.Value
                 Else
-                    .Parameters("PARENT").Value = CInt(parentCode)
+                    .Parameters("PARENT").Value = parentCode
                 End If
 
                 .ExecuteNonQuery()
@@ -343,7 +343,7 @@ Public Class DbIOPlant
                 ' Get path of parent:
                 cmdGetPathForPlant.Connection = CType(connection, OleDb.OleDbConnection)
                 cmdGetPathForPlant.Transaction = CType(transaction, OleDb.OleDbTransaction)
-                cmdGetPathForPlant.Parameters("CODE").Value = CInt(parentCode)
+                cmdGetPathForPlant.Parameters("CODE").Value = parentCode
                 ParentPath = cmdGetPathForPlant.ExecuteScalar
             Else
                 ParentPath = ""
@@ -459,7 +459,7 @@ Public Class DbIOPlant
         Try
             cmdGetPlantData.Connection = CType(connection, OleDb.OleDbConnection)
             cmdGetPlantData.Transaction = CType(transaction, OleDb.OleDbTransaction)
-            cmdGetPlantData.Parameters("CODE").Value = CInt(plantCode)
+            cmdGetPlantData.Parameters("CODE").Value = plantCode
             dr = cmdGetPlantData.ExecuteReader(CommandBehavior.SingleResult)
 
             If dr.Read Then
