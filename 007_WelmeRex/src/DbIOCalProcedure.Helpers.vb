@@ -436,7 +436,7 @@ Partial Public Class DbIOCalProcedure
 
     Private Function IsFrequencyUnit(ByVal UnitCode As Integer) As Boolean
         Select Case UnitCode
-            Case -5, -6, -7, -120, -121, -122, -9, -8
+            Case Units.HZ, Units.KHZ, Units.MHZ, Units.ONE_PER_HZ, Units.ONE_PER_KHZ, Units.ONE_PER_MHZ, Units.CPM, Units.CPH
                 Return True
             Case Else
                 Return False
