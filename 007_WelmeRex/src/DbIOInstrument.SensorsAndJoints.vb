@@ -123,20 +123,20 @@ Partial Public Class DbIOInstrument
 
         Select Case famCode
             ' Family -2 also reads reference-junction data from the same row.
-            Case -2
+            Case Constants.SensorFamilies.TC
                 ms = New SensorTC(sType)
                 CType(ms, SensorTC).RJ = GetRefJunctionDta(dbReader)
                 ms.TempScale = scale
-            Case -1
+            Case Constants.SensorFamilies.RTD
                 ms = New SensorRTD(sType)
                 Dim rtd As SensorRTD = CType(ms, SensorRTD)
                 rtd.WiresNbr = ReadDb.GetInt32(dbReader, "WIRECOUNTCODE")
                 rtd.TempScale = scale
-            Case -3
+            Case Constants.SensorFamilies.PH
                 ms = New SensorPH(sType)
                 ' pH sensors always use the C scale, and TEMPSCALECODE is ignored for them.
                 ms.TempScale = Constants.TempScales.None
-            Case -4
+            Case Constants.SensorFamilies.CALLENDAR_VAN_DUSEN
                 ms = New SensorCallendarVanDusen(sType)
                 Dim rtd As SensorCallendarVanDusen = CType(ms, SensorCallendarVanDusen)
                 rtd.WiresNbr = ReadDb.GetInt32(dbReader, "WIRECOUNTCODE")
