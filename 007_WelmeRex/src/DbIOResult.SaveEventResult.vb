@@ -719,15 +719,15 @@ Partial Public Class DbIOResult
                                     ' with unit -52 sets LastCalnDate to two months after the
                                     ' event time.
                                     Select Case dueForCalibrationInterval.UnitCode
-                                        Case -53
+                                        Case Units.YEAR
                                             ' CInt rounds the reading to the nearest integer with
                                             ' ties going to even, so 1.5 and 2.5 both become 2.
                                             eventResult.CalnProcedure.CalnIntrvl.LastCalnDate = eventResult.Time.AddYears(CInt(dueForCalibrationInterval.Value.Reading))
-                                        Case -52
+                                        Case Units.MONTH
                                             eventResult.CalnProcedure.CalnIntrvl.LastCalnDate = eventResult.Time.AddMonths(CInt(dueForCalibrationInterval.Value.Reading))
-                                        Case -51
+                                        Case Units.WEEK
                                             eventResult.CalnProcedure.CalnIntrvl.LastCalnDate = eventResult.Time.AddDays(7 * CInt(dueForCalibrationInterval.Value.Reading))
-                                        Case -50
+                                        Case Units.DAY
                                             eventResult.CalnProcedure.CalnIntrvl.LastCalnDate = eventResult.Time.AddDays(CInt(dueForCalibrationInterval.Value.Reading))
                                     End Select
                                 Else
