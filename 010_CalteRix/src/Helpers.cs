@@ -43,30 +43,30 @@ namespace CalteRix
 		{
 			// Start value for the running maximum. With no versions it stays 0.0, and only a
 			// required entry within 0.0001 of zero can then match.
-			double num = 0.0;
-			foreach (string text in versions)
+			double highest = 0.0;
+			foreach (string versionText in versions)
 			{
 				// Parsed with the invariant culture so "2.5" always uses a dot, whatever the
 				// Windows regional settings are. Because the text is read as a number, "2.10"
 				// becomes 2.1 and is the same as "2.1", and it is lower than "2.9".
-				double num2 = double.Parse(text, CultureInfo.InvariantCulture);
-				if (num2 > num)
+				double version = double.Parse(versionText, CultureInfo.InvariantCulture);
+				if (version > highest)
 				{
-					num = num2;
+					highest = version;
 				}
 			}
-			string[] array = requiredVersions.Split(new char[] { ';' });
-			foreach (string text2 in array)
+			string[] requiredTexts = requiredVersions.Split(new char[] { ';' });
+			foreach (string requiredText in requiredTexts)
 			{
 				// Skips empty entries, such as the one left by a trailing ";" in "1.0;2.0;".
 				// Without this check double.Parse would be given an empty string.
-				if (!string.IsNullOrEmpty(text2))
+				if (!string.IsNullOrEmpty(requiredText))
 				{
-					double num3 = double.Parse(text2, CultureInfo.InvariantCulture);
+					double requiredNumber = double.Parse(requiredText, CultureInfo.InvariantCulture);
 					// Compares with a tolerance instead of ==, because values parsed from
 					// different strings may differ in the last binary digits. Versions closer
 					// together than 0.0001, such as 2.00001 and 2.00002, count as equal.
-					if (Math.Abs(num3 - num) < 0.0001)
+					if (Math.Abs(requiredNumber - highest) < 0.0001)
 					{
 						return true;
 					}
@@ -93,11 +93,11 @@ namespace CalteRix
 		}
 		private static bool VersionNumbersSame(string elvilixVer, string dtoVer)
 		{
-			string[] array = dtoVer.Split(new char[] { '.' });
-			string[] array2 = elvilixVer.Split(new char[] { '.' });
-			for (int i = 0; i < array.Length; i++)
+			string[] dtoParts = dtoVer.Split(new char[] { '.' });
+			string[] elvilixParts = elvilixVer.Split(new char[] { '.' });
+			for (int i = 0; i < dtoParts.Length; i++)
 			{
-				if (i >= array2.Length || array[i] != array2[i])
+				if (i >= elvilixParts.Length || dtoParts[i] != elvilixParts[i])
 				{
 					return false;
 				}
