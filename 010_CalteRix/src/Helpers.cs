@@ -125,7 +125,7 @@ namespace CalteRix
 		internal static string GetFreeFieldTexts(IInstrumentServices instrumentServices)
 		{
 			// Format version written into the BxDataVersion attribute of the root element.
-			string text = "1.0";
+			string formatVersion = "1.0";
 			// A StringWriter reports UTF-16 as its encoding, so the XML declaration in the
 			// returned string says utf-16 and not utf-8.
 			StringWriter stringWriter = new StringWriter();
@@ -135,7 +135,7 @@ namespace CalteRix
 			};
 			xmlTextWriter.WriteStartDocument(standalone: true);
 			xmlTextWriter.WriteStartElement("FreeFields");
-			xmlTextWriter.WriteAttributeString("BxDataVersion", text);
+			xmlTextWriter.WriteAttributeString("BxDataVersion", formatVersion);
 			// All labels come before all visibility flags. Each label uses the translated form
 			// text for the current language. The last argument is the fallback text used when no
 			// translation is found.
