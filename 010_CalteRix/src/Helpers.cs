@@ -264,7 +264,7 @@ namespace CalteRix
 		/// </summary>
 		internal static string CalibIntErrorMsg(CalibIntError error)
 		{
-			string text = "";
+			string mainMessage = "";
 			string extraMessage = "";
 			try
 			{
@@ -273,286 +273,286 @@ namespace CalteRix
 				switch (error.ErrorId)
 				{
 					case ErrorId.NO_ERROR:
-						text = LangMan.GetuniversalText("COMCONNECTERR001", "No error!");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR001", "No error!");
 						break;
 					case ErrorId.CALIBINT_NO_RESPONSE:
-						text = LangMan.GetuniversalText("COMCONNECTERR002", "MailSlot: No answer from CalibInt.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR002", "MailSlot: No answer from CalibInt.");
 						break;
 					case ErrorId.INVALID_DATA:
-						text = LangMan.GetuniversalText("COMCONNECTERR003", "MailSlot: Invalid data.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR003", "MailSlot: Invalid data.");
 						break;
 					case ErrorId.INVALID_HANDLE:
-						text = LangMan.GetuniversalText("COMCONNECTERR004", "MailSlot: Invalid handle.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR004", "MailSlot: Invalid handle.");
 						break;
 					case ErrorId.MEMORY_ERROR:
-						text = LangMan.GetuniversalText("COMCONNECTERR005", "MailSlot: Memory error.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR005", "MailSlot: Memory error.");
 						break;
 					case ErrorId.READ_ERROR:
-						text = LangMan.GetuniversalText("COMCONNECTERR006", "MailSlot: Read error.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR006", "MailSlot: Read error.");
 						break;
 					case ErrorId.WRITE_ERROR:
-						text = LangMan.GetuniversalText("COMCONNECTERR007", "MailSlot: Write error");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR007", "MailSlot: Write error");
 						break;
 					case ErrorId.CALIBINT_EXE_NOT_FOUND:
-						text = LangMan.GetuniversalText("COMCONNECTERR008", "MailSlot: CalibInt not found.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR008", "MailSlot: CalibInt not found.");
 						break;
 					case ErrorId.FLUKE_PORT:
-						text = LangMan.GetuniversalText("COMCONNECTERR009", "Selected calibrator type is able to communicate only trough COM1 port.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR009", "Selected calibrator type is able to communicate only trough COM1 port.");
 						break;
 					case ErrorId.CONNECTION_ALREADY_OPEN:
-						text = LangMan.GetuniversalText("COMCONNECTERR010", "CalibInt already started.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR010", "CalibInt already started.");
 						break;
 					case ErrorId.CONNECTION_NOT_OPEN:
-						text = LangMan.GetuniversalText("COMCONNECTERR011", "CalibInt driver is not started.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR011", "CalibInt driver is not started.");
 						break;
 					case ErrorId.REQUIRED_DRIVER_NOT_DEFINED:
-						text = LangMan.GetuniversalText("COMCONNECTERR012", "Required driver is not defined in the system.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR012", "Required driver is not defined in the system.");
 						break;
 					case ErrorId.SERIALPORT_INITIALIZATION:
-						text = LangMan.GetuniversalText("COMCONNECTERR013", "Serial port initialization failed.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR013", "Serial port initialization failed.");
 						break;
 					case ErrorId.REQUIRED_DLL_NOT_FOUND:
-						text = LangMan.GetuniversalText("COMCONNECTERR014", "Required dll cannot be found.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR014", "Required dll cannot be found.");
 						break;
 					case ErrorId.INITIALIZATION_FUNCTION_MISSING:
-						text = LangMan.GetuniversalText("COMCONNECTERR015", "Initialization function is missing from the dll.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR015", "Initialization function is missing from the dll.");
 						break;
 					case ErrorId.CLOSING_FUNCTION_MISSING:
-						text = LangMan.GetuniversalText("COMCONNECTERR016", "Closing function is missing from the dll.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR016", "Closing function is missing from the dll.");
 						break;
 					case ErrorId.DRIVER_FUNCTION_MISSING:
-						text = LangMan.GetuniversalText("COMCONNECTERR017", "Driver control function is missing from the dll.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR017", "Driver control function is missing from the dll.");
 						break;
 					case ErrorId.TRANSFERRING_FUNCTION_MISSING:
-						text = LangMan.GetuniversalText("COMCONNECTERR018", "Driver transfer function is missing from the dll.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR018", "Driver transfer function is missing from the dll.");
 						break;
 					case ErrorId.CALIBRATOR_NO_RESPONSE:
-						text = LangMan.GetuniversalText("COMCONNECTERR019", "No response from the calibrator.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR019", "No response from the calibrator.");
 						break;
 					case ErrorId.DRIVER_DOESNT_SUPPORT_CALIBRATOR:
-						text = LangMan.GetuniversalText("COMCONNECTERR020", "Required driver doesn't support a calibrator connected to the serial port.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR020", "Required driver doesn't support a calibrator connected to the serial port.");
 						break;
 					case ErrorId.UNSUPPORTED_CALIBRATOR_VERSION:
-						text = LangMan.GetuniversalText("COMCONNECTERR021", "The driver doesn't support connected calibrator software version.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR021", "The driver doesn't support connected calibrator software version.");
 						break;
 					case ErrorId.INITIALIZATION_BCP_ERROR:
-						text = LangMan.GetuniversalText("COMCONNECTERR022", "BCP error during initialization.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR022", "BCP error during initialization.");
 						break;
 					case ErrorId.HARDWARE_ERROR:
-						text = LangMan.GetuniversalText("COMCONNECTERR023", "Hardware error. Make sure calibrator is connected.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR023", "Hardware error. Make sure calibrator is connected.");
 						break;
 					case ErrorId.NO_QCAL_OPTION:
-						text = LangMan.GetuniversalText("COMCONNECTERR024", "QCAL option is not installed on the calibrator.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR024", "QCAL option is not installed on the calibrator.");
 						break;
 					case ErrorId.AUTODETECT_UNKNOWN_MODEL:
-						text = LangMan.GetuniversalText("COMCONNECTERR025", "Autodetection failed, unknown calibrator model or calibrator not connected.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR025", "Autodetection failed, unknown calibrator model or calibrator not connected.");
 						break;
 					case ErrorId.IPCE_NODRV:
-						text = LangMan.GetuniversalText("COMCONNECTERR026", "There is no driver running in required communication port.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR026", "There is no driver running in required communication port.");
 						break;
 					case ErrorId.IPCE_CALIBOFF:
-						text = LangMan.GetuniversalText("COMCONNECTERR027", "Calibrator is off or its type doesn't match the driver running in the communication port.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR027", "Calibrator is off or its type doesn't match the driver running in the communication port.");
 						break;
 					case ErrorId.IPCE_QRY_TIME_OUT:
-						text = LangMan.GetuniversalText("COMCONNECTERR028", "Time-out occurred.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR028", "Time-out occurred.");
 						break;
 					case ErrorId.IPCE_CALIB_ERROR:
-						text = LangMan.GetuniversalText("COMCONNECTERR029", "Error has been generated by calibrator.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR029", "Error has been generated by calibrator.");
 						break;
 					case ErrorId.IPCE_DOWNLOAD_ACT:
-						text = LangMan.GetuniversalText("COMCONNECTERR030", "Data downloading session is still active.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR030", "Data downloading session is still active.");
 						break;
 					case ErrorId.IPCE_UPLOAD_ACT:
-						text = LangMan.GetuniversalText("COMCONNECTERR031", "Data uploading session is still active.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR031", "Data uploading session is still active.");
 						break;
 					case ErrorId.IPCE_UPLOAD_NO_DATA:
-						text = LangMan.GetuniversalText("COMCONNECTERR032", "There is no data in the calibrator that can be uploaded.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR032", "There is no data in the calibrator that can be uploaded.");
 						break;
 					case ErrorId.IPCE_WRONG_NUMBER_RESULT_POINTS:
-						text = LangMan.GetuniversalText("COMCONNECTERR033", "Wrong number of result points has been read from the calibrator.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR033", "Wrong number of result points has been read from the calibrator.");
 						break;
 					case ErrorId.IPCE_UNKNOWN_STATUS:
-						text = LangMan.GetuniversalText("COMCONNECTERR034", "Calibrator is in unknown status. It has to be reset manually.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR034", "Calibrator is in unknown status. It has to be reset manually.");
 						break;
 					case ErrorId.IPCE_DATA_INTEGRITY:
-						text = LangMan.GetuniversalText("COMCONNECTERR035", "Integrity of data being saved on the calibrator has been destroyed.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR035", "Integrity of data being saved on the calibrator has been destroyed.");
 						break;
 					case ErrorId.IPCE_WRNG_CALIB:
-						text = LangMan.GetuniversalText("COMCONNECTERR036", "The calibrator connected to the serial port does not match the driver.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR036", "The calibrator connected to the serial port does not match the driver.");
 						break;
 					case ErrorId.IPCE_UNEXPECTED_MSGE:
-						text = LangMan.GetuniversalText("COMCONNECTERR037", "Unexpected message arrived from calibrator.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR037", "Unexpected message arrived from calibrator.");
 						break;
 					case ErrorId.IPCE_COMM_ERROR:
-						text = LangMan.GetuniversalText("COMCONNECTERR038", "Communication error.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR038", "Communication error.");
 						break;
 					case ErrorId.IPCE_NON_DOCKING:
-						text = LangMan.GetuniversalText("COMCONNECTERR039", "This is non-docking calibrator. No messages can be sent to it.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR039", "This is non-docking calibrator. No messages can be sent to it.");
 						break;
 					case ErrorId.IPCE_ONLINE_SETUP:
-						text = LangMan.GetuniversalText("COMCONNECTERR040", "This error message informs that data for set-up of the calibrator are not correct.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR040", "This error message informs that data for set-up of the calibrator are not correct.");
 						break;
 					case ErrorId.IPCE_WRONG_COMMPORT:
-						text = LangMan.GetuniversalText("COMCONNECTERR041", "Wrong number of communication port. Contact the dealer.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR041", "Wrong number of communication port. Contact the dealer.");
 						break;
 					case ErrorId.IPCE_DRVR_NOT_READY:
-						text = LangMan.GetuniversalText("COMCONNECTERR042", "Driver is not ready yet. Some initialisation procedures are still active.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR042", "Driver is not ready yet. Some initialisation procedures are still active.");
 						break;
 					case ErrorId.IPCE_INIT_FAILED:
-						text = LangMan.GetuniversalText("COMCONNECTERR043", "Initialisation phase failed.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR043", "Initialisation phase failed.");
 						break;
 					case ErrorId.IPCE_DUT_UPLD:
-						text = LangMan.GetuniversalText("COMCONNECTERR044", "Uploading of field-defined DUT is not supported.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR044", "Uploading of field-defined DUT is not supported.");
 						break;
 					case ErrorId.CALIBR_SUPPORTED_FUNCTION:
-						text = LangMan.GetuniversalText("COMCONNECTERR045", "The calibrator does not support required function.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR045", "The calibrator does not support required function.");
 						break;
 					case ErrorId.SYSTEM_ERROR_ASCII_FILE:
-						text = LangMan.GetuniversalText("COMCONNECTERR046", "System error. Ascii file cannot be opened.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR046", "System error. Ascii file cannot be opened.");
 						break;
 					case ErrorId.MEMORY_ALREADY_OCCUPIED:
-						text = LangMan.GetuniversalText("COMCONNECTERR047", "Required memory area is already occupied.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR047", "Required memory area is already occupied.");
 						break;
 					case ErrorId.CALIBR_NO_SPACE_FOR_DATA:
-						text = LangMan.GetuniversalText("COMCONNECTERR048", "There is no space for data in the calibrator.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR048", "There is no space for data in the calibrator.");
 						break;
 					case ErrorId.CALIBR_IN_ERROR_STATE:
-						text = LangMan.GetuniversalText("COMCONNECTERR049", "Data for batch calibration cannot be transferred to the calibrator because it is found in error state.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR049", "Data for batch calibration cannot be transferred to the calibrator because it is found in error state.");
 						break;
 					case ErrorId.CALIBR_TRANSMISSION_ERROR:
-						text = LangMan.GetuniversalText("COMCONNECTERR050", "Transmission of data for batch calibration has been completed with an error.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR050", "Transmission of data for batch calibration has been completed with an error.");
 						break;
 					case ErrorId.CALIBR_WRONG_DATA_SETTING:
-						text = LangMan.GetuniversalText("COMCONNECTERR051", "Data settings are wrong.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR051", "Data settings are wrong.");
 						break;
 					case ErrorId.DATA_TRANSMISSION_ABORTED:
-						text = LangMan.GetuniversalText("COMCONNECTERR052", "Data transfer to an instrument has been aborted by third-part software.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR052", "Data transfer to an instrument has been aborted by third-part software.");
 						break;
 					case ErrorId.CALIBR_MEMORY_HANDLE:
-						text = LangMan.GetuniversalText("COMCONNECTERR053", "Memory area handle cannot be obtained from the calibrator.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR053", "Memory area handle cannot be obtained from the calibrator.");
 						break;
 					case ErrorId.MEM_AREA_CONTAINS_RESULTS:
-						text = LangMan.GetuniversalText("COMCONNECTERR054", "The required memory area contains results of calibration.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR054", "The required memory area contains results of calibration.");
 						break;
 					case ErrorId.ERROR_LIMITS:
-						text = LangMan.GetuniversalText("COMCONNECTERR055", "Procedure error limits cannot be sent to calibrator!");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR055", "Procedure error limits cannot be sent to calibrator!");
 						break;
 					case ErrorId.ERROR_TRANSFER_FUNCTION:
-						text = LangMan.GetuniversalText("COMCONNECTERR056", "Unknown transfer function is used in procedure.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR056", "Unknown transfer function is used in procedure.");
 						break;
 					case ErrorId.ERROR_INPUT_METHOD:
-						text = LangMan.GetuniversalText("COMCONNECTERR057", "Unsupported input method in procedure.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR057", "Unsupported input method in procedure.");
 						break;
 					case ErrorId.ERROR_OUTPUT_METHOD:
-						text = LangMan.GetuniversalText("COMCONNECTERR058", "Unsupported output method in procedure.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR058", "Unsupported output method in procedure.");
 						break;
 					case ErrorId.ERROR_QUANTITY:
-						text = LangMan.GetuniversalText("COMCONNECTERR059", "Unsupported quantity used in procedure.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR059", "Unsupported quantity used in procedure.");
 						break;
 					case ErrorId.ERROR_UNIT:
-						text = LangMan.GetuniversalText("COMCONNECTERR060", "Unsupported unit used in procedure.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR060", "Unsupported unit used in procedure.");
 						break;
 					case ErrorId.ERROR_SENSOR:
-						text = LangMan.GetuniversalText("COMCONNECTERR061", "Unsupported sensor used in procedure.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR061", "Unsupported sensor used in procedure.");
 						break;
 					case ErrorId.ERROR_EXCEPTION:
-						text = LangMan.GetuniversalText("COMCONNECTERR062", "Exception: AppDataConv conversions.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR062", "Exception: AppDataConv conversions.");
 						break;
 					case ErrorId.ERROR_NO_DATA:
-						text = LangMan.GetuniversalText("COMCONNECTERR063", "No results to receive. Instrument has no calibration results.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR063", "No results to receive. Instrument has no calibration results.");
 						break;
 					case ErrorId.ERROR_DETECT:
-						text = LangMan.GetuniversalText("COMCONNECTERR064", "Calibrator detection works only with Contoso calibrators!");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR064", "Calibrator detection works only with Contoso calibrators!");
 						break;
 					case ErrorId.ERROR_NO_TESTPOINTS:
-						text = LangMan.GetuniversalText("COMCONNECTERR065", "No testpoints defined for instrument!");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR065", "No testpoints defined for instrument!");
 						break;
 					case ErrorId.ERROR_NO_OPTION:
-						text = LangMan.GetuniversalText("COMCONNECTERR067", "Communication cancelled, no option installed!");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR067", "Communication cancelled, no option installed!");
 						break;
 					case ErrorId.ERROR_DBOLE_EXCEPTION:
-						text = LangMan.GetuniversalText("COMCONNECTERR068", "Database error!");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR068", "Database error!");
 						break;
 					case ErrorId.ERROR_POSID_CHARS:
-						text = LangMan.GetuniversalText("COMCONNECTERR069", "Position ID contains illegal characters!");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR069", "Position ID contains illegal characters!");
 						break;
 					case ErrorId.ERROR_DEVID_CHARS:
-						text = LangMan.GetuniversalText("COMCONNECTERR070", "Device ID contains illegal characters!");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR070", "Device ID contains illegal characters!");
 						break;
 					case ErrorId.ERROR_DATETIME:
-						text = LangMan.GetuniversalText("COMCONNECTERR071", "Invalid Date/Time received from calibrator!");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR071", "Invalid Date/Time received from calibrator!");
 						break;
 					case ErrorId.ERROR_SET_RESET_POINT:
-						text = LangMan.GetuniversalText("COMCONNECTERR072", "Illegal Set / Reset point value!");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR072", "Illegal Set / Reset point value!");
 						break;
 					case ErrorId.ERROR_SCAN_HIGH_LOW:
-						text = LangMan.GetuniversalText("COMCONNECTERR073", "Illegal Scan Hi / Lo limit!");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR073", "Illegal Scan Hi / Lo limit!");
 						break;
 					case ErrorId.ERROR_NO_PROCEDURE_EXIST:
-						text = LangMan.GetuniversalText("COMCONNECTERR074", "Procedure is missing, something has changed in position or device!");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR074", "Procedure is missing, something has changed in position or device!");
 						break;
 					case ErrorId.CALIBR_SUPPORTED_SCALEFUNCTION:
-						text = LangMan.GetuniversalText("COMCONNECTERR075", "The calibrator does not support Scale functions.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR075", "The calibrator does not support Scale functions.");
 						break;
 					case ErrorId.OBJECT_CHECKED_OUT:
-						text = LangMan.GetuniversalText("COMCONNECTERR076", "Another user has Checked Out the item your were about to Send/Receive. Please wait until the item is Checked In again.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR076", "Another user has Checked Out the item your were about to Send/Receive. Please wait until the item is Checked In again.");
 						break;
 					case ErrorId.NO_WI_OPTION:
-						text = LangMan.GetuniversalText("COMCONNECTERR077", "Instrument can not be received, because Weighing Instrument option is missing.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR077", "Instrument can not be received, because Weighing Instrument option is missing.");
 						break;
 					case ErrorId.ERROR_POSID_TOOLONG:
-						text = LangMan.GetuniversalText("COMCONNECTERR079", "Position ID is longer than what the connected calibrator supports.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR079", "Position ID is longer than what the connected calibrator supports.");
 						break;
 					case ErrorId.ERROR_DEVID_TOOLONG:
-						text = LangMan.GetuniversalText("COMCONNECTERR080", "Device ID is longer than what the connected calibrator supports.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR080", "Device ID is longer than what the connected calibrator supports.");
 						break;
 					case ErrorId.ERROR_POSID_MAXUNIQUEINDEX:
-						text = LangMan.GetuniversalText("COMCONNECTERR081", "Max number (99) of unique shortened Position ID's is already used with the connected calibrator, the instrument cannot be sent.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR081", "Max number (99) of unique shortened Position ID's is already used with the connected calibrator, the instrument cannot be sent.");
 						break;
 					case ErrorId.ERROR_DEVID_MAXUNIQUEINDEX:
-						text = LangMan.GetuniversalText("COMCONNECTERR082", "Max number (99) of unique shortened Device ID's is already used with the connected calibrator, the instrument cannot be sent.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR082", "Max number (99) of unique shortened Device ID's is already used with the connected calibrator, the instrument cannot be sent.");
 						break;
 					case ErrorId.ERROR_POSID_LEADINGSPACE:
-						text = LangMan.GetuniversalText("COMCONNECTERR083", "The connected calibrator does not support spaces in the beginning of the Position ID.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR083", "The connected calibrator does not support spaces in the beginning of the Position ID.");
 						break;
 					case ErrorId.ERROR_DEVID_LEADINGSPACE:
-						text = LangMan.GetuniversalText("COMCONNECTERR084", "The connected calibrator does not support spaces in the beginning of the Device ID.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR084", "The connected calibrator does not support spaces in the beginning of the Device ID.");
 						break;
 					case ErrorId.ERROR_POSID_TRAILINGSPACE:
-						text = LangMan.GetuniversalText("COMCONNECTERR085", "The connected calibrator does not support spaces in the end of the Position ID.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR085", "The connected calibrator does not support spaces in the end of the Position ID.");
 						break;
 					case ErrorId.ERROR_DEVID_TRAILINGSPACE:
-						text = LangMan.GetuniversalText("COMCONNECTERR086", "The connected calibrator does not support spaces in the end of the Device ID.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR086", "The connected calibrator does not support spaces in the end of the Device ID.");
 						break;
 					case ErrorId.ERROR_REFERENCESIDE:
-						text = LangMan.GetuniversalText("COMCONNECTERR087", "The 'Error Limits Calculated from' setting is not supported by this calibrator.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR087", "The 'Error Limits Calculated from' setting is not supported by this calibrator.");
 						break;
 					case ErrorId.ERROR_CONTACT_TYPE:
-						text = LangMan.GetuniversalText("COMCONNECTERR088", "The selected Contact Type is not supported by this calibrator.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR088", "The selected Contact Type is not supported by this calibrator.");
 						break;
 					case ErrorId.ERROR_COMBINED_ERROR_LIMITS:
-						text = LangMan.GetuniversalText("COMCONNECTERR089", "Combined Error Limits are not supported by this calibrator.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR089", "Combined Error Limits are not supported by this calibrator.");
 						break;
 					case ErrorId.ERROR_RJ_MODE:
-						text = LangMan.GetuniversalText("COMCONNECTERR090", "The selected RJ Mode is not supported by this calibrator.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR090", "The selected RJ Mode is not supported by this calibrator.");
 						break;
 					case ErrorId.ERROR_SET_ACTION:
-						text = LangMan.GetuniversalText("COMCONNECTERR091", "The selected Set Action is not supported by this calibrator.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR091", "The selected Set Action is not supported by this calibrator.");
 						break;
 					case ErrorId.NO_MAINTENANCE_OPTION:
-						text = LangMan.GetuniversalText("COMCONNECTERR092", "Receiving Instrument failed. Maintenance Inspection option is missing.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR092", "Receiving Instrument failed. Maintenance Inspection option is missing.");
 						break;
 					case ErrorId.ERROR_BEFORE_CAL_NOTE_TOOLONG:
-						text = LangMan.GetuniversalText("ERROR_BEFORE_CAL_NOTE_TOOLONG", "Before Calibration Note is too long, max 512 characters are supported.");
+						mainMessage = LangMan.GetuniversalText("ERROR_BEFORE_CAL_NOTE_TOOLONG", "Before Calibration Note is too long, max 512 characters are supported.");
 						break;
 					case ErrorId.ERROR_ADJUSTMENT_NOTE_TOOLONG:
-						text = LangMan.GetuniversalText("ERROR_ADJUSTMENT_NOTE_TOOLONG", "Adjustment Note is too long, max 512 characters are supported.");
+						mainMessage = LangMan.GetuniversalText("ERROR_ADJUSTMENT_NOTE_TOOLONG", "Adjustment Note is too long, max 512 characters are supported.");
 						break;
 					case ErrorId.ERROR_AFTER_CAL_NOTE_TOOLONG:
-						text = LangMan.GetuniversalText("ERROR_AFTER_CAL_NOTE_TOOLONG", "After Calibration Note is too long, max 512 characters are supported.");
+						mainMessage = LangMan.GetuniversalText("ERROR_AFTER_CAL_NOTE_TOOLONG", "After Calibration Note is too long, max 512 characters are supported.");
 						break;
 					default:
-						text = LangMan.GetuniversalText("COMCONNECTERR066", "Unknown error occurred.");
+						mainMessage = LangMan.GetuniversalText("COMCONNECTERR066", "Unknown error occurred.");
 						break;
 				}
 				// The meaning of ExtraData depends on the error. For a communication error it is a
@@ -743,7 +743,7 @@ namespace CalteRix
 				}
 				// ExtraData is always appended, even when a detail text was found, so support can
 				// see the raw code.
-				return text + "\r\n" + extraMessage + "\r\nError code :" + error.ErrorId.ToString() + ". Extra code :" + error.ExtraData.ToString();
+				return mainMessage + "\r\n" + extraMessage + "\r\nError code :" + error.ErrorId.ToString() + ". Extra code :" + error.ExtraData.ToString();
 			}
 			catch
 			{
