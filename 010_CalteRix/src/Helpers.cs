@@ -790,18 +790,18 @@ namespace CalteRix
 				}
 				else if (eventResult.InstruFunction.IsSwitch())
 				{
-					foreach (ResultPointSwitch resultPoint2 in (IEnumerable)repeat.ResultPoints)
+					foreach (ResultPointSwitch switchPoint in (IEnumerable)repeat.ResultPoints)
 					{
-						AddIfNotExists(calibratorIDs, resultPoint2.SetPoint.CalibratorID);
-						AddIfNotExists(calibratorIDs, resultPoint2.ResetPoint.CalibratorID);
+						AddIfNotExists(calibratorIDs, switchPoint.SetPoint.CalibratorID);
+						AddIfNotExists(calibratorIDs, switchPoint.ResetPoint.CalibratorID);
 					}
 				}
 				else if (eventResult.InstruFunction.IsScale())
 				{
-					foreach (ResultPointScale resultPoint3 in (IEnumerable)repeat.ResultPoints)
+					foreach (ResultPointScale scalePoint in (IEnumerable)repeat.ResultPoints)
 					{
-						AddIfNotExists(calibratorIDs, resultPoint3.InputVar.CalibratorID);
-						AddIfNotExists(calibratorIDs, resultPoint3.OutputVar.CalibratorID);
+						AddIfNotExists(calibratorIDs, scalePoint.InputVar.CalibratorID);
+						AddIfNotExists(calibratorIDs, scalePoint.OutputVar.CalibratorID);
 					}
 				}
 			}
