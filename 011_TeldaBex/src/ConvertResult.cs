@@ -227,7 +227,7 @@ namespace TeldaBex
 			if (eventResult.CalnProcedure.InstruFunction.EventClass == Constants.EventClasses.EVT_CHKL
                 && rpt is DordaLixInterface.CheckListRepeat)
             {
-                ((ResultCheckList)(object)calnRepeatResult.ResultPoints).Status = (ValtaRa.Constants.CheckStatus)((DordaLixInterface.CheckListRepeat)rpt).Status;
+                ((ResultCheckList)calnRepeatResult.ResultPoints).Status = (ValtaRa.Constants.CheckStatus)((DordaLixInterface.CheckListRepeat)rpt).Status;
             }
             // Free fields are copied only when the source has some and the field is visible. Field
             // numbers 1 to 5 are text and 6 to 10 are booleans. A missing text field becomes null,
@@ -523,7 +523,7 @@ namespace TeldaBex
                         sp.ResultCheckListItems.Add(crp);
                     }
                     calnRepeatResult.ResultPoints.Add(sp);
-                    ((ResultCheckList)(object)calnRepeatResult.ResultPoints).Status = (ValtaRa.Constants.CheckStatus)((DordaLixInterface.CheckListRepeat)rpt).Status;
+                    ((ResultCheckList)calnRepeatResult.ResultPoints).Status = (ValtaRa.Constants.CheckStatus)((DordaLixInterface.CheckListRepeat)rpt).Status;
                 }
             }
 			return calnRepeatResult;
