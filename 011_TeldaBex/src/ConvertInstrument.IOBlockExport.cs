@@ -285,8 +285,8 @@ namespace TeldaBex
                     throw new DordaLixInterface.CommunicationException("", DordaLixInterface.ComStatus.BX_ERROR_STATE_UNIT);
                 }
 
-                stateInstrumentBlock.SetPoint = new DordaLixInterface.Value((double)(double)((ValtaRa.IOBlockState)iob).SetPoint);
-                stateInstrumentBlock.ReSetPoint = new DordaLixInterface.Value((double)(double)((ValtaRa.IOBlockState)iob).ReSetPoint);
+                stateInstrumentBlock.SetPoint = new DordaLixInterface.Value((double)((ValtaRa.IOBlockState)iob).SetPoint);
+                stateInstrumentBlock.ReSetPoint = new DordaLixInterface.Value((double)((ValtaRa.IOBlockState)iob).ReSetPoint);
 
                 // A state block must name the state to set. None is rejected.
                 if (((ValtaRa.IOBlockState)iob).SetState == ValtaRa.Constants.States.UNDEFINED)
