@@ -520,30 +520,30 @@ namespace TeldaBex
                 // instead of LoopSupplyInput.
                 if (((instr as InstrumentXmtr).Output is IOBlockElectrical) && UnitIsCurrent((instr as InstrumentXmtr).Output.Unit.Symbol))
                 {
-                    IOBlockElectrical electrical2 = (instr as InstrumentXmtr).Output as IOBlockElectrical;
-                    if (electrical2.IOMethod != IOMethods.NotUsed)
+                    IOBlockElectrical outputElectrical = (instr as InstrumentXmtr).Output as IOBlockElectrical;
+                    if (outputElectrical.IOMethod != IOMethods.NotUsed)
                     {
-                        if (electrical2.LoopSupply == LoopSupplys.External)
+                        if (outputElectrical.LoopSupply == LoopSupplys.External)
                         {
                             loopSupply = Constants.LoopSupplys.External;
                         }
-                        else if (electrical2.LoopSupply == LoopSupplys.External_HighPowered)
+                        else if (outputElectrical.LoopSupply == LoopSupplys.External_HighPowered)
                         {
                             loopSupply = Constants.LoopSupplys.External_HighPowered;
                         }
-                        else if (electrical2.LoopSupply == LoopSupplys.External_Ripple)
+                        else if (outputElectrical.LoopSupply == LoopSupplys.External_Ripple)
                         {
                             loopSupply = Constants.LoopSupplys.External_Ripple;
                         }
-                        else if (electrical2.LoopSupply == LoopSupplys.Internal)
+                        else if (outputElectrical.LoopSupply == LoopSupplys.Internal)
                         {
                             loopSupply = Constants.LoopSupplys.Internal;
                         }
                         else
                         {
-                            if (electrical2.LoopSupply != LoopSupplys.Internal_SenseWire)
+                            if (outputElectrical.LoopSupply != LoopSupplys.Internal_SenseWire)
                             {
-                                throw new CommunicationException(electrical2.LoopSupply.ToString(), ComStatus.SPSConversionNotPossible);
+                                throw new CommunicationException(outputElectrical.LoopSupply.ToString(), ComStatus.SPSConversionNotPossible);
                             }
                             loopSupply = Constants.LoopSupplys.Internal_SenseWire;
                         }
@@ -553,26 +553,26 @@ namespace TeldaBex
                 // IOMethod check.
                 if ((instr as InstrumentXmtr).Output is IOBlockDigital)
                 {
-                    IOBlockDigital digital2 = (instr as InstrumentXmtr).Output as IOBlockDigital;
-                    if (digital2.LoopSupply == LoopSupplys.External)
+                    IOBlockDigital outputDigital = (instr as InstrumentXmtr).Output as IOBlockDigital;
+                    if (outputDigital.LoopSupply == LoopSupplys.External)
                     {
                         loopSupply = Constants.LoopSupplys.External;
                     }
-                    else if (digital2.LoopSupply == LoopSupplys.External_HighPowered)
+                    else if (outputDigital.LoopSupply == LoopSupplys.External_HighPowered)
                     {
                         loopSupply = Constants.LoopSupplys.External_HighPowered;
                     }
-                    else if (digital2.LoopSupply == LoopSupplys.External_Ripple)
+                    else if (outputDigital.LoopSupply == LoopSupplys.External_Ripple)
                     {
                         loopSupply = Constants.LoopSupplys.External_Ripple;
                     }
-                    else if (digital2.LoopSupply == LoopSupplys.Internal)
+                    else if (outputDigital.LoopSupply == LoopSupplys.Internal)
                     {
                         loopSupply = Constants.LoopSupplys.Internal;
                     }
                     else
                     {
-                        if (digital2.LoopSupply != LoopSupplys.Internal_SenseWire)
+                        if (outputDigital.LoopSupply != LoopSupplys.Internal_SenseWire)
                         {
                             throw new CommunicationException((instr as InstrumentXmtr).Input.ToString(), ComStatus.SPSConversionNotPossible);
                         }
@@ -593,28 +593,28 @@ namespace TeldaBex
                 // leaves the earlier value in place.
                 if (((instr as InstrumentSwitch).Input is IOBlockElectrical) && UnitIsCurrent((instr as InstrumentSwitch).Input.Unit.Symbol))
                 {
-                    IOBlockElectrical electrical3 = (instr as InstrumentSwitch).Input as IOBlockElectrical;
-                    if (electrical3.IOMethod != IOMethods.NotUsed)
+                    IOBlockElectrical electrical = (instr as InstrumentSwitch).Input as IOBlockElectrical;
+                    if (electrical.IOMethod != IOMethods.NotUsed)
                     {
-                        if (electrical3.LoopSupply == LoopSupplys.External)
+                        if (electrical.LoopSupply == LoopSupplys.External)
                         {
                             cpmain.LoopSupplyInput = Constants.LoopSupplys.External;
                         }
-                        else if (electrical3.LoopSupply == LoopSupplys.External_HighPowered)
+                        else if (electrical.LoopSupply == LoopSupplys.External_HighPowered)
                         {
                             cpmain.LoopSupplyInput = Constants.LoopSupplys.External_HighPowered;
                         }
-                        else if (electrical3.LoopSupply == LoopSupplys.External_Ripple)
+                        else if (electrical.LoopSupply == LoopSupplys.External_Ripple)
                         {
                             cpmain.LoopSupplyInput = Constants.LoopSupplys.External_Ripple;
                         }
-                        else if (electrical3.LoopSupply == LoopSupplys.Internal)
+                        else if (electrical.LoopSupply == LoopSupplys.Internal)
                         {
                             cpmain.LoopSupplyInput = Constants.LoopSupplys.Internal;
                         }
                         else
                         {
-                            if (electrical3.LoopSupply != LoopSupplys.Internal_SenseWire)
+                            if (electrical.LoopSupply != LoopSupplys.Internal_SenseWire)
                             {
                                 throw new CommunicationException((instr as InstrumentSwitch).Input.ToString(), ComStatus.SPSConversionNotPossible);
                             }
@@ -626,26 +626,26 @@ namespace TeldaBex
                 // or IOMethod.
                 if ((instr as InstrumentSwitch).Input is IOBlockDigital)
                 {
-                    IOBlockDigital digital3 = (instr as InstrumentSwitch).Input as IOBlockDigital;
-                    if (digital3.LoopSupply == LoopSupplys.External)
+                    IOBlockDigital digital = (instr as InstrumentSwitch).Input as IOBlockDigital;
+                    if (digital.LoopSupply == LoopSupplys.External)
                     {
                         cpmain.LoopSupplyInput = Constants.LoopSupplys.External;
                     }
-                    else if (digital3.LoopSupply == LoopSupplys.External_HighPowered)
+                    else if (digital.LoopSupply == LoopSupplys.External_HighPowered)
                     {
                         cpmain.LoopSupplyInput = Constants.LoopSupplys.External_HighPowered;
                     }
-                    else if (digital3.LoopSupply == LoopSupplys.External_Ripple)
+                    else if (digital.LoopSupply == LoopSupplys.External_Ripple)
                     {
                         cpmain.LoopSupplyInput = Constants.LoopSupplys.External_Ripple;
                     }
-                    else if (digital3.LoopSupply == LoopSupplys.Internal)
+                    else if (digital.LoopSupply == LoopSupplys.Internal)
                     {
                         cpmain.LoopSupplyInput = Constants.LoopSupplys.Internal;
                     }
                     else
                     {
-                        if (digital3.LoopSupply != LoopSupplys.Internal_SenseWire)
+                        if (digital.LoopSupply != LoopSupplys.Internal_SenseWire)
                         {
                             throw new CommunicationException((instr as InstrumentSwitch).Input.ToString(), ComStatus.SPSConversionNotPossible);
                         }
