@@ -669,23 +669,23 @@ namespace TeldaBex
                     {
                         // IndexOf returns the first equal element. If two groups compare equal,
                         // both get the earlier group's position.
-                        ValtaRa.CheckListGroup item = new ValtaRa.CheckListGroup {
+                        ValtaRa.CheckListGroup checkListGroup = new ValtaRa.CheckListGroup {
                             Name = group.Name,
                             CheckListItems = new System.Collections.Generic.List<ValtaRa.CheckListItem>(),
                             Index = (instr as InstrumentCheckList).CalibrationProcedure.CheckListGroups.IndexOf(group)
                         };
-                        foreach (DordaLixInterface.CheckListItem item2 in group.CheckListItems)
+                        foreach (DordaLixInterface.CheckListItem sourceItem in group.CheckListItems)
                         {
                             // Item indexes are counted within their own group, so each group
                             // starts again at 0.
-                            ValtaRa.CheckListItem item3 = new ValtaRa.CheckListItem {
-                                ID = item2.Id,
-                                Description = item2.Description,
-                                Index = group.CheckListItems.IndexOf(item2)
+                            ValtaRa.CheckListItem checkListItem = new ValtaRa.CheckListItem {
+                                ID = sourceItem.Id,
+                                Description = sourceItem.Description,
+                                Index = group.CheckListItems.IndexOf(sourceItem)
                             };
-                            item.CheckListItems.Add(item3);
+                            checkListGroup.CheckListItems.Add(checkListItem);
                         }
-                        (cpmain as CalnProcedureCheckList).CheckListGroups.Add(item);
+                        (cpmain as CalnProcedureCheckList).CheckListGroups.Add(checkListGroup);
                     }
                 }
             }
