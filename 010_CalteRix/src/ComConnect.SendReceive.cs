@@ -264,8 +264,8 @@ namespace CalteRix
                     if (cboPort.SelectedItem != null)
                     {
                         string port = (string)cboPort.SelectedItem;
-                        byte port2 = Conversions.ToByte(port.Substring(3, port.Length - 4));
-                        _commonInterface.FcintfComPort = port2;
+                        byte portNumber = Conversions.ToByte(port.Substring(3, port.Length - 4));
+                        _commonInterface.FcintfComPort = portNumber;
                     }
                     else
                     {
@@ -2907,10 +2907,10 @@ namespace CalteRix
             if (cboPort.SelectedItem != null)
             {
                 string port = (string)cboPort.SelectedItem;
-                byte port2 = Conversions.ToByte(port.Substring(3, port.Length - 4));
+                byte portNumber = Conversions.ToByte(port.Substring(3, port.Length - 4));
                 if (_commonInterface != null)
                 {
-                    _commonInterface.FcintfComPort = port2;
+                    _commonInterface.FcintfComPort = portNumber;
                 }
                 _selectedComPort = (string)cboPort.SelectedItem;
             }
