@@ -874,9 +874,9 @@ namespace CalteRix
             }
             else
             {
-                IPC.CalibIntError error2 = new IPC.CalibIntError();
-                error2.ErrorId = IPC.ErrorId.ARGUMENT_ERROR;
-                calibIntConnection1_ErrorEvent(null, error2);
+                IPC.CalibIntError argumentError = new IPC.CalibIntError();
+                argumentError.ErrorId = IPC.ErrorId.ARGUMENT_ERROR;
+                calibIntConnection1_ErrorEvent(null, argumentError);
                 return await Task.FromResult(false);
             }
 
@@ -1567,10 +1567,10 @@ namespace CalteRix
             }
             else
             {
-                IPC.CalibIntError error2 = new IPC.CalibIntError();
+                IPC.CalibIntError argumentError = new IPC.CalibIntError();
 
-                error2.ErrorId = IPC.ErrorId.ARGUMENT_ERROR;
-                calibIntConnection1_ErrorEvent(null, error2);
+                argumentError.ErrorId = IPC.ErrorId.ARGUMENT_ERROR;
+                calibIntConnection1_ErrorEvent(null, argumentError);
                 return await Task.FromResult<ValtaRa.EventResultsList>(null);
             }
             try
@@ -1759,9 +1759,9 @@ namespace CalteRix
             }
             else
             {
-                IPC.CalibIntError error2 = new IPC.CalibIntError();
-                error2.ErrorId = IPC.ErrorId.ARGUMENT_ERROR;
-                calibIntConnection1_ErrorEvent(null, error2);
+                IPC.CalibIntError argumentError = new IPC.CalibIntError();
+                argumentError.ErrorId = IPC.ErrorId.ARGUMENT_ERROR;
+                calibIntConnection1_ErrorEvent(null, argumentError);
                 return;
             }
 
