@@ -622,10 +622,10 @@ namespace CalteRix
             ComConnectControlsEnabled(false);
             ValtaRa.CalibratorList weightList = null;
             ValtaRa.CalibratorList weightListInDevice = null;
-            bool sendForce = false;
-            // nothing marks that a weighing procedure is present and sendForce that a transmitter
-            // or switch procedure is present. Together they decide which reference list is sent.
-            bool nothing = false;
+            bool hasXmtrOrSwitchProcedure = false;
+            // The two flags mark that a weighing procedure, or a transmitter or switch procedure,
+            // is present. Together they decide which reference list is sent.
+            bool hasScaleProcedure = false;
 
             ValtaRa.Person[] userList = null;
 
@@ -660,7 +660,7 @@ namespace CalteRix
                         }
                         if (reccCalibratorList.Count > 0)
                             ((ValtaRa.CalnProcedure)it).RecommendedCalibrators = reccCalibratorList;
-                        nothing = true;
+                        hasScaleProcedure = true;
                     }
                     else if (it is ValtaRa.CalnProcedureXmtr || it is ValtaRa.CalnProcedureSwitch)
                     {
@@ -682,7 +682,7 @@ namespace CalteRix
                             }
                         }
                         ((ValtaRa.CalnProcedure)it).RecommendedCalibrators = reccCalibratorList;
-                        sendForce = true;
+                        hasXmtrOrSwitchProcedure = true;
                     }
                     procList.Add((ValtaRa.CalnProcedure)it);
                 }
@@ -723,11 +723,11 @@ namespace CalteRix
             // Weights only gives the weight list. Both kinds give weights followed by calibrators,
             // reloaded fresh. Transmitters or switches only give the calibrator list. With none of
             // these, null is sent.
-            if (nothing && !sendForce)
+            if (hasScaleProcedure && !hasXmtrOrSwitchProcedure)
             {
                 referencesList = weightList;
             }
-            else if (nothing)
+            else if (hasScaleProcedure)
             {
                 ValtaRa.CalibratorList tmpWghtLst = _calibratorServices.GetCalibratorsList(false, false, false, ValtaRa.Constants.CalibratorSortOrder.MODEL);
                 referencesList = _calibratorServices.GetCalibratorsList(false, true, true, ValtaRa.Constants.CalibratorSortOrder.MODEL);
@@ -736,7 +736,7 @@ namespace CalteRix
                     referencesList.Add(calib);
                 }
             }
-            else if (sendForce)
+            else if (hasXmtrOrSwitchProcedure)
             {
                 referencesList = weightListInDevice;
             }
