@@ -198,53 +198,53 @@ namespace TeldaBex
                 // checks. A value of the wrong type makes the cast throw InvalidCastException.
                 if (instrumentServices.IsFreeFieldVisible("DEVICE", "UFTEXT1", null))
                 {
-                    object obj = instr.UserDefinedDeviceFields.GetByNumber(1) == null ? null : instr.UserDefinedDeviceFields.GetByNumber(1).Value;
-                    tempInstrF.DeviceUFText1 = obj == null ? null : (string)obj;
+                    object fieldValue = instr.UserDefinedDeviceFields.GetByNumber(1) == null ? null : instr.UserDefinedDeviceFields.GetByNumber(1).Value;
+                    tempInstrF.DeviceUFText1 = fieldValue == null ? null : (string)fieldValue;
                 }
                 if (instrumentServices.IsFreeFieldVisible("DEVICE", "UFTEXT2", null))
                 {
-                    object obj = instr.UserDefinedDeviceFields.GetByNumber(2) == null ? null : instr.UserDefinedDeviceFields.GetByNumber(2).Value;
-                    tempInstrF.DeviceUFText2 = obj == null ? null : (string)obj;
+                    object fieldValue = instr.UserDefinedDeviceFields.GetByNumber(2) == null ? null : instr.UserDefinedDeviceFields.GetByNumber(2).Value;
+                    tempInstrF.DeviceUFText2 = fieldValue == null ? null : (string)fieldValue;
                 }
                 if (instrumentServices.IsFreeFieldVisible("DEVICE", "UFTEXT3", null))
                 {
-                    object obj = instr.UserDefinedDeviceFields.GetByNumber(3) == null ? null : instr.UserDefinedDeviceFields.GetByNumber(3).Value;
-                    tempInstrF.DeviceUFText3 = obj == null ? null : (string)obj;
+                    object fieldValue = instr.UserDefinedDeviceFields.GetByNumber(3) == null ? null : instr.UserDefinedDeviceFields.GetByNumber(3).Value;
+                    tempInstrF.DeviceUFText3 = fieldValue == null ? null : (string)fieldValue;
                 }
                 if (instrumentServices.IsFreeFieldVisible("DEVICE", "UFTEXT4", null))
                 {
-                    object obj = instr.UserDefinedDeviceFields.GetByNumber(4) == null ? null : instr.UserDefinedDeviceFields.GetByNumber(4).Value;
-                    tempInstrF.DeviceUFText4 = obj == null ? null : (string)obj;
+                    object fieldValue = instr.UserDefinedDeviceFields.GetByNumber(4) == null ? null : instr.UserDefinedDeviceFields.GetByNumber(4).Value;
+                    tempInstrF.DeviceUFText4 = fieldValue == null ? null : (string)fieldValue;
                 }
                 if (instrumentServices.IsFreeFieldVisible("DEVICE", "UFTEXT5", null))
                 {
-                    object obj = instr.UserDefinedDeviceFields.GetByNumber(5) == null ? null : instr.UserDefinedDeviceFields.GetByNumber(5).Value;
-                    tempInstrF.DeviceUFText5 = obj == null ? null : (string)obj;
+                    object fieldValue = instr.UserDefinedDeviceFields.GetByNumber(5) == null ? null : instr.UserDefinedDeviceFields.GetByNumber(5).Value;
+                    tempInstrF.DeviceUFText5 = fieldValue == null ? null : (string)fieldValue;
                 }
                 if (instrumentServices.IsFreeFieldVisible("DEVICE", "UFBOOLEAN1", null))
                 {
-                    object obj = instr.UserDefinedDeviceFields.GetByNumber(6) == null ? null : instr.UserDefinedDeviceFields.GetByNumber(6).Value;
-                    tempInstrF.DeviceUFCheck1 = obj == null ? false : (bool)obj;
+                    object fieldValue = instr.UserDefinedDeviceFields.GetByNumber(6) == null ? null : instr.UserDefinedDeviceFields.GetByNumber(6).Value;
+                    tempInstrF.DeviceUFCheck1 = fieldValue == null ? false : (bool)fieldValue;
                 }
                 if (instrumentServices.IsFreeFieldVisible("DEVICE", "UFBOOLEAN2", null))
                 {
-                    object obj = instr.UserDefinedDeviceFields.GetByNumber(7) == null ? null : instr.UserDefinedDeviceFields.GetByNumber(7).Value;
-                    tempInstrF.DeviceUFCheck2 = obj == null ? false : (bool)obj;
+                    object fieldValue = instr.UserDefinedDeviceFields.GetByNumber(7) == null ? null : instr.UserDefinedDeviceFields.GetByNumber(7).Value;
+                    tempInstrF.DeviceUFCheck2 = fieldValue == null ? false : (bool)fieldValue;
                 }
                 if (instrumentServices.IsFreeFieldVisible("DEVICE", "UFBOOLEAN3", null))
                 {
-                    object obj = instr.UserDefinedDeviceFields.GetByNumber(8) == null ? null : instr.UserDefinedDeviceFields.GetByNumber(8).Value;
-                    tempInstrF.DeviceUFCheck3 = obj == null ? false : (bool)obj;
+                    object fieldValue = instr.UserDefinedDeviceFields.GetByNumber(8) == null ? null : instr.UserDefinedDeviceFields.GetByNumber(8).Value;
+                    tempInstrF.DeviceUFCheck3 = fieldValue == null ? false : (bool)fieldValue;
                 }
                 if (instrumentServices.IsFreeFieldVisible("DEVICE", "UFBOOLEAN4", null))
                 {
-                    object obj = instr.UserDefinedDeviceFields.GetByNumber(9) == null ? null : instr.UserDefinedDeviceFields.GetByNumber(9).Value;
-                    tempInstrF.DeviceUFCheck4 = obj == null ? false : (bool)obj;
+                    object fieldValue = instr.UserDefinedDeviceFields.GetByNumber(9) == null ? null : instr.UserDefinedDeviceFields.GetByNumber(9).Value;
+                    tempInstrF.DeviceUFCheck4 = fieldValue == null ? false : (bool)fieldValue;
                 }
                 if (instrumentServices.IsFreeFieldVisible("DEVICE", "UFBOOLEAN5", null))
                 {
-                    object obj = instr.UserDefinedDeviceFields.GetByNumber(10) == null ? null : instr.UserDefinedDeviceFields.GetByNumber(10).Value;
-                    tempInstrF.DeviceUFCheck5 = obj == null ? false : (bool)obj;
+                    object fieldValue = instr.UserDefinedDeviceFields.GetByNumber(10) == null ? null : instr.UserDefinedDeviceFields.GetByNumber(10).Value;
+                    tempInstrF.DeviceUFCheck5 = fieldValue == null ? false : (bool)fieldValue;
                 }
             }
             // User defined instrument fields
@@ -252,53 +252,53 @@ namespace TeldaBex
             {
                 if (instrumentServices.IsFreeFieldVisible("FUNC", "UFTEXT1", null))
                 {
-                    object obj = instr.UserDefinedFunctionFields.GetByNumber(1) == null ? null : instr.UserDefinedFunctionFields.GetByNumber(1).Value;
-                    tempInstrF.InstrumentUFText1 = obj == null ? null : (string)obj;
+                    object fieldValue = instr.UserDefinedFunctionFields.GetByNumber(1) == null ? null : instr.UserDefinedFunctionFields.GetByNumber(1).Value;
+                    tempInstrF.InstrumentUFText1 = fieldValue == null ? null : (string)fieldValue;
                 }
                 if (instrumentServices.IsFreeFieldVisible("FUNC", "UFTEXT2", null))
                 {
-                    object obj = instr.UserDefinedFunctionFields.GetByNumber(2) == null ? null : instr.UserDefinedFunctionFields.GetByNumber(2).Value;
-                    tempInstrF.InstrumentUFText2 = obj == null ? null : (string)obj;
+                    object fieldValue = instr.UserDefinedFunctionFields.GetByNumber(2) == null ? null : instr.UserDefinedFunctionFields.GetByNumber(2).Value;
+                    tempInstrF.InstrumentUFText2 = fieldValue == null ? null : (string)fieldValue;
                 }
                 if (instrumentServices.IsFreeFieldVisible("FUNC", "UFTEXT3", null))
                 {
-                    object obj = instr.UserDefinedFunctionFields.GetByNumber(3) == null ? null : instr.UserDefinedFunctionFields.GetByNumber(3).Value;
-                    tempInstrF.InstrumentUFText3 = obj == null ? null : (string)obj;
+                    object fieldValue = instr.UserDefinedFunctionFields.GetByNumber(3) == null ? null : instr.UserDefinedFunctionFields.GetByNumber(3).Value;
+                    tempInstrF.InstrumentUFText3 = fieldValue == null ? null : (string)fieldValue;
                 }
                 if (instrumentServices.IsFreeFieldVisible("FUNC", "UFTEXT4", null))
                 {
-                    object obj = instr.UserDefinedFunctionFields.GetByNumber(4) == null ? null : instr.UserDefinedFunctionFields.GetByNumber(4).Value;
-                    tempInstrF.InstrumentUFText4 = obj == null ? null : (string)obj;
+                    object fieldValue = instr.UserDefinedFunctionFields.GetByNumber(4) == null ? null : instr.UserDefinedFunctionFields.GetByNumber(4).Value;
+                    tempInstrF.InstrumentUFText4 = fieldValue == null ? null : (string)fieldValue;
                 }
                 if (instrumentServices.IsFreeFieldVisible("FUNC", "UFTEXT5", null))
                 {
-                    object obj = instr.UserDefinedFunctionFields.GetByNumber(5) == null ? null : instr.UserDefinedFunctionFields.GetByNumber(5).Value;
-                    tempInstrF.InstrumentUFText5 = obj == null ? null : (string)obj;
+                    object fieldValue = instr.UserDefinedFunctionFields.GetByNumber(5) == null ? null : instr.UserDefinedFunctionFields.GetByNumber(5).Value;
+                    tempInstrF.InstrumentUFText5 = fieldValue == null ? null : (string)fieldValue;
                 }
                 if (instrumentServices.IsFreeFieldVisible("FUNC", "UFBOOLEAN1", null))
                 {
-                    object obj = instr.UserDefinedFunctionFields.GetByNumber(6) == null ? null : instr.UserDefinedFunctionFields.GetByNumber(6).Value;
-                    tempInstrF.InstrumentUFCheck1 = obj == null ? false : (bool)obj;
+                    object fieldValue = instr.UserDefinedFunctionFields.GetByNumber(6) == null ? null : instr.UserDefinedFunctionFields.GetByNumber(6).Value;
+                    tempInstrF.InstrumentUFCheck1 = fieldValue == null ? false : (bool)fieldValue;
                 }
                 if (instrumentServices.IsFreeFieldVisible("FUNC", "UFBOOLEAN2", null))
                 {
-                    object obj = instr.UserDefinedFunctionFields.GetByNumber(7) == null ? null : instr.UserDefinedFunctionFields.GetByNumber(7).Value;
-                    tempInstrF.InstrumentUFCheck2 = obj == null ? false : (bool)obj;
+                    object fieldValue = instr.UserDefinedFunctionFields.GetByNumber(7) == null ? null : instr.UserDefinedFunctionFields.GetByNumber(7).Value;
+                    tempInstrF.InstrumentUFCheck2 = fieldValue == null ? false : (bool)fieldValue;
                 }
                 if (instrumentServices.IsFreeFieldVisible("FUNC", "UFBOOLEAN3", null))
                 {
-                    object obj = instr.UserDefinedFunctionFields.GetByNumber(8) == null ? null : instr.UserDefinedFunctionFields.GetByNumber(8).Value;
-                    tempInstrF.InstrumentUFCheck3 = obj == null ? false : (bool)obj;
+                    object fieldValue = instr.UserDefinedFunctionFields.GetByNumber(8) == null ? null : instr.UserDefinedFunctionFields.GetByNumber(8).Value;
+                    tempInstrF.InstrumentUFCheck3 = fieldValue == null ? false : (bool)fieldValue;
                 }
                 if (instrumentServices.IsFreeFieldVisible("FUNC", "UFBOOLEAN4", null))
                 {
-                    object obj = instr.UserDefinedFunctionFields.GetByNumber(9) == null ? null : instr.UserDefinedFunctionFields.GetByNumber(9).Value;
-                    tempInstrF.InstrumentUFCheck4 = obj == null ? false : (bool)obj;
+                    object fieldValue = instr.UserDefinedFunctionFields.GetByNumber(9) == null ? null : instr.UserDefinedFunctionFields.GetByNumber(9).Value;
+                    tempInstrF.InstrumentUFCheck4 = fieldValue == null ? false : (bool)fieldValue;
                 }
                 if (instrumentServices.IsFreeFieldVisible("FUNC", "UFBOOLEAN5", null))
                 {
-                    object obj = instr.UserDefinedFunctionFields.GetByNumber(10) == null ? null : instr.UserDefinedFunctionFields.GetByNumber(10).Value;
-                    tempInstrF.InstrumentUFCheck5 = obj == null ? false : (bool)obj;
+                    object fieldValue = instr.UserDefinedFunctionFields.GetByNumber(10) == null ? null : instr.UserDefinedFunctionFields.GetByNumber(10).Value;
+                    tempInstrF.InstrumentUFCheck5 = fieldValue == null ? false : (bool)fieldValue;
                 }
             }
             // User position fields
@@ -306,53 +306,53 @@ namespace TeldaBex
             {
                 if (instrumentServices.IsFreeFieldVisible("POSITION", "UFTEXT1", null))
                 {
-                    object obj = instr.UserDefinedPositionFields.GetByNumber(1) == null ? null : instr.UserDefinedPositionFields.GetByNumber(1).Value;
-                    tempInstrF.PositionUFText1 = obj == null ? null : (string)obj;
+                    object fieldValue = instr.UserDefinedPositionFields.GetByNumber(1) == null ? null : instr.UserDefinedPositionFields.GetByNumber(1).Value;
+                    tempInstrF.PositionUFText1 = fieldValue == null ? null : (string)fieldValue;
                 }
                 if (instrumentServices.IsFreeFieldVisible("POSITION", "UFTEXT2", null))
                 {
-                    object obj = instr.UserDefinedPositionFields.GetByNumber(2) == null ? null : instr.UserDefinedPositionFields.GetByNumber(2).Value;
-                    tempInstrF.PositionUFText2 = obj == null ? null : (string)obj;
+                    object fieldValue = instr.UserDefinedPositionFields.GetByNumber(2) == null ? null : instr.UserDefinedPositionFields.GetByNumber(2).Value;
+                    tempInstrF.PositionUFText2 = fieldValue == null ? null : (string)fieldValue;
                 }
                 if (instrumentServices.IsFreeFieldVisible("POSITION", "UFTEXT3", null))
                 {
-                    object obj = instr.UserDefinedPositionFields.GetByNumber(3) == null ? null : instr.UserDefinedPositionFields.GetByNumber(3).Value;
-                    tempInstrF.PositionUFText3 = obj == null ? null : (string)obj;
+                    object fieldValue = instr.UserDefinedPositionFields.GetByNumber(3) == null ? null : instr.UserDefinedPositionFields.GetByNumber(3).Value;
+                    tempInstrF.PositionUFText3 = fieldValue == null ? null : (string)fieldValue;
                 }
                 if (instrumentServices.IsFreeFieldVisible("POSITION", "UFTEXT4", null))
                 {
-                    object obj = instr.UserDefinedPositionFields.GetByNumber(4) == null ? null : instr.UserDefinedPositionFields.GetByNumber(4).Value;
-                    tempInstrF.PositionUFText4 = obj == null ? null : (string)obj;
+                    object fieldValue = instr.UserDefinedPositionFields.GetByNumber(4) == null ? null : instr.UserDefinedPositionFields.GetByNumber(4).Value;
+                    tempInstrF.PositionUFText4 = fieldValue == null ? null : (string)fieldValue;
                 }
                 if (instrumentServices.IsFreeFieldVisible("POSITION", "UFTEXT5", null))
                 {
-                    object obj = instr.UserDefinedPositionFields.GetByNumber(5) == null ? null : instr.UserDefinedPositionFields.GetByNumber(5).Value;
-                    tempInstrF.PositionUFText5 = obj == null ? null : (string)obj;
+                    object fieldValue = instr.UserDefinedPositionFields.GetByNumber(5) == null ? null : instr.UserDefinedPositionFields.GetByNumber(5).Value;
+                    tempInstrF.PositionUFText5 = fieldValue == null ? null : (string)fieldValue;
                 }
                 if (instrumentServices.IsFreeFieldVisible("POSITION", "UFBOOLEAN1", null))
                 {
-                    object obj = instr.UserDefinedPositionFields.GetByNumber(6) == null ? null : instr.UserDefinedPositionFields.GetByNumber(6).Value;
-                    tempInstrF.PositionUFCheck1 = obj == null ? false : (bool)obj;
+                    object fieldValue = instr.UserDefinedPositionFields.GetByNumber(6) == null ? null : instr.UserDefinedPositionFields.GetByNumber(6).Value;
+                    tempInstrF.PositionUFCheck1 = fieldValue == null ? false : (bool)fieldValue;
                 }
                 if (instrumentServices.IsFreeFieldVisible("POSITION", "UFBOOLEAN2", null))
                 {
-                    object obj = instr.UserDefinedPositionFields.GetByNumber(7) == null ? null : instr.UserDefinedPositionFields.GetByNumber(7).Value;
-                    tempInstrF.PositionUFCheck2 = obj == null ? false : (bool)obj;
+                    object fieldValue = instr.UserDefinedPositionFields.GetByNumber(7) == null ? null : instr.UserDefinedPositionFields.GetByNumber(7).Value;
+                    tempInstrF.PositionUFCheck2 = fieldValue == null ? false : (bool)fieldValue;
                 }
                 if (instrumentServices.IsFreeFieldVisible("POSITION", "UFBOOLEAN3", null))
                 {
-                    object obj = instr.UserDefinedPositionFields.GetByNumber(8) == null ? null : instr.UserDefinedPositionFields.GetByNumber(8).Value;
-                    tempInstrF.PositionUFCheck3 = obj == null ? false : (bool)obj;
+                    object fieldValue = instr.UserDefinedPositionFields.GetByNumber(8) == null ? null : instr.UserDefinedPositionFields.GetByNumber(8).Value;
+                    tempInstrF.PositionUFCheck3 = fieldValue == null ? false : (bool)fieldValue;
                 }
                 if (instrumentServices.IsFreeFieldVisible("POSITION", "UFBOOLEAN4", null))
                 {
-                    object obj = instr.UserDefinedPositionFields.GetByNumber(9) == null ? null : instr.UserDefinedPositionFields.GetByNumber(9).Value;
-                    tempInstrF.PositionUFCheck4 = obj == null ? false : (bool)obj;
+                    object fieldValue = instr.UserDefinedPositionFields.GetByNumber(9) == null ? null : instr.UserDefinedPositionFields.GetByNumber(9).Value;
+                    tempInstrF.PositionUFCheck4 = fieldValue == null ? false : (bool)fieldValue;
                 }
                 if (instrumentServices.IsFreeFieldVisible("POSITION", "UFBOOLEAN5", null))
                 {
-                    object obj = instr.UserDefinedPositionFields.GetByNumber(10) == null ? null : instr.UserDefinedPositionFields.GetByNumber(10).Value;
-                    tempInstrF.PositionUFCheck5 = obj == null ? false : (bool)obj;
+                    object fieldValue = instr.UserDefinedPositionFields.GetByNumber(10) == null ? null : instr.UserDefinedPositionFields.GetByNumber(10).Value;
+                    tempInstrF.PositionUFCheck5 = fieldValue == null ? false : (bool)fieldValue;
                 }
             }
             // Input and Output blocks are built from the transmitter's interface blocks, and the
