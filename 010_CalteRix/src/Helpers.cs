@@ -782,7 +782,7 @@ namespace CalteRix
 				// type.
 				if (eventResult.InstruFunction.IsConventional())
 				{
-					foreach (ResultPointXmtr resultPoint in (IEnumerable)repeat.ResultPoints)
+					foreach (ResultPointXmtr resultPoint in repeat.ResultPoints)
 					{
 						AddIfNotExists(calibratorIDs, resultPoint.InputVar.CalibratorID);
 						AddIfNotExists(calibratorIDs, resultPoint.OutputVar.CalibratorID);
@@ -790,7 +790,7 @@ namespace CalteRix
 				}
 				else if (eventResult.InstruFunction.IsSwitch())
 				{
-					foreach (ResultPointSwitch switchPoint in (IEnumerable)repeat.ResultPoints)
+					foreach (ResultPointSwitch switchPoint in repeat.ResultPoints)
 					{
 						AddIfNotExists(calibratorIDs, switchPoint.SetPoint.CalibratorID);
 						AddIfNotExists(calibratorIDs, switchPoint.ResetPoint.CalibratorID);
@@ -798,7 +798,7 @@ namespace CalteRix
 				}
 				else if (eventResult.InstruFunction.IsScale())
 				{
-					foreach (ResultPointScale scalePoint in (IEnumerable)repeat.ResultPoints)
+					foreach (ResultPointScale scalePoint in repeat.ResultPoints)
 					{
 						AddIfNotExists(calibratorIDs, scalePoint.InputVar.CalibratorID);
 						AddIfNotExists(calibratorIDs, scalePoint.OutputVar.CalibratorID);
