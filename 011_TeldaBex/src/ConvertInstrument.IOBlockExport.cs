@@ -87,14 +87,14 @@ namespace TeldaBex
                 // These unit codes route an electrical block to a frequency block; every other
                 // unit falls through to a plain electrical block with a channel number. Add any
                 // new code to this list or it will be treated as plain electrical.
-                if (iob.Unit.UnitCode == -5 ||
-                        iob.Unit.UnitCode == -6 ||
-                        iob.Unit.UnitCode == -7 ||
-                        iob.Unit.UnitCode == -120 ||
-                        iob.Unit.UnitCode == -121 ||
-                        iob.Unit.UnitCode == -122 ||
-                        iob.Unit.UnitCode == -8 ||
-                        iob.Unit.UnitCode == -9)
+                if (iob.Unit.UnitCode == (int)ValtaRa.Constants.Units.HZ ||
+                        iob.Unit.UnitCode == (int)ValtaRa.Constants.Units.KHZ ||
+                        iob.Unit.UnitCode == (int)ValtaRa.Constants.Units.MHZ ||
+                        iob.Unit.UnitCode == (int)ValtaRa.Constants.Units.ONE_PER_HZ ||
+                        iob.Unit.UnitCode == (int)ValtaRa.Constants.Units.ONE_PER_KHZ ||
+                        iob.Unit.UnitCode == (int)ValtaRa.Constants.Units.ONE_PER_MHZ ||
+                        iob.Unit.UnitCode == (int)ValtaRa.Constants.Units.CPH ||
+                        iob.Unit.UnitCode == (int)ValtaRa.Constants.Units.CPM)
                 {
                     DordaLixInterface.IOBlockFrequency frequencyBlock = new DordaLixInterface.IOBlockFrequency();
                     // Output pulses must carry an amplitude. A missing amplitude is rejected here
