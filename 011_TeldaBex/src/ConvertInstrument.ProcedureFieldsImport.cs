@@ -162,7 +162,7 @@ namespace TeldaBex
                     #region Scalability
                     // Only -1 (increment scalable) and -2 (no scaling) are accepted. Any other
                     // mode throws with the mode's name as the message.
-                    if ((int)(ciProcedureBase as ProcedureXmtr).TestPointScalabilityMode == -1)
+                    if ((ciProcedureBase as ProcedureXmtr).TestPointScalabilityMode == DordaLixInterface.ProcedureBase.TestPointScalabilityModes.Fixed)
                     {
                         (cp as CalnProcedureXmtr).Scalability = Constants.ScalabilityModes.ksmIncrementScalable;
                         // An empty point list is replaced with a standard list only so the point
@@ -173,7 +173,7 @@ namespace TeldaBex
                             (cp as CalnProcedureXmtr).CalnPoints = new CalnPointsList(null, Constants.CalPointsStd.kcp10Points);
                         }
                     }
-                    else if ((int)(ciProcedureBase as ProcedureXmtr).TestPointScalabilityMode == -2)
+                    else if ((ciProcedureBase as ProcedureXmtr).TestPointScalabilityMode == DordaLixInterface.ProcedureBase.TestPointScalabilityModes.Scalable)
                     {
                         (cp as CalnProcedureXmtr).Scalability = Constants.ScalabilityModes.ksmNone;
                         if ((cp as CalnProcedureXmtr).CalnPoints.Count == 0)
@@ -233,7 +233,7 @@ namespace TeldaBex
                     // A fresh list is built. Points already on cp are never merged with the
                     // incoming ones.
                     CalnPointsList calnPointsList;
-                    if ((int)(ciProcedureBase as ProcedureXmtr).TestPointScalabilityMode == -1)
+                    if ((ciProcedureBase as ProcedureXmtr).TestPointScalabilityMode == DordaLixInterface.ProcedureBase.TestPointScalabilityModes.Fixed)
                     {
                         calnPointsList = new CalnPointsList(null, Constants.CalPointsStd.kcp10Points);
                     }
@@ -300,7 +300,7 @@ namespace TeldaBex
                 // With error type -202 the reject limit is relative and the constant limit is
                 // emptied. For any other type it is the other way round, so exactly one reject
                 // limit holds a value.
-                if ((int)ciProcedureBase.ErrorType == -202)
+                if (ciProcedureBase.ErrorType == DordaLixInterface.ProcedureBase.ErrorTypes.PercentOfReading)
                 {
                     cp.ErrLimits.RejectIfRelative = new Value((ciProcedureBase as ProcedureSwitch).RejectIf.Reading, Value.UseAwayFromZeroRounding);
                     cp.ErrLimits.RejectIfConstant = new Value((string)null, Value.UseAwayFromZeroRounding);
@@ -423,7 +423,7 @@ namespace TeldaBex
                 #region Scalability
                 // Same mode rule as for transmitters: -1 or -2, anything else throws. Each empty
                 // list gets a standard list so its point count can be compared below.
-                if ((int)(ciProcedureBase as ProcedureWeighing).TestPointScalabilityMode == -1)
+                if ((ciProcedureBase as ProcedureWeighing).TestPointScalabilityMode == DordaLixInterface.ProcedureBase.TestPointScalabilityModes.Fixed)
                 {
                     (cp as CalnProcedureScale).Scalability = Constants.ScalabilityModes.ksmIncrementScalable;
                     if ((cp as CalnProcedureScale).LinearityCalnPoints.Count == 0)
@@ -443,7 +443,7 @@ namespace TeldaBex
                         (cp as CalnProcedureScale).MinimumWeightCalnPoints = new CalnPointsList(null, Constants.CalPointsStd.kcp10Points);
                     }
                 }
-                else if ((int)(ciProcedureBase as ProcedureWeighing).TestPointScalabilityMode == -2)
+                else if ((ciProcedureBase as ProcedureWeighing).TestPointScalabilityMode == DordaLixInterface.ProcedureBase.TestPointScalabilityModes.Scalable)
                 {
                     (cp as CalnProcedureScale).Scalability = Constants.ScalabilityModes.ksmNone;
                     if ((cp as CalnProcedureScale).LinearityCalnPoints.Count == 0)
@@ -515,7 +515,7 @@ namespace TeldaBex
                     (cp as CalnProcedureScale).CalnPointsRef = Constants.EntityRoles.kerInput;
                 }
                 CalnPointsList calnPointsList;
-                if ((int)(ciProcedureBase as ProcedureWeighing).TestPointScalabilityMode == -1)
+                if ((ciProcedureBase as ProcedureWeighing).TestPointScalabilityMode == DordaLixInterface.ProcedureBase.TestPointScalabilityModes.Fixed)
                 {
                     calnPointsList = new CalnPointsList(null, Constants.CalPointsStd.kcp10Points);
                 }
@@ -584,7 +584,7 @@ namespace TeldaBex
                 {
                     (cp as CalnProcedureScale).CalnPointsRef = Constants.EntityRoles.kerInput;
                 }
-                if ((int)(ciProcedureBase as ProcedureWeighing).TestPointScalabilityMode == -1)
+                if ((ciProcedureBase as ProcedureWeighing).TestPointScalabilityMode == DordaLixInterface.ProcedureBase.TestPointScalabilityModes.Fixed)
                 {
                     calnPointsList = new CalnPointsList(null, Constants.CalPointsStd.kcp10Points);
                 }
@@ -647,7 +647,7 @@ namespace TeldaBex
                     (cp as CalnProcedureScale).CalnPointsRef = Constants.EntityRoles.kerInput;
                 }
 
-                if ((int)(ciProcedureBase as ProcedureWeighing).TestPointScalabilityMode == -1)
+                if ((ciProcedureBase as ProcedureWeighing).TestPointScalabilityMode == DordaLixInterface.ProcedureBase.TestPointScalabilityModes.Fixed)
                 {
                     calnPointsList = new CalnPointsList(null, Constants.CalPointsStd.kcp10Points);
                 }
@@ -707,7 +707,7 @@ namespace TeldaBex
                     (cp as CalnProcedureScale).CalnPointsRef = Constants.EntityRoles.kerInput;
                 }
 
-                if ((int)(ciProcedureBase as ProcedureWeighing).TestPointScalabilityMode == -1)
+                if ((ciProcedureBase as ProcedureWeighing).TestPointScalabilityMode == DordaLixInterface.ProcedureBase.TestPointScalabilityModes.Fixed)
                 {
                     calnPointsList = new CalnPointsList(null, Constants.CalPointsStd.kcp10Points);
                 }
