@@ -368,7 +368,7 @@ namespace TeldaBex
                         // A DefinedUnit becomes a custom unit scaled by Factor against its base
                         // unit's code. A RefUnit of 0 means the base symbol was not recognised, so
                         // the conversion is refused.
-                        r.Range.Unit = new MeasUnit(-2, 0, ((IOBlockSpanBase)iobb).Unit.ToString(), ((DefinedUnit)((IOBlockSpanBase)iobb).Unit).Factor, 0, (int)GetUnitCodeByName(((DefinedUnit)((IOBlockSpanBase)iobb).Unit).BaseUnitSymbol));
+                        r.Range.Unit = new MeasUnit((int)Constants.Quantities.PRESSURE, 0, ((IOBlockSpanBase)iobb).Unit.ToString(), ((DefinedUnit)((IOBlockSpanBase)iobb).Unit).Factor, 0, (int)GetUnitCodeByName(((DefinedUnit)((IOBlockSpanBase)iobb).Unit).BaseUnitSymbol));
                         if (r.Range.Unit.RefUnit == 0)
                         {
                             throw new CommunicationException(r.Range.Unit.Symbol, ComStatus.SC_ERR_TALBEDEX_UNIT_NOT_FOUND);
@@ -385,7 +385,7 @@ namespace TeldaBex
                         {
                             // An unknown pressure unit is not an error at this point. It is kept
                             // as a custom unit carrying only its symbol, with factor 1.
-                            r.Range.Unit = new MeasUnit(-14, int.MinValue, ((IOBlockSpanBase)iobb).Unit.ToString(), 1, 0, int.MinValue);
+                            r.Range.Unit = new MeasUnit((int)Constants.Quantities.VALUE, int.MinValue, ((IOBlockSpanBase)iobb).Unit.ToString(), 1, 0, int.MinValue);
                         }
                     }
                 }
@@ -400,7 +400,7 @@ namespace TeldaBex
                     }
                     else
                     {
-                        r.Range.Unit = new MeasUnit(-14, int.MinValue, ((IOBlockSpanBase)iobb).Unit.ToString(), 1, 0, int.MinValue);
+                        r.Range.Unit = new MeasUnit((int)Constants.Quantities.VALUE, int.MinValue, ((IOBlockSpanBase)iobb).Unit.ToString(), 1, 0, int.MinValue);
                     }
                 }
                 // State blocks are exempt from the blank-symbol check. Every other span block must
@@ -423,7 +423,7 @@ namespace TeldaBex
                 r.Range = new Range();
                 // Checklists get an empty-symbol custom unit. That is why they are not routed
                 // through the span branch and its blank-symbol check.
-                r.Range.Unit = new MeasUnit(-16, int.MinValue, "", 1, 0, int.MinValue);
+                r.Range.Unit = new MeasUnit((int)Constants.Quantities.CHECKLIST, int.MinValue, "", 1, 0, int.MinValue);
                 // This overwrites the IOMethod on the caller's input object as well, so the
                 // incoming checklist block is changed by this call.
                 iobb.IOMethod = IOMethods.TALBEDEX_IOMETHOD_CHECKLIST;
