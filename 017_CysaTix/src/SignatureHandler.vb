@@ -142,7 +142,7 @@ Public Class SignatureHandler
                     nRet = ValleRo.BxcExit.USER_EXIT
                 End If
                 ' The delegate takes the code ByRef, so it may turn a failed result into OK. That
-                ' is why nRet is tested again at 118 before building a signature.
+                ' is why nRet is tested again before building a signature.
                 Form.Dispose()
             Loop Until nRet = ValleRo.BxcExit.USER_EXIT Or nRet = ValleRo.BxcExit.OK Or nRet = ValleRo.BxcExit.ERR_NOTHING_TO_PRINT _
                 Or (m_Session.AppSettings.UserSecurity.UserLock And nCount >= m_Session.AppSettings.UserSecurity.IllegalLoginAttemps) _
