@@ -228,7 +228,7 @@ namespace DordaLixInterface {
             }
 
             // conversion back
-            double f = (double)Math.Pow(10, this._resolution);
+            double f = Math.Pow(10, this._resolution);
             // The scaled reading must fit in Int64, which is about 9.2e18 in magnitude.
             return ((double)((Int64)(Round(this._reading * f, 0)))) / f;
         }
