@@ -39,9 +39,9 @@ namespace Vellelia.CWSI.Infrastructure.Adapter.CommonInterface.ValueResolvers.CI
             // this order, so a type matching more than one is handled by the first branch it
             // matches.
             var instrument = source.Value as InstrumentXmtr;
-            var instrument1 = source.Value as InstrumentSwitch;
-            var instrument2 = source.Value as InstrumentCheckList;
-            var instrument3 = source.Value as InstrumentWeighing;
+            var instrumentSwitch = source.Value as InstrumentSwitch;
+            var instrumentCheckList = source.Value as InstrumentCheckList;
+            var instrumentWeighing = source.Value as InstrumentWeighing;
 
             // The mapping engine comes from the current resolution context. Nested maps (test
             // points, limits, dates, user fields) therefore use the same configuration as the
@@ -193,13 +193,13 @@ namespace Vellelia.CWSI.Infrastructure.Adapter.CommonInterface.ValueResolvers.CI
 
             // Switch branch. It follows the same pattern as the transmitter but carries a single
             // error limit instead of a list.
-            if (instrument1 != null)
+            if (instrumentSwitch != null)
             {
                 // This yields null when the instrument carries no CalibrationProcedureBase.
-                var value = GetProcedureBase<ProcedureSwitch>(instrument1.CalibrationProcedureBase, mappingEngine);
-                if (instrument1.CalibrationProcedureSwitch != null)
+                var value = GetProcedureBase<ProcedureSwitch>(instrumentSwitch.CalibrationProcedureBase, mappingEngine);
+                if (instrumentSwitch.CalibrationProcedureSwitch != null)
                 {
-                    var clientApiCalibrationProcedureSwitchEntity = instrument1.CalibrationProcedureSwitch;
+                    var clientApiCalibrationProcedureSwitchEntity = instrumentSwitch.CalibrationProcedureSwitch;
                     value = value ?? new ProcedureSwitch();
                     if (clientApiCalibrationProcedureSwitchEntity.ScanLowLimit.HasValue)
                     {
@@ -315,13 +315,13 @@ namespace Vellelia.CWSI.Infrastructure.Adapter.CommonInterface.ValueResolvers.CI
             }
 
             // Checklist branch.
-            if (instrument2 != null)
+            if (instrumentCheckList != null)
             {
                 // This yields null when the instrument carries no CalibrationProcedureBase.
-                var value = GetProcedureBase<ProcedureCheckList>(instrument2.CalibrationProcedureBase, mappingEngine);
-                if (instrument2.CalibrationProcedureCheckList != null)
+                var value = GetProcedureBase<ProcedureCheckList>(instrumentCheckList.CalibrationProcedureBase, mappingEngine);
+                if (instrumentCheckList.CalibrationProcedureCheckList != null)
                 {
-                    var procedureCheckListEntity = instrument2.CalibrationProcedureCheckList;
+                    var procedureCheckListEntity = instrumentCheckList.CalibrationProcedureCheckList;
                     value = value ?? new ProcedureCheckList();
 
                     // Mapped groups are appended to the existing CheckListGroups collection rather
@@ -348,12 +348,12 @@ namespace Vellelia.CWSI.Infrastructure.Adapter.CommonInterface.ValueResolvers.CI
             }
 
             // Weighing branch.
-            if (instrument3 != null)
+            if (instrumentWeighing != null)
             {
                 // This yields null when the instrument carries no CalibrationProcedureBase.
-                var value = GetProcedureBase<ProcedureWeighing>(instrument3.CalibrationProcedureBase, mappingEngine);
+                var value = GetProcedureBase<ProcedureWeighing>(instrumentWeighing.CalibrationProcedureBase, mappingEngine);
 
-                var procedureWeighingEntity = instrument3.CalibrationProcedureWeighing;
+                var procedureWeighingEntity = instrumentWeighing.CalibrationProcedureWeighing;
                 if (procedureWeighingEntity == null)
                 {
                     return source.New(value, typeof(ProcedureWeighing));
