@@ -563,16 +563,16 @@ Public Class CarrierNode : Inherits TreeNode
     ' Answering No skips this node and its whole subtree. Yes stops further questions for this
     ' subtree.
     If skipInactive Then
-      Dim str1 As String = LangMan.GetDialogText("dragdrop_inactive_item", "Selected Item is not active, do you want to use it anyway?")
-      Dim str2 As String = LangMan.GetDialogText("dragdrop_item", "Item: ")
+      Dim inactivePrompt As String = LangMan.GetDialogText("dragdrop_inactive_item", "Selected Item is not active, do you want to use it anyway?")
+      Dim itemCaption As String = LangMan.GetDialogText("dragdrop_item", "Item: ")
       If Not carrierObj.RenleRo.IsActive Then
-        If MessageBox.Show(str1, str2 & carrierObj.RenleRo.ToString, MessageBoxButtons.YesNo, MessageBoxIcon.Question) <> DialogResult.Yes Then
+        If MessageBox.Show(inactivePrompt, itemCaption & carrierObj.RenleRo.ToString, MessageBoxButtons.YesNo, MessageBoxIcon.Question) <> DialogResult.Yes Then
           Exit Sub
         End If
         skipInactive = False
       End If
       If Not carrierObj.Parent Is Nothing AndAlso TypeOf carrierObj.Parent Is CarrierNode AndAlso Not carrierObj.RenleRo Is Nothing AndAlso Not CType(carrierObj.Parent, CarrierNode).RenleRo.IsActive Then
-        If MessageBox.Show(str1, str2 & carrierObj.Parent.Text, MessageBoxButtons.YesNo, MessageBoxIcon.Question) <> DialogResult.Yes Then
+        If MessageBox.Show(inactivePrompt, itemCaption & carrierObj.Parent.Text, MessageBoxButtons.YesNo, MessageBoxIcon.Question) <> DialogResult.Yes Then
           Exit Sub
         End If
         skipInactive = False
