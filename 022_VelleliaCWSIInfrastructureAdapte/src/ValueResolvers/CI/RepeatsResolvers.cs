@@ -314,7 +314,7 @@ namespace Vellelia.CWSI.Infrastructure.Adapter.CommonInterface.ValueResolvers.CI
                     // With no IsUnstable flag, the older point status is used instead: a value of
                     // exactly 64 marks the reading as unstable. Any other status, or none at all,
                     // gives false.
-                    point.InputValueIsUnstable = iPoint.ObsoletePointStatus.HasValue && iPoint.ObsoletePointStatus.Value == 64;
+                    point.InputValueIsUnstable = iPoint.ObsoletePointStatus.HasValue && iPoint.ObsoletePointStatus.Value == (int)Domain.ClientApi.Entities.Enums.PointStatus.PointMarkedUnstable;
                 }
 
                 if (oPoint.IsUnstable.HasValue)
@@ -326,7 +326,7 @@ namespace Vellelia.CWSI.Infrastructure.Adapter.CommonInterface.ValueResolvers.CI
                     // This uses the same fallback as for the input reading. It must stay in step
                     // with the input side and with the switch mapping, so that all point kinds
                     // read the older status the same way.
-                    point.OutputValueIsUnstable = oPoint.ObsoletePointStatus.HasValue && oPoint.ObsoletePointStatus.Value == 64;
+                    point.OutputValueIsUnstable = oPoint.ObsoletePointStatus.HasValue && oPoint.ObsoletePointStatus.Value == (int)Domain.ClientApi.Entities.Enums.PointStatus.PointMarkedUnstable;
                 }
 
                 calibrationPoints.Add(point);
@@ -365,7 +365,7 @@ namespace Vellelia.CWSI.Infrastructure.Adapter.CommonInterface.ValueResolvers.CI
                 {
                     // The set reading takes the same IsUnstable fallback as a transmitter input:
                     // status 64 means unstable, and anything else means stable.
-                    point.SetValueIsUnstable = iPoint.ObsoletePointStatus.HasValue && iPoint.ObsoletePointStatus.Value == 64;
+                    point.SetValueIsUnstable = iPoint.ObsoletePointStatus.HasValue && iPoint.ObsoletePointStatus.Value == (int)Domain.ClientApi.Entities.Enums.SwitchPointStatus.PointMarkedUnstable;
                 }
 
                 if (oPoint.IsUnstable.HasValue)
@@ -374,7 +374,7 @@ namespace Vellelia.CWSI.Infrastructure.Adapter.CommonInterface.ValueResolvers.CI
                 }
                 else
                 {
-                    point.ResetValueIsUnstable = oPoint.ObsoletePointStatus.HasValue && oPoint.ObsoletePointStatus.Value == 64;
+                    point.ResetValueIsUnstable = oPoint.ObsoletePointStatus.HasValue && oPoint.ObsoletePointStatus.Value == (int)Domain.ClientApi.Entities.Enums.SwitchPointStatus.PointMarkedUnstable;
                 }
 
                 calibrationPoints.Add(point);
