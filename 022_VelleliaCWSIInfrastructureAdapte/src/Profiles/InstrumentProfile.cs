@@ -258,7 +258,7 @@ namespace Vellelia.CWSI.Infrastructure.Adapter.CommonInterface.Profiles
                 .ForMember(d => d.InvertOpenClose, o => o.MapFrom(s => s.InvertOpenClose));
 
             CreateMap<Vellelia.CWSI.Domain.ClientApi.Entities.IOBlockCheckList, DordaLixInterface.IOBlockCheckList>()
-                .ForMember(d => d.IOMethod, o => o.MapFrom(s => (IOMethods)(-4)));
+                .ForMember(d => d.IOMethod, o => o.MapFrom(s => IOMethods.Keyed));
 
             CreateMap<Vellelia.CWSI.Domain.ClientApi.Entities.CheckListItem, DordaLixInterface.CheckListItem>()
                 .ForMember(d => d.Id, o => o.MapFrom(s => s.Id))
