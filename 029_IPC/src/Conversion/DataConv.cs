@@ -743,7 +743,7 @@ namespace Conversion
         /// </summary>
         public static implicit operator IPC.Message ( StartDrvDef  data)
         {
-            IPC.Message msg = new IPC.Message ( (IPC.MessageId) 101 );
+            IPC.Message msg = new IPC.Message ( IPC.MessageId.IPCM_STARTDRV );
 
             msg.info[0] = (sbyte) data.ComPort;
             Conv.SetInt (msg.info,1,data.CalibId);
@@ -885,7 +885,7 @@ namespace Conversion
 
         public static implicit operator IPC.Message ( MiscInfo info)
         {
-            IPC.Message msg = new IPC.Message ( (IPC.MessageId) 121 );
+            IPC.Message msg = new IPC.Message ( IPC.MessageId.IPCM_MISCINFO );
 
             msg.info[0] = (sbyte) info.ComPort;
             // The info value must fit in one signed byte, because only byte 1 of the message
