@@ -586,54 +586,54 @@ namespace BxChartControlLibrary
 				return;
 
 			//redraw wireframe for mouseactive areas
-			Rectangle loc1, loc2, loc3;
+			Rectangle headerRect, minValueRect, maxValueRect;
 			using (Graphics g = this.CreateGraphics())
-				loc1 = NameLabel.CalculatePosition(g);
+				headerRect = NameLabel.CalculatePosition(g);
 			using (Graphics g = this.CreateGraphics())
-				loc2 = Axis.GetValuePosition(g,0);
+				minValueRect = Axis.GetValuePosition(g,0);
 			using (Graphics g = this.CreateGraphics())
-				loc3 = Axis.GetValuePosition(g,Axis.GetSetTickCount-1);
+				maxValueRect = Axis.GetValuePosition(g,Axis.GetSetTickCount-1);
 			using (Pen axisPen = new Pen(Color.Black,1.0f))
 			{
 				axisPen.DashStyle = DashStyle.Dot;
 
-				if ((e.X >= loc1.X) && (e.X <= loc1.X+loc1.Width) && (e.Y >= loc1.Y) && (e.Y <= loc1.Y+loc1.Height))
+				if ((e.X >= headerRect.X) && (e.X <= headerRect.X+headerRect.Width) && (e.Y >= headerRect.Y) && (e.Y <= headerRect.Y+headerRect.Height))
 				{
 					// Areas nobody listens to are never highlighted.
 					if (AxisHeaderClick == null)
 						return;
-					if (MyRectangle.X >= 0 && MyRectangle.X != loc1.X && MyRectangle.Y != loc1.Y)
+					if (MyRectangle.X >= 0 && MyRectangle.X != headerRect.X && MyRectangle.Y != headerRect.Y)
 						Refresh();
-					MyRectangle.X		= loc1.X;
-					MyRectangle.Y 		= loc1.Y;
-					MyRectangle.Width 	= loc1.Width-1;
-					MyRectangle.Height 	= loc1.Height-1;
+					MyRectangle.X		= headerRect.X;
+					MyRectangle.Y 		= headerRect.Y;
+					MyRectangle.Width 	= headerRect.Width-1;
+					MyRectangle.Height 	= headerRect.Height-1;
 					using (Graphics g = this.CreateGraphics())
 						g.DrawRectangle(axisPen,MyRectangle);
 				}
-				else if ((e.X >= loc2.X) && (e.X <= loc2.X+loc2.Width) && (e.Y >= loc2.Y) && (e.Y <= loc2.Y+loc2.Height))
+				else if ((e.X >= minValueRect.X) && (e.X <= minValueRect.X+minValueRect.Width) && (e.Y >= minValueRect.Y) && (e.Y <= minValueRect.Y+minValueRect.Height))
 				{
 					if (AxisMinValueClick == null)
 						return;
-					if (MyRectangle.X >= 0 && MyRectangle.X != loc2.X && MyRectangle.Y != loc2.Y)
+					if (MyRectangle.X >= 0 && MyRectangle.X != minValueRect.X && MyRectangle.Y != minValueRect.Y)
 						Refresh();
-					MyRectangle.X		= loc2.X;
-					MyRectangle.Y 		= loc2.Y;
-					MyRectangle.Width 	= loc2.Width-1;
-					MyRectangle.Height 	= loc2.Height-1;
+					MyRectangle.X		= minValueRect.X;
+					MyRectangle.Y 		= minValueRect.Y;
+					MyRectangle.Width 	= minValueRect.Width-1;
+					MyRectangle.Height 	= minValueRect.Height-1;
 					using (Graphics g = this.CreateGraphics())
 						g.DrawRectangle(axisPen,MyRectangle);
 				}
-				else if ((e.X >= loc3.X) && (e.X <= loc3.X+loc3.Width) && (e.Y >= loc3.Y) && (e.Y <= loc3.Y+loc3.Height))
+				else if ((e.X >= maxValueRect.X) && (e.X <= maxValueRect.X+maxValueRect.Width) && (e.Y >= maxValueRect.Y) && (e.Y <= maxValueRect.Y+maxValueRect.Height))
 				{
 					if (AxisMaxValueClick == null)
 						return;
-					if (MyRectangle.X >= 0 && MyRectangle.X != loc3.X && MyRectangle.Y != loc3.Y)
+					if (MyRectangle.X >= 0 && MyRectangle.X != maxValueRect.X && MyRectangle.Y != maxValueRect.Y)
 						Refresh();
-					MyRectangle.X		= loc3.X;
-					MyRectangle.Y 		= loc3.Y;
-					MyRectangle.Width 	= loc3.Width-1;
-					MyRectangle.Height 	= loc3.Height-1;
+					MyRectangle.X		= maxValueRect.X;
+					MyRectangle.Y 		= maxValueRect.Y;
+					MyRectangle.Width 	= maxValueRect.Width-1;
+					MyRectangle.Height 	= maxValueRect.Height-1;
 					using (Graphics g = this.CreateGraphics())
 						g.DrawRectangle(axisPen, MyRectangle);
 				}
@@ -663,19 +663,19 @@ namespace BxChartControlLibrary
 		/// </summary>
 		private void BxAxisControl_MouseDown(object sender, System.Windows.Forms.MouseEventArgs e)
 		{
-			Rectangle loc1, loc2, loc3;
+			Rectangle headerRect, minValueRect, maxValueRect;
 			using (Graphics g = this.CreateGraphics())
-				loc1 = NameLabel.CalculatePosition(g);
+				headerRect = NameLabel.CalculatePosition(g);
 			using (Graphics g = this.CreateGraphics())
-				loc2 = Axis.GetValuePosition(g,0);
+				minValueRect = Axis.GetValuePosition(g,0);
 			using (Graphics g = this.CreateGraphics())
-				loc3 = Axis.GetValuePosition(g,Axis.GetSetTickCount-1);
+				maxValueRect = Axis.GetValuePosition(g,Axis.GetSetTickCount-1);
 
-			if ((e.X >= loc1.X) && (e.X <= loc1.X+loc1.Width) && (e.Y >= loc1.Y) && (e.Y <= loc1.Y+loc1.Height) && AxisHeaderClick != null)
+			if ((e.X >= headerRect.X) && (e.X <= headerRect.X+headerRect.Width) && (e.Y >= headerRect.Y) && (e.Y <= headerRect.Y+headerRect.Height) && AxisHeaderClick != null)
 				AxisHeaderClick(this);
-			if ((e.X >= loc2.X) && (e.X <= loc2.X+loc2.Width) && (e.Y >= loc2.Y) && (e.Y <= loc2.Y+loc2.Height)  && AxisMinValueClick != null)
+			if ((e.X >= minValueRect.X) && (e.X <= minValueRect.X+minValueRect.Width) && (e.Y >= minValueRect.Y) && (e.Y <= minValueRect.Y+minValueRect.Height)  && AxisMinValueClick != null)
 				AxisMinValueClick(this);
-			if ((e.X >= loc3.X) && (e.X <= loc3.X+loc3.Width) && (e.Y >= loc3.Y) && (e.Y <= loc3.Y+loc3.Height)  && AxisMaxValueClick != null)
+			if ((e.X >= maxValueRect.X) && (e.X <= maxValueRect.X+maxValueRect.Width) && (e.Y >= maxValueRect.Y) && (e.Y <= maxValueRect.Y+maxValueRect.Height)  && AxisMaxValueClick != null)
 				AxisMaxValueClick(this);
 		}
 
