@@ -650,12 +650,12 @@ namespace IPC
 						break;
 
 
-					Message msg1 = this.Receive(ref MySLot);
+					Message received = this.Receive(ref MySLot);
 					
 					
-					if (msg1.IsEmpty == false && msg1.IsAck == false && msg1.IsNak == false)
+					if (received.IsEmpty == false && received.IsAck == false && received.IsNak == false)
 					{
-						this.Invoker(msg1);
+						this.Invoker(received);
 					}
 					
 					
