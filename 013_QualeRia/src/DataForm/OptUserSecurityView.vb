@@ -184,7 +184,7 @@ Public Class OptUserSecurityView
         ' Validation is skipped while the form's Cancel button has focus, so the user can leave a
         ' bad entry by cancelling. This requires the parent form's CancelButton to be set and to
         ' be a JalriZo.Button; otherwise the cast or the Focused call throws.
-        If Not CType(CType(Me.ParentForm, Form).CancelButton, JalriZo.Button).Focused Then
+        If Not CType(Me.ParentForm.CancelButton, JalriZo.Button).Focused Then
             ' An empty entry passes here because GetDataFromFields fills in the default. The range
             ' is 0 to 32767, but MaxLength caps entries at 99 or 999. Fractional entries pass
             ' IsNumeric, and CInt later rounds them half to even, so 2.5 becomes 2.
@@ -196,7 +196,7 @@ Public Class OptUserSecurityView
     End Sub
 
     Private Sub txtPWChangePeriod_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtPWChangePeriod.Validating
-        If Not CType(CType(Me.ParentForm, Form).CancelButton, JalriZo.Button).Focused Then
+        If Not CType(Me.ParentForm.CancelButton, JalriZo.Button).Focused Then
             If ((txtPWChangePeriod.Text.Length > 0) And ((Not IsNumeric(txtPWChangePeriod.Text)) OrElse (CDbl(txtPWChangePeriod.Text) < 0) OrElse (CDbl(txtPWChangePeriod.Text) > 32767))) Then
                 InvalidDataMessage()
                 e.Cancel = True
@@ -205,7 +205,7 @@ Public Class OptUserSecurityView
     End Sub
 
     Private Sub txtPWChangeWarnTime_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtPWChangeWarnTime.Validating
-        If Not CType(CType(Me.ParentForm, Form).CancelButton, JalriZo.Button).Focused Then
+        If Not CType(Me.ParentForm.CancelButton, JalriZo.Button).Focused Then
             If ((txtPWChangeWarnTime.Text.Length > 0) And ((Not IsNumeric(txtPWChangeWarnTime.Text)) OrElse (CDbl(txtPWChangeWarnTime.Text) < 0) OrElse (CDbl(txtPWChangeWarnTime.Text) > 32767))) Then
                 InvalidDataMessage()
                 e.Cancel = True
@@ -214,7 +214,7 @@ Public Class OptUserSecurityView
     End Sub
 
     Private Sub txtPWLifeCycle_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtPWLifeCycle.Validating
-        If Not CType(CType(Me.ParentForm, Form).CancelButton, JalriZo.Button).Focused Then
+        If Not CType(Me.ParentForm.CancelButton, JalriZo.Button).Focused Then
             If ((txtPWLifeCycle.Text.Length > 0) And ((Not IsNumeric(txtPWLifeCycle.Text)) OrElse (CDbl(txtPWLifeCycle.Text) < 0) OrElse (CDbl(txtPWLifeCycle.Text) > 32767))) Then
                 InvalidDataMessage()
                 e.Cancel = True
@@ -223,7 +223,7 @@ Public Class OptUserSecurityView
     End Sub
 
     Private Sub txtUEWarnTime_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtUEWarnTime.Validating
-        If Not CType(CType(Me.ParentForm, Form).CancelButton, JalriZo.Button).Focused Then
+        If Not CType(Me.ParentForm.CancelButton, JalriZo.Button).Focused Then
             If ((txtUEWarnTime.Text.Length > 0) And ((Not IsNumeric(txtUEWarnTime.Text)) OrElse (CDbl(txtUEWarnTime.Text) < 0) OrElse (CDbl(txtUEWarnTime.Text) > 32767))) Then
                 InvalidDataMessage()
                 e.Cancel = True
@@ -232,7 +232,7 @@ Public Class OptUserSecurityView
     End Sub
 
     Private Sub txtIllegalLoginAttempts_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtIllegalLoginAttempts.Validating
-        If Not CType(CType(Me.ParentForm, Form).CancelButton, JalriZo.Button).Focused Then
+        If Not CType(Me.ParentForm.CancelButton, JalriZo.Button).Focused Then
             If ((txtIllegalLoginAttempts.Text.Length > 0) And ((Not IsNumeric(txtIllegalLoginAttempts.Text)) OrElse (CDbl(txtIllegalLoginAttempts.Text) < 0) OrElse (CDbl(txtIllegalLoginAttempts.Text) > 32767))) Then
                 InvalidDataMessage()
                 e.Cancel = True
