@@ -115,7 +115,7 @@ Partial Public Class frmPrintHistoryTrend
                                 ' OrElse short-circuits, so when x is Nothing the first comparison
                                 ' (which treats Nothing as "") already succeeds and x.Length is
                                 ' never evaluated.
-                                If CType(x, String) = "" OrElse x.Length = 0 Then
+                                If x = "" OrElse x.Length = 0 Then
                                     LL.Fields.Add(strFieldName.ToString, "", LlFieldType.Text)
                                     LL.Fields.Add(strFieldName.ToString & "_STRING", "", LlFieldType.Text)
                                 Else
@@ -160,7 +160,7 @@ Partial Public Class frmPrintHistoryTrend
                                 LL.Fields.Add(strFieldName.ToString, "", LlFieldType.Text)
                                 LL.Fields.Add(strFieldName.ToString & "_STRING", "", LlFieldType.Text)
                             Else
-                                If CType(x, String) = "" OrElse x.Length = 0 Then
+                                If x = "" OrElse x.Length = 0 Then
                                     LL.Fields.Add(strFieldName.ToString, "", LlFieldType.Text)
                                     LL.Fields.Add(strFieldName.ToString & "_STRING", "", LlFieldType.Text)
                                 Else
@@ -199,14 +199,14 @@ Partial Public Class frmPrintHistoryTrend
                                 LL.Fields.Add(strFieldName.ToString, "", LlFieldType.Text)
                                 LL.Fields.Add(strFieldName.ToString & "_STRING", "", LlFieldType.Text)
                             Else
-                                If CType(x, String) = "" OrElse x.Length = 0 Then
+                                If x = "" OrElse x.Length = 0 Then
                                     LL.Fields.Add(strFieldName.ToString, "", LlFieldType.Text)
                                     LL.Fields.Add(strFieldName.ToString & "_STRING", "", LlFieldType.Text)
                                 Else
                                     ' The two reject limits are passed through as raw text and get
                                     ' no _STRING companion.
                                     If rcd.Field = "REJECTIFBASEERROR" Or rcd.Field = "REJECTIFRELATIVEERROR" Then
-                                        LL.Fields.Add(strFieldName.ToString, CType(x, String), LlFieldType.Text)
+                                        LL.Fields.Add(strFieldName.ToString, x, LlFieldType.Text)
                                     Else
                                         If Not rcd.Value Is Nothing AndAlso rcd.Value.ToString.Length > 0 Then
                                             ' In this group the base field is always formatted at
@@ -246,7 +246,7 @@ Partial Public Class frmPrintHistoryTrend
                                 LL.Fields.Add(strFieldName.ToString, "", LlFieldType.Text)
                                 LL.Fields.Add(strFieldName.ToString & "_STRING", "", LlFieldType.Text)
                             Else
-                                If CType(x, String) = "" OrElse x.Length = 0 Then
+                                If x = "" OrElse x.Length = 0 Then
                                     LL.Fields.Add(strFieldName.ToString, "", LlFieldType.Text)
                                     LL.Fields.Add(strFieldName.ToString & "_STRING", "", LlFieldType.Text)
                                 Else
@@ -299,7 +299,7 @@ Partial Public Class frmPrintHistoryTrend
                                     Else
                                         ' With no record value, the Value is built from the text
                                         ' in x (the design sample) rather than from a Double.
-                                        val = New Value(CType(x, String), _bRoundAwayFromZero)
+                                        val = New Value(x, _bRoundAwayFromZero)
                                     End If
                                     val.Resolution = resol
                                     LL.Fields.Add(strFieldName.ToString & "_STRING", val.ToString, LlFieldType.Text)
