@@ -68,10 +68,10 @@ Partial Public Class frmPrintCert
                 sbField.Append(".")
                 sbField.Append(avariable.Field)
 
-                ' The value is boxed before the Nothing test. A missing value leaves sDefaultValue
+                ' The Nothing test comes first. A missing value leaves sDefaultValue
                 ' as "", which later decides whether a design sample or a fallback text is used.
-                If (CObj(avariable.Value) IsNot Nothing) Then
-                    sDefaultValue = CObj(avariable.Value).ToString()
+                If (avariable.Value IsNot Nothing) Then
+                    sDefaultValue = avariable.Value.ToString()
                 End If
 
                 ' In design mode each field gets a sample value of its kind, so the designer
@@ -116,8 +116,8 @@ Partial Public Class frmPrintCert
                         ' A Nothing or empty value goes to the Else branch. A value that cannot be
                         ' converted to DateTime throws at the CType. The catch then skips this
                         ' variable and its repeat copies.
-                        If (CObj(avariable.Value) IsNot Nothing) AndAlso CObj(avariable.Value).ToString <> "" Then
-                            dtDateTime = CType(CObj(avariable.Value), DateTime)
+                        If (avariable.Value IsNot Nothing) AndAlso avariable.Value.ToString <> "" Then
+                            dtDateTime = CType(avariable.Value, DateTime)
                             ' The Date variable gets the DateToJulian result as a string. Any
                             ' readable text for the layout goes into a separate "_STRING"
                             ' variable.

@@ -84,7 +84,7 @@ Partial Public Class frmPrintCert
         End If
 
         'find the value record that matches the propery name
-        If recordObjPropertyResolution Is Nothing OrElse String.IsNullOrEmpty(CObj(recordObjPropertyResolution.Value).ToString) Then
+        If recordObjPropertyResolution Is Nothing OrElse String.IsNullOrEmpty(recordObjPropertyResolution.Value.ToString) Then
             ' Integer.MinValue marks "no resolution"; callers must check the return value before
             ' using propertyResolution.
             propertyResolution = Integer.MinValue
