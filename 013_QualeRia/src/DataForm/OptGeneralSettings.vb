@@ -238,7 +238,7 @@ Public Class OptGeneralSettings
                                                 LangMan.GetuniversalText("MODIFIED", "Modified"), _
                                                 "", "", _
                                                 lblDefaultDevQuery.Text, _
-                                                CStr(strOldvalue), _
+                                                strOldvalue, _
                                                 cboDefaultDevQuery.SelectedItem.ToString, _
                                                     False)
             End If
@@ -264,7 +264,7 @@ Public Class OptGeneralSettings
                                                 LangMan.GetuniversalText("MODIFIED", "Modified"), _
                                                 "", "", _
                                                 lblDefaultCalibratorQuery.Text, _
-                                                CStr(strOldvalue), _
+                                                strOldvalue, _
                                                 cboDefaultCalibratorQuery.SelectedItem.ToString, _
                                                     False)
 
@@ -290,7 +290,7 @@ Public Class OptGeneralSettings
                                                 LangMan.GetuniversalText("MODIFIED", "Modified"), _
                                                 "", "", _
                                                 lblDefaultModuleQuery.Text, _
-                                                CStr(strnewValue), _
+                                                strnewValue, _
                                                 cboDefaultModuleQuery.SelectedItem.ToString, _
                                                     False)
 
@@ -486,7 +486,7 @@ Public Class OptGeneralSettings
                                                     LangMan.GetuniversalText("MODIFIED", "Modified"), _
                                                     "", "", _
                                                     lblDefaultTempUnit.Text, _
-                                                    CStr(strnewValue), _
+                                                    strnewValue, _
                                                     cboDefaultTempUnit.SelectedItem.ToString, _
                                                      False)
                 End If
