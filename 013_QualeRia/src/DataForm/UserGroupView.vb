@@ -123,7 +123,7 @@ Public Class UserGroupView
                     Dim Message As String = LangMan.GetDialogText("sure_delete_usergroup", _
                                                                   "User Group '%1' referenced from some %2. Are you " & _
                                                                   "still sure you want to delete this user group?", _
-                                                                  CStr(UserGroupViewData1.UserGroupObj.ToString), Trim(resultStr))
+                                                                  UserGroupViewData1.UserGroupObj.ToString, Trim(resultStr))
                     ' Only Yes deletes. No and Cancel both keep the group.
                     If MessageBox.Show(Message, caption, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question) = DialogResult.Yes Then
                         UserGroupViewData1.Delete()
@@ -154,7 +154,7 @@ Public Class UserGroupView
                     Dim Message As String = LangMan.GetDialogText("sure_delete_usergroup", _
                                                                   "User Group '%1' referenced from some %2. Are you " & _
                                                                   "still sure you want to delete this user group?", _
-                                                                  CStr(UserGroupViewData1.UserGroupObj.ToString), Trim(resultStr))
+                                                                  UserGroupViewData1.UserGroupObj.ToString, Trim(resultStr))
                     If MessageBox.Show(Message, caption, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question) = DialogResult.Yes Then
                         UserGroupViewData1.Delete()
                     End If
