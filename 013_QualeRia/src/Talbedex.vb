@@ -788,7 +788,7 @@ Public Class Talbedex
                         ElseIf approveType = ValleRo.BxConst.ApproveTypes.RegularApprove Then
                             sHeader = LangMan.GetuniversalText("Approvemsg_header", "Approval")
                         End If
-                        If bUserSecurityMessage(nLogin, userObj, CType(sHeader, String)) Then
+                        If bUserSecurityMessage(nLogin, userObj, sHeader) Then
                         Else
                             If nLogin = 0 Then
                                 If Not sig.Signature.Approved Or (sig.Signature.Approved AndAlso _session.IsApproveRights(actionCode, loginUserData.UserID)) Then
