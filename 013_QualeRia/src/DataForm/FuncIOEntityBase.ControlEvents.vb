@@ -334,8 +334,8 @@ Partial Public Class FuncIOEntityBase
 
     Private Sub cboCategory_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboCategory.SelectedValueChanged
         If cboCategory.SelectedItem Is Nothing Then 'set back to none by nothingItem
-            funcIOEntityData.OutputCategoryEntity = CType(Constants.Categories.Undefined, Constants.Categories)
-            OutputCategoryEntity = CType(Constants.Categories.Undefined, Constants.Categories)
+            funcIOEntityData.OutputCategoryEntity = Constants.Categories.Undefined
+            OutputCategoryEntity = Constants.Categories.Undefined
         Else
             funcIOEntityData.OutputCategoryEntity = CType(CType(cboCategory.SelectedItem, ListObj).DbCode, Constants.Categories)
             OutputCategoryEntity = CType(CType(cboCategory.SelectedItem, ListObj).DbCode, Constants.Categories)
@@ -367,7 +367,7 @@ Partial Public Class FuncIOEntityBase
     Private Sub cboQuantity_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboQuantity.SelectedValueChanged
         If cboQuantity.SelectedItem Is Nothing Then 'set back to none by nothingItem
             funcIOEntityData.UnitList.QuantityCode = 0
-            Quantity = CType(Constants.Quantities.UNDEFINED, Constants.Quantities)
+            Quantity = Constants.Quantities.UNDEFINED
         Else
             ' QuantityCode must be set before cboUnit.BxUpdateFromSource so the reloaded unit list
             ' is filtered by the new quantity. A null quantity sets the code to 0 but reloads
