@@ -43,7 +43,7 @@ Partial Public Class FuncIOEntityBase
         ' The cast is checked for Nothing first, so an empty category selection leaves quantity
         ' and DIO method editable. Category code -6 locks both fields.
         If CType(Me.cboCategory, ComboBox).SelectedItem IsNot Nothing _
-            AndAlso CType(CType(Me.cboCategory, ComboBox).SelectedItem, ListObj).DbCode = -6 Then
+            AndAlso CType(CType(Me.cboCategory, ComboBox).SelectedItem, ListObj).DbCode = ValtaRa.Constants.Categories.SwitchState Then
             Me.cboQuantity.BxEditable = False
             Me.cboDIOMethod.BxEditable = False
         End If
@@ -117,7 +117,7 @@ Partial Public Class FuncIOEntityBase
             Me._OutputCategoryEntity = value
             ' Only 0 clears the combo selection. Other values do not select anything in the combo,
             ' and the change event is raised even when the value is unchanged.
-            If Me._OutputCategoryEntity = 0 Then
+            If Me._OutputCategoryEntity = ValtaRa.Constants.Categories.Undefined Then
                 CType(Me.cboCategory, ComboBox).SelectedItem = Nothing
             End If
             RaiseEvent CategoryChangedEvent(Me, EventArgs.Empty)
@@ -137,7 +137,7 @@ Partial Public Class FuncIOEntityBase
             Me._Quantity = value
 
             ' Same rule as the category: 0 clears the selection, and the event is always raised.
-            If Me._Quantity = 0 Then
+            If Me._Quantity = ValtaRa.Constants.Quantities.UNDEFINED Then
                 CType(Me.cboQuantity, ComboBox).SelectedItem = Nothing
             End If
 
