@@ -76,7 +76,7 @@ Public Class CalModuleRangeView
         If Me._calModobj IsNot Nothing Then
             If Me.CalibModuleRangeViewData1.IsWeigthRange(Me._calModobj.DbCode) Then
                 For Each itm As ValleRo.RenleRo.ListObj In Me.cboQuantity.Items
-                    If itm.DbCode = -15 Then
+                    If itm.DbCode = ValtaRa.Constants.Quantities.MASS Then
                         Me.cboQuantity.SelectedItem = itm
                         Exit For
                     End If
@@ -152,7 +152,7 @@ Public Class CalModuleRangeView
     ''' </summary>
     Private Sub ChangeLayout()
         If Me.cboQuantity.SelectedItem IsNot Nothing Then
-            If CType(Me.cboQuantity.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = -15 Then
+            If CType(Me.cboQuantity.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = ValtaRa.Constants.Quantities.MASS Then
                 Me.lblLoLimit.Text = TalbedexLang.LangMan.GetFormText("CalModuleRangeView", "lblLoLimitWeight", "Nominal Mass", TalbedexLang.LangMan.ReturnTextTypes.ForObjectView)
                 Me.lblHighLimit.Text = TalbedexLang.LangMan.GetFormText("CalModuleRangeView", "lblHighLimitWeight", "Conventional Mass", TalbedexLang.LangMan.ReturnTextTypes.ForObjectView)
             Else
@@ -163,8 +163,8 @@ Public Class CalModuleRangeView
 
             ' Quantity -2 shows the pressure-type combo. Quantity -3 shows the sensor type, the
             ' temperature scale and the reference junction.
-            Me.cboPType.Visible = CType(Me.cboQuantity.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = -2
-            Me.cboSType.Visible = CType(Me.cboQuantity.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = -3
+            Me.cboPType.Visible = CType(Me.cboQuantity.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = ValtaRa.Constants.Quantities.PRESSURE
+            Me.cboSType.Visible = CType(Me.cboQuantity.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = ValtaRa.Constants.Quantities.TEMPERATURE
             Me.cboTempScale.Visible = Me.cboSType.Visible
             Me.cboRefJunction.Visible = Me.cboSType.Visible
             Me.cboOhmWireCount.Visible = False
