@@ -500,7 +500,7 @@ Public Class CalModuleModelView
         ' Type code 4096 is the weighing module. Choosing it clears and hides the external flag
         ' and the communication name. Choosing another type shows them again but does not restore
         ' the cleared values.
-        If (Me.cboModuleType.SelectedItem IsNot Nothing) AndAlso CType(Me.cboModuleType.SelectedItem, ListObj).DbCode = 4096 Then
+        If (Me.cboModuleType.SelectedItem IsNot Nothing) AndAlso CType(Me.cboModuleType.SelectedItem, ListObj).DbCode = ValtaRa.Constants.ModuleTypes.WEIGHT Then
             'when module type is weighing module deselect the external check box
             chkExternal.Checked = False
             chkExternal.Visible = False
