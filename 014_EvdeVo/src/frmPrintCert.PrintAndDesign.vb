@@ -161,7 +161,7 @@ Partial Public Class frmPrintCert
             End If
 
             Dim calRecord As Integer = 0
-            Dim flag As Integer
+            Dim coverEventCode As Integer
             'Initialize LL-Print
             index = 0
             _en.Reset()
@@ -346,11 +346,11 @@ Partial Public Class frmPrintCert
                     End With
                 End If
 
-                ' flag starts at 0, so the cover pages are printed once per change of event code.
+                ' coverEventCode starts at 0, so the cover pages are printed once per change of event code.
                 ' EVENTCLASSCODE is set to -1, -2 and -3 so the layout can tell the cover pages
                 ' apart. A cover page is printed only if the layout uses the matching COVERn
                 ' variable.
-                If currentEventCode <> flag Then
+                If currentEventCode <> coverEventCode Then
                     With LL
                         .Variables.Add("Calibration.Results.EVENTCLASSCODE", -1)
                         If LL.Core.LlPrintIsVariableUsed("COVER1") Then LL.Core.LlPrint()
@@ -358,7 +358,7 @@ Partial Public Class frmPrintCert
                         If LL.Core.LlPrintIsVariableUsed("COVER2") Then LL.Core.LlPrint()
                         .Variables.Add("Calibration.Results.EVENTCLASSCODE", -3)
                         If LL.Core.LlPrintIsVariableUsed("COVER3") Then LL.Core.LlPrint()
-                        flag = currentEventCode
+                        coverEventCode = currentEventCode
                     End With
                 End If
                 With LL
