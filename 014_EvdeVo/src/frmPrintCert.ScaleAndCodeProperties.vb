@@ -15,8 +15,7 @@ Partial Public Class frmPrintCert
         Get
             ' A new Value is built on each read, so changing the returned object does not alter
             ' the stored reading. Assign it back through the setter to keep a change.
-            Dim x9 As New ValtaRa.Value(_ScaleRejectIfError9, _ScaleRejectIfErrorResolution9, _bRoundAwayFromZero)
-            Return x9
+            Return New ValtaRa.Value(_ScaleRejectIfError9, _ScaleRejectIfErrorResolution9, _bRoundAwayFromZero)
         End Get
         Set(value As ValtaRa.Value)
             ' Only RawReading is kept, and the resolution and rounding carried by the assigned
@@ -33,8 +32,7 @@ Partial Public Class frmPrintCert
         Get
             ' Built fresh on each read, so edits to the returned Value are not stored unless
             ' assigned back.
-            Dim x10 As New ValtaRa.Value(_ScaleRejectIfError10, _ScaleRejectIfErrorResolution10, _bRoundAwayFromZero)
-            Return x10
+            Return New ValtaRa.Value(_ScaleRejectIfError10, _ScaleRejectIfErrorResolution10, _bRoundAwayFromZero)
         End Get
         Set(value As ValtaRa.Value)
             ' As for ScaleRejectIfError9, only the raw reading is stored. The resolution used on
