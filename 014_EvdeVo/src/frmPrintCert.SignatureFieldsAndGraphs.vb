@@ -793,8 +793,7 @@ Partial Public Class frmPrintCert
     ''' </summary>
     Public Property ScaleRejectIfError1() As ValtaRa.Value
         Get
-            Dim val As New ValtaRa.Value(_ScaleRejectIfError1, _ScaleRejectIfErrorResolution1, _bRoundAwayFromZero)
-            Return val
+            Return New ValtaRa.Value(_ScaleRejectIfError1, _ScaleRejectIfErrorResolution1, _bRoundAwayFromZero)
         End Get
         Set(ByVal value As ValtaRa.Value)
             ' Only RawReading is kept, and the resolution of the assigned Value is dropped. Later
@@ -805,8 +804,7 @@ Partial Public Class frmPrintCert
     End Property
     Public Property ScaleRejectIfError2() As ValtaRa.Value
         Get
-            Dim val As New ValtaRa.Value(_ScaleRejectIfError2, _ScaleRejectIfErrorResolution2, _bRoundAwayFromZero)
-            Return val
+            Return New ValtaRa.Value(_ScaleRejectIfError2, _ScaleRejectIfErrorResolution2, _bRoundAwayFromZero)
         End Get
         Set(ByVal value As ValtaRa.Value)
             _ScaleRejectIfError2 = value.RawReading
@@ -814,8 +812,7 @@ Partial Public Class frmPrintCert
     End Property
     Public Property ScaleRejectIfError3() As ValtaRa.Value
         Get
-            Dim val As New ValtaRa.Value(_ScaleRejectIfError3, _ScaleRejectIfErrorResolution3, _bRoundAwayFromZero)
-            Return val
+            Return New ValtaRa.Value(_ScaleRejectIfError3, _ScaleRejectIfErrorResolution3, _bRoundAwayFromZero)
         End Get
         Set(ByVal value As ValtaRa.Value)
             _ScaleRejectIfError3 = value.RawReading
@@ -823,8 +820,7 @@ Partial Public Class frmPrintCert
     End Property
     Public Property ScaleRejectIfError4() As ValtaRa.Value
         Get
-            Dim val As New ValtaRa.Value(_ScaleRejectIfError4, _ScaleRejectIfErrorResolution4, _bRoundAwayFromZero)
-            Return val
+            Return New ValtaRa.Value(_ScaleRejectIfError4, _ScaleRejectIfErrorResolution4, _bRoundAwayFromZero)
         End Get
         Set(ByVal value As ValtaRa.Value)
             _ScaleRejectIfError4 = value.RawReading
@@ -832,8 +828,7 @@ Partial Public Class frmPrintCert
     End Property
     Public Property ScaleRejectIfError5() As ValtaRa.Value
         Get
-            Dim val As New ValtaRa.Value(_ScaleRejectIfError5, _ScaleRejectIfErrorResolution5, _bRoundAwayFromZero)
-            Return val
+            Return New ValtaRa.Value(_ScaleRejectIfError5, _ScaleRejectIfErrorResolution5, _bRoundAwayFromZero)
         End Get
         Set(ByVal value As ValtaRa.Value)
             _ScaleRejectIfError5 = value.RawReading
@@ -841,8 +836,7 @@ Partial Public Class frmPrintCert
     End Property
     Public Property ScaleRejectIfError6() As ValtaRa.Value
         Get
-            Dim val As New ValtaRa.Value(_ScaleRejectIfError6, _ScaleRejectIfErrorResolution6, _bRoundAwayFromZero)
-            Return val
+            Return New ValtaRa.Value(_ScaleRejectIfError6, _ScaleRejectIfErrorResolution6, _bRoundAwayFromZero)
         End Get
         Set(ByVal value As ValtaRa.Value)
             _ScaleRejectIfError6 = value.RawReading
@@ -850,8 +844,7 @@ Partial Public Class frmPrintCert
     End Property
     Public Property ScaleRejectIfError7() As ValtaRa.Value
         Get
-            Dim val As New ValtaRa.Value(_ScaleRejectIfError7, _ScaleRejectIfErrorResolution7, _bRoundAwayFromZero)
-            Return val
+            Return New ValtaRa.Value(_ScaleRejectIfError7, _ScaleRejectIfErrorResolution7, _bRoundAwayFromZero)
         End Get
         Set(ByVal value As ValtaRa.Value)
             _ScaleRejectIfError7 = value.RawReading
@@ -859,8 +852,7 @@ Partial Public Class frmPrintCert
     End Property
     Public Property ScaleRejectIfError8() As ValtaRa.Value
         Get
-            Dim val As New ValtaRa.Value(_ScaleRejectIfError8, _ScaleRejectIfErrorResolution8, _bRoundAwayFromZero)
-            Return val
+            Return New ValtaRa.Value(_ScaleRejectIfError8, _ScaleRejectIfErrorResolution8, _bRoundAwayFromZero)
         End Get
         Set(ByVal value As ValtaRa.Value)
             _ScaleRejectIfError8 = value.RawReading
