@@ -166,7 +166,7 @@ Partial Public Class frmPrintCert
             index = 0
             _en.Reset()
             variablesArray = Nothing
-            Dim aux As Integer = 0
+            Dim eventRepeatCount As Integer = 0
             While _en.MoveNext()
                 ' For an Integer, Nothing compares as 0. On the first record currentEventCode is
                 ' still 0, so no reset happens. The project state is reset only when a non-zero
@@ -188,9 +188,9 @@ Partial Public Class frmPrintCert
                 'reset graph-properties
                 If currentEventCode <> oldEventCode Then
                     ' Counts how many records in a row, starting at the current one, share this
-                    ' event code. Example: three repeats of one event give aux = 3.
+                    ' event code. Example: three repeats of one event give eventRepeatCount = 3.
                     Do
-                        If CType(CType(_en.Current, CarrierItem).RenleRo, ValleRo.RenleRo.Result).EventCode = currentEventCode Then aux += 1 Else Exit Do
+                        If CType(CType(_en.Current, CarrierItem).RenleRo, ValleRo.RenleRo.Result).EventCode = currentEventCode Then eventRepeatCount += 1 Else Exit Do
                     Loop While _en.MoveNext()
                     ' An enumerator cannot step back. Reset, then MoveNext index times, puts
                     ' Current back on record number index (1-based). Example: index 3 means three
@@ -209,9 +209,9 @@ Partial Public Class frmPrintCert
                     'EventClassCode zum ersten mal nach abfrage des CurrentEventCode
                     'definiert die prozedur fest !
                     EventClassCode = GetEventClass(currentEventCode)
-                    ' Example: aux = 3 gives _colorIndex = 5. aux is set back to 0 after the event
+                    ' Example: eventRepeatCount = 3 gives _colorIndex = 5. eventRepeatCount is set back to 0 after the event
                     ' loop, so the count never carries over to the next event.
-                    _colorIndex = 8 - aux
+                    _colorIndex = 8 - eventRepeatCount
                     'loop through table like in standart report
                     Do
                         If CType(CType(_en.Current, CarrierItem).RenleRo, ValleRo.RenleRo.Result).EventCode = currentEventCode Then
@@ -251,7 +251,7 @@ Partial Public Class frmPrintCert
                             Exit Do
                         End If
                     Loop While _en.MoveNext()
-                    aux = 0
+                    eventRepeatCount = 0
                     calRecord = 0
                     _en.Reset()
                     Do While calRecord < index
