@@ -374,11 +374,11 @@ Partial Public Class frmPrintCert
                 ' = 5. With EventClassCode 2 only the set and reset limits change. For 3 and
                 ' every other code only the expanded, input and output limits change, and both
                 ' of those branches compute them the same way.
-                If EventClassCode = 3 Then
+                If EventClassCode = ValtaRa.Constants.EventClasses.SCALE_CALIBRATION Then
                     nExpandedUncDigits = nUncIMR + CType(_sUncertaintyDecimals, Integer)
                     nInIntvUnitUncDigits = nUncR + CType(_sUncertaintyDecimals, Integer)
                     nOutIntvUnitUncDigits = nUncOR + CType(_sUncertaintyDecimals, Integer)
-                ElseIf EventClassCode = 2 Then
+                ElseIf EventClassCode = ValtaRa.Constants.EventClasses.SWITCH_CALIBRATION Then
                     nSetModUncDigits = nUncSPR + CType(_sUncertaintyDecimals, Integer)
                     nResetModUncDigits = nUncSMAR + CType(_sUncertaintyDecimals, Integer)
                 Else
@@ -389,13 +389,13 @@ Partial Public Class frmPrintCert
 
             Else
                 'Fixed values if empty in database
-                If EventClassCode = 3 Then
+                If EventClassCode = ValtaRa.Constants.EventClasses.SCALE_CALIBRATION Then
                     ' Without a numeric decimals setting the limits are fixed: 7 digits for
                     ' EventClassCode 3 and 5 for every other code.
                     nExpandedUncDigits = 7
                     nInIntvUnitUncDigits = 7
                     nOutIntvUnitUncDigits = 7
-                ElseIf EventClassCode = 2 Then
+                ElseIf EventClassCode = ValtaRa.Constants.EventClasses.SWITCH_CALIBRATION Then
                     nSetModUncDigits = 5
                     nResetModUncDigits = 5
                 Else

@@ -31,7 +31,7 @@ Partial Public Class frmPrintCert
         ' The variable list is built on the first call, while variablesArray is still Nothing, and
         ' is rebuilt whenever EventClassCode is 3. Otherwise the array from an earlier call is
         ' reused with the carrier chosen above.
-        If Me.variablesArray Is Nothing Or Me.EventClassCode = 3 Then
+        If Me.variablesArray Is Nothing Or Me.EventClassCode = ValtaRa.Constants.EventClasses.SCALE_CALIBRATION Then
             GetCertificateVariables(ci, e.IsDesignMode)
         End If
 

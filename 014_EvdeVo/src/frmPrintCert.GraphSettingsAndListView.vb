@@ -37,7 +37,7 @@ Partial Public Class frmPrintCert
 		crveLimits2.LineColor = Color.Blue
 		crveLimits2.LineWidth = 2
 
-		If EventClassCode = 1 Then 'Obtained in Calibration
+		If EventClassCode = ValtaRa.Constants.EventClasses.STANDARD_CALIBRATION Then 'Obtained in Calibration
 			Dim Title As String = LangMan.GetuniversalText( _
 			  "graph_ErrLimit", _
 			  "Error Limit")
@@ -254,7 +254,7 @@ Partial Public Class frmPrintCert
 					BxChartControl1.SetLegendTextVisibility(iSeries, False)
 				End If
 			End If
-		ElseIf EventClassCode = 3 Then 'Boundary in Scale Service Event
+		ElseIf EventClassCode = ValtaRa.Constants.EventClasses.SCALE_CALIBRATION Then 'Boundary in Scale Service Event
 			Dim lgCaption As String = ""
 			If CalReferenceSideOut = 2 Then 'Output
 				lgCaption = LangMan.GetuniversalText( _
@@ -304,7 +304,7 @@ Partial Public Class frmPrintCert
 			' flags set at the end take over again.
 			BxChartControl1.BottomMinMaxValues(Input0, Input100)
 
-		ElseIf EventClassCode = 2 Then 'Switch Test in Scale Service Events
+		ElseIf EventClassCode = ValtaRa.Constants.EventClasses.SWITCH_CALIBRATION Then 'Switch Test in Scale Service Events
 			Dim Setlabel As String = LangMan.GetuniversalText( _
 			  "graph_SetPoint", "Set Point")
 			Dim Resetlabel As String = LangMan.GetuniversalText( _

@@ -220,13 +220,13 @@ Partial Public Class frmPrintCert
                             oldEventCode = CType(CType(_en.Current, CarrierItem).RenleRo, ValleRo.RenleRo.Result).EventCode 'Record changed -> not longer to print
                             DefineProperties()
                             If _metaFile IsNot Nothing Then _metaFile.Dispose()
-                            If EventClassCode = 1 Then
+                            If EventClassCode = ValtaRa.Constants.EventClasses.STANDARD_CALIBRATION Then
                                 Try
                                     _metaFile = Me.CreateRegularGraph(_en, False, bxChartControlPrint, True)
                                 Catch
                                 End Try
 
-                            ElseIf EventClassCode = 3 Then
+                            ElseIf EventClassCode = ValtaRa.Constants.EventClasses.SCALE_CALIBRATION Then
                                 Try
                                     'RepeatTypes als enum mit ProcedureCodes ........
                                     If RepeatType = ValtaRa.Constants.RepeatTypes.Linearity Then _metaFile = Me.CreateRegularGraph(_en, False, bxChartControlPrint, True)
@@ -239,7 +239,7 @@ Partial Public Class frmPrintCert
                                 Catch
                                 End Try
 
-                            ElseIf EventClassCode = 2 Then
+                            ElseIf EventClassCode = ValtaRa.Constants.EventClasses.SWITCH_CALIBRATION Then
                                 Try
 
                                     _metaFile = Me.CreateSwitchGraph(_en, False, bxChartControlPrint)
@@ -261,7 +261,7 @@ Partial Public Class frmPrintCert
                 End If
                 Try
                     LL.Core.LlPrintEnableObject(":TableASL", False)
-                    If EventClassCode = 5 Then
+                    If EventClassCode = ValtaRa.Constants.EventClasses.GENERAL_MAINTENANCE_EVENT Then
                         _bOnePage = False
                     Else
                         _bOnePage = True
@@ -306,7 +306,7 @@ Partial Public Class frmPrintCert
 
                 ' The event loop above stepped through all repeats. With the enumerator back on
                 ' the current record, class 3 properties are defined again.
-                If EventClassCode = 3 Then
+                If EventClassCode = ValtaRa.Constants.EventClasses.SCALE_CALIBRATION Then
                     DefineProperties()
                 End If
 
@@ -374,7 +374,7 @@ Partial Public Class frmPrintCert
                         If currentEventCode = CType(CType(_en.Current, CarrierItem).RenleRo, ValleRo.RenleRo.Result).EventCode Then
                             _bSecondRepeat = True
                             variablesArray = Nothing
-                            If EventClassCode = 3 Then
+                            If EventClassCode = ValtaRa.Constants.EventClasses.SCALE_CALIBRATION Then
                                 DefineProperties()
                             End If
                             LL_DefineVariables(LL, _defineElements)
@@ -467,7 +467,7 @@ Partial Public Class frmPrintCert
             ' When the layout has no table object, class 3 gets an extra hint about weighing
             ' instrument tables.
             If TypeOf ex Is combit.ListLabel20.LL_No_TableObject_Exception Then
-                If Me.EventClassCode = 3 Then
+                If Me.EventClassCode = ValtaRa.Constants.EventClasses.SCALE_CALIBRATION Then
                     Dim msg2 As String = LangMan.GetDialogText("print_error_NoWITable", " The Certificate layout does not contain any table object(s) for Weighing Instruments! ")
                     MessageBox.Show(ex.Message & msg2, "ELVILIX", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Else

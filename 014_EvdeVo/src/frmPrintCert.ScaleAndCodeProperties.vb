@@ -1087,7 +1087,7 @@ Partial Public Class frmPrintCert
         ' Or, not OrElse, so EventClassCode is read even when variablesArray is Nothing, with the
         ' same outcome either way. The loading must come before the loop below, which enumerates
         ' variablesArray directly.
-        If variablesArray Is Nothing Or EventClassCode = 3 Then GetCertificateVariables(item, False)
+        If variablesArray Is Nothing Or EventClassCode = ValtaRa.Constants.EventClasses.SCALE_CALIBRATION Then GetCertificateVariables(item, False)
         ' Refreshed on every call before any property is set. The Value objects returned by
         ' ScaleRejectIfError9 and ScaleRejectIfError10 then follow the current global rounding
         ' setting rather than one captured on an earlier call.
