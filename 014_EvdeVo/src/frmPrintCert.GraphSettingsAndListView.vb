@@ -65,13 +65,13 @@ Partial Public Class frmPrintCert
 			If CLB_ERRORTYPECODE IsNot Nothing Then
 				' For code -200 the unit follows the reference side: the input unit for 1 or
 				' 3, otherwise the output unit.
-				If CInt(CLB_ERRORTYPECODE) = -200 Then
+				If CInt(CLB_ERRORTYPECODE) = ValtaRa.Constants.MeasErrorTypes.Absolute Then
 					If CalReferenceSideOut = 1 Or CalReferenceSideOut = 3 Then
 						BxChartControl1.LeftAxisLabel = lgCaption & " [" & InputUnit & "]"
 					Else
 						BxChartControl1.LeftAxisLabel = lgCaption & " [" & OutputUnit & "]"
 					End If
-				ElseIf CInt(CLB_ERRORTYPECODE) <> 0 Then
+				ElseIf CInt(CLB_ERRORTYPECODE) <> ValtaRa.Constants.MeasErrorTypes.Undefined Then
 					' Any other non-zero code shows localized formula text. Its fallback is
 					' empty, so an unknown code shows empty brackets.
 					BxChartControl1.LeftAxisLabel = lgCaption & " [" & TalbedexLang.LangMan.GetuniversalText("CBO-FORMULA" & CLB_ERRORTYPECODE, "") & "]"
@@ -272,13 +272,13 @@ Partial Public Class frmPrintCert
 			 "Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Regular, _
 			 System.Drawing.GraphicsUnit.Point, CType(0, Byte))
 			If CLB_ERRORTYPECODE IsNot Nothing Then
-				If CInt(CLB_ERRORTYPECODE) = -200 Then
+				If CInt(CLB_ERRORTYPECODE) = ValtaRa.Constants.MeasErrorTypes.Absolute Then
 					If CalReferenceSideOut = 1 Or CalReferenceSideOut = 3 Then
 						BxChartControl1.LeftAxisLabel = lgCaption & " [" & InputUnit & "]"
 					Else
 						BxChartControl1.LeftAxisLabel = lgCaption & " [" & OutputUnit & "]"
 					End If
-				ElseIf CInt(CLB_ERRORTYPECODE) <> 0 Then
+				ElseIf CInt(CLB_ERRORTYPECODE) <> ValtaRa.Constants.MeasErrorTypes.Undefined Then
 					BxChartControl1.LeftAxisLabel = lgCaption & " [" & TalbedexLang.LangMan.GetuniversalText("CBO-FORMULA" & CLB_ERRORTYPECODE, "") & "]"
 				Else
 					BxChartControl1.LeftAxisLabel = lgCaption

@@ -373,13 +373,13 @@ Partial Public Class frmPrintHistoryTrend
                         ' unit. Any other non-zero code is translated through the "CBO-FORMULA"
                         ' key. 0 keeps the raw value.
                         If CLB_ERRORTYPECODE <> Nothing Then
-                            If CInt(CLB_ERRORTYPECODE) = -200 Then
+                            If CInt(CLB_ERRORTYPECODE) = ValtaRa.Constants.MeasErrorTypes.Absolute Then
                                 If CalReferenceSideOut = 1 Or CalReferenceSideOut = 3 Then
                                     LL.Fields.Add(strFieldName.ToString, CalInputUnit, LlFieldType.Text)
                                 Else
                                     LL.Fields.Add(strFieldName.ToString, CalOutputUnit, LlFieldType.Text)
                                 End If
-                            ElseIf CInt(CLB_ERRORTYPECODE) <> 0 Then
+                            ElseIf CInt(CLB_ERRORTYPECODE) <> ValtaRa.Constants.MeasErrorTypes.Undefined Then
                                 ' The translation key is the prefix plus the code text, e.g. code
                                 ' "5" gives "CBO-FORMULA5". x is passed as the second argument.
                                 ' The same pattern repeats for every coded setting below.
@@ -395,13 +395,13 @@ Partial Public Class frmPrintHistoryTrend
                         ' and Current* members. The Calibration.* entries use the CLB_ and Cal*
                         ' members.
                         If CUR_ERRORTYPECODE <> Nothing Then
-                            If CInt(CUR_ERRORTYPECODE) = -200 Then
+                            If CInt(CUR_ERRORTYPECODE) = ValtaRa.Constants.MeasErrorTypes.Absolute Then
                                 If CurrentReferenceSideOut = 1 Or CurrentReferenceSideOut = 3 Then
                                     LL.Fields.Add(strFieldName.ToString, CurrentInputUnit, LlFieldType.Text)
                                 Else
                                     LL.Fields.Add(strFieldName.ToString, CurrentOutputUnit, LlFieldType.Text)
                                 End If
-                            ElseIf CInt(CUR_ERRORTYPECODE) <> 0 Then
+                            ElseIf CInt(CUR_ERRORTYPECODE) <> ValtaRa.Constants.MeasErrorTypes.Undefined Then
                                 LL.Fields.Add(strFieldName.ToString, LangMan.GetuniversalText("CBO-FORMULA" & CUR_ERRORTYPECODE, x), LlFieldType.Text)
                             Else
                                 LL.Fields.Add(strFieldName.ToString, x, LlFieldType.Text)
@@ -890,13 +890,13 @@ Partial Public Class frmPrintHistoryTrend
                         ' of 0 leaves it empty.
                         Dim strD As String = ""
                         If CLB_ERRORTYPECODE <> Nothing Then
-                            If CInt(CLB_ERRORTYPECODE) = -200 Then
+                            If CInt(CLB_ERRORTYPECODE) = ValtaRa.Constants.MeasErrorTypes.Absolute Then
                                 If CalReferenceSideOut = 1 Or CalReferenceSideOut = 3 Then
                                     strD = CalInputUnit
                                 Else
                                     strD = CalOutputUnit
                                 End If
-                            ElseIf CInt(CLB_ERRORTYPECODE) <> 0 Then
+                            ElseIf CInt(CLB_ERRORTYPECODE) <> ValtaRa.Constants.MeasErrorTypes.Undefined Then
                                 strD = LangMan.GetuniversalText("CBO-FORMULA" & CLB_ERRORTYPECODE, "")
                             End If
                         End If
@@ -917,13 +917,13 @@ Partial Public Class frmPrintHistoryTrend
                         ' reference side and limits.
                         Dim strD As String = ""
                         If CUR_ERRORTYPECODE <> Nothing Then
-                            If CInt(CUR_ERRORTYPECODE) = -200 Then
+                            If CInt(CUR_ERRORTYPECODE) = ValtaRa.Constants.MeasErrorTypes.Absolute Then
                                 If CurrentReferenceSideOut = 1 Or CurrentReferenceSideOut = 3 Then
                                     strD = CurrentInputUnit
                                 Else
                                     strD = CurrentOutputUnit
                                 End If
-                            ElseIf CInt(CUR_ERRORTYPECODE) <> 0 Then
+                            ElseIf CInt(CUR_ERRORTYPECODE) <> ValtaRa.Constants.MeasErrorTypes.Undefined Then
                                 strD = LangMan.GetuniversalText("CBO-FORMULA" & CUR_ERRORTYPECODE, "")
                             End If
                         End If

@@ -371,7 +371,7 @@ Partial Public Class frmPrintHistoryTrend
                         ' rather than from a translated formula name. Code 0 keeps the stored
                         ' text, and an unset code also keeps the stored text.
                         If CLB_ERRORTYPECODE <> Nothing Then
-                            If CInt(CLB_ERRORTYPECODE) = -200 Then
+                            If CInt(CLB_ERRORTYPECODE) = ValtaRa.Constants.MeasErrorTypes.Absolute Then
                                 ' Reference side 1 or 3 shows the input unit, and any other side
                                 ' shows the output unit.
                                 If CalReferenceSideOut = 1 _
@@ -380,7 +380,7 @@ Partial Public Class frmPrintHistoryTrend
                                 Else
                                     LL.Variables.Add(ObjectName.ToString, CalOutputUnit, LlFieldType.Text)
                                 End If
-                            ElseIf CInt(CLB_ERRORTYPECODE) <> 0 Then
+                            ElseIf CInt(CLB_ERRORTYPECODE) <> ValtaRa.Constants.MeasErrorTypes.Undefined Then
                                 ' The translation key is the prefix joined to the code text. For
                                 ' example, "CBO-FORMULA" and "7" give "CBO-FORMULA7". The stored
                                 ' text is the second argument, the same place where the other
@@ -397,14 +397,14 @@ Partial Public Class frmPrintHistoryTrend
                         ' This mirrors the calibration error type branch above, using the Current
                         ' code, reference side and units.
                         If CUR_ERRORTYPECODE <> Nothing Then
-                            If CInt(CUR_ERRORTYPECODE) = -200 Then
+                            If CInt(CUR_ERRORTYPECODE) = ValtaRa.Constants.MeasErrorTypes.Absolute Then
                                 If CurrentReferenceSideOut = 1 _
                                 Or CurrentReferenceSideOut = 3 Then  'output
                                     LL.Variables.Add(ObjectName.ToString, CurrentInputUnit, LlFieldType.Text)
                                 Else
                                     LL.Variables.Add(ObjectName.ToString, CurrentOutputUnit, LlFieldType.Text)
                                 End If
-                            ElseIf CInt(CUR_ERRORTYPECODE) <> 0 Then
+                            ElseIf CInt(CUR_ERRORTYPECODE) <> ValtaRa.Constants.MeasErrorTypes.Undefined Then
                                 LL.Variables.Add(ObjectName.ToString, TalbedexLang.LangMan.GetuniversalText("CBO-FORMULA" & CUR_ERRORTYPECODE, sVal), LlFieldType.Text)
                             Else
                                 LL.Variables.Add(ObjectName.ToString, sVal, LlFieldType.Text)
@@ -858,14 +858,14 @@ Partial Public Class frmPrintHistoryTrend
                         ' 0.
                         Dim sErrUnit As String = ""
                         If CLB_ERRORTYPECODE <> Nothing Then
-                            If CInt(CLB_ERRORTYPECODE) = -200 Then
+                            If CInt(CLB_ERRORTYPECODE) = ValtaRa.Constants.MeasErrorTypes.Absolute Then
                                 If CalReferenceSideOut = 1 _
                                 Or CalReferenceSideOut = 3 Then 'output
                                     sErrUnit = CalInputUnit
                                 Else
                                     sErrUnit = CalOutputUnit
                                 End If
-                            ElseIf CInt(CLB_ERRORTYPECODE) <> 0 Then
+                            ElseIf CInt(CLB_ERRORTYPECODE) <> ValtaRa.Constants.MeasErrorTypes.Undefined Then
                                 sErrUnit = TalbedexLang.LangMan.GetuniversalText("CBO-FORMULA" & CLB_ERRORTYPECODE, "")
                             End If
                         End If
@@ -891,14 +891,14 @@ Partial Public Class frmPrintHistoryTrend
                         ' RelativeErrorLimit fields.
                         Dim sErrUnit As String = ""
                         If CUR_ERRORTYPECODE <> Nothing Then
-                            If CInt(CUR_ERRORTYPECODE) = -200 Then
+                            If CInt(CUR_ERRORTYPECODE) = ValtaRa.Constants.MeasErrorTypes.Absolute Then
                                 If CurrentReferenceSideOut = 1 _
                                 Or CurrentReferenceSideOut = 3 Then 'output
                                     sErrUnit = CurrentInputUnit
                                 Else
                                     sErrUnit = CurrentOutputUnit
                                 End If
-                            ElseIf CInt(CUR_ERRORTYPECODE) <> 0 Then
+                            ElseIf CInt(CUR_ERRORTYPECODE) <> ValtaRa.Constants.MeasErrorTypes.Undefined Then
                                 sErrUnit = TalbedexLang.LangMan.GetuniversalText("CBO-FORMULA" & CUR_ERRORTYPECODE, "")
                             End If
                         End If

@@ -451,14 +451,14 @@ Partial Public Class frmPrintLabels
                     ' Cal en Current
                     If PropertyNameSB.ToString = "Calibration.Procedure.ERRORTYPE" Then
                         If CLB_ERRORTYPECODE <> Nothing Then
-                            If CInt(CLB_ERRORTYPECODE) = -200 Then
+                            If CInt(CLB_ERRORTYPECODE) = ValtaRa.Constants.MeasErrorTypes.Absolute Then
                                 'X --- Y
                                 If CalReferenceSideOut = 1 Or CalReferenceSideOut = 3 Then
                                     LL.Variables.Add(PropertyNameSB.ToString, CalInputUnit, combit.ListLabel20.LlFieldType.Text)
                                 Else
                                     LL.Variables.Add(PropertyNameSB.ToString, CalOutputUnit, combit.ListLabel20.LlFieldType.Text)
                                 End If
-                            ElseIf CInt(CLB_ERRORTYPECODE) <> 0 Then
+                            ElseIf CInt(CLB_ERRORTYPECODE) <> ValtaRa.Constants.MeasErrorTypes.Undefined Then
                                 ' The language key is the prefix with the code appended as text.
                                 ' Example: code "3" gives the key "CBO-FORMULA3". stringValue is
                                 ' passed as the second argument, in the same way the other lookups
@@ -472,14 +472,14 @@ Partial Public Class frmPrintLabels
                         End If
                     ElseIf PropertyNameSB.ToString = "Current.Procedure.ERRORTYPE" Then
                         If CUR_ERRORTYPECODE <> Nothing Then
-                            If CInt(CUR_ERRORTYPECODE) = -200 Then
+                            If CInt(CUR_ERRORTYPECODE) = ValtaRa.Constants.MeasErrorTypes.Absolute Then
                                 'X --- Y
                                 If CurrentReferenceSideOut = 1 Or CurrentReferenceSideOut = 3 Then
                                     LL.Variables.Add(PropertyNameSB.ToString, CurrentInputUnit, combit.ListLabel20.LlFieldType.Text)
                                 Else
                                     LL.Variables.Add(PropertyNameSB.ToString, CurrentOutputUnit, combit.ListLabel20.LlFieldType.Text)
                                 End If
-                            ElseIf CInt(CUR_ERRORTYPECODE) <> 0 Then
+                            ElseIf CInt(CUR_ERRORTYPECODE) <> ValtaRa.Constants.MeasErrorTypes.Undefined Then
                                 LL.Variables.Add(PropertyNameSB.ToString, LangMan.GetuniversalText("CBO-FORMULA" & CUR_ERRORTYPECODE, stringValue), combit.ListLabel20.LlFieldType.Text)
                             Else
                                 LL.Variables.Add(PropertyNameSB.ToString, stringValue, combit.ListLabel20.LlFieldType.Text)
@@ -1009,13 +1009,13 @@ Partial Public Class frmPrintLabels
                         ' For any other non-zero code it is the localized formula text. It stays
                         ' empty for code 0 or when no code is set.
                         If CLB_ERRORTYPECODE <> Nothing Then
-                            If CInt(CLB_ERRORTYPECODE) = -200 Then
+                            If CInt(CLB_ERRORTYPECODE) = ValtaRa.Constants.MeasErrorTypes.Absolute Then
                                 If CalReferenceSideOut = 1 Or CalReferenceSideOut = 3 Then
                                     strUnit = CalInputUnit
                                 Else
                                     strUnit = CalOutputUnit
                                 End If
-                            ElseIf CInt(CLB_ERRORTYPECODE) <> 0 Then
+                            ElseIf CInt(CLB_ERRORTYPECODE) <> ValtaRa.Constants.MeasErrorTypes.Undefined Then
                                 strUnit = LangMan.GetuniversalText("CBO-FORMULA" & CLB_ERRORTYPECODE, "")
                             End If
                         End If
@@ -1041,13 +1041,13 @@ Partial Public Class frmPrintLabels
                         ' The Current.* limit text is built the same way from the CUR_ codes and
                         ' the unprefixed ConstantErrorLimit and RelativeErrorLimit values.
                         If CUR_ERRORTYPECODE <> Nothing Then
-                            If CInt(CUR_ERRORTYPECODE) = -200 Then
+                            If CInt(CUR_ERRORTYPECODE) = ValtaRa.Constants.MeasErrorTypes.Absolute Then
                                 If CurrentReferenceSideOut = 1 Or CurrentReferenceSideOut = 3 Then
                                     strUnit = CurrentInputUnit
                                 Else
                                     strUnit = CurrentOutputUnit
                                 End If
-                            ElseIf CInt(CUR_ERRORTYPECODE) <> 0 Then
+                            ElseIf CInt(CUR_ERRORTYPECODE) <> ValtaRa.Constants.MeasErrorTypes.Undefined Then
                                 strUnit = LangMan.GetuniversalText("CBO-FORMULA" & CUR_ERRORTYPECODE, "")
                             End If
                         End If

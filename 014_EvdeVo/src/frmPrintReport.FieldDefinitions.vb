@@ -1280,7 +1280,7 @@ Partial Public Class frmPrintReport
                             ' Error type code -200 shows the unit of the reference side. Any other
                             ' non-zero code is translated through "CBO-FORMULA" & code, and 0
                             ' shows the stored text.
-                            If CInt(CLB_ERRORTYPECODE) = -200 Then
+                            If CInt(CLB_ERRORTYPECODE) = ValtaRa.Constants.MeasErrorTypes.Absolute Then
                                 If CalReferenceSideOut = 1 Or CalReferenceSideOut = 3 Then '(IO) or input
                                     LL.Fields.Add(sRecRecord.ToString, CalInputUnit, combit.ListLabel20.LlFieldType.Text)
 
@@ -1289,7 +1289,7 @@ Partial Public Class frmPrintReport
                                 End If
 
                             Else
-                                If CInt(CLB_ERRORTYPECODE) <> 0 Then
+                                If CInt(CLB_ERRORTYPECODE) <> ValtaRa.Constants.MeasErrorTypes.Undefined Then
                                     LL.Fields.Add(sRecRecord.ToString, LangMan.GetuniversalText("CBO-FORMULA" & CLB_ERRORTYPECODE, sDefineErr), combit.ListLabel20.LlFieldType.Text)
                                 Else
                                     LL.Fields.Add(sRecRecord.ToString, sDefineErr, combit.ListLabel20.LlFieldType.Text)
@@ -1303,7 +1303,7 @@ Partial Public Class frmPrintReport
                         ' The Current variant reads CurrentReferenceSideOut and the Current units
                         ' instead of the Cal ones.
                         If CUR_ERRORTYPECODE <> Nothing Then
-                            If CInt(CUR_ERRORTYPECODE) = -200 Then
+                            If CInt(CUR_ERRORTYPECODE) = ValtaRa.Constants.MeasErrorTypes.Absolute Then
                                 If CurrentReferenceSideOut = 1 Or CurrentReferenceSideOut = 3 Then '(IO) or input
                                     LL.Fields.Add(sRecRecord.ToString, CurrentInputUnit, combit.ListLabel20.LlFieldType.Text)
 
@@ -1312,7 +1312,7 @@ Partial Public Class frmPrintReport
                                 End If
 
                             Else
-                                If CInt(CUR_ERRORTYPECODE) <> 0 Then
+                                If CInt(CUR_ERRORTYPECODE) <> ValtaRa.Constants.MeasErrorTypes.Undefined Then
                                     LL.Fields.Add(sRecRecord.ToString, LangMan.GetuniversalText("CBO-FORMULA" & CUR_ERRORTYPECODE, sDefineErr), combit.ListLabel20.LlFieldType.Text)
                                 Else
                                     LL.Fields.Add(sRecRecord.ToString, sDefineErr, combit.ListLabel20.LlFieldType.Text)
@@ -1996,13 +1996,13 @@ Partial Public Class frmPrintReport
                             ' The unit choice matches the ERRORTYPE field: -200 gives the
                             ' reference-side unit, another non-zero code its translated formula
                             ' name, and 0 no unit.
-                            If CInt(CLB_ERRORTYPECODE) = -200 Then
+                            If CInt(CLB_ERRORTYPECODE) = ValtaRa.Constants.MeasErrorTypes.Absolute Then
                                 If CalReferenceSideOut = 1 Or CalReferenceSideOut = 3 Then '(IO) or input
                                     sUnit = CalInputUnit
                                 Else
                                     sUnit = CalOutputUnit
                                 End If
-                            ElseIf CInt(CLB_ERRORTYPECODE) <> 0 Then
+                            ElseIf CInt(CLB_ERRORTYPECODE) <> ValtaRa.Constants.MeasErrorTypes.Undefined Then
                                 sUnit = LangMan.GetuniversalText("CBO-FORMULA" & CLB_ERRORTYPECODE, "")
                             End If
                         End If
@@ -2018,13 +2018,13 @@ Partial Public Class frmPrintReport
                         'Current
                         Dim sUnit As String = ""
                         If CUR_ERRORTYPECODE <> Nothing Then
-                            If CInt(CUR_ERRORTYPECODE) = -200 Then
+                            If CInt(CUR_ERRORTYPECODE) = ValtaRa.Constants.MeasErrorTypes.Absolute Then
                                 If CurrentReferenceSideOut = 1 Or CurrentReferenceSideOut = 3 Then '(IO) or input
                                     sUnit = CurrentInputUnit
                                 Else
                                     sUnit = CurrentOutputUnit
                                 End If
-                            ElseIf CInt(CUR_ERRORTYPECODE) <> 0 Then
+                            ElseIf CInt(CUR_ERRORTYPECODE) <> ValtaRa.Constants.MeasErrorTypes.Undefined Then
                                 sUnit = LangMan.GetuniversalText("CBO-FORMULA" & CUR_ERRORTYPECODE, "")
                             End If
                         End If
