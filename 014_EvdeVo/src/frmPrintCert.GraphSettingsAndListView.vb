@@ -45,13 +45,13 @@ Partial Public Class frmPrintCert
 			'left side caption text
 			Dim lgCaption As String = ""
 			' A CalReferenceSideOut outside 1..3 leaves the caption empty.
-			If CalReferenceSideOut = 2 Then 'Output
+			If CalReferenceSideOut = ValtaRa.ErrCalculation.ReferenceSides.OUTPUT Then 'Output
 				lgCaption = LangMan.GetuniversalText( _
 				  "graph_output_caption", "Output Error")
-			ElseIf CalReferenceSideOut = 1 Then 'Input
+			ElseIf CalReferenceSideOut = ValtaRa.ErrCalculation.ReferenceSides.INPUT Then 'Input
 				lgCaption = LangMan.GetuniversalText( _
 				  "graph_output2_caption", "Input Error")
-			ElseIf CalReferenceSideOut = 3 Then 'Both
+			ElseIf CalReferenceSideOut = ValtaRa.ErrCalculation.ReferenceSides.PROJECTEDINPUT Then 'Both
 				lgCaption = LangMan.GetuniversalText( _
 				  "graph_output3_caption", "Projected Input Error")
 			End If
@@ -66,7 +66,7 @@ Partial Public Class frmPrintCert
 				' For code -200 the unit follows the reference side: the input unit for 1 or
 				' 3, otherwise the output unit.
 				If CInt(CLB_ERRORTYPECODE) = ValtaRa.Constants.MeasErrorTypes.Absolute Then
-					If CalReferenceSideOut = 1 Or CalReferenceSideOut = 3 Then
+					If CalReferenceSideOut = ValtaRa.ErrCalculation.ReferenceSides.INPUT Or CalReferenceSideOut = ValtaRa.ErrCalculation.ReferenceSides.PROJECTEDINPUT Then
 						BxChartControl1.LeftAxisLabel = lgCaption & " [" & InputUnit & "]"
 					Else
 						BxChartControl1.LeftAxisLabel = lgCaption & " [" & OutputUnit & "]"
@@ -256,13 +256,13 @@ Partial Public Class frmPrintCert
 			End If
 		ElseIf EventClassCode = ValtaRa.Constants.EventClasses.SCALE_CALIBRATION Then 'Boundary in Scale Service Event
 			Dim lgCaption As String = ""
-			If CalReferenceSideOut = 2 Then 'Output
+			If CalReferenceSideOut = ValtaRa.ErrCalculation.ReferenceSides.OUTPUT Then 'Output
 				lgCaption = LangMan.GetuniversalText( _
 				  "graph_output_caption", "Output Error")
-			ElseIf CalReferenceSideOut = 1 Then 'Input
+			ElseIf CalReferenceSideOut = ValtaRa.ErrCalculation.ReferenceSides.INPUT Then 'Input
 				lgCaption = LangMan.GetuniversalText( _
 				  "graph_output2_caption", "Input Error")
-			ElseIf CalReferenceSideOut = 3 Then 'Both
+			ElseIf CalReferenceSideOut = ValtaRa.ErrCalculation.ReferenceSides.PROJECTEDINPUT Then 'Both
 				lgCaption = LangMan.GetuniversalText( _
 				  "graph_output3_caption", "Projected Input Error")
 			End If
@@ -273,7 +273,7 @@ Partial Public Class frmPrintCert
 			 System.Drawing.GraphicsUnit.Point, CType(0, Byte))
 			If CLB_ERRORTYPECODE IsNot Nothing Then
 				If CInt(CLB_ERRORTYPECODE) = ValtaRa.Constants.MeasErrorTypes.Absolute Then
-					If CalReferenceSideOut = 1 Or CalReferenceSideOut = 3 Then
+					If CalReferenceSideOut = ValtaRa.ErrCalculation.ReferenceSides.INPUT Or CalReferenceSideOut = ValtaRa.ErrCalculation.ReferenceSides.PROJECTEDINPUT Then
 						BxChartControl1.LeftAxisLabel = lgCaption & " [" & InputUnit & "]"
 					Else
 						BxChartControl1.LeftAxisLabel = lgCaption & " [" & OutputUnit & "]"

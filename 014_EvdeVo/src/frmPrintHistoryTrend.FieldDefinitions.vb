@@ -374,7 +374,7 @@ Partial Public Class frmPrintHistoryTrend
                         ' key. 0 keeps the raw value.
                         If CLB_ERRORTYPECODE <> Nothing Then
                             If CInt(CLB_ERRORTYPECODE) = ValtaRa.Constants.MeasErrorTypes.Absolute Then
-                                If CalReferenceSideOut = 1 Or CalReferenceSideOut = 3 Then
+                                If CalReferenceSideOut = ValtaRa.ErrCalculation.ReferenceSides.INPUT Or CalReferenceSideOut = ValtaRa.ErrCalculation.ReferenceSides.PROJECTEDINPUT Then
                                     LL.Fields.Add(strFieldName.ToString, CalInputUnit, LlFieldType.Text)
                                 Else
                                     LL.Fields.Add(strFieldName.ToString, CalOutputUnit, LlFieldType.Text)
@@ -396,7 +396,7 @@ Partial Public Class frmPrintHistoryTrend
                         ' members.
                         If CUR_ERRORTYPECODE <> Nothing Then
                             If CInt(CUR_ERRORTYPECODE) = ValtaRa.Constants.MeasErrorTypes.Absolute Then
-                                If CurrentReferenceSideOut = 1 Or CurrentReferenceSideOut = 3 Then
+                                If CurrentReferenceSideOut = ValtaRa.ErrCalculation.ReferenceSides.INPUT Or CurrentReferenceSideOut = ValtaRa.ErrCalculation.ReferenceSides.PROJECTEDINPUT Then
                                     LL.Fields.Add(strFieldName.ToString, CurrentInputUnit, LlFieldType.Text)
                                 Else
                                     LL.Fields.Add(strFieldName.ToString, CurrentOutputUnit, LlFieldType.Text)
@@ -891,7 +891,7 @@ Partial Public Class frmPrintHistoryTrend
                         Dim strD As String = ""
                         If CLB_ERRORTYPECODE <> Nothing Then
                             If CInt(CLB_ERRORTYPECODE) = ValtaRa.Constants.MeasErrorTypes.Absolute Then
-                                If CalReferenceSideOut = 1 Or CalReferenceSideOut = 3 Then
+                                If CalReferenceSideOut = ValtaRa.ErrCalculation.ReferenceSides.INPUT Or CalReferenceSideOut = ValtaRa.ErrCalculation.ReferenceSides.PROJECTEDINPUT Then
                                     strD = CalInputUnit
                                 Else
                                     strD = CalOutputUnit
@@ -918,7 +918,7 @@ Partial Public Class frmPrintHistoryTrend
                         Dim strD As String = ""
                         If CUR_ERRORTYPECODE <> Nothing Then
                             If CInt(CUR_ERRORTYPECODE) = ValtaRa.Constants.MeasErrorTypes.Absolute Then
-                                If CurrentReferenceSideOut = 1 Or CurrentReferenceSideOut = 3 Then
+                                If CurrentReferenceSideOut = ValtaRa.ErrCalculation.ReferenceSides.INPUT Or CurrentReferenceSideOut = ValtaRa.ErrCalculation.ReferenceSides.PROJECTEDINPUT Then
                                     strD = CurrentInputUnit
                                 Else
                                     strD = CurrentOutputUnit

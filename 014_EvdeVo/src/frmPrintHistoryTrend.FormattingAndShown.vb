@@ -39,7 +39,7 @@ Partial Public Class frmPrintHistoryTrend
                 Else
                     ' For other event classes the reference side picks the unit: 2 uses the output
                     ' unit, anything else the input unit.
-                    If Me.CalReferenceSideOut = 2 Then 	' 1 -> input (default), 2 -> output
+                    If Me.CalReferenceSideOut = ValtaRa.ErrCalculation.ReferenceSides.OUTPUT Then 	' 1 -> input (default), 2 -> output
                         sResult = Me.CalOutputUnit
                     Else
                         sResult = Me.CalInputUnit

@@ -374,8 +374,8 @@ Partial Public Class frmPrintHistoryTrend
                             If CInt(CLB_ERRORTYPECODE) = ValtaRa.Constants.MeasErrorTypes.Absolute Then
                                 ' Reference side 1 or 3 shows the input unit, and any other side
                                 ' shows the output unit.
-                                If CalReferenceSideOut = 1 _
-                                Or CalReferenceSideOut = 3 Then 'output
+                                If CalReferenceSideOut = ValtaRa.ErrCalculation.ReferenceSides.INPUT _
+                                Or CalReferenceSideOut = ValtaRa.ErrCalculation.ReferenceSides.PROJECTEDINPUT Then 'output
                                     LL.Variables.Add(ObjectName.ToString, CalInputUnit, LlFieldType.Text)
                                 Else
                                     LL.Variables.Add(ObjectName.ToString, CalOutputUnit, LlFieldType.Text)
@@ -398,8 +398,8 @@ Partial Public Class frmPrintHistoryTrend
                         ' code, reference side and units.
                         If CUR_ERRORTYPECODE <> Nothing Then
                             If CInt(CUR_ERRORTYPECODE) = ValtaRa.Constants.MeasErrorTypes.Absolute Then
-                                If CurrentReferenceSideOut = 1 _
-                                Or CurrentReferenceSideOut = 3 Then  'output
+                                If CurrentReferenceSideOut = ValtaRa.ErrCalculation.ReferenceSides.INPUT _
+                                Or CurrentReferenceSideOut = ValtaRa.ErrCalculation.ReferenceSides.PROJECTEDINPUT Then  'output
                                     LL.Variables.Add(ObjectName.ToString, CurrentInputUnit, LlFieldType.Text)
                                 Else
                                     LL.Variables.Add(ObjectName.ToString, CurrentOutputUnit, LlFieldType.Text)
@@ -859,8 +859,8 @@ Partial Public Class frmPrintHistoryTrend
                         Dim sErrUnit As String = ""
                         If CLB_ERRORTYPECODE <> Nothing Then
                             If CInt(CLB_ERRORTYPECODE) = ValtaRa.Constants.MeasErrorTypes.Absolute Then
-                                If CalReferenceSideOut = 1 _
-                                Or CalReferenceSideOut = 3 Then 'output
+                                If CalReferenceSideOut = ValtaRa.ErrCalculation.ReferenceSides.INPUT _
+                                Or CalReferenceSideOut = ValtaRa.ErrCalculation.ReferenceSides.PROJECTEDINPUT Then 'output
                                     sErrUnit = CalInputUnit
                                 Else
                                     sErrUnit = CalOutputUnit
@@ -892,8 +892,8 @@ Partial Public Class frmPrintHistoryTrend
                         Dim sErrUnit As String = ""
                         If CUR_ERRORTYPECODE <> Nothing Then
                             If CInt(CUR_ERRORTYPECODE) = ValtaRa.Constants.MeasErrorTypes.Absolute Then
-                                If CurrentReferenceSideOut = 1 _
-                                Or CurrentReferenceSideOut = 3 Then 'output
+                                If CurrentReferenceSideOut = ValtaRa.ErrCalculation.ReferenceSides.INPUT _
+                                Or CurrentReferenceSideOut = ValtaRa.ErrCalculation.ReferenceSides.PROJECTEDINPUT Then 'output
                                     sErrUnit = CurrentInputUnit
                                 Else
                                     sErrUnit = CurrentOutputUnit

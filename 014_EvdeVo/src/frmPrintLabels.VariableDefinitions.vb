@@ -453,7 +453,7 @@ Partial Public Class frmPrintLabels
                         If CLB_ERRORTYPECODE <> Nothing Then
                             If CInt(CLB_ERRORTYPECODE) = ValtaRa.Constants.MeasErrorTypes.Absolute Then
                                 'X --- Y
-                                If CalReferenceSideOut = 1 Or CalReferenceSideOut = 3 Then
+                                If CalReferenceSideOut = ValtaRa.ErrCalculation.ReferenceSides.INPUT Or CalReferenceSideOut = ValtaRa.ErrCalculation.ReferenceSides.PROJECTEDINPUT Then
                                     LL.Variables.Add(PropertyNameSB.ToString, CalInputUnit, combit.ListLabel20.LlFieldType.Text)
                                 Else
                                     LL.Variables.Add(PropertyNameSB.ToString, CalOutputUnit, combit.ListLabel20.LlFieldType.Text)
@@ -474,7 +474,7 @@ Partial Public Class frmPrintLabels
                         If CUR_ERRORTYPECODE <> Nothing Then
                             If CInt(CUR_ERRORTYPECODE) = ValtaRa.Constants.MeasErrorTypes.Absolute Then
                                 'X --- Y
-                                If CurrentReferenceSideOut = 1 Or CurrentReferenceSideOut = 3 Then
+                                If CurrentReferenceSideOut = ValtaRa.ErrCalculation.ReferenceSides.INPUT Or CurrentReferenceSideOut = ValtaRa.ErrCalculation.ReferenceSides.PROJECTEDINPUT Then
                                     LL.Variables.Add(PropertyNameSB.ToString, CurrentInputUnit, combit.ListLabel20.LlFieldType.Text)
                                 Else
                                     LL.Variables.Add(PropertyNameSB.ToString, CurrentOutputUnit, combit.ListLabel20.LlFieldType.Text)
@@ -1010,7 +1010,7 @@ Partial Public Class frmPrintLabels
                         ' empty for code 0 or when no code is set.
                         If CLB_ERRORTYPECODE <> Nothing Then
                             If CInt(CLB_ERRORTYPECODE) = ValtaRa.Constants.MeasErrorTypes.Absolute Then
-                                If CalReferenceSideOut = 1 Or CalReferenceSideOut = 3 Then
+                                If CalReferenceSideOut = ValtaRa.ErrCalculation.ReferenceSides.INPUT Or CalReferenceSideOut = ValtaRa.ErrCalculation.ReferenceSides.PROJECTEDINPUT Then
                                     strUnit = CalInputUnit
                                 Else
                                     strUnit = CalOutputUnit
@@ -1042,7 +1042,7 @@ Partial Public Class frmPrintLabels
                         ' the unprefixed ConstantErrorLimit and RelativeErrorLimit values.
                         If CUR_ERRORTYPECODE <> Nothing Then
                             If CInt(CUR_ERRORTYPECODE) = ValtaRa.Constants.MeasErrorTypes.Absolute Then
-                                If CurrentReferenceSideOut = 1 Or CurrentReferenceSideOut = 3 Then
+                                If CurrentReferenceSideOut = ValtaRa.ErrCalculation.ReferenceSides.INPUT Or CurrentReferenceSideOut = ValtaRa.ErrCalculation.ReferenceSides.PROJECTEDINPUT Then
                                     strUnit = CurrentInputUnit
                                 Else
                                     strUnit = CurrentOutputUnit

@@ -1281,7 +1281,7 @@ Partial Public Class frmPrintReport
                             ' non-zero code is translated through "CBO-FORMULA" & code, and 0
                             ' shows the stored text.
                             If CInt(CLB_ERRORTYPECODE) = ValtaRa.Constants.MeasErrorTypes.Absolute Then
-                                If CalReferenceSideOut = 1 Or CalReferenceSideOut = 3 Then '(IO) or input
+                                If CalReferenceSideOut = ValtaRa.ErrCalculation.ReferenceSides.INPUT Or CalReferenceSideOut = ValtaRa.ErrCalculation.ReferenceSides.PROJECTEDINPUT Then '(IO) or input
                                     LL.Fields.Add(sRecRecord.ToString, CalInputUnit, combit.ListLabel20.LlFieldType.Text)
 
                                 Else
@@ -1304,7 +1304,7 @@ Partial Public Class frmPrintReport
                         ' instead of the Cal ones.
                         If CUR_ERRORTYPECODE <> Nothing Then
                             If CInt(CUR_ERRORTYPECODE) = ValtaRa.Constants.MeasErrorTypes.Absolute Then
-                                If CurrentReferenceSideOut = 1 Or CurrentReferenceSideOut = 3 Then '(IO) or input
+                                If CurrentReferenceSideOut = ValtaRa.ErrCalculation.ReferenceSides.INPUT Or CurrentReferenceSideOut = ValtaRa.ErrCalculation.ReferenceSides.PROJECTEDINPUT Then '(IO) or input
                                     LL.Fields.Add(sRecRecord.ToString, CurrentInputUnit, combit.ListLabel20.LlFieldType.Text)
 
                                 Else
@@ -1997,7 +1997,7 @@ Partial Public Class frmPrintReport
                             ' reference-side unit, another non-zero code its translated formula
                             ' name, and 0 no unit.
                             If CInt(CLB_ERRORTYPECODE) = ValtaRa.Constants.MeasErrorTypes.Absolute Then
-                                If CalReferenceSideOut = 1 Or CalReferenceSideOut = 3 Then '(IO) or input
+                                If CalReferenceSideOut = ValtaRa.ErrCalculation.ReferenceSides.INPUT Or CalReferenceSideOut = ValtaRa.ErrCalculation.ReferenceSides.PROJECTEDINPUT Then '(IO) or input
                                     sUnit = CalInputUnit
                                 Else
                                     sUnit = CalOutputUnit
@@ -2019,7 +2019,7 @@ Partial Public Class frmPrintReport
                         Dim sUnit As String = ""
                         If CUR_ERRORTYPECODE <> Nothing Then
                             If CInt(CUR_ERRORTYPECODE) = ValtaRa.Constants.MeasErrorTypes.Absolute Then
-                                If CurrentReferenceSideOut = 1 Or CurrentReferenceSideOut = 3 Then '(IO) or input
+                                If CurrentReferenceSideOut = ValtaRa.ErrCalculation.ReferenceSides.INPUT Or CurrentReferenceSideOut = ValtaRa.ErrCalculation.ReferenceSides.PROJECTEDINPUT Then '(IO) or input
                                     sUnit = CurrentInputUnit
                                 Else
                                     sUnit = CurrentOutputUnit
