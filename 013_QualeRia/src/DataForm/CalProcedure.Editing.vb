@@ -52,7 +52,7 @@ Partial Public Class CalProcedure
             CalProcedureData1.SetCalPointListNameRep(CalPointsRepeatability.Text)
             ' The layout is rebuilt only for scales whose selected accuracy class has code 10.
             ' Field visibility is left alone when the wizard is driving.
-            If CalProcedureData1.IsScale AndAlso Not cboAccuracyClass.SelectedItem Is Nothing AndAlso CType(cboAccuracyClass.SelectedItem, ListObj).Code = 10 Then
+            If CalProcedureData1.IsScale AndAlso Not cboAccuracyClass.SelectedItem Is Nothing AndAlso CType(cboAccuracyClass.SelectedItem, ListObj).Code = ValtaRa.Constants.AccuracyClasses.CUSTOM Then
                 If Not _wizarded Then ScaleFieldVisibility(True, False)
                 ReCreateProcedureLayout(False)
             End If

@@ -95,7 +95,7 @@ Partial Public Class CalProcedure
             If cboAccuracyClass.SelectedItem IsNot Nothing Then
                 ' For the class whose Code is 10 the fields are not cleared first. Any row not
                 ' rewritten below keeps its old text.
-                If CType(cboAccuracyClass.SelectedItem, ListObj).Code <> 10 Then
+                If CType(cboAccuracyClass.SelectedItem, ListObj).Code <> ValtaRa.Constants.AccuracyClasses.CUSTOM Then
                     txtScaleErrorRange1.Text = ""
                     txtScaleErrorRange2.Text = ""
                     txtScaleErrorRange3.Text = ""

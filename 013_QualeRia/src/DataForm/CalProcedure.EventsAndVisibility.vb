@@ -113,10 +113,10 @@ Namespace DataForm
         ' previous selection's Code was already 10.
         Dim bCustomisedAccuracyClassSelected As Boolean = False
         If cboAccuracyClass.SelectedItem IsNot Nothing Then _
-          bCustomisedAccuracyClassSelected = CType(cboAccuracyClass.SelectedItem, ValleRo.RenleRo.ListObj).Code = 10
+          bCustomisedAccuracyClassSelected = CType(cboAccuracyClass.SelectedItem, ValleRo.RenleRo.ListObj).Code = ValtaRa.Constants.AccuracyClasses.CUSTOM
 
         For Each ALObj As ValleRo.RenleRo.ListObj In cboAccuracyClass.Items
-          If ALObj.DbCode = 10 Then
+          If ALObj.DbCode = ValtaRa.Constants.AccuracyClasses.CUSTOM Then
             cboAccuracyClass.SelectedItem = ALObj
             ' bAll is False, so only the per-range fields are shown and the accuracy class and
             ' calibration point groups keep their state.
