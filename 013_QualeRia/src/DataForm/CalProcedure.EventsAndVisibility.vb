@@ -402,7 +402,7 @@ Namespace DataForm
           ' loop.
           nSelectedIndex = 0
           For Each SelObj As ValleRo.RenleRo.ListObj In dtDataFormComboBox.Items
-            If SelObj.DbCode = -200 Then
+            If SelObj.DbCode = ValtaRa.Constants.MeasErrorTypes.Absolute Then
               If cboErrorLimitsCalculatedFrom.SelectedItem IsNot Nothing Or _
               CalProcedureData1.IsSwitch Then
                 Dim strAbsoluteErrorUnit As String = ""
@@ -418,7 +418,7 @@ Namespace DataForm
                 ' The exception trigger unit label follows only when the -200 entry is the current
                 ' selection.
                 If Not dtDataFormComboBox.SelectedItem Is Nothing AndAlso _
-                CType(dtDataFormComboBox.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = -200 Then _
+                CType(dtDataFormComboBox.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = ValtaRa.Constants.MeasErrorTypes.Absolute Then _
                     lblDtExceptionTrigErrorUnit.Text = strAbsoluteErrorUnit
               End If
               Exit For

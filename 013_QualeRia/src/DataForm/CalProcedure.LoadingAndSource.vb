@@ -163,8 +163,8 @@ Partial Public Class CalProcedure
             ' Codes -202 and -203 use the relative reject field. The hidden field is reset to "0"
             ' so it holds no old limit. An empty selection is handled like the constant case.
             If cboSwErrorType.SelectedItem IsNot Nothing Then
-                If CType(cboSwErrorType.SelectedItem, ListObj).DbCode = -202 _
-                    Or CType(cboSwErrorType.SelectedItem, ListObj).DbCode = -203 Then
+                If CType(cboSwErrorType.SelectedItem, ListObj).DbCode = ValtaRa.Constants.MeasErrorTypes.PercentOfReading _
+                    Or CType(cboSwErrorType.SelectedItem, ListObj).DbCode = ValtaRa.Constants.MeasErrorTypes.PercentOfRate Then
                     txtRejectIfErrRelative.Visible = True
                     txtRejectIfErrConstant.Visible = False
                     txtRejectIfErrConstant.Text = "0"
@@ -279,8 +279,8 @@ Partial Public Class CalProcedure
             ' For instruments, codes -202 and -203 clear the constant field to an empty string,
             ' not to "0" as for switches.
             If cboErrorType.SelectedItem IsNot Nothing Then
-                If CType(cboErrorType.SelectedItem, ListObj).DbCode = -202 _
-                    Or CType(cboErrorType.SelectedItem, ListObj).DbCode = -203 Then
+                If CType(cboErrorType.SelectedItem, ListObj).DbCode = ValtaRa.Constants.MeasErrorTypes.PercentOfReading _
+                    Or CType(cboErrorType.SelectedItem, ListObj).DbCode = ValtaRa.Constants.MeasErrorTypes.PercentOfRate Then
                     lblRejectIfErrorUnit.Visible = False
                     txtRejectIfErrConstant.Text = ""
                     txtRejectIfErrConstant.Visible = False
@@ -503,7 +503,7 @@ Partial Public Class CalProcedure
             ' no replacement is made. Its text becomes the absolute error unit at the same index.
             Dim i As Integer = 0
             For Each itmObj As ListObj In cbo.Items
-                If itmObj.DbCode = -200 Then
+                If itmObj.DbCode = ValtaRa.Constants.MeasErrorTypes.Absolute Then
                     ' Switches always use the full-scale relation. Other types need a selection in
                     ' cboErrorLimitsCalculatedFrom before the unit text is replaced.
                     If cboErrorLimitsCalculatedFrom.SelectedItem IsNot Nothing Or CalProcedureData1.IsSwitch Then
@@ -518,7 +518,7 @@ Partial Public Class CalProcedure
                         ' The exception trigger unit label changes only while -200 is the selected
                         ' error type.
                         If cbo.SelectedItem IsNot Nothing Then
-                            If CType(cbo.SelectedItem, ListObj).DbCode = -200 Then
+                            If CType(cbo.SelectedItem, ListObj).DbCode = ValtaRa.Constants.MeasErrorTypes.Absolute Then
                                 lblDtExceptionTrigErrorUnit.Text = selText
                             End If
                         End If

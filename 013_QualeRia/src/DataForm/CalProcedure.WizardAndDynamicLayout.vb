@@ -169,7 +169,7 @@ Namespace DataForm
                     ' Only the first item with DbCode -200 is changed. Its display text becomes
                     ' the current function unit and its DbCode stays the same, so a saved
                     ' selection of that item still matches.
-                    If itm.DbCode = -200 Then
+                    If itm.DbCode = ValtaRa.Constants.MeasErrorTypes.Absolute Then
                         Dim lstObj As New ValleRo.RenleRo.ListObj(CurrentFuncUnit, itm.DbCode)
                         cboErrorLowSpan.Items(index) = lstObj
                         Exit For
