@@ -411,7 +411,7 @@ Public Class FuncView
                     MyBase.EndEdit()
                     If Not cboTransFunc.SelectedItem Is Nothing Then
                         'Save User-defined transfer function point
-                        If DirectCast(cboTransFunc.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = 64 Then
+                        If DirectCast(cboTransFunc.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = ValtaRa.Constants.TrFunTypes.Array Then
                             FuncViewData1.SaveUserDefinedTransferFunctionPoints(UdTransferFunctionView1.UserTransferFunctionPoints, True)
                         End If
                     End If
@@ -431,7 +431,7 @@ Public Class FuncView
                 Else
                     If Not cboTransFunc.SelectedItem Is Nothing Then
                         'Save User-defined transfer function point
-                        If DirectCast(cboTransFunc.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = 64 Then
+                        If DirectCast(cboTransFunc.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = ValtaRa.Constants.TrFunTypes.Array Then
                             FuncViewData1.SaveUserDefinedTransferFunctionPoints(UdTransferFunctionView1.UserTransferFunctionPoints, False)
                         End If
                     End If
@@ -661,7 +661,7 @@ Public Class FuncView
         'Changes the Layout for user-defined transfer function
         If OutputEntity.OutputCategoryEntity <> ValtaRa.Constants.Categories.SwitchState AndAlso _
             Not cboTransFunc.SelectedItem Is Nothing AndAlso _
-            DirectCast(cboTransFunc.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = 64 Then
+            DirectCast(cboTransFunc.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = ValtaRa.Constants.TrFunTypes.Array Then
             UdTransferFunctionView1.Visible = True
             'Loads set the valid values of the span 0% and span 100% to the VS Grid.
             If _wizarded AndAlso UdTransferFunctionView1.FunctionCore Is Nothing Then
@@ -919,7 +919,7 @@ Public Class FuncView
         End If
         ' Checks if the points list are valid
         If Not cboTransFunc.SelectedItem Is Nothing Then
-            If DirectCast(cboTransFunc.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = 64 Then
+            If DirectCast(cboTransFunc.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = ValtaRa.Constants.TrFunTypes.Array Then
                 If Not UdTransferFunctionView1.IsValidPoints Then
                     Dim strCaption As String = TalbedexLang.LangMan.GetuniversalText("invalid_data", "Invalid Data")
                     Dim StrMsg As String = TalbedexLang.LangMan.GetDialogText("err_invalid_userdeftransferfunction", "User defined transfer function points should be entered in progressive order according to the span ranges. The first point must be same as Input and Output range 0% values and the last point must be equal or over to the Input and Output range 100% values.")
