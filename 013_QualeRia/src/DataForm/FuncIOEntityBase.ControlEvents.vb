@@ -423,7 +423,7 @@ Partial Public Class FuncIOEntityBase
             ElseIf funcIOEntityData.GetSensorFamily(CType(cboSensorType.SelectedItem, ListObj).DbCode) = Constants.SensorFamilies.RTD _
                 Or funcIOEntityData.GetSensorFamily(CType(cboSensorType.SelectedItem, ListObj).DbCode) = Constants.SensorFamilies.DISC Then
                 For Each obj As ListObj In cboRJMode.Items
-                    If obj.DbCode = -4 Then
+                    If obj.DbCode = CInt(Constants.RJModes.MANUAL_0C) Then
                         cboRJMode.SelectedItem = obj
                         Exit For
                     End If
