@@ -198,7 +198,7 @@ Public Class CalModuleRangeView
             ' The placeholder item is excluded before the cast to ListObj. The RJ value and unit
             ' appear only for RJ mode -3.
             If Me.cboRefJunction.Visible AndAlso Me.cboRefJunction.SelectedItem IsNot Nothing AndAlso Not TypeOf Me.cboRefJunction.SelectedItem Is RenmeNia.DtComboBox.NothingItem Then
-                Me.txtRJValue.Visible = (CType(Me.cboRefJunction.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = -3)
+                Me.txtRJValue.Visible = (CType(Me.cboRefJunction.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = ValtaRa.Constants.RJModes.MANUAL)
             Else
                 Me.txtRJValue.Visible = False
             End If
@@ -207,7 +207,7 @@ Public Class CalModuleRangeView
 
             If Me.cboRefJunction.Visible AndAlso Me.cboRefJunction.SelectedItem IsNot Nothing AndAlso Not TypeOf Me.cboRefJunction.SelectedItem Is RenmeNia.DtComboBox.NothingItem Then
                 ' The external sensor type and external wire count appear only for RJ mode -1.
-                Me.cboExtStype.Visible = (CType(Me.cboRefJunction.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = -1)
+                Me.cboExtStype.Visible = (CType(Me.cboRefJunction.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = ValtaRa.Constants.RJModes.EXTERNAL)
             Else
                 Me.cboExtStype.Visible = False
             End If
