@@ -119,17 +119,17 @@ Partial Public Class CalProcedure
         've have refresh lists ... and then will there be available already selected items.
         '- this I just paste here in 5.30.2003.
         '-------------------------------
-        If (_spanUnitCodeIn = -3 Or _spanUnitCodeIn = -82) AndAlso cboLoopSupplyIn.Visible Then
+        If (_spanUnitCodeIn = ValtaRa.Constants.Units.MA Or _spanUnitCodeIn = ValtaRa.Constants.Units.MICRO_A) AndAlso cboLoopSupplyIn.Visible Then
             cboLoopSupplyIn.Visible = True
         Else
             cboLoopSupplyIn.Visible = False
         End If
         ' The output combo also stays visible for output method codes -12, -13 and -14, but again
         ' only when it is already visible.
-        If (_spanUnitCodeOut = -3 Or _spanUnitCodeOut = -82 Or
-            _methodCodeOut = -12 Or
-            _methodCodeOut = -14 Or
-            _methodCodeOut = -13) AndAlso cboLoopSupplyOut.Visible Then
+        If (_spanUnitCodeOut = ValtaRa.Constants.Units.MA Or _spanUnitCodeOut = ValtaRa.Constants.Units.MICRO_A Or
+            _methodCodeOut = ValtaRa.Constants.IOMethods.DIGITAL_HART Or
+            _methodCodeOut = ValtaRa.Constants.IOMethods.DIGITAL_PA Or
+            _methodCodeOut = ValtaRa.Constants.IOMethods.DIGITAL_FF) AndAlso cboLoopSupplyOut.Visible Then
             cboLoopSupplyOut.Visible = True
         Else
             cboLoopSupplyOut.Visible = False
@@ -388,15 +388,15 @@ Partial Public Class CalProcedure
             Select Case CType(lsObj, ListObj).DbCode
                 Case LoopSupplys.Fluke
                     'If this part is menu item 5650: SAM Module Options , "Fluke Communicator" is not updated
-                    If Talbedex.Session.GetSAMModuleOptions.OptionFlukeComm And _methodCodeOut <> -14 And _methodCodeOut <> -13 Then
+                    If Talbedex.Session.GetSAMModuleOptions.OptionFlukeComm And _methodCodeOut <> ValtaRa.Constants.IOMethods.DIGITAL_PA And _methodCodeOut <> ValtaRa.Constants.IOMethods.DIGITAL_FF Then
                         cboLoopSupplyOut.Items.Add(lsObj)
                     End If
                 Case Else
-                    If _methodCodeOut = -12 Then
+                    If _methodCodeOut = ValtaRa.Constants.IOMethods.DIGITAL_HART Then
                         If CType(lsObj, ListObj).DbCode <> LoopSupplys.Internal And CType(lsObj, ListObj).DbCode <> LoopSupplys.Isolator Then 'Na vystupu nemuze byt interni synchronizace ani isolator
                             cboLoopSupplyOut.Items.Add(lsObj)
                         End If
-                    ElseIf _methodCodeOut = -14 Or _methodCodeOut = -13 Then
+                    ElseIf _methodCodeOut = ValtaRa.Constants.IOMethods.DIGITAL_PA Or _methodCodeOut = ValtaRa.Constants.IOMethods.DIGITAL_FF Then
                         If CType(lsObj, ListObj).DbCode <> LoopSupplys.Internal And CType(lsObj, ListObj).DbCode <> LoopSupplys.OFF Then
                             cboLoopSupplyOut.Items.Add(lsObj)
                         End If
