@@ -440,7 +440,7 @@ Partial Public Class CalProcedure
         If Talbedex.Session.AppSettings.DueForCalibration.RecalculateDueDate Then
             ' A NothingItem means no start mode is chosen, so nothing is computed.
             If TypeOf cboStartDateMode.SelectedItem Is DtComboBox.NothingItem Then Exit Sub
-            If cboStartDateMode.SelectedItem IsNot Nothing AndAlso DirectCast(cboStartDateMode.SelectedItem, ListObj).DbCode = 1 Then 'If user has selected calendar
+            If cboStartDateMode.SelectedItem IsNot Nothing AndAlso DirectCast(cboStartDateMode.SelectedItem, ListObj).DbCode = ValtaRa.Constants.StartDateModes.FixedDay Then 'If user has selected calendar
                 ' An interval that is zero, negative or rounds to zero exits here, because the loop
                 ' below only ends if each step moves EndDate forward. Intervals above 32767 also exit.
                 If Not (DtInitCalDate.Text.Length <> 0 AndAlso txtInterval.Text.Length <> 0 AndAlso
@@ -473,7 +473,7 @@ Partial Public Class CalProcedure
                 ' Written as a short date string in the current culture.
                 DtDueDate.Text = timeIntervall.EndDate.ToShortDateString()
 
-            ElseIf cboStartDateMode.SelectedItem IsNot Nothing AndAlso DirectCast(cboStartDateMode.SelectedItem, ListObj).DbCode = 2 Then 'If user has selected last calibrated date
+            ElseIf cboStartDateMode.SelectedItem IsNot Nothing AndAlso DirectCast(cboStartDateMode.SelectedItem, ListObj).DbCode = ValtaRa.Constants.StartDateModes.LastCaln Then 'If user has selected last calibrated date
                 Dim endDate As DateTime = DateTime.MinValue
                 Dim resultDate As DateTime = DateTime.MinValue
                 resultDate = CalProcedureData1.GetLastCalibrationDate
