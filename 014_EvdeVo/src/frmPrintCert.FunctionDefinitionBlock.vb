@@ -347,7 +347,7 @@ Partial Public Class frmPrintCert
                 If Not String.IsNullOrEmpty(value.ToString()) Then
                     RepeatType = CType(value, ValtaRa.Constants.RepeatTypes)
                 Else
-                    RepeatType = 0
+                    RepeatType = ValtaRa.Constants.RepeatTypes.Undefined
                 End If
             Case "Calibration.Procedure.SCAMINWEIGHTUNCERTLIMITRESOL"
                 ' When the field is missing or unconvertible, the minimum-weight resolution falls
