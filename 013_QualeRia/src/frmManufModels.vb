@@ -549,8 +549,7 @@ Public Class frmManufModels
         ' ShowHelp is given a Control, created once per form, as parent. The topic comes from the edit bar's HelpURL,
         ' chosen per mode in the constructor.
         If _ctrlHelp Is Nothing Then _ctrlHelp = New Control
-        Dim ctrlHelp As Control = _ctrlHelp
-        System.Windows.Forms.Help.ShowHelp(ctrlHelp, ValleRo.Helpers.GenerateHelpFilePath(Application.StartupPath), Me.EditButtonBar1.HelpURL)
+        System.Windows.Forms.Help.ShowHelp(_ctrlHelp, ValleRo.Helpers.GenerateHelpFilePath(Application.StartupPath), Me.EditButtonBar1.HelpURL)
     End Sub
 
     Private Sub treeManufModel_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles treeManufModel.MouseDown
