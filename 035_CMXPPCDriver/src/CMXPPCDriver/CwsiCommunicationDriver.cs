@@ -24,7 +24,7 @@ namespace CMXPPCDriver
         private readonly System.Guid _destinationId;
 
         private const string ProcListFn = "ProcedureList.xml";
-        private const string EventResltsFn = "EventResults.xml";
+        private const string EventResultsFn = "EventResults.xml";
         private const string UnitListFn = "UnitList.xml";
         private const string UiTextFn = "UITexts.xml";
         private const string CalibratorListFn = "CalibratorList.xml";
@@ -51,7 +51,7 @@ namespace CMXPPCDriver
 
         async Task<bool> IComDriver.ResultsExistsAsync()
         {
-            return await FileExists(EventResltsFn);
+            return await FileExists(EventResultsFn);
         }
 
         async Task IComDriver.DisconnectAsync()
@@ -173,12 +173,12 @@ namespace CMXPPCDriver
                 if (await FileExists(tempDeviceFilePath))
                 {
                     // Exception thrown if the storage operation fails
-                    await SetXmlFileData(EventResltsFn, xml);
+                    await SetXmlFileData(EventResultsFn, xml);
 
                     // The temporary file is deleted only after the real file is confirmed present.
                     // If that check fails, the .temp file stays on the device as a spare copy
                     // holding the same xml.
-                    if (await FileExists(EventResltsFn))
+                    if (await FileExists(EventResultsFn))
                     {
                         // New file is in place, remove the temporary file
                         await DeleteFileData(tempDeviceFilePath);
@@ -207,7 +207,7 @@ namespace CMXPPCDriver
 
         async Task<EventResultsList> IComDriver.GetResultsAsync()
         {
-            string xml = await GetXmlFileData(EventResltsFn);
+            string xml = await GetXmlFileData(EventResultsFn);
 
             if (EventResultsList.XmlFileIsNewerThanELVILIX(xml))
             {
@@ -224,9 +224,9 @@ namespace CMXPPCDriver
             EventResultsList tempResultsList = null;
 
             // Get results
-            if (await FileExists(EventResltsFn))
+            if (await FileExists(EventResultsFn))
             {
-                string resultsXml = await GetXmlFileData(EventResltsFn);
+                string resultsXml = await GetXmlFileData(EventResultsFn);
 
                 // The version check on results runs before procedures are read, so an outdated
                 // application fails before any list is built.
@@ -369,9 +369,9 @@ namespace CMXPPCDriver
         {
             try
             {
-                if (await FileExists(EventResltsFn))
+                if (await FileExists(EventResultsFn))
                 {
-                    await DeleteFileData(EventResltsFn);
+                    await DeleteFileData(EventResultsFn);
                 }
             }
             catch (Exception ex)
