@@ -302,8 +302,7 @@ namespace CMXPPCDriver
 
             if (eventResultsList != null)
             {
-                // The cast makes enumeration go through the non-generic CollectionBase enumerator.
-                foreach (EventResult eventResult in (System.Collections.CollectionBase)eventResultsList)
+                foreach (EventResult eventResult in eventResultsList)
                 {
                     if (eventResult.CalnProcedure != null)
                     {
