@@ -105,14 +105,14 @@ namespace NorroRio
 			{
 				e.Handled = true;
 
-				ArrayList tmp = new ArrayList ();
+				ArrayList checkedItems = new ArrayList ();
 				foreach (Object o in this.CheckedItems)
 				{
-					tmp.Add (o);
+					checkedItems.Add (o);
 				}
 
 				// SelectHandler must be set before the list is shown, or Enter throws.
-				this.SelectHandler (tmp);
+				this.SelectHandler (checkedItems);
 			}
 		}
 
@@ -132,13 +132,13 @@ namespace NorroRio
 			// CheckedItems.
 			base.OnMouseUp (e);
 
-			ArrayList tmp = new ArrayList ();
+			ArrayList checkedItems = new ArrayList ();
 			foreach (Object o in this.CheckedItems)
 			{
-				tmp.Add (o);
+				checkedItems.Add (o);
 			}
 
-			this.SelectHandler (tmp);
+			this.SelectHandler (checkedItems);
 		}
 	}
 }
