@@ -219,7 +219,7 @@ namespace NorroRio {
             private System.Collections.IEnumerator baseEnumerator;
             private System.Collections.IEnumerable temp;
 			public RowEnumerator(RowCollection mappings) {
-				this.temp = (IEnumerable) mappings;
+				this.temp = mappings;
                 this.baseEnumerator = temp.GetEnumerator();
 			}
 
