@@ -583,10 +583,10 @@ Namespace DataAware
                     ' is found by the name this one had before the save. A DBConcurrencyException from
                     ' that update is ignored; any other exception is rethrown.
                     Try
-                        Dim ownerFunc2 As ValleRo.RenleRo.Base = Me.Session.DbhFunction.GetFuncOwner(OwnerFuncCode)
+                        Dim funcOwner As ValleRo.RenleRo.Base = Me.Session.DbhFunction.GetFuncOwner(OwnerFuncCode)
                         Dim linkedProcCode As Object
 
-                        If TypeOf ownerFunc2 Is ValleRo.RenleRo.Pos Then
+                        If TypeOf funcOwner Is ValleRo.RenleRo.Pos Then
                             linkedProcCode = _session.DbhFunction.GetLinkedFuncProcedureCode(True, CInt(OwnerFuncCode), procName)
                         Else
                             linkedProcCode = _session.DbhFunction.GetLinkedFuncProcedureCode(False, CInt(OwnerFuncCode), procName)
