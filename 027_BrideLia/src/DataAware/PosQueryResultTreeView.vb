@@ -165,10 +165,10 @@ Public Class PosQueryResultTreeView
     End Function
 
     Private Function GetMoreNodesExistsObject(ByVal lastReturnedIndex As Integer) As MoreNodesExists
-        Dim tmp = New MoreNodesExists(_session.UIText.GetuniversalText("More", "More..."))
-        tmp.Tip = _session.UIText.GetMessageText("MoreTip", "Click to get more items.")
-        tmp.LastReturnedIndex = lastReturnedIndex
-        Return tmp
+        Dim moreNode = New MoreNodesExists(_session.UIText.GetuniversalText("More", "More..."))
+        moreNode.Tip = _session.UIText.GetMessageText("MoreTip", "Click to get more items.")
+        moreNode.LastReturnedIndex = lastReturnedIndex
+        Return moreNode
     End Function
 
 #Region "Public interface towards the user"
