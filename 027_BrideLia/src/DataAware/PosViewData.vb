@@ -146,18 +146,18 @@ Public NotInheritable Class PosViewData
     End Function
 
     Public Overrides Function AddAllowed() As Boolean
-        Dim tmp As Boolean
+        Dim allowed As Boolean
 
         ' Any exception from the item limit check or the rights lookup is treated as not allowed
         ' instead of being raised.
         Try
             Me.Session.TestItemCountLimits(TargetTypes.Position)
-            tmp = _session.ActionAllowed(ActionCodes.POSITION_ADD)
+            allowed = _session.ActionAllowed(ActionCodes.POSITION_ADD)
         Catch ex As Exception
-            tmp = False
+            allowed = False
         End Try
 
-        Return tmp
+        Return allowed
     End Function
 
     Public Overrides Function DeleteAllowed() As Boolean
