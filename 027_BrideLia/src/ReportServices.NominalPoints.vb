@@ -29,9 +29,9 @@ Partial Public Class ReportServices
     Private Function GetNominalPoints(TableName As String, getInputPoints As Boolean, dbReader As IDataReader, Optional slope As Double = 0) As ArrayList
         Dim point As New Value
         Dim pts As New ArrayList
-        Dim tmp1, tmp2 As String
-        tmp1 = ""
-        tmp2 = ""
+        Dim nominalValues, remarks As String
+        nominalValues = ""
+        remarks = ""
         Dim procStepCode As Integer
         ' Default rounding; only tables whose name contains "Calibration." override it from their
         ' ROUNDAWAYFROMZERO column.
@@ -74,13 +74,13 @@ Partial Public Class ReportServices
                                 If Not IsDBNull(dbReader("POINTVALUE")) AndAlso Not IsDBNull(dbReader("POINTRESOLUTION")) Then
                                     point = New Value(CDbl(dbReader("POINTVALUE")),bRoundAwayFromZero)
                                     point.Resolution = CInt(dbReader("POINTRESOLUTION"))
-                                    tmp1 &= point.ToString() & "; "
+                                    nominalValues &= point.ToString() & "; "
                                     ' A null remark still adds an empty slot so the nth remark
                                     ' matches the nth point.
                                     If Not IsDBNull(dbReader("REMARK")) Then
-                                        tmp2 &= CStr(dbReader("REMARK")) & "; "
+                                        remarks &= CStr(dbReader("REMARK")) & "; "
                                     Else
-                                        tmp2 &= "; "
+                                        remarks &= "; "
                                     End If
                                 End If
                             Loop While dbReader.Read AndAlso Not IsDBNull(dbReader("PROCCODE")) AndAlso CInt(dbReader("PROCCODE")) = procStepCode
@@ -108,7 +108,7 @@ Partial Public Class ReportServices
                                         point = New Value(range0 + slope * TrFunction.PowN2(CDbl(dbReader("POINTVALUE")) - _rangelow, iOutFuncType),bRoundAwayFromZero)
                                     End If
                                     point.Resolution = CInt(dbReader("POINTRESOLUTION"))
-                                    tmp1 &= point.ToString() & "; "
+                                    nominalValues &= point.ToString() & "; "
                                 End If
                             Loop While dbReader.Read AndAlso Not IsDBNull(dbReader("PROCCODE")) AndAlso CInt(dbReader("PROCCODE")) = procStepCode
                         ElseIf Not getInputPoints AndAlso (Not IsDBNull(dbReader("OUTPUTPOINTS"))) AndAlso CBool(dbReader("OUTPUTPOINTS")) Then
@@ -116,7 +116,7 @@ Partial Public Class ReportServices
                                 If Not IsDBNull(dbReader("POINTVALUE")) AndAlso Not IsDBNull(dbReader("POINTRESOLUTION")) Then
                                     point = New Value(CDbl(dbReader("POINTVALUE")),bRoundAwayFromZero)
                                     point.Resolution = CInt(dbReader("POINTRESOLUTION"))
-                                    tmp1 &= point.ToString() & "; "
+                                    nominalValues &= point.ToString() & "; "
                                 End If
                             Loop While dbReader.Read AndAlso Not IsDBNull(dbReader("PROCCODE")) AndAlso CInt(dbReader("PROCCODE")) = procStepCode
                         ElseIf getInputPoints AndAlso (Not IsDBNull(dbReader("OUTPUTPOINTS"))) AndAlso CBool(dbReader("OUTPUTPOINTS")) Then
@@ -131,11 +131,11 @@ Partial Public Class ReportServices
                                     point = New Value(CDbl(dbReader("POINTVALUE")),bRoundAwayFromZero)
                                     point = New Value(range0 + slope * TrFunction.Pow2N(CDbl(dbReader("POINTVALUE")) - _rangelow, iOutFuncType),bRoundAwayFromZero)
                                     point.Resolution = CInt(dbReader("POINTRESOLUTION"))
-                                    tmp1 &= point.ToString() & "; "
+                                    nominalValues &= point.ToString() & "; "
                                     If Not IsDBNull(dbReader("REMARK")) Then
-                                        tmp2 &= CStr(dbReader("REMARK")) & "; "
+                                        remarks &= CStr(dbReader("REMARK")) & "; "
                                     Else
-                                        tmp2 &= "; "
+                                        remarks &= "; "
                                     End If
                                 End If
                             Loop While dbReader.Read AndAlso Not IsDBNull(dbReader("PROCCODE")) AndAlso CInt(dbReader("PROCCODE")) = procStepCode
@@ -163,11 +163,11 @@ Partial Public Class ReportServices
                                     ' Digits are capped at those of the stored point, so scaling
                                     ' cannot add precision.
                                     lv.SignificantNumbers = Math.Min(iSigNumbers, lv.SignificantNumbers)
-                                    tmp1 &= lv.ToString() & "; "
+                                    nominalValues &= lv.ToString() & "; "
                                     If Not IsDBNull(dbReader("REMARK")) Then
-                                        tmp2 &= CStr(dbReader("REMARK")) & "; "
+                                        remarks &= CStr(dbReader("REMARK")) & "; "
                                     Else
-                                        tmp2 &= "; "
+                                        remarks &= "; "
                                     End If
                                 End If
                             Loop While dbReader.Read AndAlso Not IsDBNull(dbReader("PROCCODE")) AndAlso CInt(dbReader("PROCCODE")) = procStepCode
@@ -205,7 +205,7 @@ Partial Public Class ReportServices
                                         point = New Value(RangeLow + tmpspan * TrFunction.PowN2(CDbl(dbReader("POINTVALUE")), iOutFuncType),bRoundAwayFromZero)
                                     End If
                                     point.Resolution = lv.Resolution
-                                    tmp1 &= point.ToString() & "; "
+                                    nominalValues &= point.ToString() & "; "
                                 End If
                             Loop While dbReader.Read AndAlso Not IsDBNull(dbReader("PROCCODE")) AndAlso CInt(dbReader("PROCCODE")) = procStepCode
                         ElseIf Not getInputPoints AndAlso (Not IsDBNull(dbReader("OUTPUTPOINTS"))) AndAlso CBool(dbReader("OUTPUTPOINTS")) Then
@@ -225,7 +225,7 @@ Partial Public Class ReportServices
                                     Dim iSigNumbers As Integer = lv.SignificantNumbers
                                     lv = New Value(RangeLow, bRoundAwayFromZero) + New Value(tmpspan, bRoundAwayFromZero) * lv
                                     lv.SignificantNumbers = Math.Min(iSigNumbers, lv.SignificantNumbers)
-                                    tmp1 &= lv.ToString() & "; "
+                                    nominalValues &= lv.ToString() & "; "
                                 End If
                             Loop While dbReader.Read AndAlso Not IsDBNull(dbReader("PROCCODE")) AndAlso CInt(dbReader("PROCCODE")) = procStepCode
                         ElseIf getInputPoints AndAlso (Not IsDBNull(dbReader("OUTPUTPOINTS"))) AndAlso CBool(dbReader("OUTPUTPOINTS")) Then
@@ -254,11 +254,11 @@ Partial Public Class ReportServices
                                     Dim lv2 As Value = New Value(CDbl(dbReader("POINTVALUE")),bRoundAwayFromZero)
                                     lv2 = New Value(RangeLow + tmpspan * TrFunction.Pow2N(CDbl(dbReader("POINTVALUE")), iOutFuncType),bRoundAwayFromZero)
                                     lv2.Resolution = lv.Resolution
-                                    tmp1 &= lv2.ToString() & "; "
+                                    nominalValues &= lv2.ToString() & "; "
                                     If Not IsDBNull(dbReader("REMARK")) Then
-                                        tmp2 &= CStr(dbReader("REMARK")) & "; "
+                                        remarks &= CStr(dbReader("REMARK")) & "; "
                                     Else
-                                        tmp2 &= "; "
+                                        remarks &= "; "
                                     End If
                                 End If
                             Loop While dbReader.Read AndAlso Not IsDBNull(dbReader("PROCCODE")) AndAlso CInt(dbReader("PROCCODE")) = procStepCode
@@ -266,40 +266,40 @@ Partial Public Class ReportServices
                     End If
                     ' Drops the last separator: "1.5; 2.5; " becomes "1.5; 2.5 ", keeping one
                     ' trailing space.
-                    If tmp1 <> String.Empty AndAlso tmp1.TrimEnd().EndsWith(";") Then
-                        tmp1 = tmp1.Substring(0, tmp1.TrimEnd().Length - 1) & " "
+                    If nominalValues <> String.Empty AndAlso nominalValues.TrimEnd().EndsWith(";") Then
+                        nominalValues = nominalValues.Substring(0, nominalValues.TrimEnd().Length - 1) & " "
                     End If
-                    If tmp2 <> String.Empty AndAlso tmp2.TrimEnd().EndsWith(";") Then
-                        tmp2 = tmp2.Substring(0, tmp2.TrimEnd().Length - 1) & " "
+                    If remarks <> String.Empty AndAlso remarks.TrimEnd().EndsWith(";") Then
+                        remarks = remarks.Substring(0, remarks.TrimEnd().Length - 1) & " "
                     End If
                     If getInputPoints Then
                         ' Only the main values and remarks carry data; the eccentricity,
                         ' repeatability and minimum weight entries are always added empty.
-                        Dim nv As BxData.RecordObj = New bme(TableName, "NOMINALINPUTVALUES", tmp1.GetType(), tmp1, 1)
+                        Dim nv As BxData.RecordObj = New bme(TableName, "NOMINALINPUTVALUES", nominalValues.GetType(), nominalValues, 1)
                         pts.Add(nv)
-                        nv = New bme(TableName, "NOMINALECCENTRICITYINPUTVALUES", tmp1.GetType(), "", 1)
+                        nv = New bme(TableName, "NOMINALECCENTRICITYINPUTVALUES", nominalValues.GetType(), "", 1)
                         pts.Add(nv)
-                        nv = New bme(TableName, "NOMINALREPEATABILITYINPUTVALUES", tmp1.GetType(), "", 1)
+                        nv = New bme(TableName, "NOMINALREPEATABILITYINPUTVALUES", nominalValues.GetType(), "", 1)
                         pts.Add(nv)
-                        nv = New bme(TableName, "NOMINALMINWEIGHTINPUTVALUES", tmp1.GetType(), "", 1)
+                        nv = New bme(TableName, "NOMINALMINWEIGHTINPUTVALUES", nominalValues.GetType(), "", 1)
                         pts.Add(nv)
-                        nv = New bme(TableName, "NOMINALREMARKS", tmp2.GetType(), tmp2, 1)
+                        nv = New bme(TableName, "NOMINALREMARKS", remarks.GetType(), remarks, 1)
                         pts.Add(nv)
-                        nv = New bme(TableName, "NOMINALECCENTRICITYREMARKS", tmp2.GetType(), "", 1)
+                        nv = New bme(TableName, "NOMINALECCENTRICITYREMARKS", remarks.GetType(), "", 1)
                         pts.Add(nv)
-                        nv = New bme(TableName, "NOMINALREPEATABILITYREMARKS", tmp2.GetType(), "", 1)
+                        nv = New bme(TableName, "NOMINALREPEATABILITYREMARKS", remarks.GetType(), "", 1)
                         pts.Add(nv)
-                        nv = New bme(TableName, "NOMINALMINWEIGHTREMARKS", tmp2.GetType(), "", 1)
+                        nv = New bme(TableName, "NOMINALMINWEIGHTREMARKS", remarks.GetType(), "", 1)
                         pts.Add(nv)
                     Else
                         ' Output mode adds no remark entries; the output branches collect none.
-                        Dim nv As bme = New bme(TableName, "NOMINALOUTPUTVALUES", tmp1.GetType(), tmp1, 1)
+                        Dim nv As bme = New bme(TableName, "NOMINALOUTPUTVALUES", nominalValues.GetType(), nominalValues, 1)
                         pts.Add(nv)
-                        nv = New bme(TableName, "NOMINALECCENTRICITYOUTPUTVALUES", tmp1.GetType(), "", 1)
+                        nv = New bme(TableName, "NOMINALECCENTRICITYOUTPUTVALUES", nominalValues.GetType(), "", 1)
                         pts.Add(nv)
-                        nv = New bme(TableName, "NOMINALREPEATABILITYOUTPUTVALUES", tmp1.GetType(), "", 1)
+                        nv = New bme(TableName, "NOMINALREPEATABILITYOUTPUTVALUES", nominalValues.GetType(), "", 1)
                         pts.Add(nv)
-                        nv = New bme(TableName, "NOMINALMINWEIGHTOUTPUTVALUES", tmp1.GetType(), "", 1)
+                        nv = New bme(TableName, "NOMINALMINWEIGHTOUTPUTVALUES", nominalValues.GetType(), "", 1)
                         pts.Add(nv)
                     End If
                 Else
@@ -307,30 +307,30 @@ Partial Public Class ReportServices
                     If getInputPoints Then
                         ' Same entries with every value empty, so callers get the same field set
                         ' whether or not rows exist.
-                        Dim nv As bme = New bme(TableName, "NOMINALINPUTVALUES", tmp1.GetType(), "", 1)
+                        Dim nv As bme = New bme(TableName, "NOMINALINPUTVALUES", nominalValues.GetType(), "", 1)
                         pts.Add(nv)
-                        nv = New bme(TableName, "NOMINALECCENTRICITYINPUTVALUES", tmp1.GetType(), "", 1)
+                        nv = New bme(TableName, "NOMINALECCENTRICITYINPUTVALUES", nominalValues.GetType(), "", 1)
                         pts.Add(nv)
-                        nv = New bme(TableName, "NOMINALREPEATABILITYINPUTVALUES", tmp1.GetType(), "", 1)
+                        nv = New bme(TableName, "NOMINALREPEATABILITYINPUTVALUES", nominalValues.GetType(), "", 1)
                         pts.Add(nv)
-                        nv = New bme(TableName, "NOMINALMINWEIGHTINPUTVALUES", tmp1.GetType(), "", 1)
+                        nv = New bme(TableName, "NOMINALMINWEIGHTINPUTVALUES", nominalValues.GetType(), "", 1)
                         pts.Add(nv)
-                        nv = New bme(TableName, "NOMINALREMARKS", tmp2.GetType(), "", 1)
+                        nv = New bme(TableName, "NOMINALREMARKS", remarks.GetType(), "", 1)
                         pts.Add(nv)
-                        nv = New bme(TableName, "NOMINALECCENTRICITYREMARKS", tmp2.GetType(), "", 1)
+                        nv = New bme(TableName, "NOMINALECCENTRICITYREMARKS", remarks.GetType(), "", 1)
                         pts.Add(nv)
-                        nv = New bme(TableName, "NOMINALREPEATABILITYREMARKS", tmp2.GetType(), "", 1)
+                        nv = New bme(TableName, "NOMINALREPEATABILITYREMARKS", remarks.GetType(), "", 1)
                         pts.Add(nv)
-                        nv = New bme(TableName, "NOMINALMINWEIGHTREMARKS", tmp2.GetType(), "", 1)
+                        nv = New bme(TableName, "NOMINALMINWEIGHTREMARKS", remarks.GetType(), "", 1)
                         pts.Add(nv)
                     Else
-                        Dim nv As bme = New bme(TableName, "NOMINALOUTPUTVALUES", tmp1.GetType(), "", 1)
+                        Dim nv As bme = New bme(TableName, "NOMINALOUTPUTVALUES", nominalValues.GetType(), "", 1)
                         pts.Add(nv)
-                        nv = New bme(TableName, "NOMINALECCENTRICITYOUTPUTVALUES", tmp1.GetType(), "", 1)
+                        nv = New bme(TableName, "NOMINALECCENTRICITYOUTPUTVALUES", nominalValues.GetType(), "", 1)
                         pts.Add(nv)
-                        nv = New bme(TableName, "NOMINALREPEATABILITYOUTPUTVALUES", tmp1.GetType(), "", 1)
+                        nv = New bme(TableName, "NOMINALREPEATABILITYOUTPUTVALUES", nominalValues.GetType(), "", 1)
                         pts.Add(nv)
-                        nv = New bme(TableName, "NOMINALMINWEIGHTOUTPUTVALUES", tmp1.GetType(), "", 1)
+                        nv = New bme(TableName, "NOMINALMINWEIGHTOUTPUTVALUES", nominalValues.GetType(), "", 1)
                         pts.Add(nv)
                     End If
                 End If
