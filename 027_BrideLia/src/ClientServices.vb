@@ -20,9 +20,7 @@ Public Class ClientServices
     Private disposed As Boolean = False
 
     Public Function GetAvailableDatabases() As ValleRo.ConnectionList
-        Dim connList As ValleRo.ConnectionList = LoadConnectionList()
-
-        Return connList
+        Return LoadConnectionList()
     End Function
 
     Private Function LoadConnectionList() As ValleRo.ConnectionList
@@ -46,9 +44,7 @@ Public Class ClientServices
 
             Return connList
         Catch
-            Dim connList As ValleRo.ConnectionList = New ValleRo.ConnectionList()
-
-            Return connList
+            Return New ValleRo.ConnectionList()
         End Try
     End Function
 
