@@ -113,10 +113,8 @@ Namespace DataAware
                     returnArray(maxc) = Me.GetMoreNodesExistsObject(maxc)
                     Return returnArray
                 Else
-                    Dim iDBI As ValleRo.RenleRo.Base()
                     ' Every result must be a Dev, otherwise ToArray throws InvalidCastException.
-                    iDBI = CType(_resultList.ToArray(GetType(ValleRo.RenleRo.Dev)), ValleRo.RenleRo.Dev())
-                    Return iDBI
+                    Return CType(_resultList.ToArray(GetType(ValleRo.RenleRo.Dev)), ValleRo.RenleRo.Dev())
                 End If
 
             ElseIf TypeOf parent Is ValleRo.RenleRo.Dev Then
