@@ -109,9 +109,7 @@ Partial Public Class ReportLayout
 
     Public Function GetUnderlyingPosition(ByVal path As String) As Integer Implements ValleRo.IReportLayoutServices.GetUnderlyingPosition
         Dim dbhReport As New FensaVik.DbhReport(_session, _session.UIText)
-        GetUnderlyingPosition = dbhReport.getUnderlyingPosition(path)
-
-        Return GetUnderlyingPosition
+        Return dbhReport.getUnderlyingPosition(path)
 
     End Function
 
