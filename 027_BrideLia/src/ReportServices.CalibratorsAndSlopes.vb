@@ -131,10 +131,9 @@ Partial Public Class ReportServices
             ' Only the connection is assigned here; no transaction is set on this command.
             Me.cmdGetExportLayoutSettings.Connection = dataConnection.DbConnection
             Me.cmdGetExportLayoutSettings.Parameters("REPORTTYPECODE").Value = repeatTypeCode
-            Dim dataReader As OleDbDataReader = Me.cmdGetExportLayoutSettings.ExecuteReader(CommandBehavior.SingleResult)
             ' The reader is returned open. The caller must close it, since it holds the connection
             ' busy.
-            Return dataReader
+            Return Me.cmdGetExportLayoutSettings.ExecuteReader(CommandBehavior.SingleResult)
         Catch
             ' Any failure yields Nothing, so callers must check for it before reading.
             Return Nothing
