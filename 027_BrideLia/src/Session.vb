@@ -486,9 +486,7 @@ Partial Public MustInherit Class Session
 
             Dim l = stop_ - start
             ' Ticks are 100 ns each, so 2,500,000 ticks are 250 ms.
-            Dim ms As Integer = CInt(l / 10000)
-
-            Return ms
+            Return CInt(l / 10000)
 
         Catch
             ' 999999 is returned for any failure, so the caller can tell it apart from a
