@@ -484,9 +484,9 @@ Partial Public MustInherit Class Session
 
             Dim stop_ = DateTime.Now.TimeOfDay.Ticks
 
-            Dim l = stop_ - start
+            Dim elapsedTicks = stop_ - start
             ' Ticks are 100 ns each, so 2,500,000 ticks are 250 ms.
-            Return CInt(l / 10000)
+            Return CInt(elapsedTicks / 10000)
 
         Catch
             ' 999999 is returned for any failure, so the caller can tell it apart from a
