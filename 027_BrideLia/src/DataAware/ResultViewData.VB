@@ -104,8 +104,8 @@ Public NotInheritable Class ResultViewData
 
         Return _session.ActionAllowed(ActionCodes.CALIBRATION_EDIT) AndAlso
         Not ResultObj Is Nothing AndAlso
-        CType(_ownerFuncCode, Integer) <> CType(0, Integer) AndAlso
-        CType(_ownerFuncCode, Integer) <> CType(Int32.MinValue, Integer) AndAlso
+        CType(_ownerFuncCode, Integer) <> 0 AndAlso
+        CType(_ownerFuncCode, Integer) <> Int32.MinValue AndAlso
         FensaVik.DbhGeneral.IsNotCheckedOutForOtherUser("FUNC", CType(_ownerFuncCode, Int32), Me.Session.User.UserID, Me.Session) AndAlso
         Not ResultObj.ResultLockedStatus = ValleRo.RenleRo.ResultLockedStatus.LOCKED
 
@@ -115,8 +115,8 @@ Public NotInheritable Class ResultViewData
 
         Return _session.ActionAllowed(ActionCodes.CALIBRATION_DELETE) AndAlso
                Not ResultObj Is Nothing AndAlso
-               CType(_ownerFuncCode, Integer) <> CType(0, Integer) AndAlso
-               CType(_ownerFuncCode, Integer) <> CType(Int32.MinValue, Integer) AndAlso
+               CType(_ownerFuncCode, Integer) <> 0 AndAlso
+               CType(_ownerFuncCode, Integer) <> Int32.MinValue AndAlso
                FensaVik.DbhGeneral.IsNotCheckedOutForOtherUser("FUNC", CType(_ownerFuncCode, Int32), Me.Session.User.UserID, Me.Session) AndAlso
                Not ResultObj.ResultLockedStatus = ValleRo.RenleRo.ResultLockedStatus.LOCKED
 
