@@ -63,7 +63,7 @@ Namespace DataAware
 
             ' This sets the return value early. The steps below still run, and none of them
             ' changes it.
-            Login = CInt(res)
+            Login = res
 
             ' The DAL handlers copy the user identity so their audit rows and results carry it.
             ' After a failed login _User is Nothing and the handlers keep their previous values.
