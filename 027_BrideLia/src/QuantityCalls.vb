@@ -29,7 +29,7 @@ Public Class QuantityCalls
     If quantityCode <> 0 Then strSQLbuilder.Append(" WHERE ISNEWEST = 1 AND REMOVED = 0 AND (QUANTITYCODE = " + CType(quantityCode, String) + ")")
     ' Units of -14 are sorted by name only. Other quantities are sorted by REFERUNITCODE
     ' descending first, then by name.
-    If quantityCode = -14 Then
+    If quantityCode = ValtaRa.Constants.Quantities.VALUE Then
       strSQLbuilder.Append(" ORDER BY UNITNAME")
     Else
       strSQLbuilder.Append(" ORDER BY REFERUNITCODE DESC, UNITNAME")
