@@ -345,7 +345,7 @@ Public Class CalibratorServices
         End If
 
         'Check user privilege to set the calibrator place
-        If Not CType(dataConnection, Session).ActionAllowed(-3502) Then Exit Sub
+        If Not CType(dataConnection, Session).ActionAllowed(ActionCodes.CALIBRATORS_MODULES_ADD) Then Exit Sub
 
         separateDbConnection.Open()
         ' Declared outside the Try so that the outer Catch can reach it. It stays Nothing if
