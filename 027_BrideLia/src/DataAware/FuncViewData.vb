@@ -167,16 +167,16 @@ Namespace DataAware
             If FuncTemplate Then
                 ' Templates need their own action right. The procedure actions below do not grant
                 ' access to templates.
-                If Not _session.ActionAllowed(-2160) Then
+                If Not _session.ActionAllowed(ActionCodes.FUNCTION_TEMPLATE_MAINTAIN) Then
                     Throw New BxAccessDeniedException(_session.UIText)
                 End If
             Else
                 ' And evaluates all four checks. Access is denied only when the user has none of
                 ' the four actions.
-                If Not _session.ActionAllowed(-7300) And _
-                   Not _session.ActionAllowed(-6400) And _
-                   Not _session.ActionAllowed(-7400) And _
-                   Not _session.ActionAllowed(-6500) Then
+                If Not _session.ActionAllowed(ActionCodes.FUNCTION_VIEW) And _
+                   Not _session.ActionAllowed(ActionCodes.FUNCTION_EDIT) And _
+                   Not _session.ActionAllowed(ActionCodes.FUNCTION_ADD) And _
+                   Not _session.ActionAllowed(ActionCodes.FUNCTION_DELETE) Then
                     Throw New BxAccessDeniedException(_session.UIText)
                 End If
             End If
@@ -271,7 +271,7 @@ Namespace DataAware
         ''' <value></value>
         ''' <remarks></remarks>
         Public Overrides Function EditAllowed() As Boolean
-            Return _session.ActionAllowed(-6400) AndAlso FuncObj IsNot Nothing AndAlso _
+            Return _session.ActionAllowed(ActionCodes.FUNCTION_EDIT) AndAlso FuncObj IsNot Nothing AndAlso _
                DbhGeneral.IsNotCheckedOutForOtherUser("FUNC", FuncObj.FuncCode, Me.Session.User.UserID, Me.Session)
         End Function
 
@@ -290,7 +290,7 @@ Namespace DataAware
                 ' Any exception, including one raised by the item count test above, makes adding
                 ' not allowed rather than propagating. Or is safe here because the right-hand side
                 ' guards FuncObj itself.
-                Return _session.ActionAllowed(-7400) AndAlso (FuncObj Is Nothing _
+                Return _session.ActionAllowed(ActionCodes.FUNCTION_ADD) AndAlso (FuncObj Is Nothing _
                     Or (FuncObj IsNot Nothing AndAlso _
                         DbhGeneral.IsNotCheckedOutForOtherUser("FUNC", FuncObj.FuncCode, Me.Session.User.UserID, Me.Session)))
             Catch ex As Exception
@@ -304,7 +304,7 @@ Namespace DataAware
         ''' <value></value>
         ''' <remarks></remarks>
         Public Overrides Function DeleteAllowed() As Boolean
-            Return _session.ActionAllowed(-6500) AndAlso FuncObj IsNot Nothing AndAlso _
+            Return _session.ActionAllowed(ActionCodes.FUNCTION_DELETE) AndAlso FuncObj IsNot Nothing AndAlso _
               DbhGeneral.IsNotCheckedOutForOtherUser("FUNC", FuncObj.FuncCode, Me.Session.User.UserID, Me.Session)
         End Function
 
