@@ -68,7 +68,7 @@ Namespace DataAware
         ''' Only the edit permission is overridden here, using the same action code as UserViewData.
         ''' </summary>
         Public Overrides Function EditAllowed() As Boolean
-            Return _session.ActionAllowed(-2300)
+            Return _session.ActionAllowed(ActionCodes.USER_AND_USER_GROUP_MAINTAIN)
         End Function
 
         Protected Overrides Sub ExecuteQuery(ByVal currentState As DataFormBase.States)
