@@ -64,15 +64,15 @@ Namespace DataAware
 
         Public Overrides Function EditAllowed() As Boolean
             ' Edit, add and delete all depend on the same action code.
-            Return _session.ActionAllowed(-2300)
+            Return _session.ActionAllowed(ActionCodes.USER_AND_USER_GROUP_MAINTAIN)
         End Function
 
         Public Overrides Function AddAllowed() As Boolean
-            Return _session.ActionAllowed(-2300)
+            Return _session.ActionAllowed(ActionCodes.USER_AND_USER_GROUP_MAINTAIN)
         End Function
 
         Public Overrides Function DeleteAllowed() As Boolean
-            Return _session.ActionAllowed(-2300)
+            Return _session.ActionAllowed(ActionCodes.USER_AND_USER_GROUP_MAINTAIN)
         End Function
 
 #Region "Methods for the Audit Trail"
