@@ -42,18 +42,18 @@ Public Class PicListsList : Inherits ListBase
         MyBase.GetObjects()
 
         Dim objects As New ArrayList()
-        If _session.ActionAllowed(-2030) Then
+        If _session.ActionAllowed(ActionCodes.CALIBRATOR_HIEARCHY_EDIT) Then
             objects.Add(New ListObj(GetListName(Lists.CALIBHIER), 0))
         End If
 
         ' In ELVILIXLight mode, process connection and process medium are left out whatever the user's
         ' rights.
         If Not _ELVILIXLight Then
-            If _session.ActionAllowed(-2060) Then
+            If _session.ActionAllowed(ActionCodes.PROCESS_CONNECTION_EDIT) Then
                 objects.Add(New ListObj(GetListName(Lists.PCONNECT), 2))
             End If
 
-            If _session.ActionAllowed(-2050) Then
+            If _session.ActionAllowed(ActionCodes.PROCESS_MEDIUM_EDIT) Then
                 objects.Add(New ListObj(GetListName(Lists.PMEDIUM), 1))
             End If
 
@@ -62,13 +62,13 @@ Public Class PicListsList : Inherits ListBase
         ' Signature status and audit trail description lists also need the change management
         ' option. `And` does not short-circuit, so the module options are read even when the right
         ' is denied.
-        If _session.ActionAllowed(-2010) And _session.GetSAMModuleOptions().OptionChangeManagement Then
+        If _session.ActionAllowed(ActionCodes.SIGNATURE_STATUS_EDIT) And _session.GetSAMModuleOptions().OptionChangeManagement Then
             objects.Add(New ListObj(GetListName(Lists.SIGNSTATUS), 3))
         End If
-        If _session.ActionAllowed(-2005) And _session.GetSAMModuleOptions().OptionChangeManagement Then
+        If _session.ActionAllowed(ActionCodes.LOGDESCTEMPLATE_EDIT) And _session.GetSAMModuleOptions().OptionChangeManagement Then
             objects.Add(New ListObj(GetListName(Lists.LOGDESCTEMPLATE), 4))
         End If
-        If _session.ActionAllowed(-2080) Then
+        If _session.ActionAllowed(ActionCodes.MEASUNIT_EDIT) Then
             objects.Add(New ListObj(GetListName(Lists.MEASUNIT), 5))
         End If
         ' The result is typed as ListObj(). It is empty when no right is granted.
