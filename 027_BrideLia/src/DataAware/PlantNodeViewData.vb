@@ -99,7 +99,7 @@ Public NotInheritable Class PlantNodeViewData : Inherits DataFormBase : Implemen
         End If
 
         ' Opening a node needs at least one of these four rights. The type check runs first.
-        If (Not _session.ActionAllowed(-2041)) And (Not _session.ActionAllowed(-2040)) And (Not _session.ActionAllowed(-2042)) And (Not _session.ActionAllowed(-2043)) Then
+        If (Not _session.ActionAllowed(ActionCodes.PLANT_STRUCTURE_VIEW)) And (Not _session.ActionAllowed(ActionCodes.PLANT_STRUCTURE_EDIT)) And (Not _session.ActionAllowed(ActionCodes.PLANT_STRUCTURE_ADD)) And (Not _session.ActionAllowed(ActionCodes.PLANT_STRUCTURE_DELETE)) Then
             Throw New BxAccessDeniedException(_session.UIText)
         End If
 
@@ -107,7 +107,7 @@ Public NotInheritable Class PlantNodeViewData : Inherits DataFormBase : Implemen
 
     Public Overrides Function EditAllowed() As Boolean
         ' Editing also needs a loaded PlantItem.
-        If _session.ActionAllowed(-2040) AndAlso (Me.PlantItem IsNot Nothing) Then
+        If _session.ActionAllowed(ActionCodes.PLANT_STRUCTURE_EDIT) AndAlso (Me.PlantItem IsNot Nothing) Then
             Return True
         End If
         Return False
@@ -115,20 +115,20 @@ Public NotInheritable Class PlantNodeViewData : Inherits DataFormBase : Implemen
 
 
     Public Overrides Function AddAllowed() As Boolean
-        Return _session.ActionAllowed(-2042)
+        Return _session.ActionAllowed(ActionCodes.PLANT_STRUCTURE_ADD)
     End Function 'AddAllowed
 
     Public Overrides Function DeleteAllowed() As Boolean
-        Return _session.ActionAllowed(-2043)
+        Return _session.ActionAllowed(ActionCodes.PLANT_STRUCTURE_DELETE)
     End Function 'DeleteAllowed
 
     Public Function IsAccessibilityViewAllowed() As Boolean
         ' In the light version the accessibility view stays hidden, whatever the right.
-        Return (_session.ActionAllowed(-11300) AndAlso Not _session.GetSAMModuleOptions().OptionLightVersion)
+        Return (_session.ActionAllowed(ActionCodes.ACCESSIBILITY_VIEW) AndAlso Not _session.GetSAMModuleOptions().OptionLightVersion)
     End Function
 
     Public Function IsAccessibilityEditAllowed() As Boolean
-        Return _session.ActionAllowed(-11310)
+        Return _session.ActionAllowed(ActionCodes.ACCESSIBILITY_EDIT)
     End Function
 
     Public Property PlantItem() As PlantItem
