@@ -626,17 +626,17 @@ Public NotInheritable Class ManufacturViewData
   ''' Edit, add and delete share one rule: either action -2190 or LINK_OBJECT grants all three.
   ''' </summary>
   Public Overrides Function EditAllowed() As Boolean
-    Return (Me._session.ActionAllowed(-2190) Or _
+    Return (Me._session.ActionAllowed(ActionCodes.CALIBRATOR_MODULE_MODEL_EDIT) Or _
              Me._session.ActionAllowed(ActionCodes.DEVICE_MODEL_EDIT))
   End Function
 
   Public Overrides Function AddAllowed() As Boolean
-    Return (Me._session.ActionAllowed(-2190) Or _
+    Return (Me._session.ActionAllowed(ActionCodes.CALIBRATOR_MODULE_MODEL_EDIT) Or _
              Me._session.ActionAllowed(ActionCodes.DEVICE_MODEL_EDIT))
   End Function
 
   Public Overrides Function DeleteAllowed() As Boolean
-    Return (Me._session.ActionAllowed(-2190) Or _
+    Return (Me._session.ActionAllowed(ActionCodes.CALIBRATOR_MODULE_MODEL_EDIT) Or _
              Me._session.ActionAllowed(ActionCodes.DEVICE_MODEL_EDIT))
   End Function
 
@@ -820,7 +820,7 @@ Public NotInheritable Class ModelViewData
         ' The manufacturer list allows new entries with LINK_OBJECT, and the process connection
         ' list with action -2060.
         Me._ManufacturerList.AddNewAllowed = Me._session.ActionAllowed(ActionCodes.DEVICE_MODEL_EDIT)
-        Me._ProcessConnectionList.AddNewAllowed = Me._session.ActionAllowed(-2060)
+        Me._ProcessConnectionList.AddNewAllowed = Me._session.ActionAllowed(ActionCodes.PROCESS_CONNECTION_EDIT)
       End If
     End Set
   End Property
