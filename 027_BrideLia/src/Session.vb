@@ -983,7 +983,7 @@ Partial Public MustInherit Class Session
     Protected Overridable Sub OnCommitTransaction()
         ' Handlers receive the Boolean result of the permission check as sender, not the
         ' session.
-        RaiseEvent TransactionCommitted(ActionAllowed(-2005), EventArgs.Empty)
+        RaiseEvent TransactionCommitted(ActionAllowed(BxConst.ActionCodes.ActionModTransFunc), EventArgs.Empty)
     End Sub
 
     Public Sub RollbackTransaction() Implements IDataConnection.RollbackTransaction
