@@ -496,7 +496,7 @@ Public Class AppHandler
         If Not design Then
             ' Design mode is gated by ReportDesign. Normal printing is gated by a separate action
             ' code.
-            allowed = Talbedex.ActionAllowed(-10400)
+            allowed = Talbedex.ActionAllowed(BrideLia.ActionCodes.PRINTING_LABELS)
         Else
             allowed = Talbedex.ActionAllowed(IDO.ReportDesign)
         End If
@@ -540,7 +540,7 @@ Public Class AppHandler
     End Sub
 
     Public Sub ObjectPrintLabel(ByVal printObj As CarrierNode) Implements QualeRia.AppComp.IActionHandler.ObjectPrintLabel
-        If Talbedex.ActionAllowed(-10400) Then
+        If Talbedex.ActionAllowed(BrideLia.ActionCodes.PRINTING_LABELS) Then
             ' Unlike the toggle, this path creates the window without TestLogin and always in
             ' non-design mode.
             If _frmPrintLabel Is Nothing Then
@@ -891,7 +891,7 @@ Public Class AppHandler
     Public Sub TogglePrintReportWindow(ByVal toolBarButton As ToolBarButton, Optional ByVal design As Boolean = False)
         Dim allowed As Boolean = False
         If Not design Then
-            allowed = Talbedex.ActionAllowed(-10200)
+            allowed = Talbedex.ActionAllowed(BrideLia.ActionCodes.PRINTING_REPORTS)
         Else
             allowed = Talbedex.ActionAllowed(IDO.ReportDesign)
         End If
@@ -930,7 +930,7 @@ Public Class AppHandler
     End Sub
 
     Public Sub ObjectPrintReport(ByVal printObj As CarrierNode) Implements QualeRia.AppComp.IActionHandler.ObjectPrintReport
-        If Talbedex.ActionAllowed(-10200) Then
+        If Talbedex.ActionAllowed(BrideLia.ActionCodes.PRINTING_REPORTS) Then
             If _frmPrintReport Is Nothing Then
                 CreateFrmPrintReport(False)
                 _frmPrintReport.MdiParent = frmMDI
@@ -1369,7 +1369,7 @@ Public Class AppHandler
         ' The wait cursor covers only the dialog's construction and row selection; it is reset
         ' before the modal dialog shows.
         frmMDI.Cursor = Cursors.WaitCursor
-        Dim auditTrailDialog As New LanviDor.frmAuditTrail(Talbedex.Session.AuditTrailServices, CType(Talbedex.Session, Session).ActionAllowed(IDO.AuditTrailWrite), id, CType(Talbedex.Session, Session).ActionAllowed(-10430), CType(Talbedex.Session, Session).ActionAllowed(IDO.ReportDesign), Talbedex.Session, Talbedex.AppSettings)
+        Dim auditTrailDialog As New LanviDor.frmAuditTrail(Talbedex.Session.AuditTrailServices, CType(Talbedex.Session, Session).ActionAllowed(IDO.AuditTrailWrite), id, CType(Talbedex.Session, Session).ActionAllowed(BrideLia.ActionCodes.PRINTING_AUDIT_TRAIL), CType(Talbedex.Session, Session).ActionAllowed(IDO.ReportDesign), Talbedex.Session, Talbedex.AppSettings)
         auditTrailDialog.StartPosition = FormStartPosition.CenterParent
         auditTrailDialog.setSelectedRow(id)
         frmMDI.Cursor = Cursors.Default
