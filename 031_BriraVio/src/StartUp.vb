@@ -100,7 +100,7 @@ Friend NotInheritable Class StartUp
 
 			splash.TopMost = True 'just to stress this on task switch will be again on front on bringing up processes, dialogs, etc.
 			' Date.MinValue means no review date is set. Or evaluates both permission checks.
-			If Talbedex.Session.AppSettings.AuditTrail.Enabled AndAlso Not Talbedex.Session.AppSettings.AuditTrail.ReviewDueDate.Equals(Date.MinValue) AndAlso Today >= Talbedex.Session.AppSettings.AuditTrail.ReviewDueDate AndAlso (Talbedex.Session.ActionAllowed(-540) Or Talbedex.Session.ActionAllowed(-541)) Then
+			If Talbedex.Session.AppSettings.AuditTrail.Enabled AndAlso Not Talbedex.Session.AppSettings.AuditTrail.ReviewDueDate.Equals(Date.MinValue) AndAlso Today >= Talbedex.Session.AppSettings.AuditTrail.ReviewDueDate AndAlso (Talbedex.Session.ActionAllowed(BrideLia.ActionCodes.AUDIT_TRAIL_VIEW) Or Talbedex.Session.ActionAllowed(BrideLia.ActionCodes.AUDIT_TRAIL_EDIT)) Then
 				Dim ShowAuditDialog As Boolean
 				If Talbedex.Session.AppSettings.AuditTrail.ReviewNotice Then
 					Dim Header As String = LangMan.GetuniversalText("Audit_trail_review", "Audit Trail Review")
@@ -116,8 +116,8 @@ Friend NotInheritable Class StartUp
 				End If
 				If ShowAuditDialog Then
 					f.Cursor = Cursors.WaitCursor
-					Dim AuditFrm As New frmAuditTrail(Talbedex.Session.AuditTrailServices, Talbedex.Session.ActionAllowed(-541), 0,
-										  Talbedex.Session.ActionAllowed(-10430), Talbedex.Session.ActionAllowed(-10410), Talbedex.Session, Talbedex.AppSettings)
+					Dim AuditFrm As New frmAuditTrail(Talbedex.Session.AuditTrailServices, Talbedex.Session.ActionAllowed(BrideLia.ActionCodes.AUDIT_TRAIL_EDIT), 0,
+										  Talbedex.Session.ActionAllowed(BrideLia.ActionCodes.PRINTING_AUDIT_TRAIL), Talbedex.Session.ActionAllowed(BrideLia.ActionCodes.DOCUMENT_LAYOUT_DESIGN), Talbedex.Session, Talbedex.AppSettings)
 					AuditFrm.StartPosition = FormStartPosition.CenterParent
 					f.Cursor = Cursors.Default
 					AuditFrm.ShowDialog()
