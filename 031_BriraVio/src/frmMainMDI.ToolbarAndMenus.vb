@@ -102,32 +102,32 @@ Partial Public Class frmMainMDI
     End Sub
 
     Private Sub mnuDatabase_Popup(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuDatabase.Popup
-        mnuDBDeviceManufacturers.Enabled = Session.ActionAllowed(-2180)
-        mnuDBCalibrators.Enabled = Session.ActionAllowed(-3501)
+        mnuDBDeviceManufacturers.Enabled = Session.ActionAllowed(BrideLia.ActionCodes.DEVICE_MODEL_EDIT)
+        mnuDBCalibrators.Enabled = Session.ActionAllowed(BrideLia.ActionCodes.CALIBRATORS_MODULES_VIEW)
         ' This set of list privileges must match the one checked in mnuDBLists_Click, or the item
         ' is enabled but refuses to open.
-        mnuDBLists.Enabled = Session.ActionAllowed(-2030) _
-                           Or Session.ActionAllowed(-2060) _
-                           Or Session.ActionAllowed(-2050) _
-                           Or Session.ActionAllowed(-2005) _
-                           Or Session.ActionAllowed(-2010) _
-                           Or Session.ActionAllowed(-2080)
+        mnuDBLists.Enabled = Session.ActionAllowed(BrideLia.ActionCodes.CALIBRATOR_HIEARCHY_EDIT) _
+                           Or Session.ActionAllowed(BrideLia.ActionCodes.PROCESS_CONNECTION_EDIT) _
+                           Or Session.ActionAllowed(BrideLia.ActionCodes.PROCESS_MEDIUM_EDIT) _
+                           Or Session.ActionAllowed(BrideLia.ActionCodes.LOGDESCTEMPLATE_EDIT) _
+                           Or Session.ActionAllowed(BrideLia.ActionCodes.SIGNATURE_STATUS_EDIT) _
+                           Or Session.ActionAllowed(BrideLia.ActionCodes.MEASUNIT_EDIT)
         mnuDBWizard.Enabled = Not UserInterfaceEditLock
-        mnuFuncTemplate.Enabled = Session.ActionAllowed(-2160)
+        mnuFuncTemplate.Enabled = Session.ActionAllowed(BrideLia.ActionCodes.FUNCTION_TEMPLATE_MAINTAIN)
     End Sub
 
     Private Sub mnuView_Popup(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuView.Popup
-        mnuViewDeviceSets.Enabled = Session.ActionAllowed(-8000)
-        mnuViewPositionSets.Enabled = Session.ActionAllowed(-8000)
+        mnuViewDeviceSets.Enabled = Session.ActionAllowed(BrideLia.ActionCodes.SET_MAINTAIN)
+        mnuViewPositionSets.Enabled = Session.ActionAllowed(BrideLia.ActionCodes.SET_MAINTAIN)
         mnuViewProperties.Enabled = Not UserInterfaceEditLock
         ' History trend needs the runtime flag, the module option and the privilege all at once.
-        mnuViewHistoryTrend.Enabled = _HistoryTrendEnabled AndAlso Session.GetSAMModuleOptions.OptionHistoryTrend AndAlso Session.ActionAllowed(-11200)
+        mnuViewHistoryTrend.Enabled = _HistoryTrendEnabled AndAlso Session.GetSAMModuleOptions.OptionHistoryTrend AndAlso Session.ActionAllowed(BrideLia.ActionCodes.HISTORY_TREND_VIEW)
     End Sub
 
     Private Sub mnuDBDeviceManufacturers_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuDBDeviceManufacturers.Click
         ' The privilege is checked again on click, because the Popup handler only greys the item
         ' out.
-        If Talbedex.ActionAllowed(-2180) Then
+        If Talbedex.ActionAllowed(BrideLia.ActionCodes.DEVICE_MODEL_EDIT) Then
             Dim frmManModel As frmManufModels
             Try
                 Cursor.Current = Cursors.WaitCursor
@@ -143,7 +143,7 @@ Partial Public Class frmMainMDI
     End Sub
 
     Private Sub mnuDBCalibrators_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuDBCalibrators.Click
-        If Talbedex.ActionAllowed(-3501) Then
+        If Talbedex.ActionAllowed(BrideLia.ActionCodes.CALIBRATORS_MODULES_VIEW) Then
             Dim frmCal As frmCalibrators
             Try
                 Cursor.Current = Cursors.WaitCursor
@@ -159,12 +159,12 @@ Partial Public Class frmMainMDI
     End Sub
 
     Private Sub mnuDBLists_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuDBLists.Click
-        If Session.ActionAllowed(-2030) _
-        Or Session.ActionAllowed(-2060) _
-        Or Session.ActionAllowed(-2050) _
-        Or Session.ActionAllowed(-2005) _
-        Or Session.ActionAllowed(-2010) _
-        Or Session.ActionAllowed(-2080) Then
+        If Session.ActionAllowed(BrideLia.ActionCodes.CALIBRATOR_HIEARCHY_EDIT) _
+        Or Session.ActionAllowed(BrideLia.ActionCodes.PROCESS_CONNECTION_EDIT) _
+        Or Session.ActionAllowed(BrideLia.ActionCodes.PROCESS_MEDIUM_EDIT) _
+        Or Session.ActionAllowed(BrideLia.ActionCodes.LOGDESCTEMPLATE_EDIT) _
+        Or Session.ActionAllowed(BrideLia.ActionCodes.SIGNATURE_STATUS_EDIT) _
+        Or Session.ActionAllowed(BrideLia.ActionCodes.MEASUNIT_EDIT) Then
             Dim frmMenu As New frmPickLists(ilsObjects)
             frmMenu.ShowDialog(Me)
             frmMenu.Dispose()
@@ -174,19 +174,19 @@ Partial Public Class frmMainMDI
     End Sub
 
     Private Sub mnuTools_Popup(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuTools.Popup
-        mnuToolsAuditTrail.Enabled = Session.ActionAllowed(-540) Or Session.ActionAllowed(-541)
-        mnuToolsOptions.Enabled = Session.ActionAllowed(-1020) Or Session.ActionAllowed(-1030) _
-                               Or Session.ActionAllowed(-1000) Or Session.ActionAllowed(-1040) _
-                               Or Session.ActionAllowed(-1010) Or Session.ActionAllowed(-1050) _
-                               Or Session.ActionAllowed(-1055) Or Session.ActionAllowed(-1060) _
-                               Or Session.ActionAllowed(-1070)
-        mnuToolsUI.Enabled = Session.ActionAllowed(-10500)
+        mnuToolsAuditTrail.Enabled = Session.ActionAllowed(BrideLia.ActionCodes.AUDIT_TRAIL_VIEW) Or Session.ActionAllowed(BrideLia.ActionCodes.AUDIT_TRAIL_EDIT)
+        mnuToolsOptions.Enabled = Session.ActionAllowed(BrideLia.ActionCodes.OPTION_EDIT_CALIBRATION) Or Session.ActionAllowed(BrideLia.ActionCodes.OPTION_EDIT_CALIBRATION_DUE_LIST) _
+                               Or Session.ActionAllowed(BrideLia.ActionCodes.OPTION_EDIT_CERTIFICATE_NUMBER) Or Session.ActionAllowed(BrideLia.ActionCodes.OPTION_EDIT_CHANGE_MANAGEMENT) _
+                               Or Session.ActionAllowed(BrideLia.ActionCodes.OPTION_EDIT_ID_GENERATION) Or Session.ActionAllowed(BrideLia.ActionCodes.OPTION_EDIT_SECURITY) _
+                               Or Session.ActionAllowed(BrideLia.ActionCodes.OPTION_EDIT_MOBILE_SECURITY) Or Session.ActionAllowed(BrideLia.ActionCodes.OPTION_EDIT_GENERAL_SETTINGS) _
+                               Or Session.ActionAllowed(BrideLia.ActionCodes.OPTION_EDIT_LDAP_SETTINGS)
+        mnuToolsUI.Enabled = Session.ActionAllowed(BrideLia.ActionCodes.TEXT_EDITING)
     End Sub
 
     Private Sub mnuToolsSecurity_Popup(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuToolsSecurity.Popup
         Dim samOptions As TOptions
 
-        mnuSecurityUsers.Enabled = Session.ActionAllowed(-2300)
+        mnuSecurityUsers.Enabled = Session.ActionAllowed(BrideLia.ActionCodes.USER_AND_USER_GROUP_MAINTAIN)
         ' With LDAP authentication the password is not changed here, so the item is hidden rather
         ' than disabled.
         mnuSecurityChangePassword.Visible = Not Session.AppSettings.LDAP.UseLDAPAuthentication AndAlso Session.AppSettings.UserSecurity.Password
@@ -211,7 +211,7 @@ Partial Public Class frmMainMDI
         End If
     End Sub
     Private Sub mnuUIEdit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuUIEdit.Click
-        If _samOptions.OptionConfigurableUI AndAlso Talbedex.ActionAllowed(-10500) Then
+        If _samOptions.OptionConfigurableUI AndAlso Talbedex.ActionAllowed(BrideLia.ActionCodes.TEXT_EDITING) Then
             Dim iDiCfg As System.Collections.IDictionary = ConfigurationManager.GetSection("UserInterfaceTexts")
 
             ' Only the exact value "false" after trimming selects the server copy; any other value
@@ -233,7 +233,7 @@ Partial Public Class frmMainMDI
     End Sub
 
     Private Sub mnuUISave_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuUISave.Click
-        If _samOptions.OptionConfigurableUI AndAlso Talbedex.ActionAllowed(-10500) Then
+        If _samOptions.OptionConfigurableUI AndAlso Talbedex.ActionAllowed(BrideLia.ActionCodes.TEXT_EDITING) Then
             Dim oDiApp As System.Collections.IDictionary
             Session.TestLogin()
             ' Edit mode ends before the local file is copied back, using the same UseLocal rule as
@@ -277,7 +277,7 @@ Partial Public Class frmMainMDI
         mnuToolsExternals.MenuItems.Clear()
 
         For Each obj In Session.AppSettings.ExternalLinks.FileList
-            If Session.ActionAllowed(-530) Then
+            If Session.ActionAllowed(BrideLia.ActionCodes.EXTERNAL_LINK_EDIT) Then
                 ' The caption "&n path" gives the accelerator keys 1, 2, ...; sParseExtFileName
                 ' depends on this first space to recover the path.
                 mnuToolsExternals.MenuItems.Add("&" & iCnt.ToString() & " " & obj.ToString, _
@@ -298,7 +298,7 @@ Partial Public Class frmMainMDI
         Next
 
         ' Adding a link needs the same privilege as deleting one.
-        If Session.ActionAllowed(-530) Then
+        If Session.ActionAllowed(BrideLia.ActionCodes.EXTERNAL_LINK_EDIT) Then
             mnuitem = New MenuItem(GetFormText("frmMainMDI", "mnuExtNew", "&New...", LangMan.ReturnTextTypes.Text), AddressOf mnuExtNew_Click)
             mnuToolsExternals.MenuItems.Add(mnuitem)
         End If
@@ -394,7 +394,7 @@ Partial Public Class frmMainMDI
 
     Private Sub mnuCalOnline_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuCalOnline.Click
         ' Connects to the calibrator that is online now, as the calibrator database's Detect does.
-        If Talbedex.ActionAllowed(-3501) Then
+        If Talbedex.ActionAllowed(BrideLia.ActionCodes.CALIBRATORS_MODULES_VIEW) Then
             Dim detect As New CalteRix.frmCalDetect(Session.InstrumentServices, Session.GetCalibratorServices, Session.GetSAMModuleOptions)
             detect.ShowDialog(Me)
             detect.Dispose()
@@ -408,8 +408,8 @@ Partial Public Class frmMainMDI
         Dim dlg_opt As frmOptions
         Session.TestLogin()
         ' This privilege list must stay the same as the one in mnuTools_Popup.
-        If (Session.ActionAllowed(-1020) Or Session.ActionAllowed(-1030) Or Session.ActionAllowed(-1000) Or Session.ActionAllowed(-1040) _
-            Or Session.ActionAllowed(-1010) Or Session.ActionAllowed(-1050) Or Session.ActionAllowed(-1055) Or Session.ActionAllowed(-1060) Or Session.ActionAllowed(-1070)) Then
+        If (Session.ActionAllowed(BrideLia.ActionCodes.OPTION_EDIT_CALIBRATION) Or Session.ActionAllowed(BrideLia.ActionCodes.OPTION_EDIT_CALIBRATION_DUE_LIST) Or Session.ActionAllowed(BrideLia.ActionCodes.OPTION_EDIT_CERTIFICATE_NUMBER) Or Session.ActionAllowed(BrideLia.ActionCodes.OPTION_EDIT_CHANGE_MANAGEMENT) _
+            Or Session.ActionAllowed(BrideLia.ActionCodes.OPTION_EDIT_ID_GENERATION) Or Session.ActionAllowed(BrideLia.ActionCodes.OPTION_EDIT_SECURITY) Or Session.ActionAllowed(BrideLia.ActionCodes.OPTION_EDIT_MOBILE_SECURITY) Or Session.ActionAllowed(BrideLia.ActionCodes.OPTION_EDIT_GENERAL_SETTINGS) Or Session.ActionAllowed(BrideLia.ActionCodes.OPTION_EDIT_LDAP_SETTINGS)) Then
             ' The plant level is kept so the position tree is reset only when the dialog changed
             ' it.
             originalPlantLevel = Session.AppSettings.GeneralSettings.PlantLevelNumber
@@ -432,64 +432,64 @@ Partial Public Class frmMainMDI
     Private Sub mnuDocument_Popup(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuDocument.Popup
         ' Design privilege -10410 alone is enough to open each document submenu, even without the
         ' print privilege.
-        mnuDocumentCertificates.Enabled = Session.ActionAllowed(-10000) Or Session.ActionAllowed(-10410)
-        mnuDocumentReports.Enabled = Session.ActionAllowed(-10200) Or Session.ActionAllowed(-10410)
-        mnuDocumentLabels.Enabled = Session.ActionAllowed(-10400) Or Session.ActionAllowed(-10410)
-        mnuDocumentHistoryTrend.Enabled = _samOptions.OptionHistoryTrend AndAlso (Session.ActionAllowed(-10420) Or Session.ActionAllowed(-10410))
+        mnuDocumentCertificates.Enabled = Session.ActionAllowed(BrideLia.ActionCodes.PRINTING_CALIBRATION_CERTIFICATE) Or Session.ActionAllowed(BrideLia.ActionCodes.DOCUMENT_LAYOUT_DESIGN)
+        mnuDocumentReports.Enabled = Session.ActionAllowed(BrideLia.ActionCodes.PRINTING_REPORTS) Or Session.ActionAllowed(BrideLia.ActionCodes.DOCUMENT_LAYOUT_DESIGN)
+        mnuDocumentLabels.Enabled = Session.ActionAllowed(BrideLia.ActionCodes.PRINTING_LABELS) Or Session.ActionAllowed(BrideLia.ActionCodes.DOCUMENT_LAYOUT_DESIGN)
+        mnuDocumentHistoryTrend.Enabled = _samOptions.OptionHistoryTrend AndAlso (Session.ActionAllowed(BrideLia.ActionCodes.PRINTING_HISTORY_TREND) Or Session.ActionAllowed(BrideLia.ActionCodes.DOCUMENT_LAYOUT_DESIGN))
     End Sub
 
     Private Sub PrintMenu_Popup(ByVal sender As Object, ByVal e As System.EventArgs) Handles PrintMenu.Popup
         ' The toolbar print menu, unlike the Document menu, does not open on the design privilege.
-        mnuPrintCertificates.Enabled = Session.ActionAllowed(-10000)
-        mnuPrintReports.Enabled = Session.ActionAllowed(-10200)
-        mnuPrintLabels.Enabled = Session.ActionAllowed(-10400)
-        mnuPrintHistoryTrend.Enabled = _samOptions.OptionHistoryTrend AndAlso Session.ActionAllowed(-10420)
+        mnuPrintCertificates.Enabled = Session.ActionAllowed(BrideLia.ActionCodes.PRINTING_CALIBRATION_CERTIFICATE)
+        mnuPrintReports.Enabled = Session.ActionAllowed(BrideLia.ActionCodes.PRINTING_REPORTS)
+        mnuPrintLabels.Enabled = Session.ActionAllowed(BrideLia.ActionCodes.PRINTING_LABELS)
+        mnuPrintHistoryTrend.Enabled = _samOptions.OptionHistoryTrend AndAlso Session.ActionAllowed(BrideLia.ActionCodes.PRINTING_HISTORY_TREND)
     End Sub
 
     Private Sub mnuDocumentCertificates_Popup(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuDocumentCertificates.Popup
-        mnuCertificateDesign.Enabled = _samOptions.OptionReportDesign AndAlso Session.ActionAllowed(-10410)
-        mnuCertificatePrint.Enabled = Session.ActionAllowed(-10000)
+        mnuCertificateDesign.Enabled = _samOptions.OptionReportDesign AndAlso Session.ActionAllowed(BrideLia.ActionCodes.DOCUMENT_LAYOUT_DESIGN)
+        mnuCertificatePrint.Enabled = Session.ActionAllowed(BrideLia.ActionCodes.PRINTING_CALIBRATION_CERTIFICATE)
     End Sub
 
     Private Sub mnuDocumentReports_Popup(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuDocumentReports.Popup
-        mnuReportDesign.Enabled = _samOptions.OptionReportDesign AndAlso Session.ActionAllowed(-10410)
-        mnuReportPrint.Enabled = Session.ActionAllowed(-10200)
+        mnuReportDesign.Enabled = _samOptions.OptionReportDesign AndAlso Session.ActionAllowed(BrideLia.ActionCodes.DOCUMENT_LAYOUT_DESIGN)
+        mnuReportPrint.Enabled = Session.ActionAllowed(BrideLia.ActionCodes.PRINTING_REPORTS)
     End Sub
 
     Private Sub mnuDocumentLabels_Popup(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuDocumentLabels.Popup
-        mnuLabelDesign.Enabled = _samOptions.OptionReportDesign AndAlso Session.ActionAllowed(-10410)
-        mnuLabelPrint.Enabled = Session.ActionAllowed(-10400)
+        mnuLabelDesign.Enabled = _samOptions.OptionReportDesign AndAlso Session.ActionAllowed(BrideLia.ActionCodes.DOCUMENT_LAYOUT_DESIGN)
+        mnuLabelPrint.Enabled = Session.ActionAllowed(BrideLia.ActionCodes.PRINTING_LABELS)
     End Sub
 
     Private Sub mnuDocumentHistoryTrend_Popup(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuDocumentHistoryTrend.Popup
-        mnuHistoryTrendDesign.Enabled = _samOptions.OptionReportDesign AndAlso _samOptions.OptionHistoryTrend AndAlso Session.ActionAllowed(-10410)
-        mnuHistoryTrendPrint.Enabled = _samOptions.OptionHistoryTrend AndAlso Session.ActionAllowed(-10420)
+        mnuHistoryTrendDesign.Enabled = _samOptions.OptionReportDesign AndAlso _samOptions.OptionHistoryTrend AndAlso Session.ActionAllowed(BrideLia.ActionCodes.DOCUMENT_LAYOUT_DESIGN)
+        mnuHistoryTrendPrint.Enabled = _samOptions.OptionHistoryTrend AndAlso Session.ActionAllowed(BrideLia.ActionCodes.PRINTING_HISTORY_TREND)
     End Sub
 
     Private Sub mnuCalibrator_Popup(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuCalibrator.Popup
         ' These rules must match CalibratorMenu_Popup, which enables the same commands on the
         ' toolbar menu.
-        mnuCalibrationSend.Enabled = Session.ActionAllowed(-8400)
-        mnuCalibrationReceive.Enabled = Session.ActionAllowed(-8500)
-        mnuCalibrationManualEntry.Enabled = _ManualEntryEnabled And Session.ActionAllowed(-8600)
+        mnuCalibrationSend.Enabled = Session.ActionAllowed(BrideLia.ActionCodes.SEND_TO_CALIBRATOR)
+        mnuCalibrationReceive.Enabled = Session.ActionAllowed(BrideLia.ActionCodes.RECEIVE_FROM_CALIBRATOR)
+        mnuCalibrationManualEntry.Enabled = _ManualEntryEnabled And Session.ActionAllowed(BrideLia.ActionCodes.MANUAL_CALIBRATION_DATA_ENTRY)
     End Sub
 
     Private Sub CalibratorMenu_Popup(ByVal sender As Object, ByVal e As System.EventArgs) Handles CalibratorMenu.Popup
-        mnuCalSend.Enabled = Session.ActionAllowed(-8400)
-        mnuCalReceive.Enabled = Session.ActionAllowed(-8500)
-        mnuCalManualEntry.Enabled = _ManualEntryEnabled And Session.ActionAllowed(-8600)
+        mnuCalSend.Enabled = Session.ActionAllowed(BrideLia.ActionCodes.SEND_TO_CALIBRATOR)
+        mnuCalReceive.Enabled = Session.ActionAllowed(BrideLia.ActionCodes.RECEIVE_FROM_CALIBRATOR)
+        mnuCalManualEntry.Enabled = _ManualEntryEnabled And Session.ActionAllowed(BrideLia.ActionCodes.MANUAL_CALIBRATION_DATA_ENTRY)
     End Sub
 
     Private Sub mnuToolsAuditTrail_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuToolsAuditTrail.Click
         Dim dlg_ats As frmAuditTrail
 
         ' Without either audit trail privilege this returns quietly, with no message.
-        If Not (Talbedex.ActionAllowed(-540) OrElse Talbedex.ActionAllowed(-541)) Then Return
+        If Not (Talbedex.ActionAllowed(BrideLia.ActionCodes.AUDIT_TRAIL_VIEW) OrElse Talbedex.ActionAllowed(BrideLia.ActionCodes.AUDIT_TRAIL_EDIT)) Then Return
 
         Cursor = Cursors.WaitCursor
         ' -541 is passed as a separate flag, so -540 alone still opens the window but without what
         ' that flag allows.
-        dlg_ats = New frmAuditTrail(Talbedex.Session.AuditTrailServices, Session.ActionAllowed(-541), 0, Session.ActionAllowed(-10430), Session.ActionAllowed(-10410), Session, Talbedex.AppSettings)
+        dlg_ats = New frmAuditTrail(Talbedex.Session.AuditTrailServices, Session.ActionAllowed(BrideLia.ActionCodes.AUDIT_TRAIL_EDIT), 0, Session.ActionAllowed(BrideLia.ActionCodes.PRINTING_AUDIT_TRAIL), Session.ActionAllowed(BrideLia.ActionCodes.DOCUMENT_LAYOUT_DESIGN), Session, Talbedex.AppSettings)
         dlg_ats.StartPosition = FormStartPosition.CenterParent
         Cursor = Cursors.Default
 
