@@ -28,7 +28,7 @@ Partial Public Class frmMainMDI
 	Protected Overrides Sub OnClosing(ByVal e As System.ComponentModel.CancelEventArgs)
 		If LangMan.IsEditMode Then
 			If LangMan.IsChanged Then
-				If QualeRia.Talbedex.ActionAllowed(-10500) Then
+				If QualeRia.Talbedex.ActionAllowed(BrideLia.ActionCodes.TEXT_EDITING) Then
 					Dim strCaption As String = LangMan.GetuniversalText("save_changes", "Save changes")
 					Dim strMessage As String = LangMan.GetDialogText("save_uitext_changes", "You have edited user interface texts. Do you want to save the changes?")
 
@@ -77,8 +77,8 @@ Partial Public Class frmMainMDI
 		tbutCalibrator.Enabled = Not UserInterfaceEditLock
 
 		' The set buttons need both action -8000 and no edit lock.
-		tbutPosSets.Enabled = Session.ActionAllowed(-8000) And Not UserInterfaceEditLock
-		tbutDevSets.Enabled = Session.ActionAllowed(-8000) And Not UserInterfaceEditLock
+		tbutPosSets.Enabled = Session.ActionAllowed(BrideLia.ActionCodes.SET_MAINTAIN) And Not UserInterfaceEditLock
+		tbutDevSets.Enabled = Session.ActionAllowed(BrideLia.ActionCodes.SET_MAINTAIN) And Not UserInterfaceEditLock
 
 		tbutPrint.Enabled = Not UserInterfaceEditLock
 		mnuDocument.Enabled = Not UserInterfaceEditLock
@@ -89,8 +89,8 @@ Partial Public Class frmMainMDI
 
 		' Import and export depend only on action -10415. mnuFile, their parent, is still disabled
 		' by the edit lock.
-		mnuFileImport.Enabled = Session.ActionAllowed(-10415)
-		mnuFileExport.Enabled = Session.ActionAllowed(-10415)
+		mnuFileImport.Enabled = Session.ActionAllowed(BrideLia.ActionCodes.DOCUMENT_LAYOUT_IMPORT_EXPORT)
+		mnuFileExport.Enabled = Session.ActionAllowed(BrideLia.ActionCodes.DOCUMENT_LAYOUT_IMPORT_EXPORT)
 
 		'Only ShowAuditTrail menu in suitable situations (MU and/or PD variant).
 		_samOptions = Session.GetSAMModuleOptions()
@@ -274,7 +274,7 @@ Partial Public Class frmMainMDI
 	End Sub
 
 	Private Sub mnuSecurityUsers_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuSecurityUsers.Click
-		If Talbedex.ActionAllowed(-2300) Then
+		If Talbedex.ActionAllowed(BrideLia.ActionCodes.USER_AND_USER_GROUP_MAINTAIN) Then
 			Dim dialogFrmUsers As frmUsers = New frmUsers(ilsObjects, Session.GetSAMModuleOptions)
 			Dim result As DialogResult = dialogFrmUsers.ShowDialog(Me)
 			dialogFrmUsers.Dispose()
@@ -424,7 +424,7 @@ Partial Public Class frmMainMDI
 	End Sub
 
 	Private Sub mnuFuncTemplate_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuFuncTemplate.Click
-		If Talbedex.ActionAllowed(-2160) Then
+		If Talbedex.ActionAllowed(BrideLia.ActionCodes.FUNCTION_TEMPLATE_MAINTAIN) Then
 			Try
 				Cursor.Current = Cursors.WaitCursor
 				Dim dialogFuncTemplate As frmFuncTemplate = New frmFuncTemplate(ilsObjects)
