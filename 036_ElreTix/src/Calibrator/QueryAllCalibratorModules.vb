@@ -15,7 +15,7 @@ Namespace Calibrator
         ''' This constant hash matches Equals, which compares type only, so every instance is equal.
         ''' </summary>
         Public Overrides Function GetHashCode() As Integer
-            Return 0
+            Return DefaultQueries.ALL
         End Function
 
         ''' <summary>
