@@ -16,7 +16,7 @@ Namespace Calibrator
         ''' class is therefore equal.
         ''' </summary>
         Public Overrides Function GetHashCode() As Integer
-            Return 0
+            Return DefaultQueries.ALL
         End Function
 
         ''' <summary>
