@@ -52,7 +52,7 @@ Namespace Calibrator
         ''' count as equal.
         ''' </summary>
         Public Overrides Function GetHashCode() As Integer
-            Return 3
+            Return DefaultQueries.DUEWITHIN
         End Function
 
         Protected Overrides Function GetWhereClause() As String
