@@ -30,7 +30,7 @@ Namespace Calibrator
         ''' count as equal.
         ''' </summary>
         Public Overrides Function GetHashCode() As Integer
-            Return 2
+            Return DefaultQueries.DUEFOR
         End Function
 
         ''' <summary>
