@@ -50,7 +50,7 @@ Namespace Calibrator
         Public Overrides Function GetHashCode() As Integer
             ' This constant hash matches the type-only Equals, so instances with different ranges
             ' count as equal.
-            Return 3
+            Return DefaultQueries.DUEWITHIN
         End Function
 
         ''' <summary>
