@@ -14,7 +14,7 @@ Namespace Device
         ''' query classes in this file use 0 to 3.
         ''' </summary>
         Public Overrides Function GetHashCode() As Integer
-            Return 0
+            Return DefaultQueries.ALL
         End Function
         ''' <summary>
         ''' When bAsAnd is True, the condition is appended to an existing WHERE clause. Otherwise it
@@ -51,7 +51,7 @@ Namespace Device
             Tip = uiText.GetUniversalText("QueryFreeDevicesTip", "Query returns devices not installed in any position.")
         End Sub
         Public Overrides Function GetHashCode() As Integer
-            Return 1
+            Return DefaultQueries.FREE
         End Function
         Protected Overrides Function GetWhereClause(Optional ByVal bAsAnd As Boolean = False) As String
             Dim sSQL As New System.Text.StringBuilder
@@ -94,7 +94,7 @@ Namespace Device
             MyBase.New("!Bug!", True)
         End Sub
         Public Overrides Function GetHashCode() As Integer
-            Return 2
+            Return DefaultQueries.DUEFOR
         End Function
         Protected Overrides Function GetWhereClause(Optional ByVal bAsAnd As Boolean = False) As String
             Dim sSQL As New System.Text.StringBuilder
@@ -170,7 +170,7 @@ Namespace Device
             MyBase.New("!Bug!", True)
         End Sub
         Public Overrides Function GetHashCode() As Integer
-            Return 3
+            Return DefaultQueries.DUEWITHIN
         End Function
         ''' <summary>
         ''' Apart from the optional date bounds, this builds the same filter as QueryDevDueForCal.
