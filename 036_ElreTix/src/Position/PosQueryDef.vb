@@ -18,7 +18,7 @@ Namespace Position
         Public Overrides Function GetHashCode() As Integer
             ' The hash is fixed per class, and Equals checks only the type, so any two instances
             ' count as the same query.
-            Return 0
+            Return DefaultQueries.ALL
         End Function
 
         ''' <summary>
@@ -63,7 +63,7 @@ Namespace Position
 
         'Функция сравнения запросов
         Public Overrides Function GetHashCode() As Integer
-            Return 1
+            Return DefaultQueries.FREE
         End Function
 
         Protected Overrides Function GetWhereClause(Optional ByVal bAsAnd As Boolean = False) As String
@@ -120,7 +120,7 @@ Namespace Position
         End Sub
 
         Public Overrides Function GetHashCode() As Integer
-            Return 2
+            Return DefaultQueries.DUEFOR
         End Function
 
         Protected Overrides Function GetWhereClause(Optional ByVal bAsAnd As Boolean = False) As String
@@ -209,7 +209,7 @@ Namespace Position
         End Sub
 
         Public Overrides Function GetHashCode() As Integer
-            Return 3
+            Return DefaultQueries.DUEWITHIN
         End Function
 
         Protected Overrides Function GetWhereClause(Optional ByVal bAsAnd As Boolean = False) As String
