@@ -91,11 +91,11 @@ Public Class CalibratorQueryList
         Select Case Session.AppSettings.GeneralSettings.DefaultCalibratorQuery
             ' Only setting values 0, 2 and 3 give a query. Any other value, including 1, returns
             ' Nothing.
-            Case 0
+            Case ElreTix.DefaultQueries.ALL
                 Return New ElreTix.Calibrator.QueryAllCalibrators(_session.UIText)
-            Case 2
+            Case ElreTix.DefaultQueries.DUEFOR
                 Return New ElreTix.Calibrator.QueryDueForCalibratorCal(_session.AppSettings.GetCalibratorDueLimitDate, _session.UIText)
-            Case 3
+            Case ElreTix.DefaultQueries.DUEWITHIN
                 Return New ElreTix.Calibrator.QueryDueCalibratorWithin(_session.UIText)
             Case Else
                 Return Nothing
@@ -259,11 +259,11 @@ Public Class CalibratorModuleQueryList
 
     Public Function GetDefaultQuery() As QueryBase
         Select Case Session.AppSettings.GeneralSettings.DefaultCalibratorModuleQuery
-            Case 0
+            Case ElreTix.DefaultQueries.ALL
                 Return New ElreTix.Calibrator.QueryAllCalibratorModules(_session.UIText)
-            Case 2
+            Case ElreTix.DefaultQueries.DUEFOR
                 Return New ElreTix.Calibrator.QueryDueForModuleCal(_session.AppSettings.GetCalibratorDueLimitDate, _session.UIText)
-            Case 3
+            Case ElreTix.DefaultQueries.DUEWITHIN
                 Return New ElreTix.Calibrator.QueryDueModuleWithin(_session.UIText)
             Case Else
                 Return Nothing
