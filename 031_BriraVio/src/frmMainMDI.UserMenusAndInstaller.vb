@@ -374,19 +374,16 @@ Partial Public Class frmMainMDI
 	Private helpOwner As New Control
 
 	Private Sub mnuHelpELVILIX_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuHelpELVILIX.Click
-		Dim ctrl As Control = helpOwner
-		Help.ShowHelp(ctrl, ValleRo.Helpers.GenerateHelpFilePath(Application.StartupPath))
+		Help.ShowHelp(helpOwner, ValleRo.Helpers.GenerateHelpFilePath(Application.StartupPath))
 	End Sub
 
 	Private Sub mnuHelpIndex_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuHelpIndex.Click
-		Dim ctrl As Control = helpOwner
-		Help.ShowHelpIndex(ctrl, ValleRo.Helpers.GenerateHelpFilePath(Application.StartupPath))
+		Help.ShowHelpIndex(helpOwner, ValleRo.Helpers.GenerateHelpFilePath(Application.StartupPath))
 	End Sub
 
 	Private Sub mnuHelpSearch_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuHelpSearch.Click
-		Dim ctrl As Control = helpOwner
 		' HelpNavigator.Find with an empty keyword opens the help search page with no search term.
-		Help.ShowHelp(ctrl, ValleRo.Helpers.GenerateHelpFilePath(Application.StartupPath), HelpNavigator.Find, "")
+		Help.ShowHelp(helpOwner, ValleRo.Helpers.GenerateHelpFilePath(Application.StartupPath), HelpNavigator.Find, "")
 	End Sub
 
 	Private Sub mnuHelpAbout_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuHelpAbout.Click
