@@ -440,8 +440,7 @@ Partial Public MustInherit Class Session
 
     Public Sub OpenDataBase()
         If _connection IsNot Nothing Then
-            ' A state of 0 is ConnectionState.Closed.
-            If _connection.State <> 0 Then
+            If _connection.State <> ConnectionState.Closed Then
                 _connection.Close()
             End If
         End If
