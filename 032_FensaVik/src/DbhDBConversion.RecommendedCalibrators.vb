@@ -21,14 +21,12 @@ Partial Public Class DbhDBConversion
 		Dim sql As New StringBuilder
 
 		Try
-			' Setting Length to 0 empties the shared builder before each statement. s and the
-			' later s1 to s14 are only aliases of the same instance, so each one starts from an
-			' empty builder.
+			' Setting Length to 0 empties the shared builder before each statement, so each one
+			' starts from an empty builder.
 			sql.Length = 0
-			Dim s As StringBuilder = sql
 			' Runs on both databases before any branch-specific DDL.
-			s.Append("DELETE FROM REPORTEXCLUDE WHERE ")
-			s.Append("FIELDNAME = 'SCALEACCURACYCLASSCODE' OR FIELDNAME = 'TRANSFCODE'")
+			sql.Append("DELETE FROM REPORTEXCLUDE WHERE ")
+			sql.Append("FIELDNAME = 'SCALEACCURACYCLASSCODE' OR FIELDNAME = 'TRANSFCODE'")
 			ExecuteConversionSentence(sql.ToString, connection, transaction)
 
 			If (ValleRo.Helpers.IsOracle) Then
@@ -100,30 +98,27 @@ Partial Public Class DbhDBConversion
 				ExecuteConversionSentence(sql.ToString, connection, transaction)
 
 				sql.Length = 0
-				Dim s1 As StringBuilder = sql
-				s1.Append("CREATE TABLE RECOMMENDEDCALIBRATORS (CODE NUMBER(10), PROCEDURECODE NUMBER(10), CALIBRATORCODE NUMBER(10), CALIBRATORMODELCODE NUMBER(10), ")
-				s1.Append("CONSTRAINT PK_RECOMMENDEDCALIBRATORS PRIMARY KEY(CODE)) ")
+				sql.Append("CREATE TABLE RECOMMENDEDCALIBRATORS (CODE NUMBER(10), PROCEDURECODE NUMBER(10), CALIBRATORCODE NUMBER(10), CALIBRATORMODELCODE NUMBER(10), ")
+				sql.Append("CONSTRAINT PK_RECOMMENDEDCALIBRATORS PRIMARY KEY(CODE)) ")
 				ExecuteConversionSentence(sql.ToString(), connection, transaction)
 
 				' Oracle has no identity column here, so this sequence and the BEFORE INSERT
 				' trigger below fill RECOMMENDEDCALIBRATORS.CODE on every insert. Inserts should
 				' leave CODE out, as they must on SQL Server with IDENTITY(1,1).
 				sql.Length = 0
-				Dim s2 As StringBuilder = sql
-				s2.Append("CREATE SEQUENCE S_RECOMMENDEDCALIBRATORS INCREMENT BY 1 START WITH 1 ")
-				s2.Append("MAXVALUE 1.0E28 MINVALUE 1 NOCYCLE  ")
-				s2.Append("CACHE 20 NOORDER ")
+				sql.Append("CREATE SEQUENCE S_RECOMMENDEDCALIBRATORS INCREMENT BY 1 START WITH 1 ")
+				sql.Append("MAXVALUE 1.0E28 MINVALUE 1 NOCYCLE  ")
+				sql.Append("CACHE 20 NOORDER ")
 				ExecuteConversionSentence(sql.ToString(), connection, transaction)
 
 				sql.Length = 0
-				Dim s3 As StringBuilder = sql
-				s3.Append("CREATE TRIGGER RECOMMENDEDCALIBRATORS BEFORE ")
-				s3.Append("INSERT ON RECOMMENDEDCALIBRATORS ")
-				s3.Append("FOR EACH ROW BEGIN ")
+				sql.Append("CREATE TRIGGER RECOMMENDEDCALIBRATORS BEFORE ")
+				sql.Append("INSERT ON RECOMMENDEDCALIBRATORS ")
+				sql.Append("FOR EACH ROW BEGIN ")
 				' The trigger always overwrites :new.CODE, so any CODE value supplied on insert is
 				' replaced by the next sequence value.
-				s3.Append("select S_RECOMMENDEDCALIBRATORS.nextval into :new.CODE from dual; ")
-				s3.Append("END; ")
+				sql.Append("select S_RECOMMENDEDCALIBRATORS.nextval into :new.CODE from dual; ")
+				sql.Append("END; ")
 				ExecuteConversionSentence(sql.ToString(), connection, transaction)
 
 				ExecuteConversionSentence("ALTER TABLE CALPROCEDUREHISTORY ADD RECOMMENDEDCALIBRATORS varchar2(4000)", connection, transaction)
@@ -131,23 +126,20 @@ Partial Public Class DbhDBConversion
 				' LOOPSUPPLY gets no sequence or identity. Its codes are assigned explicitly by
 				' the seed rows further down.
 				sql.Length = 0
-				Dim s4 As StringBuilder = sql
-				s4.Append("CREATE TABLE LOOPSUPPLY (CODE NUMBER(10), VALUE varchar2(128), REMOVED NUMBER(3), ")
-				s4.Append("CONSTRAINT PK_LOOPSUPPLY PRIMARY KEY(CODE))")
+				sql.Append("CREATE TABLE LOOPSUPPLY (CODE NUMBER(10), VALUE varchar2(128), REMOVED NUMBER(3), ")
+				sql.Append("CONSTRAINT PK_LOOPSUPPLY PRIMARY KEY(CODE))")
 				ExecuteConversionSentence(sql.ToString(), connection, transaction)
 
 				' LOOPSUPPLY must already exist before this foreign key can reference it. Oracle
 				' adds the column and the constraint in one ALTER statement.
 				sql.Length = 0
-				Dim s5 As StringBuilder = sql
-				s5.Append("ALTER TABLE CALPROCEDURE  ")
-				s5.Append("ADD LOOPSUPPLYCODE NUMBER(10) ADD CONSTRAINT FK_CALPROC_LOOPSUPPLY FOREIGN KEY(LOOPSUPPLYCODE) REFERENCES LOOPSUPPLY(CODE) ")
+				sql.Append("ALTER TABLE CALPROCEDURE  ")
+				sql.Append("ADD LOOPSUPPLYCODE NUMBER(10) ADD CONSTRAINT FK_CALPROC_LOOPSUPPLY FOREIGN KEY(LOOPSUPPLYCODE) REFERENCES LOOPSUPPLY(CODE) ")
 				ExecuteConversionSentence(sql.ToString(), connection, transaction)
 
 				sql.Length = 0
-				Dim s6 As StringBuilder = sql
-				s6.Append("ALTER TABLE CALPROCEDUREHISTORY  ")
-				s6.Append("ADD LOOPSUPPLYCODE NUMBER(10) ADD CONSTRAINT FK_CALPROCHIST_LOOPSUPPLY FOREIGN KEY(LOOPSUPPLYCODE) REFERENCES LOOPSUPPLY(CODE) ")
+				sql.Append("ALTER TABLE CALPROCEDUREHISTORY  ")
+				sql.Append("ADD LOOPSUPPLYCODE NUMBER(10) ADD CONSTRAINT FK_CALPROCHIST_LOOPSUPPLY FOREIGN KEY(LOOPSUPPLYCODE) REFERENCES LOOPSUPPLY(CODE) ")
 				ExecuteConversionSentence(sql.ToString(), connection, transaction)
 
 			Else
@@ -230,15 +222,13 @@ Partial Public Class DbhDBConversion
 				ExecuteConversionSentence(sql.ToString(), connection, transaction)
 
 				sql.Length = 0
-				Dim s7 As StringBuilder = sql
-				s7.Append("ALTER TABLE CALPROCEDURE ")
-				s7.Append("ADD LOOPSUPPLYCODE int CONSTRAINT FK_CALPROC_LOOPSUPPLY FOREIGN KEY REFERENCES LOOPSUPPLY(CODE) NOT FOR REPLICATION ")
+				sql.Append("ALTER TABLE CALPROCEDURE ")
+				sql.Append("ADD LOOPSUPPLYCODE int CONSTRAINT FK_CALPROC_LOOPSUPPLY FOREIGN KEY REFERENCES LOOPSUPPLY(CODE) NOT FOR REPLICATION ")
 				ExecuteConversionSentence(sql.ToString(), connection, transaction)
 
 				sql.Length = 0
-				Dim s8 As StringBuilder = sql
-				s8.Append("ALTER TABLE CALPROCEDUREHISTORY ")
-				s8.Append("ADD LOOPSUPPLYCODE int CONSTRAINT FK_CALPROCHIST_LOOPSUPPLY FOREIGN KEY REFERENCES LOOPSUPPLY(CODE) NOT FOR REPLICATION ")
+				sql.Append("ALTER TABLE CALPROCEDUREHISTORY ")
+				sql.Append("ADD LOOPSUPPLYCODE int CONSTRAINT FK_CALPROCHIST_LOOPSUPPLY FOREIGN KEY REFERENCES LOOPSUPPLY(CODE) NOT FOR REPLICATION ")
 				ExecuteConversionSentence(sql.ToString(), connection, transaction)
 
 			End If
@@ -368,45 +358,39 @@ Partial Public Class DbhDBConversion
 			SystemCodeGenerationSetting("SENSORTYPE", False, connection, transaction)
 
 			sql.Length = 0
-			Dim s9 As StringBuilder = sql
-			s9.Append("INSERT INTO SENSORTYPE ")
-			s9.Append("(CODE, SENSORFAMILYCODE, VALUE, DESCRIPTION, REMOVED) ")
-			s9.Append("VALUES (-136, -1, '50P (391)06', 'GOST R 8.625-2006', 0)")
+			sql.Append("INSERT INTO SENSORTYPE ")
+			sql.Append("(CODE, SENSORFAMILYCODE, VALUE, DESCRIPTION, REMOVED) ")
+			sql.Append("VALUES (-136, -1, '50P (391)06', 'GOST R 8.625-2006', 0)")
 			ExecuteConversionSentence(sql.ToString, connection, transaction)
 
 			sql.Length = 0
-			Dim s10 As StringBuilder = sql
-			s10.Append("INSERT INTO SENSORTYPE ")
-			s10.Append("(CODE, SENSORFAMILYCODE, VALUE, DESCRIPTION, REMOVED) ")
-			s10.Append("VALUES (-137, -1, '100P (391)06', 'GOST R 8.625-2006', 0)")
+			sql.Append("INSERT INTO SENSORTYPE ")
+			sql.Append("(CODE, SENSORFAMILYCODE, VALUE, DESCRIPTION, REMOVED) ")
+			sql.Append("VALUES (-137, -1, '100P (391)06', 'GOST R 8.625-2006', 0)")
 			ExecuteConversionSentence(sql.ToString, connection, transaction)
 
 			sql.Length = 0
-			Dim s11 As StringBuilder = sql
-			s11.Append("INSERT INTO SENSORTYPE ")
-			s11.Append("(CODE, SENSORFAMILYCODE, VALUE, DESCRIPTION, REMOVED) ")
-			s11.Append("VALUES (-138, -1, '500P (391)06', 'GOST R 8.625-2006', 0)")
+			sql.Append("INSERT INTO SENSORTYPE ")
+			sql.Append("(CODE, SENSORFAMILYCODE, VALUE, DESCRIPTION, REMOVED) ")
+			sql.Append("VALUES (-138, -1, '500P (391)06', 'GOST R 8.625-2006', 0)")
 			ExecuteConversionSentence(sql.ToString, connection, transaction)
 
 			sql.Length = 0
-			Dim s12 As StringBuilder = sql
-			s12.Append("INSERT INTO SENSORTYPE ")
-			s12.Append("(CODE, SENSORFAMILYCODE, VALUE, DESCRIPTION, REMOVED) ")
-			s12.Append("VALUES (-139, -1, '1000P (391)06', 'GOST R 8.625-2006', 0)")
+			sql.Append("INSERT INTO SENSORTYPE ")
+			sql.Append("(CODE, SENSORFAMILYCODE, VALUE, DESCRIPTION, REMOVED) ")
+			sql.Append("VALUES (-139, -1, '1000P (391)06', 'GOST R 8.625-2006', 0)")
 			ExecuteConversionSentence(sql.ToString, connection, transaction)
 
 			sql.Length = 0
-			Dim s13 As StringBuilder = sql
-			s13.Append("INSERT INTO SENSORTYPE ")
-			s13.Append("(CODE, SENSORFAMILYCODE, VALUE, DESCRIPTION, REMOVED) ")
-			s13.Append("VALUES (-140, -1, '50M (428)06', 'GOST R 8.625-2006', 0)")
+			sql.Append("INSERT INTO SENSORTYPE ")
+			sql.Append("(CODE, SENSORFAMILYCODE, VALUE, DESCRIPTION, REMOVED) ")
+			sql.Append("VALUES (-140, -1, '50M (428)06', 'GOST R 8.625-2006', 0)")
 			ExecuteConversionSentence(sql.ToString, connection, transaction)
 
 			sql.Length = 0
-			Dim s14 As StringBuilder = sql
-			s14.Append("INSERT INTO SENSORTYPE ")
-			s14.Append("(CODE, SENSORFAMILYCODE, VALUE, DESCRIPTION, REMOVED) ")
-			s14.Append("VALUES (-141, -1, '100M (428)06', 'GOST R 8.625-2006', 0)")
+			sql.Append("INSERT INTO SENSORTYPE ")
+			sql.Append("(CODE, SENSORFAMILYCODE, VALUE, DESCRIPTION, REMOVED) ")
+			sql.Append("VALUES (-141, -1, '100M (428)06', 'GOST R 8.625-2006', 0)")
 			ExecuteConversionSentence(sql.ToString, connection, transaction)
 
 			SystemCodeGenerationSetting("SENSORTYPE", True, connection, transaction)
