@@ -288,7 +288,6 @@ Public Class DbhModel
 
 
     Public Shared Function GetIfCurrentManufacturerLinks(ByVal bRemoved As Boolean, ByVal manufacturer As Manufacturer, ByVal dataConnection As IDataConnection) As Integer
-        Dim manufLinks As Integer = 0
         Dim linkscmd As OleDbCommand = Nothing
         Dim linksstr As String = Nothing
         Dim loop_control, bit_index As Integer
@@ -328,9 +327,7 @@ Public Class DbhModel
             loop_control += 1
         Loop While loop_control <= 3
 
-        manufLinks = bit_index
-
-        Return manufLinks
+        Return bit_index
     End Function
 
     Public Shared Sub DeleteManufacturer(ByVal manufObj As Manufacturer, ByVal dataConnection As IDataConnection)
@@ -375,11 +372,9 @@ Public Class DbhModel
     End Function
 
     Public Shared Function GetIfCurrentModelLinks(ByVal model As ListObj, ByVal dataConnection As IDataConnection) As Integer
-        Dim modelLinks As Integer = 0
         Dim linkscmd As OleDbCommand = Nothing
 
 
-        modelLinks = 0
         Dim loop_control, bit_index As Integer
         bit_index = 0
         loop_control = 1
@@ -410,9 +405,7 @@ Public Class DbhModel
             loop_control += 1
         Loop While loop_control <= 2
 
-        modelLinks = bit_index
-
-        Return modelLinks
+        Return bit_index
     End Function
 
     Public Shared Sub DeleteModel(ByVal modelObj As ListObj, ByVal dataConnection As IDataConnection)
