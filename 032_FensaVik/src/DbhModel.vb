@@ -290,8 +290,8 @@ Public Class DbhModel
     Public Shared Function GetIfCurrentManufacturerLinks(ByVal bRemoved As Boolean, ByVal manufacturer As Manufacturer, ByVal dataConnection As IDataConnection) As Integer
         Dim linkscmd As OleDbCommand = Nothing
         Dim linksstr As String = Nothing
-        Dim loop_control, bit_index As Integer
-        bit_index = 0
+        Dim loop_control, linkBits As Integer
+        linkBits = 0
         loop_control = 1
 
         Do
@@ -319,7 +319,7 @@ Public Class DbhModel
                     ' Each table sets its own bit (2 to the power of loop_control): CALMODEL
                     ' gives 2, MODULEMODEL 4 and MODEL 8, so bit 1 is never set. Links in
                     ' CALMODEL and MODEL give 2 + 8 = 10.
-                    bit_index += CInt(2 ^ loop_control)
+                    linkBits += CInt(2 ^ loop_control)
                 End If
             Finally
                 linkscmd.Dispose()
@@ -327,7 +327,7 @@ Public Class DbhModel
             loop_control += 1
         Loop While loop_control <= 3
 
-        Return bit_index
+        Return linkBits
     End Function
 
     Public Shared Sub DeleteManufacturer(ByVal manufObj As Manufacturer, ByVal dataConnection As IDataConnection)
@@ -375,8 +375,8 @@ Public Class DbhModel
         Dim linkscmd As OleDbCommand = Nothing
 
 
-        Dim loop_control, bit_index As Integer
-        bit_index = 0
+        Dim loop_control, linkBits As Integer
+        linkBits = 0
         loop_control = 1
 
         Do
@@ -397,7 +397,7 @@ Public Class DbhModel
                     IsNumeric(checkvalue) AndAlso CInt(checkvalue) <> 0 Then
                     ' DEVICE sets bit 2 and POSITION sets bit 4. A device and a position link
                     ' together give 6.
-                    bit_index += CInt(2 ^ loop_control)
+                    linkBits += CInt(2 ^ loop_control)
                 End If
             Finally
                 linkscmd.Dispose()
@@ -405,7 +405,7 @@ Public Class DbhModel
             loop_control += 1
         Loop While loop_control <= 2
 
-        Return bit_index
+        Return linkBits
     End Function
 
     Public Shared Sub DeleteModel(ByVal modelObj As ListObj, ByVal dataConnection As IDataConnection)
