@@ -124,22 +124,22 @@ Public Class DbhHiddenFields
         ' Each entry is TABLENAME & "." & FIELDNAME, for example "DEVICE.STATUS". Rows where
         ' either column is empty or NULL are skipped, since DBNull converts to an empty string.
         Dim list As New ArrayList
-        Dim SqlDataReader1 As System.Data.IDataReader = Nothing
+        Dim reader As System.Data.IDataReader = Nothing
 
         ' Setup connection fields before executing command
         Me.cmdGetHiddenFields.Connection = MyBase.DataConnection.DbConnection
         Me.cmdGetHiddenFields.Transaction = MyBase.DataConnection.DbTransaction
 
         Try
-            SqlDataReader1 = Me.cmdGetHiddenFields.ExecuteReader()
-            While SqlDataReader1.Read()
-                If SqlDataReader1("TABLENAME").ToString().Length > 0 AndAlso SqlDataReader1("FIELDNAME").ToString().Length > 0 Then
-                    list.Add(SqlDataReader1("TABLENAME").ToString() & "." & SqlDataReader1("FIELDNAME").ToString())
+            reader = Me.cmdGetHiddenFields.ExecuteReader()
+            While reader.Read()
+                If reader("TABLENAME").ToString().Length > 0 AndAlso reader("FIELDNAME").ToString().Length > 0 Then
+                    list.Add(reader("TABLENAME").ToString() & "." & reader("FIELDNAME").ToString())
                 End If
             End While
         Finally
-            If SqlDataReader1 IsNot Nothing AndAlso Not SqlDataReader1.IsClosed Then
-                SqlDataReader1.Close()
+            If reader IsNot Nothing AndAlso Not reader.IsClosed Then
+                reader.Close()
             End If
         End Try
 
