@@ -631,15 +631,15 @@ Public Class DbhDevice
     '' Returns the number of functions assigned to a device
     Function GetNumberOfFunctionsForDevice(ByVal devObj As ValleRo.RenleRo.Dev) As Integer
         Dim objRetVal As Object
-        Dim sbCmd0 As New System.Text.StringBuilder
+        Dim sbCmd As New System.Text.StringBuilder
         Dim myCmd As OleDbCommand
 
-        With sbCmd0
+        With sbCmd
             .Append("SELECT COUNT(*) AS NFUNC FROM DEVICE INNER JOIN FUNC")
             .Append(" ON DEVICE.DEVCODE = FUNC.DEVCODE WHERE FUNC.DEVCODE = ")
             .Append(devObj.DevCode)
         End With
-        myCmd = New OleDbCommand(sbCmd0.ToString, DataConnection.DbConnection, DataConnection.DbTransaction)
+        myCmd = New OleDbCommand(sbCmd.ToString, DataConnection.DbConnection, DataConnection.DbTransaction)
         objRetVal = myCmd.ExecuteScalar()
         GetNumberOfFunctionsForDevice = 0
         If Not objRetVal Is Nothing AndAlso Not objRetVal Is DBNull.Value Then
@@ -652,13 +652,13 @@ Public Class DbhDevice
     ''' </summary>
     Private Sub UnLink(ByVal dev As ValleRo.RenleRo.Dev)
         Dim myCmd As System.Data.IDbCommand
-        Dim sbCmd0 As New System.Text.StringBuilder
+        Dim sbCmd As New System.Text.StringBuilder
 
-        With sbCmd0
+        With sbCmd
             .Append("DELETE FROM JOINT WHERE DEVCODE = ")
             .Append(dev.DevCode.ToString)
         End With
-        myCmd = New OleDbCommand(sbCmd0.ToString, DataConnection.DbConnection, DataConnection.DbTransaction)
+        myCmd = New OleDbCommand(sbCmd.ToString, DataConnection.DbConnection, DataConnection.DbTransaction)
         Try
             Dim out As Integer = myCmd.ExecuteNonQuery()
             Console.WriteLine("Device unlinked. Affected rows = " & out)
