@@ -798,7 +798,7 @@ Public Class DbhDevice
     Public Function GetDeviceAccessibility(ByVal devCode As Integer, ByVal User As ValleRo.RenleRo.User,
                                            ByVal bOnlySiteGroups As Boolean) As String
         Dim dbReader As System.Data.IDataReader = Nothing
-        Dim myCmd1 As System.Data.IDbCommand = Nothing
+        Dim myCmd As System.Data.IDbCommand = Nothing
         Dim sRetAccessibility As String = ""
         Dim sExpressionPrefix As String = ""
 
@@ -806,8 +806,8 @@ Public Class DbhDevice
             ' Non-supervisors asking for site groups only get a query built by DbhUser instead of
             ' the fixed command.
             If bOnlySiteGroups AndAlso Not User.Supervisor Then
-                myCmd1 = New System.Data.OleDb.OleDbCommand(DbhUser.BuildSiteAccessibilityQuery("DEVICEACCESSIBILITY", "DEVCODE", devCode, User), DataConnection.DbConnection, DataConnection.DbTransaction)
-                dbReader = myCmd1.ExecuteReader(CommandBehavior.SingleResult)
+                myCmd = New System.Data.OleDb.OleDbCommand(DbhUser.BuildSiteAccessibilityQuery("DEVICEACCESSIBILITY", "DEVCODE", devCode, User), DataConnection.DbConnection, DataConnection.DbTransaction)
+                dbReader = myCmd.ExecuteReader(CommandBehavior.SingleResult)
             Else
                 cmdGetDeviceAccessibility.Connection = DataConnection.DbConnection
                 cmdGetDeviceAccessibility.Transaction = DataConnection.DbTransaction
@@ -823,7 +823,7 @@ Public Class DbhDevice
             Return ""
         Finally
             If Not dbReader Is Nothing Then dbReader.Close()
-            If Not myCmd1 Is Nothing Then myCmd1.Dispose()
+            If Not myCmd Is Nothing Then myCmd.Dispose()
         End Try
         Return sRetAccessibility
     End Function
