@@ -378,8 +378,8 @@ Public Class DbhResult
 
                 ' The result of Read is not checked. A POSITION row must exist for pos.PosCode, or
                 ' the column reads below throw.
-                Dim reader2 As IDataReader = .ExecuteReader(CommandBehavior.SingleRow)
-                reader2.Read()
+                Dim positionReader As IDataReader = .ExecuteReader(CommandBehavior.SingleRow)
+                positionReader.Read()
 
                 Dim insertPosHistoryCmd As OleDbCommand = Me.cmdInsertPosHistory
                 With insertPosHistoryCmd
@@ -387,36 +387,36 @@ Public Class DbhResult
                     .Transaction = dataConnection.DbTransaction
 
                     .Parameters("EVENTCODE").Value = eventCode
-                    .Parameters("POSID").Value = reader2("POSID")
-                    .Parameters("ISACTIVE").Value = reader2("ISACTIVE")
-                    .Parameters("NAME").Value = reader2("NAME")
-                    .Parameters("LOCATION").Value = reader2("LOCATION")
-                    .Parameters("PRIMMODEL").Value = reader2("PRIMMODEL")
-                    .Parameters("SECNDMODEL").Value = reader2("SECNDMODEL")
-                    .Parameters("TERTMODEL").Value = reader2("TERTMODEL")
-                    .Parameters("PMEDCODE").Value = reader2("PMEDCODE")
-                    .Parameters("PCONCODE").Value = reader2("PCONCODE")
-                    .Parameters("WORKORDER").Value = reader2("WORKORDER")
+                    .Parameters("POSID").Value = positionReader("POSID")
+                    .Parameters("ISACTIVE").Value = positionReader("ISACTIVE")
+                    .Parameters("NAME").Value = positionReader("NAME")
+                    .Parameters("LOCATION").Value = positionReader("LOCATION")
+                    .Parameters("PRIMMODEL").Value = positionReader("PRIMMODEL")
+                    .Parameters("SECNDMODEL").Value = positionReader("SECNDMODEL")
+                    .Parameters("TERTMODEL").Value = positionReader("TERTMODEL")
+                    .Parameters("PMEDCODE").Value = positionReader("PMEDCODE")
+                    .Parameters("PCONCODE").Value = positionReader("PCONCODE")
+                    .Parameters("WORKORDER").Value = positionReader("WORKORDER")
                     ' The source columns are named PERSON and PERSONGROUP in POSITION, but
                     ' OWNERPERSON and OWNERGROUP in POSITIONHISTORY.
-                    .Parameters("OWNERPERSON").Value = reader2("PERSON")
-                    .Parameters("OWNERGROUP").Value = reader2("PERSONGROUP")
-                    .Parameters("NOTE").Value = reader2("NOTE")
-                    .Parameters("UFTEXT1").Value = reader2("UFTEXT1")
-                    .Parameters("UFTEXT2").Value = reader2("UFTEXT2")
-                    .Parameters("UFTEXT3").Value = reader2("UFTEXT3")
-                    .Parameters("UFTEXT4").Value = reader2("UFTEXT4")
-                    .Parameters("UFTEXT5").Value = reader2("UFTEXT5")
-                    .Parameters("UFBOOLEAN1").Value = reader2("UFBOOLEAN1")
-                    .Parameters("UFBOOLEAN2").Value = reader2("UFBOOLEAN2")
-                    .Parameters("UFBOOLEAN3").Value = reader2("UFBOOLEAN3")
-                    .Parameters("UFBOOLEAN4").Value = reader2("UFBOOLEAN4")
-                    .Parameters("UFBOOLEAN5").Value = reader2("UFBOOLEAN5")
-                    ' Every column, including PLANTCODE, is read before reader2 closes, because a
+                    .Parameters("OWNERPERSON").Value = positionReader("PERSON")
+                    .Parameters("OWNERGROUP").Value = positionReader("PERSONGROUP")
+                    .Parameters("NOTE").Value = positionReader("NOTE")
+                    .Parameters("UFTEXT1").Value = positionReader("UFTEXT1")
+                    .Parameters("UFTEXT2").Value = positionReader("UFTEXT2")
+                    .Parameters("UFTEXT3").Value = positionReader("UFTEXT3")
+                    .Parameters("UFTEXT4").Value = positionReader("UFTEXT4")
+                    .Parameters("UFTEXT5").Value = positionReader("UFTEXT5")
+                    .Parameters("UFBOOLEAN1").Value = positionReader("UFBOOLEAN1")
+                    .Parameters("UFBOOLEAN2").Value = positionReader("UFBOOLEAN2")
+                    .Parameters("UFBOOLEAN3").Value = positionReader("UFBOOLEAN3")
+                    .Parameters("UFBOOLEAN4").Value = positionReader("UFBOOLEAN4")
+                    .Parameters("UFBOOLEAN5").Value = positionReader("UFBOOLEAN5")
+                    ' Every column, including PLANTCODE, is read before positionReader closes, because a
                     ' closed reader cannot be read. The insert then runs on the same connection
                     ' with no reader open. A NULL plant code is passed as 0.
-                    Dim plantCode As Integer = If(reader2("PLANTCODE") IsNot System.DBNull.Value, CType(reader2("PLANTCODE"), Integer), 0)
-                    reader2.Close()
+                    Dim plantCode As Integer = If(positionReader("PLANTCODE") IsNot System.DBNull.Value, CType(positionReader("PLANTCODE"), Integer), 0)
+                    positionReader.Close()
 
                     ' PLANTSTRUCTURE stores the readable plant path built by the delegate, not the
                     ' plant code.
