@@ -1568,7 +1568,7 @@ Public Class DbhCalibrator
             el = New OleDb.OleDbCommand(sSQL.ToString(), dataConnection.DbConnection, dataConnection.DbTransaction)
             rdStdr = el.ExecuteReader(CommandBehavior.SingleResult)
             bFirstRecord = True
-            Dim stuff As New Collection
+            Dim valuesLists As New Collection
             Dim sFieldsList As New StringBuilder
             Dim sValuesList As New StringBuilder
             Do While rdStdr.Read()
@@ -1606,13 +1606,13 @@ Public Class DbhCalibrator
                     End If
                 Next
                 bFirstRecord = False
-                stuff.Add(sValuesList.ToString())
+                valuesLists.Add(sValuesList.ToString())
             Loop
             ' The reader is closed before the inserts. They run on the same connection and
             ' transaction, and a connection with an open reader refuses further commands.
             rdStdr.Close()
-            If stuff.Count > 0 Then
-                For Each par As String In stuff
+            If valuesLists.Count > 0 Then
+                For Each par As String In valuesLists
                     ' Both lists end with a comma, so appending CALMODULECODE and ISMANUFSPEC
                     ' completes them. For example, "RANGENAME,QUANTITYCODE," becomes
                     ' "RANGENAME,QUANTITYCODE,CALMODULECODE,ISMANUFSPEC".
