@@ -49,7 +49,7 @@ Public Class frmPort
         Dim tempPort As Integer
         ' Only a whole number from 1 to 65535 enables OK; empty or non-numeric text disables it.
         If Integer.TryParse(txtPort.Text, tempPort) Then
-            butOK.Enabled = tempPort > 0 AndAlso tempPort <= 65535
+            butOK.Enabled = tempPort > 0 AndAlso tempPort <= System.Net.IPEndPoint.MaxPort
         Else
             butOK.Enabled = False
         End If
