@@ -1072,7 +1072,7 @@ Partial Public Class frmAuditTrail
             Dim temporaryFileName As String = System.IO.Path.GetTempPath() + "layout.lst"
             Dim failed As Boolean = False
             ' The current culture's LCID is passed to List & Label before the job starts.
-            LL.Core.LlSetOption(CType(65, LlOption), Globalization.CultureInfo.CurrentCulture.LCID)
+            LL.Core.LlSetOption(LlOption.LL_OPTION_CODEPAGE, Globalization.CultureInfo.CurrentCulture.LCID)
             Try
                 If System.IO.File.Exists(temporaryFileName) Then
                     System.IO.File.Delete(temporaryFileName)
@@ -1109,7 +1109,7 @@ Partial Public Class frmAuditTrail
 
                 If preview Then
                     LL.Core.LlPrintWithBoxStart(LlProject.List, temporaryFileName, LlPrintMode.Preview, LlBoxType.NormalWait, Me.Handle, LangMan.GetuniversalText("PrintingPreview", "Printing to Preview"))
-                    LL.Core.LlPrintSetOptionString(CType(2, LlPrintOptionString), "PRV")
+                    LL.Core.LlPrintSetOptionString(LlPrintOptionString.Export, "PRV")
                 Else
                     LL.Core.LlPrintWithBoxStart(LlProject.List, temporaryFileName, LlPrintMode.Export, LlBoxType.NormalWait, Me.Handle, LangMan.GetuniversalText("Printing", "Printing"))
                     LL.Core.LlPrintOptionsDialog(Me.Handle, "")
@@ -1118,7 +1118,7 @@ Partial Public Class frmAuditTrail
                 ' the user aborted it.
                 failed = True
 
-                Dim exportFilter As Integer = LL.Core.LlPrintGetOption(CType(13, LlPrintOption))
+                Dim exportFilter As Integer = LL.Core.LlPrintGetOption(LlPrintOption.PrintDlgDest)
                 ' Order matters: variables first, then LlPrint, then LL_DefineFields, which prints
                 ' each row, then LlPrintEnd.
                 LL_DefineVariables(LL, _defineElements)
@@ -1169,7 +1169,7 @@ Partial Public Class frmAuditTrail
                 LL.DesignerWorkspace.ProhibitedActions.Add(CType(515, LlDesignerAction))
             End If
 
-            LL.Core.LlSetOption(CType(65, LlOption), Globalization.CultureInfo.CurrentCulture.LCID)
+            LL.Core.LlSetOption(LlOption.LL_OPTION_CODEPAGE, Globalization.CultureInfo.CurrentCulture.LCID)
 
             'Write First the layout to file then the design and then read it back to database 
             'if layout changes 
@@ -1216,7 +1216,7 @@ Partial Public Class frmAuditTrail
             End If
 
             ' to define preview project always use project LL_PROJECT_LIST
-            LL.Core.LlSetOption(CType(9, LlOption), -1)
+            LL.Core.LlSetOption(LlOption.SortVariables, -1)
             LL_DefineVariables(LL, _defineDummyElements)
             LL_DefineFields(LL, _defineDummyElements)
             If bNew Then
@@ -1225,7 +1225,7 @@ Partial Public Class frmAuditTrail
             Else
                 LL.Core.LlDefineLayout(Me.Handle, "Report", LlProject.List, temporaryFileName)
             End If
-            LL.Core.LlSetOption(CType(9, LlOption), -1)
+            LL.Core.LlSetOption(LlOption.SortVariables, -1)
             Me.Cursor = Cursors.Default
 
             ' Save layout into database
