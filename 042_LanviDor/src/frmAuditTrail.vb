@@ -330,7 +330,7 @@ Partial Public Class frmAuditTrail
     End Sub
 
     Private Sub StoreCellWidths()
-        _columnWidths = gridTrail.Columns.Cast(Of DataGridViewColumn).Select(Function(x) CInt(x.Width)).ToArray()
+        _columnWidths = gridTrail.Columns.Cast(Of DataGridViewColumn).Select(Function(x) x.Width).ToArray()
     End Sub
 
     Private Sub RestoreCellWidths()
