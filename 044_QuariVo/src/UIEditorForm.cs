@@ -503,7 +503,7 @@ namespace QuariVo
 			{
 				// Tab keystrokes are swallowed for the whole application while this filter is
 				// registered, so focus cannot move between the edited fields.
-				if (m.WParam.ToInt32() == 9)
+				if (m.WParam.ToInt32() == (int)Keys.Tab)
 				{
 					return true;
 				}
