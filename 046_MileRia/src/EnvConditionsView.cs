@@ -37,7 +37,7 @@ namespace MileRia {
                         cboPresUnit.Items.Add(inuUnit);
                         // The unit with code -21 is remembered as kPAunit so it can become the
                         // default once the list is filled.
-                        if(inuUnit.UnitCode == -21) {
+                        if(inuUnit.UnitCode == (int)Constants.Units.KPA) {
                             kPAunit = inuUnit;
                         }
                     }
