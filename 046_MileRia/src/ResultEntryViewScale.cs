@@ -1009,10 +1009,10 @@ namespace MileRia
                     {
                         if (module is Weight)
                         {
-                            // When the procedure's Mass setting casts to -2, the weights' nominal
+                            // When the procedure's Mass setting is NominalMass, the weights' nominal
                             // masses are summed. Otherwise their conventional masses are summed.
                             // Weights with no mass in the input unit add nothing.
-                            if ((int)((CalnProcedureScale)CalProcedure).Mass == -2)
+                            if (((CalnProcedureScale)CalProcedure).Mass == Constants.MassModes.NominalMass)
                             {
                                 QuantityValue nominalMass = ((Weight)module).GetNominalMass(CalProcedure.InstruFunction.Input.Unit);
 
