@@ -470,7 +470,7 @@ namespace SytaFen
 				// A stability of -1 or 0 counts as stable. Any other value appends "~" to the
 				// output reading and to the error. In the scale grid the input reading never gets
 				// the mark.
-				if (point.OutputVar.Stability != -1 && point.OutputVar.Stability != 0 )
+				if (point.OutputVar.Stability != (int)ValleRo.Helpers.StabilityColors.Green && point.OutputVar.Stability != (int)ValleRo.Helpers.StabilityColors.Blue )
 					s1 = "~";
 
 				if (resultData.RepeatType == Constants.RepeatTypes.Eccentricity)
@@ -833,11 +833,11 @@ namespace SytaFen
 				// The input and the output each get their own "~". The error gets one when either
 				// reading is unstable (s3).
 				string s1 = "";
-				if (point.InputVar.Stability != -1 && point.InputVar.Stability != 0 )
+				if (point.InputVar.Stability != (int)ValleRo.Helpers.StabilityColors.Green && point.InputVar.Stability != (int)ValleRo.Helpers.StabilityColors.Blue )
 					s1 = "~";
 
 				string s2 = "";
-				if (point.OutputVar.Stability != -1 && point.OutputVar.Stability != 0 )
+				if (point.OutputVar.Stability != (int)ValleRo.Helpers.StabilityColors.Green && point.OutputVar.Stability != (int)ValleRo.Helpers.StabilityColors.Blue )
 					s2 = "~";
 
 				string s3 = "";
@@ -1197,11 +1197,11 @@ namespace SytaFen
 				string s1 = "";
 				// The set point and the reset point are marked independently. Each mark goes on
 				// that side's reading and on its deviation.
-				if (point.SetPoint.Stability != -1 && point.SetPoint.Stability != 0 )
+				if (point.SetPoint.Stability != (int)ValleRo.Helpers.StabilityColors.Green && point.SetPoint.Stability != (int)ValleRo.Helpers.StabilityColors.Blue )
 					s1 = "~";
 
 				string s2 = "";
-				if (point.ResetPoint.Stability != -1 && point.ResetPoint.Stability != 0 )
+				if (point.ResetPoint.Stability != (int)ValleRo.Helpers.StabilityColors.Green && point.ResetPoint.Stability != (int)ValleRo.Helpers.StabilityColors.Blue )
 					s2 = "~";
 
 				if (point.SetPoint.ReadingStatus == Constants.ReadingStatuses.NoError)
