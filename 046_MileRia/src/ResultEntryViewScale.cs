@@ -845,7 +845,7 @@ namespace MileRia
             {
                 // A stability other than -1 or 0 marks an unstable reading, shown with a trailing
                 // "~". ValidateEditEvent sets -2 when the user types a "~".
-                if (point.OutputVar.Stability != -1 && point.OutputVar.Stability != 0)
+                if (point.OutputVar.Stability != (int)ValleRo.Helpers.StabilityColors.Green && point.OutputVar.Stability != (int)ValleRo.Helpers.StabilityColors.Blue)
                 {
                     outputColumn.Rows[idx].Value = point.OutputVar.ToString() + "~";
                 }
@@ -1163,7 +1163,7 @@ namespace MileRia
             #region errorColumn
             if (point.IsValid)
             {
-                if (point.OutputVar.Stability != -1 && point.OutputVar.Stability != 0)
+                if (point.OutputVar.Stability != (int)ValleRo.Helpers.StabilityColors.Green && point.OutputVar.Stability != (int)ValleRo.Helpers.StabilityColors.Blue)
                 {
                     // For USP41 repeatability, the accuracy error replaces the display error in
                     // the cell, in the pass colour and on the chart.
@@ -1765,12 +1765,12 @@ namespace MileRia
                         else if (((string)e.Row.Value).StartsWith("~") || ((string)e.Row.Value).TrimEnd().EndsWith("~"))
                         {
                             resultPointsList[e.Row.Index].OutputVar.Value = new Value(((string)e.Row.Value).Replace("~", ""), Value.UseAwayFromZeroRounding);
-                            resultPointsList[e.Row.Index].OutputVar.Stability = -2;
+                            resultPointsList[e.Row.Index].OutputVar.Stability = (int)ValleRo.Helpers.StabilityColors.Yellow;
                         }
                         else
                         {
                             resultPointsList[e.Row.Index].OutputVar.Value = new Value((string)e.Row.Value, Value.UseAwayFromZeroRounding);
-                            resultPointsList[e.Row.Index].OutputVar.Stability = -1;
+                            resultPointsList[e.Row.Index].OutputVar.Stability = (int)ValleRo.Helpers.StabilityColors.Green;
                         }
                     }
                 }
