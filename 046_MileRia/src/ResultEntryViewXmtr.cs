@@ -481,7 +481,7 @@ namespace MileRia
 			//Input
 			if(point.InputVar.Exists)
 			{
-				if(point.InputVar.Stability != -1 && point.InputVar.Stability != (Int16)0)
+				if(point.InputVar.Stability != (int)ValleRo.Helpers.StabilityColors.Green && point.InputVar.Stability != (int)ValleRo.Helpers.StabilityColors.Blue)
 				{
 					inputColumn.Rows[idx].Value = point.InputVar.ToString() + "~";
 				}
@@ -522,7 +522,7 @@ namespace MileRia
 			//Output
             if (point.OutputVar.Exists)
 			{
-				if(point.OutputVar.Stability != -1 && point.OutputVar.Stability != (Int16)0)
+				if(point.OutputVar.Stability != (int)ValleRo.Helpers.StabilityColors.Green && point.OutputVar.Stability != (int)ValleRo.Helpers.StabilityColors.Blue)
 				{
 					outputColumn.Rows[idx].Value = point.OutputVar.ToString() + "~";
 				}
@@ -558,8 +558,8 @@ namespace MileRia
 			//Error
 			if(point.IsValid)
 			{				
-				if(point.InputVar.Stability != -1 && point.InputVar.Stability != (Int16)0 || 
-					point.OutputVar.Stability != -1 && point.OutputVar.Stability != (Int16)0)
+				if(point.InputVar.Stability != (int)ValleRo.Helpers.StabilityColors.Green && point.InputVar.Stability != (int)ValleRo.Helpers.StabilityColors.Blue || 
+					point.OutputVar.Stability != (int)ValleRo.Helpers.StabilityColors.Green && point.OutputVar.Stability != (int)ValleRo.Helpers.StabilityColors.Blue)
 				{
 					errorColumn.Rows[idx].Value = point.DispError + "~";
 				}
@@ -1302,14 +1302,14 @@ namespace MileRia
 							// tilde and flagged unstable with Stability -2. UpdateUIWithRowValues
 							// adds the "~" back on display for any stability other than -1 or 0,
 							// so the marker survives a redraw.
-							rpList[e.Row.Index].InputVar.Stability = -2;
+							rpList[e.Row.Index].InputVar.Stability = (int)ValleRo.Helpers.StabilityColors.Yellow;
 						}
 						else
 						{
 							rpList[e.Row.Index].InputVar.Value = new Value( (string)e.Row.Value, Value.UseAwayFromZeroRounding);
 							// A plain entry resets Stability to -1. The display treats -1 as
 							// stable, so any earlier "~" disappears.
-							rpList[e.Row.Index].InputVar.Stability = -1;
+							rpList[e.Row.Index].InputVar.Stability = (int)ValleRo.Helpers.StabilityColors.Green;
 						}
 					}
 				}
@@ -1331,12 +1331,12 @@ namespace MileRia
 							rpList[e.Row.Index].OutputVar.Value = new Value(((string)e.Row.Value).Replace("~", ""), Value.UseAwayFromZeroRounding);
 							// Same tilde rule as the input column: "~" is stripped from the value
 							// and Stability -2 marks the output reading as unstable.
-							rpList[e.Row.Index].OutputVar.Stability = -2;
+							rpList[e.Row.Index].OutputVar.Stability = (int)ValleRo.Helpers.StabilityColors.Yellow;
 						}
 						else
 						{                            
 							rpList[e.Row.Index].OutputVar.Value = new Value( (string)e.Row.Value, Value.UseAwayFromZeroRounding);
-							rpList[e.Row.Index].OutputVar.Stability = -1;
+							rpList[e.Row.Index].OutputVar.Stability = (int)ValleRo.Helpers.StabilityColors.Green;
 						}
 					}
 				}
