@@ -164,8 +164,7 @@ namespace SytaFen
 				}
 				else if (instrFunction.ErrCalculation.ReferenceSide == ErrCalculation.ReferenceSides.PROJECTEDINPUT)
 				{
-					string s = LangMan.GetuniversalText("grid_projectedinput_err_caption", "Projected Input Error");
-					_sErrorText = s;
+					_sErrorText = LangMan.GetuniversalText("grid_projectedinput_err_caption", "Projected Input Error");
 				}
 				else
 				{
@@ -182,18 +181,15 @@ namespace SytaFen
 				_sErrorUnit  = helper.GetErrTypeUnit(instrFunction);
 				if (instrFunction.ErrCalculation.ReferenceSide == ErrCalculation.ReferenceSides.OUTPUT)
 				{
-					string s = LangMan.GetuniversalText("grid_output_err_caption", "Output Error");
-					_sErrorText = s;
+					_sErrorText = LangMan.GetuniversalText("grid_output_err_caption", "Output Error");
 				}
 				else if (instrFunction.ErrCalculation.ReferenceSide == ErrCalculation.ReferenceSides.INPUT)
 				{
-					string s = LangMan.GetuniversalText("grid_input_err_caption", "Input Error");
-					_sErrorText = s;
+					_sErrorText = LangMan.GetuniversalText("grid_input_err_caption", "Input Error");
 				}
 				else if (instrFunction.ErrCalculation.ReferenceSide == ErrCalculation.ReferenceSides.PROJECTEDINPUT)
 				{
-					string s = LangMan.GetuniversalText("grid_projectedinput_err_caption", "Projected Input Error");
-					_sErrorText = s;
+					_sErrorText = LangMan.GetuniversalText("grid_projectedinput_err_caption", "Projected Input Error");
 				}
 				else
 				{
