@@ -979,10 +979,8 @@ Partial Public Class DtViewBase
         For Each dtCtrl As IDtControl In Me._dtControls
             If (dtCtrl.BxFieldId = sField And dtCtrl.BxTableId = sTable) Then
                 If (TypeOf dtCtrl Is System.Windows.Forms.CheckBox) Then
-                    ' Boxed so that ToString gives "True" or "False", the same text the old
-                    ' value produces.
-                    Dim o1 As Object = DirectCast(dtCtrl, System.Windows.Forms.CheckBox).Checked
-                    Return o1.ToString()
+                    ' ToString gives "True" or "False", the same text the old value produces.
+                    Return DirectCast(dtCtrl, System.Windows.Forms.CheckBox).Checked.ToString()
                 Else
                     Return DirectCast(dtCtrl, Control).Text
                 End If
