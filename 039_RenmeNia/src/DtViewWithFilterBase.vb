@@ -195,7 +195,7 @@ Public Class DtViewWithFilterBase
 
         ' When no box is checked, no criterion is added.
         If _requireResultNote > 0 Then
-            filterCriteraList.Add(New ValleRo.RenleRo.FilterCriteria("CALPROCEDURE", "REQUIRERESULTNOTE", CType(_requireResultNote, Object)))
+            filterCriteraList.Add(New ValleRo.RenleRo.FilterCriteria("CALPROCEDURE", "REQUIRERESULTNOTE", _requireResultNote))
         End If
 
         Return filterCriteraList
