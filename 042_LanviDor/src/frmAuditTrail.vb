@@ -1053,7 +1053,7 @@ Partial Public Class frmAuditTrail
                                                      LangMan.GetuniversalText("AuditTrailReport", "AuditTrailReport") & ".lst")
 
         Else
-            _reportCode = CType(_reportLayoutServices.GetReportCode(arrATReports(0).Filename.ToString, ReportTypes.AUDITTRAIL), Integer)
+            _reportCode = _reportLayoutServices.GetReportCode(arrATReports(0).Filename.ToString, ReportTypes.AUDITTRAIL)
             _report = New ReportItem(arrATReports(0).Filename.ToString, _
                                                                 arrATReports(0).Description.ToString, _
                                                                 _reportCode, _
