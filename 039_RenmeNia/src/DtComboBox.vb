@@ -43,7 +43,7 @@ Public Class DtComboBox
             Me._BxListSource = Value
             If Not Me._BxListSource Is Nothing Then
                 ' Registering lets the source call ForceUpdate when its data changes.
-                CType(Me._BxListSource, IDataAware).RegisterClient(CType(Me, IDataAwareClientControl))
+                CType(Me._BxListSource, IDataAware).RegisterClient(Me)
 
                 Try
                     ' The parent view is registered as sponsor of the remoting lease on the
@@ -57,9 +57,7 @@ Public Class DtComboBox
                                     System.Runtime.Remoting.Lifetime.ILease)
                         If Not objectLease Is Nothing Then
                             objectLease.Register(
-                                    CType(
-                                        CType(MyBase.Parent, DtViewBase),
-                                            System.Runtime.Remoting.Lifetime.ISponsor))
+                                        CType(MyBase.Parent, DtViewBase))
                         End If
                     End If
                 Catch ex As Exception
