@@ -1043,7 +1043,7 @@ namespace MileRia
 			{
 				// set graph sizes
 				if (ctlLocation.GraphSplitter > 0)
-					gridControl1.Width = (int)ctlLocation.GraphSplitter;	// set splitter between grid and graph
+					gridControl1.Width = ctlLocation.GraphSplitter;	// set splitter between grid and graph
 				if (ctlLocation.GridColumns != null)
 				{// set grid column sizes
 					int i = 0;
