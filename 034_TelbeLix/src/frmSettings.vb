@@ -74,9 +74,9 @@ Public Class frmSettings
 #End Region
 
     Private Sub txtDelayMinutes_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtDelayMinutes.TextChanged
-        Dim int As Integer
+        Dim minutes As Integer
         ' OK is enabled only for a whole Int32. For example, "15" or "-3" enable it, while "", "15
         ' min" or "1.5" disable it.
-        Me.butOK.Enabled = Int32.TryParse(Me.txtDelayMinutes.Text, int)
+        Me.butOK.Enabled = Int32.TryParse(Me.txtDelayMinutes.Text, minutes)
     End Sub
 End Class
