@@ -391,13 +391,13 @@ namespace CwsiServer
         /// </summary>
         private static InstrumentCollectionItem ListItem(DeviceCalibrator calibrator, Instrument instrument)
         {
-            var b = instrument.InstrumentBase ?? new InstrumentBase();
-            var item = new InstrumentCollectionItem { InstrumentId = instrument.InstrumentId, InstrumentKey = instrument.InstrumentId, PositionId = b.PositionId, DeviceId = b.DeviceId, FunctionName = b.FunctionName, PositionPath = b.PositionPath };
+            var instrumentBase = instrument.InstrumentBase ?? new InstrumentBase();
+            var item = new InstrumentCollectionItem { InstrumentId = instrument.InstrumentId, InstrumentKey = instrument.InstrumentId, PositionId = instrumentBase.PositionId, DeviceId = instrumentBase.DeviceId, FunctionName = instrumentBase.FunctionName, PositionPath = instrumentBase.PositionPath };
             foreach (var result in calibrator.Results.Where(r => r.Instrument?.InstrumentId == instrument.InstrumentId))
             {
                 item.Results.Add(new ResultCollectionItem
                 {
-                    ResultId = result.ResultId, PositionId = b.PositionId, DeviceId = b.DeviceId, FunctionName = b.FunctionName, PositionPath = b.PositionPath,
+                    ResultId = result.ResultId, PositionId = instrumentBase.PositionId, DeviceId = instrumentBase.DeviceId, FunctionName = instrumentBase.FunctionName, PositionPath = instrumentBase.PositionPath,
                     AsFound = result.Repeats.Count(r => r.Phase == AsFound || r.Phase == AsBoth),
                     AsLeft = result.Repeats.Count(r => r.Phase == AsLeft || r.Phase == AsBoth),
                     CalibrationDate = result.Repeats.Select(r => r.CalibrationDate).FirstOrDefault(),
