@@ -32,13 +32,13 @@ namespace QuariVo {
         private void BlinkThread() {
             try {
                 for (int i = 0; i < 6; i++) {
-                    bool s = state;
+                    bool enabled = state;
                     ToolBar bar = _button.Parent;
                     if (bar != null && bar.InvokeRequired) {
-                        bar.Invoke(new MethodInvoker(delegate { _button.Enabled = s; }));
+                        bar.Invoke(new MethodInvoker(delegate { _button.Enabled = enabled; }));
                     }
                     else {
-                        _button.Enabled = s;
+                        _button.Enabled = enabled;
                     }
                     Thread.Sleep(200);
                 }
