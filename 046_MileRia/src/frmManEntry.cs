@@ -1669,11 +1669,11 @@ namespace MileRia
 
       asFoundFound = false;
       asLeftFound = false;
-      for (int aCount = 0; aCount < resultClone.Repeats.Count; aCount++)
+      for (int repeatIndex = 0; repeatIndex < resultClone.Repeats.Count; repeatIndex++)
       {
-        if (resultClone.Repeats[aCount].CalnPhase == CalnPhases.AsFound && resultClone.Repeats[aCount].ResultPoints.Count>0)
+        if (resultClone.Repeats[repeatIndex].CalnPhase == CalnPhases.AsFound && resultClone.Repeats[repeatIndex].ResultPoints.Count>0)
           asFoundFound = true;
-        if (resultClone.Repeats[aCount].CalnPhase == CalnPhases.AsLeft && resultClone.Repeats[aCount].ResultPoints.Count > 0)
+        if (resultClone.Repeats[repeatIndex].CalnPhase == CalnPhases.AsLeft && resultClone.Repeats[repeatIndex].ResultPoints.Count > 0)
           asLeftFound = true;
       }
 
@@ -1690,16 +1690,16 @@ namespace MileRia
           // The count is taken before the loop. Repeats appended inside the loop are then not
           // visited again, so they are not copied a second time.
           int rCount = resultClone.Repeats.Count;
-          for (int aCount = 0; aCount < rCount; aCount++)
+          for (int repeatIndex = 0; repeatIndex < rCount; repeatIndex++)
           {
-            if (resultClone.Repeats[aCount].CalnPhase == CalnPhases.AsFound && resultClone.Repeats[aCount].ResultPoints.Count > 0)
+            if (resultClone.Repeats[repeatIndex].CalnPhase == CalnPhases.AsFound && resultClone.Repeats[repeatIndex].ResultPoints.Count > 0)
             {
-              CalnRepeatResult crpl = resultClone.CreateRepeatResult(true, resultClone.Repeats[aCount].RepeatType, settings.DisplayInputAndOutput);
+              CalnRepeatResult crpl = resultClone.CreateRepeatResult(true, resultClone.Repeats[repeatIndex].RepeatType, settings.DisplayInputAndOutput);
               crpl.SaveSource = ValtaRa.Constants.SaveSources.CopyEvent;
               treeResults.Nodes.Add(handler.RepeatBar.GetTreeNodeByCalnRepeatResult(crpl));
               // The target is the last repeat, which relies on CreateRepeatResult appending the
               // new As Left repeat at the end.
-              CopyAsFoundResultToAsLeft(resultClone, resultClone.Repeats[aCount], (CalnRepeatResult)resultClone.Repeats[resultClone.Repeats.Count - 1]);
+              CopyAsFoundResultToAsLeft(resultClone, resultClone.Repeats[repeatIndex], (CalnRepeatResult)resultClone.Repeats[resultClone.Repeats.Count - 1]);
             }
           }
         }
