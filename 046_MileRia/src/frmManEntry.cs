@@ -1699,7 +1699,7 @@ namespace MileRia
               treeResults.Nodes.Add(handler.RepeatBar.GetTreeNodeByCalnRepeatResult(crpl));
               // The target is the last repeat, which relies on CreateRepeatResult appending the
               // new As Left repeat at the end.
-              CopyAsFoundResultToAsLeft(resultClone, resultClone.Repeats[repeatIndex], (CalnRepeatResult)resultClone.Repeats[resultClone.Repeats.Count - 1]);
+              CopyAsFoundResultToAsLeft(resultClone, resultClone.Repeats[repeatIndex], resultClone.Repeats[resultClone.Repeats.Count - 1]);
             }
           }
         }
