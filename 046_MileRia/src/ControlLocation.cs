@@ -116,7 +116,7 @@ namespace MileRia
                             ctl.State = ctlLocation.State;
                             // Width and Height are copied only when State is 0, so any other state
                             // keeps the size stored earlier for that type.
-                            if (ctl.State == 0)
+                            if (ctl.State == (int)FormWindowState.Normal)
                             {
                                 ctl.Width = ctlLocation.Width;
                                 ctl.Height = ctlLocation.Height;
