@@ -88,8 +88,8 @@ namespace SytaFen
 			// A pressure input appends its pressure type text after the input unit.
 			if( instruFun.Input is ValtaRa.IOBlockPressure )
 			{
-				Helpers hh = new Helpers();
-				s = hh.GetPressureType(
+				Helpers helper = new Helpers();
+				s = helper.GetPressureType(
 								(ValtaRa.Constants.PressureTypes)
 								(((ValtaRa.IOBlockPressure)instruFun.Input).PressureType));
 			}
@@ -133,10 +133,10 @@ namespace SytaFen
 					this.lblSetPoint.Visible = false;
 					this.lblResetErrMultip.Visible = false;
 
-					Helpers hh = new Helpers();
+					Helpers helper = new Helpers();
 					if( instruFun.Output is ValtaRa.IOBlockPressure )
 					{
-						s = hh.GetPressureType((ValtaRa.Constants.PressureTypes)
+						s = helper.GetPressureType((ValtaRa.Constants.PressureTypes)
 												(((ValtaRa.IOBlockPressure)instruFun.Output).PressureType));
 					}
 		
@@ -144,7 +144,7 @@ namespace SytaFen
 										instruFun.Output.Range.High.ToString()  + " "    + 
 										instruFun.Output.Unit.Symbol.ToString() + s;
 
-					this.txtTransFunc.Text = hh.GetTransferFunction(instruFun.Relationship);
+					this.txtTransFunc.Text = helper.GetTransferFunction(instruFun.Relationship);
 				}
 			}
 		}
