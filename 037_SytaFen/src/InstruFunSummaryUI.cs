@@ -77,7 +77,7 @@ namespace SytaFen
 		/// </summary>
 		private void UpdateUIWithData()
 		{
-			string	s  = "";
+			string	pressureType  = "";
 
 			this.txtFuncName.Text = instruFun.Name;
 						
@@ -89,7 +89,7 @@ namespace SytaFen
 			if( instruFun.Input is ValtaRa.IOBlockPressure )
 			{
 				Helpers helper = new Helpers();
-				s = helper.GetPressureType(
+				pressureType = helper.GetPressureType(
 								(ValtaRa.Constants.PressureTypes)
 								(((ValtaRa.IOBlockPressure)instruFun.Input).PressureType));
 			}
@@ -100,11 +100,11 @@ namespace SytaFen
 			{
 				this.txtIn0.Text  = instruFun.Input.Range.Low.ToString()  + " - " + 
 									instruFun.Input.Range.High.ToString() + " "    + 
-									instruFun.Input.Unit.Symbol.ToString() + s;
+									instruFun.Input.Unit.Symbol.ToString() + pressureType;
 
 				// The input pressure suffix is cleared here so it cannot be appended to the output
 				// range when the output is not a pressure block.
-				s  = "";
+				pressureType  = "";
 
 				// Switch outputs are cast straight to IOBlockState, so a switch whose output is
 				// another block type throws here.
@@ -136,13 +136,13 @@ namespace SytaFen
 					Helpers helper = new Helpers();
 					if( instruFun.Output is ValtaRa.IOBlockPressure )
 					{
-						s = helper.GetPressureType((ValtaRa.Constants.PressureTypes)
+						pressureType = helper.GetPressureType((ValtaRa.Constants.PressureTypes)
 												(((ValtaRa.IOBlockPressure)instruFun.Output).PressureType));
 					}
 		
 					this.txtOut0.Text = instruFun.Output.Range.Low.ToString()   + " - " +
 										instruFun.Output.Range.High.ToString()  + " "    + 
-										instruFun.Output.Unit.Symbol.ToString() + s;
+										instruFun.Output.Unit.Symbol.ToString() + pressureType;
 
 					this.txtTransFunc.Text = helper.GetTransferFunction(instruFun.Relationship);
 				}
