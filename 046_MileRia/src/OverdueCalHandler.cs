@@ -213,24 +213,24 @@ namespace MileRia
 		/// </summary>
 		private string CreateCalibratorsModulesList(List<Calibrator> overdueCalibrators, List<Module> overdueExtModules)
 		{
-			string s = "";
-			string sLabel = "";
+			string listText = "";
+			string separator = "";
 
 			foreach (Calibrator olCalibr in overdueCalibrators)
 			{
 				// The separator is empty before the first entry and becomes ", " after it, which
 				// keeps a trailing comma off the end.
-				s = s + sLabel;
-				s = s + olCalibr.Model + " " + olCalibr.SerialNbr;
-				sLabel = ", ";
+				listText = listText + separator;
+				listText = listText + olCalibr.Model + " " + olCalibr.SerialNbr;
+				separator = ", ";
 			}
 			foreach (Module olModule in overdueExtModules)
 			{
-				s = s + sLabel;
-				s = s + olModule.Model + " " + olModule.SerialNbr;
-				sLabel = ", ";
+				listText = listText + separator;
+				listText = listText + olModule.Model + " " + olModule.SerialNbr;
+				separator = ", ";
 			}
-			return s;
+			return listText;
 		}
 
 		/// <summary>
