@@ -72,9 +72,9 @@ public class TalbedexDbCommand
         }
         // On a hit the database is never contacted and the connection and transaction are ignored.
         if (cachedResults.ContainsKey(args)) {
-            TalbedexCachedResult argsResults0;
-            cachedResults.TryGetValue(args, out argsResults0);
-            return new TalbedexDbReader(argsResults0);
+            TalbedexCachedResult cachedResult;
+            cachedResults.TryGetValue(args, out cachedResult);
+            return new TalbedexDbReader(cachedResult);
         }
         else {
             OleDbCommand curr_command;
@@ -132,10 +132,10 @@ public class TalbedexDbCommand
             args = new TalbedexSqlWithParameters(sqlCmdText, ownParameters);
         }
         if (cachedResults.ContainsKey(args)) {
-            TalbedexCachedResult argsResults0;
-            cachedResults.TryGetValue(args, out argsResults0);
+            TalbedexCachedResult cachedResult;
+            cachedResults.TryGetValue(args, out cachedResult);
             // A cached scalar sits at row 0, column 0. A null result is cached too.
-            return argsResults0[0, 0];
+            return cachedResult[0, 0];
         }
         else {
             OleDbCommand curr_command;
