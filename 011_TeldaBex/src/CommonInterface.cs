@@ -290,7 +290,7 @@ namespace TeldaBex
                     }
                 }
 
-                ((ICommonInterfaceUser)_commonInterfaceUser).CommonInterface_StartSending();
+                _commonInterfaceUser.CommonInterface_StartSending();
                 try
                 {
                     // Users and references are sent only to drivers without GetIFcIntF, and before
