@@ -358,7 +358,7 @@ namespace TeldaBex
                 {
                     DefinedUnit unit = new DordaLixInterface.DefinedUnit();
                     unit.Symbol = ConvertInstrument.GetUnitNameByCode(iob.Range.Unit);
-                    unit.Factor = (double)iob.Range.Unit.Factor;
+                    unit.Factor = iob.Range.Unit.Factor;
                     // A temporary unit is built only so the reference unit code can be looked up
                     // by name.
                     unit.BaseUnitSymbol = ConvertInstrument.GetUnitNameByCode(new ValtaRa.MeasUnit { UnitCode = iob.Range.Unit.RefUnit });
