@@ -440,7 +440,7 @@ namespace TeldaBex
                             // matches the import setting it only for a defined mode.
                             if (((ValtaRa.SensorTC)((ValtaRa.TemperatureModuleSpecs)modSpecs).Sensor).RJ != null)
                             {
-                                connectedSpecs.RJMode = (DordaLixInterface.IOBlockTemperatureTC.RJModes)((int)((ValtaRa.SensorTC)((ValtaRa.TemperatureModuleSpecs)modSpecs).Sensor).RJ.Mode);
+                                connectedSpecs.RJMode = (DordaLixInterface.IOBlockTemperatureTC.RJModes)(((ValtaRa.SensorTC)((ValtaRa.TemperatureModuleSpecs)modSpecs).Sensor).RJ.Mode);
                             }
                         }
                     }
