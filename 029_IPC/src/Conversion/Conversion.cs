@@ -461,7 +461,7 @@ namespace Conversion
 			}
 			set
 			{
-				base[index]=(InstrumentIk)value.Clone();
+				base[index]=value.Clone();
 			}
 		}
 		public static implicit operator string[](InstrumentIkCollection coll)
