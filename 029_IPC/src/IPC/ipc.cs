@@ -266,7 +266,7 @@ namespace IPC
 		{
 			get
 			{
-				MessageId id = (MessageId)this.mid;
+				MessageId id = this.mid;
 
 				switch (id)
 				{
@@ -673,7 +673,7 @@ namespace IPC
 			}
 			finally
 			{
-				MySLot.SendMailSlotMesssage(new Message((MessageId)MessageId.IPCM_STOP));
+				MySLot.SendMailSlotMesssage(new Message(MessageId.IPCM_STOP));
 	
 				MySLot.Dispose();
 				
