@@ -504,7 +504,7 @@ Partial Public Class DbIOCalProcedure
         Dim checkListgroupCodes As New ArrayList()
         While rdr.Read
             ' Codes are kept as strings and converted back with CInt when deleting.
-            checkListgroupCodes.Add(CType(rdr("CHECKLISTGROUPCODE"), Object).ToString())
+            checkListgroupCodes.Add(rdr("CHECKLISTGROUPCODE").ToString())
         End While
 
         If rdr IsNot Nothing Then rdr.Close()
