@@ -408,8 +408,8 @@ Partial Public Class DbIOCalibrator
                         End If
 
                         'calibration laboratories
-                        If DirectCast(calModule, [Module]).CalnLabs IsNot Nothing AndAlso DirectCast(calModule, [Module]).CalnLabs.Length > 0 Then
-                            .Parameters.Item("CALLABORATORY").Value = DirectCast(calModule, [Module]).CalnLabs
+                        If calModule.CalnLabs IsNot Nothing AndAlso calModule.CalnLabs.Length > 0 Then
+                            .Parameters.Item("CALLABORATORY").Value = calModule.CalnLabs
                         Else
                             .Parameters.Item("CALLABORATORY").Value = DBNull.Value
                         End If
