@@ -113,7 +113,7 @@ Partial Public Class DbIOCalibrator
                 ' doc.ParentCode still holds fromCode as it was read, so each copy stays with
                 ' the old record.
                 cmdInsertDoc.Parameters("PARENTCODE").Value = doc.ParentCode
-                cmdInsertDoc.Parameters("PARENTTYPECODE").Value = CInt(doc.ParentType)
+                cmdInsertDoc.Parameters("PARENTTYPECODE").Value = doc.ParentType
                 cmdInsertDoc.Parameters("NAME").Value = doc.Name
                 cmdInsertDoc.Parameters("DESCRIPTION").Value = doc.Description
                 cmdInsertDoc.Parameters("SENDTOCALIBRATOR").Value = doc.SendToCalibrator
