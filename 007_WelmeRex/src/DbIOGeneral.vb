@@ -102,7 +102,7 @@ Public Class DbIOGeneral
 			' inserted stay if a later one fails, unless the caller rolls back the transaction.
 			For Each nwLink As DocumentLink In AddArray
 				cmdWriter.Parameters("PARENTCODE").Value = nwLink.ParentCode
-				cmdWriter.Parameters("PARENTTYPECODE").Value = CInt(nwLink.ParentType)
+				cmdWriter.Parameters("PARENTTYPECODE").Value = nwLink.ParentType
 				' An empty Name or Description is stored as NULL, not as "".
 				If Not (nwLink.Name Is Nothing OrElse nwLink.Name.Length <= 0) Then
 					cmdWriter.Parameters("NAME").Value = nwLink.Name
