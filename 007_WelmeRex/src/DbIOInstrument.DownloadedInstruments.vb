@@ -545,7 +545,7 @@ Partial Public Class DbIOInstrument
 
         .Parameters("FUNCCODE").Value = funcCode
         .Parameters("ENTITYROLECODE").Value = ioBlock.Role
-        .Parameters("DIGITALINSTRUMENTDATA").Value = CType(CType(ioBlock, IOBlockDigital).DigitalInstrumentData, Int64)
+        .Parameters("DIGITALINSTRUMENTDATA").Value = CType(ioBlock, IOBlockDigital).DigitalInstrumentData
         .Parameters("DIGITALVARIABLEINDEX").Value = CType(ioBlock, IOBlockDigital).DigitalVariableIndex
         .ExecuteNonQuery()
       End With
