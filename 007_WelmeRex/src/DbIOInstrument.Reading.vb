@@ -426,7 +426,7 @@ Partial Public Class DbIOInstrument
 
                     ' Category -2 is checked before the quantity code, so a row in that
                     ' category always becomes an IOBlockDigital, whatever its quantity.
-                    Select Case CInt(enCat)
+                    Select Case enCat
                         Case -2
                             curBlock = New IOBlockDigital(entityCode, enRange)
                             Try
