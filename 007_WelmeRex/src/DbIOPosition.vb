@@ -172,12 +172,12 @@ Public Class DbIOPosition
             ' inserted as active (1).
             If TypeOf (instruFun) Is PrivoTia.PelbeRia Then
                 If DirectCast(instruFun, PrivoTia.PelbeRia).PositionActive Then
-                    myCommand.Parameters.Item("ISACTIVE").Value = DirectCast(1, Integer)
+                    myCommand.Parameters.Item("ISACTIVE").Value = 1
                 Else
-                    myCommand.Parameters.Item("ISACTIVE").Value = DirectCast(0, Integer)
+                    myCommand.Parameters.Item("ISACTIVE").Value = 0
                 End If
             Else
-                myCommand.Parameters.Item("ISACTIVE").Value = DirectCast(1, Integer)
+                myCommand.Parameters.Item("ISACTIVE").Value = 1
             End If
 
             ' A new position always starts offline, with no status user, time or location.
