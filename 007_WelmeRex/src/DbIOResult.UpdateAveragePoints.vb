@@ -525,7 +525,7 @@ Partial Public Class DbIOResult
           End If
           ' A single expanded uncertainty covers both variables, combining input and output
           ' uncertainty with the selected deviation. A failure leaves NaN.
-          pt.ExpandedUncertainty = New Value(pt.Error(eventResult.InstruFunction.ErrCalculation.DisplayErrorType, eventResult.InstruFunction.ErrCalculation.ExpandedUncertainty(CType(pt.InputVar, Variable), CType(pt.OutputVar, Variable), calnResult.InputUncertainty, calnResult.OutputUncertainty, StandardDeviationOfAverage).RawReading), eventResult.RoundAwayFromZero)
+          pt.ExpandedUncertainty = New Value(pt.Error(eventResult.InstruFunction.ErrCalculation.DisplayErrorType, eventResult.InstruFunction.ErrCalculation.ExpandedUncertainty(pt.InputVar, pt.OutputVar, calnResult.InputUncertainty, calnResult.OutputUncertainty, StandardDeviationOfAverage).RawReading), eventResult.RoundAwayFromZero)
         Catch
           pt.ExpandedUncertainty = New Value(Double.NaN, ValtaRa.Value.UseAwayFromZeroRounding)
         End Try
