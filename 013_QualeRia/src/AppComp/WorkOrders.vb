@@ -107,7 +107,7 @@ Public Class WorkOrders
             Or DirectCast(CType(treeResults.SelectedNode.Parent, CarrierNode).RenleRo, Dev).ImageIndex = 54 _
             Or DirectCast(CType(treeResults.SelectedNode.Parent, CarrierNode).RenleRo, Dev).ImageIndex = 8 _
             Or DirectCast(CType(treeResults.SelectedNode.Parent, CarrierNode).RenleRo, Dev).ImageIndex = 51 _
-            ) AndAlso Not DirectCast(CType(treeResults.BxSelectedObject, ValleRo.RenleRo.DevFunc), ValleRo.RenleRo.DevFunc).IsLinked)
+            ) AndAlso Not CType(treeResults.BxSelectedObject, ValleRo.RenleRo.DevFunc).IsLinked)
 
             mnuCalibrationSend.Visible = (TypeOf treeResults.BxSelectedObject Is Dev AndAlso Me.ObjectAllowedForCurrentUser(treeResults.BxSelectedObject) AndAlso (DirectCast(treeResults.BxSelectedObject, Dev).ImageIndex = 5 _
             Or DirectCast(treeResults.BxSelectedObject, Dev).ImageIndex = 49 _
@@ -122,7 +122,7 @@ Public Class WorkOrders
             Or DirectCast(CType(treeResults.SelectedNode.Parent, CarrierNode).RenleRo, Dev).ImageIndex = 54 _
             Or DirectCast(CType(treeResults.SelectedNode.Parent, CarrierNode).RenleRo, Dev).ImageIndex = 8 _
             Or DirectCast(CType(treeResults.SelectedNode.Parent, CarrierNode).RenleRo, Dev).ImageIndex = 51 _
-            ) AndAlso Not DirectCast(CType(treeResults.BxSelectedObject, ValleRo.RenleRo.DevFunc), ValleRo.RenleRo.DevFunc).IsLinked)
+            ) AndAlso Not CType(treeResults.BxSelectedObject, ValleRo.RenleRo.DevFunc).IsLinked)
 
             mnuCalibrationReceive.Visible = (Not (TypeOf treeResults.BxSelectedObject Is CalProcedure Or TypeOf treeResults.BxSelectedObject Is Result Or TypeOf treeResults.BxSelectedObject Is Pos))
 
@@ -150,14 +150,14 @@ Public Class WorkOrders
             Or DirectCast(CType(treeResults.SelectedNode.Parent, CarrierNode).RenleRo, Pos).ImageIndex = 48 _
             Or DirectCast(CType(treeResults.SelectedNode.Parent, CarrierNode).RenleRo, Pos).ImageIndex = 30 _
             Or DirectCast(CType(treeResults.SelectedNode.Parent, CarrierNode).RenleRo, Pos).ImageIndex = 53 _
-            ) AndAlso DirectCast(CType(treeResults.BxSelectedObject, ValleRo.RenleRo.PosFunc), ValleRo.RenleRo.PosFunc).IsLinked) Or
+            ) AndAlso CType(treeResults.BxSelectedObject, ValleRo.RenleRo.PosFunc).IsLinked) Or
             (TypeOf treeResults.BxSelectedObject Is DevFunc AndAlso Me.ObjectAllowedForCurrentUser(CType(treeResults.SelectedNode.Parent, CarrierNode).RenleRo) AndAlso (DirectCast(CType(treeResults.SelectedNode.Parent, CarrierNode).RenleRo, Dev).ImageIndex = 5 _
             Or DirectCast(CType(treeResults.SelectedNode.Parent, CarrierNode).RenleRo, Dev).ImageIndex = 49 _
             Or DirectCast(CType(treeResults.SelectedNode.Parent, CarrierNode).RenleRo, Dev).ImageIndex = 31 _
             Or DirectCast(CType(treeResults.SelectedNode.Parent, CarrierNode).RenleRo, Dev).ImageIndex = 54 _
             Or DirectCast(CType(treeResults.SelectedNode.Parent, CarrierNode).RenleRo, Dev).ImageIndex = 8 _
             Or DirectCast(CType(treeResults.SelectedNode.Parent, CarrierNode).RenleRo, Dev).ImageIndex = 51 _
-            ) AndAlso Not DirectCast(CType(treeResults.BxSelectedObject, ValleRo.RenleRo.DevFunc), ValleRo.RenleRo.DevFunc).IsLinked)
+            ) AndAlso Not CType(treeResults.BxSelectedObject, ValleRo.RenleRo.DevFunc).IsLinked)
 
             ' Work orders and work order collections can always be sent, with no per-user or image
             ' index check.
@@ -171,14 +171,14 @@ Public Class WorkOrders
                 Or DirectCast(CType(treeResults.SelectedNode.Parent, CarrierNode).RenleRo, Pos).ImageIndex = 48 _
                 Or DirectCast(CType(treeResults.SelectedNode.Parent, CarrierNode).RenleRo, Pos).ImageIndex = 30 _
                 Or DirectCast(CType(treeResults.SelectedNode.Parent, CarrierNode).RenleRo, Pos).ImageIndex = 53 _
-                ) AndAlso DirectCast(CType(treeResults.BxSelectedObject, ValleRo.RenleRo.PosFunc), ValleRo.RenleRo.PosFunc).IsLinked) Or
+                ) AndAlso CType(treeResults.BxSelectedObject, ValleRo.RenleRo.PosFunc).IsLinked) Or
                 (TypeOf treeResults.BxSelectedObject Is DevFunc AndAlso Me.ObjectAllowedForCurrentUser(CType(treeResults.SelectedNode.Parent, CarrierNode).RenleRo) AndAlso (DirectCast(CType(treeResults.SelectedNode.Parent, CarrierNode).RenleRo, Dev).ImageIndex = 5 _
                 Or DirectCast(CType(treeResults.SelectedNode.Parent, CarrierNode).RenleRo, Dev).ImageIndex = 49 _
                 Or DirectCast(CType(treeResults.SelectedNode.Parent, CarrierNode).RenleRo, Dev).ImageIndex = 31 _
                 Or DirectCast(CType(treeResults.SelectedNode.Parent, CarrierNode).RenleRo, Dev).ImageIndex = 54 _
                 Or DirectCast(CType(treeResults.SelectedNode.Parent, CarrierNode).RenleRo, Dev).ImageIndex = 8 _
                 Or DirectCast(CType(treeResults.SelectedNode.Parent, CarrierNode).RenleRo, Dev).ImageIndex = 51 _
-                ) AndAlso Not DirectCast(CType(treeResults.BxSelectedObject, ValleRo.RenleRo.DevFunc), ValleRo.RenleRo.DevFunc).IsLinked)
+                ) AndAlso Not CType(treeResults.BxSelectedObject, ValleRo.RenleRo.DevFunc).IsLinked)
 
             ' In this branch a Dev is not directly under a work order, so receiving is hidden for
             ' it.
