@@ -152,7 +152,7 @@ Public Class CalPointsView
         If chkFixed.Checked = True Then
             CreatePoints(_Points)
         ElseIf chkFixed.Checked = False Then
-            CreatePoints(ConvertPointGrid(CType(Me._Points, ValtaRa.CalnPointsList), False, False))
+            CreatePoints(ConvertPointGrid(Me._Points, False, False))
         End If
 
         updateSpanUnit()
@@ -635,7 +635,7 @@ Public Class CalPointsView
                 If colValue.Rows(e.Row.Index).Value.ToString.Trim.Length > 0 Then
                     ' The value is reformatted to the entered resolution. The resolution is then
                     ' recomputed from that result, so the two cells always agree.
-                    colValue.Rows(e.Row.Index).Value = ValtaRa.Value.FormatByResolution(CType((Double.Parse((New ValtaRa.Value(colValue.Rows(e.Row.Index).Value.ToString, ValtaRa.Value.UseAwayFromZeroRounding)).ToString)), Double), CType((Integer.Parse((New ValtaRa.Value(colPointResolution.Rows(e.Row.Index).Value.ToString, ValtaRa.Value.UseAwayFromZeroRounding)).Resolution.ToString)), Integer), ValtaRa.Value.UseAwayFromZeroRounding)
+                    colValue.Rows(e.Row.Index).Value = ValtaRa.Value.FormatByResolution(Double.Parse((New ValtaRa.Value(colValue.Rows(e.Row.Index).Value.ToString, ValtaRa.Value.UseAwayFromZeroRounding)).ToString), Integer.Parse((New ValtaRa.Value(colPointResolution.Rows(e.Row.Index).Value.ToString, ValtaRa.Value.UseAwayFromZeroRounding)).Resolution.ToString), ValtaRa.Value.UseAwayFromZeroRounding)
                     colPointResolution.Rows(e.Row.Index).Value = (New ValtaRa.Value(colValue.Rows(e.Row.Index).Value.ToString, ValtaRa.Value.UseAwayFromZeroRounding)).ToPrecisionString
                 Else
                     colValue.Rows(e.Row.Index).Value = ""
