@@ -475,12 +475,12 @@ Partial Public Class CalProcedure
         Dim cbo As DtComboBox
         If _funcCoreData IsNot Nothing Then
             If CalProcedureData1.IsSwitch Then
-                cbo = DirectCast(cboSwErrorType, DtComboBox)
+                cbo = cboSwErrorType
             Else
                 If CalProcedureData1.IsScale Then
-                    cbo = DirectCast(cboScaleErrorType, DtComboBox)
+                    cbo = cboScaleErrorType
                 Else
-                    cbo = DirectCast(cboErrorType, DtComboBox)
+                    cbo = cboErrorType
                 End If
             End If
 
