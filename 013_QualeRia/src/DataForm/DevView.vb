@@ -557,7 +557,7 @@ Partial Public Class DevView
             ' Besides the criteria list, the approval state and status code are also set on the
             ' position or device query. Status code 0 stands for no status selected.
             If TypeOf (QueryToExecute) Is ElreTix.Position.QueryPosBase Then
-                CType(QueryToExecute, ElreTix.Position.QueryPosBase).DEVApproved = CType(Me.chkApproved.CheckState, System.Windows.Forms.CheckState)
+                CType(QueryToExecute, ElreTix.Position.QueryPosBase).DEVApproved = Me.chkApproved.CheckState
                 If Me.cboSignStatus.SelectedItem Is Nothing _
                     Or TypeOf (Me.cboSignStatus.SelectedItem) Is DtComboBox.NothingItem Then
                     CType(QueryToExecute, ElreTix.Position.QueryPosBase).DEVStatusCode = 0
@@ -565,7 +565,7 @@ Partial Public Class DevView
                     CType(QueryToExecute, ElreTix.Position.QueryPosBase).DEVStatusCode = CType(Me.cboSignStatus.SelectedItem, ValleRo.RenleRo.ListObj).DbCode
                 End If
             ElseIf TypeOf (QueryToExecute) Is ElreTix.Device.QueryDevBase Then
-                CType(QueryToExecute, ElreTix.Device.QueryDevBase).DEVApproved = CType(Me.chkApproved.CheckState, System.Windows.Forms.CheckState)
+                CType(QueryToExecute, ElreTix.Device.QueryDevBase).DEVApproved = Me.chkApproved.CheckState
                 If Me.cboSignStatus.SelectedItem Is Nothing _
                     Or TypeOf (Me.cboSignStatus.SelectedItem) Is DtComboBox.NothingItem Then
                     CType(QueryToExecute, ElreTix.Device.QueryDevBase).DEVStatusCode = 0
