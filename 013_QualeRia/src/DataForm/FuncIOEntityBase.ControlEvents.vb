@@ -220,7 +220,7 @@ Partial Public Class FuncIOEntityBase
             If cboUnit.SelectedItem IsNot Nothing Then 'check if a range unit is selected
                 ' The dialog needs the selected range unit's code, so a custom sensor can only be
                 ' added after a unit is picked.
-                frm = New frmCustomSensorConfiguration(CType(funcIOEntityData.SensorTypeList, SensorTypeList), 0, DirectCast(cboUnit.SelectedItem, ListObj).DbCode)
+                frm = New frmCustomSensorConfiguration(funcIOEntityData.SensorTypeList, 0, DirectCast(cboUnit.SelectedItem, ListObj).DbCode)
 
                 If frm.ShowDialog = DialogResult.OK Then
                     ' ClearCache is set only around this reload to force a fresh read, then reset
@@ -265,7 +265,7 @@ Partial Public Class FuncIOEntityBase
 
         Try
             If cboUnit.SelectedItem IsNot Nothing Then 'check if a range unit is selected
-                frm = New frmCustomSensorConfiguration(CType(funcIOEntityData.SensorTypeList, SensorTypeList), 0, DirectCast(cboUnit.SelectedItem, ListObj).DbCode)
+                frm = New frmCustomSensorConfiguration(funcIOEntityData.SensorTypeList, 0, DirectCast(cboUnit.SelectedItem, ListObj).DbCode)
 
                 If frm.ShowDialog = DialogResult.OK Then
                     funcIOEntityData.EXTSensorTypeList.ClearCache = True
