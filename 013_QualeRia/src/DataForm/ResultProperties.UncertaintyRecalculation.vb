@@ -482,7 +482,7 @@ Namespace DataForm
               ' Without new values, the stored module uncertainty is the single list entry, so the
               ' full calculation below still has a module part.
               uncertaintiesOfThreePointInput.Add( _
-              CType(CurrentResultPoint, ResultPointScale).InputVar.ModuleUncertainty)
+              CurrentResultPoint.InputVar.ModuleUncertainty)
             End If
 
             ' Adds the substitution load uncertainty and the entered input uncertainties to the
@@ -623,20 +623,20 @@ Namespace DataForm
             ' The input side gets no resolution term, only module and entered uncertainties.
             CurrentResultPoint.InputVar.Uncertainty = _
               ErrCalculation.Uncertainty(True, _
-                                         CType(CurrentResultPoint, ResultPointXmtr).InputVar.ModuleUncertainty, _
+                                         CurrentResultPoint.InputVar.ModuleUncertainty, _
                                          New Value(Double.NaN, Value.UseAwayFromZeroRounding), _
                                          RepeatResult.InputUncertainty, _
-                                         CType(CurrentResultPoint, ResultPointXmtr).InputVar.ReadingStatus, _
+                                         CurrentResultPoint.InputVar.ReadingStatus, _
                                          Me.IsRoundAwayFromZero)
 
-            If CType(CurrentResultPoint, ResultPointXmtr).InputVar.Uncertainty.IsIllegalValue OrElse _
-               CType(CurrentResultPoint, ResultPointXmtr).InputVar.Uncertainty.RawReading = 0D Then
+            If CurrentResultPoint.InputVar.Uncertainty.IsIllegalValue OrElse _
+               CurrentResultPoint.InputVar.Uncertainty.RawReading = 0D Then
               CType(CurrentResultPoint, ResultPointXmtr).InputVar.Uncertainty = _
                 New Value(Double.NaN, Value.UseAwayFromZeroRounding)
             Else
               ' Transmitter values keep at most 5 decimals, e.g. 0.0123456 becomes 0.01235.
               CType(CurrentResultPoint, ResultPointXmtr).InputVar.Uncertainty = _
-                New Value(CType(CurrentResultPoint, ResultPointXmtr).InputVar. _
+                New Value(CurrentResultPoint.InputVar. _
                             Uncertainty.RawReading.ToString("0.#####"), Me.IsRoundAwayFromZero)
             End If
 
@@ -644,22 +644,22 @@ Namespace DataForm
             uncertaintiesOfThreePointInput = New List(Of Value)
 
             If TempChanged Then
-              If Not CType(CurrentResultPoint, ResultPointXmtr).OutputVar.CalibratorID Is Nothing AndAlso _
-                 Not CType(CurrentResultPoint, ResultPointXmtr).OutputVar.ModuleID Is Nothing Then
+              If Not CurrentResultPoint.OutputVar.CalibratorID Is Nothing AndAlso _
+                 Not CurrentResultPoint.OutputVar.ModuleID Is Nothing Then
 
-                For Each measModuleID As ModuleID In CType(CurrentResultPoint, ResultPointXmtr).OutputVar.ModuleID
-                  For Each calibratorID As CalibratorID In CType(CurrentResultPoint, ResultPointXmtr).OutputVar.CalibratorID
+                For Each measModuleID As ModuleID In CurrentResultPoint.OutputVar.ModuleID
+                  For Each calibratorID As CalibratorID In CurrentResultPoint.OutputVar.CalibratorID
                     Dim measModule As MeasModule = Nothing
 
                     measModule = GetMeasModule(calibratorID, measModuleID)
 
                     If Not measModule Is Nothing Then
                       Dim currentvalueExcludedToCalculateAvgUncert As Boolean = _
-                          CType(CurrentResultPoint, ResultPointXmtr).OutputVar.ModuleID.Count > 1 And measModule.Model.ExcludeUncertainty
+                          CurrentResultPoint.OutputVar.ModuleID.Count > 1 And measModule.Model.ExcludeUncertainty
 
                       Dim currentuncertainty As Value = measModule.GetUncertaintyValue(Output, _
                                                                                        New QuantityValue(Output.Unit, _
-                                                                                         CType(CurrentResultPoint, ResultPointXmtr).OutputVar.Value), _
+                                                                                         CurrentResultPoint.OutputVar.Value), _
                                                                                          OutCalTemp, RJTemp, _
                                                                                          Date.Now, Date.Now). _
                                                         GetNewUnit(Output.Unit).Value
@@ -677,7 +677,7 @@ Namespace DataForm
                         Output.DataIOMethod = CType(-1, IOMethods)
                         currentuncertainty = measModule.GetUncertaintyValue(Output, _
                                                                                          New QuantityValue(Output.Unit, _
-                                                                                           CType(CurrentResultPoint, ResultPointXmtr).OutputVar.Value), _
+                                                                                           CurrentResultPoint.OutputVar.Value), _
                                                                                              OutCalTemp, RJTemp, _
                                                                                              Date.Now, Date.Now). _
                                                           GetNewUnit(Output.Unit).Value
@@ -721,34 +721,34 @@ Namespace DataForm
               If Output.RequiredResolutionDefined Then
                 OutputResolution = New Value(Output.RequiredResolution, Me.IsRoundAwayFromZero)
               Else
-                OutputResolution = New Value(CType(CurrentResultPoint, ResultPointXmtr).OutputVar.Value.ToPrecisionString, Me.IsRoundAwayFromZero)
+                OutputResolution = New Value(CurrentResultPoint.OutputVar.Value.ToPrecisionString, Me.IsRoundAwayFromZero)
               End If
 
               CType(CurrentResultPoint, ResultPointXmtr).OutputVar.Uncertainty = _
                 ErrCalculation.Uncertainty(True, _
-                                           CType(CurrentResultPoint, ResultPointXmtr).OutputVar.ModuleUncertainty, _
+                                           CurrentResultPoint.OutputVar.ModuleUncertainty, _
                                            OutputResolution, _
                                            RepeatResult.OutputUncertainty, _
-                                           CType(CurrentResultPoint, ResultPointXmtr).OutputVar.ReadingStatus, _
+                                           CurrentResultPoint.OutputVar.ReadingStatus, _
                                            Me.IsRoundAwayFromZero)
             Else
               CType(CurrentResultPoint, ResultPointXmtr).OutputVar.Uncertainty = _
                 ErrCalculation.Uncertainty(True, _
-                                         CType(CurrentResultPoint, ResultPointXmtr).OutputVar.ModuleUncertainty, _
+                                         CurrentResultPoint.OutputVar.ModuleUncertainty, _
                                          New Value(Double.NaN, Value.UseAwayFromZeroRounding), _
                                          RepeatResult.OutputUncertainty, _
-                                         CType(CurrentResultPoint, ResultPointXmtr).OutputVar.ReadingStatus, _
+                                         CurrentResultPoint.OutputVar.ReadingStatus, _
                                          Me.IsRoundAwayFromZero)
             End If
 
-            If CType(CurrentResultPoint, ResultPointXmtr).OutputVar.Uncertainty.IsIllegalValue OrElse _
-               CType(CurrentResultPoint, ResultPointXmtr).OutputVar.Uncertainty.RawReading = 0D _
+            If CurrentResultPoint.OutputVar.Uncertainty.IsIllegalValue OrElse _
+               CurrentResultPoint.OutputVar.Uncertainty.RawReading = 0D _
             Then
               CType(CurrentResultPoint, ResultPointXmtr).OutputVar.Uncertainty = _
                 New Value(Double.NaN, Value.UseAwayFromZeroRounding)
             Else
               CType(CurrentResultPoint, ResultPointXmtr).OutputVar.Uncertainty = _
-                New Value(CType(CurrentResultPoint, ResultPointXmtr).OutputVar. _
+                New Value(CurrentResultPoint.OutputVar. _
                             Uncertainty.RawReading.ToString("0.#####"), Me.IsRoundAwayFromZero)
             End If
 
@@ -779,13 +779,13 @@ Namespace DataForm
               For Each ResultPnt As ResultPointXmtr In AverageResults(AvgIdx).ResultPoints
                 If GotMin Then
                   ' MinDelta keeps its sign, but only its absolute value is compared.
-                  MinDelta = CType(CurrentResultPoint, ResultPointXmtr).InputVar.Value.RawReading - ResultPnt.InputVar.Value.RawReading
+                  MinDelta = CurrentResultPoint.InputVar.Value.RawReading - ResultPnt.InputVar.Value.RawReading
                   ResultForAbsoluteStandardDeviation = ResultPnt
                   GotMin = False
                 Else
-                  If Math.Abs((CType(CurrentResultPoint, ResultPointXmtr).InputVar.Value.RawReading - _
+                  If Math.Abs((CurrentResultPoint.InputVar.Value.RawReading - _
                                ResultPnt.InputVar.Value.RawReading)) < Math.Abs(MinDelta) Then
-                    MinDelta = CType(CurrentResultPoint, ResultPointXmtr).InputVar.Value.RawReading - ResultPnt.InputVar.Value.RawReading
+                    MinDelta = CurrentResultPoint.InputVar.Value.RawReading - ResultPnt.InputVar.Value.RawReading
                     ResultForAbsoluteStandardDeviation = ResultPnt
                   End If
                 End If
@@ -799,20 +799,20 @@ Namespace DataForm
             ' output are rounded.
             CType(CurrentResultPoint, ResultPointXmtr).ExpandedUncertainty = _
              New Value(CurrentResultPoint.Error(ErrCalculation.DisplayErrorType, _
-                                                ErrCalculation.ExpandedUncertainty(CType(CurrentResultPoint, ResultPointXmtr).InputVar, _
-                                                                                   CType(CurrentResultPoint, ResultPointXmtr).OutputVar, _
+                                                ErrCalculation.ExpandedUncertainty(CurrentResultPoint.InputVar, _
+                                                                                   CurrentResultPoint.OutputVar, _
                                                                                    RepeatResult.InputUncertainty, _
                                                                                    RepeatResult.OutputUncertainty, _
                                                                                    AbsoluteStandardDeviation). _
               RawReading), Me.IsRoundAwayFromZero)
-            If CType(CurrentResultPoint, ResultPointXmtr).ExpandedUncertainty.IsIllegalValue OrElse _
-               CType(CurrentResultPoint, ResultPointXmtr).ExpandedUncertainty.RawReading = 0D _
+            If CurrentResultPoint.ExpandedUncertainty.IsIllegalValue OrElse _
+               CurrentResultPoint.ExpandedUncertainty.RawReading = 0D _
             Then
               CType(CurrentResultPoint, ResultPointXmtr).ExpandedUncertainty = _
                 New Value(Double.NaN, Value.UseAwayFromZeroRounding)
             Else
               CType(CurrentResultPoint, ResultPointXmtr).ExpandedUncertainty = _
-                New Value(CType(CurrentResultPoint, ResultPointXmtr).ExpandedUncertainty. _
+                New Value(CurrentResultPoint.ExpandedUncertainty. _
                             RawReading.ToString("0.#####"), Me.IsRoundAwayFromZero)
             End If
 
