@@ -676,7 +676,7 @@ Partial Public Class ResultView
 
                 Talbedex.Session.ProcessAuditTrailLog(
                     uiText.GetUniversalText("EVENTHISTORY", "Calibration Result"),
-                    ResultViewData1.GetObjectKeyFieldValue(), CType(Session.User, RenleRo.User).DbCode, "",
+                    ResultViewData1.GetObjectKeyFieldValue(), Session.User.DbCode, "",
                     LangMan.GetuniversalText("MODIFIED", "Modified"), txtPosWONumber.Text,
                     ResultSummaryUI1.PosWONumber,
                     LangMan.GetFormText("ResultSummaryUI1", "lblPosWoNumber", "Position Work Order Number", TalbedexLang.LangMan.ReturnTextTypes.TextOnly),
@@ -691,7 +691,7 @@ Partial Public Class ResultView
 
                 Talbedex.Session.ProcessAuditTrailLog(
                     uiText.GetUniversalText("EVENTHISTORY", "Calibration Result"),
-                    ResultViewData1.GetObjectKeyFieldValue(), CType(Session.User, RenleRo.User).DbCode, "",
+                    ResultViewData1.GetObjectKeyFieldValue(), Session.User.DbCode, "",
                     LangMan.GetuniversalText("MODIFIED", "Modified"), txtProcWONumber.Text,
                     ResultSummaryUI1.ProcWONumber,
                     LangMan.GetFormText("ResultSummaryUI1", "lblProcWONumber", "Procedure Work Order Number", TalbedexLang.LangMan.ReturnTextTypes.TextOnly),
