@@ -60,7 +60,7 @@ Public Class frmLogin
                         If s.Length > 6 Then
                             'Localhost replacement code
                             If s.Substring(0, 7).ToUpper() = "(LOCAL)" Then
-                                conns.Connections(n).Host = CType(lblHostName.Text & s.Substring(7, s.Length - 7), String)
+                                conns.Connections(n).Host = lblHostName.Text & s.Substring(7, s.Length - 7)
                             End If
                         End If
 
