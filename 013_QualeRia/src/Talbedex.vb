@@ -1891,7 +1891,7 @@ Public Class Talbedex
                 _session.Link(True, posFunc, devFunc)
 
                 If _session.AppSettings.AuditTrail.Enabled Then
-                    Session.ProcessAuditTrailLog(LangMan.GetuniversalText("Link", "Link"), CType(_session.GetFuncOwner(posFunc.FuncCode), RenleRo.Base).ToString & ": " & posFunc.ToString & " <> " & CType(_session.GetFuncOwner(devFunc.FuncCode), RenleRo.Base).ToString & ": " & devFunc.ToString, CType(Session.User, RenleRo.Base).DbCode, "", LangMan.GetuniversalText("MODIFIED", "Modified"), "", "", "", LangMan.GetuniversalText("UnLinked", "UnLinked"), LangMan.GetuniversalText("Linked", "Linked"), False)
+                    Session.ProcessAuditTrailLog(LangMan.GetuniversalText("Link", "Link"), _session.GetFuncOwner(posFunc.FuncCode).ToString & ": " & posFunc.ToString & " <> " & _session.GetFuncOwner(devFunc.FuncCode).ToString & ": " & devFunc.ToString, CType(Session.User, RenleRo.Base).DbCode, "", LangMan.GetuniversalText("MODIFIED", "Modified"), "", "", "", LangMan.GetuniversalText("UnLinked", "UnLinked"), LangMan.GetuniversalText("Linked", "Linked"), False)
 
                 End If
 
@@ -2125,7 +2125,7 @@ Public Class Talbedex
                     Application.DoEvents()
                     _session.UnLink(posFunc)
                     If _session.AppSettings.AuditTrail.Enabled Then
-                        Session.ProcessAuditTrailLog(LangMan.GetuniversalText("UnLink", "UnLink"), CType(_session.GetFuncOwner(posFunc.FuncCode), RenleRo.Base).ToString & ": " & posFunc.ToString & " <> " & CType(_session.GetFuncOwner(nDevFuncCode), RenleRo.Base).ToString, CType(Session.User, RenleRo.Base).DbCode, "", LangMan.GetuniversalText("MODIFIED", "Modified"), "", "", "", LangMan.GetuniversalText("Linked", "Linked"), LangMan.GetuniversalText("UnLinked", "UnLinked"), False)
+                        Session.ProcessAuditTrailLog(LangMan.GetuniversalText("UnLink", "UnLink"), _session.GetFuncOwner(posFunc.FuncCode).ToString & ": " & posFunc.ToString & " <> " & _session.GetFuncOwner(nDevFuncCode).ToString, CType(Session.User, RenleRo.Base).DbCode, "", LangMan.GetuniversalText("MODIFIED", "Modified"), "", "", "", LangMan.GetuniversalText("Linked", "Linked"), LangMan.GetuniversalText("UnLinked", "UnLinked"), False)
                     End If
 
                     ElectronicSignatureHandler.SaveSignatureData(sig, _session.GetFuncOwner(posFunc.FuncCode), _session.GetFuncOwner(nDevFuncCode))
