@@ -383,7 +383,7 @@ Partial Public Class UDTransferFunctionView
             ' The last column takes up the slack so the columns fill the grid, less 2 pixels.
             ' With the 592-wide designer grid and columns totalling 344, it grows by 246 to
             ' 326.
-            tempColumn.Width = CType(tempColumn.Width + (GridControl1.Size.Width - GridControl1.Columns.TotalWidth - 2), Integer)
+            tempColumn.Width = tempColumn.Width + (GridControl1.Size.Width - GridControl1.Columns.TotalWidth - 2)
         End If
     End Sub
 
