@@ -812,7 +812,7 @@ Public Class frmCalibrators
                 frmSerialSet = New frmSerialNumber(calibratorNew, calibratorServices, dicSerialNbr)
                 If (DialogResult.OK = frmSerialSet.ShowDialog) Then
 
-                    calibratorNew.SerialNbr = CType(frmSerialSet, frmSerialNumber).txtSerialNumber.Text
+                    calibratorNew.SerialNbr = frmSerialSet.txtSerialNumber.Text
                     ' The copy's Model is set to the ModelID looked up from the original's code.
                     CType(calibratorNew, PrivoTia.BxCalibrator).Model = calibratorID.ModelID
 
@@ -835,7 +835,7 @@ Public Class frmCalibrators
                         If Not addModule.External AndAlso exitValue = DialogResult.OK Then
                             Dim newModule As PrivoTia.BxModule = CType(ValtaRa.ObjCloner.DeepCopy(addModule), PrivoTia.BxModule)
                             newModule.Model.Model = addModule.Model.Model
-                            newModule.SerialNbr = CType(frm, frmSerialNumber).txtSerialNumber.Text
+                            newModule.SerialNbr = frm.txtSerialNumber.Text
                             ' Serials entered so far are keyed by the module's ToString and passed
                             ' to later serial dialogs and to AddCalibratorToDatabase. Two copied
                             ' modules with the same ToString make Add throw ArgumentException,
@@ -943,10 +943,10 @@ Public Class frmCalibrators
             Dim carrierObject As ValleRo.RenleRo.Base
             ' Now the tab from wich the object will come depends on the selected Tab
             If Me.TabControl1.SelectedTab Is Me.tabCalibrator Then
-                carrierObject = CType(CType(Me.treeCalibrator.SelectedNode, NorleRen.Tree.CarrierNode).RenleRo, Base)
+                carrierObject = CType(Me.treeCalibrator.SelectedNode, NorleRen.Tree.CarrierNode).RenleRo
 
             Else
-                carrierObject = CType(CType(Me.treeCalModule.SelectedNode, NorleRen.Tree.CarrierNode).RenleRo, Base)
+                carrierObject = CType(Me.treeCalModule.SelectedNode, NorleRen.Tree.CarrierNode).RenleRo
             End If
 
             If TypeOf carrierObject Is Calibrator Then
