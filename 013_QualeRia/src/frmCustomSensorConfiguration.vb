@@ -174,8 +174,8 @@ Public Class frmCustomSensorConfiguration
                 sensor.C = CDbl(txtC.Text) * (10 ^ -(cboCUnit.SelectedIndex + 1))
             End If
             ' Limits are typed in the dialog unit but stored in °C.
-            sensor.LowLimit = CDbl(ValtaRa.MeasUnit.Recalculate(_celsiusUnit, New ValtaRa.Value(txtLowLimit.Text, Value.UseAwayFromZeroRounding), _funcUnit))
-            sensor.HighLimit = CDbl(ValtaRa.MeasUnit.Recalculate(_celsiusUnit, New ValtaRa.Value(txtHighLimit.Text, Value.UseAwayFromZeroRounding), _funcUnit))
+            sensor.LowLimit = ValtaRa.MeasUnit.Recalculate(_celsiusUnit, New ValtaRa.Value(txtLowLimit.Text, Value.UseAwayFromZeroRounding), _funcUnit)
+            sensor.HighLimit = ValtaRa.MeasUnit.Recalculate(_celsiusUnit, New ValtaRa.Value(txtHighLimit.Text, Value.UseAwayFromZeroRounding), _funcUnit)
             Dim reso As New SytaFen.Helpers
             ' A new NumberFormatInfo is culture-invariant, so items such as "0.01" parse with a
             ' dot under any user culture.
