@@ -70,7 +70,7 @@ Public Class frmMainMDIBase
             If TypeOf t.Exception Is System.NotImplementedException Then
                 MessageBox.Show("This functionality has still to be implemented.", "Not Implemented Error")
             ElseIf TypeOf t.Exception Is BxLoggedOffErrorMessageException Then
-                MessageBox.Show(Me, CType(t.Exception, System.Exception).Message, CType(t.Exception, BxLoggedOffErrorMessageException).Caption, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                MessageBox.Show(Me, t.Exception.Message, CType(t.Exception, BxLoggedOffErrorMessageException).Caption, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 ' The message is shown first, then the error form cleanup runs, and finally the
                 ' user is logged off and the application restarted.
                 RalvaRa.ErrorForm.KillCalibintIfRunningFromThisInstance()
@@ -100,7 +100,7 @@ Public Class frmMainMDIBase
             ElseIf TypeOf t.Exception Is BxNoErrorMessageException Then
                 MessageBox.Show(Me, t.Exception.Message, CType(t.Exception, BxNoErrorMessageException).Caption, MessageBoxButtons.OK, MessageBoxIcon.Error)
             ElseIf TypeOf t.Exception Is BxErrorMessageException Then
-                MessageBox.Show(Me, CType(t.Exception, System.Exception).Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                MessageBox.Show(Me, t.Exception.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             ElseIf TypeOf t.Exception Is System.UnauthorizedAccessException Then
                 MessageBox.Show(Me, "You do not have the required privileges to perform this action.", "Unauthorized Access", MessageBoxButtons.OK, MessageBoxIcon.Error)
             ElseIf TypeOf t.Exception Is System.InvalidOperationException Then
