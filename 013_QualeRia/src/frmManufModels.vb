@@ -282,16 +282,16 @@ Public Class frmManufModels
         ' node is rebuilt by the refresh below. For any other node type objNewSelection stays
         ' Nothing.
         If TypeOf treeManufModel.BxSelectedObject Is ValleRo.RenleRo.Manufacturer Then
-            objNewSelection = CType(manufacturDataView.ManufacturViewData1.ManufacturObj, ValleRo.RenleRo.Manufacturer)
+            objNewSelection = manufacturDataView.ManufacturViewData1.ManufacturObj
 
         ElseIf TypeOf treeManufModel.BxSelectedObject Is ValleRo.RenleRo.Model Then
             objNewSelection = CType(modelDataView.ModelViewData1.ModelObj, ValleRo.RenleRo.Model)
 
         ElseIf TypeOf treeManufModel.BxSelectedObject Is ValleRo.RenleRo.CalibratorModel Then
-            objNewSelection = CType(calibratorModelDataView.CalibModelViewData1.CalibModelObj, ValleRo.RenleRo.CalibratorModel)
+            objNewSelection = calibratorModelDataView.CalibModelViewData1.CalibModelObj
 
         ElseIf TypeOf treeManufModel.BxSelectedObject Is ValleRo.RenleRo.CalModuleModel Then
-            objNewSelection = CType(calModuleModelDataView.CalibModuleModelViewData1.CalibModuleModelObj, ValleRo.RenleRo.CalModuleModel)
+            objNewSelection = calModuleModelDataView.CalibModuleModelViewData1.CalibModuleModelObj
 
         End If
 
