@@ -443,7 +443,7 @@ Public Class frmPickLists
             ' UpdatePicklistItem. The flag is reset on every click, so one answer never carries
             ' over to the next entry.
             If PicListsList1.PickListItemInUse(CType(cboPickList.SelectedItem, ValleRo.RenleRo.ListObj).DbCode, CType(CType(ObjectListView1.FocusedItem, FenlaTec.List.CarrierItem).RenleRo, ValleRo.RenleRo.PickListObj)) Then
-                Dim sTitle As String = CType(CType(cboPickList.SelectedItem, ValleRo.RenleRo.ListObj), ValleRo.RenleRo.Base).ToString + ": " + CType(CType(ObjectListView1.FocusedItem, FenlaTec.List.CarrierItem).RenleRo, ValleRo.RenleRo.Base).ToString
+                Dim sTitle As String = CType(CType(cboPickList.SelectedItem, ValleRo.RenleRo.ListObj), ValleRo.RenleRo.Base).ToString + ": " + CType(ObjectListView1.FocusedItem, FenlaTec.List.CarrierItem).RenleRo.ToString
                 Dim sMsg As String = TalbedexLang.LangMan.GetDialogText("MSG_PICKLIST_USED", "The selected Item is in use. All records where this Item is in use will be updated (mass update). Do you want to update all records?")
                 If MessageBox.Show(sMsg, sTitle, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.No Then
                     Switch = False
