@@ -1336,12 +1336,12 @@ Partial Public Class frmPrintCert
                             ' ShowDateTimeWithUTCOffset as DateTime.MinValue. Every field
                             ' whose name contains REPEATTIME gets this text, and bShowDate
                             ' selects the date-only form.
-                            LL.Fields.Add(strNameOfField.ToString & "_STRING", DateTimeHandler.ShowDateTimeWithUTCOffset(CType(dTime, DateTime), CType(dtUtcTime, DateTime?), _showUTCOffset, bShowDate), LlFieldType.Text)
+                            LL.Fields.Add(strNameOfField.ToString & "_STRING", DateTimeHandler.ShowDateTimeWithUTCOffset(dTime, CType(dtUtcTime, DateTime?), _showUTCOffset, bShowDate), LlFieldType.Text)
 
                         ElseIf strNameOfField.ToString = "Signature.SIGNTIME" Then                       ' add print utc offset for accreditation
                             ' The signature time always passes False for date-only and uses
                             ' its own UTC time from SIGNUTCTIME, not UTCTIME.
-                            LL.Fields.Add(strNameOfField.ToString & "_STRING", DateTimeHandler.ShowDateTimeWithUTCOffset(CType(dTime, DateTime), CType(dtUtcSIGNTime, DateTime?), _showUTCOffset, False), LlFieldType.Text) ' add print utc offset for accreditation
+                            LL.Fields.Add(strNameOfField.ToString & "_STRING", DateTimeHandler.ShowDateTimeWithUTCOffset(dTime, CType(dtUtcSIGNTime, DateTime?), _showUTCOffset, False), LlFieldType.Text) ' add print utc offset for accreditation
 
                         End If
                     Else
