@@ -596,7 +596,7 @@ Partial Public Class frmPrintCert
                             Try
                                 ' The report key always starts with "CBO-1-", followed by
                                 ' LayoutName with special characters removed.
-                                Dim report As New ReportItem(LayoutName, LayoutDescription, 0, "CBO-" & CType(1, Integer) & "-" & Helpers.RemoveSpecialCharacters(LayoutName))
+                                Dim report As New ReportItem(LayoutName, LayoutDescription, 0, "CBO-" & 1 & "-" & Helpers.RemoveSpecialCharacters(LayoutName))
                                 reportLayoutServices.InsertReport(False, report, ReportTypes.CERTIFICATE, layoutData)
                                 ' The list is reloaded from the store and the first entry is
                                 ' selected. That entry is not necessarily the new layout.
