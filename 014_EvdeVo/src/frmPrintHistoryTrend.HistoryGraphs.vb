@@ -158,7 +158,7 @@ Partial Public Class frmPrintHistoryTrend
             ' The history data came by groups of individual events (each entry describing a repeat)
             ' Now it is ready to be plotted, according to each Data series -
             For Each _ArrayList As ArrayList In allHistoryData
-                For Each ItemData In CType(_ArrayList, ArrayList)
+                For Each ItemData In _ArrayList
                     Select Case ItemData.Field
                         Case "ERRORRESOLUTIONCODE"
                             If TypeOf ItemData.Value Is DBNull Then

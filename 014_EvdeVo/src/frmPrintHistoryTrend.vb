@@ -166,9 +166,9 @@ Partial Public Class frmPrintHistoryTrend
                 Me.recordArray = Nothing
             End If
             If pos Then
-                Me.recordArray = CType(Me.reportServices.GetPosReportVariables(_userId, Me._session, Joint, repeatObj, testPointCode, -1, dummy, False), ValleRo.BxData.RecordObj())
+                Me.recordArray = Me.reportServices.GetPosReportVariables(_userId, Me._session, Joint, repeatObj, testPointCode, -1, dummy, False)
             Else
-                Me.recordArray = CType(Me.reportServices.GetDevReportVariables(_userId, Me._session, Joint, repeatObj, testPointCode, -1, dummy, False), ValleRo.BxData.RecordObj())
+                Me.recordArray = Me.reportServices.GetDevReportVariables(_userId, Me._session, Joint, repeatObj, testPointCode, -1, dummy, False)
             End If
         End If
     End Sub
