@@ -93,16 +93,16 @@ Partial Public Class frmPrintReport
                 ' CType(Nothing, Integer) also gives 0. Any other non-numeric value makes CType
                 ' throw.
                 If Not rec.Value Is Nothing AndAlso rec.Value.ToString() = "" Then
-                    liInputResolution = CInt(0)
+                    liInputResolution = 0
 
                 Else
-                    liInputResolution = CInt((CType(rec.Value, Integer)))
+                    liInputResolution = (CType(rec.Value, Integer))
                 End If
             End If
 
             If rec.Field = "OUTPUTRESOLUTION" Then
                 If Not rec.Value Is Nothing AndAlso rec.Value.ToString() = "" Then
-                    liOutputResolution = CInt(0)
+                    liOutputResolution = 0
 
                 Else
                     liOutputResolution = (CType(rec.Value, Integer))
@@ -120,7 +120,7 @@ Partial Public Class frmPrintReport
 
             If rec.Field = "SETRESOLUTION" Then
                 If Not rec.Value Is Nothing AndAlso rec.Value.ToString() = "" Then
-                    liSetResolution = CInt(0)
+                    liSetResolution = 0
 
                 Else
                     liSetResolution = (CType(rec.Value, Integer))
@@ -135,7 +135,7 @@ Partial Public Class frmPrintReport
 
             If rec.Field = "RESETRESOLUTION" Then
                 If Not rec.Value Is Nothing AndAlso rec.Value.ToString() = "" Then
-                    liResetResolution = CInt(0)
+                    liResetResolution = 0
                 Else
                     liResetResolution = (CType(rec.Value, Integer))
                 End If
