@@ -1187,7 +1187,7 @@ Namespace DataAware
                         ' Points are paired by position, new point i with old point i. Audit
                         ' labels number them from 1, so i = 2 is logged as "(3)".
                         For Each calPoint As CalnPoint In calPointsList
-                            If calPoint.Value.ToString() <> CType(oldCalPointListtemp.Item(i), CalnPoint).Value.ToString() Then
+                            If calPoint.Value.ToString() <> oldCalPointListtemp.Item(i).Value.ToString() Then
                                 ' Value entries log the span lists when the caller supplied them,
                                 ' and the raw lists otherwise. If Standardization differs between
                                 ' the old and new lists, the raw lists are used.
@@ -1203,24 +1203,24 @@ Namespace DataAware
                                 End If
 
                                 If DbhGeneral.GetValueWhereX(_ownerFuncCode, "TEMPLATE", "FUNC", "FUNCCODE", Me.Session) = "1" Then
-                                    Me._session.DbhAuditTrail.ProcessAuditTrailLog(Me.Session.DbhAuditTrail.GetFriendlyObjectName("PROCEDURETEMPLATE"), GetObjectKeyFieldValue(), Me.Session.User.DbCode, "", Me.Session.UIText.GetuniversalText("MODIFIED", "Modified"), "", "", GetCalPointListName(repeatType) & " (" & CStr(i + 1) & ")", CType(oldspancalPointsList.Item(i), CalnPoint).Value.ToString(), CType(spancalPointsList.Item(i), CalnPoint).Value.ToString())
+                                    Me._session.DbhAuditTrail.ProcessAuditTrailLog(Me.Session.DbhAuditTrail.GetFriendlyObjectName("PROCEDURETEMPLATE"), GetObjectKeyFieldValue(), Me.Session.User.DbCode, "", Me.Session.UIText.GetuniversalText("MODIFIED", "Modified"), "", "", GetCalPointListName(repeatType) & " (" & CStr(i + 1) & ")", oldspancalPointsList.Item(i).Value.ToString(), spancalPointsList.Item(i).Value.ToString())
                                 Else
-                                    Me._session.DbhAuditTrail.ProcessAuditTrailLog(Me.Session.DbhAuditTrail.GetFriendlyObjectName(CalProcedureObj), GetObjectKeyFieldValue(), Me.Session.User.DbCode, "", Me.Session.UIText.GetuniversalText("MODIFIED", "Modified"), "", "", GetCalPointListName(repeatType) & " (" & CStr(i + 1) & ")", CType(oldspancalPointsList.Item(i), CalnPoint).Value.ToString(), CType(spancalPointsList.Item(i), CalnPoint).Value.ToString())
+                                    Me._session.DbhAuditTrail.ProcessAuditTrailLog(Me.Session.DbhAuditTrail.GetFriendlyObjectName(CalProcedureObj), GetObjectKeyFieldValue(), Me.Session.User.DbCode, "", Me.Session.UIText.GetuniversalText("MODIFIED", "Modified"), "", "", GetCalPointListName(repeatType) & " (" & CStr(i + 1) & ")", oldspancalPointsList.Item(i).Value.ToString(), spancalPointsList.Item(i).Value.ToString())
 
                                 End If
                             End If
-                            If calPoint.Remark <> CType(oldCalPointListtemp.Item(i), CalnPoint).Remark Then
+                            If calPoint.Remark <> oldCalPointListtemp.Item(i).Remark Then
                                 If DbhGeneral.GetValueWhereX(_ownerFuncCode, "TEMPLATE", "FUNC", "FUNCCODE", Me.Session) = "1" Then
-                                    Me._session.DbhAuditTrail.ProcessAuditTrailLog(Me.Session.DbhAuditTrail.GetFriendlyObjectName("PROCEDURETEMPLATE"), GetObjectKeyFieldValue(), Me.Session.User.DbCode, "", Me.Session.UIText.GetuniversalText("MODIFIED", "Modified"), "", "", GetCalPointListName(repeatType) & " (" & CStr(i + 1) & ") " & Me.Session.UIText.GetuniversalText("Instruction", "Instruction"), CType(oldCalPointListtemp.Item(i), CalnPoint).Remark, calPoint.Remark)
+                                    Me._session.DbhAuditTrail.ProcessAuditTrailLog(Me.Session.DbhAuditTrail.GetFriendlyObjectName("PROCEDURETEMPLATE"), GetObjectKeyFieldValue(), Me.Session.User.DbCode, "", Me.Session.UIText.GetuniversalText("MODIFIED", "Modified"), "", "", GetCalPointListName(repeatType) & " (" & CStr(i + 1) & ") " & Me.Session.UIText.GetuniversalText("Instruction", "Instruction"), oldCalPointListtemp.Item(i).Remark, calPoint.Remark)
                                 Else
-                                    Me._session.DbhAuditTrail.ProcessAuditTrailLog(Me.Session.DbhAuditTrail.GetFriendlyObjectName(CalProcedureObj), GetObjectKeyFieldValue(), Me.Session.User.DbCode, "", Me.Session.UIText.GetuniversalText("MODIFIED", "Modified"), "", "", GetCalPointListName(repeatType) & " (" & CStr(i + 1) & ") " & Me.Session.UIText.GetuniversalText("Instruction", "Instruction"), CType(oldCalPointListtemp.Item(i), CalnPoint).Remark, calPoint.Remark)
+                                    Me._session.DbhAuditTrail.ProcessAuditTrailLog(Me.Session.DbhAuditTrail.GetFriendlyObjectName(CalProcedureObj), GetObjectKeyFieldValue(), Me.Session.User.DbCode, "", Me.Session.UIText.GetuniversalText("MODIFIED", "Modified"), "", "", GetCalPointListName(repeatType) & " (" & CStr(i + 1) & ") " & Me.Session.UIText.GetuniversalText("Instruction", "Instruction"), oldCalPointListtemp.Item(i).Remark, calPoint.Remark)
                                 End If
                             End If
-                            If calPoint.MaxDeviation <> CType(oldCalPointListtemp.Item(i), CalnPoint).MaxDeviation Then
+                            If calPoint.MaxDeviation <> oldCalPointListtemp.Item(i).MaxDeviation Then
                                 If DbhGeneral.GetValueWhereX(_ownerFuncCode, "TEMPLATE", "FUNC", "FUNCCODE", Me.Session) = "1" Then
-                                    Me._session.DbhAuditTrail.ProcessAuditTrailLog(Me.Session.DbhAuditTrail.GetFriendlyObjectName("PROCEDURETEMPLATE"), GetObjectKeyFieldValue(), Me.Session.User.DbCode, "", Me.Session.UIText.GetuniversalText("MODIFIED", "Modified"), "", "", GetCalPointListName(repeatType) & " (" & CStr(i + 1) & ") " & Me.Session.UIText.GetuniversalText("Max_deviation", "Max Deviation"), CType(oldCalPointListtemp.Item(i), CalnPoint).MaxDeviation.ToString(), calPoint.MaxDeviation.ToString())
+                                    Me._session.DbhAuditTrail.ProcessAuditTrailLog(Me.Session.DbhAuditTrail.GetFriendlyObjectName("PROCEDURETEMPLATE"), GetObjectKeyFieldValue(), Me.Session.User.DbCode, "", Me.Session.UIText.GetuniversalText("MODIFIED", "Modified"), "", "", GetCalPointListName(repeatType) & " (" & CStr(i + 1) & ") " & Me.Session.UIText.GetuniversalText("Max_deviation", "Max Deviation"), oldCalPointListtemp.Item(i).MaxDeviation.ToString(), calPoint.MaxDeviation.ToString())
                                 Else
-                                    Me._session.DbhAuditTrail.ProcessAuditTrailLog(Me.Session.DbhAuditTrail.GetFriendlyObjectName(CalProcedureObj), GetObjectKeyFieldValue(), Me.Session.User.DbCode, "", Me.Session.UIText.GetuniversalText("MODIFIED", "Modified"), "", "", GetCalPointListName(repeatType) & " (" & CStr(i + 1) & ") " & Me.Session.UIText.GetuniversalText("Max_deviation", "Max Deviation"), CType(oldCalPointListtemp.Item(i), CalnPoint).MaxDeviation.ToString(), calPoint.MaxDeviation.ToString())
+                                    Me._session.DbhAuditTrail.ProcessAuditTrailLog(Me.Session.DbhAuditTrail.GetFriendlyObjectName(CalProcedureObj), GetObjectKeyFieldValue(), Me.Session.User.DbCode, "", Me.Session.UIText.GetuniversalText("MODIFIED", "Modified"), "", "", GetCalPointListName(repeatType) & " (" & CStr(i + 1) & ") " & Me.Session.UIText.GetuniversalText("Max_deviation", "Max Deviation"), oldCalPointListtemp.Item(i).MaxDeviation.ToString(), calPoint.MaxDeviation.ToString())
                                 End If
                             End If
                             i = i + 1
