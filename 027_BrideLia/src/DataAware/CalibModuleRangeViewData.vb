@@ -292,7 +292,7 @@ Public NotInheritable Class CalibModuleRangeViewData
                             ' No audit entry is written if no owning module is found, but the
                             ' reset below still runs.
                             If Not [module] Is Nothing Then
-                                _session.DbhAuditTrail.ProcessAuditTrailLog(Me.Session.DbhAuditTrail.GetFriendlyObjectName([module]), Me.Session.DbhCalibrator.ObjectKeyFieldValue(CType([module], ValleRo.RenleRo.CalModule), _
+                                _session.DbhAuditTrail.ProcessAuditTrailLog(Me.Session.DbhAuditTrail.GetFriendlyObjectName([module]), Me.Session.DbhCalibrator.ObjectKeyFieldValue([module], _
                                                                             _session), _
                                 Me.Session.User.DbCode, "", _
                                 Me.Session.UIText.GetuniversalText("MODIFIED", "Modified"), "", _
