@@ -164,10 +164,10 @@ Public NotInheritable Class CalibModuleViewData : Inherits DataFormBase : Implem
         Dim sInterval As String = dataFromUI("CALMODULE")("INTERVAL").ToString()
         ' Val reads only the leading numeric part, so "12abc" gives 12 and an empty string gives
         ' 0, which passes both range checks. The upper bound of 32767 is the largest Int16 value.
-        If CDbl(Val(sInterval)) < 0 Then
+        If Val(sInterval) < 0 Then
             Throw New BxInvalidDataException("CALMODULE", "INTERVAL", _session.UIText.GetMessageText("err_negative_value", "A negative value is not allowed."))
         End If
-        If CDbl(Val(sInterval)) > 32767 Then
+        If Val(sInterval) > 32767 Then
             Throw New BxInvalidDataException("CALMODULE", "INTERVAL", _session.UIText.GetMessageText("err_invalid_value", "Invalid value for this field."))
         End If
         ' A unit is required whenever any interval text is given, including "0"; an empty interval
