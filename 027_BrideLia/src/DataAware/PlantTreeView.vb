@@ -62,7 +62,7 @@ Public Class PlantTreeView : Inherits TreeViewBase
                 If Not _OnlyPlantNodes Then
                     ' Unlinked positions are capped at Max. The list can still exceed Max because
                     ' plant items are added before them.
-                    list.AddRange(_session.DbhPosition.GetPositionsNotLinkedToPlant(Session.User, separateDbConnection, Nothing, CInt(Session.AppSettings.GeneralSettings.MaxNumberOfResults)))
+                    list.AddRange(_session.DbhPosition.GetPositionsNotLinkedToPlant(Session.User, separateDbConnection, Nothing, Session.AppSettings.GeneralSettings.MaxNumberOfResults))
                 End If
             ElseIf TypeOf parent Is PlantItem Then
 
@@ -134,7 +134,7 @@ Public Class PlantTreeView : Inherits TreeViewBase
         Next objctx
 
         Try
-            list.AddRange(_session.DbhPosition.GetPositionsNotLinkedToPlant(Session.User, separateDbConnection, Nothing, CInt(lastNodeIndex + Session.AppSettings.GeneralSettings.MaxNumberOfResults)))
+            list.AddRange(_session.DbhPosition.GetPositionsNotLinkedToPlant(Session.User, separateDbConnection, Nothing, lastNodeIndex + Session.AppSettings.GeneralSettings.MaxNumberOfResults))
 
             currentList = list
         Finally
