@@ -305,7 +305,7 @@ Namespace DataAware
             If currentState = States.ADD_NEW Then
                 If Session.AppSettings.AuditTrail.Enabled Then
                     ' The key value comes from the new UserObj built above.
-                    _session.DbhAuditTrail.ProcessAuditTrailLog(Session.DbhAuditTrail.GetFriendlyObjectName(UserObj), CStr(Me.GetObjectKeyFieldValue), Session.User.DbCode, "", Session.UIText.GetuniversalText("CREATED", "Created"), "", "", "", "", "", False, 0, False)
+                    _session.DbhAuditTrail.ProcessAuditTrailLog(Session.DbhAuditTrail.GetFriendlyObjectName(UserObj), Me.GetObjectKeyFieldValue, Session.User.DbCode, "", Session.UIText.GetuniversalText("CREATED", "Created"), "", "", "", "", "", False, 0, False)
                 End If
 
             ElseIf currentState = States.EDIT Then
@@ -337,7 +337,7 @@ Namespace DataAware
 
                                             _session.DbhAuditTrail.ProcessAuditTrailLog(
                                                 Session.DbhAuditTrail.GetFriendlyObjectName(UserObj),
-                                                CStr(Me.GetObjectKeyFieldValue),
+                                                Me.GetObjectKeyFieldValue,
                                                 Session.User.DbCode,
                                                 "",
                                                 Session.UIText.GetuniversalText("MODIFIED", "Modified"),
