@@ -301,7 +301,7 @@ Partial Public Class InstrumentServices
         params.IncludePlantPath = _session.AppSettings.Calibration.IncludePlantPath
         ' This is True only when the overdue setting equals Warning. Every other value gives
         ' False.
-        params.WarnIfCalibratorOverDue = CBool(_session.AppSettings.Calibration.CalibratorOverdue = Constants.CalibratorOverdueWarning.YES)
+        params.WarnIfCalibratorOverDue = (_session.AppSettings.Calibration.CalibratorOverdue = Constants.CalibratorOverdueWarning.YES)
         ' Both the general setting and the module option must be on, and AndAlso skips the
         ' module query when the setting is off.
         params.EnhancedWorkOrderHandlingEnabled = _session.AppSettings.GeneralSettings.EnhancedWorkOrderHandling _
