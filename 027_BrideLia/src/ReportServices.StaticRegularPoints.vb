@@ -207,7 +207,7 @@ Partial Public Class ReportServices
                     ' ERRORSIGNIFICANCE follow the same rule.
                     If (Not dbReader("INPUTREADINGSTATUSCODE") Is DBNull.Value) Or (Not dbReader("OUTPUTREADINGSTATUSCODE") Is DBNull.Value) Then
                         recObj = New RecordObj( _
-                         "Calibration.Calibration_Points_in_Rows.Process_Instruments", "ERROR" & j, j.ToString.GetType, GetReadingStatus(CType(ReadingStatuses.ValueNotAvailable, ReadingStatuses)), 1)
+                         "Calibration.Calibration_Points_in_Rows.Process_Instruments", "ERROR" & j, j.ToString.GetType, GetReadingStatus(ReadingStatuses.ValueNotAvailable), 1)
                     Else
                         recObj = New RecordObj( _
                          "Calibration.Calibration_Points_in_Rows.Process_Instruments", "ERROR" & j, j.ToString.GetType, "", 1)
@@ -260,7 +260,7 @@ Partial Public Class ReportServices
                 If dbReader("ABSOLUTEERROR") Is DBNull.Value Then
                     If (Not dbReader("INPUTREADINGSTATUSCODE") Is DBNull.Value) Or (Not dbReader("OUTPUTREADINGSTATUSCODE") Is DBNull.Value) Then
                         recObj = New RecordObj( _
-                         "Calibration.Calibration_Points_in_Rows.Process_Instruments", "ABSOLUTEERROR" & j, j.ToString.GetType, GetReadingStatus(CType(ReadingStatuses.ValueNotAvailable, ReadingStatuses)), 1)
+                         "Calibration.Calibration_Points_in_Rows.Process_Instruments", "ABSOLUTEERROR" & j, j.ToString.GetType, GetReadingStatus(ReadingStatuses.ValueNotAvailable), 1)
                     Else
                         recObj = New RecordObj( _
                          "Calibration.Calibration_Points_in_Rows.Process_Instruments", "ABSOLUTEERROR" & j, j.ToString.GetType, "", 1)
@@ -299,7 +299,7 @@ Partial Public Class ReportServices
                 If dbReader("ERRORSIGNIFICANCE") Is DBNull.Value Then
                     If (Not dbReader("INPUTREADINGSTATUSCODE") Is DBNull.Value) Or (Not dbReader("OUTPUTREADINGSTATUSCODE") Is DBNull.Value) Then
                         recObj = New RecordObj( _
-                          "Calibration.Calibration_Points_in_Rows.Process_Instruments", "ERRORSIGNIFICANCE" & j, j.ToString.GetType, GetReadingStatus(CType(ReadingStatuses.ValueNotAvailable, ReadingStatuses)), 1)
+                          "Calibration.Calibration_Points_in_Rows.Process_Instruments", "ERRORSIGNIFICANCE" & j, j.ToString.GetType, GetReadingStatus(ReadingStatuses.ValueNotAvailable), 1)
                     Else
                         recObj = New RecordObj( _
                          "Calibration.Calibration_Points_in_Rows.Process_Instruments", "ERRORSIGNIFICANCE" & j, j.ToString.GetType, "", 1)
