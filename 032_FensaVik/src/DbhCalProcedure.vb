@@ -1640,7 +1640,7 @@ Public Class DbhCalProcedure
                instrumentFunction.ScaleInstrument.ScaleDivision4Range0 = Double.NaN
             End If
 
-            Dim calProcedureScale As New TalbedexAppData.CalnProcedureScale(CType(instrumentFunction, ValtaRa.InstrumentFunction), 0, String.Empty, _
+            Dim calProcedureScale As New TalbedexAppData.CalnProcedureScale(instrumentFunction, 0, String.Empty, _
                scalabilityMode)
             calProcedureScale.AccuracyClass = iAccClassCode
             calProcedureScale.ScaleErrorLimits = New TalbedexAppData.ScaleErrorLimits(Nothing, instrumentFunction.ErrCalculation)
