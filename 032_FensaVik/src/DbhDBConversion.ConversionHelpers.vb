@@ -249,7 +249,7 @@ Partial Public Class DbhDBConversion
                                     .Append("VALUES(")
                                     .Append(oLink.ParentCode.ToString)
                                     .Append(",")
-                                    .Append(CType(oLink.ParentType, Integer).ToString)
+                                    .Append(oLink.ParentType.ToString)
                                     .Append(",?,?,0,0)")
                                 End With
                                 ExecuteConversionSentenceWith2Parameters(sbSql.ToString, _
