@@ -167,7 +167,7 @@ Public Class DbhDocumentLink
 
                 For Each NewObj As ValleRo.RenleRo.DocumentLink In AddArray
                     AddCommand.Parameters("PARENTCODE").Value = NewObj.ParentCode
-                    AddCommand.Parameters("PARENTTYPECODE").Value = CInt(NewObj.ParentType)
+                    AddCommand.Parameters("PARENTTYPECODE").Value = NewObj.ParentType
                     AddCommand.Parameters("NAME").Value = NewObj.Name
                     AddCommand.Parameters("DESCRIPTION").Value = NewObj.Description
                     AddCommand.Parameters("SENDTOCALIBRATOR").Value = NewObj.SendToCalibrator
