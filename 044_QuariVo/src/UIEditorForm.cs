@@ -518,9 +518,9 @@ namespace QuariVo
 			// wins.
 			for (int i = 0; i < BxList.Count; i ++)
 			{
-				if (((BxControl) BxList[i]).InsideLocation (x, y) == true)
+				if (BxList[i].InsideLocation (x, y) == true)
 				{
-					hlcontrol = (BxControl) BxList[i];
+					hlcontrol = BxList[i];
 				}
 			}
 
@@ -557,9 +557,9 @@ namespace QuariVo
 			BxControl hlcontrol = null;
 			for (int i = 0; i < BxList.Count; i ++)
 			{
-				if (((BxControl) BxList[i]).InsideLocation (x, y) == true)
+				if (BxList[i].InsideLocation (x, y) == true)
 				{
-					hlcontrol = (BxControl) BxList[i];
+					hlcontrol = BxList[i];
 				} //if
 			} //for
 
@@ -596,9 +596,9 @@ namespace QuariVo
 			BxControl hlcontrol = null;
 			for (int i = 0; i < BxList.Count; i ++)
 			{
-				if (((BxControl) BxList[i]).InsideLocation (x, y) == true)
+				if (BxList[i].InsideLocation (x, y) == true)
 				{
-					hlcontrol = (BxControl) BxList[i];
+					hlcontrol = BxList[i];
 				} //if
 			} //for
 
