@@ -917,7 +917,7 @@ Partial Public Class DtViewBase
                         If (labelText Is Nothing) Then
                             Throw New BxInvalidDataException(data.TableName, data.ItemName(f), TalbedexLang.LangMan.GetDialogText("wrong_data", "Wrong data! The data entered in field can't be formatted to correct type."))
                         Else
-                            Dim msg As String = TalbedexLang.LangMan.GetDialogText("wrong_data2", "Wrong data! The data entered in the field '%1' cannot be formatted to correct type.", DirectCast(labelText, String))
+                            Dim msg As String = TalbedexLang.LangMan.GetDialogText("wrong_data2", "Wrong data! The data entered in the field '%1' cannot be formatted to correct type.", labelText)
                             Throw New BxInvalidDataException(data.TableName, data.ItemName(f), msg)
                         End If
                     Catch e As OverflowException
