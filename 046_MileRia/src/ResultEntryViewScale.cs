@@ -514,12 +514,12 @@ namespace MileRia
                         }
                         // The row index is taken with IndexOf, not a counter. If the same point
                         // object appears twice, both calls get the first index.
-                        this.UpdateUIWithRowValues(calResult.ResultPoints.IndexOf(point), (ResultPointScale)point, points);
+                        this.UpdateUIWithRowValues(calResult.ResultPoints.IndexOf(point), point, points);
                     }
                     else
                     {
                         this.bxChartControl1.SeriesCollection[0].AddPoint(null);
-                        this.UpdateUIWithRowValues(calResult.ResultPoints.IndexOf(point), (ResultPointScale)point, points);
+                        this.UpdateUIWithRowValues(calResult.ResultPoints.IndexOf(point), point, points);
                     }
                 }
                 // Limits are drawn after the measured series so they sit at indexes 1 and up. The
@@ -1396,7 +1396,7 @@ namespace MileRia
                 // Chart entry idx must already exist, because it was added as a placeholder per
                 // point or by AfterAddNewRowEvent. It is replaced, or filled in place, with the
                 // input value and the error shown in the grid.
-                if (((BxPoint)this.bxChartControl1.SeriesCollection[0][idx]) == null)
+                if (this.bxChartControl1.SeriesCollection[0][idx] == null)
                 {
                     Value accuracy = point.DispError;
                     if (accuracy.IsIllegalValue)
@@ -1887,7 +1887,7 @@ namespace MileRia
             UpdateUIWithRowValues(e.Row.Index, (ResultPointScale)this._handler.CurrentCalnResult.ResultPoints[e.Row.Index], points);
             foreach (ResultPointScale point in this._handler.CurrentCalnResult.ResultPoints)
             {
-                UpdateUIWithRowValues(this._handler.CurrentCalnResult.ResultPoints.IndexOf(point), (ResultPointScale)point, points);
+                UpdateUIWithRowValues(this._handler.CurrentCalnResult.ResultPoints.IndexOf(point), point, points);
             }
 
             this.UpdateGraphHeading();
