@@ -399,7 +399,7 @@ namespace MileRia
 			bxChartControl1.SeriesCollection.AddSeries(lowerErrorLimitSeriesPos);
 
 			//Draw adjust if error limit
-			if(!((Value)(eventData.CalnProcedure.ErrLimits.ToAbsolute(0).AdjustIf)).IsIllegalValue && (Value)(eventData.CalnProcedure.ErrLimits.ToAbsolute(0).AdjustIf) != 0)
+			if(!eventData.CalnProcedure.ErrLimits.ToAbsolute(0).AdjustIf.IsIllegalValue && eventData.CalnProcedure.ErrLimits.ToAbsolute(0).AdjustIf != 0)
 			{
 				upperErrorLimitSeriesAdjIfPos = new BxSeries();
 				lowerErrorLimitSeriesAdjIfPos = new BxSeries();
@@ -424,7 +424,7 @@ namespace MileRia
 			}
 
 			//Draw adjust to error limit
-			if(!((Value)(eventData.CalnProcedure.ErrLimits.ToAbsolute(0).AdjustTo)).IsIllegalValue && (Value)(eventData.CalnProcedure.ErrLimits.ToAbsolute(0).AdjustTo) != 0)
+			if(!eventData.CalnProcedure.ErrLimits.ToAbsolute(0).AdjustTo.IsIllegalValue && eventData.CalnProcedure.ErrLimits.ToAbsolute(0).AdjustTo != 0)
 			{
 				upperErrorLimitSeriesAdjToPos = new BxSeries();
 				lowerErrorLimitSeriesAdjToPos = new BxSeries();
@@ -449,7 +449,7 @@ namespace MileRia
 			}
 
 			//Draw do not adjust if error limit
-			if(!((Value)(eventData.CalnProcedure.ErrLimits.ToAbsolute(0).DoNotAdjustIf)).IsIllegalValue && (Value)(eventData.CalnProcedure.ErrLimits.ToAbsolute(0).DoNotAdjustIf) != 0)
+			if(!eventData.CalnProcedure.ErrLimits.ToAbsolute(0).DoNotAdjustIf.IsIllegalValue && eventData.CalnProcedure.ErrLimits.ToAbsolute(0).DoNotAdjustIf != 0)
 			{
 				upperErrorLimitSeriesNotAdjIfPos = new BxSeries();
 				lowerErrorLimitSeriesNotAdjIfPos = new BxSeries();
@@ -795,14 +795,14 @@ namespace MileRia
                         // Any illegal uncertainty, whether returned or produced by the catch, is
                         // normalized to a NaN Value. The display branch below then sees only a
                         // legal number or NaN.
-                        if( ((Value)point.InputVar.Uncertainty).IsIllegalValue )
+                        if( point.InputVar.Uncertainty.IsIllegalValue )
                             point.InputVar.Uncertainty = new Value( double.NaN, Value.UseAwayFromZeroRounding );
                     }
 
-                    if (!((Value)point.InputVar.Uncertainty).IsIllegalValue)
+                    if (!point.InputVar.Uncertainty.IsIllegalValue)
                     {
                         if (_showUncertainty)
-                            inUncertColumn.Rows[idx].Value = ((Value)point.InputVar.Uncertainty).RawReading.ToString("0.#####");
+                            inUncertColumn.Rows[idx].Value = point.InputVar.Uncertainty.RawReading.ToString("0.#####");
                     }
                     else
                     {
@@ -1006,7 +1006,7 @@ namespace MileRia
                                 // from the precision of the entered output reading. For example,
                                 // "4.00" gives a resolution at the 0.01 digit, assuming
                                 // ToPrecisionString returns that step.
-                                requiredResolutionValue = new Value(((Value)point.OutputVar.Value).ToPrecisionString(), Value.UseAwayFromZeroRounding);
+                                requiredResolutionValue = new Value(point.OutputVar.Value.ToPrecisionString(), Value.UseAwayFromZeroRounding);
                             }
                             point.OutputVar.Uncertainty = repeatBar1.EventResult.InstruFunction.ErrCalculation.Uncertainty(true, point.OutputVar.ModuleUncertainty, requiredResolutionValue , _handler.EnvConditionsView.OutputUncertainty, point.OutputVar.ReadingStatus, Value.UseAwayFromZeroRounding);
                         }
@@ -1021,13 +1021,13 @@ namespace MileRia
                     }
                     finally
                     {                        
-                        if( ((Value)point.OutputVar.Uncertainty).IsIllegalValue )
+                        if( point.OutputVar.Uncertainty.IsIllegalValue )
                             point.OutputVar.Uncertainty = new Value( double.NaN, Value.UseAwayFromZeroRounding );
                     }
-                    if (!((Value)point.OutputVar.Uncertainty).IsIllegalValue)
+                    if (!point.OutputVar.Uncertainty.IsIllegalValue)
                     {
                         if (_showUncertainty)
-                            outUncertColumn.Rows[idx].Value = ((Value)point.OutputVar.Uncertainty).RawReading.ToString("0.#####");
+                            outUncertColumn.Rows[idx].Value = point.OutputVar.Uncertainty.RawReading.ToString("0.#####");
                     }
                     else
                     {
@@ -1059,7 +1059,7 @@ namespace MileRia
             if (point.InputVar.Exists)
             {
                 if (_showUncertainty)
-                    inResolColumn.Rows[idx].Value = ((Value)point.InputVar.Value).ToPrecisionString();
+                    inResolColumn.Rows[idx].Value = point.InputVar.Value.ToPrecisionString();
             }
             else
             {
@@ -1071,7 +1071,7 @@ namespace MileRia
             if (point.OutputVar.Exists)
             {
                 if (_showUncertainty)
-                    outResolColumn.Rows[idx].Value = ((Value)point.OutputVar.Value).ToPrecisionString();
+                    outResolColumn.Rows[idx].Value = point.OutputVar.Value.ToPrecisionString();
             }
             else
             {
