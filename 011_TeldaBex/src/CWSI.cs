@@ -974,7 +974,7 @@ namespace TeldaBex
                                             // 2. If write of new instrument fail because device memory is full, then original instrument should be restored...
                                             try
                                             {
-                                                cwsiStatus = await DoDownloadInstrument(instrumentExistsInCalibrator, instrumentExistsMessage, destinationId);
+                                                await DoDownloadInstrument(instrumentExistsInCalibrator, instrumentExistsMessage, destinationId);
                                                 await _consumerClient.RefreshCalibratorInstrumentListAsync(destinationId, _secret, _selectedDevice.CommunicationID, GetCancellationToken());
                                             }
                                             catch { }
