@@ -118,9 +118,9 @@ namespace TeldaBex
                 }
                 module.SerialNbr = connectedModule.SerialNumber;
                 module.Model.External = connectedModule.External;
-                // The calibration date and interval are stored as a fixed interval with an
-                // undefined unit.
-                module.DueCaln = (ValtaRa.CalnIntrvl)new ValtaRa.CalnIntrvlFixed(connectedModule.CalibrationDate, connectedModule.CalibrationInterval, Constants.Units.UNDEFINED);
+                // The calibration date and interval are stored as a fixed interval in days, the
+                // unit that the export writes.
+                module.DueCaln = (ValtaRa.CalnIntrvl)new ValtaRa.CalnIntrvlFixed(connectedModule.CalibrationDate, connectedModule.CalibrationInterval, Constants.Units.DAY);
                 module.CalnLabs = connectedModule.CalibrationLaboratoryName;
 
                 if (connectedModule.Specs.Count > 0)
@@ -174,7 +174,7 @@ namespace TeldaBex
                                     break;
                                 case (int)ValtaRa.Constants.Quantities.TEMPERATURE:
                                     // A sensor family other than RTD or TC leaves the sensor null,
-                                    // and setting TempScale on it then throws.
+                                    // and the specs then hold no sensor.
                                     ValtaRa.MeasSensor sensor = null;
                                     if (specs.SensorFamily == DordaLixInterface.SensorFamilies.RTD)
                                     {
@@ -188,7 +188,8 @@ namespace TeldaBex
                                             ((ValtaRa.SensorTC)sensor).RJ = new ValtaRa.RefJunction((int)specs.RJMode);
                                         }
                                     }
-                                    sensor.TempScale = ConvertInstrument.GetTemperatureScale(specs.TemperatureScale);
+                                    if (sensor != null)
+                                        sensor.TempScale = ConvertInstrument.GetTemperatureScale(specs.TemperatureScale);
 
                                     // The temperature specs are created with a wire count of 0.
                                     moduleSpecs = new ValtaRa.TemperatureModuleSpecs(uncSpecs, sensor, 0);

@@ -47,6 +47,9 @@ namespace Calibrator.Tests
                     case "GetUnitData":
                         answer = Unit.GetUnitList().Cast<MeasUnit>().First(u => u.UnitCode == (int)call.Args[0]);
                         break;
+                    case "GetAllUnitData":
+                        answer = Unit.GetUnitList();
+                        break;
                     case "GetAppSettings":
                         answer = new AppSettings();
                         break;
@@ -199,6 +202,19 @@ namespace Calibrator.Tests
             var item = Assert.Single(list);
             Assert.Equal(("PT-101", "D-7", "Pressure", 0, 0), (item.PositionID, item.DeviceID, item.FunctionName, item.AsFoundResultCount, item.AsLeftResultCount));
             Assert.Equal("7f0d9a52-0000-4000-8000-000000000001", item.InstrumentId);
+        }
+
+        [Fact]
+        public void AReferenceModuleKeepsItsIntervalInDaysAndATemperatureSpecOfNoSensorFamilyHasNoSensor()
+        {
+            var specs = new DordaLixInterface.Specs { Unit = "°C", Low = new DordaLixInterface.Value(-50.0), High = new DordaLixInterface.Value(150.0), BasicError = new DordaLixInterface.Value(0.1), RelativeError = new DordaLixInterface.Value(0.0), SensorFamily = DordaLixInterface.SensorFamilies.UNDEFINED };
+            var connected = new DordaLixInterface.Module { Manufacturer = "Maker", Model = "M1", SerialNumber = "SN1", CalibrationDate = new DateTime(2026, 1, 1), CalibrationInterval = 365, Specs = new List<DordaLixInterface.Specs> { specs } };
+
+            var module = (MeasModule)Call("TeldaBex.ConvertReference", "ConvCIModuleToModule", connected, (IInstrumentServices)new Database().GetTransparentProxy());
+
+            Assert.Equal(365, module.DueCaln.CalibrationInterval);
+            var converted = Assert.IsType<TemperatureModuleSpecs>(Assert.Single(module.Specs));
+            Assert.Null(converted.Sensor);
         }
 
         [Fact]
