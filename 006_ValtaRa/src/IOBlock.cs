@@ -180,8 +180,9 @@ namespace ValtaRa
 			// Move to the Range Element
 			XmlHelpers.MoveToNext(xmlRd, typeof(Range));
 
-			// Get a Range object
-			this.Range = new Range(xmlRd);
+			// Get a Range object; an empty Range element stands for a null range
+			if (!xmlRd.IsEmptyElement)
+				this.Range = new Range(xmlRd);
 		}
 
 		/// <summary>
@@ -199,9 +200,14 @@ namespace ValtaRa
 			xmlWr.WriteAttributeString("Category", _category.ToString());
 			xmlWr.WriteAttributeString("RequiredResolution", XmlConvert.ToString(_requiredResolution));
 
-			// The range is written only when present. ReadElements always expects a Range element.
+			// A null range is written as an empty Range element, since ReadElements always expects one.
 			if(_range!=null)
 				this._range.WriteValues(xmlWr);
+			else
+			{
+				xmlWr.WriteStartElement(typeof(Range).Name);
+				xmlWr.WriteEndElement();
+			}
 		}
 
 	} // END CLASS DEFINITION IOBlock

@@ -249,6 +249,27 @@ namespace ValtaRa.Tests
             Assert.Equal(100.0, typeK.TempValue(4.096, 50.0, 0.0001), 0.05);
         }
 
+        static InstrumentFunction ReadBackTemperatureFunction(Range range, MeasSensor sensor)
+        {
+            var function = new InstrumentFunction(1);
+            function.Input = new IOBlockTemperature(1, range);
+            ((IOBlockTemperature)function.Input).TempSensor = sensor;
+            function.Output = new IOBlockElectrical(2, new Range(Unit.mA, V(4, 3), V(20, 3)));
+            var list = new InstruFunsList();
+            list.Add(function);
+            return InstruFunsList.CreateNewFromXML(list.GetXml())[0];
+        }
+
+        [Fact]
+        public void TemperatureBlockWithoutRangeWrittenToXmlAndReadBack()
+        {
+            InstrumentFunction read = ReadBackTemperatureFunction(null, new SensorRTD((int)Sensors.RTD_PT100_385));
+
+            Assert.Null(read.Input.Range);
+            Assert.IsType<SensorRTD>(((IOBlockTemperature)read.Input).TempSensor);
+            Assert.Equal(20.0, read.Output.Range.High.RawReading);
+        }
+
         [Fact]
         public void NickelIronRtdGivesItsResistanceRatio()
         {
