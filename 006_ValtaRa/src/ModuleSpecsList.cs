@@ -164,7 +164,7 @@ namespace ValtaRa
                                 }
                             }
                         }
-                        else if (spec.Sensor is SensorRTD && spec.Sensor is SensorRTD)
+                        else if (spec.Sensor is SensorRTD && rdng.TempSensor is SensorRTD)
                         {
                             if ((((SensorRTD)spec.Sensor).WiresNbr != (int)WireCounts.UNDEFINED) &&
                                 (((SensorRTD)spec.Sensor).WiresNbr != (((SensorRTD)rdng.TempSensor).WiresNbr)))

@@ -271,6 +271,21 @@ namespace ValtaRa.Tests
         }
 
         [Fact]
+        public void RtdSpecForAnySensorTypeMatchesAThermocoupleReading()
+        {
+            var spec = new TemperatureModuleSpecs(new UncertaintySpecs(), new SensorRTD((int)Sensors.UNDEFINED), WireCounts.UNDEFINED);
+            spec.Range = new Range(Unit.C, V(-200, 2), V(800, 2));
+            spec.DataIOMethod = IOMethods.MEASURED;
+            var specs = new ModuleSpecsList();
+            specs.Add(spec);
+            var reading = new IOBlockTemperature(1, new Range(Unit.C, V(0, 2), V(400, 2)));
+            reading.DataIOMethod = IOMethods.MEASURED;
+            reading.TempSensor = new SensorTC((int)Sensors.TC_K);
+
+            Assert.Same(spec, specs.GetSpecs(new QuantityValue(Unit.C, V(100, 2)), reading, DateTime.Today, DateTime.Today));
+        }
+
+        [Fact]
         public void NickelIronRtdGivesItsResistanceRatio()
         {
             // NiFe 527: R(100 C) / R0 = 1.527; R0 = 908.4 ohm.
