@@ -342,10 +342,10 @@ namespace ValtaRa
         }
 
         /// <summary>
-        /// Used when loading settings. Values come only from the XML, and this constructor does not
-        /// run the snsrType switch that sets R0.
+        /// Used when loading settings. The stored type first runs the snsrType switch that sets R0
+        /// and the evaluator; the other values then come from the XML.
         /// </summary>
-        internal SensorRTD( XmlTextReader xmlRd )
+        internal SensorRTD( XmlTextReader xmlRd ) : this( XmlConvert.ToInt32( xmlRd.GetAttribute( "Type" ) ) )
         {
             ReadValues( xmlRd );
         }

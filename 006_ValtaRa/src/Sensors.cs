@@ -235,9 +235,9 @@ namespace ValtaRa
 		}
 
 		/// <summary>
-		/// This constructor creates no evaluator. polySnsr is set only by the int constructor.
+		/// The stored type goes through the int constructor first, which creates the evaluator.
 		/// </summary>
-		internal SensorTC(XmlTextReader xmlRd)
+		internal SensorTC(XmlTextReader xmlRd) : this(XmlConvert.ToInt32(xmlRd.GetAttribute("Type")))
 		{
 			ReadValues(xmlRd);
 		}

@@ -271,6 +271,17 @@ namespace ValtaRa.Tests
         }
 
         [Fact]
+        public void TemperatureSensorsReadFromXmlGiveTheirOutput()
+        {
+            var range = new Range(Unit.C, V(0, 2), V(400, 2));
+            MeasSensor rtd = ((IOBlockTemperature)ReadBackTemperatureFunction(range, new SensorRTD((int)Sensors.RTD_PT100_385)).Input).TempSensor;
+            MeasSensor typeK = ((IOBlockTemperature)ReadBackTemperatureFunction(range, new SensorTC((int)Sensors.TC_K)).Input).TempSensor;
+
+            Assert.Equal(138.5055, rtd.ElOutValue(100.0), 0.001);
+            Assert.Equal(4.096, typeK.ElOutValue(100.0), 0.001);
+        }
+
+        [Fact]
         public void RtdSpecForAnySensorTypeMatchesAThermocoupleReading()
         {
             var spec = new TemperatureModuleSpecs(new UncertaintySpecs(), new SensorRTD((int)Sensors.UNDEFINED), WireCounts.UNDEFINED);
