@@ -211,8 +211,8 @@ namespace ValtaRa
                     R0 = 1;
                     break;
 
-                // With R0 = 0, ElOutValue and ElOut1Derive return 0 whatever polynomial is in
-                // place.
+                // A type without a table keeps R0 = 0, and SelectPolynomial reports it as not
+                // supported.
                 default:
                     R0 = 0;
                     break;
@@ -249,8 +249,7 @@ namespace ValtaRa
         /// </summary>
         private void SelectPolynomial( double t )
         {
-            // This switch has no default branch. For a type not listed here, polySnsr keeps
-            // whatever coefficients it had before.
+            // A type not listed here has no table and is reported as not supported.
             switch ( (Sensors)_type )
             {
                 case Sensors.RTD_PT1000_375:
@@ -338,6 +337,9 @@ namespace ValtaRa
                 case Sensors.RTD_NIFE1_262:
                     polySnsr.Coeffs = SearchRange( t, NIFE_1_262, _tempScale ).A;
                     break;
+
+                default:
+                    throw new Exceptions.EDorvelin( Exceptions.ErrCodes.SensorNotSupported, "Sensor type: " + _type.ToString() );
             }
         }
 

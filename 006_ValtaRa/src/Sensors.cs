@@ -163,8 +163,8 @@ namespace ValtaRa
 				// Type K needs the added exponential term, so it gets its own evaluator.
 				case Sensors.TC_K: polySnsr = new HornerK(); break; // type-K sensor
 
-				// These types leave polySnsr unassigned, and SelectPolynomial does nothing for
-				// them.
+				// These types leave polySnsr unassigned, and SelectPolynomial reports them as not
+				// supported.
 				case Sensors.TC_G: case Sensors.TC_D: case Sensors.TC_U: // not supported now
 				case Sensors.TC_L: case Sensors.TC_C:
 				case Sensors.EXT_TC: case Sensors.EXT_mV:
@@ -229,8 +229,8 @@ namespace ValtaRa
 				case Sensors.TC_T:
 					polySnsr.Coeffs = SearchRange(t, T, _tempScale).A;
 					break;
-				// Types without a table keep whatever coefficients polySnsr already holds.
-				default: return;
+				// Types without a table are not supported.
+				default: throw new EDorvelin(ErrCodes.SensorNotSupported, "Sensor type: " + _type.ToString());
 			}
 		}
 

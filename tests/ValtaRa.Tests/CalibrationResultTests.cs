@@ -247,6 +247,10 @@ namespace ValtaRa.Tests
             var typeK = new SensorTC((int)Sensors.TC_K);
             Assert.Equal(4.096, typeK.ElOutValue(100.0), 0.001);
             Assert.Equal(100.0, typeK.TempValue(4.096, 50.0, 0.0001), 0.05);
+
+            // Types without a table report that they are not supported.
+            Assert.Throws<ValtaRa.Exceptions.EDorvelin>(() => new SensorTC((int)Sensors.TC_G).ElOutValue(100.0));
+            Assert.Throws<ValtaRa.Exceptions.EDorvelin>(() => new SensorRTD((int)Sensors.RTD_CU100_426).ElOutValue(100.0));
         }
 
         static InstrumentFunction ReadBackTemperatureFunction(Range range, MeasSensor sensor)
