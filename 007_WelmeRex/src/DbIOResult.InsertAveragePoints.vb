@@ -330,7 +330,7 @@ Partial Public Class DbIOResult
                             .Parameters.Item("ABSOLUTESETERROR").Value = DBNull.Value
                             If Not bOld Then .Parameters.Item("ABSOLUTESETERRORRESOL").Value = DBNull.Value
                         ElseIf Not bOld Then
-                            If rp.AbsSetPointDeviation.UndefinedResolution Then
+                            If Not rp.AbsSetPointDeviation.UndefinedResolution Then
                                 .Parameters.Item("ABSOLUTESETERROR").Value = rp.AbsSetPointDeviation.RawReading
                                 .Parameters.Item("ABSOLUTESETERRORRESOL").Value = rp.AbsSetPointDeviation.Resolution
                             Else
@@ -444,7 +444,7 @@ Partial Public Class DbIOResult
                             .Parameters.Item("ABSOLUTERESETERROR").Value = DBNull.Value
                             If Not bOld Then .Parameters.Item("ABSOLUTERESETERRORRESOL").Value = DBNull.Value
                         ElseIf Not bOld Then
-                            If rp.AbsResetPointDeviation.UndefinedResolution Then
+                            If Not rp.AbsResetPointDeviation.UndefinedResolution Then
                                 .Parameters.Item("ABSOLUTERESETERROR").Value = rp.AbsResetPointDeviation.RawReading
                                 .Parameters.Item("ABSOLUTERESETERRORRESOL").Value = rp.AbsResetPointDeviation.Resolution
                             Else
