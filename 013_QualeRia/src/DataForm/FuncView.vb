@@ -725,7 +725,7 @@ Public Class FuncView
             ' When only the output becomes a scale, the input is forced to a scale too. A cuno
             ' output category is cleared, and the input gets the category cna if it has none.
             If OutputEntity.Quantity = ValtaRa.Constants.Quantities.MASS And InputEntity.Quantity <> ValtaRa.Constants.Quantities.MASS Then
-                If DirectCast(OutputEntity.cboCategory.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = ValtaRa.Constants.Categories.SwitchState Then
+                If OutputEntity.cboCategory.SelectedItem IsNot Nothing AndAlso DirectCast(OutputEntity.cboCategory.SelectedItem, ValleRo.RenleRo.ListObj).DbCode = ValtaRa.Constants.Categories.SwitchState Then
                     OutputEntity.cboCategory.SelectedItem = Nothing
                 End If
                 If InputEntity.cboCategory.SelectedItem Is Nothing Then
