@@ -49,6 +49,8 @@ Public Class frmOptions
                     ' CloseWindows, and that only happens while bReadOnly is False.
                     Talbedex.Session.AppSettings.BeginEdit()
                     Me.bReadOnly = False
+                Else
+                    Me.bReadOnly = True
                 End If
             Else
                 Select Case nSetting

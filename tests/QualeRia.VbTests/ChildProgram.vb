@@ -40,6 +40,8 @@ Public Module ChildProgram
                 NewPlantNode()
             Case "deletenode"
                 DeletePlantNode()
+            Case "options"
+                OptionsWithoutRights()
         End Select
         closer.Dispose()
         ' The session's keep-alive thread runs until a logout stops it: end the process here.
@@ -228,6 +230,21 @@ Public Module ChildProgram
             Click(String.Format("delete node, positions {0}, {1}, without {2}", positionsLinked, answer, deniedRight), tree, area, "Delete")
             Console.WriteLine("DeleteDevicesUnderPlant=" & deleteDevices.GetValue(Nothing).ToString())
         Next
+    End Sub
+
+    Private Function NoRight(ByRef __result As Boolean) As Boolean
+        __result = False
+        Return False
+    End Function
+
+    ''' <summary>The options window of all settings, opened and closed by a user who holds none of the option rights.</summary>
+    Private Sub OptionsWithoutRights()
+        Dim harmony As New HarmonyLib.Harmony("OptionsTests")
+        harmony.Patch(GetType(BrideLia.Session).GetMethod("ActionAllowed", New Type() {GetType(Integer)}), New HarmonyLib.HarmonyMethod(GetType(ChildProgram), "NoRight"))
+        LogIn()
+        Dim options As VeltaRia.TOptions = Talbedex.Session.GetSAMModuleOptions
+        Dim window As New frmOptions(Settings.ALL, options)
+        Run("close options", Sub() window.Menu.MenuItems(0).MenuItems(0).PerformClick())
     End Sub
 
 End Module
