@@ -220,8 +220,8 @@ Namespace DataAware
             Set(ByVal Value As DataAwareSession)
 
                 'hindra att session nollas..
-                If Value Is Nothing And _session Is Nothing Then
-                    ' Assigning Nothing while no session is set leaves the object unchanged.
+                If Value Is Nothing Then
+                    ' Assigning Nothing leaves the object unchanged, with the session already set.
                     Exit Property
                 End If
 

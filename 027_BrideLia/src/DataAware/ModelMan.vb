@@ -812,8 +812,7 @@ Public NotInheritable Class ModelViewData
     End Get
     Set(ByVal Value As DataAwareSession)
       MyBase.Session = Value
-      ' Setting Session to Nothing clears the lists' sessions but leaves their AddNewAllowed
-      ' values as they were.
+      ' Setting Session to Nothing keeps the session already set, and the lists get it again.
       Me._ManufacturerList.Session = MyBase.Session
       Me._ProcessConnectionList.Session = MyBase.Session
       If Not MyBase.Session Is Nothing Then
