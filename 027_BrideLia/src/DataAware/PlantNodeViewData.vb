@@ -19,7 +19,7 @@ Public NotInheritable Class PlantNodeViewData : Inherits DataFormBase : Implemen
 
     Public Sub New(ByVal session As DataAwareSession)
 
-        MyBase.New(session)
+        MyBase.New(Nothing)
 
         dalPlant = New FensaVik.dalPlant()
 
@@ -29,6 +29,7 @@ Public NotInheritable Class PlantNodeViewData : Inherits DataFormBase : Implemen
         _PersonGroupList = New UserGroupList()
         _PersonGroupList.AllGroups = True
         _PersonGroupList.OnlySiteGroups = True
+        Me.Session = session
     End Sub
 
 
