@@ -1043,9 +1043,9 @@ Partial Public Class InstrumentServices
                         ' position and the device. DevSignature is Nothing in that case because
                         ' only the combined signature was verified, so the device-only save below
                         ' is skipped.
-                        If jiPosDev.PosCode <> 0 And jiPosDev.DevCode <> 0 Then
-                            'both signatures are needed
-                            If Not _session.ElectronicSignatureServices.SaveSignature(PosSignature, New ValleRo.RenleRo.Pos("", jiPosDev.PosCode), New ValleRo.RenleRo.Dev("", jiPosDev.DevCode)) Then
+                        If jiPosDev.PosCode <> 0 Then
+                            'both signatures are needed, or the position's alone when there is no device
+                            If Not _session.ElectronicSignatureServices.SaveSignature(PosSignature, New ValleRo.RenleRo.Pos("", jiPosDev.PosCode), If(jiPosDev.DevCode <> 0, New ValleRo.RenleRo.Dev("", jiPosDev.DevCode), Nothing)) Then
                                 _session.RollbackTransaction()
                                 Throw New Exception(sCancelElecSign, New Exception("CANCEL")) ' add was canceled by user!
                             End If
