@@ -110,7 +110,7 @@ Namespace DataAware
         End Sub
 
         Public Sub New(session As DataAwareSession)
-            MyBase.New(session)
+            MyBase.New(Nothing)
             ' The DAL is stored in the base class's _dal field through dalprocedure.
             dalprocedure = New FensaVik.dalProcedure
 
@@ -153,6 +153,7 @@ Namespace DataAware
             _PreScanPointDelayUnitList.Quantity = Constants.Quantities.SHORT_TERM
             _FinalRampDelayUnitList = New UnitList
             _FinalRampDelayUnitList.Quantity = Constants.Quantities.SHORT_TERM
+            Me.Session = session
         End Sub
 
         Protected Overrides Sub Dispose(disposing As Boolean)

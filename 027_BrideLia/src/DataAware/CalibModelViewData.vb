@@ -22,9 +22,10 @@ Public NotInheritable Class CalibModelViewData
     ''' setter.
     ''' </summary>
     Public Sub New(ByVal session As DataAwareSession)
-        MyBase.New(session)
+        MyBase.New(Nothing)
         Me.dalCalibModel = New dalCalibModel()
         _ManufacturerList = New ManufacturerList()
+        Me.Session = session
     End Sub
     Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
         If disposing Then

@@ -22,10 +22,11 @@ Namespace DataAware
         End Sub
 
         Public Sub New(ByVal session As DataAwareSession)
-            MyBase.New(session)
+            MyBase.New(Nothing)
             dalCalibModuleModel = New FensaVik.dalCalibModuleModel
             _ManufacturerList = New ManufacturerList
             _ModuleTypeList = New GeneralListBuilder("MODULETYPE", "VALUE", "CODE")
+            Me.Session = session
         End Sub
 
         ''' <summary>

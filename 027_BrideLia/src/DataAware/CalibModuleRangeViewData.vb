@@ -22,7 +22,7 @@ Public NotInheritable Class CalibModuleRangeViewData
     ''' setter hands the session to the lists later.
     ''' </summary>
     Public Sub New(ByVal session As DataAwareSession)
-        MyBase.New(session)
+        MyBase.New(Nothing)
         Me.dalCalibModuleRange = New dalCalibModuleRange()
         _QuantityList = New GeneralListBuilder("QUANTITY", "VALUE", "CODE")
         _MethodList = New GeneralListBuilder("DIOMETHOD", "VALUE", "CODE")
@@ -48,6 +48,7 @@ Public NotInheritable Class CalibModuleRangeViewData
         _SuperPosList = New GeneralListBuilder("SUPERPOSMETHOD", "VALUE", "CODE")
         _SpecFormulaList = New FormulaList
         _SpecFormulaList.FormulaType = ValtaRa.Constants.FormulaTypes.SPECS_CALCULATION
+        Me.Session = session
     End Sub
     ''' <summary>
     ''' The DAL and the lists are created by this object and are disposed only when disposing is

@@ -10,13 +10,14 @@ Public NotInheritable Class CalibModuleViewData : Inherits DataFormBase : Implem
         MyClass.New(Nothing)
     End Sub
     Public Sub New(ByVal session As DataAwareSession)
-        MyBase.new(session)
+        MyBase.new(Nothing)
         dalCalibModule = New FensaVik.dalCalibModule
         _ManufacturerList = New ManufacturerList
         _CalModuleModelList = New CalModuleModelList
         _CalibrationPeriodUnitList = New UnitList
         _CalibrationPeriodUnitList.Quantity = Quantities.LONG_TERM
         _CommProtocolList = New GeneralListBuilder("COMMPROTOCOL", "PROTOCOL", "CODE")
+        Me.Session = session
     End Sub
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
         If disposing Then

@@ -36,10 +36,11 @@ Public NotInheritable Class CalibViewData
     End Sub
 
     Public Sub New(ByVal session As DataAwareSession)
-        MyBase.new(session)
+        MyBase.new(Nothing)
         dalCalibrator = New FensaVik.dalCalibrator()
         ' Limits the unit choices for the calibration interval to time units.
         _CalibrationPeriodUnitList.Quantity = ValtaRa.Constants.Quantities.LONG_TERM
+        Me.Session = session
     End Sub
 
     <System.ComponentModel.Browsable(False)> _

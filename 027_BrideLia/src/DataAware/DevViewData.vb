@@ -23,7 +23,7 @@ Public NotInheritable Class DevViewData
     End Sub
 
     Public Sub New(ByVal session As DataAwareSession)
-        MyBase.New(session)
+        MyBase.New(Nothing)
         _dal = New FensaVik.dalDevice
         _ModelList = New ModelManufList
         _PersonList = New GroupUserList
@@ -33,6 +33,7 @@ Public NotInheritable Class DevViewData
         _PersonGroupList = New UserGroupList
         _PersonGroupList.AllGroups = True
         _PersonGroupList.OnlySiteGroups = True
+        Me.Session = session
     End Sub
 
 

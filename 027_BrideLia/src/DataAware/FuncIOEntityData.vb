@@ -41,7 +41,7 @@ Namespace DataAware
         End Sub
 
         Sub New(ByVal dataSession As DataAwareSession)
-            MyBase.New(dataSession)
+            MyBase.New(Nothing)
             _dalEntityBlock = New dalEntityBlock
             _CategoryList = New CategoryList
             _QuantityList = New QuantityList
@@ -62,6 +62,7 @@ Namespace DataAware
             _WaveFormList = New GeneralListBuilder("WAVEFORM", "VALUE", "CODE")
             _MethodList = New MethodList
             _ChannelList = New ChannelList
+            Me.Session = dataSession
         End Sub
 
         ''' <summary>

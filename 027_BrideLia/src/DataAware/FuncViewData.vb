@@ -45,7 +45,7 @@ Namespace DataAware
         End Sub
 
         Public Sub New(session As DataAwareSession)
-            MyBase.New(session)
+            MyBase.New(Nothing)
             _dalFunction = New dalFunction
             _EventClassList = New GeneralListBuilder("EVENTCLASS", "VALUE", "CODE")
             _TransferFunctList = New GeneralListBuilder("TRANSFERFUNCTION", "VALUE", "CODE")
@@ -76,6 +76,7 @@ Namespace DataAware
                                                          "FROM FUNCSCALE INNER JOIN FUNC ON FUNCSCALE.FUNCCODE = FUNC.FUNCCODE " & _
                                                          "WHERE (FUNC.FUNCCODE = ?) ")
             selFuncScaleCommand.Parameters.Add(New OleDb.OleDbParameter("FUNCCODE", OleDb.OleDbType.Integer))
+            Me.Session = session
 
 
         End Sub

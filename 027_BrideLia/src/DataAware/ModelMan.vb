@@ -792,8 +792,9 @@ Public NotInheritable Class ModelViewData
   End Sub
 
   Public Sub New(ByVal session As DataAwareSession)
-    MyBase.New(session)
+    MyBase.New(Nothing)
     Me.dalModel = New dalModel
+    Me.Session = session
   End Sub
 
   Protected Overrides Sub Dispose(ByVal disposing As Boolean)

@@ -30,7 +30,7 @@ Public NotInheritable Class PosViewData
     End Sub
 
     Public Sub New(ByVal session As DataAwareSession)
-        MyBase.New(session)
+        MyBase.New(Nothing)
 
         dalPosition = New FensaVik.dalPosition
 
@@ -43,6 +43,7 @@ Public NotInheritable Class PosViewData
         _PersonGroupList.AllGroups = True
         ' The group list offers only site groups.
         _PersonGroupList.OnlySiteGroups = True
+        Me.Session = session
     End Sub
 
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
