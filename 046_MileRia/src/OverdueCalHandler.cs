@@ -24,12 +24,12 @@ namespace MileRia
 
 		Form _mainForm;
 		/// <summary>
-		/// Calibrators already evaluated in the current check, so each one is looked up and tested
-		/// at most once per call.
+		/// Calibrators already evaluated in the current repeat, so each one is looked up and tested
+		/// at most once per repeat time.
 		/// </summary>
 		List<Calibrator> _checkedCalibrators;
 		/// <summary>
-		/// External modules already evaluated in the current check, matched by model and serial
+		/// External modules already evaluated in the current repeat, matched by model and serial
 		/// number rather than by reference.
 		/// </summary>
 		List<Module> _checkedExtModules;
@@ -59,6 +59,8 @@ namespace MileRia
 			// later repeat and not for an earlier one.
 			foreach (CalnRepeatResult crResult in eventResult.Repeats)
 			{
+				_checkedCalibrators.Clear();
+				_checkedExtModules.Clear();
 				if (crResult.IsSwitch())
 				{
 					foreach (ResultPointSwitch pxbPoint in crResult.ResultPoints)
@@ -67,9 +69,8 @@ namespace MileRia
 						{
 							foreach (CalibratorID cID in pxbPoint.SetPoint.CalibratorID)
 							{
-								// A calibrator first seen at an earlier repeat time is not tested
-								// again at a later time, because it is already in the checked
-								// list.
+								// A calibrator already tested for this repeat is not tested again
+								// at its later points, because it is already in the checked list.
 								AddCalibratorIfOverdue(cID, crResult.CalnTime, calibratorList, overdueCalibrators);
 
 								// Every module ID of the point is paired with every calibrator ID
@@ -235,7 +236,7 @@ namespace MileRia
 
 		/// <summary>
 		/// Looks up the calibrator for calID and adds it to overdueCalibrators when it is overdue
-		/// at date. Each calibrator is tested only once per check.
+		/// at date. Each calibrator is tested only once per repeat.
 		/// </summary>
 		private void AddCalibratorIfOverdue(CalibratorID calID, DateTime date, CalibratorList calibratorList, List<Calibrator> overdueCalibrators)
 		{
@@ -250,7 +251,8 @@ namespace MileRia
 						overdueCalibrators.Add(calibrator);
 					}
 				}
-				// Recorded as checked whether or not it was overdue, so later repeats skip it.
+				// Recorded as checked whether or not it was overdue, so later points of the same
+				// repeat skip it.
 				_checkedCalibrators.Add(calibrator);
 			}
 		}

@@ -209,6 +209,47 @@ namespace ManualEntry.Tests
             }
         }
 
+        [Fact]
+        public void SavingStopsForACalibratorThatFallsDueBetweenTwoRepeats()
+        {
+            var calibrator = new Calibrator { Model = "MC6", SerialNbr = "1001" };
+            calibrator.DueCaln = new CalnIntrvlFixed(new DateTime(2024, 1, 1), 60, Constants.Units.DAY);
+            calibrator.DueCaln.DueDateDatabase = new DateTime(2024, 3, 1);
+            var calibrators = new CalibratorList();
+            calibrators.Add(calibrator);
+            // The same calibrator is used in date for the first repeat and after its due date
+            // for the second.
+            var eventResult = new EventResult(Transmitter());
+            foreach (DateTime time in new[] { new DateTime(2024, 2, 1), new DateTime(2024, 4, 1) })
+            {
+                CalnRepeatResult repeat = eventResult.CreateRepeatResult();
+                repeat.CalnTime = time;
+                var point = (ResultPointXmtr)repeat.ResultPoints.Add();
+                point.InputVar.Value = V(50, 2);
+                point.InputVar.CalibratorID.Add(calibrator.GetCalibratorID());
+            }
+
+            using (var owner = new Form())
+            {
+                // The rejection notice is closed as soon as it is shown.
+                var timer = new Timer { Interval = 50 };
+                timer.Tick += (s, e) =>
+                {
+                    foreach (Form f in Application.OpenForms)
+                        if (f != owner && f.Visible) { timer.Stop(); f.Close(); return; }
+                };
+                timer.Start();
+                Type handlerType = typeof(frmManEntry).Assembly.GetType("MileRia.OverdueCalHandler");
+                object handler = Activator.CreateInstance(handlerType, owner);
+                bool stop = (bool)handlerType.GetMethod("VerifyModuleCalibrationsOverdued")
+                    .Invoke(handler, new object[] { eventResult, calibrators, false, true });
+                timer.Stop();
+                timer.Dispose();
+
+                Assert.True(stop);
+            }
+        }
+
         static int jobRuns;
         static void CountRun(frmWait sender, object args) { jobRuns++; }
 
