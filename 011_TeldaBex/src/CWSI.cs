@@ -639,6 +639,10 @@ namespace TeldaBex
             IResultAdapter adapter = CommonInterfaceAdapterFactory.GetResultAdapter();
 
             ICWSIResponse<Vellelia.CWSI.Domain.ClientApi.Entities.Result> cwsiResult = await _consumerClient.GetCalibratorResultAsync(destinationId, _secret, SelectedDevice.CommunicationID, resultId, GetCancellationToken());
+            if (cwsiResult.Status.Code != HttpStatusCode.Ok)
+            {
+                return new CWSIResponse<DordaLixInterface.Result>(cwsiResult.Status, null);
+            }
 
             // Check if the result is incomplete, that is - it has more instruments.
             // (PC Communicator only supports that a result has one and only one instrument.)

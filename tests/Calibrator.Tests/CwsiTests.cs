@@ -194,5 +194,21 @@ namespace Calibrator.Tests
                 Assert.DoesNotContain("D-1", Wait(cwsi.GetResultsList(device)).Select(i => i.DeviceID));
             }
         }
+
+        [Fact]
+        public void AResultTheCalibratorNoLongerHoldsIsReportedAndGivesNoEventResult()
+        {
+            using (var server = StartServer())
+            {
+                var user = new User();
+                var cwsi = Connect(server, user, out var configuration);
+                Detect(cwsi, configuration, out var device);
+                var item = new CWSIResultListItem("FT-9", "D-9", "Pressure", 1, 1, DateTime.Now, "", null, null) { ResultId = Guid.NewGuid().ToString() };
+
+                Assert.Null(Wait(cwsi.ReceiveResult(new ValtaRa.Calibrator(), item, device, false, false)));
+
+                Assert.Equal("No such result.", string.Join(" | ", user.Messages));
+            }
+        }
     }
 }
