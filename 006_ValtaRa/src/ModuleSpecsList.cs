@@ -105,10 +105,10 @@ namespace ValtaRa
                     TemperatureModuleSpecs spec = specs as TemperatureModuleSpecs;
                     IOBlockTemperature rdng = rdngEntity as IOBlockTemperature;
 
-                    // A missing reading sensor is tolerated only for CONTROLLED_AND_MEASD. Further
-                    // down, a spec with a sensor dereferences rdng.TempSensor.
+                    // A missing reading sensor is tolerated only for CONTROLLED_AND_MEASD, and then
+                    // only by a spec without a sensor, since a spec's sensor is compared with it below.
                     if (rdng.TempSensor == null &&
-                        rdng.DataIOMethod != IOMethods.CONTROLLED_AND_MEASD)
+                        (rdng.DataIOMethod != IOMethods.CONTROLLED_AND_MEASD || spec.Sensor != null))
                         continue;
 
                     if (spec.Sensor != null)

@@ -301,6 +301,24 @@ namespace ValtaRa.Tests
         }
 
         [Fact]
+        public void ControlledAndMeasuredReadingWithoutSensorTakesTheSpecWithoutSensor()
+        {
+            var sensorSpec = new TemperatureModuleSpecs(new UncertaintySpecs(), new SensorTC((int)Sensors.TC_K), WireCounts.UNDEFINED);
+            sensorSpec.Range = new Range(Unit.C, V(-200, 2), V(800, 2));
+            sensorSpec.DataIOMethod = IOMethods.MEASURED;
+            var blockSpec = new TemperatureModuleSpecs(new UncertaintySpecs(), null, WireCounts.UNDEFINED);
+            blockSpec.Range = new Range(Unit.C, V(-200, 2), V(800, 2));
+            blockSpec.DataIOMethod = IOMethods.CONTROLLED_AND_MEASD;
+            var specs = new ModuleSpecsList();
+            specs.Add(sensorSpec);
+            specs.Add(blockSpec);
+            var reading = new IOBlockTemperature(1, new Range(Unit.C, V(0, 2), V(400, 2)));
+            reading.DataIOMethod = IOMethods.CONTROLLED_AND_MEASD;
+
+            Assert.Same(blockSpec, specs.GetSpecs(new QuantityValue(Unit.C, V(100, 2)), reading, DateTime.Today, DateTime.Today));
+        }
+
+        [Fact]
         public void NickelIronRtdGivesItsResistanceRatio()
         {
             // NiFe 527: R(100 C) / R0 = 1.527; R0 = 908.4 ohm.
