@@ -95,10 +95,11 @@ public class TalbedexDbCommand
             }
             OleDbDataReader argsReaderOut = curr_command.ExecuteReader(behavior);
             TalbedexCachedResult argsResultsOut = new TalbedexCachedResult(argsReaderOut);
-            // The entry is stored before any rows are read. It fills only as the caller calls
-            // Read, so a reader closed early leaves a partial result cached for later hits.
-            cachedResults[args] = argsResultsOut;
-            return new TalbedexDbReader(argsReaderOut, argsResultsOut);
+            // The result fills only as the caller calls Read, so the entry is stored when Read
+            // reaches the end. A reader closed early leaves nothing cached, and the query runs again.
+            TalbedexDbReader argsReader = new TalbedexDbReader(argsReaderOut, argsResultsOut);
+            argsReader.allRowsRead = delegate { cachedResults[args] = argsResultsOut; };
+            return argsReader;
         }
     }
 

@@ -20,6 +20,11 @@ public class TalbedexDbReader : IDataReader {
     /// </summary>
     private int iCurrRow = -1;
 
+    /// <summary>
+    /// Called when a live Read finds no more rows, so the command can store the complete result.
+    /// </summary>
+    internal Action allRowsRead;
+
     public TalbedexDbReader(OleDbDataReader oleRdr, TalbedexCachedResult cachedRsltOut) {
         this.oleDbReader = oleRdr;
         this.cachedResult = cachedRsltOut;
@@ -35,6 +40,8 @@ public class TalbedexDbReader : IDataReader {
             bool retRead = oleDbReader.Read();
             if (retRead)
                 cachedResult.AddRow(oleDbReader);
+            else if (allRowsRead != null)
+                allRowsRead();
             return retRead;
         }
         else {
