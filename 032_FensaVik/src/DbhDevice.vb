@@ -308,7 +308,7 @@ Public Class DbhDevice
         ' gives Expired, and a date up to getDueLimitDate() gives DueSoon. For example, with the
         ' limit ten days ahead, a date one day back is Expired, five days ahead is DueSoon, and
         ' twenty days ahead leaves DueState unchanged.
-        If Not IsDBNull(dbReader.Item("EARLIESTDUEDATE")) AndAlso CBool(dbReader.Item("ISACTIVE")) Then
+        If Not IsDBNull(dbReader.Item("EARLIESTDUEDATE")) AndAlso (IsDBNull(dbReader.Item("ISACTIVE")) OrElse CBool(dbReader.Item("ISACTIVE"))) Then
             CreateDevByReader.Tip = CreateDevByReader.Tip & " " & Format(dbReader.Item("EARLIESTDUEDATE"), "Short Date")
             If CDate(dbReader.Item("EARLIESTDUEDATE")) < Today Then
                 CreateDevByReader.DueState = ValleRo.RenleRo.DueStatus.OVERDUED

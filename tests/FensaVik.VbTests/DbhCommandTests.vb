@@ -32,6 +32,27 @@ Public Class DbhCommandTests
     End Sub
 
     <Fact>
+    Public Sub DeviceWithADueDateAndNoActiveFlagIsReadAsActive()
+        ' The designer constructor builds OleDb commands, which Mono cannot.
+        Dim handler As DbhDevice = CType(System.Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(DbhDevice)), DbhDevice)
+        GC.SuppressFinalize(handler)
+        Dim dueLimit As GetDueLimitDateDelegate = Function() Today.AddDays(14)
+        GetType(DbhDevice).GetField("getDueLimitDate", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(handler, dueLimit)
+        Dim rows As New DataTable()
+        For Each column In {"DEVID", "DEVCODE", "STATUS", "NPOS", "NSPARE", "ISACTIVE", "SERNO", "EARLIESTDUEDATE"}
+            rows.Columns.Add(column, If(column = "EARLIESTDUEDATE", GetType(Date), GetType(Object)))
+        Next
+        rows.Rows.Add("D-100", 7, DBNull.Value, 1, 0, DBNull.Value, "SN-1", Today.AddDays(-1))
+        Dim reader As IDataReader = rows.CreateDataReader()
+        reader.Read()
+
+        Dim device As Dev = handler.CreateDevByReader(reader)
+
+        Assert.Equal(ImageIndexes.DEV_POS, device.ImageIndex)
+        Assert.Equal(DueStatus.OVERDUED, device.DueState)
+    End Sub
+
+    <Fact>
     Public Sub ConversionHasAStepForEveryVersionFromOneElevenToOneThirtyTwo()
         Dim steps = GetType(DbhDBConversion).GetMethods(BindingFlags.Instance Or BindingFlags.NonPublic) _
             .Select(Function(m) Regex.Match(m.Name, "^ConvertToVersion_1_(\d+)$")) _
