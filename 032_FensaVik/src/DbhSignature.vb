@@ -406,11 +406,14 @@ Public Class DbhSignature
 
             cmdInsertSignature.ExecuteNonQuery()
 
-            ' The new row's code is read back as the highest CODE in SIGNATURE, on the same
-            ' connection and transaction as the insert. If no numeric value comes back, 0 is
-            ' returned.
-            Dim cmFetchLastCode As New OleDb.OleDbCommand("SELECT MAX(CODE) AS CODE FROM SIGNATURE",
+            ' The new row's code is read back as the highest CODE of this target and version, on the
+            ' same connection and transaction as the insert, so a signature that another session adds
+            ' meanwhile to another target is not taken. If no numeric value comes back, 0 is returned.
+            Dim cmFetchLastCode As New OleDb.OleDbCommand("SELECT MAX(CODE) AS CODE FROM SIGNATURE WHERE " &
+                                                           qSignatureUser.GetList(signatureParent) & " = ? AND SIGNVERSION = ?",
                                                            DataConnection.DbConnection, DataConnection.DbTransaction)
+            cmFetchLastCode.Parameters.AddWithValue("TARGETCODE", objSign.SignTargetCode)
+            cmFetchLastCode.Parameters.AddWithValue("SIGNVERSION", objSign.SignVersion)
 
             Dim codeObject As Object = cmFetchLastCode.ExecuteScalar
             cmFetchLastCode.Dispose()
