@@ -43,7 +43,7 @@ Public Class DbConversionStepTests
         End Function
     End Class
 
-    Private Class TextLinkUpdateFailed
+    Private Class StatementFailed
         Inherits Exception
     End Class
 
@@ -53,7 +53,7 @@ Public Class DbConversionStepTests
     Private Shared _failOn As String
 
     Private Shared Function RecordStatement(ByVal sSQLString As String) As Boolean
-        If _failOn IsNot Nothing AndAlso sSQLString.StartsWith(_failOn) Then Throw New TextLinkUpdateFailed()
+        If _failOn IsNot Nothing AndAlso sSQLString.StartsWith(_failOn) Then Throw New StatementFailed()
         _statements.Add(sSQLString)
         Return False
     End Function
@@ -124,10 +124,31 @@ Public Class DbConversionStepTests
         Try
             Dim failure As TargetInvocationException = Assert.Throws(Of TargetInvocationException)(
                 Sub() RunStep(NewConversion(New ApostropheTexts()), "ConvertToVersion_1_28"))
-            Assert.IsType(Of TextLinkUpdateFailed)(failure.InnerException)
+            Assert.IsType(Of StatementFailed)(failure.InnerException)
             Assert.Empty(_progress)
         Finally
             harmony.UnpatchAll("DbConversionStepTests.128")
+            _failOn = Nothing
+        End Try
+    End Sub
+
+    <Theory>
+    <InlineData("ConvertToVersion_1_17", "INSERT INTO MODULEMODEL")>
+    <InlineData("ConvertToVersion_1_19", "INSERT INTO CALMODEL")>
+    Public Sub UpgradeStopsWhenACalibratorModelInsertFails(ByVal stepName As String, ByVal failingStatement As String)
+        Dim harmony As Harmony = Patched("DbConversionStepTests.Models")
+        harmony.Patch(AccessTools.Constructor(GetType(OleDbCommand), New Type() {GetType(String), GetType(OleDbConnection), GetType(OleDbTransaction)}), New HarmonyMethod(GetType(DbConversionStepTests), "NoCommand"))
+        harmony.Patch(AccessTools.Method(GetType(OleDbCommand), "Dispose", New Type() {GetType(Boolean)}), New HarmonyMethod(GetType(DbConversionStepTests), "Skip"))
+        harmony.Patch(AccessTools.Method(GetType(OleDbCommand), "System.Data.IDbCommand.ExecuteReader", New Type() {GetType(CommandBehavior)}), New HarmonyMethod(GetType(DbConversionStepTests), "NoRows"))
+        _progress.Clear()
+        _failOn = failingStatement
+        Try
+            Dim failure As TargetInvocationException = Assert.Throws(Of TargetInvocationException)(
+                Sub() RunStep(NewConversion(New ApostropheTexts()), stepName))
+            Assert.IsType(Of StatementFailed)(failure.InnerException)
+            Assert.Empty(_progress)
+        Finally
+            harmony.UnpatchAll("DbConversionStepTests.Models")
             _failOn = Nothing
         End Try
     End Sub
