@@ -76,5 +76,31 @@ namespace Cwsi.Tests
                 }
             }
         }
+
+        [Fact]
+        public void TwoPendingCallsOfOneOperationEachGetTheirOwnAnswer()
+        {
+            var devices = CwsiServerStandIn.LoadDevices(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Devices.xml"));
+            using (var server = new CwsiServerStandIn("127.0.0.1", 0, new[] { "cwsi" }, devices))
+            {
+                server.Start();
+                using (var client = new ConsumerClient(new ClientSettings(server.Port)))
+                {
+                    Wait(client.ConnectAsync());
+                    var calibratorId = devices.Calibrators[0].Info.CalibratorId;
+
+                    // Both requests are out before either answer comes back.
+                    var unknown = client.GetCalibratorInfoAsync(server.Device.ClientId, "", "no-such-calibrator");
+                    var known = client.GetCalibratorInfoAsync(server.Device.ClientId, "", calibratorId);
+
+                    Assert.Equal(HttpStatusCode.NotFound, Wait(unknown).Status.Code);
+                    var info = Wait(known);
+                    Assert.Equal(HttpStatusCode.Ok, info.Status.Code);
+                    Assert.Equal(calibratorId, info.DtoResult.CalibratorId);
+
+                    client.Shutdown();
+                }
+            }
+        }
     }
 }

@@ -38,6 +38,9 @@ namespace Vellelia.CWSI.Clients.Consumer
 			// the callback stays attached to the token for its lifetime.
 			cancellationToken.Register(() => taskSource.TrySetCanceled());
 
+			// The reply carries the request's sequence number back, so the handler takes only the
+			// reply to this call and leaves those to other pending calls of the same operation.
+			int sequenceNumber = Interlocked.Increment(ref this._sequenceNumber);
 			try
 			{
 				// The handler is declared as null first so the lambda can refer to itself and
@@ -47,11 +50,11 @@ namespace Vellelia.CWSI.Clients.Consumer
 				// TransferCompletion receives the callback that interprets the event arguments and
 				// an action that detaches this handler, so one response settles exactly one task
 				// and the handler does not stay subscribed for later responses.
-				handler = (sender, args) => TaskHelper.TransferCompletion(
+				handler = (sender, args) => { if (args.MessageMetadata.SequenceNumber == sequenceNumber) TaskHelper.TransferCompletion(
 					taskSource,
 					args,
 					() => this.RefreshCalibratorInstrumentListCallback(args),
-					() => RefreshCalibratorInstrumentListEventHandler -= handler);
+					() => RefreshCalibratorInstrumentListEventHandler -= handler); };
 
 				// The subscription must come before the send. If the order were swapped, a
 				// response arriving before the subscription would raise the event with no
@@ -60,7 +63,7 @@ namespace Vellelia.CWSI.Clients.Consumer
 				// A synchronous failure while sending is routed into the task through the catch
 				// below instead of escaping to the caller. The handler stays subscribed in that
 				// case, because only a response detaches it.
-				this.SendRefreshCalibratorInstrumentListRequest(destinationId, secret, calibratorId);
+				this.SendRefreshCalibratorInstrumentListRequest(sequenceNumber, destinationId, secret, calibratorId);
 			}
 			catch (Exception exc)
 			{
@@ -96,17 +99,18 @@ namespace Vellelia.CWSI.Clients.Consumer
 			TaskCompletionSource<ICWSIResponse<UserCollection>> taskSource = TaskHelper.CreateSource<ICWSIResponse<UserCollection>>();
 			cancellationToken.Register(() => taskSource.TrySetCanceled());
 
+			int sequenceNumber = Interlocked.Increment(ref this._sequenceNumber);
 			try
 			{
 				RoutingEventHandler handler = null;
-				handler = (sender, args) => TaskHelper.TransferCompletion(
+				handler = (sender, args) => { if (args.MessageMetadata.SequenceNumber == sequenceNumber) TaskHelper.TransferCompletion(
 					taskSource,
 					args,
 					() => this.GetCalibratorUserListCallback(args),
-					() => GetCalibratorUserListEventHandler -= handler);
+					() => GetCalibratorUserListEventHandler -= handler); };
 
 				GetCalibratorUserListEventHandler += handler;
-				this.SendGetCalibratorUserListRequest(destinationId, secret, calibratorId);
+				this.SendGetCalibratorUserListRequest(sequenceNumber, destinationId, secret, calibratorId);
 			}
 			catch (Exception exc)
 			{
@@ -138,17 +142,18 @@ namespace Vellelia.CWSI.Clients.Consumer
 			TaskCompletionSource<ICWSIResponse<User>> taskSource = TaskHelper.CreateSource<ICWSIResponse<User>>();
 			cancellationToken.Register(() => taskSource.TrySetCanceled());
 
+			int sequenceNumber = Interlocked.Increment(ref this._sequenceNumber);
 			try
 			{
 				RoutingEventHandler handler = null;
-				handler = (sender, args) => TaskHelper.TransferCompletion(
+				handler = (sender, args) => { if (args.MessageMetadata.SequenceNumber == sequenceNumber) TaskHelper.TransferCompletion(
 					taskSource,
 					args,
 					() => this.GetCalibratorUserCallback(args),
-					() => GetCalibratorUserEventHandler -= handler);
+					() => GetCalibratorUserEventHandler -= handler); };
 
 				GetCalibratorUserEventHandler += handler;
-				this.SendGetCalibratorUserRequest(destinationId, secret, calibratorId, userId);
+				this.SendGetCalibratorUserRequest(sequenceNumber, destinationId, secret, calibratorId, userId);
 			}
 			catch (Exception exc)
 			{
@@ -181,17 +186,18 @@ namespace Vellelia.CWSI.Clients.Consumer
 			TaskCompletionSource<ICWSIResponse> taskSource = TaskHelper.CreateSource<ICWSIResponse>();
 			cancellationToken.Register(() => taskSource.TrySetCanceled());
 
+			int sequenceNumber = Interlocked.Increment(ref this._sequenceNumber);
 			try
 			{
 				RoutingEventHandler handler = null;
-				handler = (sender, args) => TaskHelper.TransferCompletion(
+				handler = (sender, args) => { if (args.MessageMetadata.SequenceNumber == sequenceNumber) TaskHelper.TransferCompletion(
 					taskSource,
 					args,
 					() => this.AddCalibratorUserCallback(args),
-					() => AddCalibratorUserEventHandler -= handler);
+					() => AddCalibratorUserEventHandler -= handler); };
 
 				AddCalibratorUserEventHandler += handler;
-				this.SendAddCalibratorUserRequest(destinationId, secret, calibratorId, user);
+				this.SendAddCalibratorUserRequest(sequenceNumber, destinationId, secret, calibratorId, user);
 			}
 			catch (Exception exc)
 			{
@@ -224,17 +230,18 @@ namespace Vellelia.CWSI.Clients.Consumer
 			TaskCompletionSource<ICWSIResponse> taskSource = TaskHelper.CreateSource<ICWSIResponse>();
 			cancellationToken.Register(() => taskSource.TrySetCanceled());
 
+			int sequenceNumber = Interlocked.Increment(ref this._sequenceNumber);
 			try
 			{
 				RoutingEventHandler handler = null;
-				handler = (sender, args) => TaskHelper.TransferCompletion(
+				handler = (sender, args) => { if (args.MessageMetadata.SequenceNumber == sequenceNumber) TaskHelper.TransferCompletion(
 					taskSource,
 					args,
 					() => this.UpdateCalibratorUserListCallback(args),
-					() => UpdateCalibratorUserListEventHandler -= handler);
+					() => UpdateCalibratorUserListEventHandler -= handler); };
 
 				UpdateCalibratorUserListEventHandler += handler;
-				this.SendUpdateCalibratorUserListRequest(destinationId, secret, calibratorId, userCollection);
+				this.SendUpdateCalibratorUserListRequest(sequenceNumber, destinationId, secret, calibratorId, userCollection);
 			}
 			catch (Exception exc)
 			{
@@ -266,17 +273,18 @@ namespace Vellelia.CWSI.Clients.Consumer
 			TaskCompletionSource<ICWSIResponse> taskSource = TaskHelper.CreateSource<ICWSIResponse>();
 			cancellationToken.Register(() => taskSource.TrySetCanceled());
 
+			int sequenceNumber = Interlocked.Increment(ref this._sequenceNumber);
 			try
 			{
 				RoutingEventHandler handler = null;
-				handler = (sender, args) => TaskHelper.TransferCompletion(
+				handler = (sender, args) => { if (args.MessageMetadata.SequenceNumber == sequenceNumber) TaskHelper.TransferCompletion(
 					taskSource,
 					args,
 					() => this.DeleteCalibratorUserCallback(args),
-					() => DeleteCalibratorUserEventHandler -= handler);
+					() => DeleteCalibratorUserEventHandler -= handler); };
 
 				DeleteCalibratorUserEventHandler += handler;
-				this.SendDeleteCalibratorUserRequest(destinationId, secret, calibratorId, userId);
+				this.SendDeleteCalibratorUserRequest(sequenceNumber, destinationId, secret, calibratorId, userId);
 			}
 			catch (Exception exc)
 			{
@@ -310,17 +318,18 @@ namespace Vellelia.CWSI.Clients.Consumer
 			TaskCompletionSource<ICWSIResponse> taskSource = TaskHelper.CreateSource<ICWSIResponse>();
 			cancellationToken.Register(() => taskSource.TrySetCanceled());
 
+			int sequenceNumber = Interlocked.Increment(ref this._sequenceNumber);
 			try
 			{
 				RoutingEventHandler handler = null;
-				handler = (sender, args) => TaskHelper.TransferCompletion(
+				handler = (sender, args) => { if (args.MessageMetadata.SequenceNumber == sequenceNumber) TaskHelper.TransferCompletion(
 					taskSource,
 					args,
 					() => this.DoesCalibratorInstrumentWithResultExistCallback(args),
-					() => DoesCalibratorInstrumentWithResultExistEventHandler -= handler);
+					() => DoesCalibratorInstrumentWithResultExistEventHandler -= handler); };
 
 				DoesCalibratorInstrumentWithResultExistEventHandler += handler;
-				this.SendDoesCalibratorInstrumentWithResultExistRequest(destinationId, secret, calibratorId, instrument);
+				this.SendDoesCalibratorInstrumentWithResultExistRequest(sequenceNumber, destinationId, secret, calibratorId, instrument);
 			}
 			catch (Exception exc)
 			{
@@ -353,17 +362,18 @@ namespace Vellelia.CWSI.Clients.Consumer
 			TaskCompletionSource<ICWSIResponse> taskSource = TaskHelper.CreateSource<ICWSIResponse>();
 			cancellationToken.Register(() => taskSource.TrySetCanceled());
 
+			int sequenceNumber = Interlocked.Increment(ref this._sequenceNumber);
 			try
 			{
 				RoutingEventHandler handler = null;
-				handler = (sender, args) => TaskHelper.TransferCompletion(
+				handler = (sender, args) => { if (args.MessageMetadata.SequenceNumber == sequenceNumber) TaskHelper.TransferCompletion(
 					taskSource,
 					args,
 					() => this.SetCalibratorDatabaseInfoCallback(args),
-					() => SetCalibratorDatabaseInfoEventHandler -= handler);
+					() => SetCalibratorDatabaseInfoEventHandler -= handler); };
 
 				SetCalibratorDatabaseInfoEventHandler += handler;
-				this.SendSetCalibratorDatabaseInfoRequest(destinationId, secret, calibratorId, databaseInfo);
+				this.SendSetCalibratorDatabaseInfoRequest(sequenceNumber, destinationId, secret, calibratorId, databaseInfo);
 			}
 			catch (Exception exc)
 			{
@@ -394,17 +404,18 @@ namespace Vellelia.CWSI.Clients.Consumer
 			TaskCompletionSource<ICWSIResponse<ReferenceCollection>> taskSource = TaskHelper.CreateSource<ICWSIResponse<ReferenceCollection>>();
 			cancellationToken.Register(() => taskSource.TrySetCanceled());
 
+			int sequenceNumber = Interlocked.Increment(ref this._sequenceNumber);
 			try
 			{
 				RoutingEventHandler handler = null;
-				handler = (sender, args) => TaskHelper.TransferCompletion(
+				handler = (sender, args) => { if (args.MessageMetadata.SequenceNumber == sequenceNumber) TaskHelper.TransferCompletion(
 					taskSource,
 					args,
 					() => this.GetCalibratorReferenceListCallback(args),
-					() => GetCalibratorReferenceListEventHandler -= handler);
+					() => GetCalibratorReferenceListEventHandler -= handler); };
 
 				GetCalibratorReferenceListEventHandler += handler;
-				this.SendGetCalibratorReferenceListRequest(destinationId, secret, calibratorId);
+				this.SendGetCalibratorReferenceListRequest(sequenceNumber, destinationId, secret, calibratorId);
 			}
 			catch (Exception exc)
 			{
@@ -437,17 +448,18 @@ namespace Vellelia.CWSI.Clients.Consumer
 			TaskCompletionSource<ICWSIResponse<Reference>> taskSource = TaskHelper.CreateSource<ICWSIResponse<Reference>>();
 			cancellationToken.Register(() => taskSource.TrySetCanceled());
 
+			int sequenceNumber = Interlocked.Increment(ref this._sequenceNumber);
 			try
 			{
 				RoutingEventHandler handler = null;
-				handler = (sender, args) => TaskHelper.TransferCompletion(
+				handler = (sender, args) => { if (args.MessageMetadata.SequenceNumber == sequenceNumber) TaskHelper.TransferCompletion(
 					taskSource,
 					args,
 					() => this.GetCalibratorReferenceCallback(args),
-					() => GetCalibratorReferenceEventHandler -= handler);
+					() => GetCalibratorReferenceEventHandler -= handler); };
 
 				GetCalibratorReferenceEventHandler += handler;
-				this.SendGetCalibratorReferenceRequest(destinationId, secret, calibratorId, referenceId);
+				this.SendGetCalibratorReferenceRequest(sequenceNumber, destinationId, secret, calibratorId, referenceId);
 			}
 			catch (Exception exc)
 			{
@@ -479,17 +491,18 @@ namespace Vellelia.CWSI.Clients.Consumer
 			TaskCompletionSource<ICWSIResponse> taskSource = TaskHelper.CreateSource<ICWSIResponse>();
 			cancellationToken.Register(() => taskSource.TrySetCanceled());
 
+			int sequenceNumber = Interlocked.Increment(ref this._sequenceNumber);
 			try
 			{
 				RoutingEventHandler handler = null;
-				handler = (sender, args) => TaskHelper.TransferCompletion(
+				handler = (sender, args) => { if (args.MessageMetadata.SequenceNumber == sequenceNumber) TaskHelper.TransferCompletion(
 					taskSource,
 					args,
 					() => this.AddCalibratorReferenceCallback(args),
-					() => AddCalibratorReferenceEventHandler -= handler);
+					() => AddCalibratorReferenceEventHandler -= handler); };
 
 				AddCalibratorReferenceEventHandler += handler;
-				this.SendAddCalibratorReferenceRequest(destinationId, secret, calibratorId, reference);
+				this.SendAddCalibratorReferenceRequest(sequenceNumber, destinationId, secret, calibratorId, reference);
 			}
 			catch (Exception exc)
 			{
@@ -524,17 +537,18 @@ namespace Vellelia.CWSI.Clients.Consumer
 			TaskCompletionSource<ICWSIResponse> taskSource = TaskHelper.CreateSource<ICWSIResponse>();
 			cancellationToken.Register(() => taskSource.TrySetCanceled());
 
+			int sequenceNumber = Interlocked.Increment(ref this._sequenceNumber);
 			try
 			{
 				RoutingEventHandler handler = null;
-				handler = (sender, args) => TaskHelper.TransferCompletion(
+				handler = (sender, args) => { if (args.MessageMetadata.SequenceNumber == sequenceNumber) TaskHelper.TransferCompletion(
 					taskSource,
 					args,
 					() => this.UpdateCalibratorReferenceCallback(args),
-					() => UpdateCalibratorReferenceEventHandler -= handler);
+					() => UpdateCalibratorReferenceEventHandler -= handler); };
 
 				UpdateCalibratorReferenceEventHandler += handler;
-				this.SendUpdateCalibratorReferenceRequest(destinationId, secret, calibratorId, referenceId, reference);
+				this.SendUpdateCalibratorReferenceRequest(sequenceNumber, destinationId, secret, calibratorId, referenceId, reference);
 			}
 			catch (Exception exc)
 			{
@@ -566,17 +580,18 @@ namespace Vellelia.CWSI.Clients.Consumer
 			TaskCompletionSource<ICWSIResponse> taskSource = TaskHelper.CreateSource<ICWSIResponse>();
 			cancellationToken.Register(() => taskSource.TrySetCanceled());
 
+			int sequenceNumber = Interlocked.Increment(ref this._sequenceNumber);
 			try
 			{
 				RoutingEventHandler handler = null;
-				handler = (sender, args) => TaskHelper.TransferCompletion(
+				handler = (sender, args) => { if (args.MessageMetadata.SequenceNumber == sequenceNumber) TaskHelper.TransferCompletion(
 					taskSource,
 					args,
 					() => this.UpdateCalibratorReferenceListCallback(args),
-					() => UpdateCalibratorReferenceListEventHandler -= handler);
+					() => UpdateCalibratorReferenceListEventHandler -= handler); };
 
 				UpdateCalibratorReferenceListEventHandler += handler;
-				this.SendUpdateCalibratorReferenceListRequest(destinationId, secret, calibratorId, referenceCollection);
+				this.SendUpdateCalibratorReferenceListRequest(sequenceNumber, destinationId, secret, calibratorId, referenceCollection);
 			}
 			catch (Exception exc)
 			{

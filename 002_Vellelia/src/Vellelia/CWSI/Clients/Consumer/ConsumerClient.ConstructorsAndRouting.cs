@@ -41,6 +41,7 @@ namespace Vellelia.CWSI.Clients.Consumer
             // is not withdrawn, and the handler stays subscribed until a response arrives.
             cancellationToken.Register(() => taskSource.TrySetCanceled());
 
+            int sequenceNumber = Interlocked.Increment(ref _sequenceNumber);
             try
             {
                 RoutingEventHandler handler = null;
@@ -48,7 +49,7 @@ namespace Vellelia.CWSI.Clients.Consumer
                 // and unsubscribe once the response has been transferred to the task.
                 handler = (sender, args) =>
                     {
-                        TaskHelper.TransferCompletion(taskSource, args,
+                        if (args.MessageMetadata.SequenceNumber == sequenceNumber) TaskHelper.TransferCompletion(taskSource, args,
                                                       () => DeleteCalibratorReferenceCallback(args),
                                                       () => DeleteCalibratorReferenceEventHandler -= handler
                             );
@@ -57,7 +58,7 @@ namespace Vellelia.CWSI.Clients.Consumer
                 // Subscribes before sending so a fast response cannot arrive before anyone is
                 // listening for it.
                 DeleteCalibratorReferenceEventHandler += handler;
-                SendDeleteCalibratorReferenceRequest(destinationId, secret, calibratorId, referenceId);
+                SendDeleteCalibratorReferenceRequest(sequenceNumber, destinationId, secret, calibratorId, referenceId);
             }
             catch (Exception e)
             {
@@ -87,6 +88,7 @@ namespace Vellelia.CWSI.Clients.Consumer
 
             cancellationToken.Register(() => taskSource.TrySetCanceled());
 
+            int sequenceNumber = Interlocked.Increment(ref _sequenceNumber);
             try
             {
                 RoutingEventHandler handler = null;
@@ -94,13 +96,13 @@ namespace Vellelia.CWSI.Clients.Consumer
                 // response into the task, then unsubscribes.
                 handler = (sender, args) =>
                     {
-                        TaskHelper.TransferCompletion(taskSource, args,
+                        if (args.MessageMetadata.SequenceNumber == sequenceNumber) TaskHelper.TransferCompletion(taskSource, args,
                                                       () => DeleteCalibratorReferenceListCallback(args),
                                                       () => DeleteCalibratorReferenceListEventHandler -= handler
                             );
                     };
                 DeleteCalibratorReferenceListEventHandler += handler;
-                SendDeleteCalibratorReferenceListRequest(destinationId, secret, calibratorId);
+                SendDeleteCalibratorReferenceListRequest(sequenceNumber, destinationId, secret, calibratorId);
             }
             catch (Exception e)
             {

@@ -67,9 +67,10 @@ namespace Vellelia.CWSI.Clients.Consumer
         #endregion
 
         /// <summary>
-        /// Shared by every Send…Request method; Interlocked.Increment keeps concurrent senders from
-        /// drawing the same number. The first request gets 1, and after int.MaxValue the value
-        /// wraps to int.MinValue rather than throwing.
+        /// Shared by every async wrapper, which draws its request's number before it sends and
+        /// completes its task only on the reply that carries that number back; Interlocked.Increment
+        /// keeps concurrent callers from drawing the same number. The first request gets 1, and
+        /// after int.MaxValue the value wraps to int.MinValue rather than throwing.
         /// </summary>
         private int _sequenceNumber;
 
@@ -79,7 +80,7 @@ namespace Vellelia.CWSI.Clients.Consumer
 
         #region GetClientInfo
 
-        private void SendGetClientInfoRequest(Guid destinationId, string secret)
+        private void SendGetClientInfoRequest(int sequenceNumber, Guid destinationId, string secret)
         {
             // Every request carries the same six header fields. ClientMethod tells the far side
             // which operation to run, and SourceGuid/DestinationGuid route it through the message
@@ -88,7 +89,7 @@ namespace Vellelia.CWSI.Clients.Consumer
             {
                 ClientMethod = ClientMethod.GetClientInfo,
                 SourceGuid = ConnectionInfo.ClientId,
-                SequenceNumber = Interlocked.Increment(ref _sequenceNumber),
+                SequenceNumber = sequenceNumber,
                 DestinationGuid = destinationId,
                 Secret = HashBuilder.BuildHashForSecret(secret),
                 CallbackSecret = Configuration.Secret
@@ -140,13 +141,13 @@ namespace Vellelia.CWSI.Clients.Consumer
         /// The API version object is the only payload, and its type is the ClientApi
         /// ApiVersionInfo.
         /// </summary>
-        private void SendSetApiVersionRequest(Guid destinationId, string secret, ConsumerApiVersionInfo apiVersionInfo)
+        private void SendSetApiVersionRequest(int sequenceNumber, Guid destinationId, string secret, ConsumerApiVersionInfo apiVersionInfo)
         {
             MessageMetadata sendMetadata = new MessageMetadata
             {
                 ClientMethod = ClientMethod.SetApiVersion,
                 SourceGuid = ConnectionInfo.ClientId,
-                SequenceNumber = Interlocked.Increment(ref _sequenceNumber),
+                SequenceNumber = sequenceNumber,
                 DestinationGuid = destinationId,
                 Secret = HashBuilder.BuildHashForSecret(secret),
                 CallbackSecret = Configuration.Secret
@@ -186,13 +187,13 @@ namespace Vellelia.CWSI.Clients.Consumer
         /// No CalibratorId is set here. The list covers every calibrator reachable at
         /// destinationId.
         /// </summary>
-        private void SendGetCalibratorInfoListRequest(Guid destinationId, string secret)
+        private void SendGetCalibratorInfoListRequest(int sequenceNumber, Guid destinationId, string secret)
         {
             MessageMetadata sendMetadata = new MessageMetadata
             {
                 ClientMethod = ClientMethod.GetCalibratorInfoList,
                 SourceGuid = ConnectionInfo.ClientId,
-                SequenceNumber = Interlocked.Increment(ref _sequenceNumber),
+                SequenceNumber = sequenceNumber,
                 DestinationGuid = destinationId,
                 Secret = HashBuilder.BuildHashForSecret(secret),
                 CallbackSecret = Configuration.Secret
@@ -232,14 +233,14 @@ namespace Vellelia.CWSI.Clients.Consumer
         /// of destinationId. Both must identify the same endpoint for the request to be routed
         /// correctly.
         /// </summary>
-        private void SendGetCalibratorInfoRequest(Guid destinationId, string secret, string calibratorId)
+        private void SendGetCalibratorInfoRequest(int sequenceNumber, Guid destinationId, string secret, string calibratorId)
         {
             MessageMetadata sendMetadata = new MessageMetadata
             {
                 CalibratorId = calibratorId,
                 ClientMethod = ClientMethod.GetCalibratorInfo,
                 SourceGuid = ConnectionInfo.ClientId,
-                SequenceNumber = Interlocked.Increment(ref _sequenceNumber),
+                SequenceNumber = sequenceNumber,
                 DestinationGuid = destinationId,
                 Secret = HashBuilder.BuildHashForSecret(secret),
                 CallbackSecret = Configuration.Secret
@@ -278,14 +279,14 @@ namespace Vellelia.CWSI.Clients.Consumer
         /// Reserve and Release send only the calibrator id. Whether the caller holds the
         /// reservation is reported back through the response Status alone.
         /// </summary>
-        private void SendReserveCalibratorRequest(Guid destinationId, string secret, string calibratorId)
+        private void SendReserveCalibratorRequest(int sequenceNumber, Guid destinationId, string secret, string calibratorId)
         {
             MessageMetadata sendMetadata = new MessageMetadata
             {
                 CalibratorId = calibratorId,
                 ClientMethod = ClientMethod.ReserveCalibrator,
                 SourceGuid = ConnectionInfo.ClientId,
-                SequenceNumber = Interlocked.Increment(ref _sequenceNumber),
+                SequenceNumber = sequenceNumber,
                 DestinationGuid = destinationId,
                 Secret = HashBuilder.BuildHashForSecret(secret),
                 CallbackSecret = Configuration.Secret
@@ -323,14 +324,14 @@ namespace Vellelia.CWSI.Clients.Consumer
 
         #region ReleaseCalibrator
 
-        private void SendReleaseCalibratorRequest(Guid destinationId, string secret, string calibratorId)
+        private void SendReleaseCalibratorRequest(int sequenceNumber, Guid destinationId, string secret, string calibratorId)
         {
             MessageMetadata sendMetadata = new MessageMetadata
             {
                 CalibratorId = calibratorId,
                 ClientMethod = ClientMethod.ReleaseCalibrator,
                 SourceGuid = ConnectionInfo.ClientId,
-                SequenceNumber = Interlocked.Increment(ref _sequenceNumber),
+                SequenceNumber = sequenceNumber,
                 DestinationGuid = destinationId,
                 Secret = HashBuilder.BuildHashForSecret(secret),
                 CallbackSecret = Configuration.Secret
@@ -364,14 +365,14 @@ namespace Vellelia.CWSI.Clients.Consumer
 
         #region GetCalibratorSettings
 
-        private void SendGetCalibratorSettingsRequest(Guid destinationId, string secret, string calibratorId)
+        private void SendGetCalibratorSettingsRequest(int sequenceNumber, Guid destinationId, string secret, string calibratorId)
         {
             MessageMetadata sendMetadata = new MessageMetadata
             {
                 CalibratorId = calibratorId,
                 ClientMethod = ClientMethod.GetCalibratorSettings,
                 SourceGuid = ConnectionInfo.ClientId,
-                SequenceNumber = Interlocked.Increment(ref _sequenceNumber),
+                SequenceNumber = sequenceNumber,
                 DestinationGuid = destinationId,
                 Secret = HashBuilder.BuildHashForSecret(secret),
                 CallbackSecret = Configuration.Secret
@@ -410,14 +411,14 @@ namespace Vellelia.CWSI.Clients.Consumer
         /// The full Settings object is sent as the payload, and the response gives back only a
         /// status, not the updated settings.
         /// </summary>
-        private void SendUpdateCalibratorSettingsRequest(Guid destinationId, string secret, string calibratorId, Settings settings)
+        private void SendUpdateCalibratorSettingsRequest(int sequenceNumber, Guid destinationId, string secret, string calibratorId, Settings settings)
         {
             MessageMetadata sendMetadata = new MessageMetadata
             {
                 CalibratorId = calibratorId,
                 ClientMethod = ClientMethod.UpdateCalibratorSettings,
                 SourceGuid = ConnectionInfo.ClientId,
-                SequenceNumber = Interlocked.Increment(ref _sequenceNumber),
+                SequenceNumber = sequenceNumber,
                 DestinationGuid = destinationId,
                 Secret = HashBuilder.BuildHashForSecret(secret),
                 CallbackSecret = Configuration.Secret
@@ -455,14 +456,14 @@ namespace Vellelia.CWSI.Clients.Consumer
         /// Sends the Communication object as the payload. To read the value the calibrator now
         /// uses, issue GetCalibratorCommunication separately.
         /// </summary>
-        private void SendSetCalibratorCommunicationRequest(Guid destinationId, string secret, string calibratorId, Communication communication)
+        private void SendSetCalibratorCommunicationRequest(int sequenceNumber, Guid destinationId, string secret, string calibratorId, Communication communication)
         {
             MessageMetadata sendMetadata = new MessageMetadata
             {
                 CalibratorId = calibratorId,
                 ClientMethod = ClientMethod.SetCalibratorCommunication,
                 SourceGuid = ConnectionInfo.ClientId,
-                SequenceNumber = Interlocked.Increment(ref _sequenceNumber),
+                SequenceNumber = sequenceNumber,
                 DestinationGuid = destinationId,
                 Secret = HashBuilder.BuildHashForSecret(secret),
                 CallbackSecret = Configuration.Secret
@@ -496,14 +497,14 @@ namespace Vellelia.CWSI.Clients.Consumer
 
         #region GetCalibratorCommunication
 
-        private void SendGetCalibratorCommunicationRequest(Guid destinationId, string secret, string calibratorId)
+        private void SendGetCalibratorCommunicationRequest(int sequenceNumber, Guid destinationId, string secret, string calibratorId)
         {
             MessageMetadata sendMetadata = new MessageMetadata
             {
                 CalibratorId = calibratorId,
                 ClientMethod = ClientMethod.GetCalibratorCommunication,
                 SourceGuid = ConnectionInfo.ClientId,
-                SequenceNumber = Interlocked.Increment(ref _sequenceNumber),
+                SequenceNumber = sequenceNumber,
                 DestinationGuid = destinationId,
                 Secret = HashBuilder.BuildHashForSecret(secret),
                 CallbackSecret = Configuration.Secret
@@ -538,14 +539,14 @@ namespace Vellelia.CWSI.Clients.Consumer
 
         #region GetCalibratorInstrumentList
 
-        private void SendGetCalibratorInstrumentListRequest(Guid destinationId, string secret, string calibratorId)
+        private void SendGetCalibratorInstrumentListRequest(int sequenceNumber, Guid destinationId, string secret, string calibratorId)
         {
             MessageMetadata sendMetadata = new MessageMetadata
             {
                 CalibratorId = calibratorId,
                 ClientMethod = ClientMethod.GetCalibratorInstrumentList,
                 SourceGuid = ConnectionInfo.ClientId,
-                SequenceNumber = Interlocked.Increment(ref _sequenceNumber),
+                SequenceNumber = sequenceNumber,
                 DestinationGuid = destinationId,
                 Secret = HashBuilder.BuildHashForSecret(secret),
                 CallbackSecret = Configuration.Secret
@@ -585,14 +586,14 @@ namespace Vellelia.CWSI.Clients.Consumer
         /// Instrument that was sent, so any identifiers the far side assigns come from the
         /// response.
         /// </summary>
-        private void SendAddCalibratorInstrumentRequest(Guid destinationId, string secret, string calibratorId, Instrument instrument)
+        private void SendAddCalibratorInstrumentRequest(int sequenceNumber, Guid destinationId, string secret, string calibratorId, Instrument instrument)
         {
             MessageMetadata sendMetadata = new MessageMetadata
             {
                 CalibratorId = calibratorId,
                 ClientMethod = ClientMethod.AddCalibratorInstrument,
                 SourceGuid = ConnectionInfo.ClientId,
-                SequenceNumber = Interlocked.Increment(ref _sequenceNumber),
+                SequenceNumber = sequenceNumber,
                 DestinationGuid = destinationId,
                 Secret = HashBuilder.BuildHashForSecret(secret),
                 CallbackSecret = Configuration.Secret
@@ -635,14 +636,14 @@ namespace Vellelia.CWSI.Clients.Consumer
         /// Carries no filter or payload. Every instrument on the given calibrator is targeted, and
         /// the result is reported only as a status.
         /// </summary>
-        private void SendDeleteAllCalibratorInstrumentsRequest(Guid destinationId, string secret, string calibratorId)
+        private void SendDeleteAllCalibratorInstrumentsRequest(int sequenceNumber, Guid destinationId, string secret, string calibratorId)
         {
             MessageMetadata sendMetadata = new MessageMetadata
             {
                 CalibratorId = calibratorId,
                 ClientMethod = ClientMethod.DeleteAllCalibratorInstruments,
                 SourceGuid = ConnectionInfo.ClientId,
-                SequenceNumber = Interlocked.Increment(ref _sequenceNumber),
+                SequenceNumber = sequenceNumber,
                 DestinationGuid = destinationId,
                 Secret = HashBuilder.BuildHashForSecret(secret),
                 CallbackSecret = Configuration.Secret

@@ -29,6 +29,7 @@ namespace Vellelia.CWSI.Clients.Consumer
 			// Register to listen to cancellation requests.
 			cancellationToken.Register( () => taskSource.TrySetCanceled() );
 
+			int sequenceNumber = Interlocked.Increment( ref this._sequenceNumber );
 			try
 			{
 				// We want to listen once to the response.
@@ -40,7 +41,7 @@ namespace Vellelia.CWSI.Clients.Consumer
 						// Receives the task source, the reply arguments, a function that turns the
 						// reply into the response, and an action that removes this handler, so the
 						// subscription lasts for one reply only.
-						TaskHelper.TransferCompletion(
+						if ( args.MessageMetadata.SequenceNumber == sequenceNumber ) TaskHelper.TransferCompletion(
 							taskSource,
 							args,
 							() => UpdateCalibratorInstrumentCallback( args ),
@@ -51,7 +52,7 @@ namespace Vellelia.CWSI.Clients.Consumer
 				this.UpdateCalibratorInstrumentEventHandler += handler;
 				// Errors thrown here are caught below and reach the caller through the returned
 				// task, not as a synchronous throw.
-				this.SendUpdateCalibratorInstrumentRequest( destinationId, secret, calibratorId, instrumentId, instrument );
+				this.SendUpdateCalibratorInstrumentRequest( sequenceNumber, destinationId, secret, calibratorId, instrumentId, instrument );
 			}
 			catch ( System.Exception ex )
 			{
@@ -91,6 +92,7 @@ namespace Vellelia.CWSI.Clients.Consumer
 			// Register to listen to cancellation requests.
 			cancellationToken.Register( () => taskSource.TrySetCanceled() );
 
+			int sequenceNumber = Interlocked.Increment( ref this._sequenceNumber );
 			try
 			{
 				// We want to listen once to the response.
@@ -98,7 +100,7 @@ namespace Vellelia.CWSI.Clients.Consumer
 				// Refers to itself so it can unsubscribe after the first reply.
 				handler = ( sender, args ) =>
 				{
-					TaskHelper.TransferCompletion(
+					if ( args.MessageMetadata.SequenceNumber == sequenceNumber ) TaskHelper.TransferCompletion(
 						taskSource,
 						args,
 						() => DeleteCalibratorInstrumentCallback( args ),
@@ -106,7 +108,7 @@ namespace Vellelia.CWSI.Clients.Consumer
 				};
 				// Attached before the send so an early reply is not lost.
 				this.DeleteCalibratorInstrumentEventHandler += handler;
-				this.SendDeleteCalibratorInstrumentRequest( destinationId, secret, calibratorId, instrumentId );
+				this.SendDeleteCalibratorInstrumentRequest( sequenceNumber, destinationId, secret, calibratorId, instrumentId );
 			}
 			catch ( System.Exception ex )
 			{
@@ -139,13 +141,14 @@ namespace Vellelia.CWSI.Clients.Consumer
 			// Register to listen to cancellation requests.
 			cancellationToken.Register( () => taskSource.TrySetCanceled() );
 
+			int sequenceNumber = Interlocked.Increment( ref this._sequenceNumber );
 			try
 			{
 				// We want to listen once to the response.
 				RoutingEventHandler handler = null;
 				handler = ( sender, args ) =>
 				{
-					TaskHelper.TransferCompletion(
+					if ( args.MessageMetadata.SequenceNumber == sequenceNumber ) TaskHelper.TransferCompletion(
 						taskSource,
 						args,
 						() => GetCalibratorResultListCallback( args ),
@@ -153,7 +156,7 @@ namespace Vellelia.CWSI.Clients.Consumer
 				};
 				// Subscribe before sending, so a fast reply still finds the handler.
 				this.GetCalibratorResultListEventHandler += handler;
-				this.SendGetCalibratorResultListRequest( destinationId, secret, calibratorId );
+				this.SendGetCalibratorResultListRequest( sequenceNumber, destinationId, secret, calibratorId );
 			}
 			catch ( System.Exception ex )
 			{
@@ -188,13 +191,14 @@ namespace Vellelia.CWSI.Clients.Consumer
 			// Register to listen to cancellation requests.
 			cancellationToken.Register( () => taskSource.TrySetCanceled() );
 
+			int sequenceNumber = Interlocked.Increment( ref this._sequenceNumber );
 			try
 			{
 				// We want to listen once to the response.
 				RoutingEventHandler handler = null;
 				handler = ( sender, args ) =>
 				{
-					TaskHelper.TransferCompletion(
+					if ( args.MessageMetadata.SequenceNumber == sequenceNumber ) TaskHelper.TransferCompletion(
 						taskSource,
 						args,
 						() => GetCalibratorResultCallback( args ),
@@ -202,7 +206,7 @@ namespace Vellelia.CWSI.Clients.Consumer
 				};
 				// Subscribe before sending, so a fast reply still finds the handler.
 				this.GetCalibratorResultEventHandler += handler;
-				this.SendGetCalibratorResultRequest( destinationId, secret, calibratorId, resultId );
+				this.SendGetCalibratorResultRequest( sequenceNumber, destinationId, secret, calibratorId, resultId );
 			}
 			catch ( System.Exception ex )
 			{
@@ -236,13 +240,14 @@ namespace Vellelia.CWSI.Clients.Consumer
 			// Register to listen to cancellation requests.
 			cancellationToken.Register( () => taskSource.TrySetCanceled() );
 
+			int sequenceNumber = Interlocked.Increment( ref this._sequenceNumber );
 			try
 			{
 				// We want to listen once to the response.
 				RoutingEventHandler handler = null;
 				handler = ( sender, args ) =>
 				{
-					TaskHelper.TransferCompletion(
+					if ( args.MessageMetadata.SequenceNumber == sequenceNumber ) TaskHelper.TransferCompletion(
 						taskSource,
 						args,
 						() => DeleteCalibratorResultCallback( args ),
@@ -250,7 +255,7 @@ namespace Vellelia.CWSI.Clients.Consumer
 				};
 				// Subscribe before sending, so a fast reply still finds the handler.
 				this.DeleteCalibratorResultEventHandler += handler;
-				this.SendDeleteCalibratorResultRequest( destinationId, secret, calibratorId, resultId );
+				this.SendDeleteCalibratorResultRequest( sequenceNumber, destinationId, secret, calibratorId, resultId );
 			}
 			catch ( System.Exception ex )
 			{
@@ -283,13 +288,14 @@ namespace Vellelia.CWSI.Clients.Consumer
 			// Register to listen to cancellation requests.
 			cancellationToken.Register( () => taskSource.TrySetCanceled() );
 
+			int sequenceNumber = Interlocked.Increment( ref this._sequenceNumber );
 			try
 			{
 				// We want to listen once to the response.
 				RoutingEventHandler handler = null;
 				handler = ( sender, args ) =>
 				{
-					TaskHelper.TransferCompletion(
+					if ( args.MessageMetadata.SequenceNumber == sequenceNumber ) TaskHelper.TransferCompletion(
 						taskSource,
 						args,
 						() => GetCalibratorDataCallback( args ),
@@ -297,7 +303,7 @@ namespace Vellelia.CWSI.Clients.Consumer
 				};
 				// Subscribe before sending, so a fast reply still finds the handler.
 				this.GetCalibratorDataEventHandler += handler;
-				this.SendGetCalibratorDataRequest( destinationId, secret, calibratorId );
+				this.SendGetCalibratorDataRequest( sequenceNumber, destinationId, secret, calibratorId );
 			}
 			catch ( System.Exception ex )
 			{
@@ -331,13 +337,14 @@ namespace Vellelia.CWSI.Clients.Consumer
 			// Register to listen to cancellation requests.
 			cancellationToken.Register( () => taskSource.TrySetCanceled() );
 
+			int sequenceNumber = Interlocked.Increment( ref this._sequenceNumber );
 			try
 			{
 				// We want to listen once to the response.
 				RoutingEventHandler handler = null;
 				handler = ( sender, args ) =>
 				{
-					TaskHelper.TransferCompletion(
+					if ( args.MessageMetadata.SequenceNumber == sequenceNumber ) TaskHelper.TransferCompletion(
 						taskSource,
 						args,
 						() => AddCalibratorDataCallback( args ),
@@ -345,7 +352,7 @@ namespace Vellelia.CWSI.Clients.Consumer
 				};
 				// Subscribe before sending, so a fast reply still finds the handler.
 				this.AddCalibratorDataEventHandler += handler;
-				this.SendAddCalibratorDataRequest( destinationId, secret, calibratorId, data );
+				this.SendAddCalibratorDataRequest( sequenceNumber, destinationId, secret, calibratorId, data );
 			}
 			catch ( System.Exception ex )
 			{
@@ -377,13 +384,14 @@ namespace Vellelia.CWSI.Clients.Consumer
 			// Register to listen to cancellation requests.
 			cancellationToken.Register( () => taskSource.TrySetCanceled() );
 
+			int sequenceNumber = Interlocked.Increment( ref this._sequenceNumber );
 			try
 			{
 				// We want to listen once to the response.
 				RoutingEventHandler handler = null;
 				handler = ( sender, args ) =>
 				{
-					TaskHelper.TransferCompletion(
+					if ( args.MessageMetadata.SequenceNumber == sequenceNumber ) TaskHelper.TransferCompletion(
 						taskSource,
 						args,
 						() => DeleteCalibratorDataCallback( args ),
@@ -391,7 +399,7 @@ namespace Vellelia.CWSI.Clients.Consumer
 				};
 				// Subscribe before sending, so a fast reply still finds the handler.
 				this.DeleteCalibratorDataEventHandler += handler;
-				this.SendDeleteCalibratorDataRequest( destinationId, secret, calibratorId );
+				this.SendDeleteCalibratorDataRequest( sequenceNumber, destinationId, secret, calibratorId );
 			}
 			catch ( System.Exception ex )
 			{
@@ -424,13 +432,14 @@ namespace Vellelia.CWSI.Clients.Consumer
 			// Register to listen to cancellation requests.
 			cancellationToken.Register( () => taskSource.TrySetCanceled() );
 
+			int sequenceNumber = Interlocked.Increment( ref this._sequenceNumber );
 			try
 			{
 				// We want to listen once to the response.
 				RoutingEventHandler handler = null;
 				handler = ( sender, args ) =>
 				{
-					TaskHelper.TransferCompletion(
+					if ( args.MessageMetadata.SequenceNumber == sequenceNumber ) TaskHelper.TransferCompletion(
 						taskSource,
 						args,
 						() => GetCalibratorFileListCallback( args ),
@@ -438,7 +447,7 @@ namespace Vellelia.CWSI.Clients.Consumer
 				};
 				// Subscribe before sending, so a fast reply still finds the handler.
 				this.GetCalibratorFileListEventHandler += handler;
-				this.SendGetCalibratorFileListRequest( destinationId, secret, calibratorId );
+				this.SendGetCalibratorFileListRequest( sequenceNumber, destinationId, secret, calibratorId );
 			}
 			catch ( System.Exception ex )
 			{
@@ -472,13 +481,14 @@ namespace Vellelia.CWSI.Clients.Consumer
 			// Register to listen to cancellation requests.
 			cancellationToken.Register( () => taskSource.TrySetCanceled() );
 
+			int sequenceNumber = Interlocked.Increment( ref this._sequenceNumber );
 			try
 			{
 				// We want to listen once to the response.
 				RoutingEventHandler handler = null;
 				handler = ( sender, args ) =>
 				{
-					TaskHelper.TransferCompletion(
+					if ( args.MessageMetadata.SequenceNumber == sequenceNumber ) TaskHelper.TransferCompletion(
 						taskSource,
 						args,
 						() => GetCalibratorFileCallback( args ),
@@ -486,7 +496,7 @@ namespace Vellelia.CWSI.Clients.Consumer
 				};
 				// Subscribe before sending, so a fast reply still finds the handler.
 				this.GetCalibratorFileEventHandler += handler;
-				this.SendGetCalibratorFileRequest( destinationId, secret, calibratorId, fileId );
+				this.SendGetCalibratorFileRequest( sequenceNumber, destinationId, secret, calibratorId, fileId );
 			}
 			catch ( System.Exception ex )
 			{
@@ -522,13 +532,14 @@ namespace Vellelia.CWSI.Clients.Consumer
 			// Register to listen to cancellation requests.
 			cancellationToken.Register( () => taskSource.TrySetCanceled() );
 
+			int sequenceNumber = Interlocked.Increment( ref this._sequenceNumber );
 			try
 			{
 				// We want to listen once to the response.
 				RoutingEventHandler handler = null;
 				handler = ( sender, args ) =>
 				{
-					TaskHelper.TransferCompletion(
+					if ( args.MessageMetadata.SequenceNumber == sequenceNumber ) TaskHelper.TransferCompletion(
 						taskSource,
 						args,
 						() => AddCalibratorFileCallback( args ),
@@ -536,7 +547,7 @@ namespace Vellelia.CWSI.Clients.Consumer
 				};
 				// Subscribe before sending, so a fast reply still finds the handler.
 				this.AddCalibratorFileEventHandler += handler;
-				this.SendAddCalibratorFileRequest( destinationId, secret, calibratorId, file );
+				this.SendAddCalibratorFileRequest( sequenceNumber, destinationId, secret, calibratorId, file );
 			}
 			catch ( System.Exception ex )
 			{
@@ -570,13 +581,14 @@ namespace Vellelia.CWSI.Clients.Consumer
 			// Register to listen to cancellation requests.
 			cancellationToken.Register( () => taskSource.TrySetCanceled() );
 
+			int sequenceNumber = Interlocked.Increment( ref this._sequenceNumber );
 			try
 			{
 				// We want to listen once to the response.
 				RoutingEventHandler handler = null;
 				handler = ( sender, args ) =>
 				{
-					TaskHelper.TransferCompletion(
+					if ( args.MessageMetadata.SequenceNumber == sequenceNumber ) TaskHelper.TransferCompletion(
 						taskSource,
 						args,
 						() => DeleteCalibratorFileCallback( args ),
@@ -584,7 +596,7 @@ namespace Vellelia.CWSI.Clients.Consumer
 				};
 				// Subscribe before sending, so a fast reply still finds the handler.
 				this.DeleteCalibratorFileEventHandler += handler;
-				this.SendDeleteCalibratorFileRequest( destinationId, secret, calibratorId, fileId );
+				this.SendDeleteCalibratorFileRequest( sequenceNumber, destinationId, secret, calibratorId, fileId );
 			}
 			catch ( System.Exception ex )
 			{
@@ -619,13 +631,14 @@ namespace Vellelia.CWSI.Clients.Consumer
 			// Register to listen to cancellation requests.
 			cancellationToken.Register( () => taskSource.TrySetCanceled() );
 
+			int sequenceNumber = Interlocked.Increment( ref this._sequenceNumber );
 			try
 			{
 				// We want to listen once to the response.
 				RoutingEventHandler handler = null;
 				handler = ( sender, args ) =>
 				{
-					TaskHelper.TransferCompletion(
+					if ( args.MessageMetadata.SequenceNumber == sequenceNumber ) TaskHelper.TransferCompletion(
 						taskSource,
 						args,
 						() => DoesCalibratorInstrumentExistCallback( args ),
@@ -633,7 +646,7 @@ namespace Vellelia.CWSI.Clients.Consumer
 				};
 				// Subscribe before sending, so a fast reply still finds the handler.
 				this.DoesCalibratorInstrumentExistEventHandler += handler;
-				this.SendDoesCalibratorInstrumentExistRequest( destinationId, secret, calibratorId, instrument );
+				this.SendDoesCalibratorInstrumentExistRequest( sequenceNumber, destinationId, secret, calibratorId, instrument );
 			}
 			catch ( System.Exception ex )
 			{

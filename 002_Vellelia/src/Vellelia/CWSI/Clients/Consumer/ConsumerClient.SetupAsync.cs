@@ -25,6 +25,7 @@ namespace Vellelia.CWSI.Clients.Consumer
             // response or exception has already completed it, so completing from both paths never
             // throws.
             cancellationToken.Register(() => { taskSource.TrySetCanceled(); });
+            int sequenceNumber = Interlocked.Increment(ref _sequenceNumber);
             try
             {
                 RoutingEventHandler handler = null;
@@ -32,14 +33,14 @@ namespace Vellelia.CWSI.Clients.Consumer
                 // itself when it unsubscribes. The third delegate passed to TransferCompletion
                 // removes this handler from the event, so each call's handler handles one response
                 // rather than staying attached.
-                handler = (sender, args) => TaskHelper.TransferCompletion(taskSource, args, () => this.GetCalibratorInfoListCallback(args), () => { GetCalibratorInfoListEventHandler -= handler; });
+                handler = (sender, args) => { if (args.MessageMetadata.SequenceNumber == sequenceNumber) TaskHelper.TransferCompletion(taskSource, args, () => this.GetCalibratorInfoListCallback(args), () => { GetCalibratorInfoListEventHandler -= handler; }); };
                 // The handler is attached before the request is sent. If the order were reversed,
                 // a reply that arrives before the subscription exists would never reach this task
                 // source, and the task would never finish.
                 GetCalibratorInfoListEventHandler += handler;
                 // If sending throws synchronously, the catch below faults the returned task. The
                 // caller then sees the error when awaiting, and the call itself does not throw.
-                SendGetCalibratorInfoListRequest(destinationId, secret);
+                SendGetCalibratorInfoListRequest(sequenceNumber, destinationId, secret);
             }
             catch (Exception ex)
             {
@@ -64,16 +65,17 @@ namespace Vellelia.CWSI.Clients.Consumer
         {
             var taskSource = TaskHelper.CreateSource<ICWSIResponse<CalibratorInfo>>();
             cancellationToken.Register(() => { taskSource.TrySetCanceled(); });
+            int sequenceNumber = Interlocked.Increment(ref _sequenceNumber);
             try
             {
                 RoutingEventHandler handler = null;
                 // Same pattern as the list request. The handler wraps the callback that turns the
                 // routed event arguments into the typed response, and it detaches itself from
                 // GetCalibratorInfoEventHandler.
-                handler = (sender, args) => TaskHelper.TransferCompletion(taskSource, args, () => this.GetCalibratorInfoCallback(args), () => { GetCalibratorInfoEventHandler -= handler; });
+                handler = (sender, args) => { if (args.MessageMetadata.SequenceNumber == sequenceNumber) TaskHelper.TransferCompletion(taskSource, args, () => this.GetCalibratorInfoCallback(args), () => { GetCalibratorInfoEventHandler -= handler; }); };
                 // Subscribe before sending so that a fast reply is not lost.
                 GetCalibratorInfoEventHandler += handler;
-                SendGetCalibratorInfoRequest(destinationId, secret, calibratorId);
+                SendGetCalibratorInfoRequest(sequenceNumber, destinationId, secret, calibratorId);
             }
             catch (Exception ex)
             {
@@ -91,15 +93,16 @@ namespace Vellelia.CWSI.Clients.Consumer
         {
             var taskSource = TaskHelper.CreateSource<ICWSIResponse>();
             cancellationToken.Register(() => { taskSource.TrySetCanceled(); });
+            int sequenceNumber = Interlocked.Increment(ref _sequenceNumber);
             try
             {
                 RoutingEventHandler handler = null;
                 // Reserve returns an untyped response, so only success or failure is reported,
                 // with no payload.
-                handler = (sender, args) => TaskHelper.TransferCompletion(taskSource, args, () => this.ReserveCalibratorCallback(args), () => { ReserveCalibratorEventHandler -= handler; });
+                handler = (sender, args) => { if (args.MessageMetadata.SequenceNumber == sequenceNumber) TaskHelper.TransferCompletion(taskSource, args, () => this.ReserveCalibratorCallback(args), () => { ReserveCalibratorEventHandler -= handler; }); };
                 // Subscribe before sending so that a fast reply is not lost.
                 ReserveCalibratorEventHandler += handler;
-                SendReserveCalibratorRequest(destinationId, secret, calibratorId);
+                SendReserveCalibratorRequest(sequenceNumber, destinationId, secret, calibratorId);
             }
             catch (Exception ex)
             {
@@ -117,15 +120,16 @@ namespace Vellelia.CWSI.Clients.Consumer
         {
             var taskSource = TaskHelper.CreateSource<ICWSIResponse>();
             cancellationToken.Register(() => { taskSource.TrySetCanceled(); });
+            int sequenceNumber = Interlocked.Increment(ref _sequenceNumber);
             try
             {
                 RoutingEventHandler handler = null;
                 // Release mirrors Reserve, with its own event, so a pending reserve and a pending
                 // release are completed by different events.
-                handler = (sender, args) => TaskHelper.TransferCompletion(taskSource, args, () => this.ReleaseCalibratorCallback(args), () => { ReleaseCalibratorEventHandler -= handler; });
+                handler = (sender, args) => { if (args.MessageMetadata.SequenceNumber == sequenceNumber) TaskHelper.TransferCompletion(taskSource, args, () => this.ReleaseCalibratorCallback(args), () => { ReleaseCalibratorEventHandler -= handler; }); };
                 // Subscribe before sending so that a fast reply is not lost.
                 ReleaseCalibratorEventHandler += handler;
-                SendReleaseCalibratorRequest(destinationId, secret, calibratorId);
+                SendReleaseCalibratorRequest(sequenceNumber, destinationId, secret, calibratorId);
             }
             catch (Exception ex)
             {
@@ -143,15 +147,16 @@ namespace Vellelia.CWSI.Clients.Consumer
         {
             var taskSource = TaskHelper.CreateSource<ICWSIResponse<Settings>>();
             cancellationToken.Register(() => { taskSource.TrySetCanceled(); });
+            int sequenceNumber = Interlocked.Increment(ref _sequenceNumber);
             try
             {
                 RoutingEventHandler handler = null;
                 // The settings payload is produced by GetCalibratorSettingsCallback from the event
                 // arguments when the response arrives.
-                handler = (sender, args) => TaskHelper.TransferCompletion(taskSource, args, () => this.GetCalibratorSettingsCallback(args), () => { GetCalibratorSettingsEventHandler -= handler; });
+                handler = (sender, args) => { if (args.MessageMetadata.SequenceNumber == sequenceNumber) TaskHelper.TransferCompletion(taskSource, args, () => this.GetCalibratorSettingsCallback(args), () => { GetCalibratorSettingsEventHandler -= handler; }); };
                 // Subscribe before sending so that a fast reply is not lost.
                 GetCalibratorSettingsEventHandler += handler;
-                SendGetCalibratorSettingsRequest(destinationId, secret, calibratorId);
+                SendGetCalibratorSettingsRequest(sequenceNumber, destinationId, secret, calibratorId);
             }
             catch (Exception ex)
             {
@@ -169,15 +174,16 @@ namespace Vellelia.CWSI.Clients.Consumer
         {
             var taskSource = TaskHelper.CreateSource<ICWSIResponse>();
             cancellationToken.Register(() => { taskSource.TrySetCanceled(); });
+            int sequenceNumber = Interlocked.Increment(ref _sequenceNumber);
             try
             {
                 RoutingEventHandler handler = null;
                 // The settings object is passed straight to the send method. This method does no
                 // validation of its own.
-                handler = (sender, args) => TaskHelper.TransferCompletion(taskSource, args, () => this.UpdateCalibratorSettingsCallback(args), () => { UpdateCalibratorSettingsEventHandler -= handler; });
+                handler = (sender, args) => { if (args.MessageMetadata.SequenceNumber == sequenceNumber) TaskHelper.TransferCompletion(taskSource, args, () => this.UpdateCalibratorSettingsCallback(args), () => { UpdateCalibratorSettingsEventHandler -= handler; }); };
                 // Subscribe before sending so that a fast reply is not lost.
                 UpdateCalibratorSettingsEventHandler += handler;
-                SendUpdateCalibratorSettingsRequest(destinationId, secret, calibratorId, settings);
+                SendUpdateCalibratorSettingsRequest(sequenceNumber, destinationId, secret, calibratorId, settings);
             }
             catch (Exception ex)
             {
@@ -195,15 +201,16 @@ namespace Vellelia.CWSI.Clients.Consumer
         {
             var taskSource = TaskHelper.CreateSource<ICWSIResponse>();
             cancellationToken.Register(() => { taskSource.TrySetCanceled(); });
+            int sequenceNumber = Interlocked.Increment(ref _sequenceNumber);
             try
             {
                 RoutingEventHandler handler = null;
                 // Setting communication uses a different event from reading it, so a set and a get
                 // can be pending together without completing each other's task.
-                handler = (sender, args) => TaskHelper.TransferCompletion(taskSource, args, () => this.SetCalibratorCommunicationCallback(args), () => { SetCalibratorCommunicationEventHandler -= handler; });
+                handler = (sender, args) => { if (args.MessageMetadata.SequenceNumber == sequenceNumber) TaskHelper.TransferCompletion(taskSource, args, () => this.SetCalibratorCommunicationCallback(args), () => { SetCalibratorCommunicationEventHandler -= handler; }); };
                 // Subscribe before sending so that a fast reply is not lost.
                 SetCalibratorCommunicationEventHandler += handler;
-                SendSetCalibratorCommunicationRequest(destinationId, secret, calibratorId, communication);
+                SendSetCalibratorCommunicationRequest(sequenceNumber, destinationId, secret, calibratorId, communication);
             }
             catch (Exception ex)
             {
@@ -221,13 +228,14 @@ namespace Vellelia.CWSI.Clients.Consumer
         {
             var taskSource = TaskHelper.CreateSource<ICWSIResponse<Communication>>();
             cancellationToken.Register(() => { taskSource.TrySetCanceled(); });
+            int sequenceNumber = Interlocked.Increment(ref _sequenceNumber);
             try
             {
                 RoutingEventHandler handler = null;
-                handler = (sender, args) => TaskHelper.TransferCompletion(taskSource, args, () => this.GetCalibratorCommunicationCallback(args), () => { GetCalibratorCommunicationEventHandler -= handler; });
+                handler = (sender, args) => { if (args.MessageMetadata.SequenceNumber == sequenceNumber) TaskHelper.TransferCompletion(taskSource, args, () => this.GetCalibratorCommunicationCallback(args), () => { GetCalibratorCommunicationEventHandler -= handler; }); };
                 // Subscribe before sending so that a fast reply is not lost.
                 GetCalibratorCommunicationEventHandler += handler;
-                SendGetCalibratorCommunicationRequest(destinationId, secret, calibratorId);
+                SendGetCalibratorCommunicationRequest(sequenceNumber, destinationId, secret, calibratorId);
             }
             catch (Exception ex)
             {
@@ -245,14 +253,15 @@ namespace Vellelia.CWSI.Clients.Consumer
         {
             var taskSource = TaskHelper.CreateSource<ICWSIResponse<InstrumentCollection>>();
             cancellationToken.Register(() => { taskSource.TrySetCanceled(); });
+            int sequenceNumber = Interlocked.Increment(ref _sequenceNumber);
             try
             {
                 RoutingEventHandler handler = null;
                 // The instrument list arrives as one collection in a single response.
-                handler = (sender, args) => TaskHelper.TransferCompletion(taskSource, args, () => this.GetCalibratorInstrumentListCallback(args), () => { GetCalibratorInstrumentListEventHandler -= handler; });
+                handler = (sender, args) => { if (args.MessageMetadata.SequenceNumber == sequenceNumber) TaskHelper.TransferCompletion(taskSource, args, () => this.GetCalibratorInstrumentListCallback(args), () => { GetCalibratorInstrumentListEventHandler -= handler; }); };
                 // Subscribe before sending so that a fast reply is not lost.
                 GetCalibratorInstrumentListEventHandler += handler;
-                SendGetCalibratorInstrumentListRequest(destinationId, secret, calibratorId);
+                SendGetCalibratorInstrumentListRequest(sequenceNumber, destinationId, secret, calibratorId);
             }
             catch (Exception ex)
             {
@@ -270,15 +279,16 @@ namespace Vellelia.CWSI.Clients.Consumer
         {
             var taskSource = TaskHelper.CreateSource<ICWSIResponse<InstrumentCollectionItem>>();
             cancellationToken.Register(() => { taskSource.TrySetCanceled(); });
+            int sequenceNumber = Interlocked.Increment(ref _sequenceNumber);
             try
             {
                 RoutingEventHandler handler = null;
                 // Adding returns the created collection item, which is built by
                 // AddCalibratorInstrumentCallback from the response.
-                handler = (sender, args) => TaskHelper.TransferCompletion(taskSource, args, () => this.AddCalibratorInstrumentCallback(args), () => { AddCalibratorInstrumentEventHandler -= handler; });
+                handler = (sender, args) => { if (args.MessageMetadata.SequenceNumber == sequenceNumber) TaskHelper.TransferCompletion(taskSource, args, () => this.AddCalibratorInstrumentCallback(args), () => { AddCalibratorInstrumentEventHandler -= handler; }); };
                 // Subscribe before sending so that a fast reply is not lost.
                 AddCalibratorInstrumentEventHandler += handler;
-                SendAddCalibratorInstrumentRequest(destinationId, secret, calibratorId, instrument);
+                SendAddCalibratorInstrumentRequest(sequenceNumber, destinationId, secret, calibratorId, instrument);
             }
             catch (Exception ex)
             {
@@ -296,15 +306,16 @@ namespace Vellelia.CWSI.Clients.Consumer
         {
             var taskSource = TaskHelper.CreateSource<ICWSIResponse>();
             cancellationToken.Register(() => { taskSource.TrySetCanceled(); });
+            int sequenceNumber = Interlocked.Increment(ref _sequenceNumber);
             try
             {
                 RoutingEventHandler handler = null;
                 // Clearing all instruments takes no instrument id. One request covers the whole
                 // calibrator.
-                handler = (sender, args) => TaskHelper.TransferCompletion(taskSource, args, () => this.DeleteAllCalibratorInstrumentsCallback(args), () => { DeleteAllCalibratorInstrumentsEventHandler -= handler; });
+                handler = (sender, args) => { if (args.MessageMetadata.SequenceNumber == sequenceNumber) TaskHelper.TransferCompletion(taskSource, args, () => this.DeleteAllCalibratorInstrumentsCallback(args), () => { DeleteAllCalibratorInstrumentsEventHandler -= handler; }); };
                 // Subscribe before sending so that a fast reply is not lost.
                 DeleteAllCalibratorInstrumentsEventHandler += handler;
-                SendDeleteAllCalibratorInstrumentsRequest(destinationId, secret, calibratorId);
+                SendDeleteAllCalibratorInstrumentsRequest(sequenceNumber, destinationId, secret, calibratorId);
             }
             catch (Exception ex)
             {
@@ -322,15 +333,16 @@ namespace Vellelia.CWSI.Clients.Consumer
         {
             var taskSource = TaskHelper.CreateSource<ICWSIResponse<Instrument>>();
             cancellationToken.Register(() => { taskSource.TrySetCanceled(); });
+            int sequenceNumber = Interlocked.Increment(ref _sequenceNumber);
             try
             {
                 RoutingEventHandler handler = null;
                 // Both the calibrator id and the instrument id are forwarded. The instrument is
                 // looked up within that calibrator.
-                handler = (sender, args) => TaskHelper.TransferCompletion(taskSource, args, () => this.GetCalibratorInstrumentCallback(args), () => { GetCalibratorInstrumentEventHandler -= handler; });
+                handler = (sender, args) => { if (args.MessageMetadata.SequenceNumber == sequenceNumber) TaskHelper.TransferCompletion(taskSource, args, () => this.GetCalibratorInstrumentCallback(args), () => { GetCalibratorInstrumentEventHandler -= handler; }); };
                 // Subscribe before sending so that a fast reply is not lost.
                 GetCalibratorInstrumentEventHandler += handler;
-                SendGetCalibratorInstrumentRequest(destinationId, secret, calibratorId, instrumentId);
+                SendGetCalibratorInstrumentRequest(sequenceNumber, destinationId, secret, calibratorId, instrumentId);
             }
             catch (Exception ex)
             {

@@ -21,7 +21,7 @@ namespace Vellelia.CWSI.Clients.Consumer
 		/// Builds and sends a request with no payload. Only the metadata travels, so everything the
 		/// receiver needs must be carried in these fields.
 		/// </summary>
-		private void SendGetCalibratorUserRequest(System.Guid destinationId, string secret, string calibratorId, string userId)
+		private void SendGetCalibratorUserRequest(int sequenceNumber, System.Guid destinationId, string secret, string calibratorId, string userId)
 		{
 			var messageMetadata = new MessageMetadata
 			{
@@ -29,7 +29,7 @@ namespace Vellelia.CWSI.Clients.Consumer
 				UserId = userId,
 				ClientMethod = ClientMethod.GetCalibratorUser,
 				SourceGuid = this.ConnectionInfo.ClientId,
-				SequenceNumber = Interlocked.Increment(ref this._sequenceNumber),
+				SequenceNumber = sequenceNumber,
 				DestinationGuid = destinationId,
 				Secret = HashBuilder.BuildHashForSecret(secret),
 				CallbackSecret = this.Configuration.Secret,
@@ -71,14 +71,14 @@ namespace Vellelia.CWSI.Clients.Consumer
 			return new CWSIResponse<User>(metadata.Status, payload);
 		}
 
-		private void SendAddCalibratorUserRequest(System.Guid destinationId, string secret, string calibratorId, User user)
+		private void SendAddCalibratorUserRequest(int sequenceNumber, System.Guid destinationId, string secret, string calibratorId, User user)
 		{
 			var messageMetadata = new MessageMetadata
 			{
 				CalibratorId = calibratorId,
 				ClientMethod = ClientMethod.AddCalibratorUser,
 				SourceGuid = this.ConnectionInfo.ClientId,
-				SequenceNumber = Interlocked.Increment(ref this._sequenceNumber),
+				SequenceNumber = sequenceNumber,
 				DestinationGuid = destinationId,
 				Secret = HashBuilder.BuildHashForSecret(secret),
 				CallbackSecret = this.Configuration.Secret,
@@ -114,14 +114,14 @@ namespace Vellelia.CWSI.Clients.Consumer
 				messageMetadata.Status);
 		}
 
-		private void SendUpdateCalibratorUserListRequest(System.Guid destinationId, string secret, string calibratorId, UserCollection userCollection)
+		private void SendUpdateCalibratorUserListRequest(int sequenceNumber, System.Guid destinationId, string secret, string calibratorId, UserCollection userCollection)
 		{
 			var messageMetadata = new MessageMetadata
 			{
 				CalibratorId = calibratorId,
 				ClientMethod = ClientMethod.UpdateCalibratorUserList,
 				SourceGuid = this.ConnectionInfo.ClientId,
-				SequenceNumber = Interlocked.Increment(ref this._sequenceNumber),
+				SequenceNumber = sequenceNumber,
 				DestinationGuid = destinationId,
 				Secret = HashBuilder.BuildHashForSecret(secret),
 				CallbackSecret = this.Configuration.Secret,
@@ -154,7 +154,7 @@ namespace Vellelia.CWSI.Clients.Consumer
 				messageMetadata.Status);
 		}
 
-		private void SendDeleteCalibratorUserRequest(System.Guid destinationId, string secret, string calibratorId, string userId)
+		private void SendDeleteCalibratorUserRequest(int sequenceNumber, System.Guid destinationId, string secret, string calibratorId, string userId)
 		{
 			var messageMetadata = new MessageMetadata
 			{
@@ -162,7 +162,7 @@ namespace Vellelia.CWSI.Clients.Consumer
 				UserId = userId,
 				ClientMethod = ClientMethod.DeleteCalibratorUser,
 				SourceGuid = this.ConnectionInfo.ClientId,
-				SequenceNumber = Interlocked.Increment(ref this._sequenceNumber),
+				SequenceNumber = sequenceNumber,
 				DestinationGuid = destinationId,
 				Secret = HashBuilder.BuildHashForSecret(secret),
 				CallbackSecret = this.Configuration.Secret,
@@ -197,14 +197,14 @@ namespace Vellelia.CWSI.Clients.Consumer
 		/// The instrument travels as the payload. The answer comes back only as a status, with no
 		/// body.
 		/// </summary>
-		private void SendDoesCalibratorInstrumentWithResultExistRequest(System.Guid destinationId, string secret, string calibratorId, Instrument instrument)
+		private void SendDoesCalibratorInstrumentWithResultExistRequest(int sequenceNumber, System.Guid destinationId, string secret, string calibratorId, Instrument instrument)
 		{
 			var messageMetadata = new MessageMetadata
 			{
 				CalibratorId = calibratorId,
 				ClientMethod = ClientMethod.DoesCalibratorInstrumentWithResultExist,
 				SourceGuid = this.ConnectionInfo.ClientId,
-				SequenceNumber = Interlocked.Increment(ref this._sequenceNumber),
+				SequenceNumber = sequenceNumber,
 				DestinationGuid = destinationId,
 				Secret = HashBuilder.BuildHashForSecret(secret),
 				CallbackSecret = this.Configuration.Secret,
@@ -238,14 +238,14 @@ namespace Vellelia.CWSI.Clients.Consumer
 				messageMetadata.Status);
 		}
 
-		private void SendSetCalibratorDatabaseInfoRequest(System.Guid destinationId, string secret, string calibratorId, DatabaseInfo databaseInfo)
+		private void SendSetCalibratorDatabaseInfoRequest(int sequenceNumber, System.Guid destinationId, string secret, string calibratorId, DatabaseInfo databaseInfo)
 		{
 			var messageMetadata = new MessageMetadata
 			{
 				CalibratorId = calibratorId,
 				ClientMethod = ClientMethod.SetCalibratorDatabaseInfo,
 				SourceGuid = this.ConnectionInfo.ClientId,
-				SequenceNumber = Interlocked.Increment(ref this._sequenceNumber),
+				SequenceNumber = sequenceNumber,
 				DestinationGuid = destinationId,
 				Secret = HashBuilder.BuildHashForSecret(secret),
 				CallbackSecret = this.Configuration.Secret,
@@ -276,14 +276,14 @@ namespace Vellelia.CWSI.Clients.Consumer
 				messageMetadata.Status);
 		}
 
-		private void SendGetCalibratorReferenceListRequest(System.Guid destinationId, string secret, string calibratorId)
+		private void SendGetCalibratorReferenceListRequest(int sequenceNumber, System.Guid destinationId, string secret, string calibratorId)
 		{
 			var messageMetadata = new MessageMetadata
 			{
 				CalibratorId = calibratorId,
 				ClientMethod = ClientMethod.GetCalibratorReferenceList,
 				SourceGuid = this.ConnectionInfo.ClientId,
-				SequenceNumber = Interlocked.Increment(ref this._sequenceNumber),
+				SequenceNumber = sequenceNumber,
 				DestinationGuid = destinationId,
 				Secret = HashBuilder.BuildHashForSecret(secret),
 				CallbackSecret = this.Configuration.Secret,
@@ -317,7 +317,7 @@ namespace Vellelia.CWSI.Clients.Consumer
 			return new CWSIResponse<ReferenceCollection>(metadata.Status, payload);
 		}
 
-		private void SendGetCalibratorReferenceRequest(System.Guid destinationId, string secret, string calibratorId, string referenceId)
+		private void SendGetCalibratorReferenceRequest(int sequenceNumber, System.Guid destinationId, string secret, string calibratorId, string referenceId)
 		{
 			var messageMetadata = new MessageMetadata
 			{
@@ -325,7 +325,7 @@ namespace Vellelia.CWSI.Clients.Consumer
 				ReferenceId = referenceId,
 				ClientMethod = ClientMethod.GetCalibratorReference,
 				SourceGuid = this.ConnectionInfo.ClientId,
-				SequenceNumber = Interlocked.Increment(ref this._sequenceNumber),
+				SequenceNumber = sequenceNumber,
 				DestinationGuid = destinationId,
 				Secret = HashBuilder.BuildHashForSecret(secret),
 				CallbackSecret = this.Configuration.Secret,
@@ -359,14 +359,14 @@ namespace Vellelia.CWSI.Clients.Consumer
 			return new CWSIResponse<Reference>(metadata.Status, payload);
 		}
 
-		private void SendAddCalibratorReferenceRequest(System.Guid destinationId, string secret, string calibratorId, Reference reference)
+		private void SendAddCalibratorReferenceRequest(int sequenceNumber, System.Guid destinationId, string secret, string calibratorId, Reference reference)
 		{
 			var messageMetadata = new MessageMetadata
 			{
 				CalibratorId = calibratorId,
 				ClientMethod = ClientMethod.AddCalibratorReference,
 				SourceGuid = this.ConnectionInfo.ClientId,
-				SequenceNumber = Interlocked.Increment(ref this._sequenceNumber),
+				SequenceNumber = sequenceNumber,
 				DestinationGuid = destinationId,
 				Secret = HashBuilder.BuildHashForSecret(secret),
 				CallbackSecret = this.Configuration.Secret,
@@ -397,7 +397,7 @@ namespace Vellelia.CWSI.Clients.Consumer
 				messageMetadata.Status);
 		}
 
-		private void SendUpdateCalibratorReferenceRequest(System.Guid destinationId, string secret, string calibratorId, string referenceId, Reference reference)
+		private void SendUpdateCalibratorReferenceRequest(int sequenceNumber, System.Guid destinationId, string secret, string calibratorId, string referenceId, Reference reference)
 		{
 			var messageMetadata = new MessageMetadata
 			{
@@ -405,7 +405,7 @@ namespace Vellelia.CWSI.Clients.Consumer
 				ReferenceId = referenceId,
 				ClientMethod = ClientMethod.UpdateCalibratorReference,
 				SourceGuid = this.ConnectionInfo.ClientId,
-				SequenceNumber = Interlocked.Increment(ref this._sequenceNumber),
+				SequenceNumber = sequenceNumber,
 				DestinationGuid = destinationId,
 				Secret = HashBuilder.BuildHashForSecret(secret),
 				CallbackSecret = this.Configuration.Secret,
@@ -437,14 +437,14 @@ namespace Vellelia.CWSI.Clients.Consumer
 				messageMetadata.Status);
 		}
 
-		private void SendUpdateCalibratorReferenceListRequest(System.Guid destinationId, string secret, string calibratorId, ReferenceCollection referenceCollection)
+		private void SendUpdateCalibratorReferenceListRequest(int sequenceNumber, System.Guid destinationId, string secret, string calibratorId, ReferenceCollection referenceCollection)
 		{
 			var messageMetadata = new MessageMetadata
 			{
 				CalibratorId = calibratorId,
 				ClientMethod = ClientMethod.UpdateCalibratorReferenceList,
 				SourceGuid = this.ConnectionInfo.ClientId,
-				SequenceNumber = Interlocked.Increment(ref this._sequenceNumber),
+				SequenceNumber = sequenceNumber,
 				DestinationGuid = destinationId,
 				Secret = HashBuilder.BuildHashForSecret(secret),
 				CallbackSecret = this.Configuration.Secret,
@@ -476,7 +476,7 @@ namespace Vellelia.CWSI.Clients.Consumer
 				messageMetadata.Status);
 		}
 
-		private void SendDeleteCalibratorReferenceRequest(System.Guid destinationId, string secret, string calibratorId, string referenceId)
+		private void SendDeleteCalibratorReferenceRequest(int sequenceNumber, System.Guid destinationId, string secret, string calibratorId, string referenceId)
 		{
 			var messageMetadata = new MessageMetadata
 			{
@@ -484,7 +484,7 @@ namespace Vellelia.CWSI.Clients.Consumer
 				ReferenceId = referenceId,
 				ClientMethod = ClientMethod.DeleteCalibratorReference,
 				SourceGuid = this.ConnectionInfo.ClientId,
-				SequenceNumber = Interlocked.Increment(ref this._sequenceNumber),
+				SequenceNumber = sequenceNumber,
 				DestinationGuid = destinationId,
 				Secret = HashBuilder.BuildHashForSecret(secret),
 				CallbackSecret = this.Configuration.Secret,
@@ -518,14 +518,14 @@ namespace Vellelia.CWSI.Clients.Consumer
 		/// <summary>
 		/// Sent with metadata only. The calibrator id is the sole selector in the message.
 		/// </summary>
-		private void SendDeleteCalibratorReferenceListRequest(System.Guid destinationId, string secret, string calibratorId)
+		private void SendDeleteCalibratorReferenceListRequest(int sequenceNumber, System.Guid destinationId, string secret, string calibratorId)
 		{
 			var messageMetadata = new MessageMetadata
 			{
 				CalibratorId = calibratorId,
 				ClientMethod = ClientMethod.DeleteCalibratorReferenceList,
 				SourceGuid = this.ConnectionInfo.ClientId,
-				SequenceNumber = Interlocked.Increment(ref this._sequenceNumber),
+				SequenceNumber = sequenceNumber,
 				DestinationGuid = destinationId,
 				Secret = HashBuilder.BuildHashForSecret(secret),
 				CallbackSecret = this.Configuration.Secret,
@@ -580,6 +580,7 @@ namespace Vellelia.CWSI.Clients.Consumer
 				completion.TrySetCanceled();
 			});
 
+			int sequenceNumber = Interlocked.Increment(ref this._sequenceNumber);
 			try
 			{
 				// Declared null first so the lambda below can refer to itself and unsubscribe
@@ -590,7 +591,7 @@ namespace Vellelia.CWSI.Clients.Consumer
 				// call removes only its own delegate, so other pending calls keep listening.
 				handler = (sender, args) =>
                 {
-            		TaskHelper.TransferCompletion(
+            		if (args.MessageMetadata.SequenceNumber == sequenceNumber) TaskHelper.TransferCompletion(
                         completion,
                         args,
                         () => this.GetClientInfoCallback(args),
@@ -604,7 +605,7 @@ namespace Vellelia.CWSI.Clients.Consumer
 
 				// Send errors become a faulted task instead of a synchronous throw, so callers
 				// only ever need to await.
-				this.SendGetClientInfoRequest(destinationId, secret);
+				this.SendGetClientInfoRequest(sequenceNumber, destinationId, secret);
 			}
 			catch(Exception exn)
 			{
@@ -640,6 +641,7 @@ namespace Vellelia.CWSI.Clients.Consumer
 				completion.TrySetCanceled();
 			});
 
+			int sequenceNumber = Interlocked.Increment(ref this._sequenceNumber);
 			try
 			{
 				// Declared null first so the lambda can unsubscribe itself.
@@ -649,7 +651,7 @@ namespace Vellelia.CWSI.Clients.Consumer
 				// response.
 				handler = (sender, args) =>
                 {
-            		TaskHelper.TransferCompletion(
+            		if (args.MessageMetadata.SequenceNumber == sequenceNumber) TaskHelper.TransferCompletion(
                         completion,
                         args,
                         () => this.SetApiVersionCallback(args),
@@ -659,7 +661,7 @@ namespace Vellelia.CWSI.Clients.Consumer
 				// Registered before sending so that an immediate response is not missed.
 				this.SetApiVersionEventHandler += handler;
 
-				this.SendSetApiVersionRequest(destinationId, secret, apiVersionInfo);
+				this.SendSetApiVersionRequest(sequenceNumber, destinationId, secret, apiVersionInfo);
 			}
 			catch(Exception exn)
 			{

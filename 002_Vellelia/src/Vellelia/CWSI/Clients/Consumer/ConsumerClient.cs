@@ -27,6 +27,7 @@ namespace Vellelia.CWSI.Clients.Consumer
         /// <param name="calibratorId">The calibrator Id</param>
         /// <param name="instrumentId">The instrument Id</param>
         private void SendGetCalibratorInstrumentRequest(
+            int sequenceNumber,
             Guid destinationId,
             string secret,
             string calibratorId,
@@ -41,7 +42,7 @@ namespace Vellelia.CWSI.Clients.Consumer
                                    InstrumentId = instrumentId,
                                    ClientMethod = ClientMethod.GetCalibratorInstrument,
                                    SourceGuid = this.ConnectionInfo.ClientId,
-                                   SequenceNumber = Interlocked.Increment(ref this._sequenceNumber),
+                                   SequenceNumber = sequenceNumber,
                                    DestinationGuid = destinationId,
                                    Secret = HashBuilder.BuildHashForSecret(secret),
                                    CallbackSecret = this.Configuration.Secret
@@ -97,6 +98,7 @@ namespace Vellelia.CWSI.Clients.Consumer
         /// <param name="instrumentId">The instrument Id</param>
         /// <param name="instrument">The instrument</param>
         private void SendUpdateCalibratorInstrumentRequest(
+            int sequenceNumber,
             Guid destinationId,
             string secret,
             string calibratorId,
@@ -111,7 +113,7 @@ namespace Vellelia.CWSI.Clients.Consumer
                                    InstrumentId = instrumentId,
                                    ClientMethod = ClientMethod.UpdateCalibratorInstrument,
                                    SourceGuid = this.ConnectionInfo.ClientId,
-                                   SequenceNumber = Interlocked.Increment(ref this._sequenceNumber),
+                                   SequenceNumber = sequenceNumber,
                                    DestinationGuid = destinationId,
                                    Secret = HashBuilder.BuildHashForSecret(secret),
                                    CallbackSecret = this.Configuration.Secret
@@ -159,7 +161,7 @@ namespace Vellelia.CWSI.Clients.Consumer
         /// <param name="secret">The calibrator secret</param>
         /// <param name="calibratorId">The calibrator Id</param>
         /// <param name="instrumentId">The instrument Id</param>
-        private void SendDeleteCalibratorInstrumentRequest(Guid destinationId, string secret, string calibratorId, string instrumentId)
+        private void SendDeleteCalibratorInstrumentRequest(int sequenceNumber, Guid destinationId, string secret, string calibratorId, string instrumentId)
         {
             // A delete sends only ids. The instrument is identified by CalibratorId together with
             // InstrumentId.
@@ -169,7 +171,7 @@ namespace Vellelia.CWSI.Clients.Consumer
                                    InstrumentId = instrumentId,
                                    ClientMethod = ClientMethod.DeleteCalibratorInstrument,
                                    SourceGuid = this.ConnectionInfo.ClientId,
-                                   SequenceNumber = Interlocked.Increment(ref this._sequenceNumber),
+                                   SequenceNumber = sequenceNumber,
                                    DestinationGuid = destinationId,
                                    Secret = HashBuilder.BuildHashForSecret(secret),
                                    CallbackSecret = this.Configuration.Secret
@@ -215,7 +217,7 @@ namespace Vellelia.CWSI.Clients.Consumer
         /// <param name="destinationId">The calibrator GUID</param>
         /// <param name="secret">The calibrator secret</param>
         /// <param name="calibratorId">The calibrator Id</param>
-        private void SendGetCalibratorResultListRequest(Guid destinationId, string secret, string calibratorId)
+        private void SendGetCalibratorResultListRequest(int sequenceNumber, Guid destinationId, string secret, string calibratorId)
         {
             // A list request names only the calibrator; InstrumentId, ResultId and FileId stay
             // unset.
@@ -224,7 +226,7 @@ namespace Vellelia.CWSI.Clients.Consumer
                                    CalibratorId = calibratorId,
                                    ClientMethod = ClientMethod.GetCalibratorResultList,
                                    SourceGuid = this.ConnectionInfo.ClientId,
-                                   SequenceNumber = Interlocked.Increment(ref this._sequenceNumber),
+                                   SequenceNumber = sequenceNumber,
                                    DestinationGuid = destinationId,
                                    Secret = HashBuilder.BuildHashForSecret(secret),
                                    CallbackSecret = this.Configuration.Secret
@@ -274,6 +276,7 @@ namespace Vellelia.CWSI.Clients.Consumer
         /// <param name="calibratorId">The calibrator Id</param>
         /// <param name="resultId">The result Id</param>
         private void SendGetCalibratorResultRequest(
+            int sequenceNumber,
             Guid destinationId,
             string secret,
             string calibratorId,
@@ -287,7 +290,7 @@ namespace Vellelia.CWSI.Clients.Consumer
                                    ResultId = resultId,
                                    ClientMethod = ClientMethod.GetCalibratorResult,
                                    SourceGuid = this.ConnectionInfo.ClientId,
-                                   SequenceNumber = Interlocked.Increment(ref this._sequenceNumber),
+                                   SequenceNumber = sequenceNumber,
                                    DestinationGuid = destinationId,
                                    Secret = HashBuilder.BuildHashForSecret(secret),
                                    CallbackSecret = this.Configuration.Secret
@@ -337,7 +340,7 @@ namespace Vellelia.CWSI.Clients.Consumer
         /// <param name="secret">The calibrator secret</param>
         /// <param name="calibratorId">The calibrator Id</param>
         /// <param name="resultId">The result Id</param>
-        private void SendDeleteCalibratorResultRequest(Guid destinationId, string secret, string calibratorId, string resultId)
+        private void SendDeleteCalibratorResultRequest(int sequenceNumber, Guid destinationId, string secret, string calibratorId, string resultId)
         {
             // The result to delete is picked by CalibratorId together with ResultId.
             var metadata = new MessageMetadata
@@ -346,7 +349,7 @@ namespace Vellelia.CWSI.Clients.Consumer
                                    ResultId = resultId,
                                    ClientMethod = ClientMethod.DeleteCalibratorResult,
                                    SourceGuid = this.ConnectionInfo.ClientId,
-                                   SequenceNumber = Interlocked.Increment(ref this._sequenceNumber),
+                                   SequenceNumber = sequenceNumber,
                                    DestinationGuid = destinationId,
                                    Secret = HashBuilder.BuildHashForSecret(secret),
                                    CallbackSecret = this.Configuration.Secret
@@ -392,7 +395,7 @@ namespace Vellelia.CWSI.Clients.Consumer
         /// <param name="destinationId">The calibrator GUID</param>
         /// <param name="secret">The calibrator secret</param>
         /// <param name="calibratorId">The calibrator Id</param>
-        private void SendGetCalibratorDataRequest(Guid destinationId, string secret, string calibratorId)
+        private void SendGetCalibratorDataRequest(int sequenceNumber, Guid destinationId, string secret, string calibratorId)
         {
             // Calibrator data is addressed by CalibratorId alone.
             var metadata = new MessageMetadata
@@ -400,7 +403,7 @@ namespace Vellelia.CWSI.Clients.Consumer
                                    CalibratorId = calibratorId,
                                    ClientMethod = ClientMethod.GetCalibratorData,
                                    SourceGuid = this.ConnectionInfo.ClientId,
-                                   SequenceNumber = Interlocked.Increment(ref this._sequenceNumber),
+                                   SequenceNumber = sequenceNumber,
                                    DestinationGuid = destinationId,
                                    Secret = HashBuilder.BuildHashForSecret(secret),
                                    CallbackSecret = this.Configuration.Secret
@@ -449,7 +452,7 @@ namespace Vellelia.CWSI.Clients.Consumer
         /// <param name="secret">The calibrator secret</param>
         /// <param name="calibratorId">The calibrator Id</param>
         /// <param name="data">The data</param>
-        private void SendAddCalibratorDataRequest(Guid destinationId, string secret, string calibratorId, Data data)
+        private void SendAddCalibratorDataRequest(int sequenceNumber, Guid destinationId, string secret, string calibratorId, Data data)
         {
             // Add uses the same metadata as get data, and only ClientMethod tells them apart.
             var metadata = new MessageMetadata
@@ -457,7 +460,7 @@ namespace Vellelia.CWSI.Clients.Consumer
                                    CalibratorId = calibratorId,
                                    ClientMethod = ClientMethod.AddCalibratorData,
                                    SourceGuid = this.ConnectionInfo.ClientId,
-                                   SequenceNumber = Interlocked.Increment(ref this._sequenceNumber),
+                                   SequenceNumber = sequenceNumber,
                                    DestinationGuid = destinationId,
                                    Secret = HashBuilder.BuildHashForSecret(secret),
                                    CallbackSecret = this.Configuration.Secret
@@ -503,7 +506,7 @@ namespace Vellelia.CWSI.Clients.Consumer
         /// <param name="destinationId">The calibrator GUID</param>
         /// <param name="secret">The calibrator secret</param>
         /// <param name="calibratorId">The calibrator Id</param>
-        private void SendDeleteCalibratorDataRequest(Guid destinationId, string secret, string calibratorId)
+        private void SendDeleteCalibratorDataRequest(int sequenceNumber, Guid destinationId, string secret, string calibratorId)
         {
             // Deleting calibrator data is addressed by CalibratorId alone, with no item id.
             var metadata = new MessageMetadata
@@ -511,7 +514,7 @@ namespace Vellelia.CWSI.Clients.Consumer
                                    CalibratorId = calibratorId,
                                    ClientMethod = ClientMethod.DeleteCalibratorData,
                                    SourceGuid = this.ConnectionInfo.ClientId,
-                                   SequenceNumber = Interlocked.Increment(ref this._sequenceNumber),
+                                   SequenceNumber = sequenceNumber,
                                    DestinationGuid = destinationId,
                                    Secret = HashBuilder.BuildHashForSecret(secret),
                                    CallbackSecret = this.Configuration.Secret
@@ -557,7 +560,7 @@ namespace Vellelia.CWSI.Clients.Consumer
         /// <param name="destinationId">The calibrator GUID</param>
         /// <param name="secret">The calibrator secret</param>
         /// <param name="calibratorId">The calibrator Id</param>
-        private void SendGetCalibratorFileListRequest(Guid destinationId, string secret, string calibratorId)
+        private void SendGetCalibratorFileListRequest(int sequenceNumber, Guid destinationId, string secret, string calibratorId)
         {
             // The file list is addressed by CalibratorId alone; FileId stays unset.
             var metadata = new MessageMetadata
@@ -565,7 +568,7 @@ namespace Vellelia.CWSI.Clients.Consumer
                                    CalibratorId = calibratorId,
                                    ClientMethod = ClientMethod.GetCalibratorFileList,
                                    SourceGuid = this.ConnectionInfo.ClientId,
-                                   SequenceNumber = Interlocked.Increment(ref this._sequenceNumber),
+                                   SequenceNumber = sequenceNumber,
                                    DestinationGuid = destinationId,
                                    Secret = HashBuilder.BuildHashForSecret(secret),
                                    CallbackSecret = this.Configuration.Secret
@@ -614,7 +617,7 @@ namespace Vellelia.CWSI.Clients.Consumer
         /// <param name="secret">The calibrator secret</param>
         /// <param name="calibratorId">The calibrator Id</param>
         /// <param name="fileId">The file ID</param>
-        private void SendGetCalibratorFileRequest(Guid destinationId, string secret, string calibratorId, string fileId)
+        private void SendGetCalibratorFileRequest(int sequenceNumber, Guid destinationId, string secret, string calibratorId, string fileId)
         {
             // FileId selects the file, and InstrumentId and ResultId stay unset.
             var metadata = new MessageMetadata
@@ -623,7 +626,7 @@ namespace Vellelia.CWSI.Clients.Consumer
                                    FileId = fileId,
                                    ClientMethod = ClientMethod.GetCalibratorFile,
                                    SourceGuid = this.ConnectionInfo.ClientId,
-                                   SequenceNumber = Interlocked.Increment(ref this._sequenceNumber),
+                                   SequenceNumber = sequenceNumber,
                                    DestinationGuid = destinationId,
                                    Secret = HashBuilder.BuildHashForSecret(secret),
                                    CallbackSecret = this.Configuration.Secret
@@ -672,7 +675,7 @@ namespace Vellelia.CWSI.Clients.Consumer
         /// <param name="secret">The calibrator secret</param>
         /// <param name="calibratorId">The calibrator Id</param>
         /// <param name="file">The file</param>
-        private void SendAddCalibratorFileRequest(Guid destinationId, string secret, string calibratorId, File file)
+        private void SendAddCalibratorFileRequest(int sequenceNumber, Guid destinationId, string secret, string calibratorId, File file)
         {
             // No FileId is set, because the file being added travels in the payload instead.
             var metadata = new MessageMetadata
@@ -680,7 +683,7 @@ namespace Vellelia.CWSI.Clients.Consumer
                                    CalibratorId = calibratorId,
                                    ClientMethod = ClientMethod.AddCalibratorFile,
                                    SourceGuid = this.ConnectionInfo.ClientId,
-                                   SequenceNumber = Interlocked.Increment(ref this._sequenceNumber),
+                                   SequenceNumber = sequenceNumber,
                                    DestinationGuid = destinationId,
                                    Secret = HashBuilder.BuildHashForSecret(secret),
                                    CallbackSecret = this.Configuration.Secret
@@ -732,7 +735,7 @@ namespace Vellelia.CWSI.Clients.Consumer
         /// <param name="secret">The calibrator secret</param>
         /// <param name="calibratorId">The calibrator Id</param>
         /// <param name="fileId">The file ID</param>
-        private void SendDeleteCalibratorFileRequest(Guid destinationId, string secret, string calibratorId, string fileId)
+        private void SendDeleteCalibratorFileRequest(int sequenceNumber, Guid destinationId, string secret, string calibratorId, string fileId)
         {
             // The file to delete is picked by CalibratorId together with FileId.
             var metadata = new MessageMetadata
@@ -741,7 +744,7 @@ namespace Vellelia.CWSI.Clients.Consumer
                                    FileId = fileId,
                                    ClientMethod = ClientMethod.DeleteCalibratorFile,
                                    SourceGuid = this.ConnectionInfo.ClientId,
-                                   SequenceNumber = Interlocked.Increment(ref this._sequenceNumber),
+                                   SequenceNumber = sequenceNumber,
                                    DestinationGuid = destinationId,
                                    Secret = HashBuilder.BuildHashForSecret(secret),
                                    CallbackSecret = this.Configuration.Secret
@@ -789,7 +792,7 @@ namespace Vellelia.CWSI.Clients.Consumer
         /// <param name="secret">The calibrator secret</param>
         /// <param name="calibratorId">The calibrator Id</param>
         /// <param name="instrument">The instrument</param>
-        private void SendDoesCalibratorInstrumentExistRequest(Guid destinationId, string secret, string calibratorId, Instrument instrument)
+        private void SendDoesCalibratorInstrumentExistRequest(int sequenceNumber, Guid destinationId, string secret, string calibratorId, Instrument instrument)
         {
             // No InstrumentId is set; the instrument to match is sent whole in the payload
             // instead.
@@ -798,7 +801,7 @@ namespace Vellelia.CWSI.Clients.Consumer
                                    CalibratorId = calibratorId,
                                    ClientMethod = ClientMethod.DoesCalibratorInstrumentExist,
                                    SourceGuid = this.ConnectionInfo.ClientId,
-                                   SequenceNumber = Interlocked.Increment(ref this._sequenceNumber),
+                                   SequenceNumber = sequenceNumber,
                                    DestinationGuid = destinationId,
                                    Secret = HashBuilder.BuildHashForSecret(secret),
                                    CallbackSecret = this.Configuration.Secret
@@ -850,7 +853,7 @@ namespace Vellelia.CWSI.Clients.Consumer
         /// <param name="destinationId">The calibrator GUID</param>
         /// <param name="secret">The calibrator secret</param>
         /// <param name="calibratorId">The calibrator Id</param>
-        private void SendRefreshCalibratorInstrumentListRequest(Guid destinationId, string secret, string calibratorId)
+        private void SendRefreshCalibratorInstrumentListRequest(int sequenceNumber, Guid destinationId, string secret, string calibratorId)
         {
             // A refresh is addressed by CalibratorId alone and carries no instrument ids.
             var metadata = new MessageMetadata
@@ -858,7 +861,7 @@ namespace Vellelia.CWSI.Clients.Consumer
                                    CalibratorId = calibratorId,
                                    ClientMethod = ClientMethod.RefreshCalibratorInstrumentList,
                                    SourceGuid = this.ConnectionInfo.ClientId,
-                                   SequenceNumber = Interlocked.Increment(ref this._sequenceNumber),
+                                   SequenceNumber = sequenceNumber,
                                    DestinationGuid = destinationId,
                                    Secret = HashBuilder.BuildHashForSecret(secret),
                                    CallbackSecret = this.Configuration.Secret
@@ -905,7 +908,7 @@ namespace Vellelia.CWSI.Clients.Consumer
         /// <param name="destinationId">The calibrator GUID</param>
         /// <param name="secret">The calibrator secret</param>
         /// <param name="calibratorId">The calibrator Id</param>
-        private void SendGetCalibratorUserListRequest(Guid destinationId, string secret, string calibratorId)
+        private void SendGetCalibratorUserListRequest(int sequenceNumber, Guid destinationId, string secret, string calibratorId)
         {
             // The user list is addressed by CalibratorId alone.
             var metadata = new MessageMetadata
@@ -913,7 +916,7 @@ namespace Vellelia.CWSI.Clients.Consumer
                                    CalibratorId = calibratorId,
                                    ClientMethod = ClientMethod.GetCalibratorUserList,
                                    SourceGuid = this.ConnectionInfo.ClientId,
-                                   SequenceNumber = Interlocked.Increment(ref this._sequenceNumber),
+                                   SequenceNumber = sequenceNumber,
                                    DestinationGuid = destinationId,
                                    Secret = HashBuilder.BuildHashForSecret(secret),
                                    CallbackSecret = this.Configuration.Secret
