@@ -198,7 +198,7 @@ namespace WelmeRex
 			}
 			catch (System.Exception)
 			{
-				return instruFunc;
+				throw;
 			}
 			finally
 			{

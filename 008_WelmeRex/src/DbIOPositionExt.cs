@@ -235,7 +235,7 @@ namespace WelmeRex
             }
             catch (Exception)
             {
-                return instruFunc;
+                throw;
             }
             finally
             {
