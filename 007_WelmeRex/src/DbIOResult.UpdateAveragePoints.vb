@@ -206,11 +206,12 @@ Partial Public Class DbIOResult
             If resetPoint.ModuleUncertainty Is Nothing Then resetPoint.ModuleUncertainty = New System.Collections.Generic.List(Of Value)
             resetPoint.ModuleUncertainty.Add(resetModuleUncertainty)
           End If
-          ' The reset uncertainty uses calnResult.InputUncertainty, the same term as the set side.
+          ' The reset uncertainty uses calnResult.OutputUncertainty, the same term as the reset
+          ' expanded uncertainty below, where the set side uses InputUncertainty.
           resetPoint.Uncertainty = eventResult.InstruFunction.ErrCalculation.Uncertainty(True, _
                                                                                         resetPoint.ModuleUncertainty, _
                                                                                         New Value(Double.NaN, Value.UseAwayFromZeroRounding), _
-                                                                                        calnResult.InputUncertainty, _
+                                                                                        calnResult.OutputUncertainty, _
                                                                                         resetPoint.ReadingStatus, _
                                                                                         eventResult.RoundAwayFromZero)
 
