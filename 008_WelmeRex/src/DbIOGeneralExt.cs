@@ -669,11 +669,17 @@ namespace WelmeRex
 
 				StringBuilder strSQL = new StringBuilder();
 				strSQL.Length = 0;
-				strSQL.Append("SELECT MAX(CODE) AS CODE FROM DBLOG");
+				strSQL.Append("SELECT MAX(CODE) AS CODE FROM DBLOG WHERE (PERSONID = ? OR PERSONID IS NULL AND ? IS NULL) AND (OBJECTREF = ? OR OBJECTREF IS NULL AND ? IS NULL)");
 				OleDbCommand selectCommand = new OleDbCommand(strSQL.ToString(), (OleDbConnection)connection, (OleDbTransaction)transaction);
+				selectCommand.Parameters.Add("PERSONID", OleDbType.VarWChar, 20).Value = this.cmdInsertATRow.Parameters["PERSONID"].Value;
+				selectCommand.Parameters.Add("PERSONIDNULL", OleDbType.VarWChar, 20).Value = this.cmdInsertATRow.Parameters["PERSONID"].Value;
+				selectCommand.Parameters.Add("OBJECTREF", OleDbType.VarWChar, 254).Value = this.cmdInsertATRow.Parameters["OBJECTREF"].Value;
+				selectCommand.Parameters.Add("OBJECTREFNULL", OleDbType.VarWChar, 254).Value = this.cmdInsertATRow.Parameters["OBJECTREF"].Value;
 				selectCommand.CommandTimeout = 120;
-				// The returned ATCode is the highest CODE in DBLOG after the insert. It stays 0 if
-				// the result is missing or not numeric, or if any step throws.
+				// The returned ATCode is the highest CODE in DBLOG among the rows of this row's user
+				// and object, as just inserted, so an audit row that another session adds meanwhile
+				// for another user or object is not taken. It stays 0 if the result is missing or
+				// not numeric, or if any step throws.
 				object lastIndex = selectCommand.ExecuteScalar();
 				selectCommand.Dispose();
 				if (lastIndex != null && Information.IsNumeric(lastIndex))
