@@ -937,9 +937,15 @@ Public Class DbhAuditTrail
                     End If
                 End Try
                 ' Read on the same connection and transaction right after the insert, so the new
-                ' row is visible. The value becomes _LastLogRowsAdded, which callers use as the
-                ' new row's Code.
-                Dim result As Object = New OleDb.OleDbCommand("SELECT MAX(CODE) AS CODE FROM DBLOG", DbConnection, DbTransaction).ExecuteScalar()
+                ' row is visible, among the rows of this row's user and object, so that a row another
+                ' session adds meanwhile for another user or object is not taken. The value becomes
+                ' _LastLogRowsAdded, which callers use as the new row's Code.
+                Dim cmdLastCode As New OleDb.OleDbCommand("SELECT MAX(CODE) AS CODE FROM DBLOG WHERE (PERSONID = ? OR PERSONID IS NULL AND ? IS NULL) AND (OBJECTREF = ? OR OBJECTREF IS NULL AND ? IS NULL)", DbConnection, DbTransaction)
+                cmdLastCode.Parameters.Add("PERSONID", OleDb.OleDbType.VarWChar, 20).Value = cmdAddLogRow.Parameters("PERSONID").Value
+                cmdLastCode.Parameters.Add("PERSONIDNULL", OleDb.OleDbType.VarWChar, 20).Value = cmdAddLogRow.Parameters("PERSONID").Value
+                cmdLastCode.Parameters.Add("OBJECTREF", OleDb.OleDbType.VarWChar, 254).Value = cmdAddLogRow.Parameters("OBJECTREF").Value
+                cmdLastCode.Parameters.Add("OBJECTREFNULL", OleDb.OleDbType.VarWChar, 254).Value = cmdAddLogRow.Parameters("OBJECTREF").Value
+                Dim result As Object = cmdLastCode.ExecuteScalar()
 
                 If Not result Is Nothing AndAlso Not result Is DBNull.Value AndAlso IsNumeric(result) Then
                     Me._LastLogRowsAdded = CType(result, Integer)
