@@ -97,8 +97,8 @@ Public Class FilterListCalls
 
             Dim lastAddedId As Integer = 0
             ' This runs inside the same transaction, so the FILTER row inserted above is visible
-            ' to the MAX(CODE) query.
-            lastAddedId = getLastAddedFilterItem(myCon, myTrans)
+            ' to the MAX(CODE) query, which counts only the filters of this name.
+            lastAddedId = getLastAddedFilterItem(myCon, myTrans, sFilterName)
 
             Dim sqlQuerySB As New StringBuilder
             ' The FILTERQUERY row needs the new FILTER code, so this insert has to come after the
@@ -244,9 +244,15 @@ Public Class FilterListCalls
     '/// even when different connections are used for data insertion.
     '/// @@ IDENTITY returns the value of the last inserted ID in 
     '/// the current connection
-    Friend Shared Function getLastAddedFilterItem(ByVal dbCon As OleDbConnection, ByVal dbTrans As OleDbTransaction) As Integer
+    Friend Shared Function getLastAddedFilterItem(ByVal dbCon As OleDbConnection, ByVal dbTrans As OleDbTransaction, Optional ByVal filterName As String = Nothing) As Integer
         Dim dbCmd As IDbCommand
         dbCmd = New OleDbCommand("SELECT MAX(CODE) AS CODE FROM FILTER", dbCon, dbTrans)
+        ' With a filter name, only the filters of that name count, so a filter that another
+        ' session adds meanwhile under another name is not taken.
+        If filterName IsNot Nothing Then
+            dbCmd.CommandText &= " WHERE FILTERNAME = ?"
+            dbCmd.Parameters.Add(New OleDbParameter("FILTERNAME", filterName))
+        End If
 
         Dim value As Object = dbCmd.ExecuteScalar
         ' Returns 0 when FILTER is empty, because MAX then yields DBNull.
