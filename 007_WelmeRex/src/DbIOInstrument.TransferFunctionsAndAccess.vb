@@ -414,7 +414,10 @@ Partial Public Class DbIOInstrument
                 Console.WriteLine("No record affected by function SaveUserDefinedUnit()")
             End If
 
-            DBCommand = New OleDbCommand("SELECT MAX (CODE) AS CODE FROM SENSORTYPE", CType(connection, OleDbConnection), CType(transaction, OleDbTransaction))
+            ' The new code is read back among the Callendar-Van Dusen sensor types of this name, so
+            ' a sensor type that another session adds meanwhile is not taken.
+            DBCommand = New OleDbCommand("SELECT MAX (CODE) AS CODE FROM SENSORTYPE WHERE VALUE = ? AND SENSORFAMILYCODE = -4", CType(connection, OleDbConnection), CType(transaction, OleDbTransaction))
+            DBCommand.Parameters.Add(New OleDbParameter("VALUE", Sensor.Name))
             Dim scalar As Object = DBCommand.ExecuteScalar
             Dim iSensorCode As Integer
             If Not scalar Is Nothing AndAlso Not scalar Is DBNull.Value AndAlso IsNumeric(scalar) Then

@@ -517,12 +517,14 @@ Partial Public Class DbhFunction
                 Console.WriteLine("No record affected by function SaveUserDefinedUnit()")
             End If
 
-            ' The new row's code is taken as the highest CODE in SENSORTYPE, read on the same
-            ' connection and transaction as the insert. If nothing numeric comes back, returnCode
-            ' stays 0 and the SYSTEMCODE update below targets CODE 0.
+            ' The new row's code is taken as the highest CODE among the Callendar-Van Dusen sensor
+            ' types of this name, read on the same connection and transaction as the insert, so a
+            ' sensor type that another session adds meanwhile is not taken. If nothing numeric
+            ' comes back, returnCode stays 0 and the SYSTEMCODE update below targets CODE 0.
             dbCmd.Dispose()
-            dbCmd = New OleDbCommand("SELECT MAX (CODE) AS CODE FROM SENSORTYPE", dataConnection.DbConnection, _
+            dbCmd = New OleDbCommand("SELECT MAX (CODE) AS CODE FROM SENSORTYPE WHERE VALUE = ? AND SENSORFAMILYCODE = -4", dataConnection.DbConnection, _
                                      dataConnection.DbTransaction)
+            dbCmd.Parameters.Add(New OleDbParameter("VALUE", Sensor.Name))
             Dim o As Object
             Dim returnCode As Integer
             o = dbCmd.ExecuteScalar()
