@@ -1103,11 +1103,11 @@ Partial Public Class InstrumentServices
                     End If
 
                     ' Second transaction of the add path, for the result only. The result
-                    ' signature is verified whenever results exist, while it is stored only when
-                    ' electronic signatures are on.
+                    ' signature is verified and stored only when electronic signatures are on
+                    ' and results exist.
                     _session.BeginTransaction(Session.Islationlevel.ReadCommitted)
                     'Electronic Signature 
-                    If eventResult.Repeats.Count > 0 Then
+                    If _session.AppSettings.AuditTrail.ElectronicSignature AndAlso eventResult.Repeats.Count > 0 Then
                         PosDevAppSignature = _session.ElectronicSignatureServices.VerifySignature(BxConst.ApproveTypes.ElectronicSignature, BxConst.QSignatureTargets.EVENTCODE, DateTimeHandler.ShowDateTimeWithUTCOffset(eventResult.Time, eventResult.CalibrationTimeUTCOffsetIncludingDayLightSaving, _session.AppSettings.GeneralSettings.ShowUTCOffset, eventResult.ShowDateOnly))
                     End If
 
