@@ -359,10 +359,12 @@ Partial Public Class DbIOInstrument
                     SetCallendarVanDusenParameters(False, DBCommand, Sensor)
                     DBCommand.ExecuteNonQuery()
 
-                    ' The new code is read back as the highest CODE in the table, on the same
-                    ' connection and transaction as the insert. If the query yields nothing
-                    ' numeric, the code stays 0, and 0 is written and returned.
-                    DBCommand = New OleDbCommand("SELECT MAX (CODE) AS CODE FROM SENSORTYPE", CType(connection, OleDbConnection), CType(transaction, OleDbTransaction))
+                    ' The new code is read back as the highest CODE among the Callendar-Van Dusen
+                    ' sensor types of this name, on the same connection and transaction as the
+                    ' insert, so a sensor type that another session adds meanwhile is not taken. If
+                    ' the query yields nothing numeric, the code stays 0, and 0 is written and returned.
+                    DBCommand = New OleDbCommand("SELECT MAX (CODE) AS CODE FROM SENSORTYPE WHERE VALUE = ? AND SENSORFAMILYCODE = -4", CType(connection, OleDbConnection), CType(transaction, OleDbTransaction))
+                    DBCommand.Parameters.Add(New OleDbParameter("VALUE", Sensor.Name))
                     Dim scalar As Object = DBCommand.ExecuteScalar
                     Dim iSensorCode As Integer
                     If Not scalar Is Nothing AndAlso Not scalar Is DBNull.Value AndAlso IsNumeric(scalar) Then
