@@ -130,15 +130,16 @@ namespace ValtaRa
                             if (spec_sensor.RJ != null)
                             {
                                 // When the spec names a junction, the reading's junction must use
-                                // the same mode. A reading TC without RJ would throw here.
-                                if (spec_sensor.RJ.Mode != rdng_sensor.RJ.Mode)
+                                // the same mode. A reading TC without RJ does not match it.
+                                if (rdng_sensor.RJ == null || spec_sensor.RJ.Mode != rdng_sensor.RJ.Mode)
                                     continue;
 
                                 if (spec_sensor.RJ is ExternalRJ)
                                 {
                                     if (((ExternalRJ)spec_sensor.RJ).Sensor != null)
                                     {
-                                        if (((ExternalRJ)spec_sensor.RJ).Sensor.Type != 
+                                        if (((ExternalRJ)rdng_sensor.RJ).Sensor == null ||
+                                            ((ExternalRJ)spec_sensor.RJ).Sensor.Type != 
                                             ((ExternalRJ)rdng_sensor.RJ).Sensor.Type)
                                             continue;
 

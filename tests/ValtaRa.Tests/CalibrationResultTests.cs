@@ -319,6 +319,37 @@ namespace ValtaRa.Tests
         }
 
         [Fact]
+        public void ThermocoupleReadingWithoutJunctionDetailTakesTheSpecThatNamesNone()
+        {
+            // A K thermocouple read without a reference junction, then with an external junction
+            // whose sensor is not given.
+            var reading = new IOBlockTemperature(1, new Range(Unit.C, V(0, 2), V(400, 2)));
+            reading.DataIOMethod = IOMethods.MEASURED;
+            var sensor = new SensorTC((int)Sensors.TC_K);
+            reading.TempSensor = sensor;
+            Func<RefJunction, TemperatureModuleSpecs> spec = rj =>
+            {
+                var s = new TemperatureModuleSpecs(new UncertaintySpecs(), new SensorTC((int)Sensors.TC_K) { RJ = rj }, WireCounts.UNDEFINED);
+                s.Range = new Range(Unit.C, V(-200, 2), V(800, 2));
+                s.DataIOMethod = IOMethods.MEASURED;
+                return s;
+            };
+            TemperatureModuleSpecs manualSpec = spec(new ManualRJ()), plainSpec = spec(null);
+            var specs = new ModuleSpecsList();
+            specs.Add(manualSpec);
+            specs.Add(plainSpec);
+            Assert.Same(plainSpec, specs.GetSpecs(new QuantityValue(Unit.C, V(100, 2)), reading, DateTime.Today, DateTime.Today));
+
+            sensor.RJ = new ExternalRJ();
+            TemperatureModuleSpecs pt100Spec = spec(new ExternalRJ { Sensor = new SensorRTD((int)Sensors.RTD_PT100_385) });
+            TemperatureModuleSpecs externalSpec = spec(new ExternalRJ());
+            specs = new ModuleSpecsList();
+            specs.Add(pt100Spec);
+            specs.Add(externalSpec);
+            Assert.Same(externalSpec, specs.GetSpecs(new QuantityValue(Unit.C, V(100, 2)), reading, DateTime.Today, DateTime.Today));
+        }
+
+        [Fact]
         public void NickelIronRtdGivesItsResistanceRatio()
         {
             // NiFe 527: R(100 C) / R0 = 1.527; R0 = 908.4 ohm.
