@@ -98,11 +98,15 @@ namespace ValtaRa
         {
             base.ReadValues(xmlRd);
 
-            // calnInterval is null after the XmlTextReader constructor, so this setter throws
-            // whenever the attribute is present.
-            if (xmlRd.GetAttribute("CalibrationInterval") != null)
+            // The interval is rebuilt as in CalnIntrvlFixed: CalibrationInterval is written in
+            // the display unit, so it is read in IntervalUnit from the _lastCalnDate just loaded.
+            if (xmlRd.GetAttribute("CalibrationInterval") != null &&
+                xmlRd.GetAttribute("IntervalUnit") != null)
             {
-                CalibrationInterval = XmlConvert.ToInt32(xmlRd.GetAttribute("CalibrationInterval"));
+                calnInterval = new TimeInterval(
+                    XmlConvert.ToInt32(xmlRd.GetAttribute("CalibrationInterval")),
+                    (Units)CFHelpers.ParseEnum(typeof(Units), xmlRd.GetAttribute("IntervalUnit")),
+                    this._lastCalnDate);
             }
         }
 

@@ -203,6 +203,22 @@ namespace ValtaRa.Tests
         }
 
         [Fact]
+        public void NoneIntervalReadBackFromXmlKeepsItsLengthInItsUnit()
+        {
+            var list = new CalnProcsList();
+            CalnProcedure procedure = Scale().CalnProcedure;
+            procedure.CalnIntrvl = new CalnIntrvlNone(new DateTime(2024, 1, 31), 12, (int)Units.MONTH);
+            list.Add(procedure);
+
+            CalnIntrvl read = ((CalnProcedure)Assert.Single(CalnProcsList.CreateNewFromXml(list.GetXml()))).CalnIntrvl;
+
+            Assert.IsType<CalnIntrvlNone>(read);
+            Assert.Equal(Units.MONTH, read.IntervalUnit);
+            Assert.Equal(12, read.DispValue);
+            Assert.Equal(366, read.CalibrationInterval);
+        }
+
+        [Fact]
         public void FixedCalibrationIntervalSetInDays()
         {
             var lastCalibration = new DateTime(2024, 1, 31);
