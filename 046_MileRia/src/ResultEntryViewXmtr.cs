@@ -709,12 +709,17 @@ namespace MileRia
                                                     // DataIOMethod temporarily set to Undefined, for the
                                                     // three IO methods listed, when the first lookup
                                                     // gives an illegal value. The original method is
-                                                    // restored straight after. If the retry throws, the
-                                                    // catch below runs before the restore, so the
-                                                    // function keeps Undefined.
+                                                    // restored straight after, also when the retry
+                                                    // throws.
                                                     repeatBar1.EventResult.InstruFunction.Input.DataIOMethod = Constants.IOMethods.UNDEFINED;
-                                                    uncertValue = module.GetUncertaintyValue(repeatBar1.EventResult.InstruFunction.Input, new QuantityValue(repeatBar1.EventResult.InstruFunction.Input.Unit, point.InputVar.Value), _handler.EnvConditionsView.InCalibratorTemperature, _handler.EnvConditionsView.RjTemperature, DateTime.Now, DateTime.Now ).GetNewUnit( repeatBar1.EventResult.InstruFunction.Input.Unit ).Value;
-                                                    repeatBar1.EventResult.InstruFunction.Input.DataIOMethod = defIOMethod;
+                                                    try
+                                                    {
+                                                        uncertValue = module.GetUncertaintyValue(repeatBar1.EventResult.InstruFunction.Input, new QuantityValue(repeatBar1.EventResult.InstruFunction.Input.Unit, point.InputVar.Value), _handler.EnvConditionsView.InCalibratorTemperature, _handler.EnvConditionsView.RjTemperature, DateTime.Now, DateTime.Now ).GetNewUnit( repeatBar1.EventResult.InstruFunction.Input.Unit ).Value;
+                                                    }
+                                                    finally
+                                                    {
+                                                        repeatBar1.EventResult.InstruFunction.Input.DataIOMethod = defIOMethod;
+                                                    }
                                                 }
                                             }
 											if (!uncertValue.IsIllegalValue && !excludeUncert) 							
@@ -930,11 +935,17 @@ namespace MileRia
                                             {
                                                 // Output retry: this is reached only when the method
                                                 // is Calibrator20mA, so restoring that constant puts
-                                                // back the original value. If the retry throws, the
-                                                // restore is skipped.
+                                                // back the original value, also when the retry
+                                                // throws.
                                                 repeatBar1.EventResult.InstruFunction.Output.DataIOMethod = Constants.IOMethods.UNDEFINED;
-                                                uncertValue = module.GetUncertaintyValue(repeatBar1.EventResult.InstruFunction.Output, new QuantityValue(repeatBar1.EventResult.InstruFunction.Output.Unit, point.OutputVar.Value), _handler.EnvConditionsView.OutCalibratorTemperature, _handler.EnvConditionsView.RjTemperature, DateTime.Now, DateTime.Now ).GetNewUnit( repeatBar1.EventResult.InstruFunction.Output.Unit ).Value;
-                                                repeatBar1.EventResult.InstruFunction.Output.DataIOMethod = Constants.IOMethods.Calibrator20mA;
+                                                try
+                                                {
+                                                    uncertValue = module.GetUncertaintyValue(repeatBar1.EventResult.InstruFunction.Output, new QuantityValue(repeatBar1.EventResult.InstruFunction.Output.Unit, point.OutputVar.Value), _handler.EnvConditionsView.OutCalibratorTemperature, _handler.EnvConditionsView.RjTemperature, DateTime.Now, DateTime.Now ).GetNewUnit( repeatBar1.EventResult.InstruFunction.Output.Unit ).Value;
+                                                }
+                                                finally
+                                                {
+                                                    repeatBar1.EventResult.InstruFunction.Output.DataIOMethod = Constants.IOMethods.Calibrator20mA;
+                                                }
                                             }
 
 											if (!uncertValue.IsIllegalValue && !excludeUncert) 							

@@ -250,6 +250,44 @@ namespace ManualEntry.Tests
             }
         }
 
+        [Fact]
+        public void InputIOMethodIsKeptWhenTheRetriedModuleUncertaintyThrows()
+        {
+            // A K thermocouple read as EMF; the module's only spec is for an undefined IO method,
+            // and the module is not connected to its calibrator, so the retried lookup throws.
+            CalnProcedureXmtr procedure = Transmitter();
+            var input = (IOBlockTemperature)procedure.InstruFunction.Input;
+            input.TempSensor = new SensorTC((int)Constants.Sensors.TC_K);
+            input.DataIOMethod = Constants.IOMethods.BmxCbxEmfReadMv;
+            var spec = new TemperatureModuleSpecs(new UncertaintySpecs(), new SensorTC((int)Constants.Sensors.TC_K), Constants.WireCounts.UNDEFINED);
+            spec.Range = new Range(Unit.C, V(-200, 2), V(800, 2));
+            var module = new MeasModule { SerialNbr = "2002" };
+            module.Model.Model = "TC-R";
+            module.Specs.Add(spec);
+            var calibrator = new Calibrator { Model = "MC6", SerialNbr = "1001" };
+            calibrator.IOModules.Add(module);
+            var calibrators = new CalibratorList();
+            calibrators.Add(calibrator);
+
+            var func = new ValleRo.RenleRo.PosFunc("TT-101", 5, true) { CanBeCalibrated = true, NamePrefix = "TT-101" };
+            using (var form = Open(func, procedure))
+            {
+                var view = Find<ResultEntryViewXmtr>(form);
+                typeof(ResultEntryViewBase).GetField("_calibratorList", BindingFlags.Instance | BindingFlags.NonPublic).SetValue(view, calibrators);
+                var handler = Field<Handler>(view, "_handler");
+                var temperatureUnit = Field<ComboBox>(handler.EnvConditionsView, "cboTemperatureUnit");
+                temperatureUnit.Items.Add(Unit.C);
+                temperatureUnit.SelectedIndex = 0;
+                var point = (ResultPointXmtr)handler.CurrentCalnResult.ResultPoints[1];
+                point.InputVar.CalibratorID = new System.Collections.Generic.List<CalibratorID> { calibrator.GetCalibratorID() };
+                point.InputVar.ModuleID = new System.Collections.Generic.List<ModuleID> { module.GetModuleID() };
+
+                Enter(Field<GridControl>(view, "gridControl1"), Field<Column>(view, "inputColumn"), 1, "50.00");
+
+                Assert.Equal(Constants.IOMethods.BmxCbxEmfReadMv, input.DataIOMethod);
+            }
+        }
+
         static int jobRuns;
         static void CountRun(frmWait sender, object args) { jobRuns++; }
 
