@@ -245,7 +245,7 @@ namespace MileRia {
             try {
                 if((txtEnvTemp.Text == null) || (txtEnvTemp.Text.Length < 1)) {
                     // All temperatures take the unit selected in the shared temperature combo box
-                    // at save time, not the unit they were loaded with.
+                    // at save time; loading a run selects the run's unit there.
                     repeatResult.EnviTemp = new QuantityValue((MeasUnit)cboTemperatureUnit.SelectedItem, new Value(Double.NaN, Value.UseAwayFromZeroRounding));
                 } else {
                     repeatResult.EnviTemp = new QuantityValue((MeasUnit)cboTemperatureUnit.SelectedItem, new Value(txtEnvTemp.Text, Value.UseAwayFromZeroRounding));
@@ -386,9 +386,11 @@ namespace MileRia {
             txtNote.Text = repeatResult.CalNote;
 
             // A null quantity clears the text box, so no value from the previously shown run
-            // stays on screen.
+            // stays on screen. The unit combos show the units the run was stored with (all its
+            // temperatures share one), so saving it again keeps them.
             if(repeatResult.EnviTemp != null) {
                 txtEnvTemp.Text = repeatResult.EnviTemp.Value.ToString();
+                cboTemperatureUnit.SelectedItem = repeatResult.EnviTemp.Unit;
             } else {
                 txtEnvTemp.Text = "";
             }
@@ -401,6 +403,7 @@ namespace MileRia {
 
             if(repeatResult.EnviPressure != null) {
                 txtEnvPress.Text = repeatResult.EnviPressure.Value.ToString();
+                cboPresUnit.SelectedItem = repeatResult.EnviPressure.Unit;
             } else {
                 txtEnvPress.Text = "";
             }

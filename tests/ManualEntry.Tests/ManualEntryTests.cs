@@ -288,6 +288,33 @@ namespace ManualEntry.Tests
             }
         }
 
+        [Fact]
+        public void ConditionsOfARunAreSavedAgainInTheUnitsTheyWereStoredIn()
+        {
+            CalnProcedureXmtr procedure = Transmitter();
+            CalnRepeatResult run = new EventResult(procedure).CreateRepeatResult();
+            run.EnviTemp = new QuantityValue(Unit.F, V(68, 1));
+            run.EnviPressure = new QuantityValue(Unit.bar, V(1.013, 3));
+            using (var view = new EnvConditionsView())
+            {
+                // Filled as the instrument services fill them, with C and kPa selected.
+                var temperatureUnit = Field<ComboBox>(view, "cboTemperatureUnit");
+                temperatureUnit.Items.AddRange(new object[] { Unit.C, Unit.F });
+                temperatureUnit.SelectedIndex = 0;
+                var pressureUnit = Field<ComboBox>(view, "cboPresUnit");
+                pressureUnit.Items.AddRange(new object[] { Unit.kPa, Unit.bar });
+                pressureUnit.SelectedIndex = 0;
+                const BindingFlags flags = BindingFlags.Instance | BindingFlags.NonPublic;
+
+                typeof(EnvConditionsView).GetMethod("UpdateUIWithCalnRepeatData", flags).Invoke(view, new object[] { run, procedure.InstruFunction });
+                typeof(EnvConditionsView).GetMethod("FillCalnResultWithDataFromUI", flags).Invoke(view, new object[] { run });
+
+                Assert.Equal(Unit.F, run.EnviTemp.Unit);
+                Assert.Equal(68, run.EnviTemp.Value.RawReading);
+                Assert.Equal(Unit.bar, run.EnviPressure.Unit);
+            }
+        }
+
         static int jobRuns;
         static void CountRun(frmWait sender, object args) { jobRuns++; }
 
