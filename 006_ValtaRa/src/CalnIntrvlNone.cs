@@ -46,8 +46,6 @@ namespace ValtaRa
             }
             set
             {
-                // This throws NullReferenceException when calnInterval
-                // has not been created.
                 this.calnInterval.Value = TimeSpan.FromDays(value);
             }
         }
