@@ -29,6 +29,8 @@ Public Class frmOptions
         MyClass.New()
 
         Me.m_Options = options
+        ' A single page's own item, taken before items 7 to 9 may be removed below.
+        Dim pageItem As ListViewItem = If(nSetting = Settings.ALL, Nothing, Me.BxListViewOptions.Items(nSetting))
 
         'Begin edit
         Try
@@ -133,7 +135,7 @@ Public Class frmOptions
 
             ' In single-page mode, selecting the item still raises SelectedIndexChanged, which
             ' builds and shows that page's view.
-            Me.BxListViewOptions.Items(nSetting).Selected = True
+            pageItem.Selected = True
         End If
 
     End Sub
@@ -246,14 +248,15 @@ Public Class frmOptions
 
                 Case Settings.MOBILESECURITY
                     If m_Options.OptionMobileSecurityPlus Then
+                        ' The checkbox on the general settings view, or the stored setting where
+                        ' that view was never opened (a single-page dialog).
+                        Dim mobileSecurityPlus As Boolean = If(optGeneralSettingsView Is Nothing, Talbedex.Session.AppSettings.GeneralSettings.MobileSecurityPlus, optGeneralSettingsView.chkMobileSecurityPlus.Checked)
                         If optMobileSecurityView Is Nothing Then
-                            ' This reads the checkbox on the general settings view, so that view
-                            ' is expected to exist already. The page is read-only unless Mobile
-                            ' Security Plus is checked there.
-                            optMobileSecurityView = New DataForm.OptMobileSecurityView(bReadOnly Or Not optGeneralSettingsView.chkMobileSecurityPlus.Checked)
+                            ' The page is read-only unless Mobile Security Plus is checked.
+                            optMobileSecurityView = New DataForm.OptMobileSecurityView(bReadOnly Or Not mobileSecurityPlus)
                             ShowView(optMobileSecurityView)
                             If Not bReadOnly AndAlso _
-                            optGeneralSettingsView.chkMobileSecurityPlus.Checked AndAlso _
+                            mobileSecurityPlus AndAlso _
                             Talbedex.Session.ActionAllowed(-1055) Then
                                 optMobileSecurityView.BeginEdit()
                             End If
@@ -261,7 +264,7 @@ Public Class frmOptions
 
                         ' This runs on every visit, so toggling Mobile Security Plus on the
                         ' general page takes effect when the user returns here.
-                        optMobileSecurityView.ControlSetting(Not optGeneralSettingsView.chkMobileSecurityPlus.Checked)
+                        optMobileSecurityView.ControlSetting(Not mobileSecurityPlus)
 
                         optMobileSecurityView.BringToFront()
                     End If
@@ -277,8 +280,8 @@ Public Class frmOptions
                         End If
 
                         ' Mobile security counts as in effect only when the option is on and it is
-                        ' checked on the general page.
-                        optChangeManagementView.MobileSecurity(m_Options.OptionMobileSecurityPlus AndAlso optGeneralSettingsView.chkMobileSecurityPlus.Checked)
+                        ' checked on the general page (stored, where that page was never opened).
+                        optChangeManagementView.MobileSecurity(m_Options.OptionMobileSecurityPlus AndAlso If(optGeneralSettingsView Is Nothing, Talbedex.Session.AppSettings.GeneralSettings.MobileSecurityPlus, optGeneralSettingsView.chkMobileSecurityPlus.Checked))
 
                         optChangeManagementView.BringToFront()
                     End If

@@ -42,6 +42,8 @@ Public Module ChildProgram
                 DeletePlantNode()
             Case "options"
                 OptionsWithoutRights()
+            Case "optionpages"
+                OptionPages()
         End Select
         closer.Dispose()
         ' The session's keep-alive thread runs until a logout stops it: end the process here.
@@ -245,6 +247,44 @@ Public Module ChildProgram
         Dim options As VeltaRia.TOptions = Talbedex.Session.GetSAMModuleOptions
         Dim window As New frmOptions(Settings.ALL, options)
         Run("close options", Sub() window.Menu.MenuItems(0).MenuItems(0).PerformClick())
+    End Sub
+
+    ''' <summary>A prefix that skips the method: no settings rows, no table, no tree.</summary>
+    Private Function Skip() As Boolean
+        Return False
+    End Function
+
+    ''' <summary>The session's settings as a database without settings rows gives them: all defaults.</summary>
+    Private Sub DefaultSettings(ByVal harmony As HarmonyLib.Harmony)
+        harmony.Patch(HarmonyLib.AccessTools.Method(GetType(BrideLia.Config), "LoadGlobalData"), New HarmonyLib.HarmonyMethod(GetType(ChildProgram), "Skip"))
+        GetType(BrideLia.Session).GetField("_appSettings", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(Talbedex.Session, New BrideLia.AppSettings(CType(Talbedex.Session, BrideLia.Session)))
+    End Sub
+
+    Private Function NoRows(ByRef __result As Base()) As Boolean
+        __result = New Base() {}
+        Return False
+    End Function
+
+    ''' <summary>
+    ''' The options window opened on one page, for the pages behind the key's options (the
+    ''' evaluation key has Change Management and Mobile Security Plus, not LDAP): writes the view
+    ''' shown. The stored settings and the unit list, read from the database, are given here.
+    ''' </summary>
+    Private Sub OptionPages()
+        Dim harmony As New HarmonyLib.Harmony("OptionsTests")
+        harmony.Patch(GetType(BrideLia.Session).GetMethod("ActionAllowed", New Type() {GetType(Integer)}), New HarmonyLib.HarmonyMethod(GetType(ChildProgram), "NoRight"))
+        harmony.Patch(GetType(BrideLia.DataAware.UnitList).GetMethod("GetObjects"), New HarmonyLib.HarmonyMethod(GetType(ChildProgram), "NoRows"))
+        LogIn()
+        DefaultSettings(harmony)
+        Talbedex.Session.AppSettings.GeneralSettings.MobileSecurityPlus = True
+        For Each page As Settings In New Settings() {Settings.MOBILESECURITY, Settings.CHANGEMANAGEMENT}
+            Run("options page " & page.ToString(), Sub()
+                                                       Dim window As New frmOptions(page, Talbedex.Session.GetSAMModuleOptions)
+                                                       ' The list raises its selection when its handle is made, as when the window is shown.
+                                                       Dim list As IntPtr = window.Controls.Find("BxListViewOptions", True).Single().Handle
+                                                       Console.WriteLine("View=" & window.Controls.Find("panContainer", True).Single().Controls(0).GetType().Name)
+                                                   End Sub)
+        Next
     End Sub
 
 End Module

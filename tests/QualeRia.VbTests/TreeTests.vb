@@ -6,7 +6,7 @@
 Public Class TreeTests
 
     ''' <summary>The child's output from the line "Job=job" up to the next job.</summary>
-    Private Shared Function JobOutput(ByVal lines As String(), ByVal job As String) As String
+    Friend Shared Function JobOutput(ByVal lines As String(), ByVal job As String) As String
         Return String.Join(vbLf, lines.SkipWhile(Function(l) l <> "Job=" & job).Skip(1).TakeWhile(Function(l) Not l.StartsWith("Job=")))
     End Function
 
