@@ -44,6 +44,8 @@ Public Module ChildProgram
                 OptionsWithoutRights()
             Case "optionpages"
                 OptionPages()
+            Case "deleteposition"
+                DeletePosition()
         End Select
         closer.Dispose()
         ' The session's keep-alive thread runs until a logout stops it: end the process here.
@@ -285,6 +287,49 @@ Public Module ChildProgram
                                                        Console.WriteLine("View=" & window.Controls.Find("panContainer", True).Single().Controls(0).GetType().Name)
                                                    End Sub)
         Next
+    End Sub
+
+    Private Function TwoDevices(ByRef __result As ArrayList) As Boolean
+        __result = New ArrayList From {5, 6}
+        Return False
+    End Function
+
+    ''' <summary>Every signature is given but device 5's.</summary>
+    Private Function SignAllButDevice5(ByVal signatureParent As BxConst.QSignatureTargets, ByVal dbCode As Integer, ByRef __result As Boolean) As Boolean
+        Console.WriteLine("Signature=" & signatureParent.ToString() & " " & dbCode)
+        __result = Not (signatureParent = BxConst.QSignatureTargets.DEVCODE AndAlso dbCode = 5)
+        Return False
+    End Function
+
+    Private Function PositionDeleted() As Boolean
+        Console.WriteLine("PositionDeleted")
+        Return False
+    End Function
+
+    ''' <summary>
+    ''' Deletes a position with two devices (Yes To All) under electronic signatures, where the
+    ''' first device's signature is refused. The database calls are answered here.
+    ''' </summary>
+    Private Sub DeletePosition()
+        Dim harmony As New HarmonyLib.Harmony("PosViewTests")
+        harmony.Patch(GetType(BrideLia.Session).GetMethod("ActionAllowed", New Type() {GetType(Integer)}), New HarmonyLib.HarmonyMethod(GetType(ChildProgram), "ActionAllowed"))
+        harmony.Patch(GetType(BrideLia.DataAware.PosViewData).GetMethod("GetDeviceCodesToSign"), New HarmonyLib.HarmonyMethod(GetType(ChildProgram), "TwoDevices"))
+        harmony.Patch(GetType(BrideLia.DataAware.PosViewData).GetMethod("Delete"), New HarmonyLib.HarmonyMethod(GetType(ChildProgram), "PositionDeleted"))
+        harmony.Patch(GetType(Talbedex).GetMethod("SaveElectronicSignature", New Type() {GetType(BxConst.QSignatureTargets), GetType(Integer), GetType(Integer)}), New HarmonyLib.HarmonyMethod(GetType(ChildProgram), "SignAllButDevice5"))
+        ' The view's position table (Mono's OleDb) and the plant tree of its plant dialog are not made.
+        harmony.Patch(GetType(FensaVik.dalPosition).GetConstructor(Type.EmptyTypes), New HarmonyLib.HarmonyMethod(GetType(ChildProgram), "Skip"))
+        harmony.Patch(GetType(EllaLinTreeView).GetMethod("BxUpdateFromSource", New Type() {GetType(Boolean)}), New HarmonyLib.HarmonyMethod(GetType(ChildProgram), "Skip"))
+        harmony.Patch(GetType(BrideLia.DataAware.SignatureList).GetMethod("GetObjects"), New HarmonyLib.HarmonyMethod(GetType(ChildProgram), "NoRows"))
+        LogIn()
+        DefaultSettings(harmony)
+        Dim view As New DataForm.PosView()
+        view.BxDataSource.RenleRo = New Pos("PT-101", 7)
+        Talbedex.Session.AppSettings.AuditTrail.ElectronicSignature = True
+        Dim host As New Form With {.Tag = "host"}
+        host.Controls.Add(view)
+        host.Show()
+        answer = DialogResult.OK
+        Run("delete position", AddressOf view.Delete)
     End Sub
 
 End Module

@@ -554,9 +554,9 @@ Partial Public Class PosView
                 If Talbedex.Session.AppSettings.AuditTrail.ElectronicSignature AndAlso delDevices Then
                     'get the device codes which need a signature due to device delete
                     For Each dev As Integer In lstDev
-                        ' bSave is overwritten on each pass, so only the last device's result
-                        ' decides whether the delete runs.
-                        bSave = Talbedex.SaveElectronicSignature(QSignatureTargets.DEVCODE, dev, 0)
+                        ' Every device must be signed: once one signature fails, no more are
+                        ' asked for and the delete does not run.
+                        bSave = bSave AndAlso Talbedex.SaveElectronicSignature(QSignatureTargets.DEVCODE, dev, 0)
                     Next
                 End If
 
