@@ -61,6 +61,10 @@ namespace Vellelia.CWSI.Clients.ClientBase
         /// </summary>
         private int _reconnectAttempts;
         private readonly Timer _reconnectTimer;
+        /// <summary>
+        /// Numbers the client-list requests. The server's reply carries the number back.
+        /// </summary>
+        private int _sequenceNumber;
 
         /// <summary>
         ///     This function routes messages received from the CWSI Server to the appropriate event handler
@@ -73,8 +77,9 @@ namespace Vellelia.CWSI.Clients.ClientBase
         /// <summary>
         ///     Sends a GetClients request to the server to fetch a list of all the connected clients
         /// </summary>
+        /// <param name="sequenceNumber">The request's number, carried back by the reply</param>
         /// <param name="clientListRequest">These are the filtering parameters</param>
-        private void SendGetServerClientListRequest(ClientListRequest clientListRequest)
+        private void SendGetServerClientListRequest(int sequenceNumber, ClientListRequest clientListRequest)
         {
             // ConnectionInfo must be set, either supplied or received in a connect response.
             // Otherwise reading ClientId throws, and GetServerClientListAsync returns a faulted
@@ -82,6 +87,7 @@ namespace Vellelia.CWSI.Clients.ClientBase
             var messageMetadata = new MessageMetadata
             {
                 ServerMethod = ServerMethod.GetServerClientList,
+                SequenceNumber = sequenceNumber,
                 SourceGuid = ConnectionInfo.ClientId,
                 DestinationGuid = Guid.Empty
             };
@@ -148,7 +154,9 @@ namespace Vellelia.CWSI.Clients.ClientBase
             cancellationToken.Register(() => { taskSource.TrySetCanceled(); });
 
             // The handler is registered before the request is sent, so a quick response cannot
-            // arrive before anyone listens.
+            // arrive before anyone listens. It takes only the reply that carries this request's
+            // number, and leaves the others to the requests still waiting for theirs.
+            int sequenceNumber = Interlocked.Increment(ref _sequenceNumber);
             try
             {
                 //Create the event handler (this will be called when the server sends the response and de-registers itself)
@@ -158,7 +166,7 @@ namespace Vellelia.CWSI.Clients.ClientBase
                 handler =
                     (sender, args) =>
                     {
-                        TaskHelper.TransferCompletion(
+                        if (args.MessageMetadata.SequenceNumber == sequenceNumber) TaskHelper.TransferCompletion(
                             taskSource,
                             args,
                             () =>
@@ -172,7 +180,7 @@ namespace Vellelia.CWSI.Clients.ClientBase
                 GetServerClientListEventHandler += handler;
 
                 //Send the request to the server
-                SendGetServerClientListRequest(clientListRequest);
+                SendGetServerClientListRequest(sequenceNumber, clientListRequest);
             }
             catch (Exception e)
             {

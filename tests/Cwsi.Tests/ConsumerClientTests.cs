@@ -98,6 +98,12 @@ namespace Cwsi.Tests
                     Assert.Equal(HttpStatusCode.Ok, info.Status.Code);
                     Assert.Equal(calibratorId, info.DtoResult.CalibratorId);
 
+                    // The same for two client lists asked for with different filters.
+                    var calibrators = client.GetServerClientListAsync(new ClientListRequest { ClientType = ClientType.Calibrator });
+                    var consumers = client.GetServerClientListAsync(new ClientListRequest { ClientType = ClientType.Elvilix });
+                    Assert.Equal(server.Device.ClientId, Assert.Single(Wait(calibrators).Clients).ClientId);
+                    Assert.Equal(client.ConnectionInfo.ClientId, Assert.Single(Wait(consumers).Clients).ClientId);
+
                     client.Shutdown();
                 }
             }
