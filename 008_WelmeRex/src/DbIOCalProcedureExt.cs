@@ -325,7 +325,7 @@ namespace WelmeRex
 				// Get the last calibration time (if any)
 				OleDbParameterCollection cmdPars = this.cmdGetLastCalnTime.Parameters;
 				// FUNCCODE is looked up by name just after this call, so it must still be in the
-				// collection. A missing name throws, and the catch below handles it.
+				// collection. A missing name throws to the caller.
 				Helpers.ClearParameters(ref cmdPars);
 
 				this.cmdGetLastCalnTime.Connection = connection as OleDbConnection;
@@ -405,11 +405,10 @@ namespace WelmeRex
 			}
 			catch
 			{
-				// Any exception in the active path lands here, including failures while loading
-				// points, check lists or documents. With notActive it then tries the non-active
-				// query, so a load error can return an inactive procedure.
-				if (notActive) return GetNonActiveProcedureData(instruFunc, notActive, connection, transaction);
-				else return null;
+				// Any exception in the active path, including failures while loading points,
+				// check lists or documents, reaches the caller, and no inactive procedure is
+				// returned in its place.
+				throw;
 			}
 		}
 
@@ -489,9 +488,8 @@ namespace WelmeRex
 				}
 				catch
 				{
-					// Every failure returns null, so callers cannot tell a missing procedure from
-					// an error.
-					return null;
+					// Every failure reaches the caller, so it is not taken for a missing procedure.
+					throw;
 				}
 			}
 			else
@@ -890,8 +888,7 @@ namespace WelmeRex
 			}
 			catch
 			{
-				// GetProcedureData already catches its own errors, so this mainly covers
-				// SetTransaction.
+				// Any failure, in SetTransaction or while reading the procedure, returns null.
 				return null;
 			}
 			finally

@@ -75,5 +75,36 @@ namespace WelmeRex.Tests
                 harmony.UnpatchAll("InstrumentReadErrorTests");
             }
         }
+
+        private static bool ProcedureRowFails() { throw new InvalidOperationException("procedure row read failed"); }
+
+        /// <summary>
+        /// A failure while the active procedure is read reaches the caller, not null or the
+        /// function's inactive procedure in its place.
+        /// </summary>
+        [Fact]
+        public void FailedProcedureReadReachesTheCaller()
+        {
+            var harmony = new Harmony("InstrumentReadErrorTests.Procedure");
+            harmony.Patch(AccessTools.Method(typeof(DbIOCalProcedureExt), "GetProcedureBaseData"), new HarmonyMethod(typeof(InstrumentReadErrorTests), "ProcedureRowFails"));
+            try
+            {
+                var lastCalibration = new DataTable();
+                lastCalibration.Columns.Add("LASTCALNTIME", typeof(object));
+                lastCalibration.Rows.Add(DBNull.Value);
+                using (new OleDbStandIn(lastCalibration))
+                {
+                    var io = (DbIOCalProcedureExt)FormatterServices.GetUninitializedObject(typeof(DbIOCalProcedureExt));
+                    GC.SuppressFinalize(io);
+                    foreach (string command in new[] { "cmdGetLastCalnTime", "cmdSelectProcedure" })
+                        typeof(DbIOCalProcedureExt).GetField(command, BindingFlags.Instance | BindingFlags.NonPublic).SetValue(io, OleDbStandIn.Command());
+                    Assert.Throws<InvalidOperationException>(() => io.GetProcedureData(new PelbeRia(), true, null, null));
+                }
+            }
+            finally
+            {
+                harmony.UnpatchAll("InstrumentReadErrorTests.Procedure");
+            }
+        }
     }
 }
